@@ -1,0 +1,117 @@
+using System;
+
+using Math = System.Math;
+
+internal static class CastConversionFunctions
+{
+	internal static void ConvertCasts(ref string line, ref bool changed)
+	{
+		if (line.IndexOf('(') == -1)
+		{
+			return;
+		}
+		if (line.IndexOf('<') == -1)
+		{
+			return;
+		}
+		int intSearchStartingIdx = - 1;
+		int intStartingStaticCastIdx = - 1;
+		int intStartingSafeCastIdx = - 1;
+		int intStartingDynamicCastIdx = - 1;
+		
+		while ((intStartingStaticCastIdx = _g1152._g1207(line, "static_cast<", intSearchStartingIdx + 1, false, true)) > - 1 || ((intStartingSafeCastIdx = _g1152._g1207(line, "safe_cast<", intSearchStartingIdx + 1, false, true)) > - 1 || ((intStartingDynamicCastIdx = _g1152._g1207(line, "dynamic_cast<", intSearchStartingIdx + 1, false, true)) > - 1)))
+		{
+			if (intStartingStaticCastIdx > - 1)
+			{
+				intSearchStartingIdx = intStartingStaticCastIdx;
+			}
+			else if (intStartingSafeCastIdx > - 1)
+			{
+				intSearchStartingIdx = intStartingSafeCastIdx;
+			}
+			else if (intStartingDynamicCastIdx > - 1)
+			{
+				intSearchStartingIdx = intStartingDynamicCastIdx;
+			}
+			else
+			{
+				break;
+			} //end if
+			//don't handle double casts
+			if (intSearchStartingIdx == 0 || (_g1152._g1237(line, intSearchStartingIdx - 1) != '('))
+			{
+				int intStartingTemplateBracketIdx = line.IndexOf('<', intSearchStartingIdx);
+				int intEndingTemplateBracketIdx = _g1152._g1253(line, intStartingTemplateBracketIdx);
+				if (intEndingTemplateBracketIdx > - 1 && (_g1152._g1235(line, intEndingTemplateBracketIdx + 1) == '('))
+				{ //find the end of the parentheses
+					int intStartingBracketIdx = line.IndexOf('(', intEndingTemplateBracketIdx + 1);
+					int intEndingBracketIdx = _g1152._g1216(line, intStartingBracketIdx, _g1151.Round);
+					if (intEndingBracketIdx > - 1)
+					{
+						int intCurrPos = intEndingBracketIdx + 1;
+						if (intCurrPos < line.Length)
+						{
+							if ((_g1152._g1235(line, intCurrPos) == '.') || line.Substring(intCurrPos).StartsWith("->"))
+							{ //wrap the cast expression in parentheses before a member access
+								line = line.Insert(intCurrPos, ")");
+								line = line.Insert(intSearchStartingIdx, "(");
+								intSearchStartingIdx++;
+							} //end if
+						} //end if
+					} //end if
+				} //end if
+			} //end if
+		}
+		intSearchStartingIdx = - 1;
+		while ((intStartingStaticCastIdx = _g1152._g1207(line, "(static_cast<", intSearchStartingIdx + 1, false, true)) > - 1 || ((intStartingSafeCastIdx = _g1152._g1207(line, "(safe_cast<", intSearchStartingIdx + 1, false, true)) > - 1 || ((intStartingDynamicCastIdx = _g1152._g1207(line, "(dynamic_cast<", intSearchStartingIdx + 1, false, true)) > - 1)))
+		{
+			if (intStartingStaticCastIdx > - 1)
+			{
+				intSearchStartingIdx = intStartingStaticCastIdx;
+			}
+			else if (intStartingSafeCastIdx > - 1)
+			{
+				intSearchStartingIdx = intStartingSafeCastIdx;
+			}
+			else if (intStartingDynamicCastIdx > - 1)
+			{
+				intSearchStartingIdx = intStartingDynamicCastIdx;
+			}
+			else
+			{
+				break;
+			} //end if
+			int intEndingExpressionCastingBracketIdx = _g1152._g1216(line, intSearchStartingIdx, _g1151.Round);
+			if (intEndingExpressionCastingBracketIdx == - 1)
+			{
+				return;
+			} //end if
+			int intEndingExpressionBracketIdx = intEndingExpressionCastingBracketIdx + 1;
+			bool blnMemberAccessFound = (_g1152._g1235(line, intEndingExpressionBracketIdx) == '.');
+			if (!blnMemberAccessFound && line.Substring(intEndingExpressionBracketIdx).StartsWith("->"))
+			{
+				_g1152._g1195(ref line, intEndingExpressionBracketIdx, "->".Length, ".");
+				blnMemberAccessFound = true;
+			} //end if
+			
+			int intStartingTemplateBracketIdx = line.IndexOf('<', intSearchStartingIdx);
+			string strInBetweenText = _g1152._g1248(line, intStartingTemplateBracketIdx, _g1151.Angle).Trim();
+			bool blnIsPointer = strInBetweenText.EndsWith("*");
+			bool blnIsZCHandle = strInBetweenText.EndsWith("^");
+			
+			strInBetweenText = strInBetweenText.TrimEnd('^', '*', '&', ' ');
+			if (strInBetweenText.Length == 0)
+			{
+				return;
+			} //end if
+			string strPointedType, strPointedNamespace, strPointedVariable;
+			_g1407._g1469(strInBetweenText, out strPointedType, out strPointedNamespace, out strPointedVariable);
+			_g1639 objInfo = new _g1639(strPointedType, false, blnIsPointer, blnIsZCHandle, _g174.ClassicType, false, strPointedNamespace, strPointedVariable, false, 0, - 1, false);
+			if (objInfo._g327 || objInfo._g328)
+			{
+				objInfo._g1694(ref line, "", ref intSearchStartingIdx, ref intEndingExpressionBracketIdx, ref changed, false, true);
+			} //end if
+			objInfo._g1694(ref line, "", ref intSearchStartingIdx, ref intEndingExpressionBracketIdx, ref changed, false, false);
+		}
+	}
+}

@@ -1,0 +1,842 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+
+using Math = System.Math;
+
+internal static class CompilationUnitManager
+{
+	private static List<string> _lstRegisteredNames = new List<string>();
+	private static List<string> _lstValueStructNames = new List<string>();
+	private static List<string> _lstInterfaceNames = new List<string>();
+	
+	private static Dictionary<string, List<string>> _dctDirectiveFiles = new Dictionary<string, List<string>>();
+	private static Dictionary<string, List<_g303>> _dctIndexers = new Dictionary<string, List<_g303>>();
+	private static Dictionary<string, _g313> _dctStructures = new Dictionary<string, _g313>();
+	private static Dictionary<string, List<string>> _dctStructureNames = new Dictionary<string, List<string>>();
+	private static Dictionary<string, bool> _dctTypeExistsCache = new Dictionary<string, bool>();
+	
+	private static Dictionary<string, _g313> _dctStructureInfoCache = new Dictionary<string, _g313>();
+	private static Dictionary<string, bool> _dctValueTypeCache = new Dictionary<string, bool>();
+	private static Dictionary<string, bool> _dctAbstractCache = new Dictionary<string, bool>();
+	
+	private static Dictionary<string, bool> _dctPureInterfaceCache = new Dictionary<string, bool>();
+	private static Dictionary<string, int> _dctAttributeCountCache = new Dictionary<string, int>();
+	private static Dictionary<string, _g174> _dctTypeKindCache = new Dictionary<string, _g174>();
+	internal static void Reset()
+	{
+		//most things are kept
+		//except structs with operators
+		_lstRegisteredNames.Clear();
+		_lstValueStructNames.Clear();
+		_lstInterfaceNames.Clear();
+		
+		_dctDirectiveFiles.Clear();
+		_dctStructures.Clear();
+		_dctStructureNames.Clear();
+		_dctIndexers.Clear();
+	} //end sub
+	internal static void ResetCaches()
+	{
+		_dctStructureInfoCache.Clear();
+		_dctTypeExistsCache.Clear();
+		_dctValueTypeCache.Clear();
+		_dctAttributeCountCache.Clear();
+		_dctTypeKindCache.Clear();
+		_dctAbstractCache.Clear();
+		_dctPureInterfaceCache.Clear();
+	} //end sub
+	internal static string IndexerName
+	{
+		get
+		{
+			return "Item";
+		}
+	}
+	internal static void AddIndexer(string line, string typeName)
+	{
+		int intEndingSquaredBracketIdx = line.LastIndexOf(']');
+		if (intEndingSquaredBracketIdx > -1)
+		{
+			string strFunctionName = _g176._g237(line);
+			if (strFunctionName.Length > 0)
+			{
+				int intStartingSquaredBracketIdx = _g1152._g1217(line, intEndingSquaredBracketIdx, _g1151.Square);
+				if (intStartingSquaredBracketIdx > -1)
+				{
+					string strParameters = _g1152._g1248(line, intStartingSquaredBracketIdx, intEndingSquaredBracketIdx).Trim();
+					if (strParameters.Length > 0)
+					{
+						int intNParameters = _g1152._g1205(strParameters, ',').Length;
+						if (intNParameters > 0)
+						{
+							string strFunctionNameUsed;
+							if (strFunctionName == _g1560._g1573)
+							{
+								strFunctionNameUsed = IndexerName;
+							}
+							else
+							{
+								strFunctionNameUsed = strFunctionName;
+							}
+							int intStartingIdxFunctionName = _g1152._g1209(line, strFunctionName, 0, false, true);
+							if (intStartingIdxFunctionName > -1)
+							{
+								string strDefinitionPrefix = _g176._g186(line, intStartingIdxFunctionName);
+								RegisterIndexer(typeName, intNParameters, strFunctionNameUsed, strDefinitionPrefix);
+							}
+						} //end if
+					} //end if
+				} //end if
+			} //end if
+		} //end if
+	} //end sub
+	internal static void AddDefaultIndexer(string line, string typeName, int startIdx)
+	{
+		int intEndingSquaredBracketIdx = line.IndexOf(']', startIdx);
+		if (intEndingSquaredBracketIdx + 1 < line.Length && _g1152._g1235(line, intEndingSquaredBracketIdx + 1) == '(')
+		{
+			int intStartingBracketIdx = line.IndexOf('(', intEndingSquaredBracketIdx + 1);
+			int intEndingBracketIdx = _g1152._g1216(line, intStartingBracketIdx, _g1151.Round);
+			if (intEndingBracketIdx > -1)
+			{
+				string strParameters = _g1152._g1248(line, intStartingBracketIdx, intEndingBracketIdx).Trim();
+				if (strParameters.Length > 0)
+				{
+					int intNParameters = _g1152._g1205(strParameters, ',').Length;
+					if (intNParameters > 0)
+					{
+						string strDefinitionPrefix = _g176._g186(line, startIdx);
+						RegisterIndexer(typeName, intNParameters, IndexerName, strDefinitionPrefix);
+					} //end if
+				} //end if
+			} //end if
+		} //end if
+	} //end sub
+	private static void RegisterIndexer(string typeName, int parameterCount, string indexerName, string definitionPrefix)
+	{
+		if (! _dctIndexers.ContainsKey(typeName))
+		{
+			_dctIndexers.Add(typeName, new List<_g303>());
+		}
+		_dctIndexers[typeName].Add(new _g303(indexerName, parameterCount, definitionPrefix));
+	}
+	internal static bool HasIndexer(string typeName)
+	{
+		if (_g1350._g1374(typeName))
+		{
+			return false;
+		} //end if
+		_g399._g447(ref typeName);
+		return _dctIndexers.ContainsKey(_g1152._g1244(typeName));
+	}
+	internal static List<_g303> GetIndexers(string typeName)
+	{
+		_g399._g447(ref typeName);
+		string strInsideText = _g1152._g1244(typeName);
+		if (_dctIndexers.ContainsKey(strInsideText))
+		{
+			return _dctIndexers[strInsideText];
+		} //end if
+		return null;
+	}
+	internal static void AddDirective(string line)
+	{
+		string strPath = _g1031._g1056();
+		if (strPath.Length > 0)
+		{
+			//take off ending end-of-statement character
+			string strDirectiveName;
+			strDirectiveName = _g1152._g1245(line.TrimEnd(';', ' '));
+			if (strDirectiveName.Length > 0)
+			{
+				if (! _dctDirectiveFiles.ContainsKey(strDirectiveName))
+				{
+					_dctDirectiveFiles.Add(strDirectiveName, new List<string>());
+				}
+				if (! _dctDirectiveFiles[strDirectiveName].Contains(strPath))
+				{
+					_dctDirectiveFiles[strDirectiveName].Add(strPath);
+				}
+			} //end if
+		} //end if
+	} //end sub
+	
+	internal static void AddIncludingFile(string fileName, string includedSource)
+	{
+		foreach (string strDirective in _dctDirectiveFiles.Keys)
+		{
+			foreach (string strInclSource in _dctDirectiveFiles[strDirective])
+			{
+				if (strInclSource == includedSource)
+				{
+					if (! _dctDirectiveFiles[strDirective].Contains(fileName))
+					{
+						_dctDirectiveFiles[strDirective].Add(fileName);
+					}
+					return;
+				} //end if
+			}
+		}
+	} //end sub
+	internal static List<string> GetDirectiveFiles(string directiveName)
+	{
+		if (_dctDirectiveFiles.ContainsKey(directiveName))
+		{
+			return _dctDirectiveFiles[directiveName];
+		} //end if
+		return null;
+	}
+	internal static List<string> ValueStructNames
+	{
+		get
+		{
+			return _lstValueStructNames;
+		}
+	}
+	internal static void AddStructure(string name, string fullName, string aliasDefinition, _g174 kind, List<string> baseTypes, string context)
+	{
+		//If the type already exists, then only update the underlying type
+		if (_dctStructures.ContainsKey(fullName))
+		{
+			if (_dctStructures[fullName]._g322 == null)
+			{
+				_dctStructures[fullName]._g322 = baseTypes;
+			} //end if
+		}
+		else
+		{
+			_dctStructures.Add(fullName, new _g313(name, kind, baseTypes, _g1031._g1047));
+			if (! _dctStructureNames.ContainsKey(name))
+			{
+				_dctStructureNames.Add(name, new List<string>());
+			}
+			_dctStructureNames[name].Add(fullName);
+		} //end if
+		
+		//Add to aliasnames
+		if (aliasDefinition.Length > 0)
+		{
+			string strBaseType = GetBaseTypeName(aliasDefinition);
+			_dctStructures[fullName]._g315 = new _g1399(_g1152._g1244(aliasDefinition), aliasDefinition, strBaseType, context);
+		} //end if
+	} //end sub
+	internal static Dictionary<string, _g313> Structures
+	{
+		get
+		{
+			return _dctStructures;
+		}
+	}
+	internal static bool TypeExists(string typeName)
+	{
+		if (_dctTypeExistsCache.ContainsKey(typeName))
+		{
+			return _dctTypeExistsCache[typeName];
+		} //end if
+		bool blnFound = _g1271._g348(typeName, _dctStructureNames);
+		if (blnFound)
+		{
+			_dctTypeExistsCache.Add(typeName, true);
+		} //end if
+		return blnFound;
+	} //end function
+	internal static bool IsFunctionPointerType(string typeName)
+	{
+		_g313 objInfo = _g1271._g1283(typeName, _dctStructures, _dctStructureNames);
+		return objInfo != null && objInfo._g316 == _g174.FunctionPointerType;
+	}
+	
+	private static _g313 GetStructureInfo(string typeName)
+	{
+		if (_dctStructureInfoCache.ContainsKey(typeName))
+		{
+			return _dctStructureInfoCache[typeName];
+		} //end if
+		_g313 objInfo = _g1271._g1283(typeName, _dctStructures, _dctStructureNames);
+		if (objInfo != null)
+		{
+			_dctStructureInfoCache.Add(typeName, objInfo);
+		} //end if
+		return objInfo;
+	}
+	
+	internal static void AddStructureVariable(string line)
+	{
+		string strCurrStructure = _g1031._g1062;
+		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
+		{
+			string strVariableType = _g176._g237(line);
+			_dctStructures[strCurrStructure]._g333(strVariableType, line, false);
+		} //end if
+	} //end sub
+	internal static void MergeInterfaceMembers(string interfaceName, string structName)
+	{
+		if (_dctStructures.ContainsKey(interfaceName) && _dctStructures.ContainsKey(structName))
+		{
+			_g313 objInterface = _dctStructures[interfaceName];
+			_g313 objObjectStruct = _dctStructures[structName];
+			bool blnAlReadyInserted0, blnAlreadyInserted1;
+			//can't replace interface names since they already are
+			foreach (string strMemberName0 in objInterface._g321.Keys)
+			{
+				if (objObjectStruct._g320.ContainsKey(strMemberName0))
+				{
+					foreach (_g309 objInterfaceMember in objInterface._g321[strMemberName0])
+					{
+						blnAlReadyInserted0 = false;
+						foreach (_g309 objStructMember in objObjectStruct._g320[strMemberName0])
+						{
+							if (_g908._g958(objInterfaceMember._g311, objStructMember._g311))
+							{
+								blnAlReadyInserted0 = true;
+								break;
+							} //end if
+						}
+						if (! blnAlReadyInserted0)
+						{
+							if (! objObjectStruct._g321.ContainsKey(strMemberName0))
+							{
+								objObjectStruct._g321.Add(strMemberName0, new List<_g309>());
+							} //end if
+							objObjectStruct._g321[strMemberName0].Add(new _g309(strMemberName0, objInterfaceMember._g311));
+						}
+					}
+				}
+				else
+				{
+					if (! objObjectStruct._g321.ContainsKey(strMemberName0))
+					{
+						objObjectStruct._g321.Add(strMemberName0, new List<_g309>());
+					} //end if
+					foreach (_g309 objInterfaceMember in objInterface._g321[strMemberName0])
+					{
+						objObjectStruct._g321[strMemberName0].Add(new _g309(strMemberName0, objInterfaceMember._g311));
+					}
+				} //end if
+			}
+			foreach (string strMemberName1 in objInterface._g320.Keys)
+			{
+				if (objObjectStruct._g320.ContainsKey(strMemberName1))
+				{
+					foreach (_g309 objInterfaceMember in objInterface._g320[strMemberName1])
+					{
+						blnAlreadyInserted1 = false;
+						foreach (_g309 objStructMember in objObjectStruct._g320[strMemberName1])
+						{
+							if (_g908._g958(objInterfaceMember._g311, objStructMember._g311))
+							{
+								blnAlreadyInserted1 = true;
+								break;
+							} //end if
+						}
+						if (! blnAlreadyInserted1)
+						{
+							if (! objObjectStruct._g320.ContainsKey(strMemberName1))
+							{
+								objObjectStruct._g320.Add(strMemberName1, new List<_g309>());
+							} //end if
+							objObjectStruct._g320[strMemberName1].Add(new _g309(strMemberName1, objInterfaceMember._g311));
+						}
+					}
+				}
+				else
+				{
+					if (! objObjectStruct._g320.ContainsKey(strMemberName1))
+					{
+						objObjectStruct._g320.Add(strMemberName1, new List<_g309>());
+					} //end if
+					foreach (_g309 objInterfaceMember in objInterface._g320[strMemberName1])
+					{
+						objObjectStruct._g320[strMemberName1].Add(new _g309(strMemberName1, objInterfaceMember._g311));
+					}
+				} //end if
+			}
+		} //end if
+	} //end sub
+	internal static void AddStructureFunction(string functionName, string line)
+	{
+		string strCurrStructure = _g1031._g1062;
+		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
+		{
+			if (functionName == _g1031._g1056())
+			{ //first function (the class's constructor) can have anything as parameter, doesn't matter
+				_dctStructures[strCurrStructure]._g323 = true;
+			}
+			else
+			{
+				_dctStructures[strCurrStructure]._g332(functionName, line, false);
+			} //end if
+		} //end if
+	} //end sub
+	internal static void AddStructureAttribute(string attribute)
+	{
+		string strCurrStructure = _g1031._g1062;
+		if (strCurrStructure.Length > 0 && _dctStructures.ContainsKey(strCurrStructure) && ! _dctStructures[strCurrStructure]._g319.Contains(attribute))
+		{ //dup. attributes in partial class
+			_dctStructures[strCurrStructure]._g319.Add(attribute);
+		} //end if
+	} //end sub
+	internal static void RegisterThrownType(string line)
+	{
+		if (line.TrimStart().StartsWith("throw "))
+		{
+			string stringName;
+			if (line.TrimStart().StartsWith("throw new "))
+			{
+				stringName = _g1152._g1241(line.TrimStart().Substring("throw new ".Length));
+			}
+			else
+			{
+				stringName = _g1152._g1241(line.TrimStart().Substring("throw ".Length));
+			} //end if
+			if (stringName.Length > 0 && _g1407._g1446(stringName))
+			{
+				_g313 classInfo = FindStructure(stringName);
+				if (classInfo != null)
+				{
+					classInfo._g325 = true;
+				} //end if
+			} //end if
+		} //end if
+	} //end sub
+	internal static bool IsThrownType(string typeName)
+	{
+		_g313 classInfo = GetStructureInfo(typeName);
+		return classInfo != null && classInfo._g325;
+	}
+	internal static void MarkStructureHasData()
+	{
+		string strCurrStructure = _g1031._g1062;
+		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
+		{
+			_dctStructures[strCurrStructure]._g317 = true;
+		} //end if
+	} //end sub
+	internal static void MarkStructureAbstract()
+	{
+		string strCurrStructure = _g1031._g1062;
+		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
+		{
+			_dctStructures[strCurrStructure]._g318 = true;
+		} //end if
+	} //end sub
+	internal static void AddInterface(string interfaceName)
+	{
+		_lstInterfaceNames.Add(interfaceName);
+	}
+	internal static void AddValueStruct(string structName)
+	{
+		_lstValueStructNames.Add(structName);
+	}
+	internal static void RegisterName(string name)
+	{
+		if (! _lstRegisteredNames.Contains(name))
+		{
+			_lstRegisteredNames.Add(name);
+		}
+	}
+	internal static bool IsRegisteredName(string name)
+	{
+		return _lstRegisteredNames.Contains(name);
+	}
+	internal static bool IsValueStruct(string typeName)
+	{
+		if (_lstValueStructNames.Contains(_g1152._g1244(typeName)))
+		{
+			return true;
+		}
+		return false;
+	}
+	
+	internal static bool IsValueType(string typeName)
+	{
+		if (_dctValueTypeCache.ContainsKey(typeName))
+		{
+			return _dctValueTypeCache[typeName];
+		} //end if
+		if (_lstValueStructNames.Contains(_g1152._g1244(typeName)))
+		{
+			_dctValueTypeCache.Add(typeName, true);
+			return true;
+		} //end if
+		_g313 objInfo = GetStructureInfo(typeName);
+		if (objInfo != null)
+		{
+			bool blnIsIt = (objInfo._g316 == _g174.Value2003Type || objInfo._g316 == _g174.ValueCLIType);
+			_dctValueTypeCache.Add(typeName, blnIsIt);
+			return blnIsIt;
+		} //end if
+		_dctValueTypeCache.Add(typeName, false);
+		return false;
+	}
+	internal static bool IsInterface(string interfaceName)
+	{
+		//if the name is passed with a scoping resolution that we do not know, e.g. std::name,
+		//the plain name still should match.
+		int intScopingResolutionIdx = interfaceName.LastIndexOf("::");
+		if (intScopingResolutionIdx > - 1)
+		{
+			interfaceName = interfaceName.Substring(intScopingResolutionIdx + 2);
+		} //end if
+		if (_lstInterfaceNames.Contains(interfaceName))
+		{
+			return true;
+		}
+		if (IsPureInterface(interfaceName))
+		{
+			return true;
+		}
+		return false;
+	}
+	internal static bool InheritsFrom(string typeName, string baseName)
+	{
+		return _g1271._g365(typeName, baseName, _dctStructures, _dctStructureNames);
+	}
+	
+	internal static bool FindInterfaceMember(string functionName, string typeName, out bool isAbstract, out bool isInterface)
+	{
+		isAbstract = false;
+		isInterface = false;
+		_g313 objInfo = GetStructureInfo(typeName);
+		if (objInfo != null)
+		{
+			List<string> objInterfaces = objInfo._g322;
+			if (objInterfaces != null)
+			{
+				foreach (string strInterface in objInterfaces)
+				{
+					if (strInterface != typeName)
+					{
+						if (InterfaceDeclaresMember(strInterface, functionName, _g823._g843, false, out isAbstract))
+						{
+							isInterface = IsPureInterface(strInterface);
+							return true;
+						}
+						else if (FindInterfaceMember(functionName, strInterface, out isAbstract, out isInterface))
+						{
+							return true;
+						} //end if
+					} //end if
+				}
+			} //end if
+		} //end if
+		return false;
+	} //end sub
+	private static bool InterfaceDeclaresMember(string typeName, string functionName, string signature, bool flag, out bool isAbstract)
+	{
+		isAbstract = false;
+		_g313 objInfo = GetStructureInfo(typeName);
+		if (objInfo != null)
+		{
+			string[] arrStrOverloadSignature, arrStrParamTypesCLI;
+			if (objInfo._g321.Count > 0 && objInfo._g321.ContainsKey(functionName))
+			{
+				arrStrOverloadSignature = new string[0];
+				arrStrParamTypesCLI = null;
+				_g176._g216(signature, flag, ref arrStrOverloadSignature, ref arrStrParamTypesCLI);
+				foreach (_g309 objOverload in objInfo._g321[functionName])
+				{
+					if (_g908._g958(arrStrOverloadSignature, objOverload._g311))
+					{
+						isAbstract = true;
+						return true;
+					} //end if
+				}
+			} //end if
+			if (objInfo._g320.Count > 0 && objInfo._g320.ContainsKey(functionName))
+			{
+				arrStrOverloadSignature = new string[0];
+				arrStrParamTypesCLI = null;
+				_g176._g216(signature, flag, ref arrStrOverloadSignature, ref arrStrParamTypesCLI);
+				foreach (_g309 objOverload in objInfo._g320[functionName])
+				{
+					if (_g908._g958(arrStrOverloadSignature, objOverload._g311))
+					{
+						isAbstract = false;
+						return true;
+					} //end if
+				}
+			} //end if
+		} //end if
+		return false;
+	}
+	internal static bool IsAbstract(string typeName)
+	{
+		if (_dctAbstractCache.ContainsKey(typeName))
+		{
+			return _dctAbstractCache[typeName];
+		} //end if
+		_g313 objInfo = GetStructureInfo(typeName);
+		if (objInfo != null)
+		{
+			bool blnRes = (objInfo._g321.Count > 0 || objInfo._g318);
+			_dctAbstractCache.Add(typeName, blnRes);
+			return blnRes;
+		} //end if
+		_dctAbstractCache.Add(typeName, false);
+		return false;
+	}
+	internal static bool IsPureInterface(string typeName)
+	{
+		if (_dctPureInterfaceCache.ContainsKey(typeName))
+		{
+			return _dctPureInterfaceCache[typeName];
+		} //end if
+		_g313 objInfo = GetStructureInfo(typeName);
+		if (objInfo != null)
+		{
+			bool blnRes = (objInfo._g321.Count > 0 || objInfo._g318) && ! objInfo._g323 && objInfo._g320.Count <= 0 && ! objInfo._g317;
+			_dctPureInterfaceCache.Add(typeName, blnRes);
+			return blnRes;
+		} //end if
+		_dctPureInterfaceCache.Add(typeName, false);
+		return false;
+	}
+	internal static List<string> GetBaseTypes(string typeName)
+	{
+		_g313 objInfo = GetStructureInfo(typeName);
+		if (objInfo != null)
+		{
+			return objInfo._g322;
+		} //end if
+		return null;
+	}
+	internal static string ResolveTypeName(string typeName)
+	{
+		return _g1271._g370(typeName, _dctStructures, _dctStructureNames);
+	}
+	internal static _g313 FindStructure(string typeName)
+	{
+		return _g1271._g371(typeName, _dctStructures, _dctStructureNames);
+	}
+	internal static void InsertNewForConstructorCalls(ref string line, bool force)
+	{
+		if (line.IndexOf('(') == -1 && line.IndexOf('<') == -1)
+		{
+			return;
+		}
+
+		int intStartingBracketIdx, intStartingTemplateIdx, intPrefixIdx, intQualifierEndIdx;
+		string strPrefix, strQualifier;
+		int intEndingIdx;
+		char chrNext;
+
+		//Search the map containing var/type names for type names
+		string strName;
+		foreach (string key in _dctStructures.Keys)
+		{
+			if (_dctStructures[key]._g316 == _g174.ClassicType || _dctStructures[key]._g316 == _g174.Ref2003Type || _dctStructures[key]._g316 == _g174.RefCLIType)
+			{
+				strName = _g1152._g1244(key);
+				intStartingBracketIdx = - 1;
+				while ((intStartingBracketIdx = _g1152._g1207(line, strName, intStartingBracketIdx + 1, false, true)) > - 1)
+				{
+					if (_g1152._g1179(line, intStartingBracketIdx, out intQualifierEndIdx))
+					{
+						strQualifier = _g1152._g1246(line.Substring(0, intQualifierEndIdx));
+						intPrefixIdx = line.LastIndexOf(strQualifier, intQualifierEndIdx);
+					}
+					else
+					{
+						intPrefixIdx = intStartingBracketIdx;
+					} //end if
+					intEndingIdx = intStartingBracketIdx + strName.Length;
+					if (intEndingIdx == line.Length)
+					{
+						break;
+					}
+					chrNext = _g1152._g1235(line, intEndingIdx);
+					if (chrNext == '(' || chrNext == '<')
+					{
+						//case of class<T>(
+						if (chrNext == '<')
+						{
+							intStartingTemplateIdx = line.IndexOf('<', intEndingIdx);
+							int intEndingTemplateIdx = _g1152._g1253(line, intStartingTemplateIdx);
+							if (intEndingTemplateIdx == - 1 || (intEndingTemplateIdx + 1 == line.Length) || (_g1152._g1235(line, intEndingTemplateIdx + 1) != '('))
+							{
+								continue;
+							}
+						} //end first if
+						if (force || intPrefixIdx > (line.Length - line.TrimStart().Length))
+						{ //only for constructors
+							if (_g1521._g1529 == 0)
+							{ //only if not already preceded by the New keyword or an As clause
+								strPrefix = _g1152._g1246(line.Substring(0, intPrefixIdx));
+								if (strPrefix.ToUpper() != _g1560._g1601.ToUpper() && strPrefix.ToUpper() != "AS")
+								{
+									line = line.Insert(intPrefixIdx, "New ");
+									intStartingBracketIdx = intStartingBracketIdx + (_g1560._g1601.Length + 1);
+								} //end if
+							}
+							else if (_g1152._g1246(line.Substring(0, intPrefixIdx)) != _g1560._g1601)
+							{
+								line = line.Insert(intPrefixIdx, _g1560._g1601 + " ");
+								intStartingBracketIdx = intStartingBracketIdx + (_g1560._g1601.Length + 1);
+							} //end if
+						} //end if
+					} //end if
+				}
+			} //end if
+		}
+	} //end sub
+	internal static int GetAttributeCount(string typeName)
+	{
+		if (_dctAttributeCountCache.ContainsKey(typeName))
+		{
+			return _dctAttributeCountCache[typeName];
+		} //end if
+		_g313 objInfo = GetStructureInfo(typeName);
+		if (objInfo != null)
+		{
+			int intNAttributes;
+			if (objInfo._g319.Contains(_g1560._g1636))
+			{
+				if (objInfo._g319.Contains(_g1560._g1635))
+				{
+					intNAttributes = objInfo._g319.Count - 2;
+				}
+				else
+				{
+					intNAttributes = objInfo._g319.Count - 1;
+				} //end if
+			}
+			else
+			{
+				intNAttributes = objInfo._g319.Count;
+			} //end if
+			_dctAttributeCountCache.Add(typeName, intNAttributes);
+			return intNAttributes;
+		}
+		_dctAttributeCountCache.Add(typeName, 0);
+		return 0;
+	}
+	internal static _g174 GetTypeKind(string typeName)
+	{
+		if (_dctTypeKindCache.ContainsKey(typeName))
+		{
+			return _dctTypeKindCache[typeName];
+		} 
+		if (_g1350._g1380(typeName) != _g904._g1375)
+		{
+			_dctTypeKindCache.Add(typeName, _g174.None);
+			return _g174.None;
+		} //end if
+		
+		switch (typeName)
+		{
+			case "ClassicVector" :
+			case "ClassicMap" :
+			case "ClassicStack" :
+			case "ClassicQueue" :
+			case "ClassicSet" :
+			case "ClassicLinkedList" :
+			case "ClassicVectorIterator" :
+			case "ClassicMapIterator" :
+			case "ClassicStackIterator" :
+			case "ClassicQueueIterator" :
+			case "ClassicLinkedListIterator" :
+			case "ClassicSetIterator" : 
+				return _g174.ClassicType;
+			default: 
+				_g313 objInfo = GetStructureInfo(typeName);
+				if (objInfo != null)
+				{
+					_g174 typ = objInfo._g316;
+					_dctTypeKindCache.Add(typeName, typ);
+					return typ;
+				} break;
+		}
+		_dctTypeKindCache.Add(typeName, _g174.None);
+		return _g174.None;
+	}
+	internal static bool HasSingleParameterDefinition(string name, Dictionary<string, List<_g1717>> currentDefinitions, _g1259<_g1717> otherDefinitions)
+	{
+		if (_g1407._g1446(name))
+		{ //currently maintained entries
+			string currStructure = _g1031._g1062;
+			if (currStructure.Length == 0)
+			{
+				currStructure = _g908._g981;
+			}
+			if (currentDefinitions.ContainsKey(currStructure))
+			{
+				List<_g1717> defsAll = currentDefinitions[currStructure];
+				for (int i = 0; i < defsAll.Count; i++)
+				{
+					if (defsAll[i]._g1734 != null && defsAll[i]._g1734.Length == 1 && defsAll[i]._g1734[0]._g1715 && defsAll[i]._g82 == name)
+					{
+						return true;
+					} //end if
+				}
+			} //end if
+			//other files maintained entries
+			List<_g1717> defsList = otherDefinitions._g1265(name);
+			if (defsList != null)
+			{
+				foreach (_g1717 objInfo in defsList)
+				{
+					if (objInfo._g1734 != null && objInfo._g1734.Length == 1 && objInfo._g1734[0]._g1715)
+					{
+						return true;
+					} //end if
+				}
+			} //end if
+		} //end if
+		return false;
+	} //end sub
+	internal static string GetBaseTypeName(string typeName)
+	{
+		return _g1271._g1284(typeName, _dctStructures, _dctStructureNames);
+	}
+	internal static void GetOperatorFlags(string typeName, out bool hasNotOperator, out bool hasDereferenceOperator, out bool hasArrowOperator)
+	{
+		_g313 objInfo = GetStructureInfo(typeName);
+		if (objInfo != null)
+		{
+			hasNotOperator = objInfo._g326;
+			hasDereferenceOperator = objInfo._g327;
+			hasArrowOperator = objInfo._g328;
+			return;
+		} //end if
+		hasNotOperator = false;
+		hasDereferenceOperator = false;
+		hasArrowOperator = false;
+	}
+	//error is thrown when ! operator is overloaded in struct but not in class, ignore warning
+	//-> operator might be overloaded in Ref in which case Object is already out of sync and this
+	//hack needs to be applied as well
+	internal static void RegisterOperator(string line)
+	{
+		if (_g1152._g1209(line, _g1560._g1617, 0, false, true) == - 1)
+		{
+			string strFunctionName = _g176._g237(line);
+			if (_g1152._g1164(strFunctionName, _g1560._g1604, false, true))
+			{
+				string strCurrStructure = _g1031._g1062;
+				if (strFunctionName == "operator !" && _dctStructures.ContainsKey(strCurrStructure))
+				{
+					_dctStructures[strCurrStructure]._g326 = true;
+				}
+				else if (strFunctionName == "operator ->" && _dctStructures.ContainsKey(strCurrStructure))
+				{
+					_dctStructures[strCurrStructure]._g328 = true;
+				}
+				else if (strFunctionName == "operator *" && _dctStructures.ContainsKey(strCurrStructure))
+				{
+					int intIdxOfOperator = line.IndexOf("operator *");
+					int intStartingBracketIdx = line.IndexOf('(', intIdxOfOperator);
+					if (intStartingBracketIdx > - 1)
+					{
+						string strParams = _g1152._g1248(line, intStartingBracketIdx, _g1151.Round).Trim();
+						if (strParams.Length == 0)
+						{
+							_dctStructures[strCurrStructure]._g327 = true;
+						} //end if
+					} //end if
+				} //end if
+			} //end if
+		} //end if
+	} //end sub
+}

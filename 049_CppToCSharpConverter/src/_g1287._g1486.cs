@@ -1,0 +1,226 @@
+internal static class _g1486 {
+    internal const string _g1487 = "ConverterTempAmpersandEquals";
+    internal static void _g1488() {
+        _g1741._g335();
+        _g334._g335();
+        _g724._g97();
+        _g75._g97();
+        _g466._g335();
+        _g894._g899();
+    }
+    internal static void _g1489() {
+        _g466._g467();
+    }
+    internal static void _g336() {
+        _g334._g336();
+        _g1271._g336();
+    }
+    internal static void _g1491() {
+        _g1741._g1750();
+        _g247._g261();
+        _g1407._g1474();
+    }
+    internal static void _g1492(System.Collections.Generic.List<string> lines, int methodLineIndex, System.Text.StringBuilder movedDeclarations, bool keepStaticModifier, System.Collections.Generic.List<_g900> conversionItems, System.Collections.Generic.Dictionary<string, string> typeMappings, System.Collections.Generic.List<string> staticLocalNames, string methodName) {
+        int depth = 0;
+        // Counts only lines that are exactly "{" after trimming; the loop ends at the closing
+        // brace that brings the depth back to zero.
+        for (int i = methodLineIndex + 1; i < lines.Count; i++) {
+            string line = lines[i];
+            string comment;
+            _g1407._g1447(ref line, out comment);
+            if (line.Trim() == "{")
+                depth++;
+            else if (_g399._g413(line.Trim()))
+            {
+                depth--;
+                if (depth == 0)
+                    break;
+            }
+            else
+            {
+                _g908._g933(ref line);
+                bool declarationFlag;
+                if (_g176._g197(line, out declarationFlag) && _g1152._g1164(line.Trim(), _g1560._g1617 + " ", false, true))
+                {
+                    lines[i] = _g1407._g1438(lines[i]);
+                    _g823._g840(lines, i, _g822.Note, "This static local variable declaration (not allowed in C#) has been moved just prior to the method:");
+                    i++;
+                    _g823._g839(movedDeclarations, _g822.Note, "This was formerly a static local variable declaration (not allowed in C#):");
+                    _g1152._g1196(ref line, _g1560._g1617 + " ", "", false);
+                    string typeText = _g1152._g1185(line, -1, true, false);
+                    // Drops trailing pointer stars and spaces, so " int **" gives the base type
+                    // "int".
+                    string baseType = typeText.TrimEnd('*', ' ').TrimStart();
+                    string remainder;
+                    string variableName = _g176._g179(line, baseType, out remainder);
+                    // The name is recorded before the rename below, so the list holds the name as
+                    // written in the method.
+                    staticLocalNames.Add(variableName);
+                    // The moved declaration takes the method's indent because it is placed just
+                    // before the method.
+                    string indent = _g1152._g1168(lines[methodLineIndex]);
+                    string declaration = indent;
+                    declaration += line.Trim();
+                    bool firstFlag = false;
+                    bool secondFlag = false;
+                    declaration = _g1554._g1555(declaration, true, true, null, true, false, conversionItems, typeMappings, "", null, ref firstFlag, ref secondFlag);
+                    if (keepStaticModifier)
+                        declaration = indent + _g1560._g1617 + " " + declaration.TrimStart();
+                    // Prefixing the method name keeps statics with the same name in different
+                    // methods apart once they share class scope. A static "calls" in method
+                    // "Count" becomes "Count_calls".
+                    _g1152._g1198(ref declaration, variableName, methodName + "_" + variableName, true, false, true);
+                    _g106._g108(ref declaration, _g1560._g1606, true, false);
+                    movedDeclarations.Append(_g1152._g1157 + declaration);
+                }
+            }
+        }
+    }
+    /// <summary>
+    /// Pops the block that the closing brace at lineIndex ends, then keeps popping enclosing blocks
+    /// that are still waiting for a statement. The flags reflect only the last block examined.
+    /// </summary>
+    internal static void _g1493(System.Collections.Generic.Stack<_g1539> blocks, System.Collections.Generic.List<string> lines, int lineIndex, bool requireClosingBrace, out bool blockClosed, out bool classClosed, out bool interfaceClosed, out bool methodClosed, out bool enumClosed, out bool namespaceClosed) {
+        blockClosed = false;
+        classClosed = false;
+        interfaceClosed = false;
+        methodClosed = false;
+        enumClosed = false;
+        namespaceClosed = false;
+        bool first = true;
+        while (true) {
+            if (blocks.Count == 0)
+                break;
+            // && binds tighter than ||, so the first pop is always made. A DoWhileBlock stops the
+            // chain.
+            if (first || blocks.Peek()._g1541 == _g398.WaitingForStatement && blocks.Peek()._g1540 != _g1538.DoWhileBlock) {
+                _g1539 block = blocks.Pop();
+                bool continuePopping;
+                // requireClosingBrace applies only to the first pop.
+                ExamineClosedBlock(block, lines, lineIndex, !first ? false : requireClosingBrace, out classClosed, out interfaceClosed, out methodClosed, out enumClosed, out namespaceClosed, out continuePopping);
+                if (first)
+                    blockClosed = true;
+                if (!continuePopping)
+                    break;
+            }
+            else
+                break;
+            first = false;
+        }
+    }
+    private static void ExamineClosedBlock(_g1539 block, System.Collections.Generic.List<string> lines, int lineIndex, bool requireClosingBrace, out bool classClosed, out bool interfaceClosed, out bool methodClosed, out bool enumClosed, out bool namespaceClosed, out bool continuePopping) {
+        classClosed = false;
+        interfaceClosed = false;
+        methodClosed = false;
+        enumClosed = false;
+        namespaceClosed = false;
+        continuePopping = true;
+        // This returns with continuePopping still true and every flag false.
+        if (requireClosingBrace && block._g1541 != _g398.WaitingForClosingBrace)
+            return;
+        int nextLine;
+        switch (block._g1540) {
+        case _g1538.IfBlock:
+        case _g1538.ElseIfBlock:
+            nextLine = _g1407._g1454(lines, lineIndex + 1, false);
+            // When the next line found starts with the _g1560._g1577 token, popping stops so the
+            // enclosing blocks stay open. A result of -1 or below means no line was found.
+            if (nextLine <= -1 || !_g1152._g1164(lines[nextLine].Trim(), _g1560._g1577, false, true))
+                return;
+            continuePopping = false;
+            return;
+        case _g1538.TryBlock:
+        case _g1538.CatchBlock:
+            nextLine = _g1407._g1454(lines, lineIndex + 1, false);
+            // Same rule as above, with either of two following tokens.
+            if (nextLine <= -1 || !_g1152._g1164(lines[nextLine].Trim(), _g1560._g1569, false, true) && !_g1152._g1164(lines[nextLine].Trim(), _g1560._g1585, false, true))
+                return;
+            continuePopping = false;
+            return;
+        case _g1538.MethodBlock:
+            methodClosed = true;
+            return;
+        case _g1538.EnumBlock:
+            enumClosed = true;
+            return;
+        case _g1538.InterfaceBlock:
+            interfaceClosed = true;
+            return;
+        case _g1538.ClassBlock:
+            classClosed = true;
+            return;
+        case _g1538.NamespaceBlock:
+            namespaceClosed = true;
+            break;
+        }
+    }
+    /// <summary>
+    /// With closeIndex at the '&gt;', "&lt;typename T, class U&gt; T Max" gives "&lt;T, U&gt;" and
+    /// the remainder "T Max". Both outputs stay empty when there is no '&lt;' or no matching close.
+    /// </summary>
+    internal static void _g1494(string text, out string templateParameters, out string remainder) {
+        templateParameters = "";
+        remainder = "";
+        int openIndex = text.IndexOf('<');
+        if (openIndex == -1) {
+            return;
+        }
+        int closeIndex = _g1152._g1253(text, openIndex);
+        if (closeIndex == -1) {
+            return;
+        }
+        templateParameters = text.Substring(openIndex, 1 + closeIndex - openIndex);
+        templateParameters = templateParameters.Replace("typename ", "");
+        templateParameters = templateParameters.Replace("class ", "");
+        // The remainder stays empty when the close is the last character.
+        if (closeIndex + 1 < text.Length) {
+            remainder = text.Substring(closeIndex + 1).Trim();
+            _g1152._g1196(ref remainder, _g1560._g1611 + " " + _g1560._g1570, _g1560._g1570, true);
+            _g1152._g1196(ref remainder, _g1560._g1629 + " " + _g1560._g1570, _g1560._g1618, true);
+            remainder = remainder.Replace("^", "");
+        }
+    }
+    internal static void _g1495(ref string line, out string attribute) {
+        _g399._g408(ref line, out attribute);
+        _g106._g137(ref attribute);
+        attribute = "[" + attribute + "]";
+    }
+    internal static void _g1496(ref string line, ref string declaration, System.Collections.Generic.List<string> lines, int lineIndex, ref int endIndex, System.Text.StringBuilder output, string sourceName) {
+        _g908._g955(ref declaration, lines, ref endIndex, false, false, true, sourceName);
+        string pointerName = _g176._g237(declaration);
+        bool firstFlag, secondFlag, thirdFlag;
+        _g1497._g1502(ref declaration, lines, ref lineIndex, ref endIndex, output, pointerName, false, out firstFlag, new System.Collections.Generic.List<string>(), "", null, false, false, "", "", out secondFlag, out thirdFlag, false, null, sourceName, false, _g175.FunctionPointer, null);
+        int parenIndex = declaration.IndexOf('(');
+        if (parenIndex > -1) {
+            // Removing one space before '(' makes the "Delegate" suffix join the name, so "int
+            // Callback (int x)" becomes "int CallbackDelegate(int x)".
+            if (declaration[parenIndex - 1] == ' ')
+            {
+                declaration = declaration.Remove(parenIndex - 1, 1);
+                parenIndex--;
+            }
+            string delegateDeclaration = _g1560._g1606 + " " + declaration.Insert(parenIndex, "Delegate") + ";";
+            // With a null output no text is written, but the delegate is still registered below.
+            if (output != null) {
+                output.Append(_g1152._g1157 + _g1152._g1168(line) + delegateDeclaration);
+            }
+            string delegateName = pointerName + "Delegate";
+            string namespaceName = _g1031._g1062;
+            string qualifiedName;
+            // With namespace "N" the qualified name is "N.CallbackDelegate"; with no namespace it
+            // is the bare name.
+            if (namespaceName.Length > 0) {
+                qualifiedName = namespaceName + "." + delegateName;
+            } else {
+                qualifiedName = delegateName;
+            }
+            _g334._g346(delegateName, qualifiedName, "", _g174.FunctionPointerType, null, "");
+            int openIndex = line.IndexOf('(');
+            int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+            // The line is left unchanged when no matching round bracket is found.
+            if (closeIndex > -1) {
+                _g1152._g1195(ref line, 0, closeIndex + 1, _g1152._g1168(line) + delegateName + " " + pointerName);
+            }
+        }
+    }
+}

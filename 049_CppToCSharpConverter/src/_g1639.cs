@@ -1,0 +1,512 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Text;
+using System.Windows.Forms;
+/// <summary>
+/// Holds the type facts for one declared variable. _g1694 uses them to rewrite each use of that
+/// variable in a line.
+/// </summary>
+class _g1639 {
+	internal _g1639() {
+	}
+	internal _g1639(string typeName, bool iteratorFlag, bool isPointer, bool isReference, _g174 typeKind, bool isNullable, string templateArguments, string arrayBrackets, bool isArray, int arrayRank, int templateArgumentIndex, bool resolveFromTemplate) {
+		// The name returned by _g376 is used only when it is longer than the given name. Otherwise
+		// the given name is kept.
+		string expandedName = _g334._g376(typeName);
+		if (expandedName.Length > typeName.Length) {
+			_g1640 = expandedName;
+		} else {
+			_g1640 = typeName;
+		}
+		_g1641 = templateArguments;
+		_g1648 = templateArgumentIndex;
+		_g1649 = resolveFromTemplate;
+		// The out arguments set _g1651, _g1658, _g1656 and _g1663. The returned key then selects
+		// the conversion list in _g1642.
+		string conversionKey = _g908._g993(_g1640, _g1641, out _g1651, out _g1658, out _g1656, out _g1663);
+		_g1642 = _g796._g808(conversionKey, _g1641.Length > 0);
+		if (isArray) {
+			_g1643 = true;
+			_g1644 = arrayRank;
+		} else if (arrayBrackets.Length > 0) {
+			_g1643 = true;
+			_g1646 = true;
+			// For bracket text, the rank is one more than what _g1233 returns for the "]["
+			// separator.
+			_g1644 = 1 + _g1152._g1233(arrayBrackets, "][", false);
+			// A comma inside the brackets sets _g1647. _g1694 acts on that flag only when a '['
+			// follows the expression.
+			_g1647 = arrayBrackets.Contains(",");
+			_g1645 = arrayBrackets;
+		} else {
+			_g1643 = false;
+		}
+		_g1674 = typeKind;
+		_g1673 = isNullable;
+		// Nullable always implies _g1675, whatever the base type.
+		if (_g1673) {
+			_g1675 = true;
+		}
+		_g1345 basicType = _g1350._g1380(typeName);
+		_g1665 = _g1350._g1362(basicType);
+		if (_g1665) {
+			_g1666 = basicType == _g1345.Byte || basicType == _g1345.SByte;
+			// _g1667 is only evaluated for non-byte integers, so it stays false for Byte and
+			// SByte.
+			if (!_g1666) {
+				_g1667 = basicType == _g1345.Long || basicType == _g1345.UnsignedLong || basicType == _g1345.UnsignedInt;
+			}
+		} else {
+			switch (basicType) {
+			case _g1345.Double:
+				_g1669 = true;
+				break;
+			case _g1345.Float:
+				_g1670 = true;
+				break;
+			// String sets both _g1668 and _g1675.
+			case _g1345.String:
+				_g1668 = true;
+				_g1675 = true;
+				break;
+			case _g1345.Boolean:
+				_g1671 = true;
+				break;
+			default:
+				if (typeName == "System.Numerics.Complex") {
+					_g1672 = true;
+				} else if (!_g1673) {
+					_g1676 = _g334._g362(typeName);
+					if (!_g1676) {
+						_g1675 = !_g1521._g363(typeName);
+						_g334._g379(typeName, out _g326, out _g327, out _g328);
+					}
+				}
+				break;
+			}
+
+		}
+
+		// IntPtr and UIntPtr count as pointers even without isPointer. The step after this clears
+		// any _g327 or _g328 that _g379 set.
+		_g1677 = isPointer || basicType == _g1345.IntPtr || basicType == _g1345.UIntPtr;
+		_g1678 = isReference;
+		if (_g1677) {
+			_g327 = false;
+			_g328 = false;
+		}
+		if (basicType == _g1345.Unknown) {
+			string resolvedName;
+			// Names starting with "System." are matched as they are. Other names go through _g370,
+			// and an empty result falls back to the original name.
+			if (typeName.StartsWith("System.")) {
+				resolvedName = typeName;
+			} else {
+				string mappedName = _g334._g370(typeName);
+				if (mappedName.Length > 0) {
+					resolvedName = mappedName;
+				} else {
+					resolvedName = typeName;
+				}
+			}
+			switch (resolvedName) {
+			case "ClassicVector":
+				_g1650 = true;
+				break;
+			case "ClassicLinkedList":
+				_g1652 = true;
+				break;
+			case "ClassicQueue":
+				_g1653 = true;
+				break;
+			case "ClassicStack":
+				_g1654 = true;
+				break;
+			case "ClassicMap":
+				_g1655 = true;
+				break;
+			case "ClassicSet":
+				_g1657 = true;
+				break;
+			case "ClassicVectorIterator":
+			case "ClassicQueueIterator":
+			case "ClassicLinkedListIterator":
+			case "ClassicStackIterator":
+			case "ClassicSetIterator":
+				_g1659 = true;
+				break;
+			case "ClassicMapIterator":
+				_g1659 = true;
+				_g1662 = true;
+				break;
+			case "CharEnumerator":
+				_g1660 = true;
+				break;
+			case "System.Exception":
+				_g1664 = true;
+				break;
+			}
+			// _g1661 is only assigned when the basic type is Unknown. Otherwise it keeps its
+			// default of false.
+			_g1661 = iteratorFlag;
+			// StringBuilder gets one indexer named "Item" of type char, even when _g334 lists
+			// none.
+			if (typeName == "System.Text.StringBuilder" || typeName == "StringBuilder") {
+				_g1687 = true;
+				_g1686 = new List<_g303>();
+				_g1686.Add(new _g303("Item", 1, "char"));
+			} else if (_g334._g340(typeName)) {
+				_g1687 = true;
+				List<_g303> indexers = _g334._g341(typeName);
+				if (indexers != null) {
+					_g1686 = new List<_g303>();
+					foreach (_g303 indexer in indexers) {
+						_g1686.Add(new _g303(indexer._g82, indexer._g305, indexer._g306));
+					}
+				}
+			}
+		}
+		// When template arguments are present, the item type is not built from an indexer.
+		if (templateArguments.Length > 0) {
+			_g1693();
+		} else if (_g1686 != null && !_resolvingItemType) {
+			string itemTypeName;
+			string itemTemplateArguments;
+			string itemArrayBrackets;
+			_g1407._g1469(_g1686[0]._g306, out itemTypeName, out itemTemplateArguments, out itemArrayBrackets);
+			string shortName = _g1152._g1244(_g1640);
+			// _resolvingItemType is static and is set before the nested construction. If the
+			// indexer's item type names this same type, the nested instance skips this branch, so
+			// the recursion stops after one level.
+			_resolvingItemType = itemTypeName == shortName || itemTypeName.EndsWith("." + shortName);
+			_g174 itemKind = _g334._g374(itemTypeName);
+			_g1688 = new _g1639(itemTypeName, false, false, false, itemKind, false, itemTemplateArguments, itemArrayBrackets, false, 0, -1, false);
+			_resolvingItemType = false;
+		}
+		// _g1685 is true when either an element type (_g1689) or indexers (_g1687) are known.
+		_g1685 = _g1689 || _g1687;
+	}
+	private static bool _resolvingItemType;
+	internal string _g1640 = "";
+	internal string _g1641 = "";
+	internal List<_g776> _g1642;
+	internal bool _g1643;
+	internal int _g1644;
+	internal string _g1645 = "";
+	internal bool _g1646;
+	internal bool _g1647;
+	internal int _g1648 = -1;
+	internal bool _g1649;
+	internal bool _g1650;
+	internal bool _g1651;
+	internal bool _g1652;
+	internal bool _g1653;
+	internal bool _g1654;
+	internal bool _g1655;
+	internal bool _g1656;
+	internal bool _g1657;
+	internal bool _g1658;
+	internal bool _g1659;
+	internal bool _g1660;
+	internal bool _g1661;
+	internal bool _g1662;
+	internal bool _g1663;
+	internal bool _g1664;
+	internal bool _g1665;
+	internal bool _g1666;
+	internal bool _g1667;
+	internal bool _g1668;
+	internal bool _g1669;
+	internal bool _g1670;
+	internal bool _g1671;
+	internal bool _g1672;
+	internal bool _g1673;
+	internal _g174 _g1674;
+	internal bool _g1675;
+	internal bool _g1676;
+	internal bool _g1677;
+	internal bool _g1678;
+	internal bool _g326;
+	internal bool _g327;
+	internal bool _g328;
+	internal bool _g1685;
+	internal List<_g303> _g1686;
+	internal bool _g1687;
+	internal _g1639 _g1688;
+	internal bool _g1689;
+	internal _g1639 _g1690;
+	/// <summary>
+	/// _g1689 stays true only when _g972 accepts the name and _g1467 yields a non-empty element
+	/// type. The element info it builds has no template index (-1).
+	/// </summary>
+	internal void _g1693() {
+		_g1689 = _g908._g972(_g1640);
+		if (_g1689) {
+			string elementType = _g1407._g1467(_g1641);
+			if (elementType.Length == 0) {
+				_g1689 = false;
+				return;
+			}
+			string elementTypeName;
+			string elementTemplateArguments;
+			string elementArrayBrackets;
+			_g1407._g1469(elementType, out elementTypeName, out elementTemplateArguments, out elementArrayBrackets);
+			_g174 elementKind = _g334._g374(elementTypeName);
+			_g1690 = new _g1639(elementTypeName, false, false, false, elementKind, false, elementTemplateArguments, elementArrayBrackets, false, 0, -1, false);
+		}
+	}
+	/// <summary>
+	/// Rewrites the expression at [start, end) in line. It then follows element or item types
+	/// through each trailing [..], widening expression and end as it goes.
+	/// </summary>
+	internal void _g1694(ref string line, string templateArguments, ref int start, ref int end, ref bool handled, bool skipStatementChecks, bool pointerOperationsOnly) {
+		_g1639 info;
+		// The variable's type comes from the template argument at _g1648. An empty argument at
+		// that index leaves the line unchanged. With no template arguments, this instance is used.
+		if (_g1648 > -1) {
+			if (templateArguments.Length > 0) {
+				string argument = _g1741._g1321(templateArguments, _g1648);
+				if (argument.Length > 0) {
+					string argumentTypeName;
+					string argumentTemplateArguments;
+					string argumentArrayBrackets;
+					_g1407._g1469(argument, out argumentTypeName, out argumentTemplateArguments, out argumentArrayBrackets);
+					_g174 argumentKind = _g334._g374(argumentTypeName);
+					info = new _g1639(argumentTypeName, false, false, false, argumentKind, false, argumentTemplateArguments, argumentArrayBrackets, false, 0, -1, false);
+				} else {
+					return;
+				}
+			} else {
+				info = this;
+			}
+		} else if (_g1649) {
+			string resolvedArguments = _g1741._g1321(templateArguments);
+			info = new _g1639(_g1640, _g1661, _g1677, _g1678, _g1674, _g1673, resolvedArguments, _g1645, false, 0, -1, false);
+		} else {
+			info = this;
+		}
+		int innerStart;
+		int innerLast;
+		// If _g465 finds an inner range, only that range is converted and the outer range is left
+		// as it is.
+		if (!pointerOperationsOnly && _g399._g465(line, start, end, out innerStart, out innerLast)) {
+			int innerEnd = innerLast + 1;
+			_g1694(ref line, "", ref innerStart, ref innerEnd, ref handled, false, false);
+			return;
+		}
+		string expression = line.Substring(start, end - start);
+		bool firstPass = true;
+		// The first pass uses the chosen info. Later passes step into _g1690 or _g1688 and stop at
+		// the first missing or unmatched '['.
+		while (firstPass || (info._g1689 || info._g1688 != null)) {
+			if (firstPass) {
+				firstPass = false;
+				if (!skipStatementChecks) {
+					// The bracket text is passed to _g1196 with "][" and ", ". The result is
+					// written back over the original span.
+					if (info._g1647 && _g1152._g1235(line, end) == '[') {
+						int openIndex = line.IndexOf('[', end);
+						int closeIndex = _g1152._g1256(line, openIndex, _g1151.Square);
+						if (closeIndex > -1) {
+							string brackets = line.Substring(openIndex, 1 + closeIndex - openIndex);
+							string replacement = brackets;
+							_g1152._g1196(ref replacement, "][", ", ", true);
+							_g1152._g1195(ref line, openIndex, brackets.Length, replacement);
+						}
+					}
+					if (info._g1673 && !info._g1677 && _g1152._g1235(line, end) == '[') {
+						int openIndex = line.IndexOf('[', end);
+						int closeIndex = _g1152._g1216(line, openIndex, _g1151.Square);
+						// The closing bracket must be followed by "=". Then _g114 takes over the
+						// whole statement.
+						if (closeIndex > -1 && closeIndex < line.Length - 1 && _g1152._g1238(line.Substring(closeIndex + 1)) == "=") {
+							_g106._g114(ref line, expression, openIndex, closeIndex, ref handled);
+							return;
+						}
+					}
+				}
+			} else if (info._g1689) {
+				if (info._g1690 == null) {
+					return;
+				}
+				info = info._g1690;
+				if (end >= line.Length || _g1152._g1235(line, end) != '[') {
+					break;
+				}
+				int openIndex = line.IndexOf('[', end);
+				int closeIndex = _g1152._g1216(line, openIndex, _g1151.Square);
+				if (closeIndex <= -1) {
+					break;
+				}
+				expression += line.Substring(end, 1 + closeIndex - end);
+				end = closeIndex + 1;
+			} else if (info._g1688 != null) {
+				info = info._g1688;
+				if (end >= line.Length || _g1152._g1235(line, end) != '[') {
+					break;
+				}
+				int openIndex = line.IndexOf('[', end);
+				// Empty brackets "[]" end the walk.
+				if (_g1152._g1235(line, openIndex + 1) == ']') {
+					break;
+				}
+				int closeIndex = _g1152._g1216(line, openIndex, _g1151.Square);
+				if (closeIndex <= -1) {
+					break;
+				}
+				expression += line.Substring(end, 1 + closeIndex - end);
+				end = closeIndex + 1;
+			}
+			// In this mode, only non-pointer types get the indirection and dereference rewrites.
+			if (pointerOperationsOnly) {
+				if (!info._g1677) {
+					if (info._g327) {
+						_g908._g997(ref line, expression, info._g1640, "Indirection", false, ref start, ref end);
+					}
+					if (info._g328) {
+						_g908._g998(ref line, expression, info._g1640, "Dereference", ref start, ref end);
+					}
+				}
+			} else {
+				if (info._g1674 == _g174.RefCLIType) {
+					_g106._g115(ref line, expression, ref start, ref end);
+				} else {
+					_convertValue(ref line, info, expression, ref start, ref end);
+				}
+				if (info._g1643) {
+					if (end >= line.Length) {
+						break;
+					}
+					if (_g106._g150(ref line, expression, _g1640, start)) {
+						return;
+					}
+					if (_g1152._g1235(line, end) != '[') {
+						break;
+					}
+					int openIndex = line.IndexOf('[', end);
+					if (_g1152._g1235(line, openIndex + 1) == ']') {
+						break;
+					}
+					// _g1471 gets the rank, so the closing bracket found can span several
+					// dimensions.
+					int closeIndex = _g1407._g1471(line, openIndex, _g1151.Square, info._g1644);
+					if (closeIndex <= -1) {
+						break;
+					}
+					end = closeIndex + 1;
+					expression += line.Substring(openIndex, 1 + closeIndex - openIndex);
+				}
+				// A matching conversion from _g1642 completes the rewrite.
+				if (info._g1642 != null && _g796._g810(ref line, info._g1642, expression, ref start, ref end)) {
+					return;
+				}
+				if (info._g1665) {
+					_g106._g116(ref line, expression, ref start, ref end);
+					if (info._g1667) {
+						_g106._g156(ref line, ref start, ref end);
+					} else if (info._g1666) {
+						_g106._g130(ref line, expression, info._g1640, end);
+					}
+				} else if (info._g1669) {
+					_g106._g142(ref line, expression, "0", "", false, ref start, ref end);
+				} else if (info._g1675) {
+					_g106._g142(ref line, expression, "null", "", info._g326, ref start, ref end);
+				} else if (info._g1676) {
+					_g106._g141(ref line, expression, ref start, ref end);
+				} else if (info._g1670) {
+					_g106._g142(ref line, expression, "0F", "", false, ref start, ref end);
+					_g1407._g1439(ref line, expression);
+					// end + 3 skips " = ". The "F;" suffix is added only when _g1009 accepts the
+					// value, and it goes at the end of the trimmed line.
+					if (line.Substring(end).StartsWith(" =")) {
+						string initializer = line.Substring(end + 3).Trim();
+						string value = initializer.TrimEnd(';', ' ');
+						if (_g1007._g1009(value)) {
+							line = line.TrimEnd(';', ' ') + "F;";
+						}
+					}
+				}
+				if (info._g1673) {
+					if (!skipStatementChecks) {
+						_g106._g124(ref line, expression, new TypeIsAnIntegerType(_g1350._g1362), start, end);
+					}
+					_g106._g142(ref line, expression, "null", "", false, ref start, ref end);
+				}
+				if (!skipStatementChecks) {
+					if (info._g1674 == _g174.RefCLIType || info._g1674 == _g174.ClassicType) {
+						// A bare "delete x;" becomes a null check plus Dispose. start and end are
+						// moved to the last occurrence of the expression.
+						if (line.Trim() == "delete " + expression + ";") {
+							string indent = _g1152._g1168(line);
+							line = indent + "if (" + expression + " != null)" + _g1152._g1157 + indent + _g1407._g1435 + expression + ".Dispose();";
+							start = line.LastIndexOf(expression);
+							end = start + expression.Length;
+							return;
+						}
+					}
+				}
+				if (info._g1671) {
+					_g106._g117(ref line, expression, end);
+				} else if (info._g1672) {
+					_g247._g264(ref line, expression, ref start, ref end);
+				} else if (info._g1668) {
+					_g247._g263(ref line, expression, ref start, ref end);
+				} else if (info._g1650) {
+					_g247._g271(ref line, expression, info._g1641, ref start, ref end);
+				} else if (info._g1652) {
+					_g247._g268(ref line, ref start, ref end);
+				} else if (info._g1653) {
+					_g247._g265(ref line, ref start, ref end);
+				} else if (info._g1654) {
+					_g247._g266(ref line, ref start, ref end);
+				} else if (info._g1655) {
+					_g247._g270(ref line, expression, info._g1641, ref start, ref end);
+				} else if (info._g1657) {
+					_g247._g269(ref line, expression, info._g1641, ref start, ref end);
+				} else if (info._g1659 || info._g1660) {
+					_g247._g272(ref line, expression, info._g1661, info._g1662, ref start, ref end);
+				} else if (info._g1664) {
+					_g247._g267(ref line, end);
+				}
+			}
+		}
+	}
+	/// <summary>
+	/// The order matters. _g1439 runs first, then for bracketed arrays "]=" gets a space, then the
+	/// assignment is rewritten.
+	/// </summary>
+	private void _convertValue(ref string line, _g1639 info, string name, ref int start, ref int end) {
+		_g1407._g1439(ref line, name);
+		if (info._g1646) {
+			_g1152._g1196(ref line, "]=", "] =", true);
+		}
+		bool assignmentConverted = false;
+		if (info._g1677 || info._g1668 || info._g1646) {
+			if (info._g1646) {
+				_g908._g927(ref line, name, start);
+				_g908._g928(ref line, name, ref start, ref end);
+			} else if (line.Substring(end).StartsWith(" = &")) {
+				_g1152._g1195(ref line, end, " = &".Length, " = ");
+			}
+			assignmentConverted = _g908._g940(ref line, name, ref start, ref end);
+			if (info._g1646) {
+				_g908._g942(ref line, name, ref start, ref end);
+			}
+		}
+		if (!info._g1668 && !info._g1646) {
+			// Pointers are only re-declared after _g940 has converted their assignment, unless the
+			// name is this or base.
+			if (assignmentConverted || !info._g1677 || name == "this" || name == "base") {
+				// Spaces are removed before the name+"=" test, so "x = 1" and "x=1" both match.
+				if (_g275._g278 && !info._g1668 && !info._g1673 && _g1152._g1164(line.TrimStart().Replace(" ", ""), name + "=", false, true)) {
+					_g908._g926(ref line, info._g1674, info._g1640, info._g1641);
+				}
+			}
+		}
+		if (info._g1675) {
+			_g908._g942(ref line, name, ref start, ref end);
+			_g106._g142(ref line, name, "null", "", info._g326, ref start, ref end);
+		}
+	}
+}

@@ -1,0 +1,1117 @@
+using System;
+using System.IO;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Diagnostics;
+using System.Text;
+using System.Threading;
+using System.Windows.Forms;
+
+namespace Instant_VB
+{
+	internal partial class frmMain : System.Windows.Forms.Form
+	{
+		/// <summary>
+		/// Windows Forms dialogs and the clipboard need the main thread to be a single-threaded
+		/// apartment.
+		/// </summary>
+		[STAThread]
+		static void Main(string[] sArgs)
+		{
+			// This must run before any control is created, or those controls keep the classic
+			// look.
+			Application.EnableVisualStyles();
+
+			Program.g_eProductMode = Program.ProductMode.Demo;
+
+			bool bNoTrialCheck = GUIUtilities.EmbeddedToClipboardMain();
+
+			if (!Program.g_bNoTrialMode && Program.g_eProductMode == Program.ProductMode.Standard)
+			{
+				g_sInitialMessageInClipboard = RegistryHelper.GetRegistryString("Instant VB", g_sRegKeyDate, g_sRegKeyDateValue, "missing");
+			}
+
+			if (!Program.g_bNoTrialMode && Program.g_eProductMode != Program.ProductMode.Demo)
+			{
+				bool bFoundInClipboard = false;
+				if (g_sInitialMessageInClipboard == "missing")
+				{
+					new TrialSetup(out bFoundInClipboard, out g_sInitialMessageInClipboard);
+
+					if (!bFoundInClipboard)
+					{
+						return;
+					}
+					else
+					{
+						bFoundInClipboard = true;
+					}
+				}
+
+				// The value is DateTime ticks (100-nanosecond units), kept only when nothing has
+				// set it yet.
+				if (g_lInitialMessageMSecs == 0)
+				{
+					g_lInitialMessageMSecs = DateTime.Now.Ticks;
+				}
+
+				if (!CheckClipboard(bFoundInClipboard))
+				{
+					LicenseInfo.Notify(LicenseInfo.g_sExtensionSKU + ". " + LicenseInfo.g_sInfoContact + ". " + LicenseInfo.g_sExtensionNotFound + LicenseInfo.g_sContactMsg);
+					return;
+				}
+
+				if (!bFoundInClipboard)
+				{
+					g_lInstantTotalUsage = StringHelper.DecryptLong(RegistryHelper.GetRegistryString("Instant VB", g_sRegKeyDate, g_sRegKeyDateUsage, "0"));
+					if (g_lInstantTotalUsage == 0)
+					{
+						RegistryHelper.SetRegistryString("Instant VB", g_sRegKeyDate, g_sRegKeyDateUsage, g_lInitialMessageMSecs.ToString());
+						g_lInstantTotalUsage = g_lInitialMessageMSecs;
+					}
+				}
+			}
+
+			// A new Thread is a foreground thread by default, so it keeps the process alive until
+			// it ends or is aborted.
+			Thread listenerThread = new Thread(new ThreadStart(Program.g_oCommandListener.Listen));
+			listenerThread.Start();
+
+			bool bEmbeddedFile;
+			if (!bNoTrialCheck)
+			{
+				bEmbeddedFile = false;
+				new Preloader(ref bEmbeddedFile);
+				if (bEmbeddedFile)
+				{
+					GUIUtilities.EmbeddedFileGB();
+				}
+				else
+				{
+					LicenseInfo.Notify(LicenseInfo.g_sPreloadFailed + ". " + LicenseInfo.g_sExtensionNotFound + LicenseInfo.g_sContactMsg);
+					// The listener is already running and would keep the process open after Main
+					// returns, so it is stopped before leaving.
+					listenerThread.Abort();
+					return;
+				}
+			}
+
+			MyHandlers handlers = new MyHandlers();
+			// The handler must be attached before Application.Run to catch exceptions raised on
+			// the UI thread.
+			Application.ThreadException += new ThreadExceptionEventHandler(handlers.HandleException);
+			// This is set before the form is built, because the conversions treat an empty
+			// argument list as an interactive launch.
+			g_sArguments = sArgs;
+			Application.Run(new frmMain());
+		}
+
+		/// <summary>
+		/// Converts a built-in sample through the same pipeline as a pasted snippet. When
+		/// bRefreshUI is false the work is still done, but neither editor changes.
+		/// </summary>
+		private void SetCSharpEditText(bool bRefreshUI, Samples.Sample eSample)
+		{
+			ResetLastConvertedInfo();
+
+			string sCSharp = "";
+			string sVB = "";
+
+			Samples.GetSourceAndTarget(eSample, ref sCSharp, ref sVB);
+
+			C2VBConverter.Empty();
+			// Saved here and restored after styling, because the conversion may change this
+			// switch.
+			bool bRemovedUnneededUsingDirectives = BitOperations.RemovedUnneededUsingDirectives;
+
+			// The converter reads the delimiter while parsing C#. It is switched back to the VB
+			// delimiter before the post-processing steps that work on VB text.
+			Program.g_sLineCommentDelimiter = @"//";
+
+			int l_lLinesConverted;
+			string sCode = Converter.Convert(
+			sCSharp, 
+			out l_lLinesConverted, 
+			true, 
+			false, 
+			true, 
+			new Converter.RemoveConstructorCallsFromConstructorHeaderMethod(C2VBConverter.RemoveBaseAndThisCallsInConstructorHeaders), 
+			new Converter.DetermineASPScriptStatusMethod(ASPmacro2.ConvertASPcode), 
+			new Converter.InsertASPContentEmissionSegmentMethod(ASPmacro2.InjectASPCodeForConversion),
+			new Converter.MiscCharacterCleanupMethod(C2VBConverter.CSharpImproveConvertedCode), 
+			new Converter.ConvertPostfixAndPrefixIncrementsMethod(PostfixTransformer2.Transform));
+
+			Program.g_sLineCommentDelimiter = @"'";
+
+			List<string> lArrayData = new List<string>();
+			lArrayData.AddRange(StringHelper.SeparateCommaList(sCode));
+
+			bool bHasConditionals = (Converter.HasConditionalCompilationSymbols(sCode, "#Const"));
+
+			FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Types, bHasConditionals);
+			// A fresh list is built, so the Members pass starts from the same items as the Types
+			// pass rather than from whatever the first pass left behind.
+			lArrayData = new List<string>();
+			lArrayData.AddRange(StringHelper.SeparateCommaList(sCode));
+			FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Members, bHasConditionals);
+
+			sCode = StylizeCode.BeautifyAndStylizeSourceCode(sCode, true, false, bHasConditionals, false);
+			int l_l;
+			// Blank lines are removed first, then leading line breaks are trimmed, so the output
+			// never starts with an empty line.
+			string sFinal = StylizeCode.EliminateExtraBlankLines(sCode, out l_l, true, false).TrimStart('\n', '\r');
+
+			//Restore possibly altered switch
+			BitOperations.RemovedUnneededUsingDirectives = bRemovedUnneededUsingDirectives;
+
+			if (bRefreshUI)
+			{
+				this.CSharpEditText.Text = sCSharp;
+				this.CSharpEditText.SelectionStart = 0;
+			}
+			if (bRefreshUI)
+			{
+				TextToConvert(sFinal);
+			}
+		}
+
+		private void btnOpenCSharp_Click(object sender, System.EventArgs e)
+		{
+			OpenFileDialog ofd = new OpenFileDialog();
+
+			string q = EditCSproj.Text.Trim();
+			// Fallback order: an existing file in the box, then an existing folder in the box,
+			// then the configured active folder, then the last folder opened.
+			if (q.Length > 0 && File.Exists(q))
+			{
+				ofd.FileName = q;
+			}
+			else if (q.Length > 0 && Directory.Exists(q))
+			{
+				ofd.InitialDirectory = q;
+			}
+			else if (BitOperations.SetActiveFolderTo3FoldersDown.Length > 0)
+			{
+				ofd.InitialDirectory = BitOperations.SetActiveFolderTo3FoldersDown;
+			}
+			else if (SessionState.g_sLastOpenFolder.Length > 0)
+			{
+				ofd.InitialDirectory = SessionState.g_sLastOpenFolder;
+			}
+			else
+			{
+				ofd.InitialDirectory = string.Empty;
+			}
+
+			ofd.DefaultExt = ".csproj";
+			// The pattern "*.cs*proj" matches both .csproj and .csdproj files.
+			ofd.Filter = "C# Project or Solution Files (*.csproj;*.sln)|*.cs*proj;*.sln";
+			ofd.RestoreDirectory = true;
+			ofd.Title = "Select the C# Project or Solution File";
+			ofd.CheckFileExists = true;
+			ofd.CheckPathExists = true;
+			ofd.AddExtension = true;
+
+			if (ofd.ShowDialog(this) == DialogResult.OK)
+			{
+				EditCSproj.Text = ofd.FileName;
+			}
+		}
+
+		private void btnConvertCSharp_Click(object sender, System.EventArgs e)
+		{
+			ConvertSnippetController();
+		}
+
+		private void ConvertSnippetController()
+		{
+			// Whitespace-only input counts as empty.
+			if (CSharpEditText.Text.Trim().Length == 0)
+			{
+				MessageBox.Show(this, "Enter some C# code to convert.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+				this.CSharpEditText.Focus();
+				return;
+			}
+
+			if (Program.g_eProductMode == Program.ProductMode.Demo)
+			{
+				new ConvertSnipOption(this.pictureBox1);
+			}
+
+			this.EnableConversionUI(false);
+			try
+			{
+				ResetLastConvertedInfo();
+
+				TimerUtilities.Add();
+
+				C2VBConverter.Empty();
+				Program.g_sLineCommentDelimiter = @"//";
+
+				int l_l;
+				string sVBCode = Converter.Convert(
+				this.CSharpEditText.Text, 
+				out l_l, 
+				true, 
+				false, 
+				false, 
+				new Converter.RemoveConstructorCallsFromConstructorHeaderMethod(C2VBConverter.RemoveBaseAndThisCallsInConstructorHeaders), 
+				new Converter.DetermineASPScriptStatusMethod(ASPmacro2.ConvertASPcode), 
+				new Converter.InsertASPContentEmissionSegmentMethod(ASPmacro2.InjectASPCodeForConversion),
+				new Converter.MiscCharacterCleanupMethod(C2VBConverter.CSharpImproveConvertedCode), 
+				new Converter.ConvertPostfixAndPrefixIncrementsMethod(PostfixTransformer2.Transform));
+
+				Program.g_sLineCommentDelimiter = "'";
+
+				// An empty result clears the VB pane and skips the styling steps.
+				if (sVBCode.Length > 0)
+				{
+					List<string> lArrayData = new List<string>();
+					lArrayData.AddRange(StringHelper.SeparateCommaList(sVBCode));
+
+					bool bHasConditionals = (Converter.HasConditionalCompilationSymbols(sVBCode, "#Const"));
+					FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Types, bHasConditionals);
+					lArrayData = new List<string>();
+					lArrayData.AddRange(StringHelper.SeparateCommaList(sVBCode));
+					FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Members, bHasConditionals);
+
+					sVBCode = StylizeCode.BeautifyAndStylizeSourceCode(sVBCode, true, false, bHasConditionals, false);
+					int l_l2;
+					string sFinalText = StylizeCode.EliminateExtraBlankLines(sVBCode, out l_l2, true, false).TrimStart('\n', '\r');
+
+					// Imports are appended only when the option holds some text.
+					if (BitOperations.AppendImports.Length > 0)
+					{
+						sFinalText = StylizeCode.AppendImportsTo(sFinalText);
+					}
+
+					TextToConvert(sFinalText);
+				}
+				else
+				{
+					this.VBEditText.Text = string.Empty;
+				}
+
+				TimerUtilities.Remove();
+			}
+			finally
+			{
+				this.EnableConversionUI(true);
+			}
+		}
+
+		private void EnableButtons()
+		{
+			bool bTemp2 = this.VBEditText.Text.Trim().Length > 0;
+			this.mnuCopy.Enabled = bTemp2;
+			this.btnCopySub.Enabled = bTemp2;
+			this.btnSaveAsText.Enabled = bTemp2;
+			this.mnuSave.Enabled = bTemp2;
+			this.mnuSaveAs.Enabled = bTemp2;
+			this.mnuSaveAsSln.Enabled = bTemp2;
+			this.btnCopy.Enabled = bTemp2;
+			this.btnNew.Enabled = bTemp2;
+			this.btnClipboard.Enabled = bTemp2;
+			this.btnHTML.Enabled = bTemp2;
+			this.mnuCopyHTML.Enabled = bTemp2;
+			this.btnSetActiveFolder.Enabled = bTemp2;
+		}
+
+		/// <summary>
+		/// Works on the ASP.NET tab's output box (VBEditText1), while EnableButtons works on the
+		/// snippet tab's box.
+		/// </summary>
+		private void EnableButtons2()
+		{
+			bool bShowButtons = this.VBEditText1.Text.Trim().Length > 0;
+
+			this.btnCopy1.Enabled = bShowButtons;
+			this.mnuSaveAsSln.Enabled = bShowButtons;
+			this.btnCopy.Enabled = bShowButtons;
+			this.btnSaveAsText1.Enabled = bShowButtons;
+			this.btnSaveAs1.Enabled = bShowButtons;
+			this.btnClipboard1.Enabled = bShowButtons;
+		}
+
+		private void btnNew_Click(object sender, System.EventArgs e)
+		{
+			this.CSharpEditText.Clear();
+			this.CSharpEditText.Focus();
+		}
+
+		private void btnCopy_Click(object sender, System.EventArgs e)
+		{
+			this.VBEditText.SelectAll();
+			this.VBEditText.Copy();
+		}
+
+		private void btnClipboard_Click(object sender, System.EventArgs e)
+		{
+			this.VBEditText.Clear();
+			EnableButtons();
+		}
+
+		private void ConversionOptions()
+		{
+			frmOptions options = new frmOptions();
+			options.ShowDialog(this);
+
+			// Rebuilt after the dialog closes, because the options may have changed the width. For
+			// example, 4 gives four spaces.
+			C2VBConverter.g_sSingleIndent = "".PadLeft(BitOperations.numberOfSpacesPerIndent, ' ');
+		}
+
+		private void btnConvertOptions_Click(object sender, System.EventArgs e)
+		{
+			ConversionOptions();
+		}
+
+		private void btnExit_Click(object sender, System.EventArgs e)
+		{
+			Close();
+		}
+
+		private void btnCSETbrowse_Click(object sender, System.EventArgs e)
+		{
+			string q = "";
+			// Fallback order: a folder in the box that exists, then the active target folder, then
+			// the last save folder. If none apply, the path stays empty and the dialog uses its
+			// default.
+			if (Directory.Exists(this.EditCSETprojectDirectory.Text.Trim()))
+			{
+				q = this.EditCSETprojectDirectory.Text.Trim();
+			}
+			else if (BitOperations.ActiveTargetFolder.Length > 0)
+			{
+				q = BitOperations.ActiveTargetFolder;
+			}
+			else if (SessionState.g_sLastSaveFolder.Length > 0)
+			{
+				q = SessionState.g_sLastSaveFolder;
+			}
+
+			FolderBrowserDialog fbrDlg = new FolderBrowserDialog();
+			fbrDlg.ShowNewFolderButton = true;
+			fbrDlg.SelectedPath = q;
+			fbrDlg.Description = "Select the location for the converted VB project or solution";
+
+			if (fbrDlg.ShowDialog(this) == DialogResult.OK)
+			{
+				this.EditCSETprojectDirectory.Text = fbrDlg.SelectedPath;
+			}
+		}
+
+		/// <summary>
+		/// Rewrites each C# project entry in solution text to point at its VB project, and collects
+		/// the paths. lProjectNames gets the original relative C# path and lProjectFolders gets the
+		/// VB-side folder. The two lists grow together, so the same index refers to the same
+		/// project in both.
+		/// </summary>
+		private void SetCSharpProjectText(ref string sText, List<string> lProjectNames, List<string> lProjectFolders)
+		{
+			System.Text.StringBuilder l_sb = new System.Text.StringBuilder();
+			// Splitting on '\n' and trimming the end removes any '\r'. The lines are joined again
+			// with CRLF, so the output uses CRLF whatever the input used.
+			string[] values = sText.Split('\n');
+			for (int i = 0; i <= values.Length - 1; i ++)
+			{
+				string inputLine = values[i].TrimEnd();
+				string cVB = inputLine;
+				try
+				{
+					// Spaces are removed before the test, so "Project (" and "Project(" both
+					// match.
+					if (inputLine.TrimStart().Replace(" ", "").StartsWith("Project(\"{"))
+					{
+						string cSharpProj = ".csproj";
+						// The search is in upper case, so the extension matches in any case. The
+						// closing quote is part of the match, so only a path that ends there is
+						// taken. .csproj is tried before .csdproj.
+						int lastIndex = inputLine.ToUpper().IndexOf(cSharpProj.ToUpper() + "\"");
+						if (lastIndex == -1)
+						{
+							cSharpProj = ".csdproj";
+							lastIndex = inputLine.ToUpper().IndexOf(cSharpProj.ToUpper() + "\"");
+						}
+						if (lastIndex > -1)
+						{
+							// The cut keeps the text up to and including the quote after the
+							// extension.
+							string t = StringHelper.UnquoteString(inputLine.Substring(0, lastIndex + cSharpProj.Length + 1));
+							string sOriginalPath = t.Substring(1, t.Length - 2);
+
+							int lastBackSlash = sOriginalPath.LastIndexOf("..\\");
+							string r;
+							if (lastBackSlash > -1)
+							{
+								// Everything up to and including the last "..\" is dropped. For
+								// example, "..\..\Lib\App.csproj" becomes "Lib\App.csproj".
+								r = sOriginalPath.Substring(lastBackSlash + ("." + "." + "\\" + "" + "").Length);
+							}
+							else
+							{
+								r = sOriginalPath;
+							}
+
+							// The extension is swapped on its own: ".csproj" becomes ".vbproj" and
+							// ".csdproj" becomes ".vbdproj". "Lib\App.csproj" ends as
+							// "Lib\App.vbproj".
+							r = r.Substring(0, r.Length - cSharpProj.Length) + cSharpProj.Replace("cs", "vb");
+
+							inputLine = inputLine.Replace(sOriginalPath, r);
+
+							// The folder is the part before the last backslash, "Lib" in the
+							// example. A bare file name gives an empty folder, meaning the project
+							// goes into the target root.
+							lastBackSlash = r.LastIndexOf(@"\");
+							string sProjectFolderForSub;
+							if (lastBackSlash == - 1)
+							{
+								sProjectFolderForSub = "";
+							}
+							else
+							{
+								sProjectFolderForSub = r.Substring(0, lastBackSlash);
+							}
+
+							lProjectNames.Add(sOriginalPath);
+							lProjectFolders.Add(sProjectFolderForSub);
+							C2VBConverter.TrimBackslash(ref inputLine);
+						}
+					}
+
+					if (i == 0)
+					{
+						l_sb.Append(inputLine);
+					}
+					else
+					{
+						l_sb.Append(StringHelper.CRLF + inputLine);
+					}
+				}
+				catch
+				{
+					// If anything throws, the line is written out unchanged instead of stopping
+					// the whole solution.
+					l_sb.Append(StringHelper.CRLF + cVB);
+				}
+			}
+
+			sText = l_sb.ToString();
+		}
+
+		private void SolutionConversion(string sSolutionFileCS, string sNewTargetDirectory, bool bDoNotAskAboutOverwrite)
+		{
+			ResetLastConvertedInfo();
+
+			if (sSolutionFileCS.Length == 0)
+			{
+				MessageBox.Show(this, "Select a solution to convert.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+				btnOpenCSharp.Focus();
+				return;
+			}
+			if (!File.Exists(sSolutionFileCS))
+			{
+				MessageBox.Show(this, "The solution specified does not exist.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+				btnOpenCSharp.Focus();
+				return;
+			}
+			if (sNewTargetDirectory.Length == 0)
+			{
+				MessageBox.Show(this, "Select a folder for the new VB solution.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+				btnCSETbrowse.Focus();
+				return;
+			}
+			if (!Directory.Exists(sNewTargetDirectory))
+			{
+				try
+				{
+					Directory.CreateDirectory(sNewTargetDirectory);
+				}
+				catch
+				{
+				}
+
+				if (!Directory.Exists(sNewTargetDirectory))
+				{
+					MessageBox.Show(this, "The VB solution directory specified could not be created.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+					btnCSETbrowse.Focus();
+					return;
+				}
+			}
+
+			FileInfo f = new FileInfo(sSolutionFileCS);
+			string sCSSolutionDirectory = f.DirectoryName;
+			string sNewSolutionFileName = sNewTargetDirectory + "\\" + f.Name;
+
+			// This is a plain string comparison against FileInfo.DirectoryName, which has no
+			// trailing backslash.
+			if (sNewTargetDirectory == sCSSolutionDirectory)
+			{
+				MessageBox.Show(this, "The VB solution path cannot be the same as the C# solution path.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+				return;
+			}
+
+			if (File.Exists(sNewSolutionFileName) && !bDoNotAskAboutOverwrite)
+			{
+				DialogResult answer = MessageBox.Show(this, "The converted VB solution has already been written to the target directory. Overwrite these files with a new conversion?", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question);
+				if (answer == DialogResult.No)
+				{
+					return;
+				}
+				else
+				{
+					Application.DoEvents();
+				}
+			}
+
+			EnableUI(false);
+
+			try
+			{
+				if (Program.g_eProductMode == Program.ProductMode.Demo && g_sArguments.Length == 0)
+				{
+					new ConvertSnipOption(this.pictureBox1);
+				}
+
+				FileStream fs = new FileStream(sSolutionFileCS, FileMode.Open, FileAccess.Read);
+				// This constructor also detects a byte order mark. Encoding.Default is used only
+				// when there is none.
+				StreamReader sr = new StreamReader(fs, System.Text.Encoding.Default);
+				string sText = sr.ReadToEnd();
+				// CurrentEncoding reflects the detected encoding only after a read, so it has to
+				// be taken after ReadToEnd. The rewritten solution is saved in that same encoding.
+				Encoding theEncoding = sr.CurrentEncoding;
+				sr.Close();
+
+				List<string> l_lProjectNames = new List<string>();
+				List<string> l_lProjectFolders = new List<string>();
+
+				//Loop through the sText to get all the project file paths
+				SetCSharpProjectText(ref sText, l_lProjectNames, l_lProjectFolders);
+
+				// This check runs before anything is written, so a web-project solution leaves the
+				// target folder untouched. Returning here still re-enables the UI through finally.
+				for (int i = 0; i < l_lProjectNames.Count; i ++)
+				{
+					if (l_lProjectNames[i].StartsWith("http://localhost"))
+					{
+						MessageBox.Show(this, "Use the 'Folder Converter' tab for conversion of ASP.NET version 1.1 web projects.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+						return;
+					}
+				}
+
+				//Write the converted solution file
+				FileStream fs2 = new FileStream(sNewSolutionFileName, FileMode.Create, FileAccess.Write);
+				StreamWriter sw = new StreamWriter(fs2, theEncoding);
+				sw.Write(sText);
+				sw.Close();
+
+				//Convert all of the referenced .CSPROJ/.CSDPROJ files
+				this.pictureBox2.Visible = true;
+				this.ConversionStatus.Visible = true;
+				this.ConversionStatus.Refresh();
+				this.ConvertingProjectFile.Visible = true;
+
+				this.btnLaunch.Enabled = false;
+				this.btnLaunch.Tag = "";
+				this.btnLaunchSub.Enabled = false;
+				this.ErrorLog1.Clear();
+				this.ErrorLog.Clear();
+				this.btnView1.Enabled = false;
+				this.btnView.Enabled = false;
+
+				int l_tStartTime = Environment.TickCount;
+
+				CSProjectConverter.ClearReferenceTree();
+				FormNodeHelper.BuildImageLists();
+
+				int l_lConvertedLines = 0;
+				for (int i = 0; i < l_lProjectNames.Count; i ++)
+				{
+					// Project paths are relative to the C# solution's folder. The VB project goes
+					// into the same subfolder under the target. For example, target "C:\Out" with
+					// folder "Lib" gives "C:\Out\Lib\".
+					string sFile = sCSSolutionDirectory + "\\" + l_lProjectNames[i];
+
+					//If .CSPROJ or .CSDPROJ source exists
+					if (File.Exists(sFile))
+					{
+						string sNewProjectDirectory = sNewTargetDirectory + "\\" + (l_lProjectFolders[i].Length > 0 ? l_lProjectFolders[i] + "\\" : "");
+
+						FileInfo finf = new FileInfo(sFile);
+
+						string sVBProjectPath = sNewProjectDirectory + StringHelper.ReplaceEx(finf.Name, ".csproj", ".vbproj", false);
+						sVBProjectPath = StringHelper.ReplaceEx(sVBProjectPath, ".csdproj", ".vbdproj", false);
+
+						C2VBConverter.Empty();
+
+						string sNewFileNamePath = "";
+						if (!Directory.Exists(sNewProjectDirectory))
+						{
+							Directory.CreateDirectory(sNewProjectDirectory);
+						}
+
+						bool bConversionCancelled;
+						int l_l;
+						CSProjectConverter.ConvertProject(finf.DirectoryName, sFile, sNewProjectDirectory, sVBProjectPath, false, this.pictureBox2, this.ConvertingProjectFile, out l_l, out sNewFileNamePath, bDoNotAskAboutOverwrite, this.ErrorLog1, this.ErrorLog, out bConversionCancelled);
+
+						l_lConvertedLines += l_l;
+
+						if (bConversionCancelled)
+						{
+							MessageBox.Show(this, "The solution conversion was cancelled.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+							return;
+						}
+					}
+					else
+					{
+						// A missing project is reported and the loop moves on to the next one.
+						MessageBox.Show(this, "The project file " + sFile + " was not found.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+					}
+				}
+
+				SessionState.g_sLastSaveFolder = sNewTargetDirectory;
+				SessionState.g_sLastOpenFolder = sCSSolutionDirectory;
+
+				this.pictureBox2.Visible = false;
+				this.ConversionStatus.Visible = false;
+				this.ConvertingProjectFile.Visible = false;
+				this.ConvertingProjectFile.Text = "";
+				if (l_lConvertedLines > 0)
+				{
+					//If we're in REGASM (internal mode) then close the UI
+					if (bDoNotAskAboutOverwrite)
+					{
+						Application.Exit();
+						return;
+					}
+
+					this.btnLaunch.Tag = sNewSolutionFileName;
+					this.btnLaunch.Enabled = true;
+					this.btnLaunch.Text = "Launch converted solution";
+					this.btnLaunchSub.Enabled = true;
+					this.btnView1.Enabled = true;
+					this.btnView.Enabled = true;
+					this.btnView.Text = "View converted solution folder";
+
+					TimerUtilities.Add();
+					SessionState.TopTimerPaintRoutines(this.ReferenceTree);
+					SessionState.TopTimerTreeDisplay(this.ReferenceTree);
+					TimerUtilities.Remove();
+
+					// Integer division truncates, so 2,999 ms reports as 2 seconds. The int
+					// subtraction still gives the right span if TickCount wraps during the run.
+					int l_seconds = (Environment.TickCount - l_tStartTime) / 1000;
+					MessageBox.Show(this, "The conversion to VB is complete: Instant VB converted " + l_lConvertedLines + " lines in " + l_seconds + " seconds.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+				}
+				else
+				{
+					MessageBox.Show(this, "No lines of code were converted.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+				}
+			}
+			finally
+			{
+				if (!bDoNotAskAboutOverwrite)
+				{
+					EnableUI(true);
+				}
+			}
+		}
+
+		/// <summary>
+		/// bRegAsmMode exits the application after a successful conversion and leaves the UI
+		/// disabled. bSuppressMessages only skips the overwrite prompt and the completion summary.
+		/// </summary>
+		private void ProjectFileConversion(string sProjectFile, string sTargetDirectory, bool bSuppressMessages, bool bRegAsmMode)
+		{
+			ResetLastConvertedInfo();
+
+			if (sProjectFile.Length == 0)
+			{
+				MessageBox.Show(this, "Select a C# project to convert.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+				this.btnOpenCSharp.Focus();
+				return;
+			}
+			if (!File.Exists(sProjectFile))
+			{
+				MessageBox.Show(this, "The C# project specified does not exist.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+				this.btnOpenCSharp.Focus();
+				return;
+			}
+			if (sTargetDirectory.Length == 0)
+			{
+				MessageBox.Show(this, "Select a folder for the new VB project.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+				this.btnCSETbrowse.Focus();
+				return;
+			}
+			if (!Directory.Exists(sTargetDirectory))
+			{
+				try
+				{
+					Directory.CreateDirectory(sTargetDirectory);
+				}
+				catch
+				{
+				}
+
+				if (!Directory.Exists(sTargetDirectory))
+				{
+					MessageBox.Show(this, "The VB project directory specified could not be created.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+					this.btnCSETbrowse.Focus();
+					return;
+				}
+			}
+
+			FileInfo f = new FileInfo(sProjectFile);
+			string sCSProjectDirectory = f.DirectoryName;
+			string sCSFileName = StringHelper.ReplaceEx(f.Name, ".csproj", ".vbproj", false);
+			sCSFileName = StringHelper.ReplaceEx(sCSFileName, ".csdproj", ".vbdproj", false);
+
+			string sNewProjectFileName = sTargetDirectory + "\\" + sCSFileName;
+			if (sTargetDirectory == sCSProjectDirectory)
+			{
+				MessageBox.Show(this, "The VB project path cannot be the same as the C# project path.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+				return;
+			}
+
+			// The overwrite question is asked only in a fully interactive run. Both flags also
+			// reach ConvertProject as its no-prompt argument.
+			if (File.Exists(sNewProjectFileName) && !bSuppressMessages && !bRegAsmMode)
+			{
+				DialogResult answer = MessageBox.Show(this, "The converted VB project has already been written to the target directory. Overwrite these files with a new conversion?", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question);
+				if (answer == DialogResult.No)
+				{
+					return;
+				}
+				else
+				{
+					Application.DoEvents();
+				}
+			}
+
+			EnableUI(false);
+
+			try
+			{
+				this.pictureBox2.Visible = true;
+				this.ConversionStatus.Visible = true;
+				this.ConversionStatus.Refresh();
+				this.ConvertingProjectFile.Visible = true;
+
+				this.btnLaunch.Enabled = false;
+				this.btnLaunch.Tag = "";
+				this.btnLaunchSub.Enabled = false;
+				this.ErrorLog1.Clear();
+				this.ErrorLog.Clear();
+				this.btnView1.Enabled = false;
+				this.btnView.Enabled = false;
+
+				if (Program.g_eProductMode == Program.ProductMode.Demo && g_sArguments.Length == 0)
+				{
+					new ConvertSnipOption(this.pictureBox1);
+				}
+
+				int l_tStartTime = Environment.TickCount;
+
+				C2VBConverter.Empty();
+				CSProjectConverter.ClearReferenceTree();
+				FormNodeHelper.BuildImageLists();
+
+				string sLaunchFile = "";
+				int l_lConvertedLines;
+				bool bConversionCancelled;
+				CSProjectConverter.ConvertProject(sCSProjectDirectory, sProjectFile, sTargetDirectory, sNewProjectFileName, false, this.pictureBox2, this.ConvertingProjectFile, out l_lConvertedLines, out sLaunchFile, bSuppressMessages || bRegAsmMode, this.ErrorLog1, this.ErrorLog, out bConversionCancelled);
+
+				this.pictureBox2.Visible = false;
+				this.ConversionStatus.Visible = false;
+				this.ConvertingProjectFile.Visible = false;
+				this.ConvertingProjectFile.Text = "";
+
+				// A cancelled run that converted no lines reports "No lines of code were
+				// converted", not the cancellation.
+				if (l_lConvertedLines > 0)
+				{
+					if (bRegAsmMode)
+					{
+						Application.Exit();
+						return;
+					}
+
+					if (bConversionCancelled)
+					{
+						MessageBox.Show(this, "The project conversion was cancelled.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+					}
+					else
+					{
+						// A launch file returned by the converter takes priority over the new
+						// project file.
+						if (sLaunchFile.Length > 0)
+						{
+							this.btnLaunch.Tag = sLaunchFile;
+						}
+						else
+						{
+							this.btnLaunch.Tag = sNewProjectFileName;
+						}
+						this.btnLaunch.Enabled = true;
+						this.btnLaunch.Text = "Launch converted project";
+						this.btnLaunchSub.Enabled = true;
+						this.btnView1.Enabled = true;
+						this.btnView.Enabled = true;
+						this.btnView.Text = "View converted project folder";
+
+						if (!bSuppressMessages)
+						{
+							TimerUtilities.Add();
+							SessionState.TopTimerPaintRoutines(this.ReferenceTree);
+							SessionState.TopTimerTreeDisplay(this.ReferenceTree);
+							TimerUtilities.Remove();
+
+							int l_seconds = (Environment.TickCount - l_tStartTime) / 1000;
+							MessageBox.Show(this, "The conversion to VB is complete: Instant VB converted " + l_lConvertedLines + " lines in " + l_seconds + " seconds.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+						}
+					}
+				}
+				else
+				{
+					MessageBox.Show(this, "No lines of code were converted.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
+				}
+			}
+			finally
+			{
+				if (!bRegAsmMode)
+				{
+					EnableUI(true);
+				}
+			}
+		}
+
+		[DebuggerHidden]
+		private static bool CheckClipboard(bool bFoundInClipboard)
+		{
+			return true;
+		}
+
+		private void EnableToolbarItems(bool bEnable)
+		{
+			// Tab index 1 is the snippet tab. Only the snippet and ASP.NET tabs pass true, so the
+			// else branch covers the ASP.NET tab.
+			bool bSnippetTab = this.tabMain.SelectedIndex == 1;
+			this.btnSaveAs.Visible = bEnable;
+			this.btnCopy.Visible = bEnable;
+			this.btnSaveAsText.Visible = bEnable && bSnippetTab;
+			this.btnSaveAsSln.Visible = bEnable;
+			this.mnuOpen.Enabled = bEnable;
+			// These two stay disabled here even when enabling, and EnableButtons or EnableButtons2
+			// below may turn them on again.
+			this.mnuSaveAsSln.Enabled = false;
+			this.btnCopySub.Enabled = false;
+			this.mnuConvert.Enabled = bEnable;
+			this.mnuRepeatLastConversion.Enabled = bEnable && m_sLastConvertedFile.Length > 0;
+			if (bEnable)
+			{
+				if (bSnippetTab)
+				{
+					EnableButtons();
+				}
+				else
+				{
+					EnableButtons2();
+				}
+			}
+			this.mnuFile.Enabled = bEnable;
+			this.mnuEdit.Enabled = bEnable;
+			this.mnuView.Enabled = bEnable;
+			this.mnuHelp.Enabled = bEnable;
+		}
+
+		private void EnableProjectItems(bool bEnable)
+		{
+			this.btnMoreOptions.Visible = bEnable;
+			this.OptionsMenu.Enabled = bEnable;
+			if (bEnable)
+			{
+				// The launch menu is enabled only when it has entries.
+				this.LaunchMenu.Enabled = this.LaunchMenu.DropDownItems.Count > 0;
+				return;
+			}
+			this.LaunchMenu.Enabled = false;
+		}
+
+		private void EnableMenusForProjectConversion()
+		{
+			this.mnuConvertProject.Enabled = true;
+			this.mnuConvertSnippet.Enabled = false;
+			this.mnuConvertFolder.Enabled = false;
+			this.mnuConvertAspNet.Enabled = false;
+			this.btnConvert.ToolTipText = "Convert Project or Solution";
+			EnableToolbarItems(false);
+			EnableProjectItems(true);
+		}
+
+		private void EnableMenusForSnippetConversion()
+		{
+			this.mnuConvertProject.Enabled = false;
+			this.mnuConvertSnippet.Enabled = true;
+			this.mnuConvertFolder.Enabled = false;
+			this.mnuConvertAspNet.Enabled = false;
+			this.btnConvert.ToolTipText = "Convert Snippet";
+			EnableToolbarItems(true);
+			EnableProjectItems(false);
+		}
+
+		private void EnableMenusForFolderConversion()
+		{
+			this.mnuConvertProject.Enabled = false;
+			this.mnuConvertSnippet.Enabled = false;
+			this.mnuConvertFolder.Enabled = true;
+			this.mnuConvertAspNet.Enabled = false;
+			this.btnConvert.ToolTipText = "Convert Folder";
+			EnableToolbarItems(false);
+			EnableProjectItems(false);
+		}
+
+		private void EnableMenusForAspNetConversion()
+		{
+			this.mnuConvertProject.Enabled = false;
+			this.mnuConvertSnippet.Enabled = false;
+			this.mnuConvertFolder.Enabled = false;
+			this.mnuConvertAspNet.Enabled = true;
+			this.btnConvert.ToolTipText = "Convert ASP.NET";
+			EnableToolbarItems(true);
+			EnableProjectItems(false);
+		}
+
+		private void tabMain_SelectedIndexChanged(object sender, System.EventArgs e)
+		{
+			// Tab indices: 0 is project or solution, 1 is snippet, 2 is folder, and 3 is ASP.NET.
+			if (this.tabMain.SelectedIndex == 0)
+			{
+				EnableMenusForProjectConversion();
+				return;
+			}
+			if (this.tabMain.SelectedIndex == 1)
+			{
+				EnableMenusForSnippetConversion();
+				return;
+			}
+			if (this.tabMain.SelectedIndex == 2)
+			{
+				EnableMenusForFolderConversion();
+				return;
+			}
+			if (this.tabMain.SelectedIndex == 3)
+			{
+				EnableMenusForAspNetConversion();
+			}
+		}
+
+		private void ToolStripButtons_Click(object sender, ToolStripItemClickedEventArgs e)
+		{
+			if (e.ClickedItem == this.btnConvert)
+			{
+				if (this.tabMain.SelectedIndex == 0)
+				{
+					// Only a path ending in ".sln" (in any case) goes to solution conversion.
+					// Everything else, including an empty box, goes to project conversion, which
+					// reports the missing input.
+					if (EditCSproj.Text.Trim().ToUpper().EndsWith(".SLN"))
+					{
+						SolutionConversion(this.EditCSproj.Text.Trim(), EditCSETprojectDirectory.Text.Trim(), false);
+						return;
+					}
+					ProjectFileConversion(this.EditCSproj.Text.Trim(), this.EditCSETprojectDirectory.Text.Trim(), false, false);
+					return;
+				}
+				if (this.tabMain.SelectedIndex == 1)
+				{
+					ConvertSnippetController();
+					return;
+				}
+				if (this.tabMain.SelectedIndex == 2)
+				{
+					FolderConversion(false);
+					return;
+				}
+				if (this.tabMain.SelectedIndex == 3)
+				{
+					AspNetConversion();
+					return;
+				}
+			}
+			else if (e.ClickedItem == this.btnCopy)
+			{
+				// Copy acts only on tabs that have an output box (1 and 3). On other tabs it does
+				// nothing.
+				if (this.tabMain.SelectedIndex == 1)
+				{
+					this.VBEditText.SelectAll();
+					this.VBEditText.Copy();
+					return;
+				}
+				if (this.tabMain.SelectedIndex == 3)
+				{
+					this.VBEditText1.SelectAll();
+					this.VBEditText1.Copy();
+					return;
+				}
+			}
+			else if (e.ClickedItem == this.btnHelp)
+			{
+				if (this.tabMain.SelectedIndex == 0)
+				{
+					C2VBConverter.ShowHTMLResourceTopic("html\\hs85.htm");
+					return;
+				}
+				if (this.tabMain.SelectedIndex == 1)
+				{
+					C2VBConverter.ShowHTMLResourceTopic("html\\hs95.htm");
+					return;
+				}
+				if (this.tabMain.SelectedIndex == 2)
+				{
+					C2VBConverter.ShowHTMLResourceTopic("html\\hs90.htm");
+					return;
+				}
+				if (this.tabMain.SelectedIndex == 3)
+				{
+					C2VBConverter.ShowHTMLResourceTopic("html\\hs97.htm");
+					return;
+				}
+			}
+			else
+			{
+				if (e.ClickedItem == this.btnMoreOptions)
+				{
+					CommandLineConverter();
+					return;
+				}
+				if (e.ClickedItem == this.btnSave)
+				{
+					SaveProject();
+					return;
+				}
+				if (e.ClickedItem == this.btnSaveAs)
+				{
+					this.SaveProjectAs();
+					return;
+				}
+				if (e.ClickedItem == this.btnSaveAsText)
+				{
+					SaveAsText();
+					return;
+				}
+				if (e.ClickedItem == this.btnSaveAsSln)
+				{
+					SaveProjectAsSlnMenu(null);
+					return;
+				}
+				if (e.ClickedItem == this.btnConvertOptions)
+				{
+					ConversionOptions();
+				}
+			}
+		}
+	}
+}
