@@ -243,6 +243,14 @@ Public Class GuageFrm
         g.Dispose()
     End Sub
 
+    Private Sub cmdDrawPie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDrawPie.Click
+        Dim brush1 As New System.Drawing.SolidBrush(Color.Purple)
+        Dim g As System.Drawing.Graphics = CreateGraphics()
+        g.FillPie(brush1, New Rectangle(20, 20, 200, 200), 300, 120)
+        brush1.Dispose()
+        g.Dispose()
+    End Sub
+
     Private Sub cmdDrawBitmap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDrawBitmap.Click
         Dim MyBitmap As System.Drawing.Bitmap
         Dim Xcount As Integer

@@ -9,5 +9,9 @@ Namespace My
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Sub New()
         End Sub
+
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.Guage.GuageFrm
+        End Sub
     End Class
 End Namespace
