@@ -42,12 +42,12 @@ namespace invaders
       // read score.theDisplay.
       score= this; // global reference to "self" for access from Sprite
       // load images
-      rocket= new Bitmap("image\\rocket.gif");
-      rocket_hit= new Bitmap("image\\rocket_hit.gif");
-      missile= new Bitmap("image\\missile.gif");
-      alien= new Bitmap("image\\alien.gif");
+      rocket= new Bitmap("image/rocket.gif");
+      rocket_hit= new Bitmap("image/rocket_hit.gif");
+      missile= new Bitmap("image/missile.gif");
+      alien= new Bitmap("image/alien.gif");
       for (int i = 1; i <= explosion.Length; i++) {
-	explosion[i-1]= new Bitmap("image\\explosion" + i + ".gif");
+	explosion[i-1]= new Bitmap("image/explosion" + i + ".gif");
       }
       // globals
       SpaceShip.rocket= rocket; 

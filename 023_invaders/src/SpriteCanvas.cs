@@ -85,7 +85,7 @@ namespace invaders
 							      | System.Windows.Forms.AnchorStyles.Left) 
 							     | System.Windows.Forms.AnchorStyles.Right));
       this.pic.BackgroundImage = new System.Drawing.Bitmap
-	("image\\space.gif");
+	("image/space.gif");
       this.pic.Location = new System.Drawing.Point(8, 0);
       this.pic.Name = "pic";
       this.pic.Size = new System.Drawing.Size(432, 304);
