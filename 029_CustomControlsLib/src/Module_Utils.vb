@@ -1,4 +1,4 @@
-Friend Module Module_Utils
+Public Module Module_Utils
 
     Friend Function CanUseWindowsDlls() As Boolean
         Select Case System.Environment.OSVersion.Platform
@@ -8,6 +8,11 @@ Friend Module Module_Utils
             Case Else
                 Return False
         End Select
+    End Function
+
+    ''' <summary>The file name less its extension (the last dot of the name and what follows).</summary>
+    Public Function RemoveExtension(ByVal filename As String) As String
+        Return filename.Substring(0, filename.Length - IO.Path.GetExtension(filename).Length)
     End Function
 
 End Module
