@@ -1,19 +1,22 @@
+Imports System.Reflection
+
 Public Class ComboTesterOKTests
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
 
     <Fact>
     Public Sub DropDownRefillsTheListAndReselectsItem4DrawnInItsColours()
         Using form As New ComboTesterOK.Form1()
-            Dim combo As CustomControlsLib.MyComboBox = CType(Reach.GetMember(form, "ComboBox1"), CustomControlsLib.MyComboBox)
+            Dim combo As CustomControlsLib.MyComboBox = CType(GetType(ComboTesterOK.Form1).GetProperty("ComboBox1", Flags).GetValue(form, Nothing), CustomControlsLib.MyComboBox)
             combo.SelectedIndex = 0
-            Reach.Click(form, "ComboBox_VideoInputDevice_DropDown")
+            GetType(ComboTesterOK.Form1).GetMethod("ComboBox_VideoInputDevice_DropDown", Flags).Invoke(form, {combo, EventArgs.Empty})
             Assert.Equal(6, combo.Items.Count)
             Assert.Equal("555555555555555", combo.Text)
+            Dim onDrawItem As MethodInfo = GetType(CustomControlsLib.MyComboBox).GetMethod("OnDrawItem", Flags)
             Using bmp As New Bitmap(200, 20), g As Graphics = Graphics.FromImage(bmp)
-                Dim draw As New DrawItemEventArgs(g, combo.Font, New Rectangle(0, 0, 200, 20), 4, DrawItemState.Selected)
-                Reach.Run(combo, "OnDrawItem", draw)
+                onDrawItem.Invoke(combo, {New DrawItemEventArgs(g, combo.Font, New Rectangle(0, 0, 200, 20), 4, DrawItemState.Selected)})
                 Assert.Equal(Color.Moccasin.ToArgb(), bmp.GetPixel(1, 1).ToArgb())
-                draw = New DrawItemEventArgs(g, combo.Font, New Rectangle(0, 0, 200, 20), 1, DrawItemState.None)
-                Reach.Run(combo, "OnDrawItem", draw)
+                onDrawItem.Invoke(combo, {New DrawItemEventArgs(g, combo.Font, New Rectangle(0, 0, 200, 20), 1, DrawItemState.None)})
                 Assert.Equal(Color.Cornsilk.ToArgb(), bmp.GetPixel(1, 1).ToArgb())
             End Using
         End Using
