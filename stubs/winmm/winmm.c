@@ -1,0 +1,403 @@
+/* Stand-in for winmm.dll (loaded by Mono as libwinmm.so). A plain sound device: it plays nothing.
+ * Wave output takes each written buffer, holds it for its playing time, marks it done and calls the
+ * caller's callback with MM_WOM_DONE. WINMM_WAVEOUT_FILE names a file that receives the bytes of
+ * every played buffer (raw PCM in the opened format). Multimedia timers run on their own threads.
+ * Structure layouts follow the callers' declarations (64-bit Mono). */
+#include <pthread.h>
+#include <stdint.h>
+#include <stdio.h>
+#include <stdlib.h>
+#include <string.h>
+#include <time.h>
+
+#define MMSYSERR_NOERROR 0
+#define MMSYSERR_BADDEVICEID 2
+#define MMSYSERR_INVALHANDLE 5
+#define MMSYSERR_NOMEM 7
+#define MMSYSERR_INVALPARAM 11
+#define WAVERR_BADFORMAT 32
+#define WAVERR_STILLPLAYING 33
+#define WAVERR_UNPREPARED 34
+#define WAVE_FORMAT_QUERY 1
+#define MM_WOM_DONE 0x3BD
+#define WHDR_DONE 1
+#define WHDR_PREPARED 2
+#define WHDR_INQUEUE 0x10
+
+typedef struct {
+    int16_t wFormatTag, nChannels;
+    int32_t nSamplesPerSec, nAvgBytesPerSec;
+    int16_t nBlockAlign, wBitsPerSample, cbSize;
+} WAVEFORMATEX;
+
+typedef struct {
+    char *lpData;
+    int32_t dwBufferLength, dwBytesRecorded, dwUser, dwFlags, dwLoops;
+    void *lpNext;
+    int32_t reserved;
+} WAVEHDR;
+
+typedef void (*WaveProc)(intptr_t h, int32_t msg, int32_t user, WAVEHDR *hdr, int32_t p2);
+
+#define QMAX 64
+#define NDEV 16
+
+typedef struct {
+    int used, stop, paused, gen, playing;
+    pthread_mutex_t mu;
+    pthread_cond_t cv;
+    pthread_t th;
+    WaveProc cb;
+    int32_t user;
+    WAVEFORMATEX fmt;
+    WAVEHDR q[QMAX];
+    int qh, qn;
+    long long bytes;            /* bytes played since open or reset */
+    struct timespec start;      /* when the head buffer began to play */
+    FILE *out;
+} Dev;
+
+static Dev devs[NDEV];
+static pthread_mutex_t table_mu = PTHREAD_MUTEX_INITIALIZER;
+
+static long long now_ns(void)
+{
+    struct timespec t;
+    clock_gettime(CLOCK_MONOTONIC, &t);
+    return t.tv_sec * 1000000000LL + t.tv_nsec;
+}
+
+static struct timespec to_ts(long long ns)
+{
+    struct timespec t = { ns / 1000000000LL, ns % 1000000000LL };
+    return t;
+}
+
+static Dev *dev_of(intptr_t h)
+{
+    return (h >= 1 && h <= NDEV && devs[h - 1].used) ? &devs[h - 1] : NULL;
+}
+
+/* Plays the queue: each buffer lasts its length at the format's byte rate. */
+static void *out_thread(void *arg)
+{
+    Dev *d = arg;
+    intptr_t h = d - devs + 1;
+    pthread_mutex_lock(&d->mu);
+    while (!d->stop) {
+        if (d->qn == 0 || d->paused) {
+            pthread_cond_wait(&d->cv, &d->mu);
+            continue;
+        }
+        int gen = d->gen;
+        WAVEHDR *head = &d->q[d->qh];
+        long long t0 = now_ns();
+        long long end = t0 + (long long)head->dwBufferLength * 1000000000LL / d->fmt.nAvgBytesPerSec;
+        d->start = to_ts(t0);
+        d->playing = 1;
+        while (!d->stop && d->gen == gen && now_ns() < end) {
+            struct timespec ts = to_ts(end);
+            pthread_cond_timedwait(&d->cv, &d->mu, &ts);
+        }
+        d->playing = 0;
+        if (d->stop || d->gen != gen)
+            continue;
+        WAVEHDR done = *head;
+        d->qh = (d->qh + 1) % QMAX;
+        d->qn--;
+        d->bytes += done.dwBufferLength;
+        if (d->out) {
+            fwrite(done.lpData, 1, done.dwBufferLength, d->out);
+            fflush(d->out);
+        }
+        done.dwFlags = (done.dwFlags & ~WHDR_INQUEUE) | WHDR_DONE;
+        pthread_mutex_unlock(&d->mu);
+        if (d->cb)
+            d->cb(h, MM_WOM_DONE, d->user, &done, 0);
+        pthread_mutex_lock(&d->mu);
+    }
+    pthread_mutex_unlock(&d->mu);
+    return NULL;
+}
+
+int32_t waveOutGetNumDevs(void) { return 1; }
+
+int32_t waveOutOpen(intptr_t *phwo, int32_t device, WAVEFORMATEX *fmt, WaveProc cb, int32_t user, int32_t flags)
+{
+    if (device != 0 && device != -1)
+        return MMSYSERR_BADDEVICEID;
+    if (!fmt || fmt->wFormatTag != 1 || (fmt->wBitsPerSample != 8 && fmt->wBitsPerSample != 16) ||
+        fmt->nChannels < 1 || fmt->nChannels > 2 || fmt->nSamplesPerSec <= 0 || fmt->nAvgBytesPerSec <= 0)
+        return WAVERR_BADFORMAT;
+    if (flags & WAVE_FORMAT_QUERY)
+        return MMSYSERR_NOERROR;
+    pthread_mutex_lock(&table_mu);
+    int i = 0;
+    while (i < NDEV && devs[i].used)
+        i++;
+    if (i == NDEV) {
+        pthread_mutex_unlock(&table_mu);
+        return MMSYSERR_NOMEM;
+    }
+    Dev *d = &devs[i];
+    memset(d, 0, sizeof *d);
+    d->used = 1;
+    pthread_mutex_unlock(&table_mu);
+    pthread_condattr_t ca;
+    pthread_condattr_init(&ca);
+    pthread_condattr_setclock(&ca, CLOCK_MONOTONIC);
+    pthread_cond_init(&d->cv, &ca);
+    pthread_mutex_init(&d->mu, NULL);
+    d->fmt = *fmt;
+    d->cb = (flags & 0x70000) == 0x30000 ? cb : NULL;
+    d->user = user;
+    const char *path = getenv("WINMM_WAVEOUT_FILE");
+    if (path && *path)
+        d->out = fopen(path, "ab");
+    pthread_create(&d->th, NULL, out_thread, d);
+    *phwo = i + 1;
+    return MMSYSERR_NOERROR;
+}
+
+int32_t waveOutPrepareHeader(intptr_t h, WAVEHDR *hdr, int32_t size)
+{
+    if (!dev_of(h))
+        return MMSYSERR_INVALHANDLE;
+    if (!hdr)
+        return MMSYSERR_INVALPARAM;
+    hdr->dwFlags = (hdr->dwFlags & ~WHDR_DONE) | WHDR_PREPARED;
+    return MMSYSERR_NOERROR;
+}
+
+static int queued(Dev *d, char *data)
+{
+    for (int k = 0; k < d->qn; k++)
+        if (d->q[(d->qh + k) % QMAX].lpData == data)
+            return 1;
+    return 0;
+}
+
+int32_t waveOutUnprepareHeader(intptr_t h, WAVEHDR *hdr, int32_t size)
+{
+    Dev *d = dev_of(h);
+    if (!d)
+        return MMSYSERR_INVALHANDLE;
+    pthread_mutex_lock(&d->mu);
+    int busy = queued(d, hdr->lpData);
+    pthread_mutex_unlock(&d->mu);
+    if (busy)
+        return WAVERR_STILLPLAYING;
+    hdr->dwFlags &= ~WHDR_PREPARED;
+    return MMSYSERR_NOERROR;
+}
+
+/* The caller's header lives only for the call, so the queue keeps a copy of it. */
+int32_t waveOutWrite(intptr_t h, WAVEHDR *hdr, int32_t size)
+{
+    Dev *d = dev_of(h);
+    if (!d)
+        return MMSYSERR_INVALHANDLE;
+    if (!(hdr->dwFlags & WHDR_PREPARED))
+        return WAVERR_UNPREPARED;
+    pthread_mutex_lock(&d->mu);
+    if (d->qn == QMAX) {
+        pthread_mutex_unlock(&d->mu);
+        return MMSYSERR_NOMEM;
+    }
+    hdr->dwFlags = (hdr->dwFlags & ~WHDR_DONE) | WHDR_INQUEUE;
+    d->q[(d->qh + d->qn) % QMAX] = *hdr;
+    d->qn++;
+    pthread_cond_broadcast(&d->cv);
+    pthread_mutex_unlock(&d->mu);
+    return MMSYSERR_NOERROR;
+}
+
+/* Returns every queued buffer as done, at once, and sets the position back to 0. */
+int32_t waveOutReset(intptr_t h)
+{
+    Dev *d = dev_of(h);
+    if (!d)
+        return MMSYSERR_INVALHANDLE;
+    WAVEHDR back[QMAX];
+    pthread_mutex_lock(&d->mu);
+    int n = d->qn;
+    for (int k = 0; k < n; k++) {
+        back[k] = d->q[(d->qh + k) % QMAX];
+        back[k].dwFlags = (back[k].dwFlags & ~WHDR_INQUEUE) | WHDR_DONE;
+    }
+    d->qn = 0;
+    d->bytes = 0;
+    d->gen++;
+    pthread_cond_broadcast(&d->cv);
+    pthread_mutex_unlock(&d->mu);
+    for (int k = 0; k < n; k++)
+        if (d->cb)
+            d->cb(h, MM_WOM_DONE, d->user, &back[k], 0);
+    return MMSYSERR_NOERROR;
+}
+
+int32_t waveOutPause(intptr_t h)
+{
+    Dev *d = dev_of(h);
+    if (!d)
+        return MMSYSERR_INVALHANDLE;
+    pthread_mutex_lock(&d->mu);
+    d->paused = 1;
+    pthread_mutex_unlock(&d->mu);
+    return MMSYSERR_NOERROR;
+}
+
+int32_t waveOutRestart(intptr_t h)
+{
+    Dev *d = dev_of(h);
+    if (!d)
+        return MMSYSERR_INVALHANDLE;
+    pthread_mutex_lock(&d->mu);
+    d->paused = 0;
+    pthread_cond_broadcast(&d->cv);
+    pthread_mutex_unlock(&d->mu);
+    return MMSYSERR_NOERROR;
+}
+
+/* MMTIME: a 4-byte wType, then the value. Units: 1 ms, 2 samples, 4 bytes (anything else: bytes). */
+int32_t waveOutGetPosition(intptr_t h, int32_t *mmt, int32_t size)
+{
+    Dev *d = dev_of(h);
+    if (!d)
+        return MMSYSERR_INVALHANDLE;
+    pthread_mutex_lock(&d->mu);
+    long long b = d->bytes;
+    if (d->playing) {
+        struct timespec s = d->start;
+        long long el = now_ns() - (s.tv_sec * 1000000000LL + s.tv_nsec);
+        long long part = el * d->fmt.nAvgBytesPerSec / 1000000000LL;
+        long long len = d->q[d->qh].dwBufferLength;
+        b += (part < len ? part : len) / d->fmt.nBlockAlign * d->fmt.nBlockAlign;
+    }
+    pthread_mutex_unlock(&d->mu);
+    if (mmt[0] == 1)
+        mmt[1] = (int32_t)(b * 1000 / d->fmt.nAvgBytesPerSec);
+    else if (mmt[0] == 2)
+        mmt[1] = (int32_t)(b / d->fmt.nBlockAlign);
+    else {
+        mmt[0] = 4;
+        mmt[1] = (int32_t)b;
+    }
+    return MMSYSERR_NOERROR;
+}
+
+/* Fails while buffers are still queued, as the callers expect. */
+int32_t waveOutClose(intptr_t h)
+{
+    Dev *d = dev_of(h);
+    if (!d)
+        return MMSYSERR_INVALHANDLE;
+    pthread_mutex_lock(&d->mu);
+    if (d->qn > 0) {
+        pthread_mutex_unlock(&d->mu);
+        return WAVERR_STILLPLAYING;
+    }
+    d->stop = 1;
+    pthread_cond_broadcast(&d->cv);
+    pthread_mutex_unlock(&d->mu);
+    if (!pthread_equal(d->th, pthread_self()))
+        pthread_join(d->th, NULL);
+    else
+        pthread_detach(d->th);
+    if (d->out)
+        fclose(d->out);
+    pthread_mutex_lock(&table_mu);
+    d->used = 0;
+    pthread_mutex_unlock(&table_mu);
+    return MMSYSERR_NOERROR;
+}
+
+/* ---- multimedia timers ---- */
+
+typedef void (*TimeProc)(int32_t id, int32_t msg, int32_t user, int32_t dw1, int32_t dw2);
+
+typedef struct {
+    int used, stop;
+    int32_t delay, user, periodic;
+    TimeProc cb;
+    pthread_t th;
+    pthread_mutex_t mu;
+    pthread_cond_t cv;
+} Timer;
+
+#define NTIMER 16
+static Timer timers[NTIMER];
+
+static void *timer_thread(void *arg)
+{
+    Timer *t = arg;
+    int32_t id = t - timers + 1;
+    long long next = now_ns();
+    pthread_mutex_lock(&t->mu);
+    for (;;) {
+        next += (long long)t->delay * 1000000LL;
+        while (!t->stop && now_ns() < next) {
+            struct timespec ts = to_ts(next);
+            pthread_cond_timedwait(&t->cv, &t->mu, &ts);
+        }
+        if (t->stop)
+            break;
+        pthread_mutex_unlock(&t->mu);
+        t->cb(id, 0, t->user, 0, 0);
+        pthread_mutex_lock(&t->mu);
+        if (!t->periodic)
+            break;
+    }
+    pthread_mutex_unlock(&t->mu);
+    return NULL;
+}
+
+/* Flags bit 0: periodic (TIME_PERIODIC), else one shot. Returns the timer id, 0 on failure. */
+int32_t timeSetEvent(int32_t delay, int32_t resolution, TimeProc cb, int32_t user, int32_t flags)
+{
+    if (!cb || delay <= 0)
+        return 0;
+    pthread_mutex_lock(&table_mu);
+    int i = 0;
+    while (i < NTIMER && timers[i].used)
+        i++;
+    if (i == NTIMER) {
+        pthread_mutex_unlock(&table_mu);
+        return 0;
+    }
+    Timer *t = &timers[i];
+    memset(t, 0, sizeof *t);
+    t->used = 1;
+    pthread_mutex_unlock(&table_mu);
+    pthread_condattr_t ca;
+    pthread_condattr_init(&ca);
+    pthread_condattr_setclock(&ca, CLOCK_MONOTONIC);
+    pthread_cond_init(&t->cv, &ca);
+    pthread_mutex_init(&t->mu, NULL);
+    t->delay = delay;
+    t->user = user;
+    t->periodic = flags & 1;
+    t->cb = cb;
+    pthread_create(&t->th, NULL, timer_thread, t);
+    return i + 1;
+}
+
+/* After it returns the callback is not running and will not run again. */
+int32_t timeKillEvent(int32_t id)
+{
+    if (id < 1 || id > NTIMER || !timers[id - 1].used)
+        return MMSYSERR_INVALPARAM;
+    Timer *t = &timers[id - 1];
+    pthread_mutex_lock(&t->mu);
+    t->stop = 1;
+    pthread_cond_broadcast(&t->cv);
+    pthread_mutex_unlock(&t->mu);
+    if (!pthread_equal(t->th, pthread_self()))
+        pthread_join(t->th, NULL);
+    else
+        pthread_detach(t->th);
+    pthread_mutex_lock(&table_mu);
+    t->used = 0;
+    pthread_mutex_unlock(&table_mu);
+    return MMSYSERR_NOERROR;
+}
