@@ -61,6 +61,8 @@ Public Class Form1
             ' active at that moment.
             OriginalGif.SelectActiveFrame(FD, CurrentFrame)
             Dim TmpBmp As New Bitmap(OriginalGif)
+            ' Mono's New Bitmap(Image) leaves the resolution at 0, which SetResolution in ConvertToRGB rejects.
+            TmpBmp.SetResolution(OriginalGif.HorizontalResolution, OriginalGif.VerticalResolution)
             Using TmpBmp
                 PicArray1.Add(ConvertToRGB(CType(TmpBmp.Clone, Bitmap)))
             End Using

@@ -1,0 +1,48 @@
+using System;
+using System.Collections;
+using System.Reflection;
+using System.Threading;
+using System.Windows.Forms;
+using announce;
+using Xunit;
+
+namespace CsTests
+{
+    public class AnnounceTests
+    {
+        const BindingFlags Any = BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public;
+
+        static object Get(object o, string name) { return o.GetType().GetField(name, Any).GetValue(o); }
+        static void Call(object o, string name, params object[] args) { o.GetType().GetMethod(name, Any).Invoke(o, args); }
+
+        [Fact]
+        public void GoClickHitsABoxAndEndStopsThemAll()
+        {
+            var form = new EventDemo();
+            form.Show();
+            try
+            {
+                Call(form, "goSlow_Click", form, EventArgs.Empty);
+                var canvas = (BoxCanvas)Get(form, "disp");
+                var states = (int[])Get(canvas, "boxState");
+                var deadline = DateTime.Now.AddSeconds(5);
+                while (Array.IndexOf(states, 0) < 8 && DateTime.Now < deadline) Thread.Sleep(50);
+                Assert.All(new ArraySegment<int>(states, 0, 8), s => Assert.Equal(1, s));
+
+                var mover = (BoxMover)canvas.listeners[canvas.listeners.Count - 1];
+                int id = (int)Get(mover, "id");
+                lock (mover)
+                    Call(canvas, "pic_MouseDown", canvas, new MouseEventArgs(MouseButtons.Left, 1, (int)Get(mover, "x") + 7, (int)Get(mover, "y") + 7, 0));
+                Assert.Equal("1", form.gameClicks.Text);
+                Assert.True(mover.me.Join(3000));
+                Assert.Equal(2, states[id]);
+                Assert.Equal(7, canvas.listeners.Count);
+
+                Call(form, "end_Click", form, EventArgs.Empty);
+                foreach (Thread t in (Thread[])Get(form, "movers")) Assert.True(t.Join(3000));
+                Assert.All(new ArraySegment<int>(states, 0, 8), s => Assert.Equal(2, s));
+            }
+            finally { form.Close(); }
+        }
+    }
+}

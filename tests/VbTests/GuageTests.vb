@@ -1,0 +1,21 @@
+Public Class GuageTests
+
+    <Fact>
+    Public Sub DrawPieAndGuageFromClassDraw()
+        Dim f As New Guage.GuageFrm()
+        f.Show()
+        Try
+            ScreenPixel(f, 0, 0)
+            CType(GetMember(f, "cmdDrawPie"), Button).PerformClick()
+            Assert.Equal(Color.Purple.ToArgb(), ScreenPixel(f, 170, 70).ToArgb())
+
+            CType(GetMember(f, "cmdDrawGuageFromClass"), Button).PerformClick()
+            Dim shown As Bitmap = CType(CType(GetMember(f, "PictureBox1"), PictureBox).Image, Bitmap)
+            Assert.Equal(New Size(200, 200), shown.Size)
+            Assert.NotEqual(shown.GetPixel(0, 0).ToArgb(), shown.GetPixel(100, 100).ToArgb())
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,56 @@
+Imports System.Reflection
+
+''' <summary>
+''' Reaches the private fields, WithEvents controls and handlers of a part's forms, so tests can drive
+''' the same code a click would.
+''' </summary>
+Friend Module Reach
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Function GetMember(ByVal target As Object, ByVal name As String) As Object
+        Dim t As Type = target.GetType()
+        Do While t IsNot Nothing
+            Dim p As PropertyInfo = t.GetProperty(name, Flags Or BindingFlags.DeclaredOnly)
+            If p IsNot Nothing Then Return p.GetValue(target, Nothing)
+            Dim f As FieldInfo = t.GetField(name, Flags Or BindingFlags.DeclaredOnly)
+            If f IsNot Nothing Then Return f.GetValue(target)
+            t = t.BaseType
+        Loop
+        Throw New MissingMemberException(target.GetType().Name, name)
+    End Function
+
+    Sub SetMember(ByVal target As Object, ByVal name As String, ByVal value As Object)
+        Dim t As Type = target.GetType()
+        Do While t IsNot Nothing
+            Dim f As FieldInfo = t.GetField(name, Flags Or BindingFlags.DeclaredOnly)
+            If f IsNot Nothing Then f.SetValue(target, value) : Return
+            t = t.BaseType
+        Loop
+        Throw New MissingMemberException(target.GetType().Name, name)
+    End Sub
+
+    Function Run(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
+    End Function
+
+    ''' <summary>Calls a control's event handler as a click on it would.</summary>
+    Sub Click(ByVal target As Object, ByVal handler As String)
+        Run(target, handler, target, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Reads one pixel of what a control shows on the screen, after pending paints ran.</summary>
+    Function ScreenPixel(ByVal ctrl As Control, ByVal x As Integer, ByVal y As Integer) As Color
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Next
+        Using shot As New Bitmap(1, 1)
+            Using g As Graphics = Graphics.FromImage(shot)
+                g.CopyFromScreen(ctrl.PointToScreen(New Point(x, y)), Point.Empty, New Size(1, 1))
+            End Using
+            Return shot.GetPixel(0, 0)
+        End Using
+    End Function
+
+End Module
