@@ -8,7 +8,7 @@ Public Class EvalProvider
 
     Friend ErrorCount As Integer
     Friend Errors As String
-    Dim CP As New VBCodeProvider()
+    Dim CP As New RoslynVBCodeProvider()
     Dim CParams As New System.CodeDom.Compiler.CompilerParameters()
     Dim CResults As CompilerResults
     Dim oAssy As System.Reflection.Assembly
