@@ -36,6 +36,8 @@ Partial Public Class MainForm
 
         'Set default path
         sDrive = Environment.GetFolderPath(Environment.SpecialFolder.System)
+        ' Mono has no system folder (""); the file system's root stands for the system drive.
+        If sDrive = "" Then sDrive = IO.Path.DirectorySeparatorChar
         ' Reduces the system folder to its drive root, e.g. "C:\Windows\system32" becomes
         ' "C:\", the default search start.
         sDrive = IO.Path.GetPathRoot(sDrive)
@@ -147,9 +149,9 @@ Partial Public Class MainForm
 
                         'Set up cells
                         myRow.Cells(0).Value = (iFileIndex + 1).ToString()       'File index
-                        ' 1 ticks the Del box, whose TrueValue is "1"; OnButtonClean deletes
-                        ' rows whose value reads "1".
-                        myRow.Cells(1).Value = 1                                 'flag for delete
+                        ' True ticks the Del box (Mono draws only a Boolean as ticked);
+                        ' OnButtonClean deletes ticked rows.
+                        myRow.Cells(1).Value = True                              'flag for delete
                         ' Left-aligned in 14 characters with group separators, e.g. 1234567
                         ' shows as "1,234,567".
                         myRow.Cells(2).Value = _
@@ -214,7 +216,7 @@ Partial Public Class MainForm
         For i = 0 To iCount - 1
             dgvRow = Me.dataGridViewFiles.Rows(i)
             If Not dgvRow Is Nothing Then
-                If dgvRow.Cells(1).Value.ToString() = "1" Then
+                If CBool(dgvRow.Cells(1).Value) Then
                     sFilePath = dgvRow.Cells(4).Value.ToString()
                     ' Skips files removed since the search.
                     If IO.File.Exists(sFilePath) Then
@@ -245,9 +247,8 @@ Partial Public Class MainForm
         For i = 0 To iCount - 1
             dgvRow = Me.dataGridViewFiles.Rows(i)
             If Not dgvRow Is Nothing Then
-                ' 0 reads as "0", the column's FalseValue, so cleared rows are skipped by
-                ' Clean.
-                dgvRow.Cells(1).Value = 0
+                ' Cleared rows are skipped by Clean.
+                dgvRow.Cells(1).Value = False
             End If
         Next
     End Sub
@@ -263,7 +264,7 @@ Partial Public Class MainForm
         For i = 0 To iCount - 1
             dgvRow = Me.dataGridViewFiles.Rows(i)
             If Not dgvRow Is Nothing Then
-                dgvRow.Cells(1).Value = 1
+                dgvRow.Cells(1).Value = True
             End If
         Next
     End Sub
