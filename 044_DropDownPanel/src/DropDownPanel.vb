@@ -11,8 +11,8 @@ Partial Public Class DropDownPanel
 
 #Region " Structures, Variables, Enums, Delegates, Events "
     Public Enum eButtonShape
-        Square
-        Circle
+        SquareCorners
+        CircularCorners
     End Enum
 
     Public Enum eGradientType
@@ -21,6 +21,11 @@ Partial Public Class DropDownPanel
         ForwardDiagonal
         Horizontal
         Vertical
+        ''' <summary>
+        ''' Colour B in the middle, fading to colour A at both sides (or top and bottom).
+        ''' </summary>
+        VerticalCenter
+        HorizontalCenter
     End Enum
 
     Public Enum ePushPinState
@@ -30,6 +35,8 @@ Partial Public Class DropDownPanel
         ''' two members.
         ''' </summary>
         Down = Not 0
+        ''' <summary>The pin as it is shown untouched, i.e. Up.</summary>
+        Show = Up
     End Enum
 
     Public Enum eStartUpState
@@ -248,7 +255,7 @@ Partial Public Class DropDownPanel
         End Set
     End Property
 
-    Private _PanelCornerRadius As Integer
+    Private _PanelCornerRadius As Integer = 5
 
     <System.ComponentModel.Description("Get or Set the Corner Radius"), _
     System.ComponentModel.Category("Appearance DropDown"), _
@@ -338,7 +345,7 @@ Partial Public Class DropDownPanel
         End Set
     End Property
 
-    Private _Text As String
+    Private _Text As String = ""
 
 
     <System.ComponentModel.Category("Appearance DropDown"), _
@@ -357,7 +364,7 @@ Partial Public Class DropDownPanel
     End Property
 
 
-    Private _TextBoxCornerRadius As Integer
+    Private _TextBoxCornerRadius As Integer = 5
 
     <System.ComponentModel.Description("Get or Set the Corner Radius of the Text Box"), _
     System.ComponentModel.Category("Appearance DropDown"), _
@@ -624,9 +631,7 @@ Partial Public Class DropDownPanel
             If _TextBoxGradientType = eGradientType.Solid Then
                 e.Graphics.FillPath(New SolidBrush(_TextBoxBackColorA), GetRectPath(rectTextBox, TextBoxCornerRadius))
             Else
-                ' The mode is looked up by name, so the non-Solid eGradientType names must stay
-                ' identical to LinearGradientMode member names. Solid never reaches this lookup.
-                Using LGB As LinearGradientBrush = New LinearGradientBrush(rectTextBox, _TextBoxBackColorA, _TextBoxBackColorB, CType([Enum].Parse(GetType(System.Drawing.Drawing2D.LinearGradientMode), _TextBoxGradientType.ToString), System.Drawing.Drawing2D.LinearGradientMode))
+                Using LGB As LinearGradientBrush = GetGradientBrush(rectTextBox, _TextBoxBackColorA, _TextBoxBackColorB, _TextBoxGradientType)
                     e.Graphics.FillPath(LGB, GetRectPath(rectTextBox, TextBoxCornerRadius))
                 End Using
             End If
@@ -651,7 +656,7 @@ Partial Public Class DropDownPanel
             If _PanelGradientType = eGradientType.Solid Then
                 e.Graphics.FillPath(New SolidBrush(_PanelBackColorA), GetRectPath(rect, PanelCornerRadius))
             Else
-                Using LGB As LinearGradientBrush = New LinearGradientBrush(rect, _PanelBackColorA, _PanelBackColorB, CType([Enum].Parse(GetType(System.Drawing.Drawing2D.LinearGradientMode), _PanelGradientType.ToString), System.Drawing.Drawing2D.LinearGradientMode))
+                Using LGB As LinearGradientBrush = GetGradientBrush(rect, _PanelBackColorA, _PanelBackColorB, _PanelGradientType)
                     e.Graphics.FillPath(LGB, GetRectPath(rect, PanelCornerRadius))
                 End Using
             End If
@@ -674,6 +679,40 @@ Partial Public Class DropDownPanel
             End If
         Next
 
+    End Sub
+
+    ''' <summary>
+    ''' The mode is looked up by name, so the non-Solid eGradientType names must stay identical to
+    ''' LinearGradientMode member names, a "Center" suffix aside. Solid never reaches this lookup.
+    ''' </summary>
+    Private Function GetGradientBrush(ByVal rect As Rectangle, ByVal ColorA As Color, ByVal ColorB As Color, ByVal GradientType As eGradientType) As LinearGradientBrush
+        Dim Name As String = GradientType.ToString.Replace("Center", "")
+        Dim LGB As New LinearGradientBrush(rect, ColorA, ColorB, CType([Enum].Parse(GetType(LinearGradientMode), Name), LinearGradientMode))
+        If Name <> GradientType.ToString Then LGB.SetBlendTriangularShape(0.5F)
+        Return LGB
+    End Function
+
+    ''' <summary>
+    ''' Lays out the 20-pixel header from left to right: the graphic, the text box, the push-pin
+    ''' (when shown) and the 21-pixel drop-down button at the right end.
+    ''' </summary>
+    Private Sub UpdateTextArea()
+        Dim Left As Integer = 0
+        If _GraphicImage IsNot Nothing Then
+            Left = IIf(_GraphicAutoWidth = True, _GraphicImage.Width / _GraphicImage.Height * 20, _GraphicWidth) + 1
+        End If
+
+        rectDropDownButton = New Rectangle(_HeaderWidth - 20, 0, 19, 19)
+        Dim Right As Integer = rectDropDownButton.X - 1
+
+        If _ShowPushPin Then
+            rectPushPin = New Rectangle(Right - 20, 0, 20, 20)
+            Right = rectPushPin.X - 1
+        Else
+            rectPushPin = Rectangle.Empty
+        End If
+
+        rectTextBox = New Rectangle(Left, 0, Right - Left, 19)
     End Sub
 
     Public Sub DrawDropDownButton(ByRef g As System.Drawing.Graphics)
@@ -727,7 +766,7 @@ Partial Public Class DropDownPanel
     Public Function GetButtonPath() As GraphicsPath
         Dim Path As New GraphicsPath
 
-        If ButtonShape = eButtonShape.Circle Then
+        If ButtonShape = eButtonShape.CircularCorners Then
             Path.AddEllipse(rectDropDownButton)
         Else
             Path.AddRectangle(rectDropDownButton)
