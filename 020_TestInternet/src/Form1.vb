@@ -134,7 +134,7 @@ Public Class Form1
 
    Public Shared Function TestNet_Dns() As Boolean
       Try
-         Dim tmp As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry("www.google.com")
+         Dim tmp As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(My.Settings.TestHost)
          Return True
       Catch ex As Exception
          Return False

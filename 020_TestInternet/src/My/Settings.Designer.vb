@@ -43,6 +43,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("www.google.com")>  _
+        Public ReadOnly Property TestHost() As String
+            Get
+                Return CType(Me("TestHost"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
