@@ -12,19 +12,19 @@ Partial Class Form1
         End If
         MyBase.Dispose(disposing)
     End Sub
-    Friend WithEvents MyComboBox1 As MyComboBox_Tester.MyComboBox
-    Friend WithEvents MyComboBox2 As MyComboBox_Tester.MyComboBox
+    Friend WithEvents MyComboBox1 As CustomControlsLib.MyComboBox
+    Friend WithEvents MyComboBox2 As CustomControlsLib.MyComboBox
     Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
-    Friend WithEvents MyComboBox3 As MyComboBox_Tester.MyComboBox
+    Friend WithEvents MyComboBox3 As CustomControlsLib.MyComboBox
     Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
-    Friend WithEvents MyComboBox4 As MyComboBox_Tester.MyComboBox
+    Friend WithEvents MyComboBox4 As CustomControlsLib.MyComboBox
     Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
     Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
-    Friend WithEvents MyComboBox5 As MyComboBox_Tester.MyComboBox
-    Friend WithEvents MyComboBox6 As MyComboBox_Tester.MyComboBox
+    Friend WithEvents MyComboBox5 As CustomControlsLib.MyComboBox
+    Friend WithEvents MyComboBox6 As CustomControlsLib.MyComboBox
     Friend WithEvents ComboBox6 As System.Windows.Forms.ComboBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
@@ -46,12 +46,12 @@ Partial Class Form1
         Me.ComboBox4 = New System.Windows.Forms.ComboBox
         Me.ComboBox5 = New System.Windows.Forms.ComboBox
         Me.ComboBox6 = New System.Windows.Forms.ComboBox
-        Me.MyComboBox1 = New MyComboBox_Tester.MyComboBox
-        Me.MyComboBox3 = New MyComboBox_Tester.MyComboBox
-        Me.MyComboBox2 = New MyComboBox_Tester.MyComboBox
-        Me.MyComboBox4 = New MyComboBox_Tester.MyComboBox
-        Me.MyComboBox5 = New MyComboBox_Tester.MyComboBox
-        Me.MyComboBox6 = New MyComboBox_Tester.MyComboBox
+        Me.MyComboBox1 = New CustomControlsLib.MyComboBox
+        Me.MyComboBox3 = New CustomControlsLib.MyComboBox
+        Me.MyComboBox2 = New CustomControlsLib.MyComboBox
+        Me.MyComboBox4 = New CustomControlsLib.MyComboBox
+        Me.MyComboBox5 = New CustomControlsLib.MyComboBox
+        Me.MyComboBox6 = New CustomControlsLib.MyComboBox
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.TabControl1.SuspendLayout()
         Me.TabPage1.SuspendLayout()
