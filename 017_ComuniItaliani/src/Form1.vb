@@ -159,9 +159,8 @@ Friend Class Form1
             InitPictureboxImage(PBox)
         End If
 
-        ' Entries are read from index 1, so an array holding only element 0 draws nothing. It also
-        ' returns before zy is set.
-        If UBound(Comuni) = 0 Then Exit Sub
+        ' With no entries there is nothing to draw. It returns before zy is set.
+        If UBound(Comuni) < 0 Then Exit Sub
 
         With PBox
             xP0 = .Width \ 2            ' Coordinata Pixel orizzontale, corrispondente allo 0
@@ -177,7 +176,7 @@ Friend Class Form1
             G.Clear(PBox.BackColor)
 
             ' Disegno Comuni:
-            For i = 1 To UBound(Comuni)
+            For i = 0 To UBound(Comuni)
                 With Comuni(i)
                     Cx = .Lon - x0
                     Cy = .Lat - y0
