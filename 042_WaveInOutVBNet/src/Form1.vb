@@ -14,6 +14,10 @@ Public Class Form1
 	Dim ChangeRandom As Boolean	
 
 	Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+		Load_INI()
+		Set_Props()
+		Timer1.Start()
+		Timer2.Start()
 		rp.Start()
 	End Sub
 	
@@ -225,7 +229,7 @@ Public Class Form1
 		
 		Slot_Input = txt_SlotIn.NumericValueInteger
 		Slot_Output = txt_SlotOut.NumericValueInteger
-		Slot_Change = txt_SlotOut.NumericValueInteger
+		Slot_Change = txt_SlotChange.NumericValueInteger
 		ChangeFile = chk_Change.Checked
 		ChangeRandom = chk_Random.Checked
 

@@ -1,9 +1,12 @@
 /* Stand-in for winmm.dll (loaded by Mono as libwinmm.so). A plain sound device: it plays nothing.
  * Wave output takes each written buffer, holds it for its playing time, marks it done and calls the
  * caller's callback with MM_WOM_DONE. WINMM_WAVEOUT_FILE names a file that receives the bytes of
- * every played buffer (raw PCM in the opened format). Multimedia timers run on their own threads.
+ * every played buffer (raw PCM in the opened format). Wave input fills each added buffer after its
+ * recording time from what WINMM_WAVEIN names: "tone:HZ" (a sine at half scale) or a PCM .wav file
+ * (played in a loop); silence otherwise. Multimedia timers run on their own threads.
  * Structure layouts follow the callers' declarations (64-bit Mono). */
 #include <pthread.h>
+#include <math.h>
 #include <stdint.h>
 #include <stdio.h>
 #include <stdlib.h>
@@ -20,6 +23,7 @@
 #define WAVERR_UNPREPARED 34
 #define WAVE_FORMAT_QUERY 1
 #define MM_WOM_DONE 0x3BD
+#define MM_WIM_DATA 0x3C0
 #define WHDR_DONE 1
 #define WHDR_PREPARED 2
 #define WHDR_INQUEUE 0x10
@@ -43,7 +47,7 @@ typedef void (*WaveProc)(intptr_t h, int32_t msg, int32_t user, WAVEHDR *hdr, in
 #define NDEV 16
 
 typedef struct {
-    int used, stop, paused, gen, playing;
+    int used, in, stop, paused, gen, playing;
     pthread_mutex_t mu;
     pthread_cond_t cv;
     pthread_t th;
@@ -55,6 +59,10 @@ typedef struct {
     long long bytes;            /* bytes played since open or reset */
     struct timespec start;      /* when the head buffer began to play */
     FILE *out;
+    double tone;                /* input: tone frequency, 0 = none */
+    int16_t *src;               /* input: .wav frames, interleaved */
+    int src_ch, src_rate;
+    long long src_frames, rec; /* input: frames recorded so far */
 } Dev;
 
 static Dev devs[NDEV];
@@ -78,8 +86,68 @@ static Dev *dev_of(intptr_t h)
     return (h >= 1 && h <= NDEV && devs[h - 1].used) ? &devs[h - 1] : NULL;
 }
 
-/* Plays the queue: each buffer lasts its length at the format's byte rate. */
-static void *out_thread(void *arg)
+static int32_t le32(const unsigned char *p) { return p[0] | p[1] << 8 | p[2] << 16 | (int32_t)p[3] << 24; }
+
+/* Reads the frames of a PCM .wav file (8 or 16 bit) as 16-bit samples. */
+static void load_wav(Dev *d, const char *path)
+{
+    FILE *f = fopen(path, "rb");
+    if (!f)
+        return;
+    unsigned char hd[12], ck[8], fmt[16];
+    int bits = 0;
+    if (fread(hd, 1, 12, f) == 12 && !memcmp(hd, "RIFF", 4) && !memcmp(hd + 8, "WAVE", 4)) {
+        while (fread(ck, 1, 8, f) == 8) {
+            long n = le32(ck + 4);
+            if (!memcmp(ck, "fmt ", 4) && n >= 16 && fread(fmt, 1, 16, f) == 16) {
+                d->src_ch = fmt[2] | fmt[3] << 8;
+                d->src_rate = le32(fmt + 4);
+                bits = fmt[14];
+                fseek(f, n - 16 + (n & 1), SEEK_CUR);
+            } else if (!memcmp(ck, "data", 4) && d->src_ch > 0 && (bits == 8 || bits == 16)) {
+                long count = n / (bits / 8);
+                unsigned char *raw = malloc(n);
+                d->src = malloc(count * sizeof(int16_t));
+                if (raw && d->src && fread(raw, 1, n, f) == (size_t)n) {
+                    for (long k = 0; k < count; k++)
+                        d->src[k] = bits == 16 ? (int16_t)(raw[2 * k] | raw[2 * k + 1] << 8) : (raw[k] - 128) << 8;
+                    d->src_frames = count / d->src_ch;
+                }
+                free(raw);
+                break;
+            } else
+                fseek(f, n + (n & 1), SEEK_CUR);
+        }
+    }
+    fclose(f);
+}
+
+/* Fills an input buffer in the opened format from the tone or the .wav frames (looped). */
+static void record(Dev *d, WAVEHDR *h)
+{
+    int ch = d->fmt.nChannels, bytes = d->fmt.wBitsPerSample / 8;
+    long frames = h->dwBufferLength / d->fmt.nBlockAlign;
+    for (long k = 0; k < frames; k++, d->rec++) {
+        for (int c = 0; c < ch; c++) {
+            double v = 0;
+            if (d->tone > 0)
+                v = 16383 * sin(2 * M_PI * d->tone * d->rec / d->fmt.nSamplesPerSec);
+            else if (d->src_frames > 0) {
+                long long fr = d->rec * d->src_rate / d->fmt.nSamplesPerSec % d->src_frames;
+                v = d->src[fr * d->src_ch + (c < d->src_ch ? c : 0)];
+            }
+            char *p = h->lpData + (k * ch + c) * bytes;
+            if (bytes == 2)
+                *(int16_t *)p = (int16_t)v;
+            else
+                *(uint8_t *)p = (uint8_t)((int)v / 256 + 128);
+        }
+    }
+    h->dwBytesRecorded = frames * d->fmt.nBlockAlign;
+}
+
+/* Plays (or records) the queue: each buffer lasts its length at the format's byte rate. */
+static void *dev_thread(void *arg)
 {
     Dev *d = arg;
     intptr_t h = d - devs + 1;
@@ -106,14 +174,16 @@ static void *out_thread(void *arg)
         d->qh = (d->qh + 1) % QMAX;
         d->qn--;
         d->bytes += done.dwBufferLength;
-        if (d->out) {
+        if (d->in)
+            record(d, &done);
+        else if (d->out) {
             fwrite(done.lpData, 1, done.dwBufferLength, d->out);
             fflush(d->out);
         }
         done.dwFlags = (done.dwFlags & ~WHDR_INQUEUE) | WHDR_DONE;
         pthread_mutex_unlock(&d->mu);
         if (d->cb)
-            d->cb(h, MM_WOM_DONE, d->user, &done, 0);
+            d->cb(h, d->in ? MM_WIM_DATA : MM_WOM_DONE, d->user, &done, 0);
         pthread_mutex_lock(&d->mu);
     }
     pthread_mutex_unlock(&d->mu);
@@ -122,7 +192,7 @@ static void *out_thread(void *arg)
 
 int32_t waveOutGetNumDevs(void) { return 1; }
 
-int32_t waveOutOpen(intptr_t *phwo, int32_t device, WAVEFORMATEX *fmt, WaveProc cb, int32_t user, int32_t flags)
+static int32_t dev_open(int in, intptr_t *phwo, int32_t device, WAVEFORMATEX *fmt, WaveProc cb, int32_t user, int32_t flags)
 {
     if (device != 0 && device != -1)
         return MMSYSERR_BADDEVICEID;
@@ -151,12 +221,23 @@ int32_t waveOutOpen(intptr_t *phwo, int32_t device, WAVEFORMATEX *fmt, WaveProc 
     d->fmt = *fmt;
     d->cb = (flags & 0x70000) == 0x30000 ? cb : NULL;
     d->user = user;
-    const char *path = getenv("WINMM_WAVEOUT_FILE");
-    if (path && *path)
+    d->in = in;
+    d->paused = in;             /* input records from waveInStart on */
+    const char *path = getenv(in ? "WINMM_WAVEIN" : "WINMM_WAVEOUT_FILE");
+    if (path && *path && !in)
         d->out = fopen(path, "ab");
-    pthread_create(&d->th, NULL, out_thread, d);
+    else if (path && *path && !strncmp(path, "tone:", 5))
+        d->tone = atof(path + 5);
+    else if (path && *path)
+        load_wav(d, path);
+    pthread_create(&d->th, NULL, dev_thread, d);
     *phwo = i + 1;
     return MMSYSERR_NOERROR;
+}
+
+int32_t waveOutOpen(intptr_t *phwo, int32_t device, WAVEFORMATEX *fmt, WaveProc cb, int32_t user, int32_t flags)
+{
+    return dev_open(0, phwo, device, fmt, cb, user, flags);
 }
 
 int32_t waveOutPrepareHeader(intptr_t h, WAVEHDR *hdr, int32_t size)
@@ -224,7 +305,9 @@ int32_t waveOutReset(intptr_t h)
     for (int k = 0; k < n; k++) {
         back[k] = d->q[(d->qh + k) % QMAX];
         back[k].dwFlags = (back[k].dwFlags & ~WHDR_INQUEUE) | WHDR_DONE;
+        back[k].dwBytesRecorded = 0;
     }
+    d->paused |= d->in;
     d->qn = 0;
     d->bytes = 0;
     d->gen++;
@@ -232,7 +315,7 @@ int32_t waveOutReset(intptr_t h)
     pthread_mutex_unlock(&d->mu);
     for (int k = 0; k < n; k++)
         if (d->cb)
-            d->cb(h, MM_WOM_DONE, d->user, &back[k], 0);
+            d->cb(h, d->in ? MM_WIM_DATA : MM_WOM_DONE, d->user, &back[k], 0);
     return MMSYSERR_NOERROR;
 }
 
@@ -306,11 +389,30 @@ int32_t waveOutClose(intptr_t h)
         pthread_detach(d->th);
     if (d->out)
         fclose(d->out);
+    free(d->src);
     pthread_mutex_lock(&table_mu);
     d->used = 0;
     pthread_mutex_unlock(&table_mu);
     return MMSYSERR_NOERROR;
 }
+
+/* ---- wave input: the same device queue, filled instead of played ---- */
+
+int32_t waveInGetNumDevs(void) { return 1; }
+
+int32_t waveInOpen(intptr_t *phwi, int32_t device, WAVEFORMATEX *fmt, WaveProc cb, int32_t user, int32_t flags)
+{
+    return dev_open(1, phwi, device, fmt, cb, user, flags);
+}
+
+int32_t waveInPrepareHeader(intptr_t h, WAVEHDR *hdr, int32_t size) { return waveOutPrepareHeader(h, hdr, size); }
+int32_t waveInUnprepareHeader(intptr_t h, WAVEHDR *hdr, int32_t size) { return waveOutUnprepareHeader(h, hdr, size); }
+int32_t waveInAddBuffer(intptr_t h, WAVEHDR *hdr, int32_t size) { return waveOutWrite(h, hdr, size); }
+int32_t waveInStart(intptr_t h) { return waveOutRestart(h); }
+int32_t waveInStop(intptr_t h) { return waveOutPause(h); }
+/* Returns every added buffer at once, empty, and stops recording. */
+int32_t waveInReset(intptr_t h) { return waveOutReset(h); }
+int32_t waveInClose(intptr_t h) { return waveOutClose(h); }
 
 /* ---- multimedia timers ---- */
 
