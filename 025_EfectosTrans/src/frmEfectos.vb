@@ -42,7 +42,8 @@ Partial Public Class frmEfectos
             Try
                 ' The path is relative to the working directory. If loading fails, the
                 ' background and ColorTrans are left unchanged.
-                pic.BackgroundImage = Global.System.Drawing.Image.FromFile("..\Dibujo2.jpg")
+                ' Read through a stream: Mono's GDI+ opens a path itself, past MONO_IOMAP.
+                pic.BackgroundImage = Global.System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes("..\Dibujo2.jpg")))
                 et.ColorTrans = Color.Transparent
                 ' Refresh so the grid shows the ColorTrans value changed in code.
                 PropertyGrid1.Refresh()

@@ -1,25 +1,7 @@
 Imports System.IO
-Imports System.Reflection
 
 Public Class FindFilesTests
-
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
-
-    Private Shared Function GetMember(ByVal target As Object, ByVal name As String) As Object
-        Dim t As Type = target.GetType()
-        Dim p As PropertyInfo = t.GetProperty(name, Flags)
-        If p IsNot Nothing Then Return p.GetValue(target, Nothing)
-        Return t.GetField(name, Flags).GetValue(target)
-    End Function
-
-    Private Shared Function Run(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
-        Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
-    End Function
-
-    ''' <summary>Calls a form's handler as a click would.</summary>
-    Private Shared Sub Click(ByVal target As Object, ByVal handler As String)
-        Run(target, handler, target, EventArgs.Empty)
-    End Sub
+    Inherits FormMembers
 
     Private Shared Function MakeTree() As String
         Dim root As String = Path.Combine(Path.GetTempPath(), "findfiles_" & Guid.NewGuid().ToString("N"))
