@@ -170,6 +170,7 @@ Public Class MyButton
     Private _over As Boolean
     Private _pressed As Boolean
     Private _repeated As Boolean
+    Private _mouse As Point
     Private WithEvents RepeatTimer As New Timer With {.Interval = 400}
 
     Public Sub New()
@@ -538,6 +539,7 @@ Public Class MyButton
         MyBase.OnMouseDown(e)
         If e.Button <> MouseButtons.Left OrElse Not IsInButtonArea(e.Location) Then Exit Sub
         If CanFocus Then Focus()
+        _mouse = e.Location
         _pressed = True
         _repeated = False
         ' The repeat runs only for a listener: the first after 400 ms, then every 100 ms.
@@ -551,9 +553,14 @@ Public Class MyButton
     Private Sub RepeatTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles RepeatTimer.Tick
         RepeatTimer.Interval = 100
         If Not _pressed OrElse Not Enabled Then RepeatTimer.Stop() : Exit Sub
-        If Not IsInButtonArea(PointToClient(MousePosition)) Then Exit Sub
+        If Not IsInButtonArea(_mouse) Then Exit Sub
         _repeated = True
         RaiseEvent AutoRepeatClick(Me, EventArgs.Empty)
+    End Sub
+
+    Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+        MyBase.OnMouseMove(e)
+        _mouse = e.Location
     End Sub
 
     Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)

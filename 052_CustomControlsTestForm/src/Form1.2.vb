@@ -43,7 +43,7 @@ Public Class Form1
         Close()
     End Sub
 
-    Private Sub MyButtonMoveUp_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MyButtonMoveUp.AutoRepeatClick
+    Private Sub MyButtonMoveUp_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MyButtonMoveUp.AutoRepeatClick, MyButtonMoveUp.ClickButtonArea
         Dim NewY, minY As Integer
         minY = 0
         ' Each auto-repeat moves the label 4 px, and it stops at 0.
@@ -52,7 +52,7 @@ Public Class Form1
         lblMove.Location = New Size(lblMove.Location.X, NewY)
     End Sub
 
-    Private Sub MyButtonMoveDn_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MyButtonMoveDn.AutoRepeatClick
+    Private Sub MyButtonMoveDn_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MyButtonMoveDn.AutoRepeatClick, MyButtonMoveDn.ClickButtonArea
         Dim NewY, maxY As Integer
         NewY = lblMove.Location.Y + 4
         ' This keeps the label's bottom edge within 100 px. For example, a height of 20 gives maxY
@@ -61,14 +61,14 @@ Public Class Form1
         If NewY > maxY Then NewY = maxY
         lblMove.Location = New Size(lblMove.Location.X, NewY)
     End Sub
-    Private Sub MyButtonMoveRight_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MyButtonMoveRight.AutoRepeatClick
+    Private Sub MyButtonMoveRight_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MyButtonMoveRight.AutoRepeatClick, MyButtonMoveRight.ClickButtonArea
         Dim NewX, maxX As Integer
         NewX = lblMove.Location.X + 4
         maxX = 100 - lblMove.Width
         If NewX > maxX Then NewX = maxX
         lblMove.Location = New Size(NewX, lblMove.Location.Y)
     End Sub
-    Private Sub MyButtonMoveLeft_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MyButtonMoveLeft.AutoRepeatClick
+    Private Sub MyButtonMoveLeft_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MyButtonMoveLeft.AutoRepeatClick, MyButtonMoveLeft.ClickButtonArea
         Dim NewX, minX As Integer
         minX = 0
         NewX = lblMove.Location.X - 4
@@ -181,8 +181,13 @@ Public Class Form1
                 ' the extension it was given.
                 img.Save(filename, ImageFormatFromFileExtension(extension))
             End If
-            ' The saved file is opened with the shell's default program for its type.
-            System.Diagnostics.Process.Start(filename)
+            ' The saved file is opened with the desktop's default program for its type; on Unix
+            ' through xdg-open, since Mono hands only executables to the shell.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                System.Diagnostics.Process.Start("xdg-open", """" & filename & """")
+            Else
+                System.Diagnostics.Process.Start(filename)
+            End If
         Catch
             MsgBox("Image save error", MsgBoxStyle.Exclamation)
         End Try
@@ -211,7 +216,7 @@ Public Class Form1
     Friend Sub SaveImage(ByVal Prefix As String, ByVal cnt As Control)
         Dim img As Image = GetImage(cnt)
         Dim sfd As New SaveFileDialog()
-        sfd.Filter = "Portable network graphics (*.png)|*png|JPEG image (*.jpg)|*.jpg"
+        sfd.Filter = "Portable network graphics (*.png)|*.png|JPEG image (*.jpg)|*.jpg"
         sfd.FileName = Prefix
         If sfd.ShowDialog = DialogResult.OK Then
             ' FilterIndex counts from 1, so 2 is the JPEG entry and every other choice saves PNG.
@@ -224,7 +229,14 @@ Public Class Form1
         ' window.
         Dim sz As Size = cnt.Size
         Dim img As New Bitmap(sz.Width, sz.Height)
-        cnt.DrawToBitmap(img, New Rectangle(0, 0, sz.Width, sz.Height))
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            ' Mono's DrawToBitmap paints the form without its controls, so the screen is copied.
+            Using g As Graphics = Graphics.FromImage(img)
+                g.CopyFromScreen(cnt.Location, Point.Empty, sz)
+            End Using
+        Else
+            cnt.DrawToBitmap(img, New Rectangle(0, 0, sz.Width, sz.Height))
+        End If
         Return img
     End Function
 
