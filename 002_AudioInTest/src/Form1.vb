@@ -16,9 +16,9 @@ Friend Class Form1
 
     Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
-        ' Test_1 never returns, so Load never finishes; the window stays responsive only through
-        ' DoEvents inside that loop.
-        Call Test_1()
+        ' Test_1 never returns; it starts once Load has returned, so the window is shown, and the
+        ' window stays responsive only through DoEvents inside that loop.
+        BeginInvoke(New MethodInvoker(AddressOf Test_1))
 
     End Sub
 
@@ -85,7 +85,7 @@ Friend Class Form1
             ' The array stays pinned only while the native call writes into it, so the garbage
             ' collector cannot move it during the copy.
             Try
-                AudioIn.GetAudioData(outTabHandle.AddrOfPinnedObject().ToInt32())
+                AudioIn.GetAudioData(outTabHandle.AddrOfPinnedObject())
             Finally
                 outTabHandle.Free()
             End Try

@@ -13,9 +13,9 @@ Friend Module AudioIn
 
     Public Declare Sub StartAudioIn Lib "Audio.dll" (ByVal InputMode As Integer)
     ''' <summary>
-    ''' TabPtr is a raw 32-bit address, so the caller keeps OutTab pinned for the whole call.
+    ''' TabPtr is the address of OutTab, so the caller keeps OutTab pinned for the whole call.
     ''' </summary>
-    Public Declare Sub GetAudioData Lib "Audio.dll" (ByVal TabPtr As Integer)
+    Public Declare Sub GetAudioData Lib "Audio.dll" (ByVal TabPtr As IntPtr)
     Public Declare Sub StopAudioIn Lib "Audio.dll" ()
 
 End Module
@@ -37,8 +37,8 @@ Friend Module DrawUtil
     Declare Sub BMP_CircleFilled Lib "DrawUtil.DLL" (ByVal x1 As Integer, ByVal y1 As Integer, ByVal r As Integer, ByVal Color As Integer)
     Declare Sub BMP_Fill Lib "DrawUtil.DLL" (ByVal Color As Integer)
     Declare Sub BMP_Scroll Lib "DrawUtil.DLL" (ByVal dx As Integer, ByVal dy As Integer, ByVal bkColor As Integer)
-    Declare Sub BMP_TextOut Lib "DrawUtil.DLL" (ByVal x As Integer, ByVal y As Integer, ByVal fontH As Integer, ByVal fontCol As Integer, ByRef fontName As String, ByRef text As String)
-    Declare Sub BMP_TextOutEx Lib "DrawUtil.DLL" (ByVal x As Integer, ByVal y As Integer, ByVal fontW As Integer, ByVal fontH As Integer, ByVal fontWeight As Integer, ByVal flagItalic As Integer, ByVal fontCol As Integer, ByVal bkCol As Integer, ByRef fontName As String, ByRef text As String)
+    Declare Sub BMP_TextOut Lib "DrawUtil.DLL" (ByVal x As Integer, ByVal y As Integer, ByVal fontH As Integer, ByVal fontCol As Integer, ByVal fontName As String, ByVal text As String)
+    Declare Sub BMP_TextOutEx Lib "DrawUtil.DLL" (ByVal x As Integer, ByVal y As Integer, ByVal fontW As Integer, ByVal fontH As Integer, ByVal fontWeight As Integer, ByVal flagItalic As Integer, ByVal fontCol As Integer, ByVal bkCol As Integer, ByVal fontName As String, ByVal text As String)
     Declare Sub BMP_Show Lib "DrawUtil.DLL" (ByVal hdcOut As Integer)
     Declare Sub BMP_Init Lib "DrawUtil.DLL" (ByVal Width As Integer, ByVal Height As Integer, ByVal BitsPixel As Integer)
     Declare Sub BMP_End Lib "DrawUtil.DLL" ()
