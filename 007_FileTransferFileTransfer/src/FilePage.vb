@@ -1,5 +1,3 @@
-Imports System.Web.UI.HtmlControls
-
 ' The page's side of the class: site/Default.aspx holds a file input, an upload button and a
 ' download form; the files are kept in the site's files folder.
 Partial Public Class File
