@@ -19,11 +19,31 @@ Module Utils_RichTextBox
     ByVal wParam As Integer, _
     ByVal lParam As Integer) As Integer
 
+    ''' <summary>
+    ''' The EM_ messages above, answered by the RichTextBox itself (under Mono no window procedure
+    ''' behind user32 knows its text).
+    ''' </summary>
+    Private Function SendMessage(ByVal rtf As System.Windows.Forms.RichTextBox, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+        Select Case wMsg
+            Case EM_LINEFROMCHAR
+                Return rtf.GetLineFromCharIndex(IIf(wParam = -1, rtf.SelectionStart, wParam))
+            Case EM_LINEINDEX
+                Return rtf.GetFirstCharIndexFromLine(IIf(wParam = -1, LineNumber(rtf), wParam))
+            Case EM_LINELENGTH
+                Dim Line As Integer = rtf.GetLineFromCharIndex(wParam)
+                If Line < rtf.Lines.Length Then Return rtf.Lines(Line).Length
+            Case EM_GETLINECOUNT
+                Return rtf.GetLineFromCharIndex(rtf.TextLength) + 1
+            Case EM_GETFIRSTVISIBLELINE
+                Return rtf.GetLineFromCharIndex(rtf.GetCharIndexFromPosition(New System.Drawing.Point(1, 1)))
+        End Select
+    End Function
+
     Public ReadOnly Property LineNumber(ByVal rtf As System.Windows.Forms.RichTextBox) As Integer
         Get
             ' wParam -1 asks for the line holding the caret or the selection start. The result is
             ' zero-based.
-            Return SendMessage(rtf.Handle.ToInt32(), EM_LINEFROMCHAR, _
+            Return SendMessage(rtf, EM_LINEFROMCHAR, _
                                  -1, 0)
         End Get
     End Property
@@ -48,7 +68,7 @@ Module Utils_RichTextBox
     Public ReadOnly Property LineStartPosition(ByVal rtf As System.Windows.Forms.RichTextBox) As Integer
         Get
             ' Character index of the first character on the caret's line.
-            Return SendMessage(rtf.Handle.ToInt32(), EM_LINEINDEX, _
+            Return SendMessage(rtf, EM_LINEINDEX, _
                                 LineNumber(rtf), 0)
         End Get
     End Property
@@ -57,7 +77,7 @@ Module Utils_RichTextBox
         Get
             ' Length of the line containing the character at SelectionStart, not counting the line
             ' break.
-            Return SendMessage(rtf.Handle.ToInt32(), EM_LINELENGTH, _
+            Return SendMessage(rtf, EM_LINELENGTH, _
                                 rtf.SelectionStart, 0)
         End Get
     End Property
@@ -65,14 +85,14 @@ Module Utils_RichTextBox
     Public ReadOnly Property LineCount(ByVal rtf As System.Windows.Forms.RichTextBox) As Integer
         Get
             ' The control reports at least one line, even when empty.
-            Return SendMessage(rtf.Handle.ToInt32(), EM_GETLINECOUNT, _
+            Return SendMessage(rtf, EM_GETLINECOUNT, _
                                 0, 0)
         End Get
     End Property
 
     Public ReadOnly Property FirstVisibleLine(ByVal rtf As System.Windows.Forms.RichTextBox) As Integer
         Get
-            Return SendMessage(rtf.Handle.ToInt32(), EM_GETFIRSTVISIBLELINE, _
+            Return SendMessage(rtf, EM_GETFIRSTVISIBLELINE, _
                                 0, 0)
         End Get
     End Property
@@ -93,7 +113,7 @@ Module Utils_RichTextBox
 
 
                 ' EM_LINEINDEX takes a zero-based line, hence the minus one.
-                rtf.SelectionStart = SendMessage(rtf.Handle.ToInt32(), EM_LINEINDEX, LineNumber - 1, 0)
+                rtf.SelectionStart = SendMessage(rtf, EM_LINEINDEX, LineNumber - 1, 0)
                 If LinePosition = Utils_RichTextBox.LinePosition.LinePosition_End Then
                     ' LineLength reads SelectionStart, which the line above just moved, so this
                     ' order is required. A line starting at 20 with 8 characters puts the caret at

@@ -176,6 +176,8 @@ Partial Public Class talroZa
     End Sub
 
     Private Sub RTF_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RTF.TextChanged
+        ' A load or a text set from code changes the lines as well as the keys do.
+        If m_Sidebar_ShowLineNumbers = True Then Panel_LineNumbers.Invalidate()
         OnTextChanged(e)
     End Sub
 
@@ -608,7 +610,8 @@ Partial Public Class talroZa
         ' -1 marks that no snapshot is held. It is set after one restore, so a second Undo does
         ' nothing until a new snapshot is taken.
         If UndoHistoryPosition <> -1 Then
-            RTF.Rtf = UndoHistory
+            ' Without the closing paragraph mark, as in ParseText: Mono would add a line break.
+            RTF.Rtf = Regex.Replace(UndoHistory, "\\par\s*\}[\s\x00]*$", "}")
             RTF.SelectionStart = UndoHistoryPosition
 
             If m_Sidebar_ShowLineNumbers = True Then
@@ -995,7 +998,12 @@ Partial Public Class talroZa
 
         'copy formated text back to RTF
         RTF.Select(Utils_RichTextBox.LineStartPosition(RTF), Utils_RichTextBox.LineLength(RTF))
-        RTF.SelectedRtf = RTF_Temp.SelectedRtf
+        ' The stream's closing paragraph mark is left out, as RichEdit leaves it out on insert;
+        ' Mono would insert it as a line break (and throw at the end of the text).
+        RTF.SelectedRtf = Regex.Replace(RTF_Temp.SelectedRtf, "\\par\s*\}[\s\x00]*$", "}")
+        ' Under Mono a selection stays after the insert; the callers then move SelectionStart,
+        ' which keeps SelectionLength, and the next key would overwrite that text.
+        RTF.SelectionLength = 0
         Utils_LockWindowUpdate.LockUpdate(False)
 
         ' Cleared so the next KeyUp does not recolour a line that has not changed since.

@@ -1,5 +1,6 @@
 /* Stand-in for user32.dll (Windows), loaded by Mono as libuser32.so beside the exe.
- * Serves the user32 calls of 005_FindFiles: GetSystemMenu and InsertMenu.
+ * Serves the user32 calls of 005_FindFiles (GetSystemMenu, InsertMenu) and 041_talroZa
+ * (LockWindowUpdate, GetDesktopWindow).
  * X11 windows have no system menu: each window gets a plain menu kept here, and inserted
  * items are recorded in it, so the caller's calls run through; nothing is shown. */
 #include <stdint.h>
@@ -69,4 +70,33 @@ int32_t InsertMenu(void *hMenu, int32_t pos, int32_t flags, int32_t id, const ch
         strncat(m->items[at].text, text, sizeof m->items[at].text - 1);
     m->count++;
     return 1;
+}
+
+/* 041_talroZa: LockWindowUpdate and GetDesktopWindow, which lock and unlock redraw around each
+ * recolouring. X11 has no such lock: the locked window is only kept here (one at a time, as
+ * Windows allows), and drawing goes on. */
+#include <dlfcn.h>
+
+static int32_t locked_window;
+
+int32_t LockWindowUpdate(int32_t hwnd)
+{
+    if (hwnd && locked_window && locked_window != hwnd)
+        return 0;
+    locked_window = hwnd;
+    return 1;
+}
+
+/* The desktop is the root window of the X display the program runs on (0 without one). */
+int32_t GetDesktopWindow(void)
+{
+    static int32_t root;
+    void *x11, *display;
+    if (!root && (x11 = dlopen("libX11.so.6", RTLD_LAZY))) {
+        void *(*open_display)(const char *) = (void *(*)(const char *))dlsym(x11, "XOpenDisplay");
+        unsigned long (*root_of)(void *) = (unsigned long (*)(void *))dlsym(x11, "XDefaultRootWindow");
+        if (open_display && root_of && (display = open_display(NULL)))
+            root = (int32_t)root_of(display);
+    }
+    return root;
 }
