@@ -7,6 +7,12 @@ Friend Class Form1
         MyBase.New()
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        ' VB6 raised Change whenever a scroll bar's value changed, also when the fade set it from code;
+        ' the upgrade kept Change only at the end of a scroll.
+        AddHandler ScrFade.ValueChanged, Sub() ScrFade_Change(ScrFade.Value)
+        For Each bar As HScrollBar In ScrVol
+            AddHandler bar.ValueChanged, Sub(sender As Object, e As EventArgs) ScrVol_Change(ScrVol.GetIndex(sender), CType(sender, HScrollBar).Value)
+        Next
     End Sub
 
 #Region "Form Evens"
