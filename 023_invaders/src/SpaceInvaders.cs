@@ -38,6 +38,7 @@ namespace invaders
       // Required for Windows Form Designer support
       //
       InitializeComponent();
+      KeyUp += new System.Windows.Forms.KeyEventHandler(this.SpaceInvaders_KeyUp);
       // Must be set before start(): AlienGenerator's field initializer and Alien's constructor
       // read score.theDisplay.
       score= this; // global reference to "self" for access from Sprite
@@ -234,6 +235,14 @@ namespace invaders
       // Stop comes first so the old ticker and its timed objects are retired before new ones
       // register.
       stop(); start();
+    }
+
+    /// <summary>
+    /// Mono's Button clicks on a Space key-up even when the form took the key-down, so the form
+    /// takes the key-up too; otherwise firing would press "New Game" while it has the focus.
+    /// </summary>
+    private void SpaceInvaders_KeyUp(object sender, System.Windows.Forms.KeyEventArgs e) {
+      if (e.KeyCode == Keys.Space) e.Handled= true;
     }
 
     private void SpaceInvaders_KeyDown(object sender, 

@@ -100,6 +100,9 @@ namespace CsTests
 
             Invoke("SpaceInvaders_KeyDown", new KeyEventArgs(Keys.Space));
             Invoke("SpaceInvaders_KeyDown", new KeyEventArgs(Keys.Space));
+            var up = new KeyEventArgs(Keys.Space);
+            Invoke("SpaceInvaders_KeyUp", up);
+            Assert.True(up.Handled);   // the key-up does not reach "New Game"
             SpaceInvaders.launcher.tick();
             SpaceInvaders.launcher.tick();
             var missile = First("missiles");
