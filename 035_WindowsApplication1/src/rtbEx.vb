@@ -21,6 +21,34 @@ Public Class rtbEx
     Private Shared Function SendScrollPosMessage(ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByRef lParam As Point) As Integer
     End Function
 
+    ''' <summary>
+    ''' EM_SETSCROLLPOS answered by the box itself: it moves its own scroll bars. The VScroll and
+    ''' HScroll this raises are not relayed, so updates do not bounce back.
+    ''' </summary>
+    Private Shared Function SendScrollPosMessage(ByVal box As RichTextBox, ByVal Msg As Integer, ByVal wParam As IntPtr, ByRef lParam As Point) As Integer
+        Relaying = True
+        SetBar(box, 0, lParam.X)
+        SetBar(box, 1, lParam.Y)
+        Relaying = False
+        Return 1
+    End Function
+
+    Private Shared Relaying As Boolean
+
+    Private Shared Sub SetBar(ByVal box As RichTextBox, ByVal n As Integer, ByVal value As Integer)
+        Dim bar As ScrollBar = scrollHandler.ScrollBarOf(box, n)
+        bar.Value = Math.Max(bar.Minimum, Math.Min(bar.Maximum - bar.LargeChange + 1, value))
+    End Sub
+
+    ''' <summary>
+    ''' Mono's own scroll bars raise VScroll and HScroll, and no WM_VSCROLL or WM_HSCROLL.
+    ''' </summary>
+    Private Sub rtbEx_Scroll(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VScroll, Me.HScroll
+        If scrollMatchedControl IsNot Nothing AndAlso Not Relaying Then
+            SendScrollPosMessage(scrollMatchedControl, EM_SETSCROLLPOS, New IntPtr(0), scrollHandler.getScrollValues(Me.Handle))
+        End If
+    End Sub
+
     Public Sub New()
         MyBase.New()
         scrollHandler = New scrollHandler
@@ -55,12 +83,14 @@ Public Class rtbEx
 
         ' Base handling runs first so the position copied below is the one after this scroll.
         MyBase.wndProc(m)
+        ' Mono's RichTextBox has no EM_SCROLL: the box moves its own scroll bar by a line.
+        If m.Msg = EM_SCROLL Then SetBar(Me, 1, scrollHandler.ScrollBarOf(Me, 1).Value + IIf(m.WParam.ToInt32 = SB_LINEUP, -1, 1) * Font.Height)
 
         If m.Msg = WM_VSCROLL OrElse m.Msg = WM_HSCROLL OrElse m.Msg = EM_SCROLL Then
 
             If scrollMatchedControl IsNot Nothing Then
                 SendScrollPosMessage( _
-                    scrollMatchedControl.Handle, _
+                    scrollMatchedControl, _
                     EM_SETSCROLLPOS, _
                      New IntPtr(0), _
                      scrollHandler.getScrollValues(Me.Handle))

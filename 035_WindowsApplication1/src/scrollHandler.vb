@@ -1,4 +1,5 @@
 Imports System.Runtime.InteropServices
+Imports System.Reflection
 
 Public Class scrollHandler
     Public Declare Function GetScrollInfo Lib "user32" (ByVal hWnd As IntPtr, ByVal n As Integer, ByRef lpScrollInfo As SCROLLINFO) As Integer
@@ -15,6 +16,29 @@ Public Class scrollHandler
     ''' <summary>
     ''' Returns the horizontal position as X and the vertical as Y.
     ''' </summary>
+    ''' <summary>
+    ''' GetScrollInfo answered by the box's own scroll bars (Mono draws them itself, so no window
+    ''' procedure behind user32 knows them).
+    ''' </summary>
+    Public Shared Function GetScrollInfo(ByVal box As Control, ByVal n As Integer, ByRef lpScrollInfo As SCROLLINFO) As Integer
+        Dim bar As ScrollBar = ScrollBarOf(box, n)
+        With lpScrollInfo
+            .nMin = bar.Minimum
+            .nMax = bar.Maximum
+            .nPage = bar.LargeChange
+            .nPos = bar.Value
+            .nTrackPos = bar.Value
+        End With
+        Return 1
+    End Function
+
+    ''' <summary>
+    ''' The horizontal (SBS_HORZ) or vertical (SBS_VERT) scroll bar of a Mono text box.
+    ''' </summary>
+    Public Shared Function ScrollBarOf(ByVal box As Control, ByVal n As Integer) As ScrollBar
+        Return CType(GetType(TextBoxBase).GetField(IIf(n = SBS_VERT, "vscroll", "hscroll"), BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box), ScrollBar)
+    End Function
+
     Public Function getScrollValues(ByVal hWnd As IntPtr) As Point
         Dim scr As New SCROLLINFO
         Dim x As Integer
@@ -28,7 +52,7 @@ Public Class scrollHandler
         End With
 
         'Horizontal
-        GetScrollInfo(hWnd, SBS_HORZ, scr)
+        GetScrollInfo(Control.FromHandle(hWnd), SBS_HORZ, scr)
         x = scr.nPos
 
         ' A fresh structure keeps horizontal results out of the vertical read.
@@ -39,7 +63,7 @@ Public Class scrollHandler
         End With
 
         'Vertical
-        GetScrollInfo(hWnd, SBS_VERT, scr)
+        GetScrollInfo(Control.FromHandle(hWnd), SBS_VERT, scr)
         y = scr.nPos
 
         coord = New Point(x, y)
