@@ -91,7 +91,9 @@ Public Class CustomControlsTestFormTests
                     If IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Length = 2 Then Exit For
                     Threading.Thread.Sleep(100)
                 Next
-                Assert.Equal({IO.Path.Combine(dir, "shot.png"), IO.Path.Combine(dir, "shot.jpg")}, IO.File.ReadAllLines(opened))
+                Dim openedFiles As String() = IO.File.ReadAllLines(opened)
+                Array.Sort(openedFiles)
+                Assert.Equal({IO.Path.Combine(dir, "shot.jpg"), IO.Path.Combine(dir, "shot.png")}, openedFiles)
             End Using
         Finally
             Environment.SetEnvironmentVariable("PATH", path)
