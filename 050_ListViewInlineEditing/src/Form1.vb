@@ -125,14 +125,14 @@ Public Class Form1
                 'Save the change
                 bCancelEdit = False
                 e.Handled = True
-                ' Hiding the focused TextBox moves focus away, which raises LostFocus, and the
-                ' save happens there. The flag is set first so that handler reads it.
-                TextBox1.Hide()
+                ' Moving focus away raises LostFocus, which hides the TextBox and saves. The flag
+                ' is set first so that handler reads it.
+                ListView1.Focus()
             Case ChrW(Keys.Escape)
                 'Cancel the edit
                 bCancelEdit = True
                 e.Handled = True
-                TextBox1.Hide()
+                ListView1.Focus()
         End Select
     End Sub
 
