@@ -1,4 +1,4 @@
-Module Mixer
+Public Module Mixer
    Public Structure Target
       Dim dwType As Integer
       Dim dwDeviceID As Integer
@@ -31,8 +31,8 @@ Module Mixer
    End Structure
 
    ''' <summary>
-   ''' Pointer fields here and in MIXERCONTROLDETAILS are 32-bit Integers, so this layout matches
-   ''' the mixer's only in a 32-bit process.
+   ''' The pointer fields here and in MIXERCONTROLDETAILS are IntPtr, as wide as the process's
+   ''' addresses.
    ''' </summary>
    Public Structure MIXERLINECONTROLS
       Dim cbStruct As Integer             ' Size of the MIXERLINECONTROLS structure
@@ -40,7 +40,7 @@ Module Mixer
       Dim dwControl As Integer            ' MIXER_GETLINECONTROLSF_ONEBYID or MIXER_GETLINECONTROLSF_ONEBYTYPE
       Dim cControls As Integer            ' Count of controls pointed to by pamxctrl
       Dim cbmxctrl As Integer             ' Size in bytes of a MIXERCONTROL structure in the buffer pointed  to by pamxctrl
-      Dim pamxctrl As Integer             ' Pointer to first MIXERCONTROL structure for info to be returned
+      Dim pamxctrl As IntPtr              ' Pointer to first MIXERCONTROL structure for info to be returned
    End Structure
 
    Public Structure MIXERCAPS
@@ -63,8 +63,8 @@ Module Mixer
       Dim cChannels As Integer            'Number of channels line supports
       Dim cConnections As Integer         'Number of connections (possible)
       Dim cControls As Integer            'Number of controls at this line
-      <VBFixedArray(MIXER_SHORT_NAME_CHARS)> Public szShortName() As Byte
-      <VBFixedArray(MIXER_LONG_NAME_CHARS)> Public szName() As Byte
+      <VBFixedArray(MIXER_SHORT_NAME_CHARS), MarshalAs(UnmanagedType.ByValArray, SizeConst:=MIXER_SHORT_NAME_CHARS)> Public szShortName() As Byte
+      <VBFixedArray(MIXER_LONG_NAME_CHARS), MarshalAs(UnmanagedType.ByValArray, SizeConst:=MIXER_LONG_NAME_CHARS)> Public szName() As Byte
       Dim lpTarget As Target
       ''' <summary>
       ''' ReDim takes an upper bound, so these arrays get 17 and 65 bytes. Until Initialize runs,
@@ -82,11 +82,11 @@ Module Mixer
       Dim dwControlType As Integer     ' MIXERCONTROL_CONTROLTYPE_xxx
       Dim fdwControl As Integer        ' MIXERCONTROL_CONTROLF_xxx
       Dim cMultipleItems As Integer    ' If MIXERCONTROL_CONTROLF_MULTIPLE set
-      <VBFixedArray(MIXER_SHORT_NAME_CHARS)> Public szShortName() As Byte
-      <VBFixedArray(MIXER_LONG_NAME_CHARS)> Public szName() As Byte
+      <VBFixedArray(MIXER_SHORT_NAME_CHARS), MarshalAs(UnmanagedType.ByValArray, SizeConst:=MIXER_SHORT_NAME_CHARS)> Public szShortName() As Byte
+      <VBFixedArray(MIXER_LONG_NAME_CHARS), MarshalAs(UnmanagedType.ByValArray, SizeConst:=MIXER_LONG_NAME_CHARS)> Public szName() As Byte
       Dim lMinimum As Integer          ' Signed minimum for value
       Dim lMaximum As Integer          ' Signed maximum for value
-      <VBFixedArray(10)> Public reserved() As Integer
+      <VBFixedArray(10), MarshalAs(UnmanagedType.ByValArray, SizeConst:=11)> Public reserved() As Integer
       Public Sub Initialize()
          ReDim szShortName(MIXER_SHORT_NAME_CHARS)
          ReDim szName(MIXER_LONG_NAME_CHARS)
@@ -105,7 +105,7 @@ Module Mixer
       ''' </summary>
       Dim item As Integer           ' hwndOwner or cMultipleItems
       Dim cbDetails As Integer      ' Size of _one_ details_XX struct
-      Dim paDetails As Integer      ' Pointer to array of details_XX structs
+      Dim paDetails As IntPtr       ' Pointer to array of details_XX structs
    End Structure
 
    Public Declare Function mixerGetNumDevs Lib "winmm.dll" () As Integer
@@ -250,35 +250,35 @@ Module Mixer
    Public Const MIXERCONTROL_NoFlags_MASK As Integer = &HFFFF0000
    Public Const MIXERCONTROL_OnlyFlags_MASK As Integer = &HFFFF
 
-   Public Const MIXERCONTROL_CONTROLTYPE_FADER As Boolean = (MIXERCONTROL_CT_CLASS_FADER Or MIXERCONTROL_CT_UNITS_UNSIGNED)
-   Public Const MIXERCONTROL_CONTROLTYPE_BASS As Boolean = (MIXERCONTROL_CONTROLTYPE_FADER + 2)
-   Public Const MIXERCONTROL_CONTROLTYPE_BOOLEAN As Boolean = (MIXERCONTROL_CT_CLASS_SWITCH Or MIXERCONTROL_CT_SC_SWITCH_BOOLEAN Or MIXERCONTROL_CT_UNITS_BOOLEAN)
-   Public Const MIXERCONTROL_CONTROLTYPE_TREBLE As Boolean = (MIXERCONTROL_CONTROLTYPE_FADER + 3)
-   Public Const MIXERCONTROL_CONTROLTYPE_VOLUME As Boolean = (MIXERCONTROL_CONTROLTYPE_FADER + 1)
-   Public Const MIXERCONTROL_CONTROLTYPE_MUTE As Boolean = (MIXERCONTROL_CONTROLTYPE_BOOLEAN + 2)
-   Public Const MIXERCONTROL_CONTROLTYPE_MONO As Boolean = MIXERCONTROL_CONTROLTYPE_MUTE + 4
-   Public Const MIXERCONTROL_CONTROLTYPE_LOUDNESS As Boolean = (MIXERCONTROL_CONTROLTYPE_BOOLEAN + 4)
-   Public Const MIXERCONTROL_CONTROLTYPE_SLIDER As Boolean = (MIXERCONTROL_CT_CLASS_SLIDER Or MIXERCONTROL_CT_CLASS_SWITCH Or MIXERCONTROL_CT_UNITS_SIGNED)
-   Public Const MIXERCONTROL_CONTROLTYPE_EQUALIZER As Boolean = MIXERCONTROL_CT_CLASS_SLIDER
-   Public Const MIXERCONTROL_CONTROLTYPE_SINGLESELECT As Boolean = MIXERCONTROL_CT_CLASS_SWITCH
-   Public Const MIXERCONTROL_CONTROLTYPE_MUX As Boolean = (MIXERCONTROL_CONTROLTYPE_SINGLESELECT + 1)
-   Public Const MIXERCONTROL_CONTROLTYPE_MULTIPLESELECT As Boolean = MIXERCONTROL_CT_CLASS_LIST
-   Public Const MIXERCONTROL_CONTROLTYPE_MIXER As Boolean = (MIXERCONTROL_CONTROLTYPE_MULTIPLESELECT + 1)
-   Public Const MIXERCONTROL_CONTROLTYPE_MICROTIME As Boolean = MIXERCONTROL_CT_CLASS_LIST
-   Public Const MIXERCONTROL_CONTROLTYPE_MILLITIME As Boolean = MIXERCONTROL_CONTROLTYPE_MICROTIME
-   Public Const MIXERCONTROL_CONTROLTYPE_PERCENT As Boolean = (MIXERCONTROL_CT_CLASS_NUMBER Or MIXERCONTROL_CT_UNITS_PERCENT)
-   Public Const MIXERCONTROL_CONTROLTYPE_SIGNED As Boolean = (MIXERCONTROL_CT_CLASS_NUMBER Or MIXERCONTROL_CT_UNITS_SIGNED)
-   Public Const MIXERCONTROL_CONTROLTYPE_UNSIGNED As Boolean = (MIXERCONTROL_CT_CLASS_NUMBER Or MIXERCONTROL_CT_UNITS_UNSIGNED)
-   Public Const MIXERCONTROL_CONTROLTYPE_DECIBELS As Boolean = (MIXERCONTROL_CT_CLASS_NUMBER Or MIXERCONTROL_CT_UNITS_DECIBELS)
-   Public Const MIXERCONTROL_CONTROLTYPE_PAN As Boolean = (MIXERCONTROL_CONTROLTYPE_SLIDER + 1)
-   Public Const MIXERCONTROL_CONTROLTYPE_QSOUNDPAN As Boolean = (MIXERCONTROL_CONTROLTYPE_SLIDER + 2)
-   Public Const MIXERCONTROL_CONTROLTYPE_PEAKMETER As Boolean = (MIXERCONTROL_CONTROLTYPE_SIGNEDMETER + 1)
-   Public Const MIXERCONTROL_CONTROLTYPE_BOOLEANMETER As Boolean = (MIXERCONTROL_CT_CLASS_METER Or MIXERCONTROL_CT_SC_METER_POLLED Or MIXERCONTROL_CT_UNITS_BOOLEAN)
-   Public Const MIXERCONTROL_CONTROLTYPE_SIGNEDMETER As Boolean = (MIXERCONTROL_CT_CLASS_METER Or MIXERCONTROL_CT_SC_METER_POLLED Or MIXERCONTROL_CT_UNITS_SIGNED)
-   Public Const MIXERCONTROL_CONTROLTYPE_UNSIGNEDMETER As Boolean = (MIXERCONTROL_CT_CLASS_METER Or MIXERCONTROL_CT_SC_METER_POLLED Or MIXERCONTROL_CT_UNITS_UNSIGNED)
-   Public Const MIXERCONTROL_CONTROLTYPE_BUTTON As Boolean = (MIXERCONTROL_CT_CLASS_SWITCH Or MIXERCONTROL_CT_SC_SWITCH_BUTTON Or MIXERCONTROL_CT_UNITS_BOOLEAN)
-   Public Const MIXERCONTROL_CONTROLTYPE_STEREOENH As Boolean = (MIXERCONTROL_CT_CLASS_SWITCH Or MIXERCONTROL_CT_SC_SWITCH_BUTTON Or MIXERCONTROL_CT_UNITS_BOOLEAN)
-   Public Const MIXERCONTROL_CONTROLTYPE_CUSTOM As Boolean = (MIXERCONTROL_CT_CLASS_CUSTOM Or MIXERCONTROL_CT_UNITS_CUSTOM)
+   Public Const MIXERCONTROL_CONTROLTYPE_FADER As Integer = (MIXERCONTROL_CT_CLASS_FADER Or MIXERCONTROL_CT_UNITS_UNSIGNED)
+   Public Const MIXERCONTROL_CONTROLTYPE_BASS As Integer = (MIXERCONTROL_CONTROLTYPE_FADER + 2)
+   Public Const MIXERCONTROL_CONTROLTYPE_BOOLEAN As Integer = (MIXERCONTROL_CT_CLASS_SWITCH Or MIXERCONTROL_CT_SC_SWITCH_BOOLEAN Or MIXERCONTROL_CT_UNITS_BOOLEAN)
+   Public Const MIXERCONTROL_CONTROLTYPE_TREBLE As Integer = (MIXERCONTROL_CONTROLTYPE_FADER + 3)
+   Public Const MIXERCONTROL_CONTROLTYPE_VOLUME As Integer = (MIXERCONTROL_CONTROLTYPE_FADER + 1)
+   Public Const MIXERCONTROL_CONTROLTYPE_MUTE As Integer = (MIXERCONTROL_CONTROLTYPE_BOOLEAN + 2)
+   Public Const MIXERCONTROL_CONTROLTYPE_MONO As Integer = MIXERCONTROL_CONTROLTYPE_MUTE + 4
+   Public Const MIXERCONTROL_CONTROLTYPE_LOUDNESS As Integer = (MIXERCONTROL_CONTROLTYPE_BOOLEAN + 4)
+   Public Const MIXERCONTROL_CONTROLTYPE_SLIDER As Integer = (MIXERCONTROL_CT_CLASS_SLIDER Or MIXERCONTROL_CT_CLASS_SWITCH Or MIXERCONTROL_CT_UNITS_SIGNED)
+   Public Const MIXERCONTROL_CONTROLTYPE_EQUALIZER As Integer = MIXERCONTROL_CT_CLASS_SLIDER
+   Public Const MIXERCONTROL_CONTROLTYPE_SINGLESELECT As Integer = MIXERCONTROL_CT_CLASS_SWITCH
+   Public Const MIXERCONTROL_CONTROLTYPE_MUX As Integer = (MIXERCONTROL_CONTROLTYPE_SINGLESELECT + 1)
+   Public Const MIXERCONTROL_CONTROLTYPE_MULTIPLESELECT As Integer = MIXERCONTROL_CT_CLASS_LIST
+   Public Const MIXERCONTROL_CONTROLTYPE_MIXER As Integer = (MIXERCONTROL_CONTROLTYPE_MULTIPLESELECT + 1)
+   Public Const MIXERCONTROL_CONTROLTYPE_MICROTIME As Integer = MIXERCONTROL_CT_CLASS_LIST
+   Public Const MIXERCONTROL_CONTROLTYPE_MILLITIME As Integer = MIXERCONTROL_CONTROLTYPE_MICROTIME
+   Public Const MIXERCONTROL_CONTROLTYPE_PERCENT As Integer = (MIXERCONTROL_CT_CLASS_NUMBER Or MIXERCONTROL_CT_UNITS_PERCENT)
+   Public Const MIXERCONTROL_CONTROLTYPE_SIGNED As Integer = (MIXERCONTROL_CT_CLASS_NUMBER Or MIXERCONTROL_CT_UNITS_SIGNED)
+   Public Const MIXERCONTROL_CONTROLTYPE_UNSIGNED As Integer = (MIXERCONTROL_CT_CLASS_NUMBER Or MIXERCONTROL_CT_UNITS_UNSIGNED)
+   Public Const MIXERCONTROL_CONTROLTYPE_DECIBELS As Integer = (MIXERCONTROL_CT_CLASS_NUMBER Or MIXERCONTROL_CT_UNITS_DECIBELS)
+   Public Const MIXERCONTROL_CONTROLTYPE_PAN As Integer = (MIXERCONTROL_CONTROLTYPE_SLIDER + 1)
+   Public Const MIXERCONTROL_CONTROLTYPE_QSOUNDPAN As Integer = (MIXERCONTROL_CONTROLTYPE_SLIDER + 2)
+   Public Const MIXERCONTROL_CONTROLTYPE_PEAKMETER As Integer = (MIXERCONTROL_CONTROLTYPE_SIGNEDMETER + 1)
+   Public Const MIXERCONTROL_CONTROLTYPE_BOOLEANMETER As Integer = (MIXERCONTROL_CT_CLASS_METER Or MIXERCONTROL_CT_SC_METER_POLLED Or MIXERCONTROL_CT_UNITS_BOOLEAN)
+   Public Const MIXERCONTROL_CONTROLTYPE_SIGNEDMETER As Integer = (MIXERCONTROL_CT_CLASS_METER Or MIXERCONTROL_CT_SC_METER_POLLED Or MIXERCONTROL_CT_UNITS_SIGNED)
+   Public Const MIXERCONTROL_CONTROLTYPE_UNSIGNEDMETER As Integer = (MIXERCONTROL_CT_CLASS_METER Or MIXERCONTROL_CT_SC_METER_POLLED Or MIXERCONTROL_CT_UNITS_UNSIGNED)
+   Public Const MIXERCONTROL_CONTROLTYPE_BUTTON As Integer = (MIXERCONTROL_CT_CLASS_SWITCH Or MIXERCONTROL_CT_SC_SWITCH_BUTTON Or MIXERCONTROL_CT_UNITS_BOOLEAN)
+   Public Const MIXERCONTROL_CONTROLTYPE_STEREOENH As Integer = (MIXERCONTROL_CT_CLASS_SWITCH Or MIXERCONTROL_CT_SC_SWITCH_BUTTON Or MIXERCONTROL_CT_UNITS_BOOLEAN)
+   Public Const MIXERCONTROL_CONTROLTYPE_CUSTOM As Integer = (MIXERCONTROL_CT_CLASS_CUSTOM Or MIXERCONTROL_CT_UNITS_CUSTOM)
 
    '----------------------Mixer Control-values
    Public CTRL_Master_Volume As MIXERCONTROL
@@ -463,15 +463,19 @@ Module Mixer
          ' Every element carries its own structure size before the buffer is handed to the mixer.
          mctrl(i).cbStruct = Len(mctrl(i))
       Next i
-      mxlc.cbStruct = Len(mxlc)
+      mxlc.cbStruct = Marshal.SizeOf(mxlc)
       mxlc.dwLineID = mxl.dwLineID
       mxlc.cControls = mxl.cControls
       ' The mixer steps through the buffer by cbmxctrl bytes per control, so this must equal the
       ' size of one array element.
-      mxlc.cbmxctrl = Len(mctrl(0))
-      mxlc.pamxctrl = VarPtr(mctrl(0))
+      mxlc.cbmxctrl = Marshal.SizeOf(mctrl(0))
+      mxlc.pamxctrl = Marshal.AllocHGlobal(mxlc.cbmxctrl * mxl.cControls)
 
       mixerGetLineControls(hmixer, mxlc, MIXER_GETLINECONTROLSF_ALL)
+      For i = 0 To mxl.cControls - 1
+         mctrl(i) = CType(Marshal.PtrToStructure(mxlc.pamxctrl + i * mxlc.cbmxctrl, GetType(MIXERCONTROL)), MIXERCONTROL)
+      Next i
+      Marshal.FreeHGlobal(mxlc.pamxctrl)
       ' Cycle through all controls
       For i = 0 To mxl.cControls - 1
          ' Every reported control is counted, whether or not AssignControl stores it.
@@ -504,6 +508,8 @@ Module Mixer
                         CTRL_Master_Volume = mc
                      Case MIXERCONTROL_CONTROLTYPE_MUTE
                         CTRL_Master_Mute = mc
+                     Case MIXERCONTROL_CONTROLTYPE_PEAKMETER
+                        CTRL_Meter = mc
                   End Select
                Case MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT
                   'dwComponentType=WAVEOUT if we get BUS source
@@ -651,9 +657,8 @@ Module Mixer
                   End Select
                Case MIXERLINE_COMPONENTTYPE_SRC_LINE 'The Line Input
                   Select Case mc.dwControlType
-                     ' CTRL_REC_LineIn_Volume is filled only with a MUX-type control, and
-                     ' Mixer_SetRECLineInVolume writes two channel values to whatever it holds.
-                     Case MIXERCONTROL_CONTROLTYPE_MUX
+                     ' Mixer_SetRECLineInVolume writes two channel values to this control.
+                     Case MIXERCONTROL_CONTROLTYPE_VOLUME
                         CTRL_REC_LineIn_Volume = mc
                   End Select
                Case MIXERLINE_COMPONENTTYPE_SRC_MICROPHONE 'The Microphone
@@ -702,12 +707,14 @@ Module Mixer
       ReDim v(0)
       d.item = mxc.cMultipleItems
       d.dwControlID = mxc.dwControlID
-      d.cbStruct = Len(d)
+      d.cbStruct = Marshal.SizeOf(d)
       d.cbDetails = Len(v(0))
-      d.paDetails = VarPtr(v(0))
+      Dim pin As GCHandle = GCHandle.Alloc(v, GCHandleType.Pinned)
+      d.paDetails = pin.AddrOfPinnedObject()
       d.cChannels = 1
       v(0).dwValue = vol
       mixerSetControlDetails(hmixer, d, MIXER_SETCONTROLDETAILSF_VALUE)
+      pin.Free()
 
    End Sub
    Private Sub SetVolumeStereo(ByRef mxc As MIXERCONTROL, ByVal volL As Integer, ByVal volR As Integer)
@@ -716,15 +723,17 @@ Module Mixer
       Dim v(1) As MIXERCONTROLDETAILS_UNSIGNED
       d.item = mxc.cMultipleItems
       d.dwControlID = mxc.dwControlID
-      d.cbStruct = Len(d)
+      d.cbStruct = Marshal.SizeOf(d)
       d.cbDetails = Len(v(0))
-      d.paDetails = VarPtr(v(0))
+      Dim pin As GCHandle = GCHandle.Alloc(v, GCHandleType.Pinned)
+      d.paDetails = pin.AddrOfPinnedObject()
       ' With two channels the mixer reads two consecutive elements of cbDetails bytes each, left
       ' first, then right.
       d.cChannels = 2
       v(0).dwValue = volL
       v(1).dwValue = volR
       mixerSetControlDetails(hmixer, d, MIXER_SETCONTROLDETAILSF_VALUE)
+      pin.Free()
 
    End Sub
    ''' <summary>
@@ -733,30 +742,34 @@ Module Mixer
    ''' </summary>
    Private Sub SetMute(ByRef mxc As MIXERCONTROL, ByVal mute As Integer)
       Dim d As MIXERCONTROLDETAILS
-      Dim v As MIXERCONTROLDETAILS_UNSIGNED
+      Dim v(0) As MIXERCONTROLDETAILS_UNSIGNED
       d.item = 0
       d.dwControlID = mxc.dwControlID
-      d.cbStruct = Len(d)
-      d.cbDetails = Len(v)
-      d.paDetails = VarPtr(v)
+      d.cbStruct = Marshal.SizeOf(d)
+      d.cbDetails = Len(v(0))
+      Dim pin As GCHandle = GCHandle.Alloc(v, GCHandleType.Pinned)
+      d.paDetails = pin.AddrOfPinnedObject()
       d.cChannels = 1
-      v.dwValue = mute
+      v(0).dwValue = mute
       mixerSetControlDetails(hmixer, d, MIXER_SETCONTROLDETAILSF_VALUE)
+      pin.Free()
 
    End Sub
    Private Function GetVolumeMono(ByRef mxc As MIXERCONTROL) As Integer
       Dim d As MIXERCONTROLDETAILS
-      Dim v As MIXERCONTROLDETAILS_UNSIGNED
+      Dim v(0) As MIXERCONTROLDETAILS_UNSIGNED
       d.item = 0
       d.dwControlID = mxc.dwControlID
-      d.cbStruct = Len(d)
-      d.cbDetails = Len(v)
-      d.paDetails = VarPtr(v)
+      d.cbStruct = Marshal.SizeOf(d)
+      d.cbDetails = Len(v(0))
+      Dim pin As GCHandle = GCHandle.Alloc(v, GCHandleType.Pinned)
+      d.paDetails = pin.AddrOfPinnedObject()
       d.cChannels = 1
       ' MIXER_SETCONTROLDETAILSF_VALUE and MIXER_GETCONTROLDETAILSF_VALUE are both 0, so the flag
       ' passed here reads the value.
       mixerGetControlDetails(hmixer, d, MIXER_SETCONTROLDETAILSF_VALUE)
-      Return v.dwValue
+      pin.Free()
+      Return v(0).dwValue
    End Function
    ''' <summary>
    ''' An n outside 0 to 15 makes v(n) raise an error. On Error Resume Next skips it, and the call
@@ -769,9 +782,10 @@ Module Mixer
       Dim i As Integer
       d.item = mxc.cMultipleItems
       d.dwControlID = mxc.dwControlID
-      d.cbStruct = Len(d)
-      d.cbDetails = Len(v(0)) * 16
-      d.paDetails = VarPtr((v(0)))
+      d.cbStruct = Marshal.SizeOf(d)
+      d.cbDetails = Len(v(0))
+      Dim pin As GCHandle = GCHandle.Alloc(v, GCHandleType.Pinned)
+      d.paDetails = pin.AddrOfPinnedObject()
       d.cChannels = 1
 
       For i = 0 To 15
@@ -779,6 +793,7 @@ Module Mixer
       Next i
       v(n).fValue = -1
       mixerSetControlDetails(hmixer, d, MIXER_SETCONTROLDETAILSF_VALUE)
+      pin.Free()
    End Sub
    ''' <summary>
    ''' Returns True only after the mixer opens and its controls are collected; an out-of-range

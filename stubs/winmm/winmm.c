@@ -3,7 +3,9 @@
  * caller's callback with MM_WOM_DONE. WINMM_WAVEOUT_FILE names a file that receives the bytes of
  * every played buffer (raw PCM in the opened format). Wave input fills each added buffer after its
  * recording time from what WINMM_WAVEIN names: "tone:HZ" (a sine at half scale) or a PCM .wav file
- * (played in a loop); silence otherwise. Multimedia timers run on their own threads.
+ * (played in a loop); silence otherwise. Multimedia timers run on their own threads. The mixer is
+ * a plain one: a speakers line (volume, mute, peak meter of the last played buffer) with wave and
+ * line-in sources, and a recording line (source select) with microphone, CD and line-in sources.
  * Structure layouts follow the callers' declarations (64-bit Mono). */
 #include <pthread.h>
 #include <math.h>
@@ -66,6 +68,7 @@ typedef struct {
 } Dev;
 
 static Dev devs[NDEV];
+static volatile int32_t last_peak;     /* peak of the last played buffer, for the mixer's meter */
 static pthread_mutex_t table_mu = PTHREAD_MUTEX_INITIALIZER;
 
 static long long now_ns(void)
@@ -174,6 +177,15 @@ static void *dev_thread(void *arg)
         d->qh = (d->qh + 1) % QMAX;
         d->qn--;
         d->bytes += done.dwBufferLength;
+        if (!d->in) {
+            int32_t peak = 0;
+            for (int k = 0; k + 1 < done.dwBufferLength; k += 2) {
+                int v = d->fmt.wBitsPerSample == 16 ? abs(*(int16_t *)(done.lpData + k)) : abs(((uint8_t)done.lpData[k] - 128) * 256);
+                if (v > peak)
+                    peak = v;
+            }
+            last_peak = peak > 32767 ? 32767 : peak;
+        }
         if (d->in)
             record(d, &done);
         else if (d->out) {
@@ -503,3 +515,218 @@ int32_t timeKillEvent(int32_t id)
     pthread_mutex_unlock(&table_mu);
     return MMSYSERR_NOERROR;
 }
+
+/* ---- mixer ---- */
+
+#define MIXERR_INVALLINE 1024
+#define MIXERR_INVALCONTROL 1025
+/* Control types as the callers name them. */
+#define CT_VOLUME 0x50030001
+#define CT_MUTE 0x20010002
+#define CT_PEAKMETER 0x10020001
+#define CT_MUX 0x20000001
+
+typedef struct {
+    int dest, src;              /* src -1: the destination line itself */
+    int32_t type, channels;
+    const char *name;
+} Line;
+
+static const Line lines[] = {
+    { 0, -1, 4, 2, "Master Volume" },      /* speakers */
+    { 0, 0, 0x1008, 2, "Wave" },
+    { 0, 1, 0x1002, 2, "Line In" },
+    { 1, -1, 7, 2, "Recording Control" },  /* wave in */
+    { 1, 0, 0x1003, 1, "Microphone" },
+    { 1, 1, 0x1005, 2, "CD Audio" },
+    { 1, 2, 0x1002, 2, "Line In" },
+};
+#define NLINES (int)(sizeof lines / sizeof lines[0])
+
+typedef struct {
+    int line;
+    int32_t type;
+    const char *name;
+    int32_t value[3];           /* per channel; for the mux the selected item */
+} Control;
+
+static Control controls[] = {
+    { 0, CT_VOLUME, "Master Volume", { 49151, 49151 } },
+    { 0, CT_MUTE, "Master Mute" },
+    { 0, CT_PEAKMETER, "Peak Meter" },
+    { 1, CT_VOLUME, "Wave Volume", { 49151, 49151 } },
+    { 1, CT_MUTE, "Wave Mute" },
+    { 2, CT_VOLUME, "Line In Volume", { 32768, 32768 } },
+    { 2, CT_MUTE, "Line In Mute" },
+    { 3, CT_MUX, "Recording Source" },
+    { 4, CT_VOLUME, "Microphone Volume", { 32768, 32768 } },
+    { 4, CT_MUTE, "Microphone Mute" },
+    { 5, CT_VOLUME, "CD Volume", { 32768, 32768 } },
+    { 5, CT_MUTE, "CD Mute" },
+    { 6, CT_VOLUME, "Line In Volume", { 32768, 32768 } },
+};
+#define NCONTROLS (int)(sizeof controls / sizeof controls[0])
+static pthread_mutex_t mix_mu = PTHREAD_MUTEX_INITIALIZER;
+
+static int line_id(int i) { return lines[i].dest << 16 | (lines[i].src + 1); }
+
+static int count_controls(int line)
+{
+    int n = 0;
+    for (int c = 0; c < NCONTROLS; c++)
+        n += controls[c].line == line;
+    return n;
+}
+
+static int mux_items(int dest)
+{
+    int n = 0;
+    for (int i = 0; i < NLINES; i++)
+        n += lines[i].dest == dest && lines[i].src >= 0;
+    return n;
+}
+
+int32_t mixerGetNumDevs(void) { return 1; }
+
+int32_t mixerGetID(intptr_t obj, int32_t *id, int32_t flags)
+{
+    *id = 0;
+    return MMSYSERR_NOERROR;
+}
+
+/* MIXERCAPS: wMid, wPid, vDriverVersion, szPname[32], fdwSupport, cDestinations. */
+int32_t mixerGetDevCapsA(intptr_t id, char *caps, int32_t size)
+{
+    if (id != 0)
+        return MMSYSERR_BADDEVICEID;
+    memset(caps, 0, size < 48 ? size : 48);
+    snprintf(caps + 8, 32, "Stand-in mixer");
+    *(int32_t *)(caps + 44) = 2;
+    return MMSYSERR_NOERROR;
+}
+
+int32_t mixerOpen(int32_t *phmx, int32_t id, intptr_t cb, intptr_t inst, int32_t flags)
+{
+    if (id != 0)
+        return MMSYSERR_BADDEVICEID;
+    *phmx = 1;
+    return MMSYSERR_NOERROR;
+}
+
+int32_t mixerClose(intptr_t h) { return MMSYSERR_NOERROR; }
+
+/* MIXERLINE up to szName: cbStruct, dwDestination, dwSource, dwLineID, fdwLine, dwUser,
+ * dwComponentType, cChannels, cConnections, cControls, szShortName[16], szName[64].
+ * Flags: 0 by destination, 1 by destination and source, 2 by line id, 3 by component type. */
+int32_t mixerGetLineInfoA(intptr_t h, int32_t *ml, int32_t flags)
+{
+    int found = -1;
+    for (int i = 0; i < NLINES && found < 0; i++)
+        switch (flags & 0xF) {
+        case 0: if (lines[i].src < 0 && lines[i].dest == ml[1]) found = i; break;
+        case 1: if (lines[i].dest == ml[1] && lines[i].src == ml[2]) found = i; break;
+        case 2: if (line_id(i) == ml[3]) found = i; break;
+        case 3: if (lines[i].type == ml[6]) found = i; break;
+        }
+    if (found < 0)
+        return MIXERR_INVALLINE;
+    const Line *l = &lines[found];
+    ml[1] = l->dest;
+    ml[2] = l->src < 0 ? 0 : l->src;
+    ml[3] = line_id(found);
+    ml[4] = 1 | (l->src >= 0 ? (int32_t)0x80000000 : 0);
+    ml[5] = 0;
+    ml[6] = l->type;
+    ml[7] = l->channels;
+    ml[8] = l->src < 0 ? mux_items(l->dest) : 0;
+    ml[9] = count_controls(found);
+    memset(ml + 10, 0, 80);
+    snprintf((char *)(ml + 10), 16, "%s", l->name);
+    snprintf((char *)(ml + 14), 64, "%s", l->name);
+    return MMSYSERR_NOERROR;
+}
+
+/* MIXERCONTROL: cbStruct, dwControlID, dwControlType, fdwControl, cMultipleItems, szShortName[16],
+ * szName[64], lMinimum, lMaximum. */
+static void fill_control(char *p, int32_t size, int c)
+{
+    int32_t *v = (int32_t *)p;
+    memset(p, 0, size);
+    v[0] = size;
+    v[1] = c + 1;
+    v[2] = controls[c].type;
+    v[3] = controls[c].type == CT_MUX ? 3 : controls[c].type == CT_VOLUME ? 0 : 1;   /* MULTIPLE|UNIFORM, UNIFORM */
+    v[4] = controls[c].type == CT_MUX ? mux_items(lines[controls[c].line].dest) : 0;
+    snprintf(p + 20, 16, "%s", controls[c].name);
+    snprintf(p + 36, 64, "%s", controls[c].name);
+    v[25] = controls[c].type == CT_PEAKMETER ? -32768 : 0;
+    v[26] = controls[c].type == CT_VOLUME ? 65535 : controls[c].type == CT_PEAKMETER ? 32767 : 1;
+}
+
+/* MIXERLINECONTROLS: cbStruct, dwLineID, dwControlID or dwControlType, cControls, cbmxctrl, then
+ * pamxctrl at offset 24. Flags: 0 all controls of the line, 1 one by id, 2 one by type. */
+int32_t mixerGetLineControlsA(intptr_t h, char *mlc, int32_t flags)
+{
+    int32_t *v = (int32_t *)mlc, stride = v[4];
+    char *out = *(char **)(mlc + 24);
+    int n = 0, line = -1;
+    for (int i = 0; i < NLINES; i++)
+        if (line_id(i) == v[1])
+            line = i;
+    for (int c = 0; c < NCONTROLS; c++) {
+        if ((flags & 0xF) == 1 ? c + 1 != v[2] : controls[c].line != line || ((flags & 0xF) == 2 && controls[c].type != v[2]))
+            continue;
+        if (n < ((flags & 0xF) ? 1 : v[3]))
+            fill_control(out + n * stride, stride, c);
+        n++;
+        if (flags & 0xF)
+            break;
+    }
+    if (n == 0)
+        return (flags & 0xF) == 0 && line < 0 ? MIXERR_INVALLINE : MIXERR_INVALCONTROL;
+    return MMSYSERR_NOERROR;
+}
+
+/* MIXERCONTROLDETAILS: cbStruct, dwControlID, cChannels, cMultipleItems, cbDetails, then
+ * paDetails at offset 24: cChannels (or, for the source select, cMultipleItems) values of
+ * cbDetails bytes. One channel stands for all channels. */
+static int32_t details(char *mcd, int set)
+{
+    int32_t *v = (int32_t *)mcd;
+    int c = v[1] - 1, stride = v[4] > 0 ? v[4] : 4;
+    char *p = *(char **)(mcd + 24);
+    if (c < 0 || c >= NCONTROLS || !p)
+        return MIXERR_INVALCONTROL;
+    Control *ctl = &controls[c];
+    pthread_mutex_lock(&mix_mu);
+    if (ctl->type == CT_MUX) {
+        int items = mux_items(lines[ctl->line].dest);
+        for (int k = 0; k < items && k < (v[3] > 0 ? v[3] : items); k++) {
+            int32_t *e = (int32_t *)(p + k * stride);
+            if (set && *e)
+                ctl->value[0] = k;
+            else if (!set)
+                *e = ctl->value[0] == k;
+        }
+    } else if (ctl->type == CT_PEAKMETER) {
+        if (!set)
+            for (int k = 0; k < (v[2] > 0 ? v[2] : 1); k++)
+                *(int32_t *)(p + k * stride) = last_peak;
+    } else {
+        int channels = v[2] > 1 ? (v[2] > 2 ? 2 : v[2]) : 1;
+        for (int k = 0; k < channels; k++) {
+            int32_t *e = (int32_t *)(p + k * stride);
+            if (set && channels == 1)
+                ctl->value[0] = ctl->value[1] = *e;
+            else if (set)
+                ctl->value[k] = *e;
+            else
+                *e = ctl->value[k];
+        }
+    }
+    pthread_mutex_unlock(&mix_mu);
+    return MMSYSERR_NOERROR;
+}
+
+int32_t mixerGetControlDetailsA(intptr_t h, char *mcd, int32_t flags) { return details(mcd, 0); }
+int32_t mixerSetControlDetails(intptr_t h, char *mcd, int32_t flags) { return details(mcd, 1); }
