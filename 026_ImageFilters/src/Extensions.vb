@@ -8,6 +8,7 @@ Public Module Extensions
     ''' <param name="Width">The width to scale to.</param>
     ''' <param name="Height">The height to scale to.</param>
     ''' <remarks>This is just a simple and quick function for creating previews. It is not for general use.</remarks>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Clone(b As Image, Width As Integer, Height As Integer) As Bitmap
 
         ' The new bitmap is sized exactly as asked. A zero or negative Width or Height makes the
@@ -31,6 +32,7 @@ Public Module Extensions
     ''' </summary>
     ''' <param name="Size">The size to scale to.</param>
     ''' <remarks>This is just a simple and quick function for creating previews. It is not for general use.</remarks>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Clone(b As Image, Size As Size) As Bitmap
 
         Return Clone(b, Size.Width, Size.Height)

@@ -74,7 +74,7 @@ Public Class tsiImage
             mc_BlockSize = value
         End Set
     End Property
-    Dim mc_BlockSize As Size
+    Dim mc_BlockSize As Size = New Size(8, 5)
 
 #End Region
 
@@ -96,8 +96,8 @@ Public Class tsiImage
     ''' <summary>
     ''' We do not need text.
     ''' </summary>
-    <ComponentModel.Browsable(False)> _
-    <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
+    <System.ComponentModel.Browsable(False)> _
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Overrides Property TextAlign() As ContentAlignment
         Get
             Return MyBase.TextAlign
@@ -110,8 +110,8 @@ Public Class tsiImage
     ''' <summary>
     ''' We do not need text.
     ''' </summary>
-    <ComponentModel.Browsable(False)> _
-    <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
+    <System.ComponentModel.Browsable(False)> _
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Overrides Property TextDirection() As ToolStripTextDirection
         Get
             Return MyBase.TextDirection
@@ -124,8 +124,8 @@ Public Class tsiImage
     ''' <summary>
     ''' We set this automattically.
     ''' </summary>
-    <ComponentModel.Browsable(False)> _
-    <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
+    <System.ComponentModel.Browsable(False)> _
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Overrides Property Size() As Size
         Get
             Return MySize
@@ -153,7 +153,7 @@ Public Class tsiImage
     ''' <summary>
     ''' Avoid confusion (We don't know what happens when it is set)
     ''' </summary>
-    <ComponentModel.Browsable(False)> _
+    <System.ComponentModel.Browsable(False)> _
     Public Overrides Property DisplayStyle() As ToolStripItemDisplayStyle
         Get
             ' This is fixed at None so the base class draws neither image nor text. The Paint
@@ -171,7 +171,7 @@ Public Class tsiImage
     ''' <summary>
     ''' This thing cannot be 'selected'. It's actually much more complicated that it looks.
     ''' </summary>
-    <ComponentModel.Browsable(False)> _
+    <System.ComponentModel.Browsable(False)> _
     Public Overrides ReadOnly Property CanSelect() As Boolean
         Get
             ' Because this returns False, the item never takes the menu selection or keyboard

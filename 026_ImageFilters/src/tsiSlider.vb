@@ -35,7 +35,8 @@ Public Class tsiSlider
         ' The 1x1 bitmap only supplies a Graphics so the thumb size can be measured before any
         ' paint happens.
         Using B As New Bitmap(1, 1), G = Graphics.FromImage(B)
-            ThumbSize = TrackBarRenderer.GetBottomPointingThumbSize(G, VisualStyles.TrackBarThumbState.Normal)
+            ' Without visual styles (Mono) TrackBarRenderer throws; the classic thumb is 11 x 21.
+            ThumbSize = If(TrackBarRenderer.IsSupported, TrackBarRenderer.GetBottomPointingThumbSize(G, VisualStyles.TrackBarThumbState.Normal), New Size(11, 21))
 
         End Using
 
@@ -172,8 +173,8 @@ Public Class tsiSlider
     ''' <summary>
     ''' We do not need text.
     ''' </summary>
-    <ComponentModel.Browsable(False)>
-    <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
+    <System.ComponentModel.Browsable(False)>
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Overrides Property TextAlign() As ContentAlignment
         Get
             Return MyBase.TextAlign
@@ -186,8 +187,8 @@ Public Class tsiSlider
     ''' <summary>
     ''' We do not need text.
     ''' </summary>
-    <ComponentModel.Browsable(False)>
-    <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
+    <System.ComponentModel.Browsable(False)>
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Overrides Property TextDirection() As ToolStripTextDirection
         Get
             Return MyBase.TextDirection
@@ -200,8 +201,8 @@ Public Class tsiSlider
     ''' <summary>
     ''' We set this automattically.
     ''' </summary>
-    <ComponentModel.Browsable(False)>
-    <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
+    <System.ComponentModel.Browsable(False)>
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Overrides Property Size() As Size
         Get
             Return MySize
@@ -215,8 +216,8 @@ Public Class tsiSlider
     ''' <summary>
     ''' We do not, will not, have images.
     ''' </summary>
-    <ComponentModel.Browsable(False)>
-    <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
+    <System.ComponentModel.Browsable(False)>
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Overrides Property Image As System.Drawing.Image
         Get
             ' This item never holds an image.
@@ -230,7 +231,7 @@ Public Class tsiSlider
     ''' <summary>
     ''' Avoids confusion (We don't know what happens when it is set)
     ''' </summary>
-    <ComponentModel.Browsable(False)>
+    <System.ComponentModel.Browsable(False)>
     Public Overrides Property DisplayStyle() As ToolStripItemDisplayStyle
         Get
             Return ToolStripItemDisplayStyle.None
@@ -245,7 +246,7 @@ Public Class tsiSlider
     ''' <summary>
     ''' These disappear when they lose focus. There's really no way to lose focus.
     ''' </summary>
-    <ComponentModel.Browsable(False)>
+    <System.ComponentModel.Browsable(False)>
     Public Overrides ReadOnly Property CanSelect() As Boolean
         Get
             Return False
@@ -334,6 +335,28 @@ Public Class tsiSlider
     End Sub
 
     ''' <summary>
+    ''' The pointer in this item's coordinates (Mono hands items the menu's mouse position, not
+    ''' their own).
+    ''' </summary>
+    Private Function ItemPoint() As Point
+        Dim p As Point = Parent.PointToClient(Control.MousePosition)
+        p.Offset(-Bounds.X, -Bounds.Y)
+        Return p
+    End Function
+
+    ''' <summary>
+    ''' The form the menu belongs to, which carries the value tooltip: Mono's ToolTip takes only a
+    ''' window on a Form, which a menu is not.
+    ''' </summary>
+    Private Function TipWindow() As Control
+        Dim item As ToolStripItem = Me
+        Do While TypeOf item.Owner Is ToolStripDropDown AndAlso DirectCast(item.Owner, ToolStripDropDown).OwnerItem IsNot Nothing
+            item = DirectCast(item.Owner, ToolStripDropDown).OwnerItem
+        Loop
+        Return If(CType(item.Owner.FindForm(), Control), Parent)
+    End Function
+
+    ''' <summary>
     ''' Tooltip Mockups
     ''' </summary>
     Private WithEvents ToolTip As New ToolTip
@@ -355,7 +378,7 @@ Public Class tsiSlider
             'We are currently sliding this thumb
 
 
-            SetValueFromXCord(e.X)
+            SetValueFromXCord(ItemPoint().X)
 
             If mc_SliderToolTip Then
 
@@ -366,7 +389,7 @@ Public Class tsiSlider
                     Application.DoEvents()   'Ensure we have painted before displaying a tooltip
                     ' The tooltip is placed on Parent at the item's top-right corner, because
                     ' Bounds is in parent coordinates.
-                    ToolTip.Show(Value.ToString, Parent, Bounds.Right, Bounds.Y)
+                    ToolTip.Show(Value.ToString, TipWindow(), TipWindow().PointToClient(Parent.PointToScreen(New Point(Bounds.Right, Bounds.Y))))
                     ToolTipValue = Value
 
                 End If
@@ -375,7 +398,7 @@ Public Class tsiSlider
 
         Else
 
-            If TrackPosition.Contains(e.Location) Then
+            If TrackPosition.Contains(ItemPoint()) Then
 
                 'Indicate we could click and drag if we wished
                 TrackState = VisualStyles.TrackBarThumbState.Hot
@@ -397,7 +420,7 @@ Public Class tsiSlider
         'Cancel action
         If TrackState <> VisualStyles.TrackBarThumbState.Pressed Then
 
-            ToolTip.Hide(Parent)
+            ToolTip.Hide(TipWindow())
             ToolTipValue = -1
             TrackState = VisualStyles.TrackBarThumbState.Normal
 
@@ -442,7 +465,17 @@ Public Class tsiSlider
         If Not Enabled Then State = VisualStyles.TrackBarThumbState.Disabled
 
         ' The thumb is drawn at the top and points down to the rail.
-        TrackBarRenderer.DrawBottomPointingThumb(e.Graphics, TrackPosition, State)
+        If TrackBarRenderer.IsSupported Then
+            TrackBarRenderer.DrawBottomPointingThumb(e.Graphics, TrackPosition, State)
+        Else
+            ' Classic thumb: a face with a point at the bottom, lit while hot or pressed.
+            Dim r As Rectangle = TrackPosition
+            Dim thumb() As Point = {New Point(r.Left, r.Top), New Point(r.Right - 1, r.Top), New Point(r.Right - 1, r.Bottom - r.Width \ 2), New Point(r.Left + r.Width \ 2, r.Bottom - 1), New Point(r.Left, r.Bottom - r.Width \ 2)}
+            Using b As New SolidBrush(If(State = VisualStyles.TrackBarThumbState.Disabled, SystemColors.Control, If(State = VisualStyles.TrackBarThumbState.Normal, SystemColors.ControlLight, SystemColors.Highlight)))
+                e.Graphics.FillPolygon(b, thumb)
+            End Using
+            e.Graphics.DrawPolygon(SystemPens.ControlDarkDark, thumb)
+        End If
 
     End Sub
 
@@ -450,7 +483,7 @@ Public Class tsiSlider
     Private Sub tsiSlider_MouseDown(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
 
         'If over button then move to part of ToolStrip bounds that are visible
-        If TrackPosition.Contains(e.Location) Then
+        If TrackPosition.Contains(ItemPoint()) Then
             ' Cursor.Clip confines the pointer to a one-pixel-high screen strip across the item at
             ' the current height, so a drag can only move sideways.
             Cursor.Clip = New Rectangle(Parent.PointToScreen(Bounds.Location).X, Cursor.Position.Y, MyBase.Size.Width, 1)
@@ -461,7 +494,7 @@ Public Class tsiSlider
                 If ToolTipValue <> Value Then
 
                     ' There is no DoEvents here, because no value has changed yet.
-                    ToolTip.Show(Value.ToString, Parent, Bounds.Right, Bounds.Y)
+                    ToolTip.Show(Value.ToString, TipWindow(), TipWindow().PointToClient(Parent.PointToScreen(New Point(Bounds.Right, Bounds.Y))))
                     ToolTipValue = Value
 
                 End If
@@ -472,16 +505,24 @@ Public Class tsiSlider
 
     End Sub
 
-    Private Sub tsiSlider_MouseUp(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    ''' <summary>
+    ''' The base closes the menu on a mouse-up (under Mono also for an item with drop-down items), so
+    ''' only the slider's own handling runs: the menu stays open for the next move.
+    ''' </summary>
+    Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        tsiSlider_MouseUp(Me, e)
+    End Sub
+
+    Private Sub tsiSlider_MouseUp(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
 
         ' MouseUp always hides the tooltip and releases the clip, even without a drag. Cursor.Clip
         ' is system-wide and would otherwise keep the pointer confined.
-        ToolTip.Hide(Parent)
+        ToolTip.Hide(TipWindow())
         ToolTipValue = -1
 
         Cursor.Clip = Nothing
         ' After a drag, the thumb shows Hot only if the pointer is still over it.
-        If TrackPosition.Contains(e.Location) Then
+        If TrackPosition.Contains(ItemPoint()) Then
             TrackState = VisualStyles.TrackBarThumbState.Hot
         Else
             TrackState = VisualStyles.TrackBarThumbState.Normal
