@@ -1,4 +1,4 @@
-/* Stand-in for kernel32's GetShortPathNameA, loaded through the program's dllmap. Linux has no 8.3
+/* Stand-in for kernel32's GetShortPathNameA, part of libkernel32.so. Linux has no 8.3
  * names: the short name of an existing path is the path itself. Returns the length copied, the size
  * needed (with the NUL) when the buffer is too small, or 0 when the path does not exist. */
 #include <string.h>

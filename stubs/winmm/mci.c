@@ -1,7 +1,7 @@
-/* Stand-in for winmm.dll's MCI string interface (mciSendStringA), loaded through the program's
- * dllmap. A plain MPEGVideo device that plays nothing: it keeps each alias's file, state, volume,
- * speed and clock, and answers "status ... length/position" in milliseconds, the length read from
- * the MP3 file's frame headers. Commands: open "<file>" type MPEGVideo alias <a>, play <a> [from
+/* Stand-in for winmm.dll's MCI string interface (mciSendStringA), part of libwinmm.so. A plain
+ * MPEGVideo device that plays nothing: it keeps each alias's file, state, volume, speed and clock, and
+ * answers "status ... length/position" in milliseconds, the length read from the MP3 file's frame
+ * headers. Commands: open "<file>" type MPEGVideo alias <a>, play <a> [from
  * <ms>], pause, resume, stop, close, status <a> length|position, setaudio <a> volume to <n>,
  * set <a> speed <n>. */
 #include <stdio.h>
