@@ -11,7 +11,7 @@ Friend Class frmDefVirtualDefinition
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 		
 		txtVirtualDirPath.Text = "" ' clear values to indicate cancel button has been clicked instead of OK
-		Me.Hide()
+		Me.DialogResult = System.Windows.Forms.DialogResult.Cancel ' ends ShowDialog; Hide leaves the owner disabled under Mono
 		
 	End Sub
 	
@@ -44,7 +44,7 @@ ErrHandler:
 			MsgBox("Please select a path to map to", MsgBoxStyle.Exclamation, "Missing a parameter")
 			Exit Sub
 		End If
-		Me.Hide()
+		Me.DialogResult = System.Windows.Forms.DialogResult.OK
 	End Sub
 	
 	Private Sub dirVirtual_Change(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles dirVirtual.Change

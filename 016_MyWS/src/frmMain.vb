@@ -111,10 +111,28 @@ Friend Class frmMain
         chkLogConnectionRequest.CheckState = CShort(GetSetting((My.Application.Info.AssemblyName), "Logs", "Requests", CStr(0)))
         chkLogStartStop.CheckState = CShort(GetSetting((My.Application.Info.AssemblyName), "Logs", "Server", CStr(0)))
 
+        'Root comes first, then the virtual folders saved by New and Edit
+        Dim strRoot As String = GetSetting((My.Application.Info.AssemblyName), "VirtualDirs", "Root", My.Application.Info.DirectoryPath & "\wwwroot")
+        With lstvwVirtualDirs.Items.Add("Root", "Root", "")
+            .SubItems.Add(strRoot)
+            .SubItems.Add(IIf(DirExists(strRoot), "Yes", "No"))
+        End With
+        Dim strSaved(,) As String = GetAllSettings((My.Application.Info.AssemblyName), "VirtualDirs")
+        If strSaved IsNot Nothing Then
+            For intLCV As Short = 0 To UBound(strSaved, 1)
+                If strSaved(intLCV, 0) <> "Root" Then
+                    With lstvwVirtualDirs.Items.Add(strSaved(intLCV, 0), strSaved(intLCV, 0), "")
+                        .SubItems.Add(strSaved(intLCV, 1))
+                        .SubItems.Add(IIf(DirExists(strSaved(intLCV, 1)), "Yes", "No"))
+                    End With
+                End If
+            Next
+        End If
+
         lblIPAddress.Text = sckServer(0).LocalIP
-        lstViewCat.Items.Add("Setup", 1)
-        lstViewCat.Items.Add("Folders", 2)
-        lstViewCat.Items.Add("Logs / Stats.", 3)
+        lstViewCat.Items.Add("Setup", 0)
+        lstViewCat.Items.Add("Folders", 1)
+        lstViewCat.Items.Add("Logs / Stats.", 2)
 
     End Sub
     Private Function DirExists(ByVal strFileName As String) As Boolean
@@ -133,16 +151,17 @@ Friend Class frmMain
         SaveSetting((My.Application.Info.AssemblyName), "Config", "DefaultDocs", CStr(txtDefaultDoc.Text))
     End Sub
 
-    Private Sub lstViewCat_ItemClick(ByVal Item As System.Windows.Forms.ListViewItem)
+    Private Sub lstViewCat_ItemClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lstViewCat.Click
         HideAllPages()
-        picPage.Item(lstViewCat.FocusedItem.Index - 1).Visible = True
+        picPage.Item(lstViewCat.FocusedItem.Index).Visible = True
 
     End Sub
 
     Private Sub lstvwVirtualDirs_AfterLabelEdit(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.LabelEditEventArgs) Handles lstvwVirtualDirs.AfterLabelEdit
         Dim cancel As Boolean, Label As String
         cancel = eventArgs.CancelEdit
-        Label = eventArgs.Label
+        'Label is Nothing when the edit ends unchanged or cancelled: the name stays as it was
+        Label = If(eventArgs.Label, lstvwVirtualDirs.FocusedItem.Text)
         DeleteSetting(My.Application.Info.AssemblyName, "VirtualDirs", lstvwVirtualDirs.FocusedItem.Text)
         SaveSetting(My.Application.Info.AssemblyName, "VirtualDirs", Label, lstvwVirtualDirs.FocusedItem.SubItems(1).Text)
     End Sub
@@ -269,8 +288,8 @@ Friend Class frmMain
         Try
             Dim strFullBase As String = System.IO.Path.GetFullPath(SwapPath(strBase & "/"))
             Dim strFull As String = System.IO.Path.GetFullPath(SwapPath(strBase & strRest & "/"))
-            If Not strFullBase.EndsWith("\") Then strFullBase = strFullBase & "\"
-            If Not strFull.EndsWith("\") Then strFull = strFull & "\"
+            If Not strFullBase.EndsWith(System.IO.Path.DirectorySeparatorChar) Then strFullBase = strFullBase & System.IO.Path.DirectorySeparatorChar
+            If Not strFull.EndsWith(System.IO.Path.DirectorySeparatorChar) Then strFull = strFull & System.IO.Path.DirectorySeparatorChar
             Return strFull.StartsWith(strFullBase, StringComparison.OrdinalIgnoreCase)
         Catch ex As Exception
             Return False
@@ -346,7 +365,10 @@ Friend Class frmMain
         If Len(Dir(SwapPath(strFileName), FileAttribute.Normal)) Then
             intFileNo = FreeFile()
             FileOpen(intFileNo, SwapPath(strFileName), OpenMode.Binary, OpenAccess.Read)
-            varHTML = InputString(intFileNo, LOF(intFileNo))
+            'the file's bytes as they are: a String would pass them through this system's text encoding
+            Dim bytHTML(CInt(LOF(intFileNo)) - 1) As Byte
+            FileGet(intFileNo, bytHTML)
+            varHTML = bytHTML
             System.Windows.Forms.Application.DoEvents()
             FileClose(intFileNo)
             sckServer(intSocketIndex).SendData(varHTML)

@@ -26,7 +26,7 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
     End Class
 
     ''' <summary>
-    ''' Lists the folder Path, its parent as "..", and its subfolders; a double click opens one.
+    ''' Lists the folder Path, its parent as "..", and its subfolders by name; a double click opens one.
     ''' Change is raised whenever Path changes.
     ''' </summary>
     Public Class DirListBox
@@ -56,9 +56,9 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         Public Overrides Sub Refresh()
             Items.Clear()
             If Directory.GetParent(current) IsNot Nothing Then Items.Add("..")
-            For Each d As String In Directory.GetDirectories(current)
-                Items.Add(System.IO.Path.GetFileName(d))
-            Next
+            Dim names() As String = Directory.GetDirectories(current).Select(Function(d) System.IO.Path.GetFileName(d)).ToArray()
+            Array.Sort(names, StringComparer.OrdinalIgnoreCase)
+            Items.AddRange(names)
             MyBase.Refresh()
         End Sub
 
