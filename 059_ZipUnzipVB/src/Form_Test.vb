@@ -33,9 +33,9 @@ Public Class Form_Test
 
         Try
 
-            ' Keeps the text after the last backslash, so "C:\data\a.txt" gives "a.txt". With no
-            ' backslash, -1 + 1 = 0 keeps the whole string.
-            Dim FileName As String = txtFilePath.Text.Substring(txtFilePath.Text.LastIndexOf("\") + 1)
+            ' Keeps the text after the last backslash (or slash, as Mono's dialogs give), so
+            ' "C:\data\a.txt" gives "a.txt". With neither, -1 + 1 = 0 keeps the whole string.
+            Dim FileName As String = txtFilePath.Text.Substring(txtFilePath.Text.LastIndexOfAny({"\"c, "/"c}) + 1)
 
             byteToCompress = System.IO.File.ReadAllBytes(txtFilePath.Text)
             compressedByte = gz.CompressByte(byteToCompress)
@@ -68,7 +68,7 @@ Public Class Form_Test
 
         Try
 
-            Dim FileName As String = txtFilePath.Text.Substring(txtFilePath.Text.LastIndexOf("\") + 1)
+            Dim FileName As String = txtFilePath.Text.Substring(txtFilePath.Text.LastIndexOfAny({"\"c, "/"c}) + 1)
             ' Drops only the last extension, so "report.txt.zip" becomes "report.txt". With no
             ' dot, LastIndexOf returns -1 and Remove throws, and the Catch below shows that as the
             ' format message.

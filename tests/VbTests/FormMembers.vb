@@ -33,4 +33,27 @@ Public MustInherit Class FormMembers
         Loop
     End Sub
 
+    ''' <summary>
+    ''' Runs an action that shows modal boxes (MsgBox, dialogs), closing each as it opens; returns
+    ''' their messages (a message box's text, else the window's title).
+    ''' </summary>
+    Protected Shared Function AnswerMessages(ByVal action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim t As New Timer With {.Interval = 20}
+        AddHandler t.Tick, Sub()
+                               Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                               If box Is Nothing Then Return
+                               Dim message As FieldInfo = box.GetType().GetField("msgbox_text", Flags)
+                               texts.Add(If(message IsNot Nothing, CStr(message.GetValue(box)), box.Text))
+                               box.Close()
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Dispose()
+        End Try
+        Return texts
+    End Function
+
 End Class
