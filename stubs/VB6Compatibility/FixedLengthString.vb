@@ -21,10 +21,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
                 text = value.PadRight(length, ChrW(0))
             End Set
         End Property
-
-        Public Overrides Function ToString() As String
-            Return text
-        End Function
     End Class
 
 End Namespace
