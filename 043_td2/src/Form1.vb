@@ -234,6 +234,7 @@ Public Class Form1
         previousbtn.Height = 30
         Me.Controls.Add(previousbtn)
         previousbtn.Visible = False
+        AddHandler previousbtn.Click, AddressOf previousbtnClick
 
         'f1btn 
         f1btn.Image = My.Resources.pf1select
@@ -278,6 +279,7 @@ Public Class Form1
         nextbtn.Height = 30
         Me.Controls.Add(nextbtn)
         nextbtn.Visible = False
+        AddHandler nextbtn.Click, AddressOf nextbtnClick
 
 
         'destgroupbox
@@ -350,10 +352,11 @@ Public Class Form1
         rmedium.Left = 90
         rmedium.Text = "Medium"
         rmedium.Width = 70
-        rmedium.Checked = True
         rmedium.ForeColor = Color.DarkSlateGray
         presetgroupbox.Controls.Add(rmedium)
         AddHandler rmedium.CheckedChanged, AddressOf rmediumcheckchanged
+        ' Checked once its handler is attached, so the default Medium also sets the preset.
+        rmedium.Checked = True
         'low
         rlow.Top = 25
         rlow.Left = 165
@@ -869,7 +872,46 @@ Public Class Form1
     End Sub
 
 
+    ''''PREVIOUS, NEXT BUTTONS
+    ' The step shown is the one whose controls are visible: step 1's file boxes, step 2's
+    ' destination, step 3's summary.
+    Private Sub previousbtnClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        If lT.Visible Then
+            f2btnClick(sender, e)
+        ElseIf destgroupbox.Visible Then
+            f1btnClick(sender, e)
+        End If
+    End Sub
+    Private Sub nextbtnClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        If filetxtbox1.Visible Then
+            f2btnClick(sender, e)
+        ElseIf destgroupbox.Visible Then
+            f3btnClick(sender, e)
+        End If
+    End Sub
     ''''PAINT LAYOUTS
+    ''' <summary>
+    ''' The intro, while Timer1 runs: two notes and the words WAV and MP3 slide in from both sides
+    ''' (r1 to r4 are their left edges), meet in the middle and pass on; past the meeting the notes
+    ''' fade with a (100 to 0), then the words with b (255 to 0).
+    ''' </summary>
+    Private Sub Form1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+        rc1 = New Rectangle(r1, 110, 28, 28)
+        rc2 = New Rectangle(r2, 145, 300, 36)
+        rc3 = New Rectangle(CInt(r3), 190, 28, 28)
+        rc4 = New Rectangle(r4, 225, 300, 36)
+        If Not Timer1.Enabled Then Exit Sub
+        e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
+        Using notes As New SolidBrush(Color.FromArgb(a * 255 \ 100, Color.SteelBlue)), _
+              words As New SolidBrush(Color.FromArgb(b, Color.DarkSlateGray)), _
+              f As New Font("Arial", 20, FontStyle.Bold), fn As New Font("Arial", 18, FontStyle.Bold)
+            e.Graphics.DrawString(ChrW(&H266A), fn, notes, rc1)
+            e.Graphics.DrawString(ChrW(&H266B), fn, notes, rc3)
+            Dim sf As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+            e.Graphics.DrawString("WAV", f, words, rc2, sf)
+            e.Graphics.DrawString("MP3", f, words, rc4, sf)
+        End Using
+    End Sub
     Private Sub pnPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         'background picture on modes
         Dim lgb As Drawing2D.LinearGradientBrush
