@@ -1,0 +1,51 @@
+Imports System.IO
+Imports System.Reflection
+
+Public Class MediaPlayerTests
+    Inherits FormMembers
+
+    ''' <summary>028 shares its names with 058 (WindowsApplication1.Form1), so it is reached by reflection.</summary>
+    Private Shared Function NewForm028() As Form
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../028_WindowsApplication1/src/bin/Debug/net48/WindowsApplication1_028.exe")
+        Return CType(Activator.CreateInstance(Assembly.LoadFrom(exe).GetType("WindowsApplication1.Form1")), Form)
+    End Function
+
+    <Fact>
+    Public Sub OpenPlaysTheFileInFullScreenAndThePlayerMenuDrivesIt()
+        Dim media As String = Path.Combine(Path.GetTempPath(), "media_" & Guid.NewGuid().ToString("N") & ".mp3")
+        File.WriteAllBytes(media, New Byte(999) {})
+        Using form As Form = NewForm028()
+            form.Show()
+            Dim player As Object = GetMember(form, "player")
+            Dim opd As OpenFileDialog = CType(GetMember(form, "opd"), OpenFileDialog)
+
+            ' The file dialog is answered with the file already in it
+            opd.FileName = media
+            AnswerMessages(Sub() Click(form, "open_Click"))
+            Assert.Equal(media, GetMember(player, "URL"))
+            Assert.Equal("wmppsPlaying", GetMember(player, "playState").ToString())
+            Assert.True(CBool(GetMember(player, "fullScreen")))
+
+            Click(form, "mpause_Click")
+            Assert.Equal("wmppsPaused", GetMember(player, "playState").ToString())
+            Click(form, "play_Click")
+            Click(form, "mstop_Click")
+            Assert.Equal("wmppsStopped", GetMember(player, "playState").ToString())
+
+            Dim settings As Object = GetMember(player, "settings")
+            Click(form, "mup_Click")
+            Assert.Equal(60, GetMember(settings, "volume"))
+            Click(form, "mdown_Click") : Click(form, "mdown_Click")
+            Assert.Equal(40, GetMember(settings, "volume"))
+            Click(form, "mmute_Click")
+            Assert.Equal(0, GetMember(settings, "volume"))
+            Click(form, "mmute_Click")
+            Assert.Equal(20, GetMember(settings, "volume"))
+
+            ' A file that is not there cannot be played
+            opd.FileName = media & ".missing"
+            Assert.Contains("Some error occur so can't play media", AnswerMessages(Sub() Click(form, "open_Click")))
+        End Using
+    End Sub
+
+End Class
