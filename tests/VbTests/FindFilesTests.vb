@@ -26,6 +26,8 @@ Public Class FindFilesTests
             Dim combo As ComboBox = CType(GetMember(form, "comboPath"), ComboBox)
             Assert.Equal(Path.DirectorySeparatorChar.ToString(), combo.Text)
             combo.Text = root
+            Run(form, "OnPathDropDown", combo, EventArgs.Empty) : Run(form, "OnPathDropDown", combo, EventArgs.Empty)
+            Assert.Equal(1, combo.Items.Cast(Of String)().Count(Function(i) i = root))    ' kept once in the history
             CType(GetMember(form, "checkInclude"), CheckBox).Checked = False
             Click(form, "OnButtonStart")
             Assert.Equal(1, Grid(form).RowCount)
