@@ -37,8 +37,8 @@ Public Class DirectSoundTests
             Click(f, "trk_ListenerDirection_Scroll")
             Assert.Equal(1.0F, listener.Orientation.Front.X, 4)
             Assert.Equal(0.0F, listener.Orientation.Front.Z, 4)
-            Assert.Equal(Color.Red.ToArgb(), ScreenPixel(box, box.Width \ 2 + 36, box.Height \ 2 - 61).ToArgb())
-            Assert.Equal(Color.Green.ToArgb(), ScreenPixel(box, box.Width \ 2 - 21, box.Height \ 2 - 30).ToArgb())
+            Assert.Equal(Color.Red.ToArgb(), PaintedPixel(box, box.Width \ 2 + 36, box.Height \ 2 - 61).ToArgb())
+            Assert.Equal(Color.Green.ToArgb(), PaintedPixel(box, box.Width \ 2 - 21, box.Height \ 2 - 30).ToArgb())
         Finally
             f.Close()
         End Try

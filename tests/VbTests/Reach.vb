@@ -53,4 +53,12 @@ Friend Module Reach
         End Using
     End Function
 
+    ''' <summary>Reads one pixel of what a control paints, drawn into a bitmap of its own.</summary>
+    Function PaintedPixel(ByVal ctrl As Control, ByVal x As Integer, ByVal y As Integer) As Color
+        Using shot As New Bitmap(ctrl.Width, ctrl.Height)
+            ctrl.DrawToBitmap(shot, New Rectangle(Point.Empty, ctrl.Size))
+            Return shot.GetPixel(x, y)
+        End Using
+    End Function
+
 End Module
