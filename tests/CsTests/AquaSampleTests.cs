@@ -14,10 +14,10 @@ namespace CsTests
         static Color Pixel(Control c, int x, int y, int waitMs)
         {
             for (var until = DateTime.Now.AddMilliseconds(waitMs); DateTime.Now < until; ) { Application.DoEvents(); Thread.Sleep(10); }
-            using (var shot = new Bitmap(1, 1))
+            using (var shot = new Bitmap(c.Width, c.Height))
             {
-                using (var g = Graphics.FromImage(shot)) g.CopyFromScreen(c.PointToScreen(new Point(x, y)), Point.Empty, new Size(1, 1));
-                return shot.GetPixel(0, 0);
+                c.DrawToBitmap(shot, new Rectangle(Point.Empty, c.Size));
+                return shot.GetPixel(x, y);
             }
         }
 
