@@ -102,7 +102,7 @@ class frmMain :Form
 		// ctlBrowseConvertProgress
 		//
 		this._gctlBrowseConvertProgress.Anchor = AnchorStyles.Top | AnchorStyles.Left | AnchorStyles.Right;
-		this._gctlBrowseConvertProgress.ConvertStatus = ConvertStatus.DisplayConvert;
+		this._gctlBrowseConvertProgress.ConvertStatus = PublicClickTypes.DisplayConvert;
 		this._gctlBrowseConvertProgress.Location = new System.Drawing.Point(5, 7);
 		this._gctlBrowseConvertProgress.Name = "ctlBrowseConvertProgress";
 		this._gctlBrowseConvertProgress.Size = new System.Drawing.Size(725, 107);
@@ -203,7 +203,7 @@ class frmMain :Form
 
 		Application.EnableVisualStyles();
 		// The app ID is set before the branding check, which may depend on it.
-		EnvironmentPublic.AppID = ConverterApp.Demo;
+		EnvironmentPublic.AppID = AccessLevel.Demo;
 
 		bool check = PrimaryBrandingFacade.IsPortableBrandingCurrent();
 		bool inDemoMode;
@@ -247,7 +247,7 @@ class frmMain :Form
 		// The controls are configured before ConverterPublicMethods.Init receives them, and event
 		// handlers are attached after that.
 		_gctlMenuAndToolbar.DrawMenu();
-		_gctlBrowseConvertProgress.SetPropertiesAsMainMenu(frmMenuIcons.FolderSource, "C++ &source folder:", "C# tar&get folder:");
+		_gctlBrowseConvertProgress.SetPropertiesAsMainMenu(SourceTypes.FolderSource, "C++ &source folder:", "C# tar&get folder:");
 		_gctlFolderHistoryList.SetTargetForm(this, _gctlBrowseConvertProgress);
 		_gctlSnippetConverter1.SetMenu(_gctlMenuAndToolbar);
 		ConverterPublicMethods.Init(this, _gctlMenuAndToolbar, _gctlBrowseConvertProgress, _gctlSnippetConverter1);
@@ -556,7 +556,7 @@ class frmMain :Form
 	{
 		ConvertFolder(true);
 	}
-	private void _gctlBrowseConvertProgress_ConvertClick(ConvertStatus convertStatus)
+	private void _gctlBrowseConvertProgress_ConvertClick(PublicClickTypes convertStatus)
 	{
 		ConvertFolder(false);
 	}

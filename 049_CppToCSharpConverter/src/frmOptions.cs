@@ -58,7 +58,7 @@ internal class frmOptions : Form
 	internal frmOptions(out bool settingsChanged)
 	{
 		InitializeComponent();
-		FormSettings.Load(this);
+		WindowSettings.Restore(this);
 
 		Text = "C++ to C# Converter Options";
 
@@ -67,7 +67,7 @@ internal class frmOptions : Form
 
 		// The designer checks overloaded methods by default, so the stored option must be applied
 		// here.
-		if (DefaultParameterOptions.UseOptionalParameters)
+		if (DorbevoCompilerSetting.UseOptionalParameters)
 			optOptionalParameters.Checked = true;
 		else
 			optOverloadedMethods.Checked = true;
@@ -90,7 +90,7 @@ internal class frmOptions : Form
 
 		// Blocks until Close. cmdOK_Click sets okClicked before closing, so it is read after this
 		// returns.
-		ShowDialog(AppState.MainForm);
+		ShowDialog(EnvironmentPublic.MainForm);
 		
 		settingsChanged = okClicked;
 	}
@@ -553,7 +553,7 @@ internal class frmOptions : Form
 	{
 		// Window layout is saved even on cancel. This also runs on Escape, because this button is
 		// the form's CancelButton.
-		FormSettings.Save(this);
+		WindowSettings.Save(this);
 		ctlCPlusFunctionReplacements1.Cleanup();
 		ctlCustomStringReplacements1.Cleanup();
 		Close();
@@ -562,7 +562,7 @@ internal class frmOptions : Form
 	{
 		// Runs before validation, so the layout is saved even if invalid entries keep the dialog
 		// open.
-		FormSettings.Save(this);
+		WindowSettings.Save(this);
 		
 		// On invalid entries the dialog stays open, nothing else is saved and okClicked stays
 		// false.
@@ -574,7 +574,7 @@ internal class frmOptions : Form
 		ctlBraces1.SaveSettings();
 		ctlSpacingOptions1.SaveSettings();
 
-		DefaultParameterOptions.UseOptionalParameters = optOptionalParameters.Checked;
+		DorbevoCompilerSetting.UseOptionalParameters = optOptionalParameters.Checked;
 		
 		ctlConversionOfWin32MessageBox1.SaveSettings();
 		
@@ -602,26 +602,26 @@ internal class frmOptions : Form
 	/// </summary>
 	private void linkMisc_Click(object sender, EventArgs e)
 	{
-		HelpViewer.ShowTopic("html\\hs50.htm");
+		FormHelper.ShowHelpTopic("html\\hs50.htm");
 	}
 	private void linkFormatting_Click(object sender, EventArgs e)
 	{
-		HelpViewer.ShowTopic("html\\hs120.htm");
+		FormHelper.ShowHelpTopic("html\\hs120.htm");
 	}
 	private void linkCustomReplacements_Click(object sender, EventArgs e)
 	{
-		HelpViewer.ShowTopic("html\\hs60.htm");
+		FormHelper.ShowHelpTopic("html\\hs60.htm");
 	}
 	private void linkFunctionReplacements_Click(object sender, EventArgs e)
 	{
-		HelpViewer.ShowTopic("html\\hs70.htm");
+		FormHelper.ShowHelpTopic("html\\hs70.htm");
 	}
 	private void linkHeaderFiles_Click(object sender, EventArgs e)
 	{
-		HelpViewer.ShowTopic("html\\hs75.htm");
+		FormHelper.ShowHelpTopic("html\\hs75.htm");
 	}
 	private void linkCustomMemberReplacements_Click(object sender, EventArgs e)
 	{
-		HelpViewer.ShowTopic("html\\hs55.htm");
+		FormHelper.ShowHelpTopic("html\\hs55.htm");
 	}
 }
