@@ -27,7 +27,7 @@ internal class AspNetPageConverter
 		if (insideCodeBlock == false && insideServerScript == false)
 		{
 			treatAsMarkup = true;
-			if (z_a474.z_a487(line.Trim(), "<script ") && z_a474.z_a526(line.Replace(" ", ""), "runat=", 0, true, false) > -1)
+			if (strings_CS.StartsWith(line.Trim(), "<script ") && strings_CS.InStr(line.Replace(" ", ""), "runat=", 0, true, false) > -1)
 			{
 				insideServerScript = true;
 				treatAsCode = false;
@@ -116,7 +116,7 @@ internal class AspNetPageConverter
 		else if (insideServerScript)
 		{
 			// Spaces are removed so that "</ script" also closes the block.
-			if (z_a474.z_a487(line.Trim().Replace(" ", ""), "</script"))
+			if (strings_CS.StartsWith(line.Trim().Replace(" ", ""), "</script"))
 			{
 				treatAsMarkup = true;
 				insideServerScript = false;
@@ -136,7 +136,7 @@ internal class AspNetPageConverter
 	internal static bool IsCSharpPage(string content)
 	{
 		int position = -1;
-		while ((position = z_a474.z_a526(content, "Language", position + 1)) > -1)
+		while ((position = strings_CS.InStr(content, "Language", position + 1)) > -1)
 		{
 			string languageValue;
 			// Reads at most 10 characters after "Language", so a value near the end of the content
@@ -159,7 +159,7 @@ internal class AspNetPageConverter
 			}
 		}
 
-		if (z_a474.z_a526(content, ";", 0) > -1)
+		if (strings_CS.InStr(content, ";", 0) > -1)
 		{
 			return true;
 		}
@@ -184,34 +184,34 @@ internal class AspNetPageConverter
 			// A match followed by a letter, such as .css or .csproj, is left unchanged.
 			if (content.Length <= position + 3 || !char.IsLetter(content[position + 3]))
 			{
-				z_a474.z_a518(ref content, position, 3, ".vb");
+				strings_CS.InsertCS(ref content, position, 3, ".vb");
 			}
 		}
 	}
 
 	internal static string GetAspNetFileKind(string fileName)
 	{
-		if (z_a474.z_a489(fileName, ".ASPX", true, false))
+		if (strings_CS.EndsWith(fileName, ".ASPX", true, false))
 		{
 			return "aspx";
 		}
-		if (z_a474.z_a489(fileName, ".ASAX", true, false))
+		if (strings_CS.EndsWith(fileName, ".ASAX", true, false))
 		{
 			return "asax";
 		}
-		if (z_a474.z_a489(fileName, ".ASHX", true, false))
+		if (strings_CS.EndsWith(fileName, ".ASHX", true, false))
 		{
 			return "ashx";
 		}
-		if (z_a474.z_a489(fileName, ".ASMX", true, false))
+		if (strings_CS.EndsWith(fileName, ".ASMX", true, false))
 		{
 			return "asmx";
 		}
-		if (z_a474.z_a489(fileName, ".ASCX", true, false))
+		if (strings_CS.EndsWith(fileName, ".ASCX", true, false))
 		{
 			return "ascx";
 		}
-		if (z_a474.z_a489(fileName, ".MASTER", true, false))
+		if (strings_CS.EndsWith(fileName, ".MASTER", true, false))
 		{
 			return "master";
 		}
@@ -222,7 +222,7 @@ internal class AspNetPageConverter
 	internal static void ReplaceLanguageAttributes(ref string content)
 	{
 		int position = -1;
-		while ((position = z_a474.z_a526(content, "Language", position + 1)) > -1)
+		while ((position = strings_CS.InStr(content, "Language", position + 1)) > -1)
 		{
 			string languageValue;
 			if (content.Length > position + "Language".Length + 10)
@@ -236,10 +236,10 @@ internal class AspNetPageConverter
 			// Only C# values are rewritten; VB values stay as they are.
 			if (languageValue.Replace(" ", "").StartsWith("=\"C#\"") || languageValue.Replace(" ", "").StartsWith("=C#"))
 			{
-				int languagePosition = z_a474.z_a491(content, "C#", position);
+				int languagePosition = strings_CS.z_a491(content, "C#", position);
 				if (languagePosition > -1)
 				{
-					z_a474.z_a518(ref content, languagePosition, 2, "vb");
+					strings_CS.InsertCS(ref content, languagePosition, 2, "vb");
 				}
 			}
 		}
@@ -250,34 +250,34 @@ internal class AspNetPageConverter
 		ReplaceLanguageAttributes(ref content);
 
 		// The spaced forms are written back without spaces.
-		z_a474.z_a520(ref content, "content=\"C#", "content=\"VB", true);
-		z_a474.z_a520(ref content, "content = \"C#", "content=\"VB", true);
-		z_a474.z_a520(ref content, "content=C#", "content=VB", true);
-		z_a474.z_a520(ref content, "content = C#", "content=VB", true);
+		strings_CS.InsertCS(ref content, "content=\"C#", "content=\"VB", true);
+		strings_CS.InsertCS(ref content, "content = \"C#", "content=\"VB", true);
+		strings_CS.InsertCS(ref content, "content=C#", "content=VB", true);
+		strings_CS.InsertCS(ref content, "content = C#", "content=VB", true);
 
 		// "//" is in place only around the C# pass and must be set back to "'" once it finishes.
-		z_a282.z_a285 = "//";
+		Conversion.CurrentFile = "//";
 
 		int lineCount;
-		string converted = z_a861.z_a870(content, out lineCount, true, true, false, new z_a861.RemoveConstructorCallsFromConstructorHeaderMethod(z_a112.z_a170), new z_a861.DetermineASPScriptStatusMethod(DetermineAspScriptStatus), new z_a861.InsertASPContentEmissionSegmentMethod(InsertContentEmissionSegment), new z_a861.MiscCharacterCleanupMethod(z_a112.z_a136), new z_a861.ConvertPostfixAndPrefixIncrementsMethod(z_a181.z_a208));
+		string converted = SourceCleanup.Cleanup(content, out lineCount, true, true, false, new SourceCleanup.RemoveConstructorCallsFromConstructorHeaderMethod(TextHelper.MoveConstructorCall), new SourceCleanup.DetermineASPScriptStatusMethod(DetermineAspScriptStatus), new SourceCleanup.InsertASPContentEmissionSegmentMethod(InsertContentEmissionSegment), new SourceCleanup.MiscCharacterCleanupMethod(TextHelper.ConvertStringLiterals), new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(z_a181.z_a208));
 
-		z_a282.z_a285 = "'";
+		Conversion.CurrentFile = "'";
 
 		// An empty result returns false, and the caller then writes no file.
 		if (converted.Length > 0)
 		{
-			string[] lines = z_a474.z_a481(converted);
+			string[] lines = strings_CS.Split(converted);
 			List<string> typeLines = new List<string>();
 			typeLines.AddRange(lines);
-			z_a734.z_a837(typeLines, true, z_a734.z_a737.Types, false);
+			Members.AcquireMemberNameStatusAndQualifyMemberReferencesPass1(typeLines, true, Members.AcquireMembersType.Types, false);
 			// The text is split a second time, so the member list does not start from the type
 			// list.
-			lines = z_a474.z_a481(converted);
+			lines = strings_CS.Split(converted);
 			List<string> memberLines = new List<string>();
 			memberLines.AddRange(lines);
-			z_a734.z_a837(memberLines, true, z_a734.z_a737.Members, false);
-			converted = z_a378.z_a411(converted, true, false, false, true);
-			content = z_a378.z_a412(converted, out lineCount, true, true).TrimStart(new char[] { '\n', '\r' });
+			Members.AcquireMemberNameStatusAndQualifyMemberReferencesPass1(memberLines, true, Members.AcquireMembersType.Members, false);
+			converted = StylizeCode.BeautifyAndStylizeSourceCode(converted, true, false, false, true);
+			content = StylizeCode.EliminateExtraBlankLines(converted, out lineCount, true, true).TrimStart(new char[] { '\n', '\r' });
 			return true;
 		}
 		return false;

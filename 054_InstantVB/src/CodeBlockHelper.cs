@@ -5,7 +5,7 @@ using System.Windows.Forms;
 
 /// <summary>
 /// Static helpers over a list of source lines. A block runs from a line that is exactly "{" to a
-/// line IsBlockEnd accepts. Lines starting with z_a282.z_a285 are passed over when braces are
+/// line IsBlockEnd accepts. Lines starting with Conversion.CurrentFile are passed over when braces are
 /// counted, and "ignore" marks lines that MoveBlock has taken out.
 /// </summary>
 class CodeBlockHelper
@@ -14,7 +14,7 @@ class CodeBlockHelper
 
     /// <summary>
     /// Passes line, and every line after index up to and including the closer of the first block,
-    /// through z_a112.z_a133, blank and z_a282.z_a285 lines too. The first brace line after index
+    /// through TextHelper.ToComment, blank and Conversion.CurrentFile lines too. The first brace line after index
     /// is expected to be "{". If the block never closes, every remaining line is processed.
     /// </summary>
     internal static void CommentOutBlock(ref string line, List<string> lines, int index)
@@ -23,18 +23,18 @@ class CodeBlockHelper
         //Wrapped in try..catch in calling function
         int depth = 0;
 
-        line = z_a112.z_a133(line);
+        line = TextHelper.ToComment(line);
 
         for (int current = index + 1; current < lines.Count; current++)
         {
             string text = lines[current].Trim();
 
-            if (!text.StartsWith(z_a282.z_a285))
+            if (!text.StartsWith(Conversion.CurrentFile))
             {
                 if (text.Length > 0)
                 {
                     string accelerator;
-                    z_a112.z_a169(ref text, out accelerator);
+                    TextHelper.SplitOffComment(ref text, out accelerator);
 
                     // Only a line that is exactly "{" counts; a brace at the end of a statement
                     // line is not seen.
@@ -49,13 +49,13 @@ class CodeBlockHelper
                         {
                             // The closer is processed here because the return skips the shared
                             // step at the end of the loop body.
-                            lines[current] = z_a112.z_a133(lines[current]);
+                            lines[current] = TextHelper.ToComment(lines[current]);
                             return;
                         }
                     }
                 }
             }
-            lines[current] = z_a112.z_a133(lines[current]);
+            lines[current] = TextHelper.ToComment(lines[current]);
         }
     }
 
@@ -86,7 +86,7 @@ class CodeBlockHelper
             return -1;
         }
 
-        int close = z_a474.z_a532(line, start, z_a474.z_a475.Square);
+        int close = strings_CS.parenthesisClosing(line, start, strings_CS.inputType.Square);
         int nested = 0;
         bool searching = true;
         while (searching)
@@ -106,7 +106,7 @@ class CodeBlockHelper
                     }
                     else
                     {
-                        close = z_a474.z_a532(line, close + 1, z_a474.z_a475.Square);
+                        close = strings_CS.parenthesisClosing(line, close + 1, strings_CS.inputType.Square);
                         nested++;
                         if (nested == maxNested)
                         {
@@ -136,7 +136,7 @@ class CodeBlockHelper
             return -1;
         }
 
-        int close = z_a474.z_a532(line, start, z_a474.z_a475.Square);
+        int close = strings_CS.parenthesisClosing(line, start, strings_CS.inputType.Square);
         bool searching = true;
         while (searching)
         {
@@ -149,7 +149,7 @@ class CodeBlockHelper
             {
                 if (line.Substring(close + 1, 1) == "[")
                 {
-                    close = z_a474.z_a532(line, close + 1, z_a474.z_a475.Square);
+                    close = strings_CS.parenthesisClosing(line, close + 1, strings_CS.inputType.Square);
                 }
                 else
                 {
@@ -174,7 +174,7 @@ class CodeBlockHelper
             return -1;
         }
 
-        int open = z_a474.z_a533(line, end, z_a474.z_a475.Square);
+        int open = strings_CS.RevparenthesisClosing(line, end, strings_CS.inputType.Square);
         bool searching = true;
         while (searching)
         {
@@ -182,7 +182,7 @@ class CodeBlockHelper
             {
                 if (line.Substring(open - 1, 1) == "]")
                 {
-                    open = z_a474.z_a533(line, open - 1, z_a474.z_a475.Square);
+                    open = strings_CS.RevparenthesisClosing(line, open - 1, strings_CS.inputType.Square);
                 }
                 else
                 {
@@ -270,12 +270,12 @@ class CodeBlockHelper
         if (inCommentBlock)
         {
             //Processing comment block
-            if (z_a474.z_a526(line, "*/", 0, false, true) > -1)
+            if (strings_CS.InStr(line, "*/", 0, false, true) > -1)
             {
                 //End of a comment block
                 inCommentBlock = false;
 
-                int end = z_a474.z_a526(line, "*/", 0, false, true);
+                int end = strings_CS.InStr(line, "*/", 0, false, true);
                 if (line.Length > end + 2)
                 {
                     if (line.Substring(end + 2).Trim().Length > 0)
@@ -283,16 +283,16 @@ class CodeBlockHelper
 
                         if (z_a218.z_a244 == false)
                         {
-                            z_a362.z_a375(z_a362.z_a366.Note, "Beginning of line comments are not maintained by " + Application.ProductName);
-                            z_a362.z_a377();
+                            comment_tag.AddErrorComment(comment_tag.Type.Note, "Beginning of line comments are not maintained by " + Application.ProductName);
+                            comment_tag.AddFirstComment();
                         }
 
-                        line = z_a474.z_a496(line) + line.Substring(end + 2).Trim();
+                        line = strings_CS.z_a496(line) + line.Substring(end + 2).Trim();
                         return;
                     }
                 }
                 // Remove the comment ending */
-                z_a474.z_a518(ref line, end, 2, "");
+                strings_CS.InsertCS(ref line, end, 2, "");
                 line = "'" + line;
                 isCommentLine = true;
             }
@@ -306,10 +306,10 @@ class CodeBlockHelper
         else
         {
             //Process comment if there is one:
-            if (z_a474.z_a526(line, "/*", 0, false, true) > -1)
+            if (strings_CS.InStr(line, "/*", 0, false, true) > -1)
             {
                 int start = -1;
-                while ((start = z_a474.z_a526(line, "/*", 0, false, true)) > -1)
+                while ((start = strings_CS.InStr(line, "/*", 0, false, true)) > -1)
                 {
                     //Handle multiple comment blocks in the same line
                     bool atLineStart = false;
@@ -327,7 +327,7 @@ class CodeBlockHelper
                     }
 
                     // Searching from start + 1 skips the '/' of the opener.
-                    int end = z_a474.z_a526(line, "*/", start + 1, false, true);
+                    int end = strings_CS.InStr(line, "*/", start + 1, false, true);
                     if (end == -1)
                     {
                         //Staring an embedded or beginning of line comment
@@ -342,7 +342,7 @@ class CodeBlockHelper
                         else
                         {
                             //Embedded comment
-                            z_a474.z_a518(ref line, start, 2, EmbeddedCommentMarker);
+                            strings_CS.InsertCS(ref line, start, 2, EmbeddedCommentMarker);
                         }
                     }
                     else
@@ -355,50 +355,50 @@ class CodeBlockHelper
                                 if (atLineStart)
                                 {
                                     //Only the beginning can be maintained
-                                    line = z_a474.z_a496(line) + line.Substring(end + 2).Trim();
+                                    line = strings_CS.z_a496(line) + line.Substring(end + 2).Trim();
 
-                                    z_a362.z_a375(z_a362.z_a366.Note, "Beginning of line comments are not maintained by " + Application.ProductName);
+                                    comment_tag.AddErrorComment(comment_tag.Type.Note, "Beginning of line comments are not maintained by " + Application.ProductName);
                                 }
                                 else
                                 {
                                     //Remove comment
                                     line = line.Substring(0, start) + line.Substring(end + 2);
                                     //Check for white space definition
-                                    z_a474.z_a535(ref line);
+                                    strings_CS.CondenseSpace(ref line);
 
-                                    z_a362.z_a375(z_a362.z_a366.Note, "Embedded comments are not maintained by " + Application.ProductName);
+                                    comment_tag.AddErrorComment(comment_tag.Type.Note, "Embedded comments are not maintained by " + Application.ProductName);
                                 }
 
                                 if (z_a218.z_a244 == false)
                                 {
-                                    z_a362.z_a377();
+                                    comment_tag.AddFirstComment();
                                 }
                             }
                             else
                             {
-                                z_a474.z_a518(ref line, end, 2, "");
+                                strings_CS.InsertCS(ref line, end, 2, "");
                                 if (atLineStart)
                                 {
-                                    z_a474.z_a518(ref line, start, 2, "'");
+                                    strings_CS.InsertCS(ref line, start, 2, "'");
                                     isCommentLine = true; // We have only part of the original where the code was on this line only
                                 }
                                 else
                                 {
-                                    z_a474.z_a518(ref line, start, 2, EmbeddedCommentMarker);
+                                    strings_CS.InsertCS(ref line, start, 2, EmbeddedCommentMarker);
                                 }
                             }
                         }
                         else
                         {
-                            z_a474.z_a518(ref line, end, 2, "");
+                            strings_CS.InsertCS(ref line, end, 2, "");
                             if (atLineStart)
                             {
-                                z_a474.z_a518(ref line, start, 2, "'");
+                                strings_CS.InsertCS(ref line, start, 2, "'");
                                 isCommentLine = true;
                             }
                             else
                             {
-                                z_a474.z_a518(ref line, start, 2, EmbeddedCommentMarker);
+                                strings_CS.InsertCS(ref line, start, 2, EmbeddedCommentMarker);
                             }
                         }
 
@@ -410,7 +410,7 @@ class CodeBlockHelper
     /// <summary>
     /// Returns the index of the line closing the first "{" at or after start (start itself
     /// included), or -1 if there is none. Only a line that is exactly "{" after trimming and the
-    /// z_a112.z_a169 step opens a block; "if (x) {" does not.
+    /// TextHelper.SplitOffComment step opens a block; "if (x) {" does not.
     /// </summary>
     internal static int FindBlockEnd(List<string> lines, int start)
     {
@@ -425,11 +425,11 @@ class CodeBlockHelper
 
             if (text.Length > 0)
             {
-                if (!text.StartsWith(z_a282.z_a285))
+                if (!text.StartsWith(Conversion.CurrentFile))
                 {
                     //Strip any leading [] accelerators
                     string accelerator;
-                    z_a112.z_a169(ref text, out accelerator);
+                    TextHelper.SplitOffComment(ref text, out accelerator);
 
                     if (text == "{")
                     {
@@ -472,10 +472,10 @@ class CodeBlockHelper
             string text = lines[index].Trim();
             if (text.Length > 0)
             {
-                if (!text.StartsWith(z_a282.z_a285))
+                if (!text.StartsWith(Conversion.CurrentFile))
                 {
                     string accelerator;
-                    z_a112.z_a169(ref text, out accelerator);
+                    TextHelper.SplitOffComment(ref text, out accelerator);
 
                     if (matchStart || matchWord)
                     {
@@ -509,7 +509,7 @@ class CodeBlockHelper
                     if (matchStart)
                     {
                         //Test for beginning
-                        if (z_a474.z_a486(text, term))
+                        if (strings_CS.z_a486(text, term))
                         {
                             found.Add(lines[index]);
                         }
@@ -517,7 +517,7 @@ class CodeBlockHelper
                     else if (matchWord)
                     {
                         //Test for whole word
-                        if (z_a474.z_a487(text, term))
+                        if (strings_CS.StartsWith(text, term))
                         {
                             found.Add(lines[index]);
                         }
@@ -525,7 +525,7 @@ class CodeBlockHelper
                     else
                     {
                         //Test for string contains
-                        if (z_a474.z_a526(text, term, 0) >= 0)
+                        if (strings_CS.InStr(text, term, 0) >= 0)
                         {
                             found.Add(lines[index]);
                         }
@@ -538,7 +538,7 @@ class CodeBlockHelper
     /// <summary>
     /// Looks at no more than count lines from start, and blank and skipped lines count toward that
     /// number; a count of 0 finds nothing. Braces are not tracked, so the range may cross block
-    /// ends. The bracket part is stripped before z_a112.z_a169, and z_a169 runs only in matchStart
+    /// ends. The bracket part is stripped before TextHelper.SplitOffComment, and z_a169 runs only in matchStart
     /// mode.
     /// </summary>
     internal static bool FindInRange(List<string> lines, string term, int start, int count, bool matchStart, bool matchWord, out int foundIndex)
@@ -556,7 +556,7 @@ class CodeBlockHelper
             string text = lines[index].Trim();
             if (text.Length > 0)
             {
-                if (!text.StartsWith(z_a282.z_a285))
+                if (!text.StartsWith(Conversion.CurrentFile))
                 {
                     if (matchStart || matchWord)
                     {
@@ -571,9 +571,9 @@ class CodeBlockHelper
                     {
                         //Test for beginning
                         string accelerator;
-                        z_a112.z_a169(ref text, out accelerator);
+                        TextHelper.SplitOffComment(ref text, out accelerator);
 
-                        if (z_a474.z_a486(text, term))
+                        if (strings_CS.z_a486(text, term))
                         {
                             foundIndex = index;
                             return true;
@@ -582,7 +582,7 @@ class CodeBlockHelper
                     else if (matchWord)
                     {
                         //Test for whole word
-                        if (z_a474.z_a487(text, term))
+                        if (strings_CS.StartsWith(text, term))
                         {
                             foundIndex = index;
                             return true;
@@ -591,7 +591,7 @@ class CodeBlockHelper
                     else
                     {
                         //Test for string contains
-                        if (z_a474.z_a526(text, term, 0) >= 0)
+                        if (strings_CS.InStr(text, term, 0) >= 0)
                         {
                             foundIndex = index;
                             return true;
@@ -621,10 +621,10 @@ class CodeBlockHelper
             string text = lines[index].Trim();
             if (text.Length > 0)
             {
-                if (!text.StartsWith(z_a282.z_a285))
+                if (!text.StartsWith(Conversion.CurrentFile))
                 {
                     string accelerator;
-                    z_a112.z_a169(ref text, out accelerator);
+                    TextHelper.SplitOffComment(ref text, out accelerator);
 
                     if (matchStart || matchWord)
                     {
@@ -638,7 +638,7 @@ class CodeBlockHelper
                     if (matchStart)
                     {
                         //Test for beginning
-                        if (z_a474.z_a486(text, term))
+                        if (strings_CS.z_a486(text, term))
                         {
                             foundIndex = index;
                             return true;
@@ -647,13 +647,13 @@ class CodeBlockHelper
                     else if (matchWord)
                     {
                         //Test for whole word
-                        if (z_a474.z_a487(text, term))
+                        if (strings_CS.StartsWith(text, term))
                         {
                             // exclude applies in matchWord mode only. "" means no exclusion, and
                             // null throws on Length.
                             if (exclude.Length > 0)
                             {
-                                if (z_a474.z_a487(text, exclude) == false)
+                                if (strings_CS.StartsWith(text, exclude) == false)
                                 {
                                     foundIndex = index;
                                     return true;
@@ -669,7 +669,7 @@ class CodeBlockHelper
                     else
                     {
                         //Test for string contains
-                        if (z_a474.z_a526(text, term, 0) >= 0)
+                        if (strings_CS.InStr(text, term, 0) >= 0)
                         {
                             foundIndex = index;
                             return true;
@@ -718,10 +718,10 @@ class CodeBlockHelper
             string text = lines[index].Trim();
             if (text.Length > 0)
             {
-                if (!text.StartsWith(z_a282.z_a285))
+                if (!text.StartsWith(Conversion.CurrentFile))
                 {
                     string accelerator;
-                    z_a112.z_a169(ref text, out accelerator);
+                    TextHelper.SplitOffComment(ref text, out accelerator);
 
                     if (matchStart || matchWord)
                     {
@@ -738,7 +738,7 @@ class CodeBlockHelper
                         for (int term = 0; term < terms.Length; term++)
                         {
                             //Test for beginning
-                            if (z_a474.z_a486(text, terms[term]))
+                            if (strings_CS.z_a486(text, terms[term]))
                             {
                                 foundIndex = index;
                                 return true;
@@ -750,7 +750,7 @@ class CodeBlockHelper
                         for (int term = 0; term < terms.Length; term++)
                         {
                             //Test for whole word
-                            if (z_a474.z_a487(text, terms[term]))
+                            if (strings_CS.StartsWith(text, terms[term]))
                             {
                                 foundIndex = index;
                                 return true;
@@ -762,7 +762,7 @@ class CodeBlockHelper
                         for (int term = 0; term < terms.Length; term++)
                         {
                             //Test for string contains
-                            if (z_a474.z_a526(text, terms[term], 0) >= 0)
+                            if (strings_CS.InStr(text, terms[term], 0) >= 0)
                             {
                                 foundIndex = index;
                                 return true;
@@ -810,10 +810,10 @@ class CodeBlockHelper
             string text = lines[index].Trim();
             if (text.Length > 0)
             {
-                if (!text.StartsWith(z_a282.z_a285))
+                if (!text.StartsWith(Conversion.CurrentFile))
                 {
                     string accelerator;
-                    z_a112.z_a169(ref text, out accelerator);
+                    TextHelper.SplitOffComment(ref text, out accelerator);
 
                     if (matchStart || matchWord)
                     {
@@ -836,13 +836,13 @@ class CodeBlockHelper
                     else if (matchWord)
                     {
                         //Test for whole word
-                        if (z_a474.z_a487(text.Replace(" ", ""), term, false, true))
+                        if (strings_CS.StartsWith(text.Replace(" ", ""), term, false, true))
                         {
                             // exclude is only checked in matchWord mode. An empty exclude means
                             // none, and a null one throws on Length.
                             if (exclude.Length > 0)
                             {
-                                if (z_a474.z_a487(text.Replace(" ", ""), exclude, false, true) == false)
+                                if (strings_CS.StartsWith(text.Replace(" ", ""), exclude, false, true) == false)
                                 {
                                     foundIndex = index;
                                     return true;
@@ -858,7 +858,7 @@ class CodeBlockHelper
                     else
                     {
                         //Test for string contains
-                        if (z_a474.z_a526(text.Replace(" ", ""), term, 0, false, true) > -1)
+                        if (strings_CS.InStr(text.Replace(" ", ""), term, 0, false, true) > -1)
                         {
                             foundIndex = index;
                             return true;
@@ -906,10 +906,10 @@ class CodeBlockHelper
             string text = lines[index].Trim();
             if (text.Length > 0)
             {
-                if (!text.StartsWith(z_a282.z_a285))
+                if (!text.StartsWith(Conversion.CurrentFile))
                 {
                     string accelerator;
-                    z_a112.z_a169(ref text, out accelerator);
+                    TextHelper.SplitOffComment(ref text, out accelerator);
 
                     if (matchStart || matchWord)
                     {
@@ -937,7 +937,7 @@ class CodeBlockHelper
                         for (int term = 0; term < terms.Length; term++)
                         {
                             //Test for whole word
-                            if (z_a474.z_a487(text.Replace(" ", ""), terms[term], false, true))
+                            if (strings_CS.StartsWith(text.Replace(" ", ""), terms[term], false, true))
                             {
                                 foundIndex = index;
                                 return true;
@@ -949,7 +949,7 @@ class CodeBlockHelper
                         for (int term = 0; term < terms.Length; term++)
                         {
                             //Test for string contains
-                            if (z_a474.z_a526(text.Replace(" ", ""), terms[term], 0, false, true) > -1)
+                            if (strings_CS.InStr(text.Replace(" ", ""), terms[term], 0, false, true) > -1)
                             {
                                 foundIndex = index;
                                 return true;
@@ -984,7 +984,7 @@ class CodeBlockHelper
     }
     /// <summary>
     /// Scans backwards from index itself, so index must be below lines.Count. Only blank,
-    /// z_a282.z_a285 and "ignore" lines are passed over; block comments are not recognised.
+    /// Conversion.CurrentFile and "ignore" lines are passed over; block comments are not recognised.
     /// </summary>
     internal static int GetPreviousLine(List<string> lines, int index)
     {
@@ -995,7 +995,7 @@ class CodeBlockHelper
         {
             if (lines[current].Trim().Length > 0)
             {
-                if (!lines[current].TrimStart().StartsWith(z_a282.z_a285) & lines[current] != "ignore")
+                if (!lines[current].TrimStart().StartsWith(Conversion.CurrentFile) & lines[current] != "ignore")
                 {
                     found = true;
                     break;
@@ -1028,12 +1028,12 @@ class CodeBlockHelper
         {
             string text = lines[current].Trim();
 
-            if (!text.StartsWith(z_a282.z_a285))
+            if (!text.StartsWith(Conversion.CurrentFile))
             {
                 if (text.Length > 0)
                 {
                     string accelerator;
-                    z_a112.z_a169(ref text, out accelerator);
+                    TextHelper.SplitOffComment(ref text, out accelerator);
 
                     if (text == "{")
                     {
@@ -1106,7 +1106,7 @@ class CodeBlockHelper
             {
                 // "ignore" is compared against the untrimmed line, since it is the exact marker
                 // MoveBlock writes. A line with spaces around the word is not skipped.
-                if (!lines[index].TrimStart().StartsWith(z_a282.z_a285) & lines[index] != "ignore")
+                if (!lines[index].TrimStart().StartsWith(Conversion.CurrentFile) & lines[index] != "ignore")
                 {
                     //See if in block comment, or the beginning of one only
                     if (inComment || lines[index].TrimStart().StartsWith("/*"))
@@ -1163,7 +1163,7 @@ class CodeBlockHelper
         {
             if (lines[index].Trim().Length > 0)
             {
-                if (!lines[index].TrimStart().StartsWith(z_a282.z_a285) & lines[index] != "ignore")
+                if (!lines[index].TrimStart().StartsWith(Conversion.CurrentFile) & lines[index] != "ignore")
                 {
                     //See if in block comment, or the beginning of one only
                     if (inComment || lines[index].TrimStart().StartsWith("/*"))
@@ -1223,7 +1223,7 @@ class CodeBlockHelper
         {
             if (lines[index].Trim().Length > 0)
             {
-                if (!lines[index].TrimStart().StartsWith(z_a282.z_a285) & lines[index] != "ignore")
+                if (!lines[index].TrimStart().StartsWith(Conversion.CurrentFile) & lines[index] != "ignore")
                 {
                     //See if in block comment, or the beginning of one only
                     if (inComment || lines[index].TrimStart().StartsWith("/*"))
@@ -1264,9 +1264,9 @@ class CodeBlockHelper
                         //then need to move index to next enclosing #end if
                         if (skipElseBranches)
                         {
-                            // The (int) cast compares the underlying value of z_a282.z_a317; 0
+                            // The (int) cast compares the underlying value of Conversion.Target; 0
                             // selects the capitalised "#If"/"#Else"/"#End If" spelling.
-                            if ((int)z_a282.z_a317 == 0)
+                            if ((int)Conversion.Target == 0)
                             {
                                 // On "#Else" the index moves to the matching "#End If", counting
                                 // nested "#If" lines, and the index++ below resumes after it. So
@@ -1418,13 +1418,13 @@ class CodeBlockHelper
                     if (delimiter == ')')
                     {
                         //Functions
-                        int open = z_a474.z_a533(line, index, z_a474.z_a475.Round);
-                        // The expression starts right after the ')' only when z_a282.z_a317 is 0
-                        // and z_a474.z_a550 of the text before the '(' equals "Function".
+                        int open = strings_CS.RevparenthesisClosing(line, index, strings_CS.inputType.Round);
+                        // The expression starts right after the ')' only when Conversion.Target is 0
+                        // and strings_CS.z_a550 of the text before the '(' equals "Function".
                         // Otherwise the whole bracket group is stepped over.
-                        if ((int)z_a282.z_a317 == 0)
+                        if ((int)Conversion.Target == 0)
                         {
-                            if (z_a474.z_a550(line.Substring(0, open)) == "Function")
+                            if (strings_CS.z_a550(line.Substring(0, open)) == "Function")
                             {
                                 found = true;
                                 start = index + 1;
@@ -1437,7 +1437,7 @@ class CodeBlockHelper
                     }
                     else if (delimiter == ']')
                     {
-                        index = z_a474.z_a533(line, index, z_a474.z_a475.Square);
+                        index = strings_CS.RevparenthesisClosing(line, index, strings_CS.inputType.Square);
                     }
                     // A bracket group that opens at index 0 leaves nothing to its left, so the
                     // scan falls through to the whole-line result below.
@@ -1470,7 +1470,7 @@ class CodeBlockHelper
         // one more character are skipped too. With 4 spaces of indentation and a 6-character word,
         // start is 4 + 6 + 1 = 11.
         found = true;
-        if (z_a474.z_a487(line.Trim(), z_a555.z_a687))
+        if (strings_CS.StartsWith(line.Trim(), z_a555.z_a687))
         {
             start = line.Length - line.TrimStart().Length + z_a555.z_a687.Length + 1;
         }
@@ -1507,14 +1507,14 @@ class CodeBlockHelper
                     switch (delimiter)
                     {
                         case '(':
-                            int close = z_a474.z_a532(line, index, z_a474.z_a475.Round);
+                            int close = strings_CS.parenthesisClosing(line, index, strings_CS.inputType.Round);
                             index = close;
                             break;
                         case '[':
-                            index = z_a474.z_a532(line, index, z_a474.z_a475.Square);
+                            index = strings_CS.parenthesisClosing(line, index, strings_CS.inputType.Square);
                             break;
                         case '"':
-                            index += z_a474.z_a509(line.Substring(index)).Length - 1;
+                            index += strings_CS.z_a509(line.Substring(index)).Length - 1;
                             break;
                     }
 

@@ -250,18 +250,18 @@ internal class Constants
 	/// </summary>
 	internal static void ShowError(string message)
 	{
-		MessageBox.Show(z_a282.z_a316, message, System.Windows.Forms.Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error);
+		MessageBox.Show(Conversion.MainForm, message, System.Windows.Forms.Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error);
 	}
 
 	 /// <summary>
-	 /// Removes padLength characters from each end before passing the rest through the z_a474
+	 /// Removes padLength characters from each end before passing the rest through the strings_CS
 	 /// calls. For example, a 20-character input keeps 14 characters starting at index 3. An input
 	 /// of exactly 6 characters leaves an empty string, and anything shorter makes Substring throw
 	 /// ArgumentOutOfRangeException.
 	 /// </summary>
 	 static string Unscramble(string text)
 	{
-					return z_a474.z_a513(z_a474.z_a512(text.Substring(padLength, text.Length - (padLength + padLength))));
+					return strings_CS.z_a513(strings_CS.z_a512(text.Substring(padLength, text.Length - (padLength + padLength))));
 	}
 
 	 /// <summary>

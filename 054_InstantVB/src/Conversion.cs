@@ -15,8 +15,8 @@ class Conversion
 
     internal static bool IsConverting = false;
     private static readonly bool s_isNet35Installed;
-    internal static ConversionData FrameworkData = new ConversionData();
-    internal static ConversionData ReferenceData = new ConversionData();
+    internal static TypeCatalog FrameworkData = new TypeCatalog();
+    internal static TypeCatalog ReferenceData = new TypeCatalog();
 
     /// <summary>
     /// Keys are all lower case because IsVBKeyword and IsCasedVBKeyword lower the word before the

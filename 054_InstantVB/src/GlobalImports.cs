@@ -25,10 +25,10 @@ internal class GlobalImports
 		int position = -1;
 		// Searching from position + 1 moves past the previous hit; the loop ends when -1 comes
 		// back.
-		while ((position = z_a474.z_a526(configText, "add namespace=\"", position + 1, false, false)) > -1)
+		while ((position = strings_CS.InStr(configText, "add namespace=\"", position + 1, false, false)) > -1)
 		{
 			int valueStart = position + "add namespace=".Length;
-			string namespaceName = z_a474.z_a509(configText.Substring(valueStart));
+			string namespaceName = strings_CS.z_a509(configText.Substring(valueStart));
 			namespaceName = namespaceName.Substring(1, namespaceName.Length - 2);
 			if (!GlobalImports.configNamespaces.Contains(namespaceName))
 			{

@@ -7,11 +7,11 @@ using System.Collections.Generic;
 /// </summary>
 internal class SearchTermIndex<T>
 {
-	private z_a53 direction;
+	private KeyOrder direction;
 	private int keyLength;
 	private Dictionary<string, List<T>> buckets = new Dictionary<string, List<T>>();
 
-	internal SearchTermIndex(z_a53 indexDirection, int indexKeyLength)
+	internal SearchTermIndex(KeyOrder indexDirection, int indexKeyLength)
 	{
 		this.direction = indexDirection;
 		this.keyLength = indexKeyLength;
@@ -24,7 +24,7 @@ internal class SearchTermIndex<T>
 		// 3 characters or fewer is keyed whole.
 		if (term.Length > this.keyLength)
 		{
-			if (this.direction == z_a53.Normal)
+			if (this.direction == KeyOrder.Normal)
 			{
 				key = term.Substring(0, this.keyLength);
 			}
@@ -50,7 +50,7 @@ internal class SearchTermIndex<T>
 		{
 			// Matching compares text with item.ToString(), not the term given to Add, so the two
 			// must agree for lookups to hit.
-			if ((this.direction == z_a53.Normal && text.StartsWith(key)) || (this.direction == z_a53.Reverse && text.EndsWith(key)))
+			if ((this.direction == KeyOrder.Normal && text.StartsWith(key)) || (this.direction == KeyOrder.Reverse && text.EndsWith(key)))
 			{
 				foreach (T item in this.buckets[key])
 				{
@@ -123,7 +123,7 @@ internal class SearchTermIndex<T>
 	internal IEnumerable<T> FindEndingWith(string text, StringEndingWithFunction endingWithFunction)
 	{
 		// Only Reverse indexes are keyed by suffix, so a Normal index yields nothing here.
-		if (this.direction == z_a53.Normal)
+		if (this.direction == KeyOrder.Normal)
 		{
 			yield break;
 		}
@@ -153,7 +153,7 @@ internal class SearchTermIndex<T>
 
 	internal bool ContainsEndingWith(string text, StringEndingWithFunction endingWithFunction)
 	{
-		if (this.direction == z_a53.Normal)
+		if (this.direction == KeyOrder.Normal)
 		{
 			return false;
 		}

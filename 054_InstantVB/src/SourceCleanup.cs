@@ -159,7 +159,7 @@ internal class SourceCleanup
 	internal static bool HasNoTypeDeclaration(string code, string excludedDirective)
 	{
 		List<string> lines = new List<string>();
-		lines.AddRange(z_a474.z_a481(code));
+		lines.AddRange(strings_CS.Split(code));
 
 		for (int index = 0; index < lines.Count; index++)
 		{
@@ -196,18 +196,18 @@ internal class SourceCleanup
 					else
 					{
 						string trailingComment;
-						z_a112.z_a169(ref line, out trailingComment);
+						TextHelper.SplitOffComment(ref line, out trailingComment);
 
-						LineType lineType = GetLineType(line, z_a900.z_a906(line, lines, index), "");
+						LineType lineType = GetLineType(line, CodeBlockHelper.IsMultiLineStatement(line, lines, index), "");
 
 						// A file-level declaration counts only when it contains z_a695 or z_a683.
 						if (lineType == LineType.FileLevelDeclaration)
 						{
-							if (z_a474.z_a527(line, z_a555.z_a695, 0, false, true) > -1)
+							if (strings_CS.StringIndex(line, z_a555.z_a695, 0, false, true) > -1)
 							{
 								return false;
 							}
-							if (z_a474.z_a527(line, z_a555.z_a683, 0, false, true) > -1)
+							if (strings_CS.StringIndex(line, z_a555.z_a683, 0, false, true) > -1)
 							{
 								return false;
 							}
@@ -239,7 +239,7 @@ internal class SourceCleanup
 
 	/// <summary>
 	/// Converts the source one entry at a time into the returned text, with each line prefixed by
-	/// z_a474.z_a480. lineCount is set to 0 first, so it is defined when an edition limit returns
+	/// strings_CS.NewLine. lineCount is set to 0 first, so it is defined when an edition limit returns
 	/// "". determineAspScriptStatus and insertAspContentEmission are called only for ASP.NET input.
 	/// The other hooks may be null.
 	/// </summary>
@@ -254,38 +254,38 @@ internal class SourceCleanup
 		lineCount = 0;
 
 		List<string> lines = new List<string>();
-		lines.AddRange(z_a474.z_a481(source));
+		lines.AddRange(strings_CS.Split(source));
 
 		// Limits apply only when checkEditionLimits is set and skipEditionLimits is not. The count
 		// is taken before any splitting, so it is the caller's own line count.
 		if (checkEditionLimits && !skipEditionLimits)
 		{
-			if (z_a282.z_a312 == z_a282.z_a314.Demo)
+			if (Conversion.Mode == Conversion.eMode.Demo)
 			{
-				// The demo limit held in z_a112.z_a126 must equal DemoLineLimit. Any other value
+				// The demo limit held in TextHelper.FirstDecodedNumber must equal DemoLineLimit. Any other value
 				// ends the conversion with an empty result.
-				if (z_a112.z_a126 != DemoLineLimit)
+				if (TextHelper.FirstDecodedNumber != DemoLineLimit)
 				{
 					z_a555.z_a732(z_a555.z_a731);
 					return "";
 				}
-				if (lines.Count > z_a112.z_a126)
+				if (lines.Count > TextHelper.FirstDecodedNumber)
 				{
 					if (isAspNet)
 					{
-						new z_a12("The Demo Edition of " + Application.ProductName.Replace("&", "&&") + " doesn't allow conversion of ASP.NET snippets or files with more than " + z_a112.z_a126 + " lines at a time.");
+						new DemoNagForm("The Demo Edition of " + Application.ProductName.Replace("&", "&&") + " doesn't allow conversion of ASP.NET snippets or files with more than " + TextHelper.FirstDecodedNumber + " lines at a time.");
 					}
 					else
 					{
-						new z_a12("The Demo Edition of " + Application.ProductName.Replace("&", "&&") + " doesn't allow conversion of snippets or files with more than " + z_a112.z_a126 + " lines at a time.");
+						new DemoNagForm("The Demo Edition of " + Application.ProductName.Replace("&", "&&") + " doesn't allow conversion of snippets or files with more than " + TextHelper.FirstDecodedNumber + " lines at a time.");
 					}
 
 					return "";
 				}
 			}
-			else if (z_a282.z_a313 && lines.Count > z_a112.z_a129)
+			else if (Conversion.ModeSet && lines.Count > TextHelper.SmallLimit)
 			{
-				new z_a12("This Evaluation Edition of " + Application.ProductName.Replace("&", "&&") + " doesn't allow conversion of snippets with more than " + z_a112.z_a129 + " lines at a time.");
+				new DemoNagForm("This Evaluation Edition of " + Application.ProductName.Replace("&", "&&") + " doesn't allow conversion of snippets with more than " + TextHelper.SmallLimit + " lines at a time.");
 				return "";
 			}
 		}
@@ -315,7 +315,7 @@ internal class SourceCleanup
 		// -1 and is advanced first inside the try, so a 'continue' never skips the increment.
 		while (index < lines.Count - 1)
 		{
-			z_a362.z_a373();
+			comment_tag.ResetComments();
 			try
 			{
 				index++;
@@ -368,18 +368,18 @@ internal class SourceCleanup
 
 				if (line.Trim().StartsWith(CommentPrefix) || line.TrimStart().StartsWith("/*"))
 				{
-					// Only the leading tabs of a comment line become z_a112.z_a130, which keeps
+					// Only the leading tabs of a comment line become TextHelper.IndentString, which keeps
 					// the tabs inside the comment text. Inside a multi-line comment, tabs are left
 					// alone.
 					if (line.IndexOf("\t") > -1)
 					{
 						int indentLength = line.Length - line.TrimStart().Length;
-						line = line.Substring(0, indentLength).Replace("\t", z_a112.z_a130) + line.Substring(indentLength);
+						line = line.Substring(0, indentLength).Replace("\t", TextHelper.IndentString) + line.Substring(indentLength);
 					}
 				}
 				else if (!inMultiLineComment)
 				{
-					z_a474.z_a520(ref line, "\t", z_a112.z_a130, true);
+					strings_CS.InsertCS(ref line, "\t", TextHelper.IndentString, true);
 				}
 
 				if (line.Replace(" ", "").StartsWith("<%@WebHandler"))
@@ -413,40 +413,40 @@ internal class SourceCleanup
 							insertIndex++;
 							lines.Insert(insertIndex, "%>");
 							insertIndex++;
-							lines.Insert(insertIndex, z_a474.z_a496(line) + line.Substring(closeIndex + 2));
+							lines.Insert(insertIndex, strings_CS.z_a496(line) + line.Substring(closeIndex + 2));
 
 							line = line.Substring(0, closeIndex);
 						}
 						else if (opensInlineCode)
 						{
 							int openIndex = line.IndexOf("<%");
-							char marker = z_a474.z_a545(line, openIndex + 2);
+							char marker = strings_CS.MonmediateChar(line, openIndex + 2);
 							// "<%" followed by '-', '#', '@', '=' or '$' stays on the line. Only
 							// plain "<%" code is moved to an entry of its own.
 							if (marker != '-' && marker != '#' && marker != '@' && marker != '=' && marker != '$')
 							{
 								insertIndex++;
-								lines.Insert(insertIndex, z_a474.z_a496(line) + line.Substring(openIndex));
+								lines.Insert(insertIndex, strings_CS.z_a496(line) + line.Substring(openIndex));
 								line = line.Substring(0, openIndex);
 							}
 						}
 						else if (opensScriptBlock)
 						{
 							int openIndex = line.IndexOf("<%");
-							char marker = z_a474.z_a545(line, openIndex + 2);
+							char marker = strings_CS.MonmediateChar(line, openIndex + 2);
 							if (marker != '-' && marker != '#' && marker != '@' && marker != '=' && marker != '$')
 							{
 								inServerScript = true;
 								insertIndex++;
 								// The code after "<%" moves to a new entry two spaces deeper. This
 								// line keeps only "<%", and the script is marked open.
-								lines.Insert(insertIndex, z_a474.z_a496(line) + "  " + line.Substring(openIndex + 2));
+								lines.Insert(insertIndex, strings_CS.z_a496(line) + "  " + line.Substring(openIndex + 2));
 								line = "<%";
 							}
 						}
 						else if (closesScriptBlock)
 						{
-							int closeIndex = z_a474.z_a526(line, "%>", 0, true, true);
+							int closeIndex = strings_CS.InStr(line, "%>", 0, true, true);
 							insertIndex++;
 							lines.Insert(insertIndex, "%>");
 							line = line.Substring(0, closeIndex);
@@ -471,26 +471,26 @@ internal class SourceCleanup
 								z_a181.z_a182(ref line);
 								// Documentation markers are written only for the TargetJava
 								// target.
-								if (z_a282.z_a317 == z_a282.z_a315.TargetJava)
+								if (Conversion.Target == Conversion.eTarget.TargetJava)
 								{
 									if (inDocComment)
 									{
 										// The marker follows "//", so the conversion below turns
 										// the line into a "'" comment that begins with the marker.
-										z_a474.z_a520(ref line, "///", "//" + DocCommentBody, false, false, true);
+										strings_CS.InsertCS(ref line, "///", "//" + DocCommentBody, false, false, true);
 									}
 									else
 									{
 										inDocComment = true;
-										docCommentIndent = z_a474.z_a496(line);
-										z_a474.z_a520(ref line, "///", "//" + DocCommentStart, false, false, true);
+										docCommentIndent = strings_CS.z_a496(line);
+										strings_CS.InsertCS(ref line, "///", "//" + DocCommentStart, false, false, true);
 									}
 								}
 							}
 
 							if (convertComments)
 							{
-								z_a474.z_a520(ref line, CommentPrefix, "'", false, false, true);
+								strings_CS.InsertCS(ref line, CommentPrefix, "'", false, false, true);
 							}
 						}
 						else
@@ -498,22 +498,22 @@ internal class SourceCleanup
 							// The first line that is not a comment ends a run of documentation
 							// comments. The end marker is written on its own line, before this
 							// one, at the indent of the run's first line.
-							if (inDocComment && z_a282.z_a317 == z_a282.z_a315.TargetJava)
+							if (inDocComment && Conversion.Target == Conversion.eTarget.TargetJava)
 							{
 								//close the documentation comment
-								output.Append(z_a474.z_a480 + docCommentIndent + "//" + DocCommentEnd);
+								output.Append(strings_CS.NewLine + docCommentIndent + "//" + DocCommentEnd);
 
 								inDocComment = false;
 								docCommentIndent = "";
 							}
 							if (!line.Trim().StartsWith("#"))
 							{
-								z_a362.z_a376 = line;
+								comment_tag.OriginalLine = line;
 								if (!inMultiLineComment && !isSplitContinuation)
 								{
 									if (!line.TrimStart().StartsWith("/*"))
 									{
-										z_a112.z_a168(ref line, lines, index);
+										TextHelper.ConvertVerbatimStrings(ref line, lines, index);
 									}
 
 									if (miscCharacterCleanup != null)
@@ -544,26 +544,26 @@ internal class SourceCleanup
 										// opening brace.
 										if (line.Trim() == "{;")
 										{
-											line = z_a474.z_a496(line) + "{";
+											line = strings_CS.z_a496(line) + "{";
 										}
-										z_a474.z_a520(ref line, "} ;", "};", true, true, true);
+										strings_CS.InsertCS(ref line, "} ;", "};", true, true, true);
 
 										// The pair z_a647 z_a680 is put into z_a680 z_a647 order
 										// first, so ReorderModifiers meets it as one compound
 										// modifier.
-										z_a474.z_a519(ref line, z_a555.z_a647 + " " + z_a555.z_a680, z_a555.z_a680 + " " + z_a555.z_a647, false, false, true);
+										strings_CS.InsertLegal(ref line, z_a555.z_a647 + " " + z_a555.z_a680, z_a555.z_a680 + " " + z_a555.z_a647, false, false, true);
 										ReorderModifiers(ref line);
-										z_a474.z_a535(ref line);
-										z_a474.z_a519(ref line, z_a555.z_a703 + " [", z_a555.z_a703 + "[", false, false, true);
-										z_a474.z_a520(ref line, " .", ".", true, false, true);
+										strings_CS.CondenseSpace(ref line);
+										strings_CS.InsertLegal(ref line, z_a555.z_a703 + " [", z_a555.z_a703 + "[", false, false, true);
+										strings_CS.InsertCS(ref line, " .", ".", true, false, true);
 									}
 
-									z_a362.z_a376 = line;
+									comment_tag.OriginalLine = line;
 								}
 
 								//Track multi-line comment status.
 								bool skipLine;
-								z_a900.z_a909(ref line, ref inMultiLineComment, out skipLine);
+								CodeBlockHelper.ConvertComments(ref line, ref inMultiLineComment, out skipLine);
 								if (skipLine)
 								{
 									emitNow = true;
@@ -575,7 +575,7 @@ internal class SourceCleanup
 								}
 								else
 								{
-									z_a112.z_a169(ref line, out trailingComment);
+									TextHelper.SplitOffComment(ref line, out trailingComment);
 
 									// An empty delegate initialiser is dropped. For example,
 									// "public event EventHandler Done = delegate { };" becomes
@@ -605,12 +605,12 @@ internal class SourceCleanup
 									// A line that was split is never joined with the next one.
 									if (!wasSplit && lines.Count > index + 1)
 									{
-										int nextIndex = z_a900.z_a921(lines, index + 1, inMultiLineComment);
+										int nextIndex = CodeBlockHelper.GetNextCodeLine(lines, index + 1, inMultiLineComment);
 										if (nextIndex > -1)
 										{
 											string nextLine = lines[nextIndex].Trim();
 											string nextComment;
-											z_a112.z_a169(ref nextLine, out nextComment);
+											TextHelper.SplitOffComment(ref nextLine, out nextComment);
 
 											if (nextLine.Length > 0)
 											{
@@ -624,7 +624,7 @@ internal class SourceCleanup
 													// unjoined.
 													if (nextIndex > index + 1)
 													{
-														int directiveIndex = z_a900.z_a920(lines, index + 1, inMultiLineComment);
+														int directiveIndex = CodeBlockHelper.GetNextLine(lines, index + 1, inMultiLineComment);
 														if (lines[directiveIndex].TrimStart().StartsWith("#"))
 														{
 															if (lines[directiveIndex].TrimStart().StartsWith("#if"))
@@ -675,7 +675,7 @@ internal class SourceCleanup
 												inEnum = false;
 											}
 										}
-										else if (IsEnumHeader(line) && z_a900.z_a906(line, lines, index))
+										else if (IsEnumHeader(line) && CodeBlockHelper.IsMultiLineStatement(line, lines, index))
 										{
 											inEnum = true;
 										}
@@ -687,7 +687,7 @@ internal class SourceCleanup
 											removeConstructorCalls(ref line, lines, index, ref insertIndex, z_a555.z_a575);
 											removeConstructorCalls(ref line, lines, index, ref insertIndex, z_a555.z_a703);
 										}
-										z_a362.z_a376 = line;
+										comment_tag.OriginalLine = line;
 									}
 								}
 							}
@@ -702,12 +702,12 @@ internal class SourceCleanup
 									// "}" goes before the matching z_a722 whose condition ends in
 									// ");". Each nested z_a595 raises nestingLevel so that the
 									// inner loop's z_a722 is passed over.
-									int bodyIndex = z_a900.z_a922(lines, index + 1, false, inMultiLineComment);
+									int bodyIndex = CodeBlockHelper.GetNextStatementLine(lines, index + 1, false, inMultiLineComment);
 
 									if (bodyIndex > -1 && !lines[bodyIndex].Trim().StartsWith("{"))
 									{
 										// insert opening brace
-										lines.Insert(bodyIndex, z_a474.z_a496(line) + "{");
+										lines.Insert(bodyIndex, strings_CS.z_a496(line) + "{");
 
 										// find the matching loop condition and insert the closing brace
 										int nestingLevel = 0;
@@ -719,12 +719,12 @@ internal class SourceCleanup
 												continue;
 											}
 
-											if (z_a474.z_a527(searchLine, z_a555.z_a595, 0, false, true) > -1)
+											if (strings_CS.StringIndex(searchLine, z_a555.z_a595, 0, false, true) > -1)
 											{
 												nestingLevel++;
 											}
 
-											int conditionIndex = z_a474.z_a527(searchLine, z_a555.z_a722, 0, false, true);
+											int conditionIndex = strings_CS.StringIndex(searchLine, z_a555.z_a722, 0, false, true);
 											if (conditionIndex == -1)
 											{
 												continue;
@@ -732,7 +732,7 @@ internal class SourceCleanup
 
 											bool isLoopEnd = false;
 											string conditionLine = "";
-											int openParen = z_a474.z_a526(searchLine, "(", conditionIndex);
+											int openParen = strings_CS.InStr(searchLine, "(", conditionIndex);
 											if (openParen > -1)
 											{
 												conditionLine = searchLine;
@@ -742,18 +742,18 @@ internal class SourceCleanup
 												// The condition's "(" may sit on the code line after
 												// the z_a722 keyword. That line is then checked for
 												// the ");" ending.
-												int conditionLineIndex = z_a900.z_a922(lines, searchIndex + 1, false, inMultiLineComment);
+												int conditionLineIndex = CodeBlockHelper.GetNextStatementLine(lines, searchIndex + 1, false, inMultiLineComment);
 												if (conditionLineIndex > -1)
 												{
 													conditionLine = lines[conditionLineIndex].TrimEnd();
-													openParen = z_a474.z_a526(conditionLine, "(", 0);
+													openParen = strings_CS.InStr(conditionLine, "(", 0);
 												}
 											}
 
 											if (openParen > -1)
 											{
-												int closeParen = z_a474.z_a532(conditionLine, openParen, z_a474.z_a475.Round);
-												if (closeParen > -1 && z_a474.z_a545(conditionLine, closeParen + 1) == ';')
+												int closeParen = strings_CS.parenthesisClosing(conditionLine, openParen, strings_CS.inputType.Round);
+												if (closeParen > -1 && strings_CS.MonmediateChar(conditionLine, closeParen + 1) == ';')
 												{
 													isLoopEnd = true;
 												}
@@ -790,7 +790,7 @@ internal class SourceCleanup
 								// trailing comment is split off before z_a181.z_a207 runs.
 								if (line.Trim().StartsWith("#"))
 								{
-									z_a112.z_a169(ref line, out trailingComment);
+									TextHelper.SplitOffComment(ref line, out trailingComment);
 									z_a181.z_a207(ref line);
 								}
 								else
@@ -816,43 +816,43 @@ internal class SourceCleanup
 									z_a181.z_a215(ref line);
 									// These replacements run in order, and each result feeds the
 									// later ones. For example, "( a , b )" becomes "(a, b)".
-									z_a474.z_a520(ref line, "< =", "<=", true, false, true);
-									z_a474.z_a520(ref line, "> =", ">=", true, false, true);
-									z_a474.z_a520(ref line, ") (", ")(", true, false, true);
-									z_a474.z_a520(ref line, "( ", "(", true, false, true);
-									z_a474.z_a520(ref line, " )", ")", true, false, true);
-									z_a474.z_a520(ref line, "] [", "][", true, false, true);
-									z_a474.z_a520(ref line, "[ ", "[", true, false, true);
-									z_a474.z_a520(ref line, " ]", "]", true, false, true);
-									z_a474.z_a520(ref line, ", ]", ",]", true, false, true);
-									z_a474.z_a520(ref line, "[ ]", "[]", true, false, true);
-									z_a474.z_a520(ref line, ") [", ")[", true, false, true);
-									z_a474.z_a520(ref line, " ,", ",", true, false, true);
-									z_a474.z_a520(ref line, ",}", "}", true);
-									z_a474.z_a520(ref line, ", }", " }", true);
-									z_a474.z_a520(ref line, "+ =", "+=", true, false, true);
-									z_a474.z_a520(ref line, "- =", "-=", true, false, true);
+									strings_CS.InsertCS(ref line, "< =", "<=", true, false, true);
+									strings_CS.InsertCS(ref line, "> =", ">=", true, false, true);
+									strings_CS.InsertCS(ref line, ") (", ")(", true, false, true);
+									strings_CS.InsertCS(ref line, "( ", "(", true, false, true);
+									strings_CS.InsertCS(ref line, " )", ")", true, false, true);
+									strings_CS.InsertCS(ref line, "] [", "][", true, false, true);
+									strings_CS.InsertCS(ref line, "[ ", "[", true, false, true);
+									strings_CS.InsertCS(ref line, " ]", "]", true, false, true);
+									strings_CS.InsertCS(ref line, ", ]", ",]", true, false, true);
+									strings_CS.InsertCS(ref line, "[ ]", "[]", true, false, true);
+									strings_CS.InsertCS(ref line, ") [", ")[", true, false, true);
+									strings_CS.InsertCS(ref line, " ,", ",", true, false, true);
+									strings_CS.InsertCS(ref line, ",}", "}", true);
+									strings_CS.InsertCS(ref line, ", }", " }", true);
+									strings_CS.InsertCS(ref line, "+ =", "+=", true, false, true);
+									strings_CS.InsertCS(ref line, "- =", "-=", true, false, true);
 									// These run after the "+ =" and "- =" joins, so a "++=" or
 									// "--=" that those joins produce is separated again.
-									z_a474.z_a520(ref line, "++=", "++ =", true, false, true);
-									z_a474.z_a520(ref line, "--=", "-- =", true, false, true);
+									strings_CS.InsertCS(ref line, "++=", "++ =", true, false, true);
+									strings_CS.InsertCS(ref line, "--=", "-- =", true, false, true);
 									// After the z_a667 keyword, a space is put before the operator
 									// symbol. For example, z_a667 + "+" becomes z_a667 + " +".
 									if (line.IndexOf(z_a555.z_a667) > -1)
 									{
-										z_a474.z_a519(ref line, z_a555.z_a667 + "&", z_a555.z_a667 + " &", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + "|", z_a555.z_a667 + " |", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + "!", z_a555.z_a667 + " !", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + "~", z_a555.z_a667 + " ~", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + "%", z_a555.z_a667 + " %", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + "^", z_a555.z_a667 + " ^", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + "+", z_a555.z_a667 + " +", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + "-", z_a555.z_a667 + " -", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + "*", z_a555.z_a667 + " *", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + "/", z_a555.z_a667 + " /", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + "=", z_a555.z_a667 + " =", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + "<", z_a555.z_a667 + " <", false);
-										z_a474.z_a519(ref line, z_a555.z_a667 + ">", z_a555.z_a667 + " >", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "&", z_a555.z_a667 + " &", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "|", z_a555.z_a667 + " |", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "!", z_a555.z_a667 + " !", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "~", z_a555.z_a667 + " ~", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "%", z_a555.z_a667 + " %", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "^", z_a555.z_a667 + " ^", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "+", z_a555.z_a667 + " +", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "-", z_a555.z_a667 + " -", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "*", z_a555.z_a667 + " *", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "/", z_a555.z_a667 + " /", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "=", z_a555.z_a667 + " =", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + "<", z_a555.z_a667 + " <", false);
+										strings_CS.InsertLegal(ref line, z_a555.z_a667 + ">", z_a555.z_a667 + " >", false);
 									}
 
 									//Space out array brackets from the following name.
@@ -861,14 +861,14 @@ internal class SourceCleanup
 									// the first "[]" is checked, and "[,]" is checked only when
 									// there is no "[]". No space is added before ' ', '{', '[',
 									// '>', ';' or ')'.
-									int bracketIndex = z_a474.z_a526(line, "[]", 0);
+									int bracketIndex = strings_CS.InStr(line, "[]", 0);
 									if (bracketIndex > -1)
 									{
 										spacePosition = bracketIndex + 2;
 									}
 									else
 									{
-										bracketIndex = z_a474.z_a526(line, "[,]", 0);
+										bracketIndex = strings_CS.InStr(line, "[,]", 0);
 										if (bracketIndex > -1)
 										{
 											spacePosition = bracketIndex + 3;
@@ -906,8 +906,8 @@ internal class SourceCleanup
 					aspEmissionText = "";
 				}
 
-				z_a362.z_a374(output);
-				output.Append(z_a474.z_a480 + line);
+				comment_tag.GetAllCommentsSoFar(output);
+				output.Append(strings_CS.NewLine + line);
 				if (trailingComment.Length > 0)
 				{
 					// The trailing comment is reattached after "'" and then cleared, so it is
@@ -918,10 +918,10 @@ internal class SourceCleanup
 			}
 			catch
 			{
-				z_a362.z_a370 = false;
-				output.Append(z_a474.z_a480 + "'TODO: INSTANT VB TODO TASK: The following line could not be converted:");
-				z_a362.z_a371(z_a362.z_a366.ToDo);
-				output.Append(z_a474.z_a480 + z_a362.z_a376);
+				comment_tag.IgnoreErrors = false;
+				output.Append(strings_CS.NewLine + "'TODO: INSTANT VB TODO TASK: The following line could not be converted:");
+				comment_tag.IncrementCommentCount(comment_tag.Type.ToDo);
+				output.Append(strings_CS.NewLine + comment_tag.OriginalLine);
 			}
 		}
 
@@ -944,7 +944,7 @@ internal class SourceCleanup
 
 		int position = -1;
 
-		while ((position = z_a474.z_a526(line, "?", position + 1, true, true)) > -1)
+		while ((position = strings_CS.InStr(line, "?", position + 1, true, true)) > -1)
 		{
 			// "??" is stepped over as a pair, so neither '?' is taken as a nullable suffix.
 			if (position + 1 < line.Length && line[position + 1] == '?')
@@ -953,27 +953,27 @@ internal class SourceCleanup
 			}
 			else if (position - 1 <= -1 || !char.IsWhiteSpace(line[position - 1]))
 			{
-				int colonIndex = z_a474.z_a526(line, ":", position, true, true);
+				int colonIndex = strings_CS.InStr(line, ":", position, true, true);
 				if (colonIndex > -1)
 				{
 					// a ternary operator is only taken as a nullable type
 					// when the operand following the ':' is a 'new' expression
 					bool found;
 					int operandIndex;
-					z_a900.z_a923(line, position, out found, out operandIndex);
+					CodeBlockHelper.FindExpressionStart(line, position, out found, out operandIndex);
 
 					// With a ':' later on the line, the '?' is converted only when the operand
 					// after ':' starts with z_a658 and a space.
-					if (!z_a474.z_a487(line.Substring(operandIndex).TrimStart(), z_a555.z_a658 + " "))
+					if (!strings_CS.StartsWith(line.Substring(operandIndex).TrimStart(), z_a555.z_a658 + " "))
 					{
 						continue;
 					}
 				}
 
-				string typeName = z_a474.z_a551(line.Substring(0, position));
+				string typeName = strings_CS.z_a551(line.Substring(0, position));
 				// Every occurrence of typeName + "?" on the line is replaced. For example, "int?
 				// x" becomes "Nullable<int> x".
-				z_a474.z_a520(ref line, typeName + "?", "Nullable<" + typeName + ">", false);
+				strings_CS.InsertCS(ref line, typeName + "?", "Nullable<" + typeName + ">", false);
 			}
 		}
 	}
@@ -996,7 +996,7 @@ internal class SourceCleanup
 			{
 				for (int otherIndex = 0; otherIndex < otherModifiers.Length; otherIndex++)
 				{
-					z_a474.z_a519(ref line, otherModifiers[otherIndex] + " " + accessModifiers[accessIndex], accessModifiers[accessIndex] + " " + otherModifiers[otherIndex], false, false, true);
+					strings_CS.InsertLegal(ref line, otherModifiers[otherIndex] + " " + accessModifiers[accessIndex], accessModifiers[accessIndex] + " " + otherModifiers[otherIndex], false, false, true);
 				}
 			}
 
@@ -1021,7 +1021,7 @@ internal class SourceCleanup
 		{
 			// The indent of a lone "{" is kept in blockIndent and reused for "}" pieces split off
 			// later.
-			blockIndent = z_a474.z_a496(line);
+			blockIndent = strings_CS.z_a496(line);
 			return false;
 		}
 		else if (line.Trim() == "}" || line.Trim() == "};")
@@ -1030,10 +1030,10 @@ internal class SourceCleanup
 		}
 
 		// keywordLength is the number of trimmed characters kept on this line. The rest moves to
-		// the next entry, one z_a112.z_a130 deeper when indentRest is set.
+		// the next entry, one TextHelper.IndentString deeper when indentRest is set.
 		int keywordLength = 0;
 		bool indentRest = false;
-		string firstWord = z_a474.z_a549(line.TrimStart());
+		string firstWord = strings_CS.z_a549(line.TrimStart());
 
 		if (firstWord == z_a555.z_a595)
 		{
@@ -1062,7 +1062,7 @@ internal class SourceCleanup
 		else if (firstWord == z_a555.z_a598)
 		{
 			// z_a598 followed by z_a639 stays on one line.
-			if (!z_a474.z_a487(line.Trim().Substring(4).Trim(), z_a555.z_a639))
+			if (!strings_CS.StartsWith(line.Trim().Substring(4).Trim(), z_a555.z_a639))
 			{
 				keywordLength = 4;
 				if (!line.Replace(" ", "").StartsWith(z_a555.z_a598 + "{"))
@@ -1074,7 +1074,7 @@ internal class SourceCleanup
 		else if (line.Trim().StartsWith(z_a555.z_a580 + " "))
 		{
 			// Everything up to and including the first ':' is kept, and the rest is indented.
-			int colonIndex = z_a474.z_a526(line, ":", 0);
+			int colonIndex = strings_CS.InStr(line, ":", 0);
 			keywordLength = line.Substring(0, colonIndex + 1).Trim().Length;
 			indentRest = true;
 		}
@@ -1082,18 +1082,18 @@ internal class SourceCleanup
 		{
 			// labels
 			string trimmed = line.Trim();
-			int colonIndex = z_a474.z_a526(trimmed, ":", 0);
+			int colonIndex = strings_CS.InStr(trimmed, ":", 0);
 			if (colonIndex > -1)
 			{
 				// A '?' before the colon marks a conditional operator, and "::" is not a label.
-				// The label must also pass z_a282.z_a328.
+				// The label must also pass Conversion.IsSimpleIdentifier.
 				int questionIndex = trimmed.IndexOf("?");
 				if (questionIndex == -1 || questionIndex > colonIndex)
 				{
 					if (colonIndex < trimmed.Length - 1 && trimmed[colonIndex + 1] != ':')
 					{
 						string label = trimmed.Substring(0, colonIndex).TrimEnd();
-						if (z_a282.z_a328(label))
+						if (Conversion.IsSimpleIdentifier(label))
 						{
 							keywordLength = colonIndex + 1;
 							if (label == z_a555.z_a590)
@@ -1113,8 +1113,8 @@ internal class SourceCleanup
 			{
 				// For example, with keywordLength 4 the line "  abcd x();" keeps "  abcd", and
 				// "x();" moves to the next entry at the same indent.
-				string indent = z_a474.z_a496(line);
-				lines.Insert(index + 1, indent + (indentRest ? z_a112.z_a130 : "") + line.Trim().Substring(keywordLength).TrimStart());
+				string indent = strings_CS.z_a496(line);
+				lines.Insert(index + 1, indent + (indentRest ? TextHelper.IndentString : "") + line.Trim().Substring(keywordLength).TrimStart());
 				line = indent + line.Trim().Substring(0, keywordLength);
 				return true;
 			}
@@ -1124,41 +1124,41 @@ internal class SourceCleanup
 
 		// A z_a591 expression is split before its "{" body, whether the body follows a parameter
 		// list or comes straight after the keyword.
-		int delegateIndex = z_a474.z_a527(line, z_a555.z_a591, 0, false, true);
+		int delegateIndex = strings_CS.StringIndex(line, z_a555.z_a591, 0, false, true);
 		if (delegateIndex > -1)
 		{
 			int bodyIndex = -1;
-			char nextChar = z_a474.z_a545(line, delegateIndex + z_a555.z_a591.Length);
+			char nextChar = strings_CS.MonmediateChar(line, delegateIndex + z_a555.z_a591.Length);
 
 			if (nextChar == '(')
 			{
-				int openParen = z_a474.z_a526(line, "(", delegateIndex);
-				int closeParen = z_a474.z_a532(line, openParen, z_a474.z_a475.Round);
+				int openParen = strings_CS.InStr(line, "(", delegateIndex);
+				int closeParen = strings_CS.parenthesisClosing(line, openParen, strings_CS.inputType.Round);
 				if (closeParen > -1)
 				{
-					bodyIndex = z_a474.z_a526(line, "{", closeParen);
+					bodyIndex = strings_CS.InStr(line, "{", closeParen);
 				}
 			}
 			else if (nextChar == '{')
 			{
-				bodyIndex = z_a474.z_a526(line, "{", delegateIndex);
+				bodyIndex = strings_CS.InStr(line, "{", delegateIndex);
 			}
 
 			if (bodyIndex > -1)
 			{
-				lines.Insert(index + 1, z_a474.z_a496(line) + line.Substring(bodyIndex).TrimStart());
+				lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(bodyIndex).TrimStart());
 				line = line.Substring(0, bodyIndex);
 				return true;
 			}
 		}
 
 		// Split code that follows a bracketed block ending in "};".
-		int openBrace = z_a474.z_a526(line, "{", 0);
+		int openBrace = strings_CS.InStr(line, "{", 0);
 		// For "]{...};", any code after the ';' moves to the next entry.
-		if (openBrace > 0 && z_a474.z_a546(line, openBrace - 1) == ']')
+		if (openBrace > 0 && strings_CS.RevLastChar(line, openBrace - 1) == ']')
 		{
-			int closeBrace = z_a474.z_a532(line, openBrace, z_a474.z_a475.Curly);
-			if (closeBrace > -1 && closeBrace + 1 < line.Length && z_a474.z_a545(line, closeBrace + 1) == ';')
+			int closeBrace = strings_CS.parenthesisClosing(line, openBrace, strings_CS.inputType.Curly);
+			if (closeBrace > -1 && closeBrace + 1 < line.Length && strings_CS.MonmediateChar(line, closeBrace + 1) == ';')
 			{
 				int semicolonIndex = line.IndexOf(";", closeBrace);
 				if (semicolonIndex + 1 < line.Length)
@@ -1166,7 +1166,7 @@ internal class SourceCleanup
 					string rest = line.Substring(semicolonIndex + 1).Trim();
 					if (rest.Trim().Length > 0)
 					{
-						lines.Insert(index + 1, z_a474.z_a496(line) + line.Substring(semicolonIndex + 1).Trim());
+						lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(semicolonIndex + 1).Trim());
 						line = line.Substring(0, semicolonIndex + 1).TrimEnd();
 						return true;
 					}
@@ -1175,12 +1175,12 @@ internal class SourceCleanup
 		}
 
 		// skip braces inside parentheses
-		while (openBrace > -1 && z_a474.z_a541(line, openBrace, z_a474.z_a475.Round))
+		while (openBrace > -1 && strings_CS.isInput(line, openBrace, strings_CS.inputType.Round))
 		{
-			int closeParen = z_a474.z_a532(line, openBrace, z_a474.z_a475.Round);
+			int closeParen = strings_CS.parenthesisClosing(line, openBrace, strings_CS.inputType.Round);
 			if (closeParen > -1)
 			{
-				openBrace = z_a474.z_a526(line, "{", closeParen);
+				openBrace = strings_CS.InStr(line, "{", closeParen);
 			}
 			else
 			{
@@ -1188,13 +1188,13 @@ internal class SourceCleanup
 			}
 		}
 
-		int closingBrace = z_a474.z_a526(line, "}", 0);
-		while (closingBrace > -1 && z_a474.z_a541(line, closingBrace, z_a474.z_a475.Round))
+		int closingBrace = strings_CS.InStr(line, "}", 0);
+		while (closingBrace > -1 && strings_CS.isInput(line, closingBrace, strings_CS.inputType.Round))
 		{
-			int closeParen = z_a474.z_a532(line, closingBrace, z_a474.z_a475.Round);
+			int closeParen = strings_CS.parenthesisClosing(line, closingBrace, strings_CS.inputType.Round);
 			if (closeParen > -1)
 			{
-				closingBrace = z_a474.z_a526(line, "{", closeParen);
+				closingBrace = strings_CS.InStr(line, "{", closeParen);
 			}
 			else
 			{
@@ -1206,20 +1206,20 @@ internal class SourceCleanup
 		if (closingBrace > -1 && (openBrace == -1 || openBrace > closingBrace))
 		{
 			// "};" closes an initializer and is not split.
-			if (closingBrace + 1 != line.Length && z_a474.z_a545(line, closingBrace + 1) == ';')
+			if (closingBrace + 1 != line.Length && strings_CS.MonmediateChar(line, closingBrace + 1) == ';')
 			{
 				skipBraceSplit = true;
 			}
 			else if (line.Trim().StartsWith("}"))
 			{
 				// A line starting with "}" and followed by nothing or by z_a722 stays whole.
-				if (line.Substring(closingBrace + 1).Trim().Length <= 0 || z_a474.z_a487(line.Substring(closingBrace + 1).Trim(), z_a555.z_a722))
+				if (line.Substring(closingBrace + 1).Trim().Length <= 0 || strings_CS.StartsWith(line.Substring(closingBrace + 1).Trim(), z_a555.z_a722))
 				{
 					skipBraceSplit = true;
 				}
 				else
 				{
-					lines.Insert(index + 1, z_a474.z_a496(line) + line.Substring(closingBrace + 1).TrimStart());
+					lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(closingBrace + 1).TrimStart());
 					line = blockIndent + line.Substring(0, closingBrace + 1).Trim();
 					return true;
 				}
@@ -1240,42 +1240,42 @@ internal class SourceCleanup
 
 			if (compactLine.EndsWith("};"))
 			{
-				int matchingBrace = z_a474.z_a533(compactLine, compactLine.Length - 2, z_a474.z_a475.Curly);
+				int matchingBrace = strings_CS.RevparenthesisClosing(compactLine, compactLine.Length - 2, strings_CS.inputType.Curly);
 				// When the matching brace is at position 0 of the compact text, the whole line is
 				// one "{...};" block.
 				if (matchingBrace == 0)
 				{
 					line = line.TrimEnd(';');
 
-					lines.Insert(index + 1, z_a474.z_a496(line) + z_a112.z_a130 + line.TrimStart().Substring(1).TrimStart());
-					line = z_a474.z_a496(line) + "{";
+					lines.Insert(index + 1, strings_CS.z_a496(line) + TextHelper.IndentString + line.TrimStart().Substring(1).TrimStart());
+					line = strings_CS.z_a496(line) + "{";
 					return true;
 				}
 
 				int lastCloseBrace = line.LastIndexOf('}');
-				int lastOpenBrace = z_a474.z_a533(line, lastCloseBrace, z_a474.z_a475.Curly);
+				int lastOpenBrace = strings_CS.RevparenthesisClosing(line, lastCloseBrace, strings_CS.inputType.Curly);
 				if (lastOpenBrace != openBrace)
 				{
-					int firstCloseBrace = z_a474.z_a532(line, openBrace, z_a474.z_a475.Curly);
+					int firstCloseBrace = strings_CS.parenthesisClosing(line, openBrace, strings_CS.inputType.Curly);
 					if (firstCloseBrace == -1)
 					{
 						if (compactLine.StartsWith("{"))
 						{
 							//block of the form {...};
-							lines.Insert(index + 1, z_a474.z_a496(line) + line.Substring(openBrace + 1));
+							lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(openBrace + 1));
 							line = line.Substring(0, openBrace + 1).TrimEnd();
 						}
 						else
 						{
 							//method or property declaration
-							lines.Insert(index + 1, z_a474.z_a496(line) + z_a112.z_a130 + line.Substring(openBrace));
+							lines.Insert(index + 1, strings_CS.z_a496(line) + TextHelper.IndentString + line.Substring(openBrace));
 							line = line.Substring(0, openBrace).TrimEnd();
 						}
 						return true;
 					}
 				}
 
-				if (z_a474.z_a527(line, z_a555.z_a620, 0, false, true) > -1)
+				if (strings_CS.StringIndex(line, z_a555.z_a620, 0, false, true) > -1)
 				{
 					line = line.TrimEnd(';');
 					compactLine = line.Trim().Replace(" ", "");
@@ -1284,7 +1284,7 @@ internal class SourceCleanup
 
 			if (openBrace > 0)
 			{
-				char previousChar = z_a474.z_a546(line, openBrace - 1);
+				char previousChar = strings_CS.RevLastChar(line, openBrace - 1);
 				// "= {" opens a collection initializer and stays whole.
 				if (previousChar == '=')
 				{
@@ -1293,7 +1293,7 @@ internal class SourceCleanup
 				else if (previousChar == ']')
 				{
 					// check for indexer
-					if (z_a474.z_a536(line, z_a555.z_a703 + "[", openBrace) == -1)
+					if (strings_CS.RevInStr(line, z_a555.z_a703 + "[", openBrace) == -1)
 					{
 						return false;
 					}
@@ -1303,9 +1303,9 @@ internal class SourceCleanup
 					// After ')', a body ending in ";};" or "{};" is split before its "{".
 					if (compactLine.EndsWith(";};") || compactLine.EndsWith("{};"))
 					{
-						lines.Insert(index + 1, z_a474.z_a496(line) + line.Substring(openBrace));
+						lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(openBrace));
 						line = line.Substring(0, openBrace).TrimEnd();
-						blockIndent = z_a474.z_a496(line);
+						blockIndent = strings_CS.z_a496(line);
 						return true;
 					}
 				}
@@ -1317,12 +1317,12 @@ internal class SourceCleanup
 				return false;
 			}
 
-			int newIndex = z_a474.z_a528(line, z_a555.z_a658, openBrace);
+			int newIndex = strings_CS.InStrRevLegal(line, z_a555.z_a658, openBrace);
 			if (newIndex > -1)
 			{
 				string createdType = line.Substring(newIndex + z_a555.z_a658.Length, openBrace - (newIndex + z_a555.z_a658.Length)).Trim();
 
-				if (createdType.Length == 0 && z_a474.z_a532(line, openBrace, z_a474.z_a475.Curly) == -1)
+				if (createdType.Length == 0 && strings_CS.parenthesisClosing(line, openBrace, strings_CS.inputType.Curly) == -1)
 				{
 					return false;
 				}
@@ -1330,7 +1330,7 @@ internal class SourceCleanup
 				string typeName = "";
 				if (createdType.EndsWith(">"))
 				{
-					int openAngle = z_a474.z_a533(createdType, createdType.Length - 1, z_a474.z_a475.Angle);
+					int openAngle = strings_CS.RevparenthesisClosing(createdType, createdType.Length - 1, strings_CS.inputType.Angle);
 					if (openAngle > -1)
 					{
 						typeName = createdType.Substring(0, openAngle).Trim();
@@ -1338,7 +1338,7 @@ internal class SourceCleanup
 				}
 				else if (createdType.EndsWith(")"))
 				{
-					int openParen = z_a474.z_a533(createdType, createdType.Length - 1, z_a474.z_a475.Round);
+					int openParen = strings_CS.RevparenthesisClosing(createdType, createdType.Length - 1, strings_CS.inputType.Round);
 					if (openParen > -1)
 					{
 						typeName = createdType.Substring(0, openParen).Trim();
@@ -1346,7 +1346,7 @@ internal class SourceCleanup
 						if (typeName.EndsWith(">"))
 						{
 							// constructor call with a generic type argument list
-							int openAngle = z_a474.z_a533(typeName, typeName.Length - 1, z_a474.z_a475.Angle);
+							int openAngle = strings_CS.RevparenthesisClosing(typeName, typeName.Length - 1, strings_CS.inputType.Angle);
 							if (openAngle > -1)
 							{
 								typeName = typeName.Substring(0, openAngle).Trim();
@@ -1359,8 +1359,8 @@ internal class SourceCleanup
 					typeName = createdType;
 				}
 
-				// When the created type passes z_a282.z_a328, the initializer stays on the line.
-				if (typeName.Length > 0 && z_a282.z_a328(typeName))
+				// When the created type passes Conversion.IsSimpleIdentifier, the initializer stays on the line.
+				if (typeName.Length > 0 && Conversion.IsSimpleIdentifier(typeName))
 				{
 					return false;
 				}
@@ -1371,7 +1371,7 @@ internal class SourceCleanup
 			{
 				if (line.Substring(openBrace + 1).Trim().Length > 0)
 				{
-					lines.Insert(index + 1, z_a474.z_a496(line) + z_a112.z_a130 + line.Substring(openBrace + 1).TrimStart());
+					lines.Insert(index + 1, strings_CS.z_a496(line) + TextHelper.IndentString + line.Substring(openBrace + 1).TrimStart());
 					line = line.Substring(0, openBrace + 1);
 					return true;
 				}
@@ -1380,10 +1380,10 @@ internal class SourceCleanup
 				return false;
 			}
 
-			blockIndent = z_a474.z_a496(line);
+			blockIndent = strings_CS.z_a496(line);
 			string block = line.Substring(openBrace).TrimEnd();
 			// A "{" directly after z_a658 is not split.
-			if (!z_a474.z_a489(line.Substring(0, openBrace).TrimEnd(), z_a555.z_a658, false, true))
+			if (!strings_CS.EndsWith(line.Substring(0, openBrace).TrimEnd(), z_a555.z_a658, false, true))
 			{
 				if (block.Replace(" ", "") == "{}")
 				{
@@ -1403,38 +1403,38 @@ internal class SourceCleanup
 		}
 
 		// split statements separated by semicolons
-		int openParenIndex = z_a474.z_a526(line, "(", 0);
+		int openParenIndex = strings_CS.InStr(line, "(", 0);
 		// Semicolons inside the first parenthesised group are never split points, so "for (i = 0;
 		// i < n; i++)" stays whole.
 		if (openParenIndex == -1)
 		{
-			int semicolonIndex = z_a474.z_a526(line, ";", 0);
+			int semicolonIndex = strings_CS.InStr(line, ";", 0);
 			if (semicolonIndex > -1 && semicolonIndex < line.Length - 1)
 			{
-				lines.Insert(index + 1, z_a474.z_a496(line) + line.Substring(semicolonIndex + 1).TrimStart());
+				lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(semicolonIndex + 1).TrimStart());
 				line = line.Substring(0, semicolonIndex + 1);
 				return true;
 			}
 		}
 		else
 		{
-			int semicolonIndex = z_a474.z_a526(line, ";", 0);
+			int semicolonIndex = strings_CS.InStr(line, ";", 0);
 			if (semicolonIndex > -1 && semicolonIndex < openParenIndex)
 			{
-				lines.Insert(index + 1, z_a474.z_a496(line) + line.Substring(semicolonIndex + 1).TrimStart());
+				lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(semicolonIndex + 1).TrimStart());
 				line = line.Substring(0, semicolonIndex + 1);
 				return true;
 			}
 
-			int closeParenIndex = z_a474.z_a532(line, openParenIndex, z_a474.z_a475.Round);
+			int closeParenIndex = strings_CS.parenthesisClosing(line, openParenIndex, strings_CS.inputType.Round);
 			if (closeParenIndex > -1)
 			{
-				semicolonIndex = z_a474.z_a526(line, ";", closeParenIndex);
+				semicolonIndex = strings_CS.InStr(line, ";", closeParenIndex);
 				if (semicolonIndex > closeParenIndex)
 				{
 					if (semicolonIndex < line.Length - 1)
 					{
-						lines.Insert(index + 1, z_a474.z_a496(line) + line.Substring(semicolonIndex + 1).TrimStart());
+						lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(semicolonIndex + 1).TrimStart());
 						line = line.Substring(0, semicolonIndex + 1);
 						return true;
 					}
@@ -1442,7 +1442,7 @@ internal class SourceCleanup
 					// controlled statement moves to its own entry one level deeper.
 					if (StartsWithStatementKeyword(line))
 					{
-						lines.Insert(index + 1, z_a474.z_a496(line) + z_a112.z_a130 + line.Substring(closeParenIndex + 1).TrimStart());
+						lines.Insert(index + 1, strings_CS.z_a496(line) + TextHelper.IndentString + line.Substring(closeParenIndex + 1).TrimStart());
 						line = line.Substring(0, closeParenIndex + 1);
 						return true;
 					}
@@ -1474,11 +1474,11 @@ internal class SourceCleanup
 
 		if (line.EndsWith(")") && compactNext.StartsWith("{"))
 		{
-			int openParen = z_a474.z_a533(line, line.Length - 1, z_a474.z_a475.Round);
+			int openParen = strings_CS.RevparenthesisClosing(line, line.Length - 1, strings_CS.inputType.Round);
 			if (openParen > -1)
 			{
 				int newIndex = line.LastIndexOf("= new", openParen);
-				if (newIndex > -1 && !z_a474.z_a541(line, newIndex, z_a474.z_a475.Round))
+				if (newIndex > -1 && !strings_CS.isInput(line, newIndex, strings_CS.inputType.Round))
 				{
 					// object creation followed by an initializer
 					return true;
@@ -1489,12 +1489,12 @@ internal class SourceCleanup
 		// unclosed attribute
 		if (compactLine.StartsWith("["))
 		{
-			int closeBracket = z_a474.z_a532(compactLine, 0, z_a474.z_a475.Square);
+			int closeBracket = strings_CS.parenthesisClosing(compactLine, 0, strings_CS.inputType.Square);
 			if (closeBracket == -1)
 			{
 				return true;
 			}
-			else if (closeBracket == compactLine.Length - 1 && z_a474.z_a487(compactLine, "[assembly:"))
+			else if (closeBracket == compactLine.Length - 1 && strings_CS.StartsWith(compactLine, "[assembly:"))
 			{
 				return false;
 			}
@@ -1509,8 +1509,8 @@ internal class SourceCleanup
 			}
 		}
 
-		int openBraces = z_a474.z_a543(line, "{", false);
-		int closeBraces = z_a474.z_a543(line, "}", false);
+		int openBraces = strings_CS.countChar(line, "{", false);
+		int closeBraces = strings_CS.countChar(line, "}", false);
 
 		if (line.Trim().EndsWith("="))
 		{
@@ -1532,7 +1532,7 @@ internal class SourceCleanup
 			}
 		}
 
-		if (line.EndsWith("]") && z_a474.z_a526(line, z_a555.z_a703 + "[", 0) == -1 && nextLine.StartsWith("{"))
+		if (line.EndsWith("]") && strings_CS.InStr(line, z_a555.z_a703 + "[", 0) == -1 && nextLine.StartsWith("{"))
 		{
 			// array creation followed by an initializer
 			return true;
@@ -1543,7 +1543,7 @@ internal class SourceCleanup
 			return true;
 		}
 
-		if (z_a474.z_a489(line.TrimEnd(), z_a555.z_a636, false, true) || z_a474.z_a489(line.TrimEnd(), z_a555.z_a691, false, true))
+		if (strings_CS.EndsWith(line.TrimEnd(), z_a555.z_a636, false, true) || strings_CS.EndsWith(line.TrimEnd(), z_a555.z_a691, false, true))
 		{
 			if (nextLine.StartsWith(";"))
 			{
@@ -1551,14 +1551,14 @@ internal class SourceCleanup
 			}
 		}
 
-		if (line.Trim() == "}" && z_a474.z_a487(nextLine, z_a555.z_a722, false, true) && compactNext.EndsWith(");") && !compactNext.Contains("{"))
+		if (line.Trim() == "}" && strings_CS.StartsWith(nextLine, z_a555.z_a722, false, true) && compactNext.EndsWith(");") && !compactNext.Contains("{"))
 		{
 			// end of a loop body followed by its condition
 			int openParen = nextLine.IndexOf("(");
 			if (openParen > -1)
 			{
-				int closeParen = z_a474.z_a532(nextLine, openParen, z_a474.z_a475.Round);
-				if (closeParen > -1 && closeParen + 1 < nextLine.Length && z_a474.z_a545(nextLine, closeParen + 1) == ';')
+				int closeParen = strings_CS.parenthesisClosing(nextLine, openParen, strings_CS.inputType.Round);
+				if (closeParen > -1 && closeParen + 1 < nextLine.Length && strings_CS.MonmediateChar(nextLine, closeParen + 1) == ';')
 				{
 					return true;
 				}
@@ -1572,24 +1572,24 @@ internal class SourceCleanup
 		// open brace after an object creation expression
 		if (nextLine.StartsWith("{"))
 		{
-			int newIndex = z_a474.z_a527(line, z_a555.z_a658, 0, false, true);
+			int newIndex = strings_CS.StringIndex(line, z_a555.z_a658, 0, false, true);
 			if (newIndex > -1)
 			{
-				if (z_a474.z_a489(line, z_a555.z_a658))
+				if (strings_CS.EndsWith(line, z_a555.z_a658))
 				{
 					return true;
 				}
 
-				string typeName = z_a474.z_a549(line.Substring(newIndex + z_a555.z_a658.Length));
+				string typeName = strings_CS.z_a549(line.Substring(newIndex + z_a555.z_a658.Length));
 				if (typeName.Length > 0)
 				{
-					if (z_a474.z_a489(line, z_a555.z_a658 + " " + typeName))
+					if (strings_CS.EndsWith(line, z_a555.z_a658 + " " + typeName))
 					{
 						return true;
 					}
 					else if (line.EndsWith(">"))
 					{
-						int openAngle = z_a474.z_a533(line, line.Length - 1, z_a474.z_a475.Angle);
+						int openAngle = strings_CS.RevparenthesisClosing(line, line.Length - 1, strings_CS.inputType.Angle);
 						if (openAngle > -1 && line.Substring(0, openAngle).EndsWith(z_a555.z_a658 + " " + typeName))
 						{
 							return true;
@@ -1600,9 +1600,9 @@ internal class SourceCleanup
 		}
 
 		// query expressions
-		if (compactLine.Contains("=from") || compactLine.Contains("=(from") || z_a474.z_a527(line, "return from", 0, false, true) > -1)
+		if (compactLine.Contains("=from") || compactLine.Contains("=(from") || strings_CS.StringIndex(line, "return from", 0, false, true) > -1)
 		{
-			if (z_a474.z_a487(nextLine, "ascending", false, true) || z_a474.z_a487(nextLine, "by", false, true) || z_a474.z_a487(nextLine, "descending", false, true) || z_a474.z_a487(nextLine, "equals", false, true) || z_a474.z_a487(nextLine, "from", false, true) || z_a474.z_a487(nextLine, "group", false, true) || z_a474.z_a487(nextLine, "into", false, true) || z_a474.z_a487(nextLine, "join", false, true) || z_a474.z_a487(nextLine, "let", false, true) || z_a474.z_a487(nextLine, "on", false, true) || z_a474.z_a487(nextLine, "orderby", false, true) || z_a474.z_a487(nextLine, "select", false, true) || z_a474.z_a487(nextLine, "where", false, true))
+			if (strings_CS.StartsWith(nextLine, "ascending", false, true) || strings_CS.StartsWith(nextLine, "by", false, true) || strings_CS.StartsWith(nextLine, "descending", false, true) || strings_CS.StartsWith(nextLine, "equals", false, true) || strings_CS.StartsWith(nextLine, "from", false, true) || strings_CS.StartsWith(nextLine, "group", false, true) || strings_CS.StartsWith(nextLine, "into", false, true) || strings_CS.StartsWith(nextLine, "join", false, true) || strings_CS.StartsWith(nextLine, "let", false, true) || strings_CS.StartsWith(nextLine, "on", false, true) || strings_CS.StartsWith(nextLine, "orderby", false, true) || strings_CS.StartsWith(nextLine, "select", false, true) || strings_CS.StartsWith(nextLine, "where", false, true))
 			{
 				return true;
 			}
@@ -1611,10 +1611,10 @@ internal class SourceCleanup
 		// The rules below apply only when the next line does not start with '{', '}' or '#'.
 		if (!nextLine.StartsWith("{") && !nextLine.StartsWith("}") && !nextLine.StartsWith("#"))
 		{
-			int openParen = z_a474.z_a526(line, "(", 0);
+			int openParen = strings_CS.InStr(line, "(", 0);
 			if (openParen > -1)
 			{
-				int closeParen = z_a474.z_a532(line, openParen, z_a474.z_a475.Round);
+				int closeParen = strings_CS.parenthesisClosing(line, openParen, strings_CS.inputType.Round);
 				if (closeParen == -1)
 				{
 					// unclosed argument list
@@ -1648,7 +1648,7 @@ internal class SourceCleanup
 				}
 			}
 
-			if (nextLine.StartsWith(z_a555.z_a721 + " ") && char.IsLetter(z_a474.z_a545(nextLine, z_a555.z_a721.Length)))
+			if (nextLine.StartsWith(z_a555.z_a721 + " ") && char.IsLetter(strings_CS.MonmediateChar(nextLine, z_a555.z_a721.Length)))
 			{
 				return true;
 			}
@@ -1663,8 +1663,8 @@ internal class SourceCleanup
 				}
 				else if (nextLine.StartsWith("*") || nextLine.StartsWith("&"))
 				{
-					int openCount = z_a474.z_a543(line, "(", false);
-					int closeCount = z_a474.z_a543(line, ")", false);
+					int openCount = strings_CS.countChar(line, "(", false);
+					int closeCount = strings_CS.countChar(line, ")", false);
 
 					// For '*' or '&', a statement-keyword line with balanced parentheses ends
 					// here. Any other line is joined.
@@ -1686,16 +1686,16 @@ internal class SourceCleanup
 				}
 
 				// method call
-				int callOpenParen = z_a474.z_a533(line, line.Length - 1, z_a474.z_a475.Round);
+				int callOpenParen = strings_CS.RevparenthesisClosing(line, line.Length - 1, strings_CS.inputType.Round);
 				// A line ending in a call joins the next only when the call's '(' follows '=' or
 				// the word z_a555.z_a687.
 				if (callOpenParen > 0)
 				{
-					if (z_a474.z_a546(line, callOpenParen - 1) == '=')
+					if (strings_CS.RevLastChar(line, callOpenParen - 1) == '=')
 					{
 						return true;
 					}
-					else if (z_a474.z_a547(line.Substring(0, callOpenParen)) == z_a555.z_a687)
+					else if (strings_CS.z_a547(line.Substring(0, callOpenParen)) == z_a555.z_a687)
 					{
 						return true;
 					}
@@ -1719,7 +1719,7 @@ internal class SourceCleanup
 				{
 					return false;
 				}
-				else if (z_a474.z_a526(compactLine, "?", 0) > -1)
+				else if (strings_CS.InStr(compactLine, "?", 0) > -1)
 				{
 					return true;
 				}
@@ -1805,10 +1805,10 @@ internal class SourceCleanup
 				if (inBranch)
 				{
 					// Within an #if, #elif or #else branch
-					if (lines[index].Trim().Length > 0 && !lines[index].TrimStart().StartsWith(z_a282.z_a285))
+					if (lines[index].Trim().Length > 0 && !lines[index].TrimStart().StartsWith(Conversion.CurrentFile))
 					{
 						// The text is joined to the first code line of each branch without a
-						// space. Lines starting with z_a282.z_a285 are passed over.
+						// space. Lines starting with Conversion.CurrentFile are passed over.
 						lines[index] = text.TrimEnd() + lines[index].TrimStart();
 						//Finished processing the branch.
 						inBranch = false;
@@ -1831,13 +1831,13 @@ internal class SourceCleanup
 
 	internal static bool HasAccessModifier(string line)
 	{
-		return z_a474.z_a527(line, z_a555.z_a681, 0, false, true) > -1 || z_a474.z_a527(line, z_a555.z_a680, 0, false, true) > -1 || z_a474.z_a527(line, z_a555.z_a647, 0, false, true) > -1 || z_a474.z_a527(line, z_a555.z_a678, 0, false, true) > -1;
+		return strings_CS.StringIndex(line, z_a555.z_a681, 0, false, true) > -1 || strings_CS.StringIndex(line, z_a555.z_a680, 0, false, true) > -1 || strings_CS.StringIndex(line, z_a555.z_a647, 0, false, true) > -1 || strings_CS.StringIndex(line, z_a555.z_a678, 0, false, true) > -1;
 	}
 
 	internal static bool StartsWithStatementKeyword(string line)
 	{
 		string compactLine = line.Trim().Replace(" ", "");
-		if (compactLine.StartsWith(z_a555.z_a639 + "(") || compactLine.StartsWith(z_a555.z_a599.Replace(" ", "") + "(") || compactLine.StartsWith(z_a555.z_a632 + "(") || compactLine.StartsWith(z_a555.z_a632 + z_a555.z_a597 + "(") || compactLine.StartsWith(z_a555.z_a722 + "(") || z_a474.z_a487(compactLine, z_a555.z_a595, false, true) || z_a474.z_a487(compactLine, z_a555.z_a598, false, true) || z_a474.z_a487(compactLine, z_a555.z_a636, false, true) || z_a474.z_a487(compactLine, z_a555.z_a691, false, true) || z_a474.z_a487(compactLine, z_a555.z_a707, false, true) || z_a474.z_a487(compactLine, z_a555.z_a581, false, true) || z_a474.z_a487(compactLine, z_a555.z_a630, false, true) || compactLine.StartsWith(z_a555.z_a700 + "(") || compactLine == "checked" || compactLine == "unchecked" || compactLine == "unsafe" || z_a474.z_a487(compactLine, z_a555.z_a571, false, true) || z_a474.z_a487(compactLine, z_a555.z_a686, false, true) || compactLine.StartsWith(z_a555.z_a709 + "(") || compactLine.StartsWith(z_a555.z_a651 + "(") || compactLine.StartsWith(z_a555.z_a631 + "("))
+		if (compactLine.StartsWith(z_a555.z_a639 + "(") || compactLine.StartsWith(z_a555.z_a599.Replace(" ", "") + "(") || compactLine.StartsWith(z_a555.z_a632 + "(") || compactLine.StartsWith(z_a555.z_a632 + z_a555.z_a597 + "(") || compactLine.StartsWith(z_a555.z_a722 + "(") || strings_CS.StartsWith(compactLine, z_a555.z_a595, false, true) || strings_CS.StartsWith(compactLine, z_a555.z_a598, false, true) || strings_CS.StartsWith(compactLine, z_a555.z_a636, false, true) || strings_CS.StartsWith(compactLine, z_a555.z_a691, false, true) || strings_CS.StartsWith(compactLine, z_a555.z_a707, false, true) || strings_CS.StartsWith(compactLine, z_a555.z_a581, false, true) || strings_CS.StartsWith(compactLine, z_a555.z_a630, false, true) || compactLine.StartsWith(z_a555.z_a700 + "(") || compactLine == "checked" || compactLine == "unchecked" || compactLine == "unsafe" || strings_CS.StartsWith(compactLine, z_a555.z_a571, false, true) || strings_CS.StartsWith(compactLine, z_a555.z_a686, false, true) || compactLine.StartsWith(z_a555.z_a709 + "(") || compactLine.StartsWith(z_a555.z_a651 + "(") || compactLine.StartsWith(z_a555.z_a631 + "("))
 		{
 			return true;
 		}
@@ -1937,15 +1937,15 @@ internal class SourceCleanup
 				return LineType.UsingStatement;
 			}
 
-			int assignIndex = z_a474.z_a526(line, "=", 0);
+			int assignIndex = strings_CS.InStr(line, "=", 0);
 			// When z_a551 returns the left side of '=' unchanged, the line is a plain assignment.
-			if (assignIndex > -1 && z_a474.z_a551(line.Substring(0, assignIndex).Trim()) == line.Substring(0, assignIndex).Trim())
+			if (assignIndex > -1 && strings_CS.z_a551(line.Substring(0, assignIndex).Trim()) == line.Substring(0, assignIndex).Trim())
 			{
 				// plain assignment
 				return LineType.Other;
 			}
 
-			int parenIndex = z_a474.z_a526(line, "(", 0);
+			int parenIndex = strings_CS.InStr(line, "(", 0);
 			// A line with no '(' at all, or with '=' before the first '(', is a
 			// FileLevelDeclaration.
 			if (parenIndex == -1)
@@ -1978,10 +1978,10 @@ internal class SourceCleanup
 
 	internal static bool IsClassHeader(string line)
 	{
-		int keywordIndex = z_a474.z_a527(line, z_a555.z_a582, 0, false, true);
+		int keywordIndex = strings_CS.StringIndex(line, z_a555.z_a582, 0, false, true);
 
 		// The keyword directly after ':' does not make a header.
-		if (keywordIndex > -1 && (keywordIndex == 0 || z_a474.z_a546(line, keywordIndex - 1) != ':'))
+		if (keywordIndex > -1 && (keywordIndex == 0 || strings_CS.RevLastChar(line, keywordIndex - 1) != ':'))
 		{
 			return true;
 		}
@@ -1991,9 +1991,9 @@ internal class SourceCleanup
 
 	internal static bool IsStructHeader(string line)
 	{
-		int keywordIndex = z_a474.z_a527(line, z_a555.z_a697, 0, false, true);
+		int keywordIndex = strings_CS.StringIndex(line, z_a555.z_a697, 0, false, true);
 
-		if (keywordIndex > -1 && (keywordIndex == 0 || z_a474.z_a546(line, keywordIndex - 1) != ':'))
+		if (keywordIndex > -1 && (keywordIndex == 0 || strings_CS.RevLastChar(line, keywordIndex - 1) != ':'))
 		{
 			return true;
 		}
@@ -2003,7 +2003,7 @@ internal class SourceCleanup
 
 	internal static bool IsInterfaceHeader(string line)
 	{
-		if (z_a474.z_a527(line, z_a555.z_a646, 0, false, true) > -1)
+		if (strings_CS.StringIndex(line, z_a555.z_a646, 0, false, true) > -1)
 		{
 			return true;
 		}
@@ -2013,7 +2013,7 @@ internal class SourceCleanup
 
 	internal static bool IsEnumHeader(string line)
 	{
-		if (z_a474.z_a527(line, z_a555.z_a620, 0, false, true) > -1)
+		if (strings_CS.StringIndex(line, z_a555.z_a620, 0, false, true) > -1)
 		{
 			return true;
 		}
@@ -2023,7 +2023,7 @@ internal class SourceCleanup
 
 	internal static bool IsEventDeclaration(string line)
 	{
-		if (z_a474.z_a527(line, z_a555.z_a621, 0, false, true) > -1)
+		if (strings_CS.StringIndex(line, z_a555.z_a621, 0, false, true) > -1)
 		{
 			return true;
 		}
@@ -2033,7 +2033,7 @@ internal class SourceCleanup
 
 	private static bool IsDelegateDeclaration(string line)
 	{
-		if (z_a474.z_a527(line, z_a555.z_a591, 0, false, true) > -1)
+		if (strings_CS.StringIndex(line, z_a555.z_a591, 0, false, true) > -1)
 		{
 			return true;
 		}
@@ -2043,11 +2043,11 @@ internal class SourceCleanup
 
 	private static bool IsAbstractMethod(string line)
 	{
-		if (z_a474.z_a527(line, z_a555.z_a568, 0, false, true) >= 0)
+		if (strings_CS.StringIndex(line, z_a555.z_a568, 0, false, true) >= 0)
 		{
-			int keywordIndex = z_a474.z_a527(line, z_a555.z_a582, 0, false, true);
+			int keywordIndex = strings_CS.StringIndex(line, z_a555.z_a582, 0, false, true);
 			// True when z_a568 is present and either z_a582 is absent or it directly follows ':'.
-			if (keywordIndex == -1 || z_a474.z_a546(line, keywordIndex - 1) == ':')
+			if (keywordIndex == -1 || strings_CS.RevLastChar(line, keywordIndex - 1) == ':')
 			{
 				return true;
 			}
@@ -2058,7 +2058,7 @@ internal class SourceCleanup
 
 	private static bool IsPartialMethod(string line)
 	{
-		if (z_a474.z_a527(line, z_a555.z_a677, 0, false, true) > -1 && z_a474.z_a527(line, z_a555.z_a582, 0, false, true) == -1)
+		if (strings_CS.StringIndex(line, z_a555.z_a677, 0, false, true) > -1 && strings_CS.StringIndex(line, z_a555.z_a582, 0, false, true) == -1)
 		{
 			return true;
 		}
@@ -2068,10 +2068,10 @@ internal class SourceCleanup
 
 	private static bool IsExternDeclaration(string line)
 	{
-		int keywordIndex = z_a474.z_a527(line, z_a555.z_a628, 0, false, true);
+		int keywordIndex = strings_CS.StringIndex(line, z_a555.z_a628, 0, false, true);
 		if (keywordIndex > -1)
 		{
-			int parenIndex = z_a474.z_a526(line, "(", keywordIndex);
+			int parenIndex = strings_CS.InStr(line, "(", keywordIndex);
 			if (parenIndex > keywordIndex)
 			{
 				return true;
@@ -2083,7 +2083,7 @@ internal class SourceCleanup
 
 	private static bool IsMethodHeader(string line, string className)
 	{
-		int parenIndex = z_a474.z_a526(line, "(", 0);
+		int parenIndex = strings_CS.InStr(line, "(", 0);
 		if (parenIndex > -1)
 		{
 			string name = line.Substring(0, parenIndex).Trim();
@@ -2123,7 +2123,7 @@ internal class SourceCleanup
 			{
 				return false;
 			}
-			else if (z_a474.z_a527(name, z_a555.z_a591, 0, false, true) > -1)
+			else if (strings_CS.StringIndex(name, z_a555.z_a591, 0, false, true) > -1)
 			{
 				return false;
 			}
@@ -2149,17 +2149,17 @@ internal class SourceCleanup
 
 	internal static bool ContainsIndexerDeclaration(string line)
 	{
-		return (z_a474.z_a527(line, z_a555.z_a703 + "[", 0, false, true) > -1);
+		return (strings_CS.StringIndex(line, z_a555.z_a703 + "[", 0, false, true) > -1);
 	}
 
 	internal static bool LacksSpecialKeyword(string line)
 	{
-		return (z_a474.z_a527(line, z_a555.z_a720, 0, false, true) == -1);
+		return (strings_CS.StringIndex(line, z_a555.z_a720, 0, false, true) == -1);
 	}
 
 	private static bool IsShorthandProperty(string line)
 	{
-		if (z_a474.z_a527(line, z_a555.z_a568, 0, false, true) == -1)
+		if (strings_CS.StringIndex(line, z_a555.z_a568, 0, false, true) == -1)
 		{
 			string compactLine = line.Trim().Replace(" ", "");
 			return compactLine.EndsWith(z_a555.z_a636 + ";}") || compactLine.EndsWith(z_a555.z_a691 + ";}");
@@ -2169,28 +2169,28 @@ internal class SourceCleanup
 
 	internal static bool ContainsOperatorKeyword(string line)
 	{
-		return (z_a474.z_a527(line, z_a555.z_a667, 0, false, true) > -1);
+		return (strings_CS.StringIndex(line, z_a555.z_a667, 0, false, true) > -1);
 	}
 
 	internal static string GetAccessModifier(string line)
 	{
-		if (z_a474.z_a527(line, z_a555.z_a681, 0, false, true) > -1)
+		if (strings_CS.StringIndex(line, z_a555.z_a681, 0, false, true) > -1)
 		{
 			return z_a555.z_a681;
 		}
-		else if (z_a474.z_a527(line, z_a555.z_a680 + " " + z_a555.z_a647, 0, false, true) > -1)
+		else if (strings_CS.StringIndex(line, z_a555.z_a680 + " " + z_a555.z_a647, 0, false, true) > -1)
 		{
 			return (z_a555.z_a680 + " " + z_a555.z_a647);
 		}
-		else if (z_a474.z_a527(line, z_a555.z_a680, 0, false, true) > -1)
+		else if (strings_CS.StringIndex(line, z_a555.z_a680, 0, false, true) > -1)
 		{
 			return z_a555.z_a680;
 		}
-		else if (z_a474.z_a527(line, z_a555.z_a647, 0, false, true) > -1)
+		else if (strings_CS.StringIndex(line, z_a555.z_a647, 0, false, true) > -1)
 		{
 			return z_a555.z_a647;
 		}
-		else if (z_a474.z_a527(line, z_a555.z_a678, 0, false, true) > -1)
+		else if (strings_CS.StringIndex(line, z_a555.z_a678, 0, false, true) > -1)
 		{
 			return z_a555.z_a678;
 		}
@@ -2205,10 +2205,10 @@ internal class SourceCleanup
 		int colonIndex = -1;
 		while ((colonIndex = line.IndexOf(":", colonIndex + 1)) > -1)
 		{
-			string label = z_a474.z_a551(line.Substring(0, colonIndex));
+			string label = strings_CS.z_a551(line.Substring(0, colonIndex));
 			// Colons whose preceding word contains '.' or follows z_a721 are skipped. The result
 			// is -1 if no other colon exists.
-			if (label.IndexOf(".") == -1 && (z_a474.z_a550(line.Substring(0, colonIndex - label.Length - 1)) != z_a555.z_a721))
+			if (label.IndexOf(".") == -1 && (strings_CS.z_a550(line.Substring(0, colonIndex - label.Length - 1)) != z_a555.z_a721))
 			{
 				break;
 			}
@@ -2218,24 +2218,24 @@ internal class SourceCleanup
 
 	internal static string GetAssignedName(string line)
 	{
-		int assignIndex = z_a474.z_a526(line, "=", 0);
+		int assignIndex = strings_CS.InStr(line, "=", 0);
 		if (assignIndex > -1)
 		{
-			return (z_a474.z_a550(line.Substring(0, assignIndex)));
+			return (strings_CS.z_a550(line.Substring(0, assignIndex)));
 		}
 		else
 		{
 			line = line.TrimEnd(';');
-			return (z_a474.z_a550(line));
+			return (strings_CS.z_a550(line));
 		}
 	}
 
 	internal static string GetClassName(string line)
 	{
-		if (z_a474.z_a527(line, z_a555.z_a582 + " ", 0) > -1)
+		if (strings_CS.StringIndex(line, z_a555.z_a582 + " ", 0) > -1)
 		{
-			int nameIndex = z_a474.z_a527(line, z_a555.z_a582 + " ", 0) + z_a555.z_a582.Length + 1;
-			return (z_a474.z_a548(line.Substring(nameIndex)));
+			int nameIndex = strings_CS.StringIndex(line, z_a555.z_a582 + " ", 0) + z_a555.z_a582.Length + 1;
+			return (strings_CS.z_a548(line.Substring(nameIndex)));
 		}
 		else
 		{
@@ -2245,10 +2245,10 @@ internal class SourceCleanup
 
 	internal static string GetStructName(string line)
 	{
-		if (z_a474.z_a527(line, z_a555.z_a697 + " ", 0) > -1)
+		if (strings_CS.StringIndex(line, z_a555.z_a697 + " ", 0) > -1)
 		{
-			int nameIndex = z_a474.z_a527(line, z_a555.z_a697 + " ", 0) + z_a555.z_a697.Length + 1;
-			return (z_a474.z_a548(line.Substring(nameIndex)));
+			int nameIndex = strings_CS.StringIndex(line, z_a555.z_a697 + " ", 0) + z_a555.z_a697.Length + 1;
+			return (strings_CS.z_a548(line.Substring(nameIndex)));
 		}
 		else
 		{
@@ -2258,10 +2258,10 @@ internal class SourceCleanup
 
 	internal static string GetInterfaceName(string line)
 	{
-		if (z_a474.z_a527(line, z_a555.z_a646 + " ", 0) > -1)
+		if (strings_CS.StringIndex(line, z_a555.z_a646 + " ", 0) > -1)
 		{
-			int nameIndex = z_a474.z_a527(line, z_a555.z_a646 + " ", 0) + z_a555.z_a646.Length + 1;
-			return (z_a474.z_a548(line.Substring(nameIndex)));
+			int nameIndex = strings_CS.StringIndex(line, z_a555.z_a646 + " ", 0) + z_a555.z_a646.Length + 1;
+			return (strings_CS.z_a548(line.Substring(nameIndex)));
 		}
 		else
 		{
@@ -2271,15 +2271,15 @@ internal class SourceCleanup
 
 	internal static string GetNameBeforeColon(string line)
 	{
-		int colonIndex = z_a474.z_a526(line, ":", 0);
+		int colonIndex = strings_CS.InStr(line, ":", 0);
 		if (colonIndex > -1)
 		{
 			// class inheritance or label
-			return (z_a474.z_a550(line.Substring(0, colonIndex)));
+			return (strings_CS.z_a550(line.Substring(0, colonIndex)));
 		}
 		else
 		{
-			return (z_a474.z_a550(line));
+			return (strings_CS.z_a550(line));
 		}
 	}
 
@@ -2287,7 +2287,7 @@ internal class SourceCleanup
 	{
 		// The line must contain '('. Otherwise Substring receives -1 and throws.
 		int parenIndex = line.IndexOf("(");
-		return (z_a474.z_a551(line.Substring(0, parenIndex)));
+		return (strings_CS.z_a551(line.Substring(0, parenIndex)));
 	}
 
 	internal static bool IsFieldDeclaration(string line, RemoveGenericListMethod removeGenericList)
@@ -2298,27 +2298,27 @@ internal class SourceCleanup
 		removeGenericList(ref line);
 
 		// One leading "volatile" or z_a583 is skipped.
-		if (z_a474.z_a527(line, "volatile", 0, false, true) == 0)
+		if (strings_CS.StringIndex(line, "volatile", 0, false, true) == 0)
 		{
 			line = line.Substring("volatile".Length + 1);
 		}
-		else if (z_a474.z_a527(line, z_a555.z_a583, 0, false, true) == 0)
+		else if (strings_CS.StringIndex(line, z_a555.z_a583, 0, false, true) == 0)
 		{
 			line = line.Substring(z_a555.z_a583.Length + 1);
 		}
 
-		string firstWord = z_a474.z_a549(line);
+		string firstWord = strings_CS.z_a549(line);
 		int spaceIndex;
 		string typeName;
 		// An array type, up to its matching ']', counts as the type name.
-		if (z_a474.z_a545(line, firstWord.Length) == '[')
+		if (strings_CS.MonmediateChar(line, firstWord.Length) == '[')
 		{
 			int bracketIndex = line.IndexOf("[");
-			int closeBracket = z_a900.z_a903(line, bracketIndex);
+			int closeBracket = CodeBlockHelper.FindClosingSquareBracket(line, bracketIndex);
 			if (closeBracket > -1)
 			{
 				typeName = line.Substring(0, 1 + closeBracket);
-				spaceIndex = z_a474.z_a526(line, " ", closeBracket);
+				spaceIndex = strings_CS.InStr(line, " ", closeBracket);
 			}
 			else
 			{
@@ -2328,7 +2328,7 @@ internal class SourceCleanup
 		else
 		{
 			typeName = firstWord;
-			spaceIndex = z_a474.z_a526(line, " ", 0);
+			spaceIndex = strings_CS.InStr(line, " ", 0);
 		}
 
 		if (spaceIndex != typeName.Length)
@@ -2337,16 +2337,16 @@ internal class SourceCleanup
 		}
 
 		// For example, "int count=0;" becomes "int count =0;", which then matches "int count =".
-		int assignIndex = z_a474.z_a526(line, "=", spaceIndex);
+		int assignIndex = strings_CS.InStr(line, "=", spaceIndex);
 		if (assignIndex > -1 && line[assignIndex - 1] != ' ')
 		{
 			line = line.Insert(assignIndex, " ");
 		}
 
-		int nextSpace = z_a474.z_a526(line, " ", spaceIndex + 1);
+		int nextSpace = strings_CS.InStr(line, " ", spaceIndex + 1);
 		if (nextSpace == -1)
 		{
-			string fieldName = z_a474.z_a548(line.Substring(spaceIndex + 1));
+			string fieldName = strings_CS.z_a548(line.Substring(spaceIndex + 1));
 			// With no second space, "T name;" and "T name,..." are accepted.
 			if (line.TrimEnd(';') == typeName + " " + fieldName)
 			{
@@ -2359,7 +2359,7 @@ internal class SourceCleanup
 			return false;
 		}
 
-		string name = z_a474.z_a548(line.Substring(spaceIndex + 1));
+		string name = strings_CS.z_a548(line.Substring(spaceIndex + 1));
 		if (line.StartsWith(typeName + " " + name + " ="))
 		{
 			return true;
@@ -2385,7 +2385,7 @@ internal class SourceCleanup
 			if (line.Trim().StartsWith("["))
 			{
 				int bracketIndex = line.IndexOf("[");
-				int closeBracket = z_a900.z_a903(line, bracketIndex);
+				int closeBracket = CodeBlockHelper.FindClosingSquareBracket(line, bracketIndex);
 				if (line.IndexOf("(", closeBracket) > -1)
 				{
 					return;
@@ -2396,10 +2396,10 @@ internal class SourceCleanup
 				return;
 			}
 
-			int nextIndex = z_a900.z_a920(lines, index + 1, false);
+			int nextIndex = CodeBlockHelper.GetNextLine(lines, index + 1, false);
 			string nextLine = lines[nextIndex].Trim();
 			string comment;
-			z_a112.z_a169(ref nextLine, out comment);
+			TextHelper.SplitOffComment(ref nextLine, out comment);
 
 			// A header, "{", an z_a636; or z_a691; line, an optional second accessor line and "}"
 			// become one line. The consumed entries are set to "ignore".
@@ -2407,12 +2407,12 @@ internal class SourceCleanup
 			{
 				string joined = line + " {";
 
-				nextIndex = z_a900.z_a920(lines, nextIndex + 1, false);
+				nextIndex = CodeBlockHelper.GetNextLine(lines, nextIndex + 1, false);
 				nextLine = lines[nextIndex].Trim();
-				z_a112.z_a169(ref nextLine, out comment);
-				z_a474.z_a520(ref nextLine, z_a555.z_a636 + " ;", z_a555.z_a636 + ";", false, false, true);
+				TextHelper.SplitOffComment(ref nextLine, out comment);
+				strings_CS.InsertCS(ref nextLine, z_a555.z_a636 + " ;", z_a555.z_a636 + ";", false, false, true);
 
-				bool hasGet = z_a474.z_a489(nextLine, z_a555.z_a636 + ";", false, true);
+				bool hasGet = strings_CS.EndsWith(nextLine, z_a555.z_a636 + ";", false, true);
 				bool hasSet;
 				if (hasGet)
 				{
@@ -2420,8 +2420,8 @@ internal class SourceCleanup
 				}
 				else
 				{
-					z_a474.z_a520(ref nextLine, z_a555.z_a691 + " ;", z_a555.z_a691 + ";", false, false, true);
-					hasSet = z_a474.z_a489(nextLine, z_a555.z_a691 + ";", false, true);
+					strings_CS.InsertCS(ref nextLine, z_a555.z_a691 + " ;", z_a555.z_a691 + ";", false, false, true);
+					hasSet = strings_CS.EndsWith(nextLine, z_a555.z_a691 + ";", false, true);
 				}
 
 				if (hasGet || hasSet)
@@ -2429,19 +2429,19 @@ internal class SourceCleanup
 					if (nextIndex + 1 < lines.Count)
 					{
 						joined += nextLine;
-						nextIndex = z_a900.z_a920(lines, nextIndex + 1, false);
+						nextIndex = CodeBlockHelper.GetNextLine(lines, nextIndex + 1, false);
 						nextLine = lines[nextIndex].Trim();
-						z_a112.z_a169(ref nextLine, out comment);
+						TextHelper.SplitOffComment(ref nextLine, out comment);
 
 						if (hasGet)
 						{
-							z_a474.z_a520(ref nextLine, z_a555.z_a691 + " ;", z_a555.z_a691 + ";", false, false, true);
-							hasSet = z_a474.z_a489(nextLine, z_a555.z_a691 + ";", false, true);
+							strings_CS.InsertCS(ref nextLine, z_a555.z_a691 + " ;", z_a555.z_a691 + ";", false, false, true);
+							hasSet = strings_CS.EndsWith(nextLine, z_a555.z_a691 + ";", false, true);
 						}
 						else if (hasSet)
 						{
-							z_a474.z_a520(ref nextLine, z_a555.z_a636 + " ;", z_a555.z_a636 + ";", false, false, true);
-							hasGet = z_a474.z_a489(nextLine, z_a555.z_a636 + ";", false, true);
+							strings_CS.InsertCS(ref nextLine, z_a555.z_a636 + " ;", z_a555.z_a636 + ";", false, false, true);
+							hasGet = strings_CS.EndsWith(nextLine, z_a555.z_a636 + ";", false, true);
 						}
 
 						if (hasGet)
@@ -2449,9 +2449,9 @@ internal class SourceCleanup
 							if (hasSet)
 							{
 								joined += nextLine;
-								nextIndex = z_a900.z_a920(lines, nextIndex + 1, false);
+								nextIndex = CodeBlockHelper.GetNextLine(lines, nextIndex + 1, false);
 								nextLine = lines[nextIndex].Trim();
-								z_a112.z_a169(ref nextLine, out comment);
+								TextHelper.SplitOffComment(ref nextLine, out comment);
 							}
 						}
 
@@ -2495,16 +2495,16 @@ internal class SourceCleanup
 	internal static int FindOpeningParenthesis(string line)
 	{
 		int parenIndex = -1;
-		while ((parenIndex = z_a474.z_a526(line, "(", parenIndex + 1)) > -1)
+		while ((parenIndex = strings_CS.InStr(line, "(", parenIndex + 1)) > -1)
 		{
 			// For the Visual Basic target, "(Of ...)" lists are stepped over. A '(' inside curly
 			// braces is passed over too. The result is -1 when no '(' remains.
-			if (z_a282.z_a317 == z_a282.z_a315.TargetVisualBasic && z_a474.z_a526(line, "(Of ", parenIndex) == parenIndex)
+			if (Conversion.Target == Conversion.eTarget.TargetVisualBasic && strings_CS.InStr(line, "(Of ", parenIndex) == parenIndex)
 			{
-				int closeParen = z_a474.z_a532(line, parenIndex, z_a474.z_a475.Round);
+				int closeParen = strings_CS.parenthesisClosing(line, parenIndex, strings_CS.inputType.Round);
 				parenIndex = closeParen;
 			}
-			else if (!z_a474.z_a541(line, parenIndex, z_a474.z_a475.Curly))
+			else if (!strings_CS.isInput(line, parenIndex, strings_CS.inputType.Curly))
 			{
 				break;
 			}
@@ -2515,7 +2515,7 @@ internal class SourceCleanup
 
 	internal static void FindAccessorLines(List<string> lines, int index, out bool hasGet, out bool hasSet, out int getIndex, out int setIndex)
 	{
-		if (z_a900.z_a913(lines, z_a555.z_a636, index + 1, false, false, out getIndex, "", false))
+		if (CodeBlockHelper.FindInBlock(lines, z_a555.z_a636, index + 1, false, false, out getIndex, "", false))
 		{
 			hasGet = true;
 		}
@@ -2524,7 +2524,7 @@ internal class SourceCleanup
 			hasGet = false;
 		}
 
-		if (z_a900.z_a913(lines, z_a555.z_a691, index + 1, false, false, out setIndex, "", false))
+		if (CodeBlockHelper.FindInBlock(lines, z_a555.z_a691, index + 1, false, false, out setIndex, "", false))
 		{
 			hasSet = true;
 		}

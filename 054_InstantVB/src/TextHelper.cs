@@ -140,8 +140,8 @@ internal class TextHelper
         // so positions still match the box.
         Index = -1;
         while ((Index = text.IndexOf("\\\"", Index + 1)) > -1)
-          if (z_a474.z_a493(text, Index + 1))
-            z_a474.z_a518(ref text, Index, 2, "**");
+          if (strings_CS.z_a493(text, Index + 1))
+            strings_CS.InsertCS(ref text, Index, 2, "**");
       }
 
       // Keywords are coloured before comments so any keyword inside a comment ends up green.
@@ -151,12 +151,12 @@ internal class TextHelper
         HighlightKeyword(box, text, Keyword, commentMarker, isCSharp);
 
       int CommentIndex = -1;
-      while ((CommentIndex = z_a474.z_a526(text, commentMarker, CommentIndex + 1, false, true)) > -1)
+      while ((CommentIndex = strings_CS.InStr(text, commentMarker, CommentIndex + 1, false, true)) > -1)
       {
         // Scanning stops past offset 50000.
         if (CommentIndex > 50000)
           break;
-        int NewLineIndex = z_a474.z_a526(text, "\n", CommentIndex, false, true);
+        int NewLineIndex = strings_CS.InStr(text, "\n", CommentIndex, false, true);
         if (NewLineIndex == -1)
           box.Select(CommentIndex, text.Length - CommentIndex);
         else
@@ -179,7 +179,7 @@ internal class TextHelper
   private static void HighlightKeyword(RichTextBox box, string text, string keyword, string commentMarker, bool isCSharp)
   {
     int Index = -1;
-    while ((Index = z_a474.z_a527(text, keyword, Index + 1, false, isCSharp)) > -1)
+    while ((Index = strings_CS.StringIndex(text, keyword, Index + 1, false, isCSharp)) > -1)
     {
       if (Index > 50000)
         return;
@@ -198,8 +198,8 @@ internal class TextHelper
     {
       // A char literal holding a double quote becomes the VB form """"c. The escaped spelling is
       // matched first.
-      z_a474.z_a520(ref line, "'\\\"'", "\"\"\"\"c", true);
-      z_a474.z_a520(ref line, "'\"'", "\"\"\"\"c", true);
+      strings_CS.InsertCS(ref line, "'\\\"'", "\"\"\"\"c", true);
+      strings_CS.InsertCS(ref line, "'\"'", "\"\"\"\"c", true);
       ConvertEscapeSequences(ref line);
       z_a181.z_a205(ref line);
     }
@@ -207,15 +207,15 @@ internal class TextHelper
 
   internal static void WarnAboutAnonymousMethod(string line)
   {
-    if (z_a474.z_a527(line, z_a555.z_a591, 0, false, true) > -1)
+    if (strings_CS.StringIndex(line, z_a555.z_a591, 0, false, true) > -1)
     {
-      int Index = z_a474.z_a527(line, z_a555.z_a591, 0, false, true);
-      switch (z_a474.z_a545(line, Index + z_a555.z_a591.Length))
+      int Index = strings_CS.StringIndex(line, z_a555.z_a591, 0, false, true);
+      switch (strings_CS.MonmediateChar(line, Index + z_a555.z_a591.Length))
       {
         case '(':
         case '{':
         case '\0':
-          z_a362.z_a375(z_a362.z_a366.ToDo, "Anonymous methods are not converted by Instant VB if local variables of the outer method are referenced within the anonymous method:");
+          comment_tag.AddErrorComment(comment_tag.Type.ToDo, "Anonymous methods are not converted by Instant VB if local variables of the outer method are referenced within the anonymous method:");
           break;
       }
     }
@@ -234,25 +234,25 @@ internal class TextHelper
   internal static void ReplaceWords(ref string line, Dictionary<string, string> replacements)
   {
     foreach (string OldText in replacements.Keys)
-      z_a474.z_a519(ref line, OldText, replacements[OldText].ToString(), true, false, true);
+      strings_CS.InsertLegal(ref line, OldText, replacements[OldText].ToString(), true, false, true);
   }
 
   internal static void FixResourceNames(ref string line, string rootNamespace)
   {
     if (line.IndexOf("ResourceManager") > -1)
     {
-      int ResourceManagerIndex = z_a474.z_a526(line, "new ResourceManager", 0);
+      int ResourceManagerIndex = strings_CS.InStr(line, "new ResourceManager", 0);
       if (ResourceManagerIndex == -1)
-        ResourceManagerIndex = z_a474.z_a526(line, "new System.Resources.ResourceManager", 0);
+        ResourceManagerIndex = strings_CS.InStr(line, "new System.Resources.ResourceManager", 0);
       if (ResourceManagerIndex == -1)
-        ResourceManagerIndex = z_a474.z_a526(line, "new Global.System.Resources.ResourceManager", 0);
+        ResourceManagerIndex = strings_CS.InStr(line, "new Global.System.Resources.ResourceManager", 0);
       if (ResourceManagerIndex > -1)
       {
         int ParenthesesIndex = line.IndexOf("(", ResourceManagerIndex);
         if (ParenthesesIndex > -1)
         {
-          string CreationArgs = z_a474.z_a552(line, ParenthesesIndex, z_a474.z_a475.Round);
-          string[] Args = z_a474.z_a524(CreationArgs, ',');
+          string CreationArgs = strings_CS.InputArea(line, ParenthesesIndex, strings_CS.inputType.Round);
+          string[] Args = strings_CS.split(CreationArgs, ',');
           if (Args.Length > 1)
           {
             string Base = Args[0].Trim();
@@ -272,8 +272,8 @@ internal class TextHelper
                 int ArgIndex;
                 for (ArgIndex = 1; ArgIndex < Args.Length; ArgIndex++)
                   NewBase += ", " + Args[ArgIndex].Trim();
-                int EndParenthesesIndex = z_a474.z_a532(line, ParenthesesIndex, z_a474.z_a475.Round);
-                z_a474.z_a518(ref line, ParenthesesIndex + 1,
+                int EndParenthesesIndex = strings_CS.parenthesisClosing(line, ParenthesesIndex, strings_CS.inputType.Round);
+                strings_CS.InsertCS(ref line, ParenthesesIndex + 1,
                     EndParenthesesIndex - ParenthesesIndex - 1, NewBase);
               }
             }
@@ -284,7 +284,7 @@ internal class TextHelper
 
     if (rootNamespace.Length > 0)
     {
-      int GetManifestResourceStreamIndex = z_a474.z_a526(line, ".GetManifestResourceStream(", 0);
+      int GetManifestResourceStreamIndex = strings_CS.InStr(line, ".GetManifestResourceStream(", 0);
       if (GetManifestResourceStreamIndex > -1)
       {
         int LeftParenthesesIndex = line.IndexOf("(", GetManifestResourceStreamIndex);
@@ -302,9 +302,9 @@ internal class TextHelper
     line1 = "";
 
     List<string> Lines1 = new List<string>();
-    Lines1.AddRange(z_a474.z_a481(text1));
+    Lines1.AddRange(strings_CS.Split(text1));
     List<string> Lines2 = new List<string>();
-    Lines2.AddRange(z_a474.z_a481(text2));
+    Lines2.AddRange(strings_CS.Split(text2));
 
     int LineCount = Lines1.Count;
     if (Lines2.Count > LineCount)
@@ -324,9 +324,9 @@ internal class TextHelper
 
   internal static void Reset()
   {
-    z_a734.z_a40();
-    z_a38.z_a40();
-    z_a441.z_a451();
+    Members.ClearAll();
+    GlobalImports.ClearConfigNamespaces();
+    Instant_VB_CS.Project.initialize();
   }
 
   [System.Diagnostics.DebuggerHidden]
@@ -347,39 +347,39 @@ internal class TextHelper
   {
     int Index = -1;
     while ((Index = line.IndexOf("\"(", Index + 1)) > -1)
-      if (!z_a474.z_a538(line, Index + 1))
+      if (!strings_CS.z_a538(line, Index + 1))
         line = line.Insert(Index + 1, ".Chars");
   }
 
   internal static void ConvertStringConcatenation(ref string line)
   {
     // Each spacing variant of += and + next to a string literal becomes & with normal spacing.
-    z_a474.z_a520(ref line, " += \"", " &= \"", false);
-    z_a474.z_a520(ref line, "+= \"", " &= \"", false);
-    z_a474.z_a520(ref line, " +=\"", " &= \"", false);
-    z_a474.z_a520(ref line, "+=\"", " &= \"", false);
-    z_a474.z_a520(ref line, " + \"", " & \"", true);
-    z_a474.z_a520(ref line, "+ \"", " & \"", true);
-    z_a474.z_a520(ref line, " +\"", " & \"", true);
-    z_a474.z_a520(ref line, "+\"", " & \"", true);
+    strings_CS.InsertCS(ref line, " += \"", " &= \"", false);
+    strings_CS.InsertCS(ref line, "+= \"", " &= \"", false);
+    strings_CS.InsertCS(ref line, " +=\"", " &= \"", false);
+    strings_CS.InsertCS(ref line, "+=\"", " &= \"", false);
+    strings_CS.InsertCS(ref line, " + \"", " & \"", true);
+    strings_CS.InsertCS(ref line, "+ \"", " & \"", true);
+    strings_CS.InsertCS(ref line, " +\"", " & \"", true);
+    strings_CS.InsertCS(ref line, "+\"", " & \"", true);
     int Index = -1;
     // Literal-then-plus cases. The replaced length covers the '+' and the spaces around it.
     // Example: "\"a\"+b" becomes "\"a\" & b".
     while ((Index = line.IndexOf("\" + ", Index + 1)) > -1)
-      if (!z_a474.z_a538(line, Index + 2))
-        z_a474.z_a518(ref line, Index + 1, 3, " & ");
+      if (!strings_CS.z_a538(line, Index + 2))
+        strings_CS.InsertCS(ref line, Index + 1, 3, " & ");
     Index = -1;
     while ((Index = line.IndexOf("\"+ ", Index + 1)) > -1)
-      if (!z_a474.z_a538(line, Index + 1))
-        z_a474.z_a518(ref line, Index + 1, 2, " & ");
+      if (!strings_CS.z_a538(line, Index + 1))
+        strings_CS.InsertCS(ref line, Index + 1, 2, " & ");
     Index = -1;
     while ((Index = line.IndexOf("\" +", Index + 1)) > -1)
-      if (!z_a474.z_a538(line, Index + 2))
-        z_a474.z_a518(ref line, Index + 1, 2, " & ");
+      if (!strings_CS.z_a538(line, Index + 2))
+        strings_CS.InsertCS(ref line, Index + 1, 2, " & ");
     Index = -1;
     while ((Index = line.IndexOf("\"+", Index + 1)) > -1)
-      if (!z_a474.z_a538(line, Index + 1))
-        z_a474.z_a518(ref line, Index + 1, 1, " & ");
+      if (!strings_CS.z_a538(line, Index + 1))
+        strings_CS.InsertCS(ref line, Index + 1, 1, " & ");
   }
 
   internal static void ReplaceNumericSuffix(ref string line, string oldSuffix, string newSuffix)
@@ -388,13 +388,13 @@ internal class TextHelper
     {
       string SearchFor = Count.ToString() + oldSuffix;
       int Index = -1;
-      while ((Index = z_a474.z_a526(line, SearchFor, Index + 1, true, false)) > -1)
+      while ((Index = strings_CS.InStr(line, SearchFor, Index + 1, true, false)) > -1)
       {
         // A "U" followed by "L" is a combined suffix and is not treated as a lone U.
         if (!(oldSuffix == "U" && Index + 2 < line.Length &&
             line[Index + 2].ToString().ToUpper() == "L"))
         {
-          string Word = z_a474.z_a507(line.Substring(0, Index + 1));
+          string Word = strings_CS.z_a507(line.Substring(0, Index + 1));
           int WordStartIndex = Index + 1 - Word.Length;
           // A digit at the start of the line, or one preceded by "_" before its word, is never
           // changed.
@@ -402,7 +402,7 @@ internal class TextHelper
           {
             if (line[WordStartIndex] == '-' || line[WordStartIndex] == '+' || !char.IsLetter(line[WordStartIndex - 1]))
             {
-              z_a474.z_a518(ref line, Index + 1, oldSuffix.Length, newSuffix);
+              strings_CS.InsertCS(ref line, Index + 1, oldSuffix.Length, newSuffix);
               // Index + 2 is the character right after a one-character suffix. A following sign is
               // split off by a space.
               if (newSuffix == "D" && Index + 2 < line.Length)
@@ -417,15 +417,15 @@ internal class TextHelper
 
   internal static void ConvertToStringIndexing(ref string line)
   {
-    z_a474.z_a520(ref line, ".ToString() [", ".ToString()[", true, false, true);
+    strings_CS.InsertCS(ref line, ".ToString() [", ".ToString()[", true, false, true);
     int Index = -1;
-    while ((Index = z_a474.z_a526(line, ".ToString()[", Index + 1, false, true)) > -1)
+    while ((Index = strings_CS.InStr(line, ".ToString()[", Index + 1, false, true)) > -1)
     {
       // "[" is replaced only when a matching "]" exists.
       int ToStringIndex = Index + ".ToString()".Length;
-      int StringIndexEnd = z_a474.z_a532(line, ToStringIndex, z_a474.z_a475.Square);
+      int StringIndexEnd = strings_CS.parenthesisClosing(line, ToStringIndex, strings_CS.inputType.Square);
       if (StringIndexEnd > -1)
-        z_a474.z_a518(ref line, ToStringIndex, 1, ".Chars[");
+        strings_CS.InsertCS(ref line, ToStringIndex, 1, ".Chars[");
     }
   }
 
@@ -444,7 +444,7 @@ internal class TextHelper
 
   internal static bool ConvertMemberToFunction(ref string line, string member, string function, bool isProperty)
   {
-    if (z_a474.z_a526(line, member, 0) == -1)
+    if (strings_CS.InStr(line, member, 0) == -1)
       return false;
 
     string Call;
@@ -455,34 +455,34 @@ internal class TextHelper
 
     // "member (" is normalised to "member(" so the call pattern matches.
     if (!isProperty)
-      z_a474.z_a520(ref line, member + " (", member + "(", true);
+      strings_CS.InsertCS(ref line, member + " (", member + "(", true);
     bool HandleAny = false;
     int Index = -1;
-    while (Index + 1 < line.Length && (Index = z_a474.z_a526(line, Call, Index + 1)) > -1)
+    while (Index + 1 < line.Length && (Index = strings_CS.InStr(line, Call, Index + 1)) > -1)
     {
       if (isProperty)
       {
         // A property followed by "(" or "[" is invoked or indexed and is left alone.
-        switch (z_a474.z_a545(line, Index + Call.Length))
+        switch (strings_CS.MonmediateChar(line, Index + Call.Length))
         {
           case '(':
           case '[':
             continue;
         }
       }
-      string Variable = z_a474.z_a516(line, Index, false);
-      int StartIndex = z_a474.z_a536(line, Variable, Index);
-      z_a474.z_a518(ref line, StartIndex, Variable.Length +
+      string Variable = strings_CS.RevPathTest(line, Index, false);
+      int StartIndex = strings_CS.RevInStr(line, Variable, Index);
+      strings_CS.InsertCS(ref line, StartIndex, Variable.Length +
           Call.Length, function + "(" + Variable + ")");
       HandleAny = true;
     }
     return HandleAny;
   }
 
-  internal static void AddOverloadsModifiers(ref string code, string methodName, string baseType, z_a378.z_a379 blockType)
+  internal static void AddOverloadsModifiers(ref string code, string methodName, string baseType, StylizeCode.BlockType blockType)
   {
     // Code that already contains z_a555.z_a692 is left unchanged.
-    if (z_a474.z_a527(code, z_a555.z_a692, 0) > -1)
+    if (strings_CS.StringIndex(code, z_a555.z_a692, 0) > -1)
       return;
 
     bool Optimized = false;
@@ -492,31 +492,31 @@ internal class TextHelper
       int Count = 0;
 
       bool BaseTypeIsQualified = baseType.IndexOf(".") > -1;
-      if (BaseTypeIsQualified || !z_a38.z_a43)
-        Count = z_a282.z_a97(baseType, methodName, false);
-      else if (z_a734.z_a96(baseType))
-        Count = z_a734.z_a97(baseType, methodName, false);
+      if (BaseTypeIsQualified || !GlobalImports.HasImports)
+        Count = Conversion.GetMemberCount(baseType, methodName, false);
+      else if (Members.IsClass(baseType))
+        Count = Members.GetOverloadCount(baseType, methodName, false);
       else
       {
-        foreach (string NameSpace in z_a38.z_a44)
+        foreach (string NameSpace in GlobalImports.AllImports)
         {
           string FullName = NameSpace + "." + baseType;
 
-          if (z_a282.z_a287.z_a96(FullName))
+          if (Conversion.FrameworkData.IsInheritableType(FullName))
           {
-            Count = z_a282.z_a287.z_a97(FullName, methodName, false);
+            Count = Conversion.FrameworkData.GetMemberCount(FullName, methodName, false);
             if (Count > 0)
               break;
           }
-          else if (z_a282.z_a288.z_a96(FullName))
+          else if (Conversion.ReferenceData.IsInheritableType(FullName))
           {
-            Count = z_a282.z_a288.z_a97(FullName, methodName, false);
+            Count = Conversion.ReferenceData.GetMemberCount(FullName, methodName, false);
             if (Count > 0)
               break;
           }
-          else if (z_a734.z_a96(FullName))
+          else if (Members.IsClass(FullName))
           {
-            Count = z_a734.z_a97(FullName, methodName, false);
+            Count = Members.GetOverloadCount(FullName, methodName, false);
             if (Count > 0)
               break;
           }
@@ -527,7 +527,7 @@ internal class TextHelper
       {
         // When code contains z_a555.z_a674, the modifier is added only if the base type has more
         // than one member named methodName. Otherwise one is enough.
-        if (z_a474.z_a527(code, z_a555.z_a674, 0) > -1)
+        if (strings_CS.StringIndex(code, z_a555.z_a674, 0) > -1)
         {
           if (Count > 1)
             Optimized = true;
@@ -539,41 +539,41 @@ internal class TextHelper
           string MethodType;
           switch (blockType)
           {
-            case z_a378.z_a379.SubBlock:
+            case StylizeCode.BlockType.SubBlock:
               MethodType = z_a555.z_a699;
               break;
-            case z_a378.z_a379.FunctionBlock:
+            case StylizeCode.BlockType.FunctionBlock:
               MethodType = z_a555.z_a635;
               break;
-            case z_a378.z_a379.PropertyBlock:
-              MethodType = z_a474.z_a511(z_a555.z_a679);
+            case StylizeCode.BlockType.PropertyBlock:
+              MethodType = strings_CS.z_a511(z_a555.z_a679);
               break;
             default:
               MethodType = "";
               break;
           }
-          z_a474.z_a519(ref code, " " + MethodType + " ", " " + z_a555.z_a671 + " " + MethodType + " ", false);
+          strings_CS.InsertLegal(ref code, " " + MethodType + " ", " " + z_a555.z_a671 + " " + MethodType + " ", false);
         }
       }
       // This path is taken when the base type exists but the modifier was not added through the
       // branch above.
       if (!Optimized)
-        z_a474.z_a520(ref code, "Protected Overrides Sub Dispose",
+        strings_CS.InsertCS(ref code, "Protected Overrides Sub Dispose",
             "Protected Overrides Overloads Sub Dispose", false);
     }
 
     if (!Optimized)
     {
-      if (z_a474.z_a527(code, z_a555.z_a674, 0) > -1)
-        z_a474.z_a520(ref code, "Overrides Function Equals",
+      if (strings_CS.StringIndex(code, z_a555.z_a674, 0) > -1)
+        strings_CS.InsertCS(ref code, "Overrides Function Equals",
             "Overrides Overloads Function Equals", false);
       else
       {
-        z_a474.z_a520(ref code, "Function Equals", "Overloads Function Equals", false);
-        z_a474.z_a520(ref code, "Function GetHashCode", "Overloads Function GetHashCode", false);
-        z_a474.z_a520(ref code, "Function GetType", "Overloads Function GetType", false);
-        z_a474.z_a520(ref code, "Function ReferenceEquals", "Overloads Function ReferenceEquals", false);
-        z_a474.z_a520(ref code, "Function ToString", "Overloads Function ToString", false);
+        strings_CS.InsertCS(ref code, "Function Equals", "Overloads Function Equals", false);
+        strings_CS.InsertCS(ref code, "Function GetHashCode", "Overloads Function GetHashCode", false);
+        strings_CS.InsertCS(ref code, "Function GetType", "Overloads Function GetType", false);
+        strings_CS.InsertCS(ref code, "Function ReferenceEquals", "Overloads Function ReferenceEquals", false);
+        strings_CS.InsertCS(ref code, "Function ToString", "Overloads Function ToString", false);
       }
     }
   }
@@ -581,17 +581,17 @@ internal class TextHelper
   internal static string SubtractOne(string expression)
   {
     expression = expression.Trim();
-    if (z_a474.z_a504(expression))
-      return (z_a474.z_a482(expression) - 1).ToString();
+    if (strings_CS.z_a504(expression))
+      return (strings_CS.z_a482(expression) - 1).ToString();
     else
     {
       // Trailing "+ 1 - 1" and "- 1 - 1" are folded. Example: "n + 1" gives "n", "n - 1" gives "n
       // - 2", and "5" gives "4".
       expression += " - 1";
-      z_a474.z_a520(ref expression, "+ 1 - 1", "", false);
-      z_a474.z_a520(ref expression, "+1 - 1", "", false);
-      z_a474.z_a520(ref expression, "- 1 - 1", "- 2", false);
-      z_a474.z_a520(ref expression, "-1 - 1", "-2", false);
+      strings_CS.InsertCS(ref expression, "+ 1 - 1", "", false);
+      strings_CS.InsertCS(ref expression, "+1 - 1", "", false);
+      strings_CS.InsertCS(ref expression, "- 1 - 1", "- 2", false);
+      strings_CS.InsertCS(ref expression, "-1 - 1", "-2", false);
       return expression.TrimEnd();
     }
   }
@@ -599,17 +599,17 @@ internal class TextHelper
   internal static string AddOne(string expression)
   {
     expression = expression.Trim();
-    if (z_a474.z_a504(expression))
-      return (z_a474.z_a482(expression) + 1).ToString();
+    if (strings_CS.z_a504(expression))
+      return (strings_CS.z_a482(expression) + 1).ToString();
     else
     {
       // This mirrors SubtractOne. Example: "n - 1" gives "n", "n + 1" gives "n + 2", and "5" gives
       // "6".
       expression += " + 1";
-      z_a474.z_a520(ref expression, "- 1 + 1", "", false);
-      z_a474.z_a520(ref expression, "-1 + 1", "", false);
-      z_a474.z_a520(ref expression, "+ 1 + 1", "+ 2", false);
-      z_a474.z_a520(ref expression, "+1 + 1", "+2", false);
+      strings_CS.InsertCS(ref expression, "- 1 + 1", "", false);
+      strings_CS.InsertCS(ref expression, "-1 + 1", "", false);
+      strings_CS.InsertCS(ref expression, "+ 1 + 1", "+ 2", false);
+      strings_CS.InsertCS(ref expression, "+1 + 1", "+2", false);
       return expression.TrimEnd();
     }
   }
@@ -617,16 +617,16 @@ internal class TextHelper
   internal static void ConvertArrayCreations(ref string line)
   {
     int Index = -1;
-    while ((Index = z_a474.z_a527(line, z_a555.z_a658 + " ", Index + 1)) > -1)
+    while ((Index = strings_CS.StringIndex(line, z_a555.z_a658 + " ", Index + 1)) > -1)
     {
       string Part = line.Substring(Index + z_a555.z_a658.Length + 1);
-      string TypeName = z_a474.z_a549(Part);
-      bool NextCharacterBelongsToMember = z_a474.z_a546(line, Index - 1) == '=';
+      string TypeName = strings_CS.z_a549(Part);
+      bool NextCharacterBelongsToMember = strings_CS.RevLastChar(line, Index - 1) == '=';
       int TypeEndIndex;
       if (Part.Replace(" ", "").StartsWith(TypeName + "(Of"))
       {
         int OfIndex = Part.IndexOf("(Of ");
-        int ParenthesesEndIndex = z_a474.z_a532(Part, OfIndex, z_a474.z_a475.Round);
+        int ParenthesesEndIndex = strings_CS.parenthesisClosing(Part, OfIndex, strings_CS.inputType.Round);
         if (ParenthesesEndIndex > -1)
           TypeEndIndex = ParenthesesEndIndex + 1;
         else
@@ -640,7 +640,7 @@ internal class TextHelper
         bool ReAddedAn = false;
 
         int TypeIndexIndex = line.IndexOf("[", Index);
-        string TypeIndexes = z_a474.z_a552(line, TypeIndexIndex, z_a474.z_a475.Square);
+        string TypeIndexes = strings_CS.InputArea(line, TypeIndexIndex, strings_CS.inputType.Square);
         string NewTypeIndexes = "";
         if (TypeIndexes.Trim().Length == 0)
         {
@@ -649,7 +649,7 @@ internal class TextHelper
         }
         else
         {
-          int TypeIndexIndexEnd = z_a900.z_a903(line, TypeIndexIndex);
+          int TypeIndexIndexEnd = CodeBlockHelper.FindClosingSquareBracket(line, TypeIndexIndex);
 
           // A VB array creation with bounds needs an initializer, so an empty "{}" is added
           // whenever none follows the bounds.
@@ -659,7 +659,7 @@ internal class TextHelper
             if (NextCharacterBelongsToMember)
               AddedAn = true;
           }
-          else if (z_a474.z_a545(line, TypeIndexIndexEnd + 1) == '{')
+          else if (strings_CS.MonmediateChar(line, TypeIndexIndexEnd + 1) == '{')
           {
             if (NextCharacterBelongsToMember)
               ReAddedAn = true;
@@ -667,17 +667,17 @@ internal class TextHelper
           else
             line = line.Insert(TypeIndexIndexEnd + 1, "{}");
 
-          string[] Ranks = z_a474.z_a524(TypeIndexes, ',');
+          string[] Ranks = strings_CS.split(TypeIndexes, ',');
           for (int Count = 0; Count < Ranks.Length; Count++)
           {
             string Rank = Ranks[Count].Trim();
             string NewRank;
-            if (z_a474.z_a504(Rank))
+            if (strings_CS.z_a504(Rank))
             {
               // C# gives array lengths and VB gives upper bounds, so each numeric size is lowered
               // by one. Example: [5] becomes 4, [1] becomes 0, [0] becomes empty, and [3, n]
               // becomes "2, n - 1".
-              double RankNumber = z_a474.z_a484(Rank) - 1;
+              double RankNumber = strings_CS.z_a484(Rank) - 1;
               if (RankNumber == -1)
                 NewRank = "";
               else
@@ -692,25 +692,25 @@ internal class TextHelper
             else
               NewTypeIndexes += ", " + NewRank;
           }
-          z_a474.z_a518(ref line, TypeIndexIndex + 1, TypeIndexes.Length, NewTypeIndexes);
+          strings_CS.InsertCS(ref line, TypeIndexIndex + 1, TypeIndexes.Length, NewTypeIndexes);
         }
 
         if (AddedAn || ReAddedAn)
         {
           if (z_a218.z_a247)
           {
-            string FirstWord = z_a474.z_a549(line);
-            if (FirstWord == z_a555.z_a594 || FirstWord == z_a555.z_a693 || z_a282.z_a318(line))
+            string FirstWord = strings_CS.z_a549(line);
+            if (FirstWord == z_a555.z_a594 || FirstWord == z_a555.z_a693 || Conversion.IsUnsafeCode(line))
             {
               int EqualsIndex = line.LastIndexOf("=", Index);
-              if (z_a474.z_a527(line.Substring(0, EqualsIndex), z_a555.z_a574 + " " + TypeName, 0) > -1)
+              if (strings_CS.StringIndex(line.Substring(0, EqualsIndex), z_a555.z_a574 + " " + TypeName, 0) > -1)
               {
                 if (ReAddedAn)
                 {
                   int LastRightCurly = line.LastIndexOf("}");
                   if (LastRightCurly > -1)
                   {
-                    int FirstLeftCurly = z_a474.z_a533(line, LastRightCurly, z_a474.z_a475.Curly);
+                    int FirstLeftCurly = strings_CS.RevparenthesisClosing(line, LastRightCurly, strings_CS.inputType.Curly);
                     if (FirstLeftCurly > -1)
                     {
                       string FirstRemoveString = line.Substring(FirstLeftCurly, 1 + LastRightCurly - FirstLeftCurly);
@@ -726,17 +726,17 @@ internal class TextHelper
                   if (FirstLeftSquare > -1 && FirstLeftSquare < Index)
                   {
                     line = line.Substring(0, EqualsIndex).TrimEnd();
-                    int SquaresEndIndex = z_a474.z_a532(line, FirstLeftSquare, z_a474.z_a475.Square);
+                    int SquaresEndIndex = strings_CS.parenthesisClosing(line, FirstLeftSquare, strings_CS.inputType.Square);
                     if (NewTypeIndexes.Length == 0)
                       NewTypeIndexes = "-1";
-                    else if (!z_a474.z_a514(NewTypeIndexes, ", "))
+                    else if (!strings_CS.z_a514(NewTypeIndexes, ", "))
                     {
                       // A "-1" goes before each comma and one at the end. Example: "," becomes
                       // "-1,-1".
                       NewTypeIndexes = NewTypeIndexes.Replace(",", "-1,");
                       NewTypeIndexes += "-1";
                     }
-                    z_a474.z_a518(ref line, FirstLeftSquare + 1, SquaresEndIndex - FirstLeftSquare - 1, NewTypeIndexes);
+                    strings_CS.InsertCS(ref line, FirstLeftSquare + 1, SquaresEndIndex - FirstLeftSquare - 1, NewTypeIndexes);
                   }
                 }
               }
@@ -751,13 +751,13 @@ internal class TextHelper
   {
     if (leftParenthesisIndex == -1)
       return -1;
-    int ArgsEndIndex = z_a474.z_a532(line, leftParenthesisIndex, z_a474.z_a475.Round);
+    int ArgsEndIndex = strings_CS.parenthesisClosing(line, leftParenthesisIndex, strings_CS.inputType.Round);
     bool LoopAgain = true;
     // This follows chained argument lists. Example: "f(a)(b)" with the "(" at 1 gives 3, then 6.
     while (LoopAgain)
       if (line.Length > ArgsEndIndex + 1)
         if (line.Substring(ArgsEndIndex + 1, 1) == "(")
-          ArgsEndIndex = z_a474.z_a532(line, ArgsEndIndex + 1, z_a474.z_a475.Round);
+          ArgsEndIndex = strings_CS.parenthesisClosing(line, ArgsEndIndex + 1, strings_CS.inputType.Round);
         else
           LoopAgain = false;
       else
@@ -773,7 +773,7 @@ internal class TextHelper
   {
     if (declaration.EndsWith("]"))
     {
-      int Index = z_a900.z_a905(declaration, declaration.Length - 1);
+      int Index = CodeBlockHelper.FindOpeningSquareBracket(declaration, declaration.Length - 1);
       brackets = declaration.Substring(Index);
       name = declaration.Substring(0, Index).Trim();
       return true;
@@ -788,11 +788,11 @@ internal class TextHelper
 
   internal static void InsertAddressOf(ref string line, string methodName)
   {
-    if (z_a734.z_a807(methodName))
+    if (Members.IsDelegateVariable(methodName))
       return;
 
-    z_a474.z_a520(ref line, "=" + methodName, "= " + methodName, false);
-    z_a474.z_a520(ref line, "=" + z_a555.z_a653 + "." + methodName, "= " + z_a555.z_a653 + "." + methodName, false);
+    strings_CS.InsertCS(ref line, "=" + methodName, "= " + methodName, false);
+    strings_CS.InsertCS(ref line, "=" + z_a555.z_a653 + "." + methodName, "= " + z_a555.z_a653 + "." + methodName, false);
     // A method name alone after "=" gets the prefix. Otherwise only occurrences used as call
     // arguments are considered.
     if (line.EndsWith("= " + methodName) || line.EndsWith("= " + z_a555.z_a653 + "." + methodName))
@@ -804,30 +804,30 @@ internal class TextHelper
     {
       int LineIndex = -1;
       int Index1;
-      while ((LineIndex = z_a474.z_a526(line, methodName, LineIndex + 1, false, true)) > -1)
+      while ((LineIndex = strings_CS.InStr(line, methodName, LineIndex + 1, false, true)) > -1)
       {
         Index1 = LineIndex;
-        if (z_a474.z_a503(line, LineIndex))
+        if (strings_CS.z_a503(line, LineIndex))
         {
-          if (!(z_a474.z_a551(line.Substring(0, LineIndex - 1)) == z_a555.z_a653))
+          if (!(strings_CS.z_a551(line.Substring(0, LineIndex - 1)) == z_a555.z_a653))
             continue;
           else
             Index1 = LineIndex - z_a555.z_a653.Length - 1;
         }
-        char Right = z_a474.z_a545(line, LineIndex + methodName.Length);
+        char Right = strings_CS.MonmediateChar(line, LineIndex + methodName.Length);
         if (Right == ',' || Right == ')')
         {
           if (Index1 - 1 > 0)
           {
-            char Left = z_a474.z_a546(line, Index1 - 1);
+            char Left = strings_CS.RevLastChar(line, Index1 - 1);
             if (Left == ',' || Left == '(')
-              if (z_a474.z_a541(line, LineIndex, z_a474.z_a475.Round) && !line.Substring(0, Index1).TrimEnd().EndsWith(z_a555.z_a569))
+              if (strings_CS.isInput(line, LineIndex, strings_CS.inputType.Round) && !line.Substring(0, Index1).TrimEnd().EndsWith(z_a555.z_a569))
               {
-                int SomeRelatedMethodIndex = z_a474.z_a534(line, LineIndex, z_a474.z_a475.Round);
+                int SomeRelatedMethodIndex = strings_CS.RevOpeningPosition(line, LineIndex, strings_CS.inputType.Round);
                 if (SomeRelatedMethodIndex > -1)
                 {
-                  string SomeRelatedMethod = z_a474.z_a551(line.Substring(0, SomeRelatedMethodIndex));
-                  if (!z_a282.z_a331(SomeRelatedMethod) || SomeRelatedMethod == z_a555.z_a588)
+                  string SomeRelatedMethod = strings_CS.z_a551(line.Substring(0, SomeRelatedMethodIndex));
+                  if (!Conversion.IsCasedVBKeyword(SomeRelatedMethod) || SomeRelatedMethod == z_a555.z_a588)
                   {
                     line = line.Insert(Index1, z_a555.z_a569 + " ");
                     // The search moves past the inserted prefix so the same name is not prefixed
@@ -846,12 +846,12 @@ internal class TextHelper
   {
     bool HandleAny = false;
     int Index = -1;
-    while ((Index = z_a474.z_a527(line, z_a555.z_a658, Index + 1)) > -1)
+    while ((Index = strings_CS.StringIndex(line, z_a555.z_a658, Index + 1)) > -1)
     {
-      int LeftParenthesesIndex = z_a474.z_a526(line, "(", Index);
+      int LeftParenthesesIndex = strings_CS.InStr(line, "(", Index);
       if (LeftParenthesesIndex == -1)
         return;
-      string Type = z_a474.z_a549(line.Substring(Index + z_a555.z_a658.Length));
+      string Type = strings_CS.z_a549(line.Substring(Index + z_a555.z_a658.Length));
       // This is where "(" would be if it came right after the keyword, one space and the type
       // name. The check below also allows one extra space.
       int RightParenthesesIndex = Index + z_a555.z_a658.Length + 1 + Type.Length;
@@ -859,28 +859,28 @@ internal class TextHelper
       {
         if (line.Substring(LeftParenthesesIndex).StartsWith("(Of "))
         {
-          int NewRightParenthesesIndex = z_a474.z_a532(line, LeftParenthesesIndex, z_a474.z_a475.Round);
-          LeftParenthesesIndex = z_a474.z_a526(line, "(", NewRightParenthesesIndex);
+          int NewRightParenthesesIndex = strings_CS.parenthesisClosing(line, LeftParenthesesIndex, strings_CS.inputType.Round);
+          LeftParenthesesIndex = strings_CS.InStr(line, "(", NewRightParenthesesIndex);
           if (LeftParenthesesIndex == -1)
             return;
         }
-        string QualifiedType = z_a474.z_a550(Type);
-        if (z_a282.z_a346(QualifiedType))
+        string QualifiedType = strings_CS.z_a550(Type);
+        if (Conversion.IsEventHandler(QualifiedType))
         {
-          string CreationArgs = z_a474.z_a552(line, LeftParenthesesIndex, z_a474.z_a475.Round);
+          string CreationArgs = strings_CS.InputArea(line, LeftParenthesesIndex, strings_CS.inputType.Round);
           if (CreationArgs.Trim().Length > 0)
           {
-            string[] Args = z_a474.z_a524(CreationArgs, ',');
+            string[] Args = strings_CS.split(CreationArgs, ',');
             // A single argument that is itself a creation expression wrapping one argument list is
             // unwrapped, so only the inner arguments remain.
-            if (Args.Length == 1 && z_a474.z_a487(Args[0].TrimStart(), z_a555.z_a658 + " ") && Args[0].TrimEnd().EndsWith(")"))
+            if (Args.Length == 1 && strings_CS.StartsWith(Args[0].TrimStart(), z_a555.z_a658 + " ") && Args[0].TrimEnd().EndsWith(")"))
             {
               int LeftParenthesesIndex1 = Args[0].IndexOf("(");
-              if (z_a474.z_a532(Args[0], LeftParenthesesIndex1, z_a474.z_a475.Round) == Args[0].TrimEnd().Length - 1)
+              if (strings_CS.parenthesisClosing(Args[0], LeftParenthesesIndex1, strings_CS.inputType.Round) == Args[0].TrimEnd().Length - 1)
               {
                 Args[0] = Args[0].Substring(LeftParenthesesIndex1 + 1).TrimEnd(')', ' ');
-                int RightParenthesesIndex1 = z_a474.z_a532(line, LeftParenthesesIndex, z_a474.z_a475.Round);
-                z_a474.z_a518(ref line, LeftParenthesesIndex + 1, RightParenthesesIndex1 - LeftParenthesesIndex - 1, Args[0]);
+                int RightParenthesesIndex1 = strings_CS.parenthesisClosing(line, LeftParenthesesIndex, strings_CS.inputType.Round);
+                strings_CS.InsertCS(ref line, LeftParenthesesIndex + 1, RightParenthesesIndex1 - LeftParenthesesIndex - 1, Args[0]);
               }
             }
             // A single plain argument, or a second plain argument after a first, is treated as the
@@ -894,7 +894,7 @@ internal class TextHelper
             {
               string NewArgs = Args[0].Trim() + ", " + z_a555.z_a569 + " " +
                   Args[1].Trim();
-              z_a474.z_a518(ref line, LeftParenthesesIndex + 1, CreationArgs.Length, NewArgs);
+              strings_CS.InsertCS(ref line, LeftParenthesesIndex + 1, CreationArgs.Length, NewArgs);
               HandleAny = true;
             }
           }
@@ -905,10 +905,10 @@ internal class TextHelper
     if (HandleAny)
     {
       int AddressOfIndex = -1;
-      while ((AddressOfIndex = z_a474.z_a526(line, "((AddressOf", AddressOfIndex + 1)) > -1)
+      while ((AddressOfIndex = strings_CS.InStr(line, "((AddressOf", AddressOfIndex + 1)) > -1)
       {
         int AddressOfRightParenthesisIndex =
-            z_a474.z_a532(line, AddressOfIndex, z_a474.z_a475.Round);
+            strings_CS.parenthesisClosing(line, AddressOfIndex, strings_CS.inputType.Round);
         if (line.Substring(AddressOfRightParenthesisIndex - 1, 2) == "))")
         {
           // The closing parenthesis is removed before the opening one so AddressOfIndex still
@@ -934,10 +934,10 @@ internal class TextHelper
     declaration = declaration.Trim();
 
     bool HasConst;
-    if (z_a474.z_a527(declaration, z_a555.z_a583, 0, false, true) > -1)
+    if (strings_CS.StringIndex(declaration, z_a555.z_a583, 0, false, true) > -1)
     {
       HasConst = true;
-      z_a474.z_a519(ref declaration, z_a555.z_a583, z_a474.z_a511(z_a555.z_a583), false);
+      strings_CS.InsertLegal(ref declaration, z_a555.z_a583, strings_CS.z_a511(z_a555.z_a583), false);
     }
     else
       HasConst = false;
@@ -947,12 +947,12 @@ internal class TextHelper
     if (allowModifiers)
     {
       int SpaceIndex;
-      while ((SpaceIndex = z_a474.z_a526(declaration, " ", 0)) > -1)
+      while ((SpaceIndex = strings_CS.InStr(declaration, " ", 0)) > -1)
       {
         string Keyword = declaration.Substring(0, SpaceIndex);
         if (Keyword == z_a555.z_a717 || Keyword == z_a555.z_a715 ||
             Keyword == z_a555.z_a633 || Keyword == z_a555.z_a716 || Keyword == z_a555.z_a718 ||
-            Keyword == z_a474.z_a511(z_a555.z_a583) || Keyword == z_a555.z_a693 || Keyword == z_a555.z_a692 || Keyword == z_a555.z_a594)
+            Keyword == strings_CS.z_a511(z_a555.z_a583) || Keyword == z_a555.z_a693 || Keyword == z_a555.z_a692 || Keyword == z_a555.z_a594)
         {
           if (modifiers.Length == 0)
             modifiers = Keyword;
@@ -962,8 +962,8 @@ internal class TextHelper
         }
         else if (HasNoVBEquivalent(Keyword))
         {
-          z_a362.z_a375(z_a362.z_a366.ToDo, "There is no VB.NET equivalent to '" + Keyword + "':");
-          z_a362.z_a377();
+          comment_tag.AddErrorComment(comment_tag.Type.ToDo, "There is no VB.NET equivalent to '" + Keyword + "':");
+          comment_tag.AddFirstComment();
           declaration = declaration.Substring(Keyword.Length + 1);
         }
         else
@@ -973,10 +973,10 @@ internal class TextHelper
     else
     {
       int SpaceIndex;
-      while ((SpaceIndex = z_a474.z_a526(declaration, " ", 0)) > -1)
+      while ((SpaceIndex = strings_CS.InStr(declaration, " ", 0)) > -1)
       {
         string Keyword = declaration.Substring(0, SpaceIndex);
-        if (Keyword == z_a474.z_a511(z_a555.z_a583))
+        if (Keyword == strings_CS.z_a511(z_a555.z_a583))
         {
           if (modifiers.Length == 0)
             modifiers = Keyword;
@@ -986,8 +986,8 @@ internal class TextHelper
         }
         else if (HasNoVBEquivalent(Keyword))
         {
-          z_a362.z_a375(z_a362.z_a366.ToDo, "There is no VB.NET equivalent to '" + Keyword + "':");
-          z_a362.z_a377();
+          comment_tag.AddErrorComment(comment_tag.Type.ToDo, "There is no VB.NET equivalent to '" + Keyword + "':");
+          comment_tag.AddFirstComment();
           declaration = declaration.Substring(Keyword.Length + 1);
         }
         else
@@ -995,7 +995,7 @@ internal class TextHelper
       }
     }
 
-    string Type = z_a474.z_a549(declaration);
+    string Type = strings_CS.z_a549(declaration);
     // The declaration is rejected when there is no type word, when the type is not followed by a
     // space or "[", or when any variable has no name.
     if (Type.Length == 0)
@@ -1004,17 +1004,17 @@ internal class TextHelper
 
     if (Remainder.Replace(" ", "").StartsWith("(Of"))
     {
-      int ParenthesesStartIndex = z_a474.z_a526(Remainder, "(" + z_a555.z_a666 + " ", 0);
+      int ParenthesesStartIndex = strings_CS.InStr(Remainder, "(" + z_a555.z_a666 + " ", 0);
       if (ParenthesesStartIndex > -1)
       {
-        int ParenthesesEndIndex = z_a474.z_a532(Remainder, ParenthesesStartIndex, z_a474.z_a475.Round);
-        typeArguments = "(" + z_a474.z_a552(Remainder, ParenthesesStartIndex, z_a474.z_a475.Round) + ")";
+        int ParenthesesEndIndex = strings_CS.parenthesisClosing(Remainder, ParenthesesStartIndex, strings_CS.inputType.Round);
+        typeArguments = "(" + strings_CS.InputArea(Remainder, ParenthesesStartIndex, strings_CS.inputType.Round) + ")";
         isGeneric = true;
         // For a type nested inside a generic, such as "A(Of T).B", ".B" is moved into
         // typeArguments and only "A" remains as the type.
         if (Remainder.Length > ParenthesesEndIndex + 1 && Remainder[ParenthesesEndIndex + 1] == '.')
         {
-          string NameOfType = z_a474.z_a549(Remainder.Substring(ParenthesesEndIndex + 2));
+          string NameOfType = strings_CS.z_a549(Remainder.Substring(ParenthesesEndIndex + 2));
           typeArguments += "." + NameOfType;
           Remainder = Remainder.Remove(ParenthesesEndIndex + 1, NameOfType.Length + 1);
         }
@@ -1027,7 +1027,7 @@ internal class TextHelper
     if (Remainder.TrimStart().StartsWith("["))
     {
       int IndexRangeStartIndex = Remainder.IndexOf("[");
-      int IndexRangeEndIndex = z_a900.z_a903(Remainder, IndexRangeStartIndex);
+      int IndexRangeEndIndex = CodeBlockHelper.FindClosingSquareBracket(Remainder, IndexRangeStartIndex);
       if (IndexRangeEndIndex > -1)
       {
         arrayBrackets = Remainder.Substring(IndexRangeStartIndex, 1 + IndexRangeEndIndex - IndexRangeStartIndex);
@@ -1037,28 +1037,28 @@ internal class TextHelper
     else if (!Remainder.StartsWith(" "))
       return false;
 
-    type = z_a282.z_a355(Type);
+    type = Conversion.GetVBTypeName(Type);
 
     bool ConstantChanged = false;
     // Constants cannot be of unsigned type here, so the unsigned types are narrowed to their
     // signed size. Casts in the initializer are changed to match below.
-    if (HasConst && !z_a282.z_a343)
+    if (HasConst && !Conversion.SupportsUnsignedTypes)
     {
       if (type == "System.UInt16")
       {
-        z_a362.z_a375(z_a362.z_a366.Note, "Constants in VB.NET must be of instrinsic or enumerated type, so the following constant was changed to Short:");
+        comment_tag.AddErrorComment(comment_tag.Type.Note, "Constants in VB.NET must be of instrinsic or enumerated type, so the following constant was changed to Short:");
         ConstantChanged = true;
         type = "Short";
       }
       else if (type == "System.UInt32")
       {
-        z_a362.z_a375(z_a362.z_a366.Note, "Constants in VB.NET must be of instrinsic or enumerated type, so the following constant was changed to Integer:");
+        comment_tag.AddErrorComment(comment_tag.Type.Note, "Constants in VB.NET must be of instrinsic or enumerated type, so the following constant was changed to Integer:");
         ConstantChanged = true;
         type = "Integer";
       }
       else if (type == "System.UInt64")
       {
-        z_a362.z_a375(z_a362.z_a366.Note, "Constants in VB.NET must be of instrinsic or enumerated type, so the following constant was changed to Long:");
+        comment_tag.AddErrorComment(comment_tag.Type.Note, "Constants in VB.NET must be of instrinsic or enumerated type, so the following constant was changed to Long:");
         ConstantChanged = true;
         type = "Long";
       }
@@ -1069,11 +1069,11 @@ internal class TextHelper
     if (type == z_a555.z_a711)
       Variables = new string[] { Remainder };
     else
-      Variables = z_a474.z_a524(Remainder, ',');
+      Variables = strings_CS.split(Remainder, ',');
     for (int Count = 0; Count < Variables.Length; Count++)
     {
       string Variable = Variables[Count].Trim();
-      string Name = z_a474.z_a548(Variable);
+      string Name = strings_CS.z_a548(Variable);
       if (Name.Length == 0)
         return false;
       // names and initializers stay parallel, with "" for a variable that has no initializer.
@@ -1085,19 +1085,19 @@ internal class TextHelper
 
         if (ConstantChanged)
         {
-          z_a474.z_a520(ref ToyRemainder, "(ushort)", "(short)", false);
-          z_a474.z_a520(ref ToyRemainder, "(System.UInt16)", "(short)", false);
-          z_a474.z_a520(ref ToyRemainder, "(uint)", "(int)", false);
-          z_a474.z_a520(ref ToyRemainder, "(System.UInt32)", "(int)", false);
-          z_a474.z_a520(ref ToyRemainder, "(ulong)", "(long)", false);
-          z_a474.z_a520(ref ToyRemainder, "(System.UInt64)", "(long)", false);
+          strings_CS.InsertCS(ref ToyRemainder, "(ushort)", "(short)", false);
+          strings_CS.InsertCS(ref ToyRemainder, "(System.UInt16)", "(short)", false);
+          strings_CS.InsertCS(ref ToyRemainder, "(uint)", "(int)", false);
+          strings_CS.InsertCS(ref ToyRemainder, "(System.UInt32)", "(int)", false);
+          strings_CS.InsertCS(ref ToyRemainder, "(ulong)", "(long)", false);
+          strings_CS.InsertCS(ref ToyRemainder, "(System.UInt64)", "(long)", false);
         }
         else if (type == "UShort" || type == "System.UInt16" || type == "UInt16" ||
             type == "UInteger" || type == "System.UInt32" || type == "UInt32" ||
             type == "ULong" || type == "System.UInt64" || type == "UInt64")
         {
           string NewCode = Name + ToyRemainder;
-          z_a734.z_a853(ref NewCode, Name, type, z_a734.z_a736.Local);
+          Members.ConvertUnsignedAssignments(ref NewCode, Name, type, Members.VariableScope.Local);
           ToyRemainder = NewCode.Substring(Name.Length);
         }
 
@@ -1120,12 +1120,12 @@ internal class TextHelper
       // As a type name, every listed short name is qualified. In other text, only the forms
       // followed by "." or after "As " or "Is " are. These short names are VB keywords.
       if (isTypeName)
-        z_a474.z_a519(ref text, Replacement.ShortName, Replacement.FullName, true, false, true);
+        strings_CS.InsertLegal(ref text, Replacement.ShortName, Replacement.FullName, true, false, true);
       else
       {
-        z_a474.z_a519(ref text, Replacement.ShortName + ".", Replacement.FullName + ".", true, false, true);
-        z_a474.z_a519(ref text, "As " + Replacement.ShortName, "As " + Replacement.FullName, true, false, true);
-        z_a474.z_a519(ref text, "Is " + Replacement.ShortName, "Is " + Replacement.FullName, true, false, true);
+        strings_CS.InsertLegal(ref text, Replacement.ShortName + ".", Replacement.FullName + ".", true, false, true);
+        strings_CS.InsertLegal(ref text, "As " + Replacement.ShortName, "As " + Replacement.FullName, true, false, true);
+        strings_CS.InsertLegal(ref text, "Is " + Replacement.ShortName, "Is " + Replacement.FullName, true, false, true);
       }
     }
   }
@@ -1134,8 +1134,8 @@ internal class TextHelper
   {
     // Only "&H" literals with at least one digit are checked, so "&H" alone and non-hex text both
     // return false.
-    if (z_a474.z_a487(literal, "&H", true, false) && literal.Length > 2)
-      if (z_a474.z_a514(literal.Substring(2), "0123456789abcdefABCDEF"))
+    if (strings_CS.StartsWith(literal, "&H", true, false) && literal.Length > 2)
+      if (strings_CS.z_a514(literal.Substring(2), "0123456789abcdefABCDEF"))
         return false;
       else
         return true;
@@ -1145,36 +1145,36 @@ internal class TextHelper
 
   internal static void RemoveCheckedKeywords(ref string line)
   {
-    if (z_a474.z_a527(line, "checked(", 0, false, true) > -1)
+    if (strings_CS.StringIndex(line, "checked(", 0, false, true) > -1)
     {
-      z_a362.z_a375(z_a362.z_a366.ToDo, "There is no VB.NET equivalent to 'checked':");
-      z_a362.z_a377();
+      comment_tag.AddErrorComment(comment_tag.Type.ToDo, "There is no VB.NET equivalent to 'checked':");
+      comment_tag.AddFirstComment();
       // The parentheses are kept so the grouping of the expression does not change.
-      z_a474.z_a519(ref line, "checked(", "(", true, false, true);
+      strings_CS.InsertLegal(ref line, "checked(", "(", true, false, true);
     }
-    if (z_a474.z_a527(line, "unchecked(", 0, false, true) > -1)
+    if (strings_CS.StringIndex(line, "unchecked(", 0, false, true) > -1)
     {
-      z_a362.z_a375(z_a362.z_a366.ToDo, "There is no VB.NET equivalent to 'unchecked':");
-      z_a362.z_a377();
-      z_a474.z_a519(ref line, "unchecked(", "(", true, false, true);
+      comment_tag.AddErrorComment(comment_tag.Type.ToDo, "There is no VB.NET equivalent to 'unchecked':");
+      comment_tag.AddFirstComment();
+      strings_CS.InsertLegal(ref line, "unchecked(", "(", true, false, true);
     }
   }
 
   internal static void AddSpacesAroundAssignment(ref string line, string name)
   {
-    z_a474.z_a520(ref line, name + "=", name + " = ", true);
+    strings_CS.InsertCS(ref line, name + "=", name + " = ", true);
     // This fixes the double space left when the source was "name= x": "name =  x" becomes "name =
     // x".
-    z_a474.z_a520(ref line, name + " =  ", name + " = ", true);
+    strings_CS.InsertCS(ref line, name + " =  ", name + " = ", true);
   }
 
   internal static void RemoveSpacesAroundAssignment(ref string line, string name)
   {
     // The fully spaced form is handled first so the one-sided forms below do not leave a stray
     // space.
-    z_a474.z_a520(ref line, name + " = ", name + "=", true);
-    z_a474.z_a520(ref line, name + " =", name + "=", true);
-    z_a474.z_a520(ref line, name + "= ", name + "=", true);
+    strings_CS.InsertCS(ref line, name + " = ", name + "=", true);
+    strings_CS.InsertCS(ref line, name + " =", name + "=", true);
+    strings_CS.InsertCS(ref line, name + "= ", name + "=", true);
   }
 
   internal static string GetLastExpression(string text)
@@ -1185,16 +1185,16 @@ internal class TextHelper
     // spaces.
     if (text[text.Length - 1] == ']')
     {
-      int Index = z_a900.z_a905(text, text.Length - 1);
+      int Index = CodeBlockHelper.FindOpeningSquareBracket(text, text.Length - 1);
       string Space1 = "";
       if (text[Index - 1] == ' ')
         Space1 = " ";
-      string FirstPart = z_a474.z_a551(text.Substring(0, Index));
+      string FirstPart = strings_CS.z_a551(text.Substring(0, Index));
       string SecondPart = text.Substring(Index);
       return FirstPart + Space1 + SecondPart;
     }
     else
-      return z_a474.z_a551(text);
+      return strings_CS.z_a551(text);
   }
 
   internal static void ParseEventSubscription(string line, out string eventName, out string handler, out bool isLambda)
@@ -1202,16 +1202,16 @@ internal class TextHelper
     eventName = "";
     handler = "";
     isLambda = false;
-    int PlusEqualsIndex = z_a474.z_a526(line, "+= " + z_a555.z_a658, 0);
+    int PlusEqualsIndex = strings_CS.InStr(line, "+= " + z_a555.z_a658, 0);
     if (PlusEqualsIndex == -1)
-      PlusEqualsIndex = z_a474.z_a526(line, "+=" + z_a555.z_a658, 0);
+      PlusEqualsIndex = strings_CS.InStr(line, "+=" + z_a555.z_a658, 0);
     if (PlusEqualsIndex > -1)
     {
       // The event name loses the z_a555.z_a653 and z_a555.z_a656 qualifiers so it matches the bare
       // member name.
       eventName = line.Substring(0, PlusEqualsIndex).Trim();
-      z_a474.z_a519(ref eventName, z_a555.z_a653 + ".", "", false);
-      z_a474.z_a519(ref eventName, z_a555.z_a656 + ".", "", false);
+      strings_CS.InsertLegal(ref eventName, z_a555.z_a653 + ".", "", false);
+      strings_CS.InsertLegal(ref eventName, z_a555.z_a656 + ".", "", false);
       int ParenthesesStartIndex = line.IndexOf("(", PlusEqualsIndex + 1);
       if (ParenthesesStartIndex > -1)
       {
@@ -1219,35 +1219,35 @@ internal class TextHelper
         // constructor's own argument list.
         if (line.Substring(ParenthesesStartIndex).StartsWith("(Of "))
         {
-          int ParenthesesEndIndex = z_a474.z_a532(line, ParenthesesStartIndex, z_a474.z_a475.Round);
+          int ParenthesesEndIndex = strings_CS.parenthesisClosing(line, ParenthesesStartIndex, strings_CS.inputType.Round);
           if (ParenthesesEndIndex > -1)
             ParenthesesStartIndex = line.IndexOf("(", ParenthesesEndIndex + 1);
         }
         if (ParenthesesStartIndex > -1)
         {
-          handler = z_a474.z_a552(line, ParenthesesStartIndex, z_a474.z_a475.Round).Trim();
-          z_a474.z_a519(ref handler, z_a555.z_a653 + ".", "", false);
+          handler = strings_CS.InputArea(line, ParenthesesStartIndex, strings_CS.inputType.Round).Trim();
+          strings_CS.InsertLegal(ref handler, z_a555.z_a653 + ".", "", false);
           return;
         }
       }
     }
     else
     {
-      PlusEqualsIndex = z_a474.z_a526(line, "+=", 0);
+      PlusEqualsIndex = strings_CS.InStr(line, "+=", 0);
       if (PlusEqualsIndex > -1 && PlusEqualsIndex + 2 < line.Length)
       {
         string Remainder = line.Substring(PlusEqualsIndex + 2).Trim();
         // Without a creation expression, the handler is read either as a prefixed anonymous method
         // name, as a lambda when the text starts with z_a555.z_a635, or as a single word accepted
-        // by z_a734.z_a812.
+        // by Members.IsEventHandler.
         if (Remainder.StartsWith(z_a555.z_a569 + " AnonymousMethod"))
         {
           eventName = line.Substring(0, PlusEqualsIndex).Trim();
-          handler = z_a474.z_a549(Remainder.Substring(
+          handler = strings_CS.z_a549(Remainder.Substring(
               z_a555.z_a569.Length));
-          z_a474.z_a519(ref handler, z_a555.z_a653 + ".", "", false);
+          strings_CS.InsertLegal(ref handler, z_a555.z_a653 + ".", "", false);
         }
-        else if (z_a474.z_a487(Remainder, z_a555.z_a635))
+        else if (strings_CS.StartsWith(Remainder, z_a555.z_a635))
         {
           isLambda = true;
           eventName = line.Substring(0, PlusEqualsIndex).Trim();
@@ -1255,12 +1255,12 @@ internal class TextHelper
         }
         else
         {
-          string Type = z_a474.z_a549(Remainder);
-          if (z_a734.z_a812(Type))
+          string Type = strings_CS.z_a549(Remainder);
+          if (Members.IsEventHandler(Type))
           {
             eventName = line.Substring(0, PlusEqualsIndex).Trim();
             handler = Type;
-            z_a474.z_a519(ref handler, z_a555.z_a653 + ".", "", false);
+            strings_CS.InsertLegal(ref handler, z_a555.z_a653 + ".", "", false);
           }
         }
       }
@@ -1271,50 +1271,50 @@ internal class TextHelper
   {
     eventName = "";
     handler = "";
-    int MinusEqualsIndex = z_a474.z_a526(line, "-= " + z_a555.z_a658, 0);
+    int MinusEqualsIndex = strings_CS.InStr(line, "-= " + z_a555.z_a658, 0);
     if (MinusEqualsIndex == -1)
-      MinusEqualsIndex = z_a474.z_a526(line, "-=" + z_a555.z_a658, 0);
+      MinusEqualsIndex = strings_CS.InStr(line, "-=" + z_a555.z_a658, 0);
     if (MinusEqualsIndex > -1)
     {
       eventName = line.Substring(0, MinusEqualsIndex).Trim();
-      z_a474.z_a519(ref eventName, z_a555.z_a653 + ".", "", false);
-      z_a474.z_a519(ref eventName, z_a555.z_a656 + ".", "", false);
+      strings_CS.InsertLegal(ref eventName, z_a555.z_a653 + ".", "", false);
+      strings_CS.InsertLegal(ref eventName, z_a555.z_a656 + ".", "", false);
       int ParenthesesStartIndex = line.IndexOf("(", MinusEqualsIndex + 1);
       if (ParenthesesStartIndex > -1)
       {
         if (line.Substring(ParenthesesStartIndex).StartsWith("(Of "))
         {
-          int ParenthesesEndIndex = z_a474.z_a532(line, ParenthesesStartIndex, z_a474.z_a475.Round);
+          int ParenthesesEndIndex = strings_CS.parenthesisClosing(line, ParenthesesStartIndex, strings_CS.inputType.Round);
           if (ParenthesesEndIndex > -1)
             ParenthesesStartIndex = line.IndexOf("(", ParenthesesEndIndex + 1);
         }
         if (ParenthesesStartIndex > -1)
         {
-          handler = z_a474.z_a552(line, ParenthesesStartIndex, z_a474.z_a475.Round).Trim();
-          z_a474.z_a519(ref handler, z_a555.z_a653 + ".", "", false);
+          handler = strings_CS.InputArea(line, ParenthesesStartIndex, strings_CS.inputType.Round).Trim();
+          strings_CS.InsertLegal(ref handler, z_a555.z_a653 + ".", "", false);
         }
       }
     }
     else
     {
-      MinusEqualsIndex = z_a474.z_a526(line, "-=", 0);
+      MinusEqualsIndex = strings_CS.InStr(line, "-=", 0);
       if (MinusEqualsIndex > -1 && MinusEqualsIndex + 2 < line.Length)
       {
         string Remainder = line.Substring(MinusEqualsIndex + 2).Trim();
         if (Remainder.StartsWith(z_a555.z_a569 + " AnonymousMethod"))
         {
           eventName = line.Substring(0, MinusEqualsIndex).Trim();
-          handler = z_a474.z_a549(Remainder.Substring(z_a555.z_a569.Length));
-          z_a474.z_a519(ref handler, z_a555.z_a653 + ".", "", false);
+          handler = strings_CS.z_a549(Remainder.Substring(z_a555.z_a569.Length));
+          strings_CS.InsertLegal(ref handler, z_a555.z_a653 + ".", "", false);
         }
         else
         {
-          string Type = z_a474.z_a549(Remainder);
-          if (z_a734.z_a812(Type))
+          string Type = strings_CS.z_a549(Remainder);
+          if (Members.IsEventHandler(Type))
           {
             eventName = line.Substring(0, MinusEqualsIndex).Trim();
             handler = Type;
-            z_a474.z_a519(ref handler, z_a555.z_a653 + ".", "", false);
+            strings_CS.InsertLegal(ref handler, z_a555.z_a653 + ".", "", false);
           }
         }
       }
@@ -1325,7 +1325,7 @@ internal class TextHelper
   {
     // For an expression ending in ".Count", the object's own mutating calls count as changes. For
     // any other expression, only assignments and += or -= at the start of a line count.
-    bool IsVBArray = z_a474.z_a489(expression, ".Count");
+    bool IsVBArray = strings_CS.EndsWith(expression, ".Count");
     string Object;
     if (IsVBArray)
       Object = expression.Substring(0, expression.Length - ".Count".Length);
@@ -1340,7 +1340,7 @@ internal class TextHelper
       {
         if (Line == "{")
           OpenCurlyCount++;
-        else if (z_a900.z_a908(Line))
+        else if (CodeBlockHelper.IsBlockEnd(Line))
         {
           // A closing line reached when OpenCurlyCount is 1 ends the search with no change found.
           if (OpenCurlyCount == 1)
@@ -1350,17 +1350,17 @@ internal class TextHelper
 
         if (IsVBArray)
         {
-          if (z_a474.z_a487(Line, Object + ".Add(") || z_a474.z_a487(Line, Object +
-              ".Insert(") || z_a474.z_a487(Line, Object + ".Remove(") ||
-              z_a474.z_a487(Line, Object + ".RemoveAt(") || z_a474.z_a487(Line, Object + ".Clear(") ||
-              z_a474.z_a487(Line, Object + ".AddRange(") || z_a474.z_a487(Line, Object + ".RemoveRange("))
+          if (strings_CS.StartsWith(Line, Object + ".Add(") || strings_CS.StartsWith(Line, Object +
+              ".Insert(") || strings_CS.StartsWith(Line, Object + ".Remove(") ||
+              strings_CS.StartsWith(Line, Object + ".RemoveAt(") || strings_CS.StartsWith(Line, Object + ".Clear(") ||
+              strings_CS.StartsWith(Line, Object + ".AddRange(") || strings_CS.StartsWith(Line, Object + ".RemoveRange("))
             return true;
         }
         else
         {
-          if (z_a474.z_a487(Line, expression + " =") || z_a474.z_a487(Line, expression + "=") ||
-              z_a474.z_a487(Line, expression + " +=") || z_a474.z_a487(Line, expression + "+=") ||
-              z_a474.z_a487(Line, expression + " -=") || z_a474.z_a487(Line, expression + "-="))
+          if (strings_CS.StartsWith(Line, expression + " =") || strings_CS.StartsWith(Line, expression + "=") ||
+              strings_CS.StartsWith(Line, expression + " +=") || strings_CS.StartsWith(Line, expression + "+=") ||
+              strings_CS.StartsWith(Line, expression + " -=") || strings_CS.StartsWith(Line, expression + "-="))
             return true;
         }
       }
@@ -1368,61 +1368,61 @@ internal class TextHelper
     return false;
   }
 
-  private static string GetBlockEndKeyword(z_a378.z_a379 blockType)
+  private static string GetBlockEndKeyword(StylizeCode.BlockType blockType)
   {
     switch (blockType)
     {
-      case z_a378.z_a379.IfBlock:
-      case z_a378.z_a379.ElseIfBlock:
-      case z_a378.z_a379.ElseBlock:
+      case StylizeCode.BlockType.IfBlock:
+      case StylizeCode.BlockType.ElseIfBlock:
+      case StylizeCode.BlockType.ElseBlock:
         return z_a555.z_a606;
-      case z_a378.z_a379.SwitchBlock:
+      case StylizeCode.BlockType.SwitchBlock:
         return z_a555.z_a612;
-      case z_a378.z_a379.ForBlock:
-      case z_a378.z_a379.ForEachBlock:
+      case StylizeCode.BlockType.ForBlock:
+      case StylizeCode.BlockType.ForEachBlock:
         return z_a555.z_a659;
-      case z_a378.z_a379.WhileBlock:
+      case StylizeCode.BlockType.WhileBlock:
         if (z_a218.z_a241)
           return z_a555.z_a652;
         else
           return z_a555.z_a619;
-      case z_a378.z_a379.SubBlock:
+      case StylizeCode.BlockType.SubBlock:
         return z_a555.z_a614;
-      case z_a378.z_a379.FunctionBlock:
+      case StylizeCode.BlockType.FunctionBlock:
         return z_a555.z_a604;
-      case z_a378.z_a379.PropertyBlock:
+      case StylizeCode.BlockType.PropertyBlock:
         return z_a555.z_a610;
-      case z_a378.z_a379.OperatorBlock:
+      case StylizeCode.BlockType.OperatorBlock:
         return z_a555.z_a609;
-      case z_a378.z_a379.GetBlock:
+      case StylizeCode.BlockType.GetBlock:
         return z_a555.z_a605;
-      case z_a378.z_a379.SetBlock:
+      case StylizeCode.BlockType.SetBlock:
         return z_a555.z_a613;
-      case z_a378.z_a379.ExplicitEventBlock:
+      case StylizeCode.BlockType.ExplicitEventBlock:
         return z_a555.z_a603;
-      case z_a378.z_a379.EventAddHandlerBlock:
+      case StylizeCode.BlockType.EventAddHandlerBlock:
         return z_a555.z_a600;
-      case z_a378.z_a379.EventRemoveHandlerBlock:
+      case StylizeCode.BlockType.EventRemoveHandlerBlock:
         return z_a555.z_a611;
-      case z_a378.z_a379.TryBlock:
-      case z_a378.z_a379.CatchBlock:
-      case z_a378.z_a379.FinallyBlock:
+      case StylizeCode.BlockType.TryBlock:
+      case StylizeCode.BlockType.CatchBlock:
+      case StylizeCode.BlockType.FinallyBlock:
         return z_a555.z_a617;
-      case z_a378.z_a379.NamespaceBlock:
+      case StylizeCode.BlockType.NamespaceBlock:
         return z_a555.z_a608;
-      case z_a378.z_a379.ClassBlock:
+      case StylizeCode.BlockType.ClassBlock:
         return z_a555.z_a601;
-      case z_a378.z_a379.StructBlock:
+      case StylizeCode.BlockType.StructBlock:
         return z_a555.z_a615;
-      case z_a378.z_a379.EnumBlock:
+      case StylizeCode.BlockType.EnumBlock:
         return z_a555.z_a602;
-      case z_a378.z_a379.InterfaceBlock:
+      case StylizeCode.BlockType.InterfaceBlock:
         return z_a555.z_a607;
-      case z_a378.z_a379.LockBlock:
+      case StylizeCode.BlockType.LockBlock:
         return z_a555.z_a616;
-      case z_a378.z_a379.UsingBlock:
-        // A using block gets an end keyword only when z_a282.z_a343 is set.
-        if (z_a282.z_a343)
+      case StylizeCode.BlockType.UsingBlock:
+        // A using block gets an end keyword only when Conversion.SupportsUnsignedTypes is set.
+        if (Conversion.SupportsUnsignedTypes)
           return z_a555.z_a618;
         else
           return "";
@@ -1448,7 +1448,7 @@ internal class TextHelper
     return Result;
   }
 
-  internal static void CloseBlocks(Stack<z_a378.z_a387> openBlocks, List<string> lines, int lineIndex, bool isBraceClose, Queue<z_a378.z_a380> closedBlocks, out bool closedClass, out bool closedStruct, out bool closedMethod, out bool closedInterface, out bool closedNamespace, out bool closedEvent, ref bool inEnum, ref bool inInterface, ref bool inProperty)
+  internal static void CloseBlocks(Stack<StylizeCode.OpenBlock> openBlocks, List<string> lines, int lineIndex, bool isBraceClose, Queue<StylizeCode.ClosedBlock> closedBlocks, out bool closedClass, out bool closedStruct, out bool closedMethod, out bool closedInterface, out bool closedNamespace, out bool closedEvent, ref bool inEnum, ref bool inInterface, ref bool inProperty)
   {
     closedClass = false;
     closedStruct = false;
@@ -1468,11 +1468,11 @@ internal class TextHelper
         return;
       // The first block is always popped. After that, popping continues only while the block on
       // top is still waiting for a statement.
-      if (First || openBlocks.Peek().z_a389 == z_a378.z_a386.WaitingForStatement)
+      if (First || openBlocks.Peek().State == StylizeCode.BlockState.WaitingForStatement)
       {
-        z_a378.z_a380 Block = new z_a378.z_a380();
+        StylizeCode.ClosedBlock Block = new StylizeCode.ClosedBlock();
         closedBlocks.Enqueue(Block);
-        z_a378.z_a387 BlockEnd = openBlocks.Pop();
+        StylizeCode.OpenBlock BlockEnd = openBlocks.Pop();
 
         bool NeedsCodeBody;
         // Only the first block popped is treated as closed by the brace itself. Each call resets
@@ -1481,27 +1481,27 @@ internal class TextHelper
             out closedMethod, out closedInterface, out closedNamespace, out closedEvent, ref inEnum, ref inInterface, ref inProperty);
         if (NeedsCodeBody)
         {
-          Block.z_a384 = true;
+          Block.NeedsEndStatement = true;
           string BlockType = "";
-          if (BlockEnd.z_a393.Length > 0)
-            BlockType = BlockEnd.z_a393;
+          if (BlockEnd.EndKeyword.Length > 0)
+            BlockType = BlockEnd.EndKeyword;
           else
-            BlockType = GetBlockEndKeyword(BlockEnd.z_a388);
+            BlockType = GetBlockEndKeyword(BlockEnd.Kind);
           // A stored end keyword on the block wins. Otherwise the keyword comes from the block
           // kind, and no end text is set when that is empty.
           if (BlockType.Length > 0)
-            Block.z_a383 = BlockEnd.z_a390 + BlockType;
+            Block.EndStatement = BlockEnd.Indent + BlockType;
         }
 
-        Block.z_a381 = BlockEnd.z_a392;
-        Block.z_a382 = BlockEnd.z_a382;
+        Block.Tag = BlockEnd.Tag;
+        Block.AddedLines = BlockEnd.AddedLines;
 
         // Popping stops after a block that neither needed an end statement nor is one of the
         // listed kinds.
-        if (!(NeedsCodeBody || BlockEnd.z_a388 == z_a378.z_a379.DoWhileBlock ||
-            BlockEnd.z_a388 == z_a378.z_a379.CheckedBlock || BlockEnd.z_a388 == z_a378.z_a379.UncheckedBlock ||
-            BlockEnd.z_a388 == z_a378.z_a379.FixedBlock || BlockEnd.z_a388 == z_a378.z_a379.Block ||
-            BlockEnd.z_a388 == z_a378.z_a379.UnsafeBlock || BlockEnd.z_a388 == z_a378.z_a379.UsingBlock))
+        if (!(NeedsCodeBody || BlockEnd.Kind == StylizeCode.BlockType.DoWhileBlock ||
+            BlockEnd.Kind == StylizeCode.BlockType.CheckedBlock || BlockEnd.Kind == StylizeCode.BlockType.UncheckedBlock ||
+            BlockEnd.Kind == StylizeCode.BlockType.FixedBlock || BlockEnd.Kind == StylizeCode.BlockType.Block ||
+            BlockEnd.Kind == StylizeCode.BlockType.UnsafeBlock || BlockEnd.Kind == StylizeCode.BlockType.UsingBlock))
           break;
         First = false;
       }
@@ -1517,7 +1517,7 @@ internal class TextHelper
     int Index = -2;
     while ((Index = line.IndexOf("@\"", Index + 2)) > -1)
     {
-      if (z_a474.z_a539(line, Index))
+      if (strings_CS.inQuotation(line, Index))
         continue;
 
       // Removing the @ turns the literal into an ordinary quoted string. Index then points at its
@@ -1527,7 +1527,7 @@ internal class TextHelper
       int Index1;
 
       if (Index + 1 < line.Length)
-        Index1 = z_a861.z_a899(line, Index + 1);
+        Index1 = SourceCleanup.FindClosingQuote(line, Index + 1);
       else
         Index1 = -1;
 
@@ -1542,7 +1542,7 @@ internal class TextHelper
           // Joined lines are blanked with the ignore marker so they are not converted a second
           // time.
           lines[Count] = IgnoreLineMarker;
-          Index1 = z_a861.z_a899(line, TempIndex + 1 + "\" + ControlChars.CrLf + \"".Length);
+          Index1 = SourceCleanup.FindClosingQuote(line, TempIndex + 1 + "\" + ControlChars.CrLf + \"".Length);
 
           if (Index1 > -1)
           {
@@ -1564,7 +1564,7 @@ internal class TextHelper
           // Backslashes inside the verbatim text are doubled because ConvertEscapeSequences turns
           // each \\ pair back into one backslash, so they come out literal. The +2 step in the
           // loop skips the backslash just inserted.
-          z_a474.z_a518(ref line, Index2, 1, "\\\\");
+          strings_CS.InsertCS(ref line, Index2, 1, "\\\\");
           // Each insertion shifts the closing quote right by one, so the end index moves with it
           // and later backslashes past the literal are not touched.
           Index1++;
@@ -1574,7 +1574,7 @@ internal class TextHelper
 
     // An empty continuation line leaves + "" + between the CrLf pieces, and this collapses it to a
     // single +.
-    z_a474.z_a520(ref line, "+ \"\" +", "+", true, false, true);
+    strings_CS.InsertCS(ref line, "+ \"\" +", "+", true, false, true);
   }
 
   private static void ReplaceEscapeSequence(ref string text, ref int index, int length, string replacement)
@@ -1604,7 +1604,7 @@ internal class TextHelper
         SecondConcat = " + \"";
     }
 
-    z_a474.z_a518(ref text, index, length, FirstConcat + replacement + SecondConcat);
+    strings_CS.InsertCS(ref text, index, length, FirstConcat + replacement + SecondConcat);
   }
 
   private static void ConvertEscapeSequences(ref string text)
@@ -1614,7 +1614,7 @@ internal class TextHelper
     {
       if (text.Length < Index + 2)
         return;
-      if (z_a474.z_a538(text, Index))
+      if (strings_CS.z_a538(text, Index))
         if (text.Length > Index + 3 && text.Substring(Index, 4) == "\\r\\n")
         {
           // \r\n is taken as one pair so it becomes a single vbCrLf rather than two separate
@@ -1629,13 +1629,13 @@ internal class TextHelper
             // Only a 4-digit hex run that decodes to a non-zero character is inlined. Any other
             // length, or a zero value, is emitted as ChrW(&H...).ToString() and concatenated into
             // the string.
-            string Hex = z_a282.z_a337(text, Index + 2, text[Index + 1]);
+            string Hex = Conversion.GetHexDigits(text, Index + 2, text[Index + 1]);
             if (Hex.Length == 4)
             {
-              char HexValue = z_a282.z_a338(text.Substring(Index + 2, 4));
+              char HexValue = Conversion.GetEscapeChar(text.Substring(Index + 2, 4));
               if (HexValue != 0)
               {
-                z_a474.z_a518(ref text, Index + 1, 5, HexValue.ToString());
+                strings_CS.InsertCS(ref text, Index + 1, 5, HexValue.ToString());
                 // Index is stepped back so the next search starts on this same backslash, which is
                 // then examined again with the decoded character after it.
                 Index--;
@@ -1652,14 +1652,14 @@ internal class TextHelper
           // because VB doubles a quote inside a string.
           char EscapedCharString = text[Index + 1];
           if (EscapedCharString == '\\')
-            z_a474.z_a518(ref text, Index, 2, "\\");
+            strings_CS.InsertCS(ref text, Index, 2, "\\");
           else if (EscapedCharString == '\'')
-            z_a474.z_a518(ref text, Index, 2, "'");
+            strings_CS.InsertCS(ref text, Index, 2, "'");
           else if (EscapedCharString == '"')
-            z_a474.z_a518(ref text, Index, 2, "\"\"");
+            strings_CS.InsertCS(ref text, Index, 2, "\"\"");
           else
           {
-            string VBEquivalent = z_a282.z_a339(EscapedCharString, true);
+            string VBEquivalent = Conversion.GetControlCharConstant(EscapedCharString, true);
             if (VBEquivalent.Length > 0)
               ReplaceEscapeSequence(ref text, ref Index, 2, VBEquivalent);
           }
@@ -1667,7 +1667,7 @@ internal class TextHelper
     }
   }
 
-  private static void EvaluateBlockEnd(z_a378.z_a387 block, List<string> lines, int lineIndex, bool isBraceClose, out bool needsEndStatement, out bool closedClass, out bool closedStruct, out bool closedMethod, out bool closedInterface, out bool closedNamespace, out bool closedEvent, ref bool inEnum, ref bool inInterface, ref bool inProperty)
+  private static void EvaluateBlockEnd(StylizeCode.OpenBlock block, List<string> lines, int lineIndex, bool isBraceClose, out bool needsEndStatement, out bool closedClass, out bool closedStruct, out bool closedMethod, out bool closedInterface, out bool closedNamespace, out bool closedEvent, ref bool inEnum, ref bool inInterface, ref bool inProperty)
   {
     closedClass = false;
     closedStruct = false;
@@ -1677,12 +1677,12 @@ internal class TextHelper
     closedEvent = false;
     // When a brace closes a block that is not waiting for that brace, none of the cases apply and
     // an end statement is still required.
-    if (!isBraceClose || block.z_a389 == z_a378.z_a386.WaitingForClosingBrace)
+    if (!isBraceClose || block.State == StylizeCode.BlockState.WaitingForClosingBrace)
     {
       int ThenIndex;
-      switch (block.z_a388)
+      switch (block.Kind)
       {
-        case z_a378.z_a379.UnknownBlock:
+        case StylizeCode.BlockType.UnknownBlock:
           if (isBraceClose)
           {
             needsEndStatement = false;
@@ -1691,82 +1691,82 @@ internal class TextHelper
           break;
         // These blocks have no counterpart here, so a note marks where they ended and no end
         // statement is written.
-        case z_a378.z_a379.CheckedBlock:
-          z_a362.z_a375(z_a362.z_a366.ToDo, "End of the original C# 'checked' block");
+        case StylizeCode.BlockType.CheckedBlock:
+          comment_tag.AddErrorComment(comment_tag.Type.ToDo, "End of the original C# 'checked' block");
           needsEndStatement = false;
           return;
-        case z_a378.z_a379.UncheckedBlock:
-          z_a362.z_a375(z_a362.z_a366.ToDo, "End of the original C# 'unchecked' block");
+        case StylizeCode.BlockType.UncheckedBlock:
+          comment_tag.AddErrorComment(comment_tag.Type.ToDo, "End of the original C# 'unchecked' block");
           needsEndStatement = false;
           return;
-        case z_a378.z_a379.UsingBlock:
-          // A using block gets an end statement only when z_a282.z_a343 is set. Otherwise only a
+        case StylizeCode.BlockType.UsingBlock:
+          // A using block gets an end statement only when Conversion.SupportsUnsignedTypes is set. Otherwise only a
           // note is left.
-          if (z_a282.z_a343)
+          if (Conversion.SupportsUnsignedTypes)
             break;
-          z_a362.z_a375(z_a362.z_a366.Note, "End of the original C# 'using' block");
+          comment_tag.AddErrorComment(comment_tag.Type.Note, "End of the original C# 'using' block");
           needsEndStatement = false;
           return;
-        case z_a378.z_a379.UnsafeBlock:
-          z_a362.z_a375(z_a362.z_a366.Note, "End of the original C# 'unsafe' block");
+        case StylizeCode.BlockType.UnsafeBlock:
+          comment_tag.AddErrorComment(comment_tag.Type.Note, "End of the original C# 'unsafe' block");
           needsEndStatement = false;
           return;
-        case z_a378.z_a379.FixedBlock:
-          z_a362.z_a375(z_a362.z_a366.Note, "End of the original C# 'fixed' block");
+        case StylizeCode.BlockType.FixedBlock:
+          comment_tag.AddErrorComment(comment_tag.Type.Note, "End of the original C# 'fixed' block");
           needsEndStatement = false;
           return;
-        case z_a378.z_a379.IfBlock:
-        case z_a378.z_a379.ElseIfBlock:
+        case StylizeCode.BlockType.IfBlock:
+        case StylizeCode.BlockType.ElseIfBlock:
           // If the next code line starts with the keyword matched through z_a555.z_a598, the if
           // chain continues and no end statement is written yet.
-          ThenIndex = z_a900.z_a922(lines, lineIndex + 1, false, false);
-          if (ThenIndex > -1 && z_a474.z_a487(lines[ThenIndex].Trim(), z_a555.z_a598))
+          ThenIndex = CodeBlockHelper.GetNextStatementLine(lines, lineIndex + 1, false, false);
+          if (ThenIndex > -1 && strings_CS.StartsWith(lines[ThenIndex].Trim(), z_a555.z_a598))
           {
             needsEndStatement = false;
             return;
           }
           break;
-        case z_a378.z_a379.DoWhileBlock:
+        case StylizeCode.BlockType.DoWhileBlock:
           needsEndStatement = false;
           return;
-        case z_a378.z_a379.TryBlock:
-        case z_a378.z_a379.CatchBlock:
+        case StylizeCode.BlockType.TryBlock:
+        case StylizeCode.BlockType.CatchBlock:
           // A try or catch followed by a catch or finally clause stays open, so no end statement
           // is written yet.
-          ThenIndex = z_a900.z_a922(lines, lineIndex + 1, false, false);
-          if (ThenIndex > -1 && (z_a474.z_a487(lines[ThenIndex].Trim(), z_a555.z_a581) || z_a474.z_a487(lines[ThenIndex].Trim(), z_a555.z_a630)))
+          ThenIndex = CodeBlockHelper.GetNextStatementLine(lines, lineIndex + 1, false, false);
+          if (ThenIndex > -1 && (strings_CS.StartsWith(lines[ThenIndex].Trim(), z_a555.z_a581) || strings_CS.StartsWith(lines[ThenIndex].Trim(), z_a555.z_a630)))
           {
             needsEndStatement = false;
             return;
           }
           break;
-        case z_a378.z_a379.OperatorBlock:
-        case z_a378.z_a379.SubBlock:
-        case z_a378.z_a379.FunctionBlock:
+        case StylizeCode.BlockType.OperatorBlock:
+        case StylizeCode.BlockType.SubBlock:
+        case StylizeCode.BlockType.FunctionBlock:
           closedMethod = true;
           break;
-        case z_a378.z_a379.ExplicitEventBlock:
+        case StylizeCode.BlockType.ExplicitEventBlock:
           closedMethod = true;
           closedEvent = true;
           break;
-        case z_a378.z_a379.PropertyBlock:
+        case StylizeCode.BlockType.PropertyBlock:
           closedMethod = true;
           inProperty = false;
           break;
-        case z_a378.z_a379.EnumBlock:
+        case StylizeCode.BlockType.EnumBlock:
           inEnum = false;
           break;
-        case z_a378.z_a379.InterfaceBlock:
+        case StylizeCode.BlockType.InterfaceBlock:
           inInterface = false;
           closedInterface = true;
           break;
-        case z_a378.z_a379.ClassBlock:
+        case StylizeCode.BlockType.ClassBlock:
           closedClass = true;
           break;
-        case z_a378.z_a379.StructBlock:
+        case StylizeCode.BlockType.StructBlock:
           closedStruct = true;
           break;
-        case z_a378.z_a379.NamespaceBlock:
+        case StylizeCode.BlockType.NamespaceBlock:
           closedNamespace = true;
           break;
       }
@@ -1777,15 +1777,15 @@ internal class TextHelper
   internal static void SplitOffComment(ref string line, out string comment)
   {
     comment = "";
-    if (line.IndexOf(z_a282.z_a285) == -1)
+    if (line.IndexOf(Conversion.CurrentFile) == -1)
       return;
     int Index = -1;
-    while ((Index = z_a474.z_a526(line, z_a282.z_a285, Index + 1)) > -1)
-      if (!z_a474.z_a538(line, Index))
+    while ((Index = strings_CS.InStr(line, Conversion.CurrentFile, Index + 1)) > -1)
+      if (!strings_CS.z_a538(line, Index))
       {
         // The comment excludes the marker itself. Only the first marker for which z_a538 is false
         // splits the line.
-        comment = line.Substring(Index + z_a282.z_a285.Length);
+        comment = line.Substring(Index + Conversion.CurrentFile.Length);
         line = line.Substring(0, Index).TrimEnd(' ');
         break;
       }
@@ -1794,25 +1794,25 @@ internal class TextHelper
   internal static void MoveConstructorCall(ref string line, List<string> lines, int lineIndex, ref int insertIndex, string keyword)
   {
     // Spacing variants are normalised so a single pattern finds ":keyword(".
-    z_a474.z_a520(ref line, ": " + keyword, ":" + keyword, false);
-    z_a474.z_a520(ref line, ":" + keyword + " (", ":" + keyword + "(", false);
-    int Index = z_a474.z_a526(line, ":" + keyword + "(", 0);
+    strings_CS.InsertCS(ref line, ": " + keyword, ":" + keyword, false);
+    strings_CS.InsertCS(ref line, ":" + keyword + " (", ":" + keyword + "(", false);
+    int Index = strings_CS.InStr(line, ":" + keyword + "(", 0);
     if (Index > -1)
     {
       string NewType = line.Substring(Index + 1).TrimStart();
-      z_a474.z_a520(ref NewType, keyword + "(",
+      strings_CS.InsertCS(ref NewType, keyword + "(",
           keyword + "." + z_a555.z_a714 + "(", false);
       line = line.Substring(0, Index).TrimEnd();
       // A header that ends with its own "{" gets the call on the very next line.
       if (NewType.EndsWith("{"))
       {
         insertIndex++;
-        lines.Insert(insertIndex, z_a474.z_a496(line) + IndentString + NewType);
+        lines.Insert(insertIndex, strings_CS.z_a496(line) + IndentString + NewType);
       }
       else
       {
         int SubLineIndex;
-        z_a900.z_a913(lines, "{", lineIndex + 1, false, true, out SubLineIndex, "", false);
+        CodeBlockHelper.FindInBlock(lines, "{", lineIndex + 1, false, true, out SubLineIndex, "", false);
 
         int CharIndex;
         string ElseIfPart;
@@ -1823,7 +1823,7 @@ internal class TextHelper
         // When an #endif sits between the header and the "{" line, the call line is copied into
         // each branch of the enclosing conditional. An #else branch with the call is added if
         // there was none.
-        if (SubLineIndex > lineIndex + 1 && z_a900.z_a912(lines, "#endif", lineIndex + 1, SubLineIndex - lineIndex, true, false, out CharIndex))
+        if (SubLineIndex > lineIndex + 1 && CodeBlockHelper.FindInRange(lines, "#endif", lineIndex + 1, SubLineIndex - lineIndex, true, false, out CharIndex))
         {
           ElseIfPart = lines[SubLineIndex];
           lines[SubLineIndex] = IgnoreLineMarker;
@@ -1863,7 +1863,7 @@ internal class TextHelper
                 SubLineIndex1--;
             }
           }
-          z_a900.z_a913(lines, "{", lineIndex + 1, true, false, out SubLineIndex, "", false);
+          CodeBlockHelper.FindInBlock(lines, "{", lineIndex + 1, true, false, out SubLineIndex, "", false);
         }
         string Line = lines[SubLineIndex].TrimEnd();
         string Remainder1;
@@ -1871,12 +1871,12 @@ internal class TextHelper
         // If the brace line holds more than "{", it is split into the brace alone, the call, and
         // then the rest of the line.
         if (Line.Trim() == "{")
-          lines.Insert(SubLineIndex + 1, z_a474.z_a496(line) + IndentString + NewType);
+          lines.Insert(SubLineIndex + 1, strings_CS.z_a496(line) + IndentString + NewType);
         else
         {
-          lines.Insert(SubLineIndex + 1, z_a474.z_a496(line) + IndentString + NewType);
-          lines[SubLineIndex] = z_a474.z_a496(Line) + "{";
-          lines.Insert(SubLineIndex + 2, z_a474.z_a496(Line) + Line.Trim().Substring(1));
+          lines.Insert(SubLineIndex + 1, strings_CS.z_a496(line) + IndentString + NewType);
+          lines[SubLineIndex] = strings_CS.z_a496(Line) + "{";
+          lines.Insert(SubLineIndex + 2, strings_CS.z_a496(Line) + Line.Trim().Substring(1));
         }
       }
     }
@@ -1896,13 +1896,13 @@ internal class TextHelper
   {
     if (line.IndexOf("==") == -1 && line.IndexOf("!=") == -1)
       return;
-    // "!=" gets its own operator only when z_a282.z_a343 is set. Otherwise it reuses the "=="
+    // "!=" gets its own operator only when Conversion.SupportsUnsignedTypes is set. Otherwise it reuses the "=="
     // replacement with a negation prefix.
-    ReplaceComparisons(ref line, identifier, "==", z_a474.z_a511(z_a555.z_a648), "", checkLeftSide, requireQualifier, hasArguments, hasIndexer, qualifier);
-    if (z_a282.z_a343)
+    ReplaceComparisons(ref line, identifier, "==", strings_CS.z_a511(z_a555.z_a648), "", checkLeftSide, requireQualifier, hasArguments, hasIndexer, qualifier);
+    if (Conversion.SupportsUnsignedTypes)
       ReplaceComparisons(ref line, identifier, "!=", z_a555.z_a649, "", checkLeftSide, requireQualifier, hasArguments, hasIndexer, qualifier);
     else
-      ReplaceComparisons(ref line, identifier, "!=", z_a474.z_a511(z_a555.z_a648), "", checkLeftSide, requireQualifier, hasArguments, hasIndexer, qualifier);
+      ReplaceComparisons(ref line, identifier, "!=", strings_CS.z_a511(z_a555.z_a648), "", checkLeftSide, requireQualifier, hasArguments, hasIndexer, qualifier);
   }
 
   /// <summary>
@@ -1914,17 +1914,17 @@ internal class TextHelper
     expression = identifier;
     if (hasArguments)
     {
-      if (z_a474.z_a545(line, index + identifier.Length) == '(')
+      if (strings_CS.MonmediateChar(line, index + identifier.Length) == '(')
       {
         int LeftRoundBracket = line.IndexOf("(", index);
-        int RightRoundBracket = z_a474.z_a532(line, LeftRoundBracket, z_a474.z_a475.Round);
+        int RightRoundBracket = strings_CS.parenthesisClosing(line, LeftRoundBracket, strings_CS.inputType.Round);
         if (hasIndexer)
         {
-          if (z_a474.z_a545(line, RightRoundBracket + 1) == '[')
+          if (strings_CS.MonmediateChar(line, RightRoundBracket + 1) == '[')
           {
             int Index1 = line.IndexOf("[", RightRoundBracket + 1);
-            int Index2 = z_a900.z_a903(line, Index1);
-            if (z_a474.z_a487(z_a474.z_a544(line.Substring(Index2 + 1)), op))
+            int Index2 = CodeBlockHelper.FindClosingSquareBracket(line, Index1);
+            if (strings_CS.StartsWith(strings_CS.z_a544(line.Substring(Index2 + 1)), op))
             {
               expression = line.Substring(index, 1 + Index2 - index);
               return line.IndexOf(op, Index2);
@@ -1937,7 +1937,7 @@ internal class TextHelper
         }
         else
         {
-          if (z_a474.z_a487(z_a474.z_a544(line.Substring(RightRoundBracket + 1)), op))
+          if (strings_CS.StartsWith(strings_CS.z_a544(line.Substring(RightRoundBracket + 1)), op))
           {
             expression = line.Substring(index, 1 + RightRoundBracket - index);
             return line.IndexOf(op, RightRoundBracket);
@@ -1951,11 +1951,11 @@ internal class TextHelper
     }
     if (hasIndexer)
     {
-      if (z_a474.z_a545(line, index + identifier.Length) == '[')
+      if (strings_CS.MonmediateChar(line, index + identifier.Length) == '[')
       {
         int Index1 = line.IndexOf("[", index);
-        int RightSquareBracket = z_a900.z_a903(line, Index1);
-        if (z_a474.z_a487(z_a474.z_a544(line.Substring(RightSquareBracket + 1)), op))
+        int RightSquareBracket = CodeBlockHelper.FindClosingSquareBracket(line, Index1);
+        if (strings_CS.StartsWith(strings_CS.z_a544(line.Substring(RightSquareBracket + 1)), op))
         {
           expression = line.Substring(index, 1 + RightSquareBracket - index);
           return line.IndexOf(op, RightSquareBracket);
@@ -1966,7 +1966,7 @@ internal class TextHelper
       else
         return -1;
     }
-    if (z_a474.z_a487(z_a474.z_a544(line.Substring(index + identifier.Length)), op))
+    if (strings_CS.StartsWith(strings_CS.z_a544(line.Substring(index + identifier.Length)), op))
       return line.IndexOf(op, index + identifier.Length);
     else
       return -1;
@@ -1975,28 +1975,28 @@ internal class TextHelper
   internal static void CastToObjectForObjectMembers(ref string line, string identifier)
   {
     // "X ()" spacing is removed first so the qualified patterns match.
-    z_a474.z_a520(ref line, "GetType ()", "GetType()", true);
-    z_a474.z_a520(ref line, identifier + ".GetType()", "CType(" + identifier + ", Object).GetType()", true);
-    z_a474.z_a520(ref line, "GetHashCode ()", "GetHashCode()", true);
-    z_a474.z_a520(ref line, identifier + ".GetHashCode()", "CType(" + identifier + ", Object).GetHashCode()", true);
-    z_a474.z_a520(ref line, "ToString ()", "ToString()", true);
-    z_a474.z_a520(ref line, identifier + ".ToString()", "CType(" + identifier + ", Object).ToString()", true);
-    z_a474.z_a520(ref line, "Equals (", "Equals(", true);
+    strings_CS.InsertCS(ref line, "GetType ()", "GetType()", true);
+    strings_CS.InsertCS(ref line, identifier + ".GetType()", "CType(" + identifier + ", Object).GetType()", true);
+    strings_CS.InsertCS(ref line, "GetHashCode ()", "GetHashCode()", true);
+    strings_CS.InsertCS(ref line, identifier + ".GetHashCode()", "CType(" + identifier + ", Object).GetHashCode()", true);
+    strings_CS.InsertCS(ref line, "ToString ()", "ToString()", true);
+    strings_CS.InsertCS(ref line, identifier + ".ToString()", "CType(" + identifier + ", Object).ToString()", true);
+    strings_CS.InsertCS(ref line, "Equals (", "Equals(", true);
     int Index = -1;
-    while ((Index = z_a474.z_a526(line, identifier + ".Equals(", Index + 1)) > -1)
+    while ((Index = strings_CS.InStr(line, identifier + ".Equals(", Index + 1)) > -1)
     {
       // A call directly after ")" has an expression as its target and is not wrapped.
       if (line[Index - 1] != ')')
       {
         int ArgsIndex = line.IndexOf("(", Index);
-        string Args = z_a474.z_a552(line, ArgsIndex, z_a474.z_a475.Round);
-        if (Args.Length > 0 && z_a474.z_a524(line, ',').Length == 1)
+        string Args = strings_CS.InputArea(line, ArgsIndex, strings_CS.inputType.Round);
+        if (Args.Length > 0 && strings_CS.split(line, ',').Length == 1)
         {
           string ToReplace;
           int Index1;
-          if (z_a474.z_a503(line, Index))
+          if (strings_CS.z_a503(line, Index))
           {
-            string NextObject = z_a474.z_a551(line.Substring(0, Index - 1));
+            string NextObject = strings_CS.z_a551(line.Substring(0, Index - 1));
             Index1 = Index - NextObject.Length - 1;
             ToReplace = NextObject + "." + identifier;
           }
@@ -2005,7 +2005,7 @@ internal class TextHelper
             Index1 = Index;
             ToReplace = identifier;
           }
-          z_a474.z_a518(ref line, Index1, ToReplace.Length, "CType(" + ToReplace + ", Object)");
+          strings_CS.InsertCS(ref line, Index1, ToReplace.Length, "CType(" + ToReplace + ", Object)");
         }
       }
     }
@@ -2020,13 +2020,13 @@ internal class TextHelper
     Index = -1;
     if (checkLeftSide)
     {
-      while ((Index = z_a474.z_a526(line, identifier, Index + 1, false, true)) > -1)
+      while ((Index = strings_CS.InStr(line, identifier, Index + 1, false, true)) > -1)
       {
         if (!requireQualifier || (Index != 0 && line[Index - 1] == '.'))
         {
           string ID;
           int IDIndex = FindOperatorAfter(line, Index, identifier, op, hasArguments, hasIndexer, out ID);
-          if (IDIndex != -1 && !z_a474.z_a504(ID))
+          if (IDIndex != -1 && !strings_CS.z_a504(ID))
           {
             // The operator is padded with spaces on both sides so the four-character replacement
             // below lines up.
@@ -2038,33 +2038,33 @@ internal class TextHelper
             if (IDIndex < line.Length - OpLength)
               if (line[IDIndex + OpLength] != ' ')
                 line = line.Insert(IDIndex + OpLength, " ");
-            string Left = z_a474.z_a516(line, IDIndex - 1, true).Trim();
+            string Left = strings_CS.RevPathTest(line, IDIndex - 1, true).Trim();
             if (!(qualifier.Length > 0 && Left != qualifier + "." + identifier))
             {
-              string Right = z_a474.z_a517(line, IDIndex + OpLength - 1, false).Trim();
-              if (!z_a474.z_a504(Right) && !z_a474.z_a498(Right))
+              string Right = strings_CS.MonPathTest(line, IDIndex + OpLength - 1, false).Trim();
+              if (!strings_CS.z_a504(Right) && !strings_CS.z_a498(Right))
               {
-                string RightWord = z_a474.z_a548(Right);
-                if (!z_a282.z_a101(RightWord))
+                string RightWord = strings_CS.z_a548(Right);
+                if (!Conversion.IsKnownTypeName(RightWord))
                 {
                   Replaced = true;
                   if (replacementOperator.Length > 0)
-                    z_a474.z_a518(ref line, IDIndex, OpLength, replacementOperator);
+                    strings_CS.InsertCS(ref line, IDIndex, OpLength, replacementOperator);
                   else if (method.Length > 0)
                   {
                     // The closing parenthesis is added after the right operand first, so IDIndex
                     // is still valid for the next replacement.
                     int SubIndex = line.IndexOf(Right, IDIndex);
-                    z_a474.z_a518(ref line, SubIndex, Right.Length, Right + ")");
+                    strings_CS.InsertCS(ref line, SubIndex, Right.Length, Right + ")");
                     // This replaces exactly " op " (space, two-character operator, space). It
                     // relies on the spacing inserted just above. Example: "a == b" becomes "a ==
                     // b)" and then "a.Equals(b)".
-                    z_a474.z_a518(ref line, IDIndex - 1, 4, "." + method + "(");
+                    strings_CS.InsertCS(ref line, IDIndex - 1, 4, "." + method + "(");
                   }
-                  if (op == "!=" && !z_a474.z_a504(Left) && replacementOperator != z_a555.z_a649)
+                  if (op == "!=" && !strings_CS.z_a504(Left) && replacementOperator != z_a555.z_a649)
                   {
-                    int NotIndex = z_a474.z_a536(line, Left, IDIndex);
-                    z_a474.z_a518(ref line, NotIndex, Left.Length, z_a555.z_a660 + " " + Left);
+                    int NotIndex = strings_CS.RevInStr(line, Left, IDIndex);
+                    strings_CS.InsertCS(ref line, NotIndex, Left.Length, z_a555.z_a660 + " " + Left);
                     // This moves the search past the inserted prefix so the same identifier is not
                     // found and rewritten again.
                     Index = Index + z_a555.z_a660.Length + 1 + identifier.Length;
@@ -2078,11 +2078,11 @@ internal class TextHelper
     }
     else
     {
-      while ((Index = z_a474.z_a527(line, identifier, Index + 1, false, true)) > -1)
+      while ((Index = strings_CS.StringIndex(line, identifier, Index + 1, false, true)) > -1)
       {
         string Right;
         int IDIndex = FindOperatorAfter(line, Index, identifier, op, hasArguments, hasIndexer, out Right);
-        if (IDIndex != -1 && !z_a474.z_a504(Right))
+        if (IDIndex != -1 && !strings_CS.z_a504(Right))
         {
           if (line[IDIndex - 1] != ' ')
           {
@@ -2092,29 +2092,29 @@ internal class TextHelper
           if (IDIndex < line.Length - OpLength)
             if (line[IDIndex + OpLength] != ' ')
               line = line.Insert(IDIndex + OpLength, " ");
-          string Right1 = z_a474.z_a517(line, IDIndex + OpLength - 1, false).Trim();
-          if (!(z_a474.z_a504(Right1) || z_a474.z_a498(Right1)))
+          string Right1 = strings_CS.MonPathTest(line, IDIndex + OpLength - 1, false).Trim();
+          if (!(strings_CS.z_a504(Right1) || strings_CS.z_a498(Right1)))
           {
-            string RightWord = z_a474.z_a548(Right1);
-            if (!z_a282.z_a101(RightWord))
+            string RightWord = strings_CS.z_a548(Right1);
+            if (!Conversion.IsKnownTypeName(RightWord))
             {
               Replaced = true;
               if (replacementOperator.Length > 0)
-                z_a474.z_a518(ref line, IDIndex, OpLength, replacementOperator);
+                strings_CS.InsertCS(ref line, IDIndex, OpLength, replacementOperator);
               else if (method.Length > 0)
               {
                 int SubIndex = line.IndexOf(Right1, IDIndex);
-                z_a474.z_a518(ref line, SubIndex, Right1.Length, Right1 + ")");
-                z_a474.z_a518(ref line, IDIndex - 1, 4, "." + method + "(");
+                strings_CS.InsertCS(ref line, SubIndex, Right1.Length, Right1 + ")");
+                strings_CS.InsertCS(ref line, IDIndex - 1, 4, "." + method + "(");
               }
               if (op == "!=")
               {
-                string Left1 = z_a474.z_a516(line, IDIndex - 1, true).Trim();
-                if (!z_a474.z_a504(Left1))
+                string Left1 = strings_CS.RevPathTest(line, IDIndex - 1, true).Trim();
+                if (!strings_CS.z_a504(Left1))
                   if (replacementOperator != z_a555.z_a649)
                   {
-                    int NotIndex = z_a474.z_a536(line, Left1, IDIndex);
-                    z_a474.z_a518(ref line, NotIndex, Left1.Length, z_a555.z_a660 + " " + Left1);
+                    int NotIndex = strings_CS.RevInStr(line, Left1, IDIndex);
+                    strings_CS.InsertCS(ref line, NotIndex, Left1.Length, z_a555.z_a660 + " " + Left1);
                     Index = Index + z_a555.z_a660.Length + 1 + identifier.Length;
                   }
               }
@@ -2126,9 +2126,9 @@ internal class TextHelper
     Index = -1;
     if (checkLeftSide)
     {
-      while ((Index = z_a474.z_a526(line, op, Index + 1)) > -1)
+      while ((Index = strings_CS.InStr(line, op, Index + 1)) > -1)
       {
-        string Right = z_a474.z_a517(line, Index + 1, false);
+        string Right = strings_CS.MonPathTest(line, Index + 1, false);
         if (!(qualifier.Length > 0 && Right.Trim() != qualifier + "." + identifier))
         {
           string ID = "";
@@ -2136,13 +2136,13 @@ internal class TextHelper
           {
             if (hasIndexer && Right.EndsWith("]"))
             {
-              int SubIndex = z_a900.z_a905(Right, Right.Length - 1);
+              int SubIndex = CodeBlockHelper.FindOpeningSquareBracket(Right, Right.Length - 1);
               if (SubIndex <= -1)
                 continue;
-              if (z_a474.z_a546(Right, SubIndex - 1) == ')')
+              if (strings_CS.RevLastChar(Right, SubIndex - 1) == ')')
               {
-                int SubIndex1 = z_a474.z_a536(Right, ")", SubIndex - 1);
-                int SubIndex2 = z_a474.z_a533(Right, SubIndex1, z_a474.z_a475.Round);
+                int SubIndex1 = strings_CS.RevInStr(Right, ")", SubIndex - 1);
+                int SubIndex2 = strings_CS.RevparenthesisClosing(Right, SubIndex1, strings_CS.inputType.Round);
                 if (SubIndex2 <= -1)
                   continue;
                 ID = Right.Substring(0, SubIndex).Trim();
@@ -2152,7 +2152,7 @@ internal class TextHelper
             {
               if (!Right.EndsWith(")"))
                 continue;
-              int SubIndex = z_a474.z_a533(Right, Right.Length - 1, z_a474.z_a475.Round);
+              int SubIndex = strings_CS.RevparenthesisClosing(Right, Right.Length - 1, strings_CS.inputType.Round);
               if (SubIndex <= -1)
                 continue;
               ID = Right.Substring(0, SubIndex).Trim();
@@ -2162,7 +2162,7 @@ internal class TextHelper
           {
             if (!Right.EndsWith("]"))
               continue;
-            int SubIndex = z_a900.z_a905(Right, Right.Length - 1);
+            int SubIndex = CodeBlockHelper.FindOpeningSquareBracket(Right, Right.Length - 1);
             if (SubIndex <= -1)
               continue;
             ID = Right.Substring(0, SubIndex).Trim();
@@ -2174,42 +2174,42 @@ internal class TextHelper
             line = line.Insert(Index, " ");
             Index++;
           }
-          string Left = z_a474.z_a516(line, Index - 1, false).Trim();
-          if (!z_a474.z_a504(Left))
+          string Left = strings_CS.RevPathTest(line, Index - 1, false).Trim();
+          if (!strings_CS.z_a504(Left))
           {
             if (Left.Length > 0 && Left.IndexOf(".") > -1 && method != "Equals")
             {
-              string NameOfType = z_a474.z_a550(Left);
-              if (NameOfType.Length > 0 && z_a282.z_a287.z_a107(NameOfType) && !z_a474.z_a486(identifier, z_a555.z_a661))
+              string NameOfType = strings_CS.z_a550(Left);
+              if (NameOfType.Length > 0 && Conversion.FrameworkData.IsValueOnlyMember(NameOfType) && !strings_CS.z_a486(identifier, z_a555.z_a661))
                 continue;
             }
             if ((ID == identifier && !requireQualifier) || ID.EndsWith("." + identifier))
             {
               if (ID.EndsWith("." + identifier))
               {
-                string WordInIndex = z_a474.z_a548(Right);
-                if (z_a282.z_a101(WordInIndex))
+                string WordInIndex = strings_CS.z_a548(Right);
+                if (Conversion.IsKnownTypeName(WordInIndex))
                   continue;
               }
               if (line[Index + OpLength] != ' ')
                 line = line.Insert(Index + OpLength, " ");
               Replaced = true;
               if (replacementOperator.Length > 0)
-                z_a474.z_a518(ref line, Index, OpLength, replacementOperator);
+                strings_CS.InsertCS(ref line, Index, OpLength, replacementOperator);
               else if (method.Length > 0)
               {
                 int IDIndex = line.IndexOf(Right, Index);
-                z_a474.z_a518(ref line, IDIndex, Right.Length, Right + ")");
-                z_a474.z_a518(ref line, Index - 1, 4, "." + method + "(");
+                strings_CS.InsertCS(ref line, IDIndex, Right.Length, Right + ")");
+                strings_CS.InsertCS(ref line, Index - 1, 4, "." + method + "(");
               }
               if (op == "!=")
               {
-                string Subject = z_a474.z_a548(Left);
-                if (!z_a282.z_a101(Subject) || z_a474.z_a486(identifier, z_a555.z_a661))
+                string Subject = strings_CS.z_a548(Left);
+                if (!Conversion.IsKnownTypeName(Subject) || strings_CS.z_a486(identifier, z_a555.z_a661))
                   if (replacementOperator != z_a555.z_a649)
                   {
-                    int NotIndex = z_a474.z_a536(line, Left, Index);
-                    z_a474.z_a518(ref line, NotIndex, Left.Length, z_a555.z_a660 + " " + Left);
+                    int NotIndex = strings_CS.RevInStr(line, Left, Index);
+                    strings_CS.InsertCS(ref line, NotIndex, Left.Length, z_a555.z_a660 + " " + Left);
                   }
               }
             }
@@ -2221,9 +2221,9 @@ internal class TextHelper
     {
       // The comparison is normalised to "op identifier" with one space, so the search below can
       // assume that layout.
-      z_a474.z_a520(ref line, op + identifier, op + " " + identifier, true, false, true);
+      strings_CS.InsertCS(ref line, op + identifier, op + " " + identifier, true, false, true);
 
-      while ((Index = z_a474.z_a526(line, op + " " + identifier, Index + 1)) > -1)
+      while ((Index = strings_CS.InStr(line, op + " " + identifier, Index + 1)) > -1)
       {
         // This assumes a two-character operator and one space. That holds for every op passed here
         // ("==", "!=", "Is").
@@ -2236,11 +2236,11 @@ internal class TextHelper
           if (NextChar == '.' || (NextChar == '(' && !hasArguments) || (NextChar == '[' && !hasIndexer))
             continue;
         }
-        string Left = z_a474.z_a516(line, Index, false).Trim();
-        if (!z_a474.z_a504(Left))
+        string Left = strings_CS.RevPathTest(line, Index, false).Trim();
+        if (!strings_CS.z_a504(Left))
         {
-          string Subject = z_a474.z_a548(Left);
-          if (!z_a282.z_a101(Subject) || z_a474.z_a486(identifier, z_a555.z_a661))
+          string Subject = strings_CS.z_a548(Left);
+          if (!Conversion.IsKnownTypeName(Subject) || strings_CS.z_a486(identifier, z_a555.z_a661))
           {
             if (Index > 0 && line[Index - 1] != ' ')
             {
@@ -2251,13 +2251,13 @@ internal class TextHelper
             string NameOfType;
             if (Left.Length > 0 && Left.IndexOf(".") > -1 && method != "Equals")
             {
-              NameOfType = z_a474.z_a550(Left);
-              if (NameOfType.Length > 0 && z_a282.z_a287.z_a107(NameOfType) && !z_a474.z_a486(identifier, z_a555.z_a661))
+              NameOfType = strings_CS.z_a550(Left);
+              if (NameOfType.Length > 0 && Conversion.FrameworkData.IsValueOnlyMember(NameOfType) && !strings_CS.z_a486(identifier, z_a555.z_a661))
                 continue;
             }
             bool Continue = false;
             if (replacementOperator.Length > 0)
-              z_a474.z_a518(ref line, Index, OpLength, replacementOperator);
+              strings_CS.InsertCS(ref line, Index, OpLength, replacementOperator);
             else if (method.Length > 0)
             {
               if (hasArguments)
@@ -2266,7 +2266,7 @@ internal class TextHelper
                 int RightRoundBracketIndex;
                 if (LeftRoundBracketIndex > -1)
                 {
-                  RightRoundBracketIndex = z_a474.z_a532(line, LeftRoundBracketIndex, z_a474.z_a475.Round);
+                  RightRoundBracketIndex = strings_CS.parenthesisClosing(line, LeftRoundBracketIndex, strings_CS.inputType.Round);
                   if (RightRoundBracketIndex > -1)
                   {
                     if (hasIndexer)
@@ -2275,7 +2275,7 @@ internal class TextHelper
                       int RightSquareBracketIndex;
                       if (LeftSquareBracketIndex > -1)
                       {
-                        RightSquareBracketIndex = z_a900.z_a903(line, LeftSquareBracketIndex);
+                        RightSquareBracketIndex = CodeBlockHelper.FindClosingSquareBracket(line, LeftSquareBracketIndex);
                         if (RightSquareBracketIndex > -1)
                           line = line.Insert(RightSquareBracketIndex + 1, ")");
                         else
@@ -2298,7 +2298,7 @@ internal class TextHelper
                 int LeftSquareIndex = line.IndexOf("[", IDIndex);
                 if (LeftSquareIndex > -1)
                 {
-                  int RightSquareIndex = z_a900.z_a903(line, LeftSquareIndex);
+                  int RightSquareIndex = CodeBlockHelper.FindClosingSquareBracket(line, LeftSquareIndex);
                   if (RightSquareIndex > -1)
                     line = line.Insert(RightSquareIndex + 1, ")");
                   else
@@ -2308,18 +2308,18 @@ internal class TextHelper
                   Continue = true;
               }
               else
-                z_a474.z_a518(ref line, IDIndex, identifier.Length, identifier + ")");
+                strings_CS.InsertCS(ref line, IDIndex, identifier.Length, identifier + ")");
 
               if (!Continue)
-                z_a474.z_a518(ref line, Index - 1, 4, "." + method + "(");
+                strings_CS.InsertCS(ref line, Index - 1, 4, "." + method + "(");
             }
             if (!Continue)
             {
               Replaced = true;
               if (op == "!=" && replacementOperator != z_a555.z_a649)
               {
-                int NotIndex = z_a474.z_a536(line, Left, Index - 1);
-                z_a474.z_a518(ref line, NotIndex, Left.Length, z_a555.z_a660 + " " + Left);
+                int NotIndex = strings_CS.RevInStr(line, Left, Index - 1);
+                strings_CS.InsertCS(ref line, NotIndex, Left.Length, z_a555.z_a660 + " " + Left);
               }
             }
           }
@@ -2337,12 +2337,12 @@ internal class TextHelper
     returnAttributes = "";
     attributes = "";
     int LeftSquareBracketsIndex = line.IndexOf("[");
-    int RightSquareBracketsIndex = z_a900.z_a903(line, LeftSquareBracketsIndex);
+    int RightSquareBracketsIndex = CodeBlockHelper.FindClosingSquareBracket(line, LeftSquareBracketsIndex);
     string NewContent = line.Substring(LeftSquareBracketsIndex + 1, RightSquareBracketsIndex - LeftSquareBracketsIndex - 1);
     line = line.Substring(0, LeftSquareBracketsIndex) + line.Substring(RightSquareBracketsIndex + 1).TrimStart();
     // Adjacent attribute sections like [A][B] are merged into one comma-separated list.
-    z_a474.z_a520(ref NewContent, "][", ", ", true);
-    string[] Attributes = z_a474.z_a524(NewContent, ',');
+    strings_CS.InsertCS(ref NewContent, "][", ", ", true);
+    string[] Attributes = strings_CS.split(NewContent, ',');
     for (int Count = 0; Count < Attributes.Length; Count++)
     {
       string Attribute = Attributes[Count].Trim();
@@ -2351,7 +2351,7 @@ internal class TextHelper
       string Attribuite = Attribute.Replace(" ", "");
       // Attributes with a return: target go to returnAttributes without the target. All others go
       // to attributes.
-      if (z_a474.z_a487(Attribuite, "return:", true, false))
+      if (strings_CS.StartsWith(Attribuite, "return:", true, false))
       {
         int ColonIndex1 = Attribute.IndexOf(":");
         if (returnAttributes.Length == 0)
@@ -2363,11 +2363,11 @@ internal class TextHelper
       {
         // DefaultValue(Nothing) gets an explicit type so the constructor call is not ambiguous.
         // Function is a VB keyword, so its attribute is written with the full class name.
-        if (z_a474.z_a487(Attribuite, "property:", true, false) ||
-            z_a474.z_a487(Attribuite, "method:", true, false) ||
-            z_a474.z_a487(Attribuite, "type:", true, false) ||
-            z_a474.z_a487(Attribuite, "field:", true, false) ||
-            z_a474.z_a487(Attribuite, "event:", true, false))
+        if (strings_CS.StartsWith(Attribuite, "property:", true, false) ||
+            strings_CS.StartsWith(Attribuite, "method:", true, false) ||
+            strings_CS.StartsWith(Attribuite, "type:", true, false) ||
+            strings_CS.StartsWith(Attribuite, "field:", true, false) ||
+            strings_CS.StartsWith(Attribuite, "event:", true, false))
         {
           int ColonIndex = Attribute.IndexOf(":");
           Attribute = Attribute.Substring(0, ColonIndex) + Attribute.Substring(ColonIndex + 1);
@@ -2400,12 +2400,12 @@ internal class TextHelper
   private static void ConvertAttributeText(ref string attributes)
   {
     int Index = -1;
-    while ((Index = z_a474.z_a526(attributes, "=", Index + 1)) > -1)
+    while ((Index = strings_CS.InStr(attributes, "=", Index + 1)) > -1)
     {
       // "=" becomes ":=" for named arguments. "==" is kept, and the Index step skips the second
       // character of either form.
       if (attributes[Index + 1] != '=')
-        z_a474.z_a518(ref attributes, Index, 1, ":=");
+        strings_CS.InsertCS(ref attributes, Index, 1, ":=");
       Index++;
     }
     // Inside a Target:= argument, project resource and settings paths are rewritten, including any
@@ -2420,20 +2420,20 @@ internal class TextHelper
         {
           int LeftQuoteIndex = attributes.LastIndexOf("\"", InsertIndex);
           if (LeftQuoteIndex > -1)
-            z_a474.z_a518(ref attributes, LeftQuoteIndex + 1, InsertIndex - LeftQuoteIndex - 1 +
+            strings_CS.InsertCS(ref attributes, LeftQuoteIndex + 1, InsertIndex - LeftQuoteIndex - 1 +
                 "Properties.Resources".Length, "My.Resources.Resources");
         }
         else
-          z_a474.z_a518(ref attributes, InsertIndex, "Properties.Resources".Length, "My.Resources.Resources");
+          strings_CS.InsertCS(ref attributes, InsertIndex, "Properties.Resources".Length, "My.Resources.Resources");
       }
     }
-    z_a474.z_a520(ref attributes, "<assembly:", "<Assembly:", false);
-    z_a474.z_a520(ref attributes, "assembly: CLSCompliantAttribute", "assembly: CLSCompliant", false);
+    strings_CS.InsertCS(ref attributes, "<assembly:", "<Assembly:", false);
+    strings_CS.InsertCS(ref attributes, "assembly: CLSCompliantAttribute", "assembly: CLSCompliant", false);
     string NewLines;
     z_a181.z_a209(ref attributes, out NewLines);
     z_a181.z_a216(ref attributes);
     z_a181.z_a196(ref attributes, false);
-    z_a181.z_a214(ref attributes, !z_a282.z_a344, new List<string>());
+    z_a181.z_a214(ref attributes, !Conversion.SupportsVB2008Features, new List<string>());
     bool Unknown;
     int LineIndex = 0;
     z_a181.z_a213(ref attributes, false, new List<string>(), ref LineIndex, out Unknown, null);
@@ -2445,7 +2445,7 @@ internal class TextHelper
     // A literal at the very start of the line is never wrapped.
     if (index > 0)
     {
-      char Left = z_a474.z_a546(line, index - 1);
+      char Left = strings_CS.RevLastChar(line, index - 1);
       switch (Left)
       {
         // A single & or | is a bitwise operator here, which needs an integer operand. A doubled &&
@@ -2461,8 +2461,8 @@ internal class TextHelper
         case '+':
           {
             int LeftIndex = line.LastIndexOf(Left, index);
-            string LeftID = z_a474.z_a516(line, LeftIndex - 1, false);
-            string LeftIDType = z_a734.z_a851(LeftID);
+            string LeftID = strings_CS.RevPathTest(line, LeftIndex - 1, false);
+            string LeftIDType = Members.GetVariableConvertedType(LeftID);
             if (LeftIDType == "Integer" || LeftIDType == "System.Int32")
               MakeItInteger = true;
             break;
@@ -2478,8 +2478,8 @@ internal class TextHelper
             int LeftIndex = line.LastIndexOf(Left, index);
             if (LeftIndex > 0 && (line[LeftIndex - 1] == '=' || line[LeftIndex - 1] == '!'))
             {
-              string LeftID = z_a474.z_a516(line, LeftIndex - 1, false);
-              string LeftIDType = z_a734.z_a851(LeftID);
+              string LeftID = strings_CS.RevPathTest(line, LeftIndex - 1, false);
+              string LeftIDType = Members.GetVariableConvertedType(LeftID);
               if (LeftIDType == "Integer" || LeftIDType == "System.Int32")
                 MakeItInteger = true;
             }
@@ -2502,8 +2502,8 @@ internal class TextHelper
             else
             {
               LeftIndex = line.LastIndexOf("<", index);
-              string LeftID = z_a474.z_a516(line, LeftIndex, false);
-              string LeftIDType = z_a734.z_a851(LeftID);
+              string LeftID = strings_CS.RevPathTest(line, LeftIndex, false);
+              string LeftIDType = Members.GetVariableConvertedType(LeftID);
               if (LeftIDType == "Integer" || LeftIDType == "System.Int32")
                 MakeItInteger = true;
             }
@@ -2517,8 +2517,8 @@ internal class TextHelper
             else
             {
               LeftIndex = line.LastIndexOf(">", index);
-              string LeftID = z_a474.z_a516(line, LeftIndex, false);
-              string LeftIDType = z_a734.z_a851(LeftID);
+              string LeftID = strings_CS.RevPathTest(line, LeftIndex, false);
+              string LeftIDType = Members.GetVariableConvertedType(LeftID);
               if (LeftIDType == "Integer" || LeftIDType == "System.Int32")
                 MakeItInteger = true;
             }
@@ -2530,7 +2530,7 @@ internal class TextHelper
       // & or a digit is compared with a numeric literal.
       if (!MakeItInteger && index + charLiteral.Length < line.Length)
       {
-        char Right = z_a474.z_a545(line, index + charLiteral.Length);
+        char Right = strings_CS.MonmediateChar(line, index + charLiteral.Length);
         switch (Right)
         {
           case '!':
@@ -2538,13 +2538,13 @@ internal class TextHelper
               int RightIndex = line.IndexOf(Right, index);
               if (RightIndex < line.Length - 1 && line[RightIndex + 1] == '=')
               {
-                char RightRight = z_a474.z_a545(line, RightIndex + 2);
+                char RightRight = strings_CS.MonmediateChar(line, RightIndex + 2);
                 if (RightRight == '&' || char.IsDigit(RightRight))
                   MakeItInteger = true;
                 else
                 {
-                  string RightID = z_a474.z_a517(line, RightIndex + 1, false);
-                  string RightIDType = z_a734.z_a851(RightID);
+                  string RightID = strings_CS.MonPathTest(line, RightIndex + 1, false);
+                  string RightIDType = Members.GetVariableConvertedType(RightID);
                   if (RightIDType == "Integer" || RightIDType == "System.Int32")
                     MakeItInteger = true;
                 }
@@ -2561,8 +2561,8 @@ internal class TextHelper
           case '+':
             {
               int RightIndex = line.IndexOf(Right, index);
-              string RightID = z_a474.z_a517(line, RightIndex + 1, false);
-              string RightIDType = z_a734.z_a851(RightID);
+              string RightID = strings_CS.MonPathTest(line, RightIndex + 1, false);
+              string RightIDType = Members.GetVariableConvertedType(RightID);
               if (RightIDType == "Integer" || RightIDType == "System.Int32")
                 MakeItInteger = true;
               break;
@@ -2586,13 +2586,13 @@ internal class TextHelper
                 MakeItInteger = true;
               else
               {
-                char RightRight = z_a474.z_a545(line, RightIndex + 1);
+                char RightRight = strings_CS.MonmediateChar(line, RightIndex + 1);
                 if (RightRight == '&' || char.IsDigit(RightRight))
                   MakeItInteger = true;
                 else
                 {
-                  string RightID = z_a474.z_a517(line, RightIndex, false);
-                  string RightIDType = z_a734.z_a851(RightID);
+                  string RightID = strings_CS.MonPathTest(line, RightIndex, false);
+                  string RightIDType = Members.GetVariableConvertedType(RightID);
                   if (RightIDType == "Integer" || RightIDType == "System.Int32")
                     MakeItInteger = true;
                 }
@@ -2606,13 +2606,13 @@ internal class TextHelper
                 MakeItInteger = true;
               else
               {
-                char RightRight = z_a474.z_a545(line, RightIndex + 1);
+                char RightRight = strings_CS.MonmediateChar(line, RightIndex + 1);
                 if (RightRight == '&' || char.IsDigit(RightRight))
                   MakeItInteger = true;
                 else
                 {
-                  string RightID = z_a474.z_a517(line, RightIndex, false);
-                  string RightIDType = z_a734.z_a851(RightID);
+                  string RightID = strings_CS.MonPathTest(line, RightIndex, false);
+                  string RightIDType = Members.GetVariableConvertedType(RightID);
                   if (RightIDType == "Integer" || RightIDType == "System.Int32")
                     MakeItInteger = true;
                 }
@@ -2624,7 +2624,7 @@ internal class TextHelper
 
       // A literal cast with (byte) is also converted to its numeric value.
       if (!MakeItInteger)
-        if (z_a474.z_a516(line, index, false).Trim() == "(byte)")
+        if (strings_CS.RevPathTest(line, index, false).Trim() == "(byte)")
           MakeItInteger = true;
 
       // ")" is inserted after the literal before "AscW(" is inserted in front, so index stays
@@ -2649,33 +2649,33 @@ internal class TextHelper
     if (line.Length > index + expression.Length)
       if (line.Substring(index + expression.Length, 1) == ")")
       {
-        int LeftRoundBracketIndex = z_a474.z_a533(line, index + expression.Length, z_a474.z_a475.Round);
-        string WordBeforeBracket = z_a474.z_a550(line.Substring(0, LeftRoundBracketIndex));
-        if (z_a474.z_a486(WordBeforeBracket, z_a555.z_a588) || z_a474.z_a486(WordBeforeBracket, "TryCast"))
+        int LeftRoundBracketIndex = strings_CS.RevparenthesisClosing(line, index + expression.Length, strings_CS.inputType.Round);
+        string WordBeforeBracket = strings_CS.z_a550(line.Substring(0, LeftRoundBracketIndex));
+        if (strings_CS.z_a486(WordBeforeBracket, z_a555.z_a588) || strings_CS.z_a486(WordBeforeBracket, "TryCast"))
           return true;
       }
     return false;
   }
 
-  internal static void MoveEmbeddedAssignments(ref string line, StringBuilder output, z_a378.z_a387 block)
+  internal static void MoveEmbeddedAssignments(ref string line, StringBuilder output, StylizeCode.OpenBlock block)
   {
     if (line.IndexOf("=") > -1)
     {
       int Index = -1;
       while ((Index = line.IndexOf("(", Index + 1)) > -1)
       {
-        int IndexEnd = z_a474.z_a532(line, Index, z_a474.z_a475.Round);
+        int IndexEnd = strings_CS.parenthesisClosing(line, Index, strings_CS.inputType.Round);
         if (IndexEnd > -1)
         {
-          int EqualsIndex = z_a474.z_a526(line, "=", Index, false, true);
+          int EqualsIndex = strings_CS.InStr(line, "=", Index, false, true);
           // The "=" must be a plain assignment (not == or !=) and must sit directly inside this
           // parenthesis pair, not inside a nested one.
           if (EqualsIndex > -1 && line[EqualsIndex + 1] != '=' && line[EqualsIndex - 1] != '!' &&
-              EqualsIndex < IndexEnd && Index == z_a474.z_a534(line, EqualsIndex,
-              z_a474.z_a475.Round))
+              EqualsIndex < IndexEnd && Index == strings_CS.RevOpeningPosition(line, EqualsIndex,
+              strings_CS.inputType.Round))
           {
             string Left = line.Substring(Index + 1, EqualsIndex - Index - 1).Trim();
-            if (z_a282.z_a328(Left))
+            if (Conversion.IsSimpleIdentifier(Left))
             {
               string Right = line.Substring(Index + 1, IndexEnd - Index - 1).Trim();
               // The text from the "=" to the closing parenthesis is removed first, then the
@@ -2683,8 +2683,8 @@ internal class TextHelper
               // assigned name stays in the expression.
               line = line.Remove(EqualsIndex, 1 + IndexEnd - EqualsIndex);
               line = line.Remove(Index, 1);
-              z_a474.z_a535(ref line);
-              string StartOfLine = z_a474.z_a496(line);
+              strings_CS.CondenseSpace(ref line);
+              string StartOfLine = strings_CS.z_a496(line);
               List<string> Lines = new List<string>();
               // The semicolon lets the statement converter treat the extracted assignment as a
               // full statement. If it splits into several lines, those lines replace the single
@@ -2698,29 +2698,29 @@ internal class TextHelper
                 for (int Count = 1; Count < Lines.Count; Count++)
                 {
                   if (Count > 1)
-                    Right += z_a474.z_a480;
+                    Right += strings_CS.NewLine;
                   string SecondPart = Lines[Count].TrimEnd().TrimEnd(';');
                   Right = Right + StartOfLine + SecondPart;
                 }
               }
               else
                 Right = StartOfLine + Right.TrimEnd(';');
-              Right = z_a378.z_a411(Right, true, true, true, false);
-              output.Append(z_a474.z_a480 + Right);
+              Right = StylizeCode.BeautifyAndStylizeSourceCode(Right, true, true, true, false);
+              output.Append(strings_CS.NewLine + Right);
               // For while blocks the assignment is also added to the block's z_a382 text, which
               // CloseBlocks copies onto the closed block.
-              if (block.z_a388 == z_a378.z_a379.WhileBlock)
+              if (block.Kind == StylizeCode.BlockType.WhileBlock)
                 if (Lines.Count > 1)
                 {
-                  foreach (string Line in z_a474.z_a481(Right))
+                  foreach (string Line in strings_CS.Split(Right))
                   {
                     string Statement = Line.TrimEnd('\r');
-                    block.z_a382 += z_a474.z_a480 + StartOfLine + IndentString +
+                    block.AddedLines += strings_CS.NewLine + StartOfLine + IndentString +
                         Statement.TrimStart();
                   }
                 }
                 else
-                  block.z_a382 += z_a474.z_a480 + StartOfLine + IndentString +
+                  block.AddedLines += strings_CS.NewLine + StartOfLine + IndentString +
                       Right.TrimStart();
             }
           }
@@ -2735,11 +2735,11 @@ internal class TextHelper
     int Index = -1;
     int Index1 = -1;
     int GroupIndex = 0;
-    while ((Index1 = z_a474.z_a527(line, z_a555.z_a634, Index + 1, false, true)) > -1)
+    while ((Index1 = strings_CS.StringIndex(line, z_a555.z_a634, Index + 1, false, true)) > -1)
     {
       HandledAny = true;
 
-      int Index2 = z_a474.z_a527(line, z_a555.z_a690, Index1, false, true);
+      int Index2 = strings_CS.StringIndex(line, z_a555.z_a690, Index1, false, true);
       if (Index2 > -1)
         Index = Index2;
       else
@@ -2748,18 +2748,18 @@ internal class TextHelper
       int Index3 = Index1 + 1;
       // Later z_a634 clauses before z_a690 are merged into the first as ",". This happens only if
       // none of z_a563, z_a721 or z_a564 appears before them.
-      while ((Index3 = z_a474.z_a527(line, z_a555.z_a634, Index3 + 1, false, true)) > -1)
+      while ((Index3 = strings_CS.StringIndex(line, z_a555.z_a634, Index3 + 1, false, true)) > -1)
         if (Index3 < Index2)
         {
-          int Index4 = z_a474.z_a527(line, z_a555.z_a563, Index1, false, true);
-          int Index5 = z_a474.z_a527(line, z_a555.z_a721, Index1, false, true);
-          int Index6 = z_a474.z_a527(line, z_a555.z_a564, Index1, false, true);
+          int Index4 = strings_CS.StringIndex(line, z_a555.z_a563, Index1, false, true);
+          int Index5 = strings_CS.StringIndex(line, z_a555.z_a721, Index1, false, true);
+          int Index6 = strings_CS.StringIndex(line, z_a555.z_a564, Index1, false, true);
           if (Index4 == -1 || Index4 > Index3)
             if (Index5 == -1 || Index5 > Index3)
               if (Index6 == -1 || Index6 > Index3)
               {
-                z_a474.z_a518(ref line, Index3, z_a555.z_a634.Length, ",");
-                Index2 = z_a474.z_a527(line, z_a555.z_a690, Index1, false, true);
+                strings_CS.InsertCS(ref line, Index3, z_a555.z_a634.Length, ",");
+                Index2 = strings_CS.StringIndex(line, z_a555.z_a690, Index1, false, true);
               }
         }
 
@@ -2767,18 +2767,18 @@ internal class TextHelper
       {
         int IndexAggregate = -1;
         int Index10 = Index1;
-        while ((Index10 = z_a474.z_a527(line, z_a555.z_a562, Index10 + 1, false, true)) > -1 && Index10 < Index2)
+        while ((Index10 = strings_CS.StringIndex(line, z_a555.z_a562, Index10 + 1, false, true)) > -1 && Index10 < Index2)
         {
-          string Variable = z_a474.z_a549(line.Substring(Index10 + z_a555.z_a562.Length));
-          z_a474.z_a519(ref line, Variable, Variable + " = Group", false, false, true);
+          string Variable = strings_CS.z_a549(line.Substring(Index10 + z_a555.z_a562.Length));
+          strings_CS.InsertLegal(ref line, Variable, Variable + " = Group", false, false, true);
           string Key = "";
           string Key1 = "";
-          int Index11 = z_a474.z_a528(line, z_a555.z_a558, Index10, false, true);
+          int Index11 = strings_CS.InStrRevLegal(line, z_a555.z_a558, Index10, false, true);
           if (Index11 > Index1)
           {
             int StartIndex = Index11 + z_a555.z_a558.Length;
             string Selector = line.Substring(StartIndex, Index10 - StartIndex).Trim();
-            if (!z_a282.z_a328(Selector))
+            if (!Conversion.IsSimpleIdentifier(Selector))
             {
               // Group keys are numbered per line: the first is "GroupKey", then "GroupKey2",
               // "GroupKey3" and so on.
@@ -2791,18 +2791,18 @@ internal class TextHelper
               string KeyLine = Key + " == ";
               line = line.Insert(StartIndex + 1, KeyLine);
               Index10 += KeyLine.Length;
-              Index2 = z_a474.z_a527(line, z_a555.z_a690, Index1, false, true);
+              Index2 = strings_CS.StringIndex(line, z_a555.z_a690, Index1, false, true);
             }
           }
           if (Key.Length == 0)
           {
-            Key = z_a474.z_a551(line.Substring(0, Index10));
-            Key1 = z_a474.z_a550(Key);
+            Key = strings_CS.z_a551(line.Substring(0, Index10));
+            Key1 = strings_CS.z_a550(Key);
           }
           string IDKey = Variable + ".Key";
-          z_a474.z_a519(ref line, IDKey, Key1, true, false, true);
+          strings_CS.InsertLegal(ref line, IDKey, Key1, true, false, true);
 
-          Index11 = z_a474.z_a528(line, z_a555.z_a563, Index10, false, true);
+          Index11 = strings_CS.InStrRevLegal(line, z_a555.z_a563, Index10, false, true);
           // IndexAggregate keeps the prefix from being inserted twice at the same or an earlier
           // position.
           if (Index11 > -1)
@@ -2813,22 +2813,22 @@ internal class TextHelper
               Index10 += z_a555.z_a561.Length + 1;
             }
 
-          Index2 = z_a474.z_a527(line, z_a555.z_a690, Index1, false, true);
+          Index2 = strings_CS.StringIndex(line, z_a555.z_a690, Index1, false, true);
         }
       }
 
-      int Index7 = z_a474.z_a527(line, z_a555.z_a645, Index1, false, true);
+      int Index7 = strings_CS.StringIndex(line, z_a555.z_a645, Index1, false, true);
       if (Index7 > -1)
       {
         int Index8 = Index1 + z_a555.z_a634.Length;
         string From = line.Substring(Index8, Index7 - Index8).Trim();
         // "Type id" in a from clause, with exactly one space, is rewritten as " id z_a712 Type ".
-        if (z_a474.z_a543(From, " ", false) == 1)
+        if (strings_CS.countChar(From, " ", false) == 1)
         {
-          int Index9 = z_a474.z_a526(From, " ", 0);
+          int Index9 = strings_CS.InStr(From, " ", 0);
           string FromType = From.Substring(0, Index9);
           string FromID = From.Substring(Index9 + 1);
-          z_a474.z_a518(ref line, Index8, Index7 - Index8, " " + FromID + " " +
+          strings_CS.InsertCS(ref line, Index8, Index7 - Index8, " " + FromID + " " +
               z_a555.z_a712 + " " + FromType + " ");
         }
       }
@@ -2837,20 +2837,20 @@ internal class TextHelper
     // Keywords are recased only when the line held at least one query.
     if (HandledAny)
     {
-      z_a474.z_a519(ref line, z_a555.z_a557, z_a474.z_a511(z_a555.z_a557), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a558, z_a474.z_a511(z_a555.z_a558), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a559, z_a474.z_a511(z_a555.z_a559), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a560, z_a474.z_a511(z_a555.z_a560), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a634, z_a474.z_a511(z_a555.z_a634), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a561, z_a474.z_a511(z_a555.z_a561), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a645, z_a474.z_a511(z_a555.z_a645), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a562, z_a474.z_a511(z_a555.z_a562), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a563, z_a474.z_a511(z_a555.z_a563), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a564, z_a474.z_a511(z_a555.z_a564), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a565, z_a474.z_a511(z_a555.z_a565), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a566, z_a555.z_a567, true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a690, z_a474.z_a511(z_a555.z_a690), true, false, true);
-      z_a474.z_a519(ref line, z_a555.z_a721, z_a474.z_a511(z_a555.z_a721), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a557, strings_CS.z_a511(z_a555.z_a557), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a558, strings_CS.z_a511(z_a555.z_a558), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a559, strings_CS.z_a511(z_a555.z_a559), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a560, strings_CS.z_a511(z_a555.z_a560), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a634, strings_CS.z_a511(z_a555.z_a634), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a561, strings_CS.z_a511(z_a555.z_a561), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a645, strings_CS.z_a511(z_a555.z_a645), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a562, strings_CS.z_a511(z_a555.z_a562), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a563, strings_CS.z_a511(z_a555.z_a563), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a564, strings_CS.z_a511(z_a555.z_a564), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a565, strings_CS.z_a511(z_a555.z_a565), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a566, z_a555.z_a567, true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a690, strings_CS.z_a511(z_a555.z_a690), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a721, strings_CS.z_a511(z_a555.z_a721), true, false, true);
     }
   }
 
@@ -2873,17 +2873,17 @@ internal class TextHelper
         {
           Indexes.Add(Count);
           Replaced.Add(false);
-          int Index1 = z_a900.z_a917(lines, Count - 1);
+          int Index1 = CodeBlockHelper.GetPreviousLine(lines, Count - 1);
           if (!lines[Index1].TrimStart().StartsWith("#"))
           {
-            int Index2 = z_a900.z_a922(lines, Count, true, false);
+            int Index2 = CodeBlockHelper.GetNextStatementLine(lines, Count, true, false);
             if (Index2 > -1)
             {
               string Remainder = lines[Index2].Trim();
               string Remainder1;
               SplitOffComment(ref Remainder, out Remainder1);
               if (Remainder.Length > 0)
-                if (z_a861.z_a871(lines[Index1].TrimEnd('\r'), Remainder, false))
+                if (SourceCleanup.ContinuesOnNextLine(lines[Index1].TrimEnd('\r'), Remainder, false))
                 {
                   Changed = true;
                   Replaced[Replaced.Count - 1] = true;
@@ -2902,7 +2902,7 @@ internal class TextHelper
           // statement.
           if (!Changed)
             break;
-          int Index2 = z_a900.z_a922(lines, Count + 1, true, false);
+          int Index2 = CodeBlockHelper.GetNextStatementLine(lines, Count + 1, true, false);
           if (Index2 > -1)
           {
             string SingleLine = lines[Index2];
@@ -2913,7 +2913,7 @@ internal class TextHelper
             {
               int Index3 = Count;
               lines.Insert(Index3, SingleLine);
-              lines.Insert(Index3, z_a474.z_a496(lines[startIndex]) + "#Else");
+              lines.Insert(Index3, strings_CS.z_a496(lines[startIndex]) + "#Else");
             }
             // Branches are processed from last to first so inserting lines does not shift the
             // indexes still to be used.
@@ -2938,12 +2938,12 @@ internal class TextHelper
   {
     // "name+" is spaced first so the patterns below match. "+=" cases are matched before plain "+"
     // and use their own marker.
-    z_a474.z_a520(ref line, name + "+", name + " +", true, false, true);
-    z_a474.z_a520(ref line, name + " += \"", name + " InstantVBTempAdditionEquals \"", false, false, true);
-    z_a474.z_a520(ref line, name + " +=\"", name + " InstantVBTempAdditionEquals \"", false, false, true);
-    z_a474.z_a520(ref line, name + " + \"", name + " InstantVBTempAddition \"", true, false, true);
-    z_a474.z_a520(ref line, name + " +\"", name + " InstantVBTempAddition \"", true, false, true);
-    z_a474.z_a520(ref line, "+" + name, "+ " + name, true, true, true);
+    strings_CS.InsertCS(ref line, name + "+", name + " +", true, false, true);
+    strings_CS.InsertCS(ref line, name + " += \"", name + " InstantVBTempAdditionEquals \"", false, false, true);
+    strings_CS.InsertCS(ref line, name + " +=\"", name + " InstantVBTempAdditionEquals \"", false, false, true);
+    strings_CS.InsertCS(ref line, name + " + \"", name + " InstantVBTempAddition \"", true, false, true);
+    strings_CS.InsertCS(ref line, name + " +\"", name + " InstantVBTempAddition \"", true, false, true);
+    strings_CS.InsertCS(ref line, "+" + name, "+ " + name, true, true, true);
     line = line.Replace("\" + " + name, "\" InstantVBTempAddition " + name);
     line = line.Replace("\"+ " + name, "\" InstantVBTempAddition " + name);
   }

@@ -45,8 +45,8 @@ internal class TypeCatalog {
    private Assembly mscorlibAssembly;
    private string frameworkDirectory = "";
    private Dictionary<string, InheritableType> inheritableTypes = new Dictionary<string, InheritableType>();
-   private KeyIndex<string> structureNames = new KeyIndex<string>(KeyOrder.Reverse, 2);
-   private KeyIndex<string> enumNames = new KeyIndex<string>(KeyOrder.Reverse, 2);
+   private SearchTermIndex<string> structureNames = new SearchTermIndex<string>(KeyOrder.Reverse, 2);
+   private SearchTermIndex<string> enumNames = new SearchTermIndex<string>(KeyOrder.Reverse, 2);
    private Dictionary<string, string> delegateSignatures = new Dictionary<string, string>();
    private Dictionary<string, TypeRegistry.InterfaceInfo> interfaces = new Dictionary<string, TypeRegistry.InterfaceInfo>();
    private Dictionary<string, int> referenceMemberNames = new Dictionary<string, int>();

@@ -43,8 +43,8 @@ internal class WebDirectoryConverter
 
 		// Lines are counted only under this condition. The target directory is still created and
 		// subfolders are still walked.
-		if (z_a282.z_a312 == z_a282.z_a745.everything
-			|| (z_a282.z_a313 == true && z_a112.z_a128 < 10000))
+		if (Conversion.Mode == Conversion.eMode.Demo
+			|| (Conversion.ModeSet == true && TextHelper.LargeLimit < 10000))
 		{
 			string[] files = Directory.GetFiles(sourceDirectory, "*.*");
 			if (files != null && files.Length > 0)
@@ -52,14 +52,14 @@ internal class WebDirectoryConverter
 				for (int index = 0; index < files.Length; index++)
 				{
 					bool isAspFile = (AspNetPageConverter.GetAspNetFileKind(files[index]).Length > 0);
-					bool isCsFile = (z_a474.z_a489(files[index], ".cs"));
+					bool isCsFile = (strings_CS.EndsWith(files[index], ".cs"));
 					if (isAspFile || isCsFile)
 					{
 						FileStream stream = new FileStream(files[index], FileMode.Open, FileAccess.Read);
 						StreamReader reader = new StreamReader(stream, Encoding.Default);
 						string content = reader.ReadToEnd();
 						reader.Close();
-						string[] lines = z_a474.z_a481(content);
+						string[] lines = strings_CS.Split(content);
 						if (isAspFile)
 						{
 							aspLineCount += lines.Length;
@@ -92,7 +92,7 @@ internal class WebDirectoryConverter
 				StreamReader reader = new StreamReader(inputStream, Encoding.Default);
 				string content = reader.ReadToEnd();
 				reader.Close();
-				content = z_a378.z_a413(content);
+				content = StylizeCode.StylizeAspNetContent(content);
 
 				FileStream outputStream = new FileStream(files[index], FileMode.Create, FileAccess.Write);
 				StreamWriter writer = new StreamWriter(outputStream, Encoding.Default);
@@ -113,12 +113,12 @@ internal class WebDirectoryConverter
 
 		// Only the App_Code folder itself marks the root of a batch. Its subfolders keep the flag
 		// because their paths contain \App_Code. A path without \App_Code clears it.
-		if (z_a474.z_a489(sourceDirectory, "\\App_Code", true, false))
+		if (strings_CS.EndsWith(sourceDirectory, "\\App_Code", true, false))
 		{
 			insideAppCode = true;
 			isAppCodeRoot = true;
 		}
-		else if (z_a474.z_a526(sourceDirectory, "\\App_Code", 0, true, false) == -1)
+		else if (strings_CS.InStr(sourceDirectory, "\\App_Code", 0, true, false) == -1)
 		{
 			insideAppCode = false;
 		}
@@ -129,7 +129,7 @@ internal class WebDirectoryConverter
 			for (int index = 0; index < files.Length; index++)
 			{
 				FileInfo fileInfo = new FileInfo(files[index]);
-				if (z_a474.z_a489(fileInfo.Name, ".cs") == false)
+				if (strings_CS.EndsWith(fileInfo.Name, ".cs") == false)
 				{
 					string targetFile = targetDirectory + "\\" + fileInfo.Name;
 					if (File.Exists(targetFile))
@@ -184,7 +184,7 @@ internal class WebDirectoryConverter
 		if (isAppCodeRoot && codeFiles.Count > 0)
 		{
 			int lineCount;
-			z_a441.z_a455(codeFiles, targetDirectory, out lineCount, codeSubFolders, true, progressBar, statusLabel);
+			Instant_VB_CS.Project.convertFiles(codeFiles, targetDirectory, out lineCount, codeSubFolders, true, progressBar, statusLabel);
 			codeFiles.Clear();
 			codeSubFolders.Clear();
 			convertedLineCount += lineCount;
@@ -208,7 +208,7 @@ internal class WebDirectoryConverter
 		}
 		catch
 		{
-			MessageBox.Show(z_a282.z_a316, "The file " + sourceFile + " could not be accessed. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+			MessageBox.Show(Conversion.MainForm, "The file " + sourceFile + " could not be accessed. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 			return;
 		}
 
@@ -236,7 +236,7 @@ internal class WebDirectoryConverter
 			}
 			catch
 			{
-				MessageBox.Show(z_a282.z_a316, "The file " + sourceFile + " could not be converted. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+				MessageBox.Show(Conversion.MainForm, "The file " + sourceFile + " could not be converted. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 			}
 		}
 	}
@@ -255,7 +255,7 @@ internal class WebDirectoryConverter
 		{
 			// App_Code folders and everything below them are skipped here and left to
 			// ConvertAppCode.
-			if (z_a474.z_a526(sourceDirectory, "\\App_Code", 0, true, false) == -1)
+			if (strings_CS.InStr(sourceDirectory, "\\App_Code", 0, true, false) == -1)
 			{
 				string[] files = Directory.GetFiles(sourceDirectory, "*.*");
 				if (files != null && files.Length > 0)
@@ -264,13 +264,13 @@ internal class WebDirectoryConverter
 					List<string> codeSubFolders = new List<string>();
 					for (int index = 0; index < files.Length; index++)
 					{
-						if (z_a441.z_a449(files[index]))
+						if (Instant_VB_CS.Project.projectExistsInModifiableFolder(files[index]))
 						{
 							// Blanked entries still count toward the progress bar but are not
 							// processed.
 							files[index] = "";
 						}
-						else if (z_a474.z_a489(files[index], ".cs"))
+						else if (strings_CS.EndsWith(files[index], ".cs"))
 						{
 							codeFiles.Add(files[index]);
 							codeSubFolders.Add("");
@@ -281,7 +281,7 @@ internal class WebDirectoryConverter
 					if (codeFiles.Count > 0)
 					{
 						int lineCount;
-						z_a441.z_a455(codeFiles, targetDirectory, out lineCount, codeSubFolders, true, progressBar, statusLabel);
+						Instant_VB_CS.Project.convertFiles(codeFiles, targetDirectory, out lineCount, codeSubFolders, true, progressBar, statusLabel);
 					}
 
 					// Maximum is set before Value, so Value = index + 1 never exceeds it and
@@ -306,7 +306,7 @@ internal class WebDirectoryConverter
 							{
 								ConvertPageFile(files[index], targetDirectory);
 							}
-							else if (z_a474.z_a489(files[index], ".config", true, false) || z_a474.z_a489(files[index], ".webinfo", true, false))
+							else if (strings_CS.EndsWith(files[index], ".config", true, false) || strings_CS.EndsWith(files[index], ".webinfo", true, false))
 							{
 								string content = "";
 								try
@@ -318,26 +318,26 @@ internal class WebDirectoryConverter
 								}
 								catch
 								{
-									MessageBox.Show(z_a282.z_a316, "The file " + files[index] + " could not be accessed. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+									MessageBox.Show(Conversion.MainForm, "The file " + files[index] + " could not be accessed. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 									continue;
 								}
 
 								// web.config is tested before the general .config case, which
 								// would otherwise catch it.
-								if (z_a474.z_a489(files[index], "\\web.config", true, false))
+								if (strings_CS.EndsWith(files[index], "\\web.config", true, false))
 								{
-									z_a441.z_a456(ref content);
+									Instant_VB_CS.Project.convertWebConfigFile(ref content);
 								}
-								else if (z_a474.z_a489(files[index], ".config", true, false))
+								else if (strings_CS.EndsWith(files[index], ".config", true, false))
 								{
-									z_a441.z_a457(ref content);
+									Instant_VB_CS.Project.convertConfigFile(ref content);
 								}
-								else if (z_a474.z_a489(files[index], ".webinfo", true, false))
+								else if (strings_CS.EndsWith(files[index], ".webinfo", true, false))
 								{
 									string webInfoResult;
 									// files[index] is passed by ref, so the target name built
 									// below may differ from the source name.
-									z_a441.z_a458(ref content, out webInfoResult, ref files[index], sourceDirectory, targetDirectory);
+									Instant_VB_CS.Project.convertWebInfoFile(ref content, out webInfoResult, ref files[index], sourceDirectory, targetDirectory);
 								}
 
 								FileInfo fileInfo = new FileInfo(files[index]);
@@ -356,10 +356,10 @@ internal class WebDirectoryConverter
 								}
 								catch
 								{
-									MessageBox.Show(z_a282.z_a316, "The file " + files[index] + " could not be converted. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+									MessageBox.Show(Conversion.MainForm, "The file " + files[index] + " could not be converted. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 								}
 							}
-							else if (z_a474.z_a489(files[index], ".sln", true, false) == false && z_a474.z_a489(files[index], ".cs", true, false) == false && z_a474.z_a489(files[index], ".user", true, false) == false && z_a474.z_a489(files[index], ".csproj", true, false) == false && z_a474.z_a489(files[index], ".csproj.user", true, false) == false && z_a474.z_a489(files[index], ".csdproj", true, false) == false && z_a474.z_a489(files[index], ".csdproj.user", true, false) == false)
+							else if (strings_CS.EndsWith(files[index], ".sln", true, false) == false && strings_CS.EndsWith(files[index], ".cs", true, false) == false && strings_CS.EndsWith(files[index], ".user", true, false) == false && strings_CS.EndsWith(files[index], ".csproj", true, false) == false && strings_CS.EndsWith(files[index], ".csproj.user", true, false) == false && strings_CS.EndsWith(files[index], ".csdproj", true, false) == false && strings_CS.EndsWith(files[index], ".csdproj.user", true, false) == false)
 							{
 								//Just copy
 								FileInfo fileInfo = new FileInfo(files[index]);
@@ -412,12 +412,12 @@ internal class WebDirectoryConverter
 			}
 			catch
 			{
-				MessageBox.Show(z_a282.z_a316, "The file " + solutionFiles[index] + " could not be accessed. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+				MessageBox.Show(Conversion.MainForm, "The file " + solutionFiles[index] + " could not be accessed. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				continue;
 			}
 			string sourceVirtualPath;
 			string targetVirtualPath;
-			z_a474.z_a501(sourceRoot, targetRoot, out sourceVirtualPath, out targetVirtualPath);
+			strings_CS.RelativePathCS(sourceRoot, targetRoot, out sourceVirtualPath, out targetVirtualPath);
 			// Both forms are replaced. For a path \Site\ these are localhost/Site/ and
 			// localhost/Site followed by a quote.
 			if (sourceVirtualPath.Length > 1)
@@ -428,7 +428,7 @@ internal class WebDirectoryConverter
 			// Only project references followed by a quote are renamed.
 			content = content.Replace(".csproj\"", ".vbproj\"");
 
-			z_a112.z_a138(ref content);
+			TextHelper.ReplaceProjectTypeGuids(ref content);
 
 			content = content.TrimStart(new char[0]);
 
@@ -448,7 +448,7 @@ internal class WebDirectoryConverter
 			}
 			catch
 			{
-				MessageBox.Show(z_a282.z_a316, "The file " + solutionFiles[index] + " could not be converted. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+				MessageBox.Show(Conversion.MainForm, "The file " + solutionFiles[index] + " could not be converted. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 			}
 		}
 
@@ -458,14 +458,14 @@ internal class WebDirectoryConverter
 		{
 			FileInfo fileInfo = new FileInfo(projectFiles[index]);
 			string projectName = fileInfo.Name;
-			projectName = z_a474.z_a523(projectName, ".csproj", ".vbproj", false);
-			projectName = z_a474.z_a523(projectName, ".csdproj", ".vbdproj", false);
+			projectName = strings_CS.z_a523(projectName, ".csproj", ".vbproj", false);
+			projectName = strings_CS.z_a523(projectName, ".csdproj", ".vbdproj", false);
 			string targetProject = targetDirectory + "\\" + projectName;
 			int lineCount;
 			string projectResult;
 			bool projectStatus;
 			// Each project gets its own new empty lists.
-			z_a441.z_a452(sourceDirectory, projectFiles[index], targetDirectory, targetProject, true, progressBar, statusLabel, out lineCount, out projectResult, projectOption, new List<string>(), new List<string>(), out projectStatus);
+			Instant_VB_CS.Project.convertProject(sourceDirectory, projectFiles[index], targetDirectory, targetProject, true, progressBar, statusLabel, out lineCount, out projectResult, projectOption, new List<string>(), new List<string>(), out projectStatus);
 			convertedLineCount += lineCount;
 		}
 

@@ -1,0 +1,1432 @@
+using System;
+using System.Collections.Generic;
+using System.Text;
+using System.Text.RegularExpressions;
+
+/// <summary>
+/// The statement converter: turns the C# statements and declarations left by the cleanup pass
+/// into VB lines, with one VB block per C# block, and the notes and warnings of comment_tag
+/// written as comments above the line they concern.
+/// </summary>
+internal class StylizeCode
+{
+	internal enum BlockType
+	{
+		Block, CatchBlock, CheckedBlock, ClassBlock, DoWhileBlock, ElseBlock, ElseIfBlock, EnumBlock,
+		EventAddHandlerBlock, EventRemoveHandlerBlock, ExplicitEventBlock, FinallyBlock, FixedBlock,
+		ForBlock, ForEachBlock, FunctionBlock, GetBlock, IfBlock, InterfaceBlock, LockBlock,
+		NamespaceBlock, OperatorBlock, PropertyBlock, SetBlock, StructBlock, SubBlock, SwitchBlock,
+		TryBlock, UncheckedBlock, UnknownBlock, UnsafeBlock, UsingBlock, WhileBlock
+	}
+
+	internal enum BlockState
+	{
+		WaitingForClosingBrace,
+		WaitingForStatement
+	}
+
+	/// <summary>
+	/// A block still open while converting.
+	/// </summary>
+	internal class OpenBlock
+	{
+		internal BlockType Kind;
+		internal BlockState State;
+		internal string Indent = "";
+		internal string Tag = "";
+		internal string EndKeyword = "";
+		internal string AddedLines = "";
+	}
+
+	/// <summary>
+	/// A block closed by CloseBlocks: its end statement and the lines to write after it.
+	/// </summary>
+	internal class ClosedBlock
+	{
+		internal string Tag = "";
+		internal string AddedLines = "";
+		internal string EndStatement = "";
+		internal bool NeedsEndStatement;
+	}
+
+	/// <summary>
+	/// One piece of the C# text: a statement or block header (Text), an opening or closing brace,
+	/// a comment line or a blank line.
+	/// </summary>
+	private class Piece
+	{
+		internal char Kind; // 's' statement, '{', '}', 'c' comment, 'b' blank
+		internal string Text = "";
+		internal string Comment = "";
+		internal bool EndsWithSemicolon;
+	}
+
+	private static string Unit
+	{
+		get { return string.IsNullOrEmpty(TextHelper.IndentString) ? "    " : TextHelper.IndentString; }
+	}
+
+	private static readonly Dictionary<string, string> typeNames = new Dictionary<string, string>
+	{
+		{"int", "Integer"}, {"long", "Long"}, {"short", "Short"}, {"byte", "Byte"}, {"bool", "Boolean"},
+		{"string", "String"}, {"object", "Object"}, {"double", "Double"}, {"float", "Single"},
+		{"decimal", "Decimal"}, {"char", "Char"}, {"uint", "UInteger"}, {"ulong", "ULong"},
+		{"ushort", "UShort"}, {"sbyte", "SByte"}, {"void", "Void"}, {"dynamic", "Object"}
+	};
+
+	private static readonly Dictionary<string, string> modifierNames = new Dictionary<string, string>
+	{
+		{"public", "Public"}, {"private", "Private"}, {"protected", "Protected"}, {"internal", "Friend"},
+		{"static", "Shared"}, {"readonly", "ReadOnly"}, {"const", "Const"}, {"virtual", "Overridable"},
+		{"override", "Overrides"}, {"abstract", "MustOverride"}, {"sealed", "NotOverridable"},
+		{"new", "Shadows"}, {"partial", "Partial"}, {"extern", ""}, {"unsafe", ""}, {"volatile", ""},
+		{"async", "Async"}, {"implicit", "Widening"}, {"explicit", "Narrowing"}
+	};
+
+	private const string typePattern = @"[A-Za-z_][\w.]*(?:<[\w\s,.<>\[\]?]*>)?(?:\[[,\s]*\])*\??";
+
+	private class Context
+	{
+		internal string Indent;
+		internal string Own = "";
+		internal string Kind = "";   // Namespace, Class, Module, Structure, Interface, Enum, Sub, Function, Property, Get, Set, Loop, Select, Block
+		internal string Name = "";
+		internal string End = "";
+		internal string LoopKind = ""; // For, Do, While (for Exit/Continue)
+		internal string Increment = ""; // statement written before Loop for a converted C# for
+		internal string PropertyType = "";
+	}
+
+	/// <summary>
+	/// Converts C# code (as left by the cleanup pass, or as typed) into VB. The flags are those of
+	/// the callers: whole-file conversion, a statement-only conversion, conditional compilation
+	/// present, ASP.NET script.
+	/// </summary>
+	internal static string BeautifyAndStylizeSourceCode(string code, bool convertAll, bool statementsOnly, bool hasConditionals, bool isAspNet)
+	{
+		List<Piece> pieces = Split(code);
+		StringBuilder output = new StringBuilder();
+		Stack<Context> blocks = new Stack<Context>();
+		string unit = Unit;
+		Context top = new Context { Indent = "", Kind = statementsOnly ? "Sub" : "" };
+		blocks.Push(top);
+		for (int i = 0; i < pieces.Count; i++)
+		{
+			Piece piece = pieces[i];
+			Context current = blocks.Peek();
+			string indent = current.Indent;
+			if (piece.Kind == 'b')
+			{
+				output.Append(strings_CS.NewLine);
+				continue;
+			}
+			if (piece.Kind == 'c')
+			{
+				Write(output, indent, piece.Text, "");
+				continue;
+			}
+			if (piece.Kind == '}')
+			{
+				if (blocks.Count > 1)
+				{
+					Context closed = blocks.Pop();
+					CloseBlock(output, closed, blocks, pieces, ref i);
+				}
+				continue;
+			}
+			if (piece.Kind == '{')
+			{
+				// A bare block: its statements stay at the same level.
+				blocks.Push(new Context { Indent = indent, Kind = "Block", LoopKind = current.LoopKind, End = "" });
+				continue;
+			}
+
+			string text = piece.Text.Trim();
+			bool opensBlock = i + 1 < pieces.Count && pieces[i + 1].Kind == '{';
+			comment_tag.ResetComments();
+			comment_tag.OriginalLine = text;
+
+			if (current.Kind == "Enum")
+			{
+				foreach (string member in strings_CS.split(text, ','))
+					if (member.Trim().Length > 0)
+						Write(output, indent, ConvertExpression(member.Trim()), piece.Comment);
+				continue;
+			}
+			if (current.Kind == "Select" && (text.StartsWith("case ") || text.StartsWith("default")))
+			{
+				// Case labels; a statement may follow the colon on the same piece.
+				string rest = text;
+				List<string> labels = new List<string>();
+				Match m;
+				while ((m = Regex.Match(rest, @"^(case\s+(.+?)|default)\s*:(?!:)\s*")).Success)
+				{
+					labels.Add(m.Groups[2].Success && m.Groups[2].Value.Length > 0 ? ConvertExpression(m.Groups[2].Value) : "Else");
+					rest = rest.Substring(m.Length);
+				}
+				// Labels that follow at once share the Case line.
+				while (rest.Trim().Length == 0 && i + 1 < pieces.Count && pieces[i + 1].Kind == 's' && (m = Regex.Match(pieces[i + 1].Text.Trim(), @"^(case\s+(.+?)|default)\s*:$")).Success)
+				{
+					labels.Add(m.Groups[2].Success && m.Groups[2].Value.Length > 0 ? ConvertExpression(m.Groups[2].Value) : "Else");
+					i++;
+				}
+				Write(output, indent, "Case " + (labels.Contains("Else") ? "Else" : string.Join(", ", labels.ToArray())), piece.Comment);
+				current.Name = "Case";
+				if (rest.Trim().Length > 0)
+				{
+					Piece restPiece = new Piece { Kind = 's', Text = rest, EndsWithSemicolon = piece.EndsWithSemicolon };
+					pieces.Insert(i + 1, restPiece);
+				}
+				continue;
+			}
+			if (current.Kind.EndsWith("Continue"))
+			{
+				// The else, catch or finally that keeps an if or try open.
+				blocks.Pop();
+				current = blocks.Peek();
+				indent = current.Indent;
+			}
+			string stmtIndent = current.Kind == "Select" ? indent + unit : indent;
+			string indentIn = stmtIndent + unit;
+
+			string header;
+			string tail;
+			if (SplitControlHeader(text, out header, out tail) && tail.Length > 0)
+			{
+				// "if (x) y;" without braces: the statement becomes a one-line block.
+				text = header;
+				pieces.Insert(i + 1, new Piece { Kind = '{' });
+				pieces.Insert(i + 2, new Piece { Kind = 's', Text = tail, EndsWithSemicolon = true });
+				pieces.Insert(i + 3, new Piece { Kind = '}' });
+				opensBlock = true;
+			}
+			else if (!opensBlock && !piece.EndsWithSemicolon && SplitControlHeader(text, out header, out tail) && i + 1 < pieces.Count && pieces[i + 1].Kind == 's')
+			{
+				// "if (x)" with the statement on the next line.
+				pieces.Insert(i + 1, new Piece { Kind = '{' });
+				pieces.Insert(i + 3, new Piece { Kind = '}' });
+				opensBlock = true;
+			}
+
+			if (opensBlock)
+			{
+				bool continuing = i > 0 && pieces[i - 1].Kind == '}' && Regex.IsMatch(text, @"^(else|catch|finally)\b");
+				Context block = OpenBlockFor(text, current, continuing, stmtIndent, indentIn, output, piece.Comment);
+				block.Own = stmtIndent;
+				pieces.RemoveAt(i + 1);
+				blocks.Push(block);
+				continue;
+			}
+			string converted = ConvertStatement(text, current, blocks);
+			if (converted == null)
+				continue;
+			foreach (string line in converted.Split('\n'))
+				Write(output, stmtIndent, line, piece.Comment);
+		}
+		while (blocks.Count > 1)
+		{
+			Context closed = blocks.Pop();
+			int none = pieces.Count;
+			CloseBlock(output, closed, blocks, pieces, ref none);
+		}
+		return output.ToString();
+	}
+
+	/// <summary>
+	/// Writes one VB line with any notes gathered for it above it.
+	/// </summary>
+	private static void Write(StringBuilder output, string indent, string line, string comment)
+	{
+		StringBuilder notes = new StringBuilder();
+		comment_tag.GetAllCommentsSoFar(notes);
+		comment_tag.ResetComments();
+		foreach (string note in notes.ToString().Split(new string[] { strings_CS.NewLine }, StringSplitOptions.RemoveEmptyEntries))
+			output.Append(strings_CS.NewLine + indent + note.Trim());
+		string vbComment = comment.Length > 0 ? " " + ConvertComment(comment) : "";
+		output.Append(strings_CS.NewLine + indent + line.TrimEnd() + vbComment);
+	}
+
+	private static void CloseBlock(StringBuilder output, Context closed, Stack<Context> blocks, List<Piece> pieces, ref int index)
+	{
+		string indent = closed.Own;
+		if (closed.Increment.Length > 0)
+			Write(output, closed.Indent, closed.Increment, "");
+		if (closed.Kind == "If" || closed.Kind == "Try")
+		{
+			// An else/catch/finally that follows keeps the statement open.
+			int next = index + 1;
+			if (next < pieces.Count && pieces[next].Kind == 's')
+			{
+				string t = pieces[next].Text.Trim();
+				if ((closed.Kind == "If" && Regex.IsMatch(t, @"^else\b")) || (closed.Kind == "Try" && Regex.IsMatch(t, @"^(catch|finally)\b")))
+				{
+					blocks.Push(new Context { Indent = blocks.Peek().Indent, Kind = closed.Kind + "Continue", LoopKind = blocks.Peek().LoopKind });
+					return;
+				}
+			}
+		}
+		if (closed.Kind == "Do")
+		{
+			// do { } while (x);
+			int next = index + 1;
+			Match m = next < pieces.Count ? Regex.Match(pieces[next].Text.Trim(), @"^while\s*\((.*)\)$") : Match.Empty;
+			if (m.Success)
+			{
+				Write(output, indent, "Loop While " + ConvertExpression(m.Groups[1].Value), pieces[next].Comment);
+				index = next;
+				return;
+			}
+		}
+		if (closed.End.Length > 0)
+			Write(output, indent, closed.End, "");
+	}
+
+	/// <summary>
+	/// Writes the VB header of a block and returns its context.
+	/// </summary>
+	private static Context OpenBlockFor(string text, Context parent, bool continuing, string stmtIndent, string indentIn, StringBuilder output, string comment)
+	{
+		Context block = new Context { Indent = indentIn, LoopKind = parent.LoopKind };
+		Match m;
+		string ownIndent = stmtIndent;
+		if ((m = Regex.Match(text, @"^namespace\s+([\w.]+)$")).Success)
+		{
+			Write(output, ownIndent, "Namespace " + m.Groups[1].Value, comment);
+			block.Kind = "Namespace"; block.End = "End Namespace";
+			return block;
+		}
+		if ((m = Regex.Match(text, @"^((?:\[.*\]\s*)*)((?:\w+\s+)*?)(class|struct|interface|enum)\s+(\w+)\s*(<[^>]*>)?\s*(?::\s*(.*?))?(\s+where\s+.*)?$")).Success)
+		{
+			string attributes = ConvertAttributes(m.Groups[1].Value);
+			string kind = m.Groups[3].Value;
+			List<string> mods = new List<string>(m.Groups[2].Value.Split(new char[] { ' ' }, StringSplitOptions.RemoveEmptyEntries));
+			bool isStatic = mods.Remove("static");
+			string vbKind = kind == "class" ? (isStatic ? "Module" : "Class") : kind == "struct" ? "Structure" : kind == "interface" ? "Interface" : "Enum";
+			string modifiers = ConvertModifiers(mods, vbKind);
+			string name = m.Groups[4].Value + ConvertGenericParameters(m.Groups[5].Value);
+			string header = attributes + modifiers + vbKind + " " + name;
+			if (kind == "enum" && m.Groups[6].Success && m.Groups[6].Value.Length > 0)
+				header += " As " + ConvertType(m.Groups[6].Value.Trim());
+			Write(output, ownIndent, header, comment);
+			if (kind != "enum" && m.Groups[6].Success && m.Groups[6].Value.Trim().Length > 0)
+			{
+				List<string> inherits = new List<string>();
+				List<string> implements = new List<string>();
+				foreach (string baseType in SplitTopLevel(m.Groups[6].Value, ','))
+				{
+					string b = baseType.Trim();
+					string simple = b.Substring(b.LastIndexOf('.') + 1);
+					bool isInterface = kind == "interface" || kind == "struct" || (inherits.Count > 0 || implements.Count > 0) || (simple.Length > 1 && simple[0] == 'I' && char.IsUpper(simple[1]));
+					(isInterface && kind != "interface" ? implements : inherits).Add(ConvertType(b));
+				}
+				if (inherits.Count > 0)
+					Write(output, indentIn, "Inherits " + string.Join(", ", inherits.ToArray()), "");
+				if (implements.Count > 0)
+					Write(output, indentIn, "Implements " + string.Join(", ", implements.ToArray()), "");
+				output.Append(strings_CS.NewLine);
+			}
+			block.Kind = vbKind; block.Name = m.Groups[4].Value; block.End = "End " + vbKind;
+			return block;
+		}
+		if ((m = Regex.Match(text, @"^(else\s+)?if\s*\((.*)\)$")).Success)
+		{
+			bool isElseIf = m.Groups[1].Success && continuing;
+			Write(output, ownIndent, (isElseIf ? "ElseIf " : "If ") + ConvertExpression(m.Groups[2].Value) + " Then", comment);
+			block.Kind = "If"; block.End = "End If";
+			return block;
+		}
+		if (text == "else")
+		{
+			Write(output, ownIndent, "Else", comment);
+			block.Kind = "Else"; block.End = "End If";
+			return block;
+		}
+		if (text == "try")
+		{
+			Write(output, ownIndent, "Try", comment);
+			block.Kind = "Try"; block.End = "End Try";
+			return block;
+		}
+		if ((m = Regex.Match(text, @"^catch\s*(?:\(\s*(" + typePattern + @")\s*(\w*)\s*\))?(?:\s*when\s*\((.*)\))?$")).Success)
+		{
+			string line = "Catch";
+			if (m.Groups[1].Success && m.Groups[1].Value.Length > 0)
+				line += " " + (m.Groups[2].Value.Length > 0 ? m.Groups[2].Value : "ex") + " As " + ConvertType(m.Groups[1].Value);
+			if (m.Groups[3].Success && m.Groups[3].Value.Length > 0)
+				line += " When " + ConvertExpression(m.Groups[3].Value);
+			Write(output, ownIndent, line, comment);
+			block.Kind = "Try"; block.End = "End Try";
+			return block;
+		}
+		if (text == "finally")
+		{
+			Write(output, ownIndent, "Finally", comment);
+			block.Kind = "Finally"; block.End = "End Try";
+			return block;
+		}
+		if ((m = Regex.Match(text, @"^while\s*\((.*)\)$")).Success)
+		{
+			Write(output, ownIndent, "Do While " + ConvertExpression(m.Groups[1].Value), comment);
+			block.Kind = "Loop"; block.LoopKind = "Do"; block.End = "Loop";
+			return block;
+		}
+		if (text == "do")
+		{
+			Write(output, ownIndent, "Do", comment);
+			block.Kind = "Do"; block.LoopKind = "Do"; block.End = "Loop";
+			return block;
+		}
+		if ((m = Regex.Match(text, @"^foreach\s*\(\s*(?:(" + typePattern + @")\s+)?(\w+)\s+in\s+(.*)\)$")).Success)
+		{
+			string type = m.Groups[1].Value;
+			string variable = m.Groups[2].Value + (type.Length == 0 || type == "var" ? "" : " As " + ConvertType(type));
+			Write(output, ownIndent, "For Each " + variable + " In " + ConvertExpression(m.Groups[3].Value), comment);
+			block.Kind = "Loop"; block.LoopKind = "For"; block.End = "Next";
+			return block;
+		}
+		if ((m = Regex.Match(text, @"^for\s*\((.*)\)$")).Success)
+		{
+			string[] parts = SplitTopLevel(m.Groups[1].Value, ';').ToArray();
+			block.Kind = "Loop";
+			if (parts.Length == 3 && TryConvertCountedFor(parts, out string forLine))
+			{
+				Write(output, ownIndent, forLine, comment);
+				block.LoopKind = "For"; block.End = "Next";
+				return block;
+			}
+			// Any other for loop: its start statements, a While loop, the step before its end.
+			if (parts.Length == 3)
+			{
+				foreach (string init in SplitTopLevel(parts[0], ','))
+					if (init.Trim().Length > 0)
+						Write(output, ownIndent, ConvertStatement(init.Trim(), new Context { Kind = "Sub" }, null), "");
+				Write(output, ownIndent, "Do While " + (parts[1].Trim().Length > 0 ? ConvertExpression(parts[1]) : "True"), comment);
+				List<string> steps = new List<string>();
+				foreach (string step in SplitTopLevel(parts[2], ','))
+					if (step.Trim().Length > 0)
+						steps.Add(ConvertStatement(step.Trim(), new Context { Kind = "Sub" }, null));
+				block.Increment = string.Join(strings_CS.NewLine + indentIn, steps.ToArray());
+				block.LoopKind = "Do"; block.End = "Loop";
+				return block;
+			}
+		}
+		if ((m = Regex.Match(text, @"^switch\s*\((.*)\)$")).Success)
+		{
+			Write(output, ownIndent, "Select Case " + ConvertExpression(m.Groups[1].Value), comment);
+			block.Kind = "Select"; block.End = "End Select";
+			return block;
+		}
+		if ((m = Regex.Match(text, @"^using\s*\((.*)\)$")).Success)
+		{
+			string resource = m.Groups[1].Value.Trim();
+			Match d = Regex.Match(resource, @"^(" + typePattern + @")\s+(\w+)\s*=\s*(.*)$");
+			if (d.Success)
+				resource = d.Groups[2].Value + (d.Groups[1].Value == "var" ? "" : " As " + ConvertType(d.Groups[1].Value)) + " = " + ConvertExpression(d.Groups[3].Value);
+			else
+				resource = ConvertExpression(resource);
+			Write(output, ownIndent, "Using " + resource, comment);
+			block.Kind = "Block"; block.End = "End Using";
+			return block;
+		}
+		if ((m = Regex.Match(text, @"^lock\s*\((.*)\)$")).Success)
+		{
+			Write(output, ownIndent, "SyncLock " + ConvertExpression(m.Groups[1].Value), comment);
+			block.Kind = "Block"; block.End = "End SyncLock";
+			return block;
+		}
+		if (Regex.IsMatch(text, @"^(unsafe|checked|unchecked|fixed\s*\(.*\))$"))
+		{
+			comment_tag.AddErrorComment(comment_tag.Type.Warning, "The C# '" + text.Split(' ', '(')[0] + "' block has no VB equivalent; its statements are converted as they stand.");
+			Write(output, ownIndent, "' " + text, comment);
+			block.Kind = "Block"; block.Indent = ownIndent; block.End = "";
+			return block;
+		}
+		if (parent.Kind == "Property" || parent.Kind == "Event")
+		{
+			if ((m = Regex.Match(text, @"^((?:\w+\s+)*)(get|set|add|remove)$")).Success)
+			{
+				string accessor = m.Groups[2].Value;
+				string mods = ConvertModifiers(new List<string>(m.Groups[1].Value.Split(new char[] { ' ' }, StringSplitOptions.RemoveEmptyEntries)), "Sub");
+				string vb = accessor == "get" ? "Get" : accessor == "set" ? "Set(ByVal value As " + parent.PropertyType + ")" : accessor == "add" ? "AddHandler(ByVal value As " + parent.PropertyType + ")" : "RemoveHandler(ByVal value As " + parent.PropertyType + ")";
+				Write(output, ownIndent, mods + vb, comment);
+				string end = accessor == "get" ? "Get" : accessor == "set" ? "Set" : accessor == "add" ? "AddHandler" : "RemoveHandler";
+				block.Kind = accessor == "get" ? "Function" : "Sub"; block.End = "End " + end;
+				return block;
+			}
+		}
+		// Methods, constructors, operators, properties, indexers, events.
+		string memberHeader;
+		if (ConvertMemberHeader(text, parent, true, out memberHeader, out block.Kind, out block.PropertyType))
+		{
+			Write(output, ownIndent, memberHeader, comment);
+			block.End = "End " + (block.Kind == "Event" ? "Event" : block.Kind == "Operator" ? "Operator" : block.Kind);
+			if (block.Kind == "Operator") block.Kind = "Function";
+			return block;
+		}
+		// An initializer ("new int[] { 1, 2 }" or "= {") or anything else: kept as a note.
+		comment_tag.AddErrorComment(comment_tag.Type.ToDo, "The statement before this block was not recognised and is kept as it stood.");
+		Write(output, ownIndent, ConvertExpression(text), comment);
+		block.Kind = "Block"; block.End = "";
+		return block;
+	}
+
+	private static bool TryConvertCountedFor(string[] parts, out string line)
+	{
+		line = "";
+		Match init = Regex.Match(parts[0].Trim(), @"^(?:(" + typePattern + @")\s+)?(\w+)\s*=\s*(.+)$");
+		if (!init.Success)
+			return false;
+		string variable = init.Groups[2].Value;
+		Match cond = Regex.Match(parts[1].Trim(), @"^" + variable + @"\s*(<=|<|>=|>)\s*(.+)$");
+		if (!cond.Success)
+			return false;
+		string step = parts[2].Trim();
+		string stepValue;
+		if (step == variable + "++" || step == "++" + variable) stepValue = "1";
+		else if (step == variable + "--" || step == "--" + variable) stepValue = "-1";
+		else
+		{
+			Match s = Regex.Match(step, @"^" + variable + @"\s*(\+|-)=\s*(\w+)$");
+			if (!s.Success)
+				return false;
+			stepValue = (s.Groups[1].Value == "-" ? "-" : "") + s.Groups[2].Value;
+		}
+		bool down = stepValue.StartsWith("-");
+		string op = cond.Groups[1].Value;
+		if (down != (op[0] == '>'))
+			return false;
+		string limit = ConvertExpression(cond.Groups[2].Value);
+		if (op == "<") limit = TextHelper.SubtractOne(limit);
+		else if (op == ">") limit = TextHelper.AddOne(limit);
+		string type = init.Groups[1].Value;
+		line = "For " + variable + (type.Length > 0 && type != "var" ? " As " + ConvertType(type) : "") + " = " + ConvertExpression(init.Groups[3].Value) + " To " + limit + (stepValue == "1" ? "" : " Step " + stepValue);
+		return true;
+	}
+
+	/// <summary>
+	/// Converts a method, constructor, operator, property, indexer, event or delegate header.
+	/// </summary>
+	private static bool ConvertMemberHeader(string text, Context parent, bool hasBody, out string header, out string kind, out string propertyType)
+	{
+		header = ""; kind = ""; propertyType = "";
+		Match m = Regex.Match(text, @"^((?:\[.*?\]\s*)*)((?:(?:public|private|protected|internal|static|virtual|override|abstract|sealed|new|extern|unsafe|partial|async|implicit|explicit|readonly)\s+)*)(.*)$");
+		string attributes = ConvertAttributes(m.Groups[1].Value);
+		List<string> mods = new List<string>(m.Groups[2].Value.Split(new char[] { ' ' }, StringSplitOptions.RemoveEmptyEntries));
+		string rest = m.Groups[3].Value.Trim();
+		bool inInterface = parent.Kind == "Interface";
+		if (parent.Kind == "Module") mods.Remove("static");
+		Match c;
+		// Event with accessors, or a field-like event.
+		if ((c = Regex.Match(rest, @"^event\s+(" + typePattern + @")\s+(\w+)$")).Success)
+		{
+			kind = "Event"; propertyType = ConvertType(c.Groups[1].Value);
+			header = attributes + ConvertModifiers(mods, "Sub") + (hasBody ? "Custom Event " : "Event ") + c.Groups[2].Value + " As " + propertyType;
+			return true;
+		}
+		// Delegate.
+		if ((c = Regex.Match(rest, @"^delegate\s+(" + typePattern + @")\s+(\w+)\s*(<[^>]*>)?\s*\((.*)\)$")).Success)
+		{
+			bool isSub = c.Groups[1].Value == "void";
+			header = attributes + ConvertModifiers(mods, "Sub") + "Delegate " + (isSub ? "Sub " : "Function ") + c.Groups[2].Value + ConvertGenericParameters(c.Groups[3].Value) + "(" + ConvertParameters(c.Groups[4].Value) + ")" + (isSub ? "" : " As " + ConvertType(c.Groups[1].Value));
+			kind = "Delegate";
+			return true;
+		}
+		// Constructor.
+		if (parent.Name.Length > 0 && (c = Regex.Match(rest, @"^" + parent.Name + @"\s*\(([^()]*)\)(?:\s*:\s*(base|this)\s*\((.*)\))?$")).Success)
+		{
+			kind = "Sub";
+			bool isStatic = mods.Contains("static");
+			header = attributes + ConvertModifiers(mods, "Sub") + "Sub New(" + ConvertParameters(c.Groups[1].Value) + ")";
+			if (c.Groups[2].Success)
+				header += strings_CS.NewLine + parent.Indent + Unit + (c.Groups[2].Value == "base" ? "MyBase" : "Me") + ".New(" + ConvertExpression(c.Groups[3].Value) + ")";
+			return true;
+		}
+		// Destructor.
+		if (parent.Name.Length > 0 && Regex.IsMatch(rest, @"^~" + parent.Name + @"\s*\(\s*\)$"))
+		{
+			kind = "Sub";
+			header = "Protected Overrides Sub Finalize()";
+			return true;
+		}
+		// Operator.
+		if ((c = Regex.Match(rest, @"^(?:(" + typePattern + @")\s+)?operator\s+(\S+?)\s*\((.*)\)$")).Success)
+		{
+			kind = "Operator";
+			string op = c.Groups[2].Value;
+			string returnType = c.Groups[1].Value;
+			if (op == "implicit" || op == "explicit" || returnType.Length == 0)
+			{
+				returnType = op;
+				op = "CType";
+			}
+			else
+				op = ConvertOperatorName(op);
+			header = attributes + ConvertModifiers(mods, "Operator") + "Operator " + op + "(" + ConvertParameters(c.Groups[3].Value) + ") As " + ConvertType(returnType);
+			return true;
+		}
+		// Method.
+		if ((c = Regex.Match(rest, @"^(" + typePattern + @")\s+([\w.]+)\s*(<[^>]*>)?\s*\((.*)\)(\s+where\s+.*)?$")).Success)
+		{
+			bool isSub = c.Groups[1].Value == "void";
+			kind = isSub ? "Sub" : "Function";
+			string name = c.Groups[2].Value;
+			string implements = "";
+			if (name.Contains("."))
+			{
+				// Explicit interface implementation.
+				implements = " Implements " + name;
+				name = name.Substring(name.LastIndexOf('.') + 1);
+				mods.Add("private");
+			}
+			if (!hasBody && mods.Contains("abstract") == false && !inInterface && !mods.Contains("extern") && !mods.Contains("partial"))
+				comment_tag.AddErrorComment(comment_tag.Type.Note, "A method without a body was converted to a declaration.");
+			string modifiers = inInterface ? "" : ConvertModifiers(mods, kind);
+			header = attributes + modifiers + kind + " " + EscapeName(name) + ConvertGenericParameters(c.Groups[3].Value) + "(" + ConvertParameters(c.Groups[4].Value) + ")" + (isSub ? "" : " As " + ConvertType(c.Groups[1].Value)) + implements;
+			return true;
+		}
+		// Indexer.
+		if ((c = Regex.Match(rest, @"^(" + typePattern + @")\s+this\s*\[(.*)\]$")).Success)
+		{
+			kind = "Property"; propertyType = ConvertType(c.Groups[1].Value);
+			header = attributes + "Default " + (inInterface ? "" : ConvertModifiers(mods, "Property")) + "Property Item(" + ConvertParameters(c.Groups[2].Value) + ") As " + propertyType;
+			return true;
+		}
+		// Property.
+		if ((c = Regex.Match(rest, @"^(" + typePattern + @")\s+([\w.]+)$")).Success && (hasBody || parent.Kind == "Interface"))
+		{
+			kind = "Property"; propertyType = ConvertType(c.Groups[1].Value);
+			string name = c.Groups[2].Value;
+			string implements = "";
+			if (name.Contains("."))
+			{
+				implements = " Implements " + name;
+				name = name.Substring(name.LastIndexOf('.') + 1);
+			}
+			header = attributes + (inInterface ? "" : ConvertModifiers(mods, "Property")) + "Property " + EscapeName(name) + "() As " + propertyType + implements;
+			return true;
+		}
+		return false;
+	}
+
+	/// <summary>
+	/// Converts one C# statement (no block) into one or more VB lines (joined with '\n'). Returns
+	/// null for a statement that has no VB counterpart (a break ending a case).
+	/// </summary>
+	private static string ConvertStatement(string text, Context current, Stack<Context> blocks)
+	{
+		Match m;
+		text = text.Trim();
+		if (text.Length == 0)
+			return null;
+		if (text.StartsWith("#"))
+			return ConvertDirective(text);
+		if ((m = Regex.Match(text, @"^using\s+(?:(\w+)\s*=\s*)?([\w.]+)$")).Success)
+			return "Imports " + (m.Groups[1].Success && m.Groups[1].Value.Length > 0 ? m.Groups[1].Value + " = " : "") + m.Groups[2].Value;
+		if (text == "break")
+		{
+			if (current.Kind == "Select" || (blocks != null && InnermostBreakable(blocks) == "Select"))
+				return null;
+			return "Exit " + LoopKindOf(blocks);
+		}
+		if (text == "continue")
+			return "Continue " + LoopKindOf(blocks);
+		if ((m = Regex.Match(text, @"^return\s*(.*)$")).Success)
+		{
+			bool inSub = blocks != null && InnermostMember(blocks) == "Sub";
+			return m.Groups[1].Value.Length == 0 ? (inSub || blocks == null ? "Return" : "Return") : "Return " + ConvertExpression(m.Groups[1].Value);
+		}
+		if ((m = Regex.Match(text, @"^throw\s*(.*)$")).Success)
+			return "Throw" + (m.Groups[1].Value.Length > 0 ? " " + ConvertExpression(m.Groups[1].Value) : "");
+		if ((m = Regex.Match(text, @"^goto\s+(case\s+.*|default|\w+)$")).Success)
+		{
+			if (m.Groups[1].Value.StartsWith("case") || m.Groups[1].Value == "default")
+			{
+				comment_tag.AddErrorComment(comment_tag.Type.ToDo, "VB has no 'goto case'.");
+				return "' " + text;
+			}
+			return "GoTo " + m.Groups[1].Value;
+		}
+		if ((m = Regex.Match(text, @"^(\w+)\s*:$")).Success)
+			return m.Groups[1].Value + ":";
+		if ((m = Regex.Match(text, @"^yield\s+(return\s+(.*)|break)$")).Success)
+			return m.Groups[2].Success && m.Groups[2].Value.Length > 0 ? "Yield " + ConvertExpression(m.Groups[2].Value) : "Return";
+
+		bool inMember = blocks == null || IsInMember(blocks) || current.Kind == "Sub" || current.Kind == "Function";
+		bool inType = !inMember && (current.Kind == "Class" || current.Kind == "Structure" || current.Kind == "Module" || current.Kind == "Interface");
+
+		// Events, delegates and members without a body (interface members, abstract members).
+		string header; string kind; string propertyType;
+		if (!inMember && (Regex.IsMatch(text, @"\bevent\b|\bdelegate\b") || text.EndsWith(")")) && ConvertMemberHeader(text, current, false, out header, out kind, out propertyType))
+			return header;
+		// An auto-property: "public int X { get; set; }".
+		Match auto = Regex.Match(text, @"^(.*?)\s*\{(get;set;|get;)\}$");
+		if (auto.Success && ConvertMemberHeader(auto.Groups[1].Value, current, true, out header, out kind, out propertyType))
+			return (auto.Groups[2].Value == "get;" ? header.Replace("Property ", "ReadOnly Property ") : header).Replace("() As ", " As ");
+
+		// Declarations: [modifiers] type name [= value][, name [= value]].
+		m = Regex.Match(text, @"^((?:\[.*?\]\s*)*)((?:(?:public|private|protected|internal|static|readonly|const|new|volatile|fixed)\s+)*)(" + typePattern + @")\s+(\w+\s*(?:=.*|,.*)?)$");
+		if (m.Success && !IsExpressionStart(m.Groups[3].Value) && (m.Groups[2].Value.Length > 0 || inType || !Regex.IsMatch(m.Groups[4].Value, @"^\w+\s*=\s*=")))
+			return ConvertDeclaration(ConvertAttributes(m.Groups[1].Value), m.Groups[2].Value, m.Groups[3].Value, m.Groups[4].Value, inMember);
+
+		// Event wiring.
+		if ((m = Regex.Match(text, @"^([\w.\[\]()]+)\s*(\+|-)=\s*new\s+[\w.]+\s*\(\s*([\w.]+)\s*\)$")).Success)
+			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", AddressOf " + ConvertExpression(m.Groups[3].Value);
+		if ((m = Regex.Match(text, @"^([\w.]+)\s*(\+|-)=\s*(\(.*\)|\w+)\s*=>\s*(.*)$")).Success)
+			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", " + ConvertExpression(m.Groups[3].Value + " => " + m.Groups[4].Value);
+
+		// Increments and assignments.
+		if ((m = Regex.Match(text, @"^(\+\+|--)(.+)$")).Success || (m = Regex.Match(text, @"^(.+?)(\+\+|--)$")).Success)
+		{
+			string target = m.Groups[1].Value == "++" || m.Groups[1].Value == "--" ? m.Groups[2].Value : m.Groups[1].Value;
+			string op = m.Groups[1].Value == "++" || m.Groups[2].Value == "++" ? "+" : "-";
+			return ConvertExpression(target) + " " + op + "= 1";
+		}
+		if ((m = Regex.Match(text, @"^(.+?)\s*(\+|-|\*|/|%|&|\||\^|<<|>>|\?\?)?=(?!=)\s*(.*)$")).Success && !m.Groups[1].Value.Contains("(") || (m.Success && Regex.IsMatch(m.Groups[1].Value, @"^[\w.]+(\[.*\]|\(.*\))?$")))
+		{
+			if (m.Success && m.Groups[1].Value.Trim().Length > 0 && !m.Groups[1].Value.EndsWith("!") && !m.Groups[1].Value.EndsWith("<") && !m.Groups[1].Value.EndsWith(">") && !m.Groups[1].Value.EndsWith("="))
+			{
+				string target = ConvertExpression(m.Groups[1].Value);
+				string value = ConvertExpression(m.Groups[3].Value);
+				switch (m.Groups[2].Value)
+				{
+					case "": return target + " = " + value;
+					case "%": return target + " = " + target + " Mod " + value;
+					case "&": return target + " = " + target + " And " + value;
+					case "|": return target + " = " + target + " Or " + value;
+					case "^": return target + " = " + target + " Xor " + value;
+					case "??": return target + " = If(" + target + ", " + value + ")";
+					default: return target + " " + m.Groups[2].Value + "= " + value;
+				}
+			}
+		}
+		string expression = ConvertExpression(text);
+		if (Regex.IsMatch(text, @"^new\s"))
+			return "Call " + expression;
+		return expression;
+	}
+
+	private static bool IsExpressionStart(string word)
+	{
+		return word == "return" || word == "new" || word == "throw" || word == "await" || word == "yield" || word == "goto" || word == "else" || word == "case" || word == "using" || word == "delete";
+	}
+
+	private static string ConvertDeclaration(string attributes, string modifierText, string type, string rest, bool inMember)
+	{
+		List<string> mods = new List<string>(modifierText.Split(new char[] { ' ' }, StringSplitOptions.RemoveEmptyEntries));
+		bool isConst = mods.Contains("const");
+		string modifiers = ConvertModifiers(mods, "Dim");
+		if (modifiers.Length == 0)
+			modifiers = inMember ? "Dim " : "Private ";
+		else if (isConst && !modifiers.Contains("Const"))
+			modifiers += "Const ";
+		if (inMember && modifiers.StartsWith("Shared "))
+		{
+			modifiers = "Static ";
+		}
+		List<string> names = new List<string>();
+		foreach (string part in SplitTopLevel(rest, ','))
+		{
+			Match v = Regex.Match(part.Trim(), @"^(\w+)\s*(?:=\s*(.*))?$", RegexOptions.Singleline);
+			if (!v.Success)
+				return modifiers + ConvertExpression(rest);
+			string name = EscapeName(v.Groups[1].Value);
+			string vbType = ConvertType(type);
+			if (!v.Groups[2].Success)
+			{
+				names.Add(name + (type == "var" ? "" : " As " + vbType));
+				continue;
+			}
+			string value = v.Groups[2].Value.Trim();
+			Match arrayNew = Regex.Match(value, @"^new\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[\s*([^\]]+)\s*\]$");
+			if (arrayNew.Success)
+			{
+				// new T[n] gives an array of upper bound n - 1.
+				names.Add(name + "(" + TextHelper.SubtractOne(ConvertExpression(arrayNew.Groups[2].Value)) + ") As " + ConvertType(arrayNew.Groups[1].Value));
+				continue;
+			}
+			Match objectNew = Regex.Match(value, @"^new\s+(" + typePattern + @")\s*\((.*)\)$");
+			if (objectNew.Success && (type == "var" || ConvertType(objectNew.Groups[1].Value) == vbType) && !isConst && inMember)
+			{
+				names.Add(name + " As New " + ConvertType(objectNew.Groups[1].Value) + "(" + ConvertExpression(objectNew.Groups[2].Value) + ")");
+				continue;
+			}
+			names.Add(name + (type == "var" ? "" : " As " + vbType) + " = " + ConvertExpression(value));
+		}
+		return attributes + modifiers + string.Join(", ", names.ToArray());
+	}
+
+	private static string ConvertDirective(string text)
+	{
+		Match m = Regex.Match(text, @"^#\s*(\w+)\s*(.*)$");
+		switch (m.Groups[1].Value)
+		{
+			case "region": return "#Region \"" + m.Groups[2].Value.Trim() + "\"";
+			case "endregion": return "#End Region";
+			case "if": return "#If " + ConvertExpression(m.Groups[2].Value) + " Then";
+			case "elif": return "#ElseIf " + ConvertExpression(m.Groups[2].Value) + " Then";
+			case "else": return "#Else";
+			case "endif": return "#End If";
+			case "define": return "#Const " + m.Groups[2].Value.Trim() + " = True";
+			case "undef": return "#Const " + m.Groups[2].Value.Trim() + " = False";
+			default:
+				comment_tag.AddErrorComment(comment_tag.Type.Note, "VB has no '#" + m.Groups[1].Value + "' directive.");
+				return "' " + text;
+		}
+	}
+
+	private static string LoopKindOf(Stack<Context> blocks)
+	{
+		if (blocks != null)
+			foreach (Context c in blocks)
+				if (c.LoopKind.Length > 0)
+					return c.LoopKind;
+		return "Do";
+	}
+
+	private static string InnermostBreakable(Stack<Context> blocks)
+	{
+		foreach (Context c in blocks)
+		{
+			if (c.Kind == "Select") return "Select";
+			if (c.Kind == "Loop" || c.Kind == "Do") return "Loop";
+		}
+		return "";
+	}
+
+	private static string InnermostMember(Stack<Context> blocks)
+	{
+		foreach (Context c in blocks)
+			if (c.Kind == "Sub" || c.Kind == "Function")
+				return c.Kind;
+		return "";
+	}
+
+	private static bool IsInMember(Stack<Context> blocks)
+	{
+		return InnermostMember(blocks).Length > 0;
+	}
+
+	/// <summary>
+	/// Splits "if (x) y" into its header and the statement that follows it.
+	/// </summary>
+	private static bool SplitControlHeader(string text, out string header, out string tail)
+	{
+		header = text; tail = "";
+		Match m = Regex.Match(text, @"^(else\s+if|if|while|for|foreach|using|lock)\s*\(");
+		if (m.Success)
+		{
+			int close = FindClose(text, m.Length - 1);
+			if (close < 0)
+				return false;
+			header = text.Substring(0, close + 1);
+			tail = text.Substring(close + 1).Trim();
+			return true;
+		}
+		m = Regex.Match(text, @"^(else|do)\b\s*");
+		if (m.Success)
+		{
+			header = m.Groups[1].Value;
+			tail = text.Substring(m.Length).Trim();
+			return true;
+		}
+		return false;
+	}
+
+	private static int FindClose(string text, int open)
+	{
+		int depth = 0;
+		bool inString = false;
+		char quote = '"';
+		for (int i = open; i < text.Length; i++)
+		{
+			char c = text[i];
+			if (inString)
+			{
+				if (c == '\\') i++;
+				else if (c == quote) inString = false;
+				continue;
+			}
+			if (c == '"' || c == '\'') { inString = true; quote = c; }
+			else if (c == '(' || c == '[' || c == '{') depth++;
+			else if (c == ')' || c == ']' || c == '}')
+			{
+				depth--;
+				if (depth == 0) return i;
+			}
+		}
+		return -1;
+	}
+
+	/// <summary>
+	/// Splits text at a separator that is outside brackets, generic argument lists and literals.
+	/// </summary>
+	private static List<string> SplitTopLevel(string text, char separator)
+	{
+		List<string> parts = new List<string>();
+		int depth = 0, start = 0;
+		bool inString = false;
+		char quote = '"';
+		for (int i = 0; i < text.Length; i++)
+		{
+			char c = text[i];
+			if (inString)
+			{
+				if (c == '\\' && quote != '@') i++;
+				else if (c == quote || (quote == '@' && c == '"')) inString = false;
+				continue;
+			}
+			if (c == '@' && i + 1 < text.Length && text[i + 1] == '"') { inString = true; quote = '@'; i++; }
+			else if (c == '"' || c == '\'') { inString = true; quote = c; }
+			else if (c == '(' || c == '[' || c == '{') depth++;
+			else if (c == ')' || c == ']' || c == '}') depth--;
+			else if (c == '<' && IsGenericOpen(text, i)) depth++;
+			else if (c == '>' && depth > 0 && IsGenericClose(text, i)) depth--;
+			else if (c == separator && depth == 0)
+			{
+				parts.Add(text.Substring(start, i - start));
+				start = i + 1;
+			}
+		}
+		parts.Add(text.Substring(start));
+		return parts;
+	}
+
+	private static bool IsGenericOpen(string text, int index)
+	{
+		return index > 0 && char.IsLetterOrDigit(text[index - 1]) && Regex.IsMatch(text.Substring(index), @"^<[\w\s,.<>\[\]?]*>");
+	}
+
+	private static bool IsGenericClose(string text, int index)
+	{
+		return text.LastIndexOf('<', index) > -1 && !(index + 1 < text.Length && text[index + 1] == '=');
+	}
+
+	/// <summary>
+	/// Splits C# text into statements, braces, comments and blank lines.
+	/// </summary>
+	private static List<Piece> Split(string code)
+	{
+		List<Piece> pieces = new List<Piece>();
+		StringBuilder current = new StringBuilder();
+		int depth = 0;
+		int i = 0;
+		int newLines = 0;
+		Action flush = () =>
+		{
+			if (current.ToString().Trim().Length > 0)
+				pieces.Add(new Piece { Kind = 's', Text = current.ToString().Trim() });
+			current.Length = 0;
+		};
+		while (i < code.Length)
+		{
+			char c = code[i];
+			if (c == '\r') { i++; continue; }
+			if (c == '\n')
+			{
+				if (current.ToString().Trim().Length == 0)
+				{
+					newLines++;
+					if (newLines >= 2 && pieces.Count > 0 && pieces[pieces.Count - 1].Kind != 'b')
+						pieces.Add(new Piece { Kind = 'b' });
+				}
+				else if (current.ToString().TrimStart().StartsWith("#"))
+				{
+					flush();
+					newLines = 1;
+				}
+				else
+					current.Append(' ');
+				if (current.ToString().Trim().Length == 0)
+					current.Length = 0;
+				if (current.Length > 0)
+					newLines = 0;
+				i++;
+				continue;
+			}
+			if (c == '\n' || current.Length == 0 && char.IsWhiteSpace(c)) { i++; continue; }
+			if (current.Length > 0 || !char.IsWhiteSpace(c))
+				if (c != ' ' || current.Length > 0)
+					newLines = 0;
+			if (c == '/' && i + 1 < code.Length && code[i + 1] == '/')
+			{
+				int end = code.IndexOf('\n', i);
+				if (end < 0) end = code.Length;
+				string comment = code.Substring(i, end - i).TrimEnd('\r');
+				if (current.ToString().Trim().Length > 0 && depth == 0)
+				{
+					// A comment after code on the same line stays with that statement.
+					string textSoFar = current.ToString().Trim();
+					current.Length = 0;
+					current.Append(textSoFar);
+					pieces.Add(new Piece { Kind = 's', Text = textSoFar, Comment = comment });
+					current.Length = 0;
+				}
+				else if (pieces.Count > 0 && current.Length == 0 && pieces[pieces.Count - 1].Kind != 'c' && pieces[pieces.Count - 1].Kind != 'b' && !StartsLine(code, i))
+					pieces[pieces.Count - 1].Comment = comment;
+				else
+					pieces.Add(new Piece { Kind = 'c', Text = ConvertComment(comment) });
+				i = end;
+				continue;
+			}
+			if (c == '/' && i + 1 < code.Length && code[i + 1] == '*')
+			{
+				int end = code.IndexOf("*/", i + 2);
+				if (end < 0) end = code.Length - 2;
+				foreach (string line in code.Substring(i + 2, end - i - 2).Split('\n'))
+				{
+					string l = line.Trim().TrimStart('*').Trim();
+					if (l.Length > 0)
+						pieces.Add(new Piece { Kind = 'c', Text = "' " + l });
+				}
+				i = end + 2;
+				continue;
+			}
+			if (c == '"' || c == '\'' || (c == '@' && i + 1 < code.Length && code[i + 1] == '"'))
+			{
+				int start = i;
+				bool verbatim = c == '@';
+				if (verbatim) i++;
+				char quote = code[i];
+				i++;
+				while (i < code.Length)
+				{
+					if (!verbatim && code[i] == '\\') { i += 2; continue; }
+					if (code[i] == quote)
+					{
+						if (verbatim && i + 1 < code.Length && code[i + 1] == '"') { i += 2; continue; }
+						break;
+					}
+					i++;
+				}
+				i = Math.Min(i + 1, code.Length);
+				current.Append(code.Substring(start, i - start));
+				continue;
+			}
+			if (c == '(' || c == '[') depth++;
+			else if (c == ')' || c == ']') depth--;
+			if (depth == 0 && c == ';')
+			{
+				string text = current.ToString().Trim();
+				current.Length = 0;
+				pieces.Add(new Piece { Kind = 's', Text = text, EndsWithSemicolon = true });
+				i++;
+				continue;
+			}
+			if (depth == 0 && c == '{')
+			{
+				// An initializer brace ("= {", "new int[] {", "new Foo {") stays in the statement.
+				string before = current.ToString().TrimEnd();
+				if (before.EndsWith("=") || before.EndsWith("]") || Regex.IsMatch(before, @"\bnew\s+[\w.<>,\s]*(\(.*\))?$") || before.EndsWith("(") || before.EndsWith(","))
+				{
+					int close = FindClose(code, i);
+					if (close > 0)
+					{
+						current.Append(Regex.Replace(code.Substring(i, close - i + 1), @"\s+", " "));
+						i = close + 1;
+						continue;
+					}
+				}
+				// "get;" "set;" auto-properties.
+				int closeBrace = FindClose(code, i);
+				if (closeBrace > 0 && Regex.IsMatch(code.Substring(i, closeBrace - i + 1), @"^\{\s*((public|private|protected|internal)\s+)?get\s*;\s*((public|private|protected|internal)\s+)?(set\s*;)?\s*\}$"))
+				{
+					string body = code.Substring(i, closeBrace - i + 1);
+					current.Append(body.Contains("set") ? " {get;set;}" : " {get;}");
+					pieces.Add(new Piece { Kind = 's', Text = current.ToString().Trim(), EndsWithSemicolon = true });
+					current.Length = 0;
+					i = closeBrace + 1;
+					continue;
+				}
+				flush();
+				pieces.Add(new Piece { Kind = '{' });
+				i++;
+				continue;
+			}
+			if (depth == 0 && c == '}')
+			{
+				flush();
+				pieces.Add(new Piece { Kind = '}' });
+				i++;
+				continue;
+			}
+			if (depth == 0 && c == ':' && Regex.IsMatch(current.ToString().Trim(), @"^(case\s+[^?]+|default)$") && !(i + 1 < code.Length && code[i + 1] == ':'))
+			{
+				current.Append(':');
+				flush();
+				i++;
+				continue;
+			}
+			current.Append(c);
+			i++;
+		}
+		flush();
+		return pieces;
+	}
+
+	private static bool StartsLine(string code, int index)
+	{
+		for (int i = index - 1; i >= 0; i--)
+		{
+			if (code[i] == '\n') return true;
+			if (!char.IsWhiteSpace(code[i])) return false;
+		}
+		return true;
+	}
+
+	private static string ConvertComment(string comment)
+	{
+		if (comment.StartsWith("///"))
+			return "'''" + comment.Substring(3);
+		if (comment.StartsWith("//"))
+			return "'" + comment.Substring(2);
+		return comment;
+	}
+
+	private static string ConvertModifiers(List<string> mods, string memberKind)
+	{
+		StringBuilder result = new StringBuilder();
+		bool isType = memberKind == "Class" || memberKind == "Structure" || memberKind == "Interface" || memberKind == "Enum" || memberKind == "Module";
+		if (mods.Contains("protected") && mods.Contains("internal"))
+		{
+			result.Append("Protected Friend ");
+			mods.Remove("protected"); mods.Remove("internal");
+		}
+		foreach (string mod in mods)
+		{
+			string vb;
+			if (mod == "abstract" && isType) vb = "MustInherit";
+			else if (mod == "sealed" && isType) vb = "NotInheritable";
+			else if (mod == "static" && memberKind == "Class") vb = "";
+			else if (mod == "const") vb = "Const";
+			else if (!modifierNames.TryGetValue(mod, out vb)) vb = "";
+			if (vb.Length > 0)
+				result.Append(vb + " ");
+		}
+		return result.ToString();
+	}
+
+	private static string ConvertAttributes(string text)
+	{
+		text = text.Trim();
+		if (text.Length == 0)
+			return "";
+		StringBuilder result = new StringBuilder();
+		foreach (Match m in Regex.Matches(text, @"\[(.*?)\](?=\s*\[|\s*$)"))
+			result.Append("<" + ConvertExpression(m.Groups[1].Value.Replace("assembly:", "Assembly: ")) + "> ");
+		return result.ToString();
+	}
+
+	private static string ConvertGenericParameters(string text)
+	{
+		text = text.Trim();
+		if (text.Length < 2)
+			return "";
+		return "(Of " + text.Substring(1, text.Length - 2).Trim() + ")";
+	}
+
+	private static string ConvertOperatorName(string op)
+	{
+		switch (op)
+		{
+			case "==": return "=";
+			case "!=": return "<>";
+			case "!": return "Not";
+			case "%": return "Mod";
+			case "&": return "And";
+			case "|": return "Or";
+			case "^": return "Xor";
+			case "true": return "IsTrue";
+			case "false": return "IsFalse";
+			default: return op;
+		}
+	}
+
+	private static string ConvertParameters(string text)
+	{
+		if (text.Trim().Length == 0)
+			return "";
+		List<string> result = new List<string>();
+		foreach (string part in SplitTopLevel(text, ','))
+		{
+			Match m = Regex.Match(part.Trim(), @"^((?:\[.*?\]\s*)*)(this\s+)?(ref\s+|out\s+|params\s+|in\s+)?(" + typePattern + @")\s+(\w+)(?:\s*=\s*(.*))?$");
+			if (!m.Success)
+			{
+				// A lambda parameter without a type.
+				result.Add(part.Trim());
+				continue;
+			}
+			string passing = m.Groups[3].Value.Trim();
+			string prefix = passing == "ref" ? "ByRef " : passing == "out" ? "<System.Runtime.InteropServices.Out()> ByRef " : passing == "params" ? "ByVal ParamArray " : "ByVal ";
+			string optional = m.Groups[6].Success && m.Groups[6].Value.Length > 0 ? "Optional " : "";
+			result.Add(ConvertAttributes(m.Groups[1].Value) + optional + prefix + EscapeName(m.Groups[5].Value) + " As " + ConvertType(m.Groups[4].Value) + (optional.Length > 0 ? " = " + ConvertExpression(m.Groups[6].Value) : ""));
+		}
+		return string.Join(", ", result.ToArray());
+	}
+
+	private static string EscapeName(string name)
+	{
+		return Conversion.IsVBKeyword(name) ? "[" + name + "]" : name;
+	}
+
+	/// <summary>
+	/// Converts a C# type name: keywords, generic arguments, arrays, nullable types.
+	/// </summary>
+	internal static string ConvertType(string type)
+	{
+		type = type.Trim();
+		if (type.EndsWith("?"))
+			return "Nullable(Of " + ConvertType(type.Substring(0, type.Length - 1)) + ")";
+		if (type.EndsWith("]"))
+		{
+			int open = type.LastIndexOf('[');
+			return ConvertType(type.Substring(0, open)) + "(" + type.Substring(open + 1, type.Length - open - 2).Replace(" ", "") + ")";
+		}
+		int lt = type.IndexOf('<');
+		if (lt > 0 && type.EndsWith(">"))
+		{
+			List<string> args = new List<string>();
+			foreach (string arg in SplitTopLevel(type.Substring(lt + 1, type.Length - lt - 2), ','))
+				args.Add(ConvertType(arg));
+			return type.Substring(0, lt) + "(Of " + string.Join(", ", args.ToArray()) + ")";
+		}
+		string vb;
+		return typeNames.TryGetValue(type, out vb) ? vb : type;
+	}
+
+	/// <summary>
+	/// Converts a C# expression: operators, literals, casts, generic arguments, indexers, lambdas.
+	/// </summary>
+	internal static string ConvertExpression(string text)
+	{
+		text = text.Trim();
+		if (text.Length == 0)
+			return text;
+		// Literals are taken out first, so no later step changes them.
+		List<string> literals = new List<string>();
+		StringBuilder masked = new StringBuilder();
+		for (int i = 0; i < text.Length; i++)
+		{
+			char c = text[i];
+			if (c == '"' || (c == '@' && i + 1 < text.Length && text[i + 1] == '"') || (c == '\'' && i + 2 < text.Length))
+			{
+				bool verbatim = c == '@';
+				int start = i;
+				if (verbatim) i++;
+				char quote = text[i];
+				StringBuilder value = new StringBuilder();
+				List<string> parts = new List<string>();
+				i++;
+				while (i < text.Length && text[i] != quote || (verbatim && i + 1 < text.Length && text[i] == '"' && text[i + 1] == '"'))
+				{
+					if (verbatim && text[i] == '"') { value.Append("\"\""); i += 2; continue; }
+					if (!verbatim && text[i] == '\\' && i + 1 < text.Length)
+					{
+						char e = text[i + 1];
+						string control = e == 'n' ? "vbLf" : e == 'r' ? "vbCr" : e == 't' ? "vbTab" : e == '0' ? "ChrW(0)" : null;
+						if (control != null)
+						{
+							if (value.Length > 0 || parts.Count == 0) parts.Add("\"" + value + "\"");
+							if (parts.Count == 1 && parts[0] == "\"\"") parts.Clear();
+							parts.Add(control);
+							value.Length = 0;
+						}
+						else if (e == '"') value.Append("\"\"");
+						else value.Append(e);
+						i += 2;
+						continue;
+					}
+					value.Append(text[i]);
+					i++;
+				}
+				string vb;
+				if (quote == '\'')
+					vb = parts.Count > 0 ? (parts[parts.Count - 1] == "vbLf" ? "ControlChars.Lf" : parts[parts.Count - 1] == "vbCr" ? "ControlChars.Cr" : parts[parts.Count - 1] == "vbTab" ? "ControlChars.Tab" : "ChrW(0)") : "\"" + value + "\"c";
+				else
+				{
+					if (value.Length > 0 || parts.Count == 0) parts.Add("\"" + value + "\"");
+					if (parts.Count > 1 && parts[parts.Count - 1] == "\"\"") parts.RemoveAt(parts.Count - 1);
+					vb = string.Join(" & ", parts.ToArray());
+				}
+				literals.Add(vb);
+				masked.Append("\u0002" + (literals.Count - 1) + "\u0003");
+				continue;
+			}
+			masked.Append(c);
+		}
+		string s = masked.ToString();
+
+		// Lambdas.
+		s = Regex.Replace(s, @"\(([\w\s,]*)\)\s*=>\s*", m => "Function(" + m.Groups[1].Value + ") ");
+		s = Regex.Replace(s, @"\b(\w+)\s*=>\s*", m => "Function(" + m.Groups[1].Value + ") ");
+		// typeof, default, sizeof, is, as.
+		s = Regex.Replace(s, @"\btypeof\s*\(([^()]*)\)", m => "GetType(" + ConvertType(m.Groups[1].Value) + ")");
+		s = Regex.Replace(s, @"\bdefault\s*\(([^()]*)\)", m => "CType(Nothing, " + ConvertType(m.Groups[1].Value) + ")");
+		s = Regex.Replace(s, @"([\w.()\[\]]+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\|))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
+		s = Regex.Replace(s, @"([\w.()\[\]]+)\s+as\s+(" + typePattern + @")", m => "TryCast(" + m.Groups[1].Value + ", " + ConvertType(m.Groups[2].Value) + ")");
+		// Casts to keyword types and simple casts "(Type)name".
+		s = Regex.Replace(s, @"\((int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)\)\s*([\w.]+(?:\([^()]*\))?|\([^()]*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value));
+		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?)\)\s*([a-z_][\w.]*(?:\([^()]*\))?)", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
+		// Object creation with initializers and arrays.
+		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[\s*\]\s*\{", m => "New " + ConvertType(m.Groups[1].Value) + "() {");
+		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]+)\]", m => "New " + ConvertType(m.Groups[1].Value) + "(" + TextHelper.SubtractOne(m.Groups[2].Value.Trim()) + ") {}");
+		s = Regex.Replace(s, @"\bnew\s*\[\s*\]\s*\{", "{");
+		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*(\(([^()]*)\))?\s*\{", m => "New " + ConvertType(m.Groups[1].Value) + (m.Groups[2].Success ? "(" + m.Groups[3].Value + ")" : "") + " With {");
+		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")", m => "New " + ConvertType(m.Groups[1].Value));
+		// Generic arguments in calls and type names.
+		s = Regex.Replace(s, @"(\w)<([\w\s,.]+(?:<[\w\s,.]+>)?)>(?=\s*[\(.\)]|\s*$|\s*\{)", m => m.Groups[1].Value + "(Of " + ConvertTypeList(m.Groups[2].Value) + ")");
+		// Indexers: name[...] to name(...).
+		s = Regex.Replace(s, @"(?<=[\w)\]\u0003])\s*\[([^\[\]]*)\]", m => "(" + m.Groups[1].Value + ")");
+		// Operators.
+		s = ConvertConditional(s);
+		s = Regex.Replace(s, @"\?\?", " ?? ");
+		s = Regex.Replace(s, @"(.+?)\s*\?\?\s*(.+)", m => "If(" + m.Groups[1].Value.Trim() + ", " + m.Groups[2].Value.Trim() + ")");
+		s = Regex.Replace(s, @"==", " = ");
+		s = Regex.Replace(s, @"!=", " <> ");
+		s = Regex.Replace(s, @"&&", " AndAlso ");
+		s = Regex.Replace(s, @"\|\|", " OrElse ");
+		s = Regex.Replace(s, @"(?<![<>=!])!(?!=)", " Not ");
+		s = Regex.Replace(s, @"(?<![&])&(?![&=])", " And ");
+		s = Regex.Replace(s, @"(?<![|])\|(?![|=])", " Or ");
+		s = Regex.Replace(s, @"\^", " Xor ");
+		s = Regex.Replace(s, @"%", " Mod ");
+		s = Regex.Replace(s, @"~", " Not ");
+		// Embedded increments: a note, since VB has no increment operator.
+		if (Regex.IsMatch(s, @"\+\+|--(?=\w)|(?<=\w)--"))
+			comment_tag.AddErrorComment(comment_tag.Type.ToDo, "VB has no increment or decrement operator within an expression.");
+		// Keywords.
+		s = Regex.Replace(s, @"\bnull\b", "Nothing");
+		s = Regex.Replace(s, @"\bthis\b", "Me");
+		s = Regex.Replace(s, @"\bbase\b", "MyBase");
+		s = Regex.Replace(s, @"\btrue\b", "True");
+		s = Regex.Replace(s, @"\bfalse\b", "False");
+		s = Regex.Replace(s, @"\bawait\b", "Await");
+		s = Regex.Replace(s, @"\b(int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)\.(?=\w)", m => ConvertType(m.Groups[1].Value) + ".");
+		s = Regex.Replace(s, @"\bout\s+|\bref\s+", "");
+		// Numeric suffixes.
+		s = Regex.Replace(s, @"\b(\d+(?:\.\d+)?)[fF]\b", "$1F");
+		s = Regex.Replace(s, @"\b(\d+(?:\.\d+)?)[mM]\b", "$1D");
+		s = Regex.Replace(s, @"\b(\d+)[uU][lL]\b", "$1UL");
+		s = Regex.Replace(s, @"\b(\d+)[lL]\b", "$1L");
+		s = Regex.Replace(s, @"\b0x([0-9a-fA-F]+)", "&H$1");
+		s = Regex.Replace(s, @"\s{2,}", " ").Replace("( ", "(").Replace(" )", ")");
+		s = Regex.Replace(s, @"\u0002(\d+)\u0003", m => literals[int.Parse(m.Groups[1].Value)]);
+		return s.Trim();
+	}
+
+	private static string ConvertTypeList(string text)
+	{
+		List<string> args = new List<string>();
+		foreach (string arg in SplitTopLevel(text, ','))
+			args.Add(ConvertType(arg));
+		return string.Join(", ", args.ToArray());
+	}
+
+	private static string ConvertCast(string type, string operand)
+	{
+		switch (type)
+		{
+			case "int": return "CInt(" + operand + ")";
+			case "long": return "CLng(" + operand + ")";
+			case "short": return "CShort(" + operand + ")";
+			case "byte": return "CByte(" + operand + ")";
+			case "bool": return "CBool(" + operand + ")";
+			case "string": return "CStr(" + operand + ")";
+			case "object": return "CObj(" + operand + ")";
+			case "double": return "CDbl(" + operand + ")";
+			case "float": return "CSng(" + operand + ")";
+			case "decimal": return "CDec(" + operand + ")";
+			case "char": return "ChrW(" + operand + ")";
+			default: return "CType(" + operand + ", " + ConvertType(type) + ")";
+		}
+	}
+
+	/// <summary>
+	/// a ? b : c to If(a, b, c), for the outermost conditional of each part.
+	/// </summary>
+	private static string ConvertConditional(string s)
+	{
+		int question = -1, depth = 0;
+		for (int i = 0; i < s.Length; i++)
+		{
+			char c = s[i];
+			if (c == '(' || c == '[' || c == '{') depth++;
+			else if (c == ')' || c == ']' || c == '}') depth--;
+			else if (c == '?' && depth == 0 && !(i + 1 < s.Length && (s[i + 1] == '?' || s[i + 1] == '.')) && !(i > 0 && s[i - 1] == '?'))
+			{
+				question = i;
+				break;
+			}
+		}
+		if (question < 0)
+		{
+			// Conditionals inside brackets.
+			return Regex.Replace(s, @"\(([^()]*\?[^()]*:[^()]*)\)", m => "(" + ConvertConditional(m.Groups[1].Value) + ")");
+		}
+		depth = 0;
+		int nested = 0;
+		for (int i = question + 1; i < s.Length; i++)
+		{
+			char c = s[i];
+			if (c == '(' || c == '[' || c == '{') depth++;
+			else if (c == ')' || c == ']' || c == '}') depth--;
+			else if (c == '?' && depth == 0) nested++;
+			else if (c == ':' && depth == 0)
+			{
+				if (nested > 0) { nested--; continue; }
+				string condition = s.Substring(0, question).Trim();
+				string prefix = "";
+				Match assign = Regex.Match(condition, @"^(.*?(?:[^=!<>]=(?!=)|\breturn\s|,|\())\s*(.*)$");
+				if (assign.Success)
+				{
+					prefix = assign.Groups[1].Value + " ";
+					condition = assign.Groups[2].Value;
+				}
+				return prefix + "If(" + condition + ", " + ConvertConditional(s.Substring(question + 1, i - question - 1).Trim()) + ", " + ConvertConditional(s.Substring(i + 1).Trim()) + ")";
+			}
+		}
+		return s;
+	}
+
+	/// <summary>
+	/// Removes runs of more than one blank line and leading blank lines.
+	/// </summary>
+	internal static string EliminateExtraBlankLines(string code, out int lineCount, bool trimStart, bool keepSingle)
+	{
+		StringBuilder result = new StringBuilder();
+		lineCount = 0;
+		bool lastBlank = trimStart;
+		foreach (string rawLine in code.Replace("\r\n", "\n").Split('\n'))
+		{
+			string line = rawLine.TrimEnd();
+			bool blank = line.Length == 0;
+			if (blank && lastBlank)
+				continue;
+			result.Append(strings_CS.NewLine + line);
+			lineCount++;
+			lastBlank = blank;
+		}
+		return result.ToString();
+	}
+
+	/// <summary>
+	/// Puts the imports named by the options (BitOperations.AppendImports, one namespace a line or
+	/// separated by commas) at the top of the text.
+	/// </summary>
+	internal static string AppendImportsTo(string text)
+	{
+		StringBuilder imports = new StringBuilder();
+		foreach (string name in BitOperations.AppendImports.Split(new char[] { ',', ';', '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries))
+			if (name.Trim().Length > 0 && text.IndexOf("Imports " + name.Trim() + strings_CS.NewLine) < 0)
+				imports.Append("Imports " + name.Trim() + strings_CS.NewLine);
+		return imports.Length > 0 ? imports + strings_CS.NewLine + text : text;
+	}
+
+	/// <summary>
+	/// Converts the script blocks of a converted ASP.NET page's content (the "&lt;% %&gt;" parts)
+	/// that still hold C# statements.
+	/// </summary>
+	internal static string StylizeAspNetContent(string content)
+	{
+		return Regex.Replace(content, @"<%(?![@=#:$-])(.*?)%>", m => "<%" + BeautifyAndStylizeSourceCode(m.Groups[1].Value, false, true, false, true).Replace(strings_CS.NewLine, " ").TrimEnd() + " %>", RegexOptions.Singleline);
+	}
+}
