@@ -13,15 +13,15 @@ internal class DemoNagForm : Form
 
 	/// <summary>
 	/// Constructing the form shows it modally and blocks until it closes. It is owned by
-	/// z_a282.z_a316 when that is not null.
+	/// Conversion.MainForm when that is not null.
 	/// </summary>
 	internal DemoNagForm(string message)
 	{
 		this.InitializeComponent();
 		this.messageLabel.Text = message;
-		if (z_a282.z_a316 != null)
+		if (Conversion.MainForm != null)
 		{
-			this.ShowDialog(z_a282.z_a316);
+			this.ShowDialog(Conversion.MainForm);
 			return;
 		}
 		this.ShowDialog();

@@ -75,7 +75,7 @@ class comment_tag
     internal static void GetAllCommentsSoFar(StringBuilder iCommentString)
     {
         for (int j = 0; j < m_Comments.Count; j++)
-            iCommentString.Append(code.NEW_LINE + "'" + m_Comments[j]);
+            iCommentString.Append(strings_CS.NewLine + "'" + m_Comments[j]);
     }
 	
 	internal static void AddErrorComment(Type iType, string iErrorStr)
@@ -84,7 +84,7 @@ class comment_tag
 			return;
 
         // KEEP NOTE OUT OF THE NAG VERSION:
-        if (settings.IsNagVersion)
+        if (Conversion.Mode == Conversion.eMode.Demo)
         {
             if (iType == Type.Note || iType == Type.Warning)
                 return;

@@ -31,7 +31,7 @@ class frmEUA : Form
 
         cmdCancel.Text = "Close";
 
-        if (utils.TargetVersion == utils.enumTargetVersion.Demo)
+        if (Conversion.Mode == Conversion.eMode.Demo)
         {
             panelDemoEULA.Height = this.Height - 80;
         }
@@ -62,7 +62,7 @@ class frmEUA : Form
 
     private void SetupForm()
     {
-        if (utils.TargetVersion == utils.enumTargetVersion.Demo)
+        if (Conversion.Mode == Conversion.eMode.Demo)
         {
             this.Text += " (Demo Edition)";
             panelEULA.Visible = false;

@@ -17,157 +17,157 @@ internal partial class frmMain : System.Windows.Forms.Form
     /// </summary>
     private void ClearTabTextFields()
     {
-        if (tabControl.SelectedIndex == 0)
+        if (tabMain.SelectedIndex == 0)
         {
-            txtExistingVBFile.Text = "";
-            txtNewCSharpFile.Text = "";
+            txtCSharpProjectFile.Text = "";
+            txtVBProjectDirectory.Text = "";
         }
         else
         {
-            if (tabControl.SelectedIndex == 1)
+            if (tabMain.SelectedIndex == 1)
             {
-                rtbVBSource.Clear();
-                rtbCSharpConverted.Clear();
-                UpdateVBSourceColumnStatistics();
+                txtVBTarget.Clear();
+                txtCSharpSource.Clear();
+                EnableButtons();
             }
             else
             {
-                if (tabControl.SelectedIndex == 2)
+                if (tabMain.SelectedIndex == 2)
                 {
                     txtSourceFolder.Text = "";
                     txtTargetFolder.Text = "";
                 }
                 else
                 {
-                    if (tabControl.SelectedIndex == 3)
+                    if (tabMain.SelectedIndex == 3)
                     {
-                        rtbVBSourceASP.Clear();
-                        rtbCSharpConvertedASP.Clear();
-                        UpdateASPVBSourceColumnStatistics();
+                        txtASPTarget.Clear();
+                        txtASPSource.Clear();
+                        EnableButtons2();
                     }
                 }
             }
         }
     }
 
-    private void mnuFileClear_Click(object sender, System.EventArgs e)
+    private void mnuClear_Click(object sender, System.EventArgs e)
     {
         ClearTabTextFields();
     }
 
-    private void mnuEditCopy_Click(object sender, System.EventArgs e)
+    private void mnuTargetSelectAndCopyAllRichText_Click(object sender, System.EventArgs e)
     {
-        if (tabControl.SelectedIndex == 1)
+        if (tabMain.SelectedIndex == 1)
         {
-            rtbVBSource.SelectAll();
-            rtbVBSource.Copy();
+            txtVBTarget.SelectAll();
+            txtVBTarget.Copy();
         }
         else
         {
-            if (tabControl.SelectedIndex == 3)
+            if (tabMain.SelectedIndex == 3)
             {
-                rtbVBSourceASP.SelectAll();
-                rtbVBSourceASP.Copy();
+                txtASPTarget.SelectAll();
+                txtASPTarget.Copy();
             }
         }
     }
 
-    private void mnuConvertVB_Click(object sender, System.EventArgs e)
+    private void mnuConvertProject_Click(object sender, System.EventArgs e)
     {
         // The solution check ignores case. Every path not ending in .sln, whatever its extension,
         // is handed to the project converter.
-        if (txtExistingVBFile.Text.Trim().ToUpper().EndsWith(".SLN"))
+        if (txtCSharpProjectFile.Text.Trim().ToUpper().EndsWith(".SLN"))
         {
-            ConvertSolution(txtExistingVBFile.Text.Trim(), txtNewCSharpFile.Text.Trim(), false);
+            SolutionConversion(txtCSharpProjectFile.Text.Trim(), txtVBProjectDirectory.Text.Trim(), false);
         }
         else
         {
-            ConvertVBProject(txtExistingVBFile.Text.Trim(), txtNewCSharpFile.Text.Trim(), false, false);
+            ProjectFileConversion(txtCSharpProjectFile.Text.Trim(), txtVBProjectDirectory.Text.Trim(), false, false);
         }
     }
 
-    private void btnConvert_Click(object sender, System.EventArgs e)
+    private void cmdConvertProject_Click(object sender, System.EventArgs e)
     {
         // The button caption doubles as the run state and must match exactly, including the
         // ampersand mnemonic. Any other caption makes a click do nothing.
-        if (btnConvert.Text == "Con&vert")
+        if (cmdConvertProject.Text == "Con&vert")
         {
-            if (txtExistingVBFile.Text.Trim().ToUpper().EndsWith(".SLN"))
+            if (txtCSharpProjectFile.Text.Trim().ToUpper().EndsWith(".SLN"))
             {
-                ConvertSolution(txtExistingVBFile.Text.Trim(), txtNewCSharpFile.Text.Trim(), false);
+                SolutionConversion(txtCSharpProjectFile.Text.Trim(), txtVBProjectDirectory.Text.Trim(), false);
             }
             else
             {
-                ConvertVBProject(txtExistingVBFile.Text.Trim(), txtNewCSharpFile.Text.Trim(), false, false);
+                ProjectFileConversion(txtCSharpProjectFile.Text.Trim(), txtVBProjectDirectory.Text.Trim(), false, false);
             }
         }
         else
         {
-            if (btnConvert.Text == "Cancel")
+            if (cmdConvertProject.Text == "Cancel")
             {
                 // This only raises the shared flag. The running conversion is what has to see it
                 // and stop.
-                InstantVBClasses.ConversionCancelled = true;
+                Instant_VB_CS.Project.IsConversionCanceled = true;
             }
         }
     }
 
     private void mnuFileExit_Click(object sender, System.EventArgs e)
     {
-        ConvertSelectedVBTextToCSharp();
+        ConvertSnippetController();
     }
 
-    private void mnuSampleCopy_Click(object sender, System.EventArgs e)
+    private void mnuConvertASPSnippet_Click(object sender, System.EventArgs e)
     {
         ConvertSelectedVBTextToCSharpASP();
     }
 
-    private void mnuEditCut_Click(object sender, System.EventArgs e)
+    private void mnuCut_Click(object sender, System.EventArgs e)
     {
-        if (tabControl.SelectedIndex == 1)
+        if (tabMain.SelectedIndex == 1)
         {
-            rtbCSharpConverted.Cut();
+            txtCSharpSource.Cut();
         }
         else
         {
-            if (tabControl.SelectedIndex == 3)
+            if (tabMain.SelectedIndex == 3)
             {
-                rtbCSharpConvertedASP.Cut();
+                txtASPSource.Cut();
             }
         }
     }
 
-    private void mnuEditCopyConverted_Click(object sender, System.EventArgs e)
+    private void mnuCopy_Click(object sender, System.EventArgs e)
     {
         // A selection in the converted box wins. Otherwise the source box selection is copied, and
         // with neither selected nothing reaches the clipboard.
-        if (tabControl.SelectedIndex == 1)
+        if (tabMain.SelectedIndex == 1)
         {
-            if (rtbCSharpConverted.SelectionLength > 0)
+            if (txtCSharpSource.SelectionLength > 0)
             {
-                rtbCSharpConverted.Copy();
+                txtCSharpSource.Copy();
             }
             else
             {
-                if (rtbVBSource.SelectionLength > 0)
+                if (txtVBTarget.SelectionLength > 0)
                 {
-                    rtbVBSource.Copy();
+                    txtVBTarget.Copy();
                 }
             }
         }
         else
         {
-            if (tabControl.SelectedIndex == 3)
+            if (tabMain.SelectedIndex == 3)
             {
-                if (rtbCSharpConvertedASP.SelectionLength > 0)
+                if (txtASPSource.SelectionLength > 0)
                 {
-                    rtbCSharpConvertedASP.Copy();
+                    txtASPSource.Copy();
                 }
                 else
                 {
-                    if (rtbVBSourceASP.SelectionLength > 0)
+                    if (txtASPTarget.SelectionLength > 0)
                     {
-                        rtbVBSourceASP.Copy();
+                        txtASPTarget.Copy();
                     }
                 }
             }
@@ -176,289 +176,289 @@ internal partial class frmMain : System.Windows.Forms.Form
 
     private void mnuConvertCSharp_Click(object sender, System.EventArgs e)
     {
-        if (tabControl.SelectedIndex == 1)
+        if (tabMain.SelectedIndex == 1)
         {
-            ConvertSelectedCSharpTextToVB();
+            ConvertSnippetController();
         }
         else
         {
-            if (tabControl.SelectedIndex == 3)
+            if (tabMain.SelectedIndex == 3)
             {
-                ConvertSelectedCSharpTextToVBASP();
+                ConvertSelectedVBTextToCSharpASP();
             }
         }
     }
 
-    private void mnuHelpAbout_Click(object sender, System.EventArgs e)
+    private void mnuAbout_Click(object sender, System.EventArgs e)
     {
-        new frmAbout(this, true, PACKAGE);
+        new frmSplash(this, true, z_b9);
     }
 
-    private void goInheritance_Click(object sender, System.EventArgs e)
+    private void mnuSampleInheritanceKeywords_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.Inheritance);
+        SetCSharpEditText(true, Samples.Sample.Inheritance);
     }
 
-    private void goNestedClasses_Click(object sender, System.EventArgs e)
+    private void mnuSampleNestedClasses_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.NestedClasses);
+        SetCSharpEditText(true, Samples.Sample.NestedClasses);
     }
 
-    private void goStructures_Click(object sender, System.EventArgs e)
+    private void mnuSampleStructures_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.Structures);
+        SetCSharpEditText(true, Samples.Sample.Structures);
     }
 
-    private void goConditionalOperator_Click(object sender, System.EventArgs e)
+    private void mnuSampleConditionalOperator_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.ConditionalOperator);
+        SetCSharpEditText(true, Samples.Sample.ConditionalOperator);
     }
 
-    private void goSwitch_Click(object sender, System.EventArgs e)
+    private void mnuSampleSwitch_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.Switch);
+        SetCSharpEditText(true, Samples.Sample.Switch);
     }
 
-    private void goForLoops_Click(object sender, System.EventArgs e)
+    private void mnuSampleForLoops_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.ForLoops);
+        SetCSharpEditText(true, Samples.Sample.ForLoops);
     }
 
-    private void goWhileLoops_Click(object sender, System.EventArgs e)
+    private void mnuSampleWhileLoops_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.WhileLoops);
+        SetCSharpEditText(true, Samples.Sample.WhileLoops);
     }
 
-    private void goMethodHeaders_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenFor_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.MethodHeaders);
+        SetCSharpEditText(true, Samples.Sample.MethodHeaders);
     }
 
-    private void goAPIFunctions_Click(object sender, System.EventArgs e)
+    private void mnuSampleAPIFunctions_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.APIFunctions);
+        SetCSharpEditText(true, Samples.Sample.APIFunctions);
     }
 
-    private void goAttributes_Click(object sender, System.EventArgs e)
+    private void mnuSampleAttributes_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.Attributes);
+        SetCSharpEditText(true, Samples.Sample.Attributes);
     }
 
-    private void goEnums_Click(object sender, System.EventArgs e)
+    private void mnuSampleEnums_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.Enums);
+        SetCSharpEditText(true, Samples.Sample.Enums);
     }
 
-    private void goEventsAndDelegates_Click(object sender, System.EventArgs e)
+    private void mnuSampleEventsAndDelegates_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.EventsAndDelegates);
+        SetCSharpEditText(true, Samples.Sample.EventsAndDelegates);
     }
 
-    private void goProperties_Click(object sender, System.EventArgs e)
+    private void mnuSampleProperties_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.Properties);
+        SetCSharpEditText(true, Samples.Sample.Properties);
     }
 
-    private void goCasting_Click(object sender, System.EventArgs e)
+    private void mnuSampleCasting_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.Casting);
+        SetCSharpEditText(true, Samples.Sample.Casting);
     }
 
-    private void goInterfaces_Click(object sender, System.EventArgs e)
+    private void mnuSampleInterfaces_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.Interfaces);
+        SetCSharpEditText(true, Samples.Sample.Interfaces);
     }
 
-    private void goStringLiterals_Click(object sender, System.EventArgs e)
+    private void mnuSampleStringLiterals_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.StringLiterals);
+        SetCSharpEditText(true, Samples.Sample.StringLiterals);
     }
 
-    private void goTryCatchFinally_Click(object sender, System.EventArgs e)
+    private void mnuSampleTryCatch_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.TryCatchFinally);
+        SetCSharpEditText(true, Samples.Sample.TryCatchFinally);
     }
 
-    private void goConditionalCompilation_Click(object sender, System.EventArgs e)
+    private void mnuSampleConditionalCompilation_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.ConditionalCompilation);
+        SetCSharpEditText(true, Samples.Sample.ConditionalCompilation);
     }
 
-    private void goDebugConditional_Click(object sender, System.EventArgs e)
+    private void mnuSampleConditionalCompilationTwo_Click(object sender, System.EventArgs e)
     {
-        // This shares the ConditionalCompilation sample with goConditionalCompilation_Click.
-        InsertSampleCode(true, Samples.Sample.ConditionalCompilation);
+        // This shares the ConditionalCompilation sample with mnuSampleConditionalCompilation_Click.
+        SetCSharpEditText(true, Samples.Sample.ConditionalCompilation);
     }
 
-    private void goComments_Click(object sender, System.EventArgs e)
+    private void mnuSampleComments_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.Comments);
+        SetCSharpEditText(true, Samples.Sample.Comments);
     }
 
-    private void goCompoundLines_Click(object sender, System.EventArgs e)
+    private void mnuSampleCompoundLines_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.CompoundLines);
+        SetCSharpEditText(true, Samples.Sample.CompoundLines);
     }
 
-    private void goFracturedLines_Click(object sender, System.EventArgs e)
+    private void mnuSampleFracturedLines_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.FracturedLines);
+        SetCSharpEditText(true, Samples.Sample.FracturedLines);
     }
 
-    private void goHiddenLogical_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenLogical_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenLogical);
+        SetCSharpEditText(true, Samples.Sample.HiddenLogical);
     }
 
-    private void goBlocks_Click(object sender, System.EventArgs e)
+    private void mnuSampleBlocks_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.Blocks);
+        SetCSharpEditText(true, Samples.Sample.Blocks);
     }
 
-    private void goHiddenArrays_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenArrays_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenArrays);
+        SetCSharpEditText(true, Samples.Sample.HiddenArrays);
     }
 
-    private void goHiddenCasting_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenCasting_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenCasting);
+        SetCSharpEditText(true, Samples.Sample.HiddenCasting);
     }
 
-    private void goHiddenOO_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenOO_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenOO);
+        SetCSharpEditText(true, Samples.Sample.HiddenOO);
     }
 
-    private void goOperatorOverloading_Click(object sender, System.EventArgs e)
+    private void mnuSampleOperatorOverloading_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.OperatorOverloading);
+        SetCSharpEditText(true, Samples.Sample.OperatorOverloading);
     }
 
-    private void goGenericClasses_Click(object sender, System.EventArgs e)
+    private void mnuSampleGenericClasses_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.GenericClasses);
+        SetCSharpEditText(true, Samples.Sample.GenericClasses);
     }
 
-    private void goVariableDeclarations_Click(object sender, System.EventArgs e)
+    private void mnuSampleVariableDeclarations_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.VariableDeclarations);
+        SetCSharpEditText(true, Samples.Sample.VariableDeclarations);
     }
 
-    private void goArrays_Click(object sender, System.EventArgs e)
+    private void mnuSampleArrays_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.Arrays);
+        SetCSharpEditText(true, Samples.Sample.Arrays);
     }
 
-    private void goReferenceTypeComparisons_Click(object sender, System.EventArgs e)
+    private void mnuSampleRefTypeComparisons_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.ReferenceTypeComparisons);
+        SetCSharpEditText(true, Samples.Sample.ReferenceTypeComparisons);
     }
 
-    private void goHiddenGeneric_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenGeneric_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenGeneric);
+        SetCSharpEditText(true, Samples.Sample.HiddenGeneric);
     }
 
-    private void goHiddenEventsAndDelegates_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenEventsAndDelegates_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenEventsAndDelegates);
+        SetCSharpEditText(true, Samples.Sample.HiddenEventsAndDelegates);
     }
 
-    private void goGenericMethods_Click(object sender, System.EventArgs e)
+    private void mnuSampleGenericMethods_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.GenericMethods);
+        SetCSharpEditText(true, Samples.Sample.GenericMethods);
     }
 
-    private void goHiddenMisc_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenMisc_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenMisc);
+        SetCSharpEditText(true, Samples.Sample.HiddenMisc);
     }
 
-    private void goLogicalExpressions_Click(object sender, System.EventArgs e)
+    private void mnuSampleLogicalExpressions_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.LogicalExpressions);
+        SetCSharpEditText(true, Samples.Sample.LogicalExpressions);
     }
 
-    private void goHiddenSwitch_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenSwitch_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenSwitch);
+        SetCSharpEditText(true, Samples.Sample.HiddenSwitch);
     }
 
-    private void goHiddenLoops_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenLoops_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenLoops);
+        SetCSharpEditText(true, Samples.Sample.HiddenLoops);
     }
 
-    private void goHiddenEnums_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenEnums_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenEnums);
+        SetCSharpEditText(true, Samples.Sample.HiddenEnums);
     }
 
-    private void goHiddenInterfaces_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenInterfaces_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenInterfaces);
+        SetCSharpEditText(true, Samples.Sample.HiddenInterfaces);
     }
 
-    private void goHiddenConditionalToIfElse_Click(object sender, System.EventArgs e)
+    private void mnuSampleConditionalToIfElse_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenConditionalToIfElse);
+        SetCSharpEditText(true, Samples.Sample.HiddenConditionalToIfElse);
     }
 
-    private void goHiddenConditionalToIIf_Click(object sender, System.EventArgs e)
+    private void mnuSampleConditionalToIIf_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenConditionalToIIf);
+        SetCSharpEditText(true, Samples.Sample.HiddenConditionalToIIf);
     }
 
-    private void goHiddenUnsafeCode_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenUnsafeCode_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenUnsafeCode);
+        SetCSharpEditText(true, Samples.Sample.HiddenUnsafeCode);
     }
 
-    private void goHiddenUnsignedTypes_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenUnsignedTypes_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenUnsignedTypes);
+        SetCSharpEditText(true, Samples.Sample.HiddenUnsignedTypes);
     }
 
-    private void goHiddenOverloads_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenOverloads_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenOverloads);
+        SetCSharpEditText(true, Samples.Sample.HiddenOverloads);
     }
 
-    private void goNullableTypes_Click(object sender, System.EventArgs e)
+    private void mnuSampleNullableTypes_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.NullableTypes);
+        SetCSharpEditText(true, Samples.Sample.NullableTypes);
     }
 
-    private void goHiddenDefaultAccessModifiersOnTypes_Click(object sender, System.EventArgs e)
+    private void mnuHiddenDefaultAccessModsOnTypes_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenDefaultAccessModifiersOnTypes);
+        SetCSharpEditText(true, Samples.Sample.HiddenDefaultAccessModifiersOnTypes);
     }
 
-    private void goHiddenStringLiterals_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenStringLiterals_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenStringLiterals);
+        SetCSharpEditText(true, Samples.Sample.HiddenStringLiterals);
     }
 
-    private void goHiddenConditionalCompilation_Click(object sender, System.EventArgs e)
+    private void mnuSampleHiddenConditionalCompilation_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenConditionalCompilation);
+        SetCSharpEditText(true, Samples.Sample.HiddenConditionalCompilation);
     }
 
-    private void goHiddenAssignmentsWithinExpressions_Click(object sender, System.EventArgs e)
+    private void mnuSampleAssignmentsWithinExpressions_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenAssignmentsWithinExpressions);
+        SetCSharpEditText(true, Samples.Sample.HiddenAssignmentsWithinExpressions);
     }
 
-    private void goHiddenCSharpThreeTest_Click(object sender, System.EventArgs e)
+    private void mnuSampleCSharp3Test_Click(object sender, System.EventArgs e)
     {
-        InsertSampleCode(true, Samples.Sample.HiddenCSharpThreeTest);
+        SetCSharpEditText(true, Samples.Sample.HiddenCSharpThreeTest);
     }
 
-    private void lnkSchemaMapping_LinkClicked(object sender, System.Windows.Forms.LinkLabelLinkClickedEventArgs e)
+    private void linkConvertedProject_LinkClicked(object sender, System.Windows.Forms.LinkLabelLinkClickedEventArgs e)
     {
-        lnkSchemaMapping.LinkVisited = true;
-        string sDocPath = lnkSchemaMapping.Tag.ToString();
+        linkConvertedProject.LinkVisited = true;
+        string sDocPath = linkConvertedProject.Tag.ToString();
         // An empty Tag does nothing. Otherwise the document opens in its associated program, or a
         // warning is shown if it is missing.
         if (sDocPath.Length > 0)
@@ -476,21 +476,21 @@ internal partial class frmMain : System.Windows.Forms.Form
 
     private void lstSmartFileListVB_DoubleClick(object sender, System.EventArgs e)
     {
-        if (lstSmartFileListVB.SelectedItems.Count > 0)
+        if (lsvProjects.SelectedItems.Count > 0)
         {
             // Re-adding the chosen entry before reloading the recent list and the quick links
             // keeps the list in step with the registry.
-            Registry.AddRecentlyConvertedProjectToList(lstSmartFileListVB.SelectedItems[0].Text);
-            Registry.LoadRecentlyConvertedListFromRegistry(lstSmartFileListVB);
-            Registry.LoadQuickLinksFromRegistry(lstSmartFileListVB);
+            z_a266.AddRecentlyConvertedProjectToList(lsvProjects.SelectedItems[0].Text);
+            z_a266.LoadRecentlyConvertedListFromRegistry(lsvProjects);
+            z_a266.LoadQuickLinksFromRegistry(lsvProjects);
         }
     }
 
-    private void goListItemOpenFile_Click(object sender, System.EventArgs e)
+    private void mnuLaunchProject_Click(object sender, System.EventArgs e)
     {
-        if (lstSmartFileListVB.SelectedItems.Count > 0)
+        if (lsvProjects.SelectedItems.Count > 0)
         {
-            string sFilePath = lstSmartFileListVB.SelectedItems[0].Text;
+            string sFilePath = lsvProjects.SelectedItems[0].Text;
             if (File.Exists(sFilePath))
             {
                 Process.Start(sFilePath);
@@ -504,27 +504,27 @@ internal partial class frmMain : System.Windows.Forms.Form
 
     /// <summary>
     /// Collects the code and ASP.NET files in the selected file's folder, one extension pattern
-    /// after another, and passes them to frmOptionsCompiler. A missing file only shows a warning.
+    /// after another, and passes them to frmNotesAndWarnings. A missing file only shows a warning.
     /// </summary>
     private void OpenVBFileInApp( string sFilePath )
     {
         if (File.Exists(sFilePath))
         {
-            WaitCursor.Add();
+            BusyCursor.Add();
 
             FileInfo oFileInfo = new FileInfo(sFilePath);
             string sFolderPath = oFileInfo.DirectoryName;
             List<string> filePaths = new List<string>();
-            FileHelper.AddFilesToList(sFolderPath, "*.vb", filePaths);
-            FileHelper.AddFilesToList(sFolderPath, "*.aspx", filePaths);
-            FileHelper.AddFilesToList(sFolderPath, "*.asax", filePaths);
-            FileHelper.AddFilesToList(sFolderPath, "*.ashx", filePaths);
-            FileHelper.AddFilesToList(sFolderPath, "*.asmx", filePaths);
-            FileHelper.AddFilesToList(sFolderPath, "*.ascx", filePaths);
+            WebDirectoryConverter.CollectFiles(sFolderPath, "*.vb", filePaths);
+            WebDirectoryConverter.CollectFiles(sFolderPath, "*.aspx", filePaths);
+            WebDirectoryConverter.CollectFiles(sFolderPath, "*.asax", filePaths);
+            WebDirectoryConverter.CollectFiles(sFolderPath, "*.ashx", filePaths);
+            WebDirectoryConverter.CollectFiles(sFolderPath, "*.asmx", filePaths);
+            WebDirectoryConverter.CollectFiles(sFolderPath, "*.ascx", filePaths);
 
-            new frmOptionsCompiler( this, filePaths );
+            new frmNotesAndWarnings( this, filePaths );
 
-            WaitCursor.Remove();
+            BusyCursor.Remove();
         }
         else
         {
@@ -532,16 +532,16 @@ internal partial class frmMain : System.Windows.Forms.Form
         }
     }
 
-    private void cbList_Click(object sender, System.EventArgs e)
+    private void mnuInstantVBNotesWarningsAndTasks_Click(object sender, System.EventArgs e)
     {
-        if (lstSmartFileListVB.SelectedItems.Count > 0)
+        if (lsvProjects.SelectedItems.Count > 0)
         {
-            string sFilePath = lstSmartFileListVB.SelectedItems[0].Text;
+            string sFilePath = lsvProjects.SelectedItems[0].Text;
             OpenVBFileInApp(sFilePath);
         }
     }
 
-    private void mnuFileOpenSource_Click(object sender, System.EventArgs e)
+    private void mnuInsertFile_Click(object sender, System.EventArgs e)
     {
         ConvertSelectedVBFileToCSharp();
     }
@@ -553,18 +553,18 @@ internal partial class frmMain : System.Windows.Forms.Form
 
         // Only tabs 1 and 3 set the folder, filter and title. On any other tab the dialog uses its
         // defaults, and a chosen file is neither loaded nor converted.
-        if (tabControl.SelectedIndex == 1)
+        if (tabMain.SelectedIndex == 1)
         {
-            openFileDialog1.InitialDirectory = Registry.RecentlyOpenedVBFolder;
+            openFileDialog1.InitialDirectory = z_a266.RecentlyOpenedVBFolder;
             openFileDialog1.DefaultExt = ".cs";
             openFileDialog1.Filter = "C# Code Files (*.cs)|*.cs|All Files (*.*)|*.*";
             openFileDialog1.Title = "Select a C# Code File to Convert";
         }
         else
         {
-            if (tabControl.SelectedIndex == 3)
+            if (tabMain.SelectedIndex == 3)
             {
-                openFileDialog1.InitialDirectory = Registry.RecentlyOpenedASPFolder;
+                openFileDialog1.InitialDirectory = z_a266.RecentlyOpenedASPFolder;
                 openFileDialog1.DefaultExt = ".aspx";
                 openFileDialog1.Filter = "ASP Code Files (*.aspx)|*.aspx|All Files (*.*)|*.*";
                 openFileDialog1.Title = "Select an ASP.NET File to Convert";
@@ -591,15 +591,15 @@ internal partial class frmMain : System.Windows.Forms.Form
 
             FileInfo oFileInfo = new FileInfo(sPath);
 
-            if (tabControl.SelectedIndex == 1)
+            if (tabMain.SelectedIndex == 1)
             {
-                Registry.RecentlyOpenedVBFolder = oFileInfo.DirectoryName;
+                z_a266.RecentlyOpenedVBFolder = oFileInfo.DirectoryName;
             }
             else
             {
-                if (tabControl.SelectedIndex == 3)
+                if (tabMain.SelectedIndex == 3)
                 {
-                    Registry.RecentlyOpenedASPFolder = oFileInfo.DirectoryName;
+                    z_a266.RecentlyOpenedASPFolder = oFileInfo.DirectoryName;
                 }
             }
 
@@ -608,28 +608,28 @@ internal partial class frmMain : System.Windows.Forms.Form
             // mark. Closing the reader also closes the stream.
             StreamReader sr = new StreamReader (fs, Encoding.Default);
 
-            if (tabControl.SelectedIndex == 1)
+            if (tabMain.SelectedIndex == 1)
             {
                 // The file text goes into the input box that the conversion below reads. For the
-                // ASP tab, ConvertSelectedVBTextToCSharpASP reads rtbCSharpConvertedASP.
-                rtbCSharpConverted.Text = sr.ReadToEnd();
+                // ASP tab, ConvertSelectedVBTextToCSharpASP reads txtASPSource.
+                txtCSharpSource.Text = sr.ReadToEnd();
             }
             else
             {
-                if (tabControl.SelectedIndex == 3)
+                if (tabMain.SelectedIndex == 3)
                 {
-                    rtbCSharpConvertedASP.Text = sr.ReadToEnd();
+                    txtASPSource.Text = sr.ReadToEnd();
                 }
             }
             sr.Close();
 
-            if (tabControl.SelectedIndex == 1)
+            if (tabMain.SelectedIndex == 1)
             {
-                ConvertSelectedVBTextToCSharp();
+                ConvertSnippetController();
             }
             else
             {
-                if (tabControl.SelectedIndex == 3)
+                if (tabMain.SelectedIndex == 3)
                 {
                     ConvertSelectedVBTextToCSharpASP();
                 }
@@ -684,48 +684,48 @@ internal partial class frmMain : System.Windows.Forms.Form
     private void ConvertSelectedVBTextToCSharpASP()
     {
         // Input that is empty or only whitespace is refused before any demo notice or menu change.
-        if (rtbCSharpConvertedASP.Text.Trim().Length == 0)
+        if (txtASPSource.Text.Trim().Length == 0)
         {
             MessageBox.Show(this, "Enter some ASP.NET script to convert.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
-            rtbCSharpConvertedASP.Focus();
+            txtASPSource.Focus();
             return;
         }
 
-        if (Globals.EditionID == Editions.Demo)
+        if (Conversion.Mode == Conversion.eMode.Demo)
         {
-            new frmDemoNotice(DemoNoticeText);
+            new DemoNagForm(z_b12);
         }
 
         // Menus are disabled for the whole run, and the finally block re-enables them even if the
         // conversion throws.
-        EnableDisableMenuItems(false);
+        z_b454(false);
 
         try
         {
-            SaveUpTextFromRegistry();
+            ResetLastConvertedInfo();
 
-            string sVB = rtbCSharpConvertedASP.Text;
+            string sVB = txtASPSource.Text;
 
             // Only script that passes IsMixedASPScriptVB is converted. Other text leaves the
             // output box unchanged and shows a message.
-            if (AspConverter.IsMixedASPScriptVB(sVB))
+            if (AspNetPageConverter.IsCSharpPage(sVB))
             {
-                WaitCursor.Add();
+                BusyCursor.Add();
                 // Settings are initialized for every conversion, so options changed since the last
                 // run take effect.
-                ConversionSettings.Initialize();
-                AspConverter.ConvertVBScript(ref sVB);
+                frmConversionWizard.Initialize();
+                AspNetPageConverter.ReplaceCsFileReferences(ref sVB);
                 // When FinishConversion reports failure, the output box is emptied rather than
                 // left holding a partial result.
-                if (AspConverter.FinishConversion(ref sVB))
+                if (AspNetPageConverter.ConvertPage(ref sVB))
                 {
-                    rtbVBSourceASP.Text = sVB;
+                    txtASPTarget.Text = sVB;
                 }
                 else
                 {
-                    rtbVBSourceASP.Text = "";
+                    txtASPTarget.Text = "";
                 }
-                WaitCursor.Remove();
+                BusyCursor.Remove();
             }
             else
             {
@@ -733,20 +733,18 @@ internal partial class frmMain : System.Windows.Forms.Form
             }
 
             // Statistics are refreshed whether or not anything was converted.
-            UpdateASPVBSourceColumnStatistics();
+            EnableButtons2();
         }
         finally
         {
-            EnableDisableMenuItems(true);
+            z_b454(true);
         }
     }
 
     private void ShowOptions()
     {
-        // ApplyOptions runs after the options form returns, so settings changed there take effect
-        // at once.
-        new frmOptions(this);
-        ApplyOptions();
+        // The options form is modal; the indent it may have changed is applied when it returns.
+        ConversionOptions();
     }
 
     private void mnuToolsOptions_Click(object sender, EventArgs e)
@@ -756,85 +754,85 @@ internal partial class frmMain : System.Windows.Forms.Form
 
     private void mnuEExistingFileText_Click(object sender, EventArgs e)
     {
-        txtExistingVBFile.SelectAll();
+        txtCSharpProjectFile.SelectAll();
     }
 
     private void mnuENewFileText_Click(object sender, EventArgs e)
     {
-        txtNewCSharpFile.SelectAll();
+        txtVBProjectDirectory.SelectAll();
     }
 
     private void mnuRefreshRecentList_Click(object sender, EventArgs e)
     {
-        WaitCursor.Add();
+        BusyCursor.Add();
         // Each listed entry is re-added before the list is reloaded once. The list is not changed
         // inside the loop, so its count stays fixed while iterating.
-        for (int i = 0; i < lstSmartFileListVB.Items.Count; i++)
+        for (int i = 0; i < lsvProjects.Items.Count; i++)
         {
-            Registry.AddRecentlyConvertedProjectToList(lstSmartFileListVB.Items[i].Text);
+            z_a266.AddRecentlyConvertedProjectToList(lsvProjects.Items[i].Text);
         }
-        Registry.LoadRecentlyConvertedListFromRegistry(lstSmartFileListVB);
-        WaitCursor.Remove();
+        z_a266.LoadRecentlyConvertedListFromRegistry(lsvProjects);
+        BusyCursor.Remove();
     }
 
-    private void mnuASPConvert_Click(object sender, EventArgs e)
+    private void mnuASPSourceConvert_Click(object sender, EventArgs e)
     {
         ConvertSelectedVBTextToCSharpASP();
     }
 
-    private void toolBarCSharpClear_Click(object sender, EventArgs e)
+    private void mnuASPSourceClear_Click(object sender, EventArgs e)
     {
-        rtbCSharpConvertedASP.Clear();
-        rtbCSharpConvertedASP.Focus();
+        txtASPSource.Clear();
+        txtASPSource.Focus();
     }
 
-    private void mnuFOpenASP_Click(object sender, EventArgs e)
+    private void mnuASPSourceInsertFile_Click(object sender, EventArgs e)
     {
         ConvertSelectedVBFileToCSharp();
     }
 
-    private void mnuEDeleteVBASP_Click(object sender, EventArgs e)
+    private void mnuASPSourceCut_Click(object sender, EventArgs e)
     {
-        rtbCSharpConvertedASP.Cut();
+        txtASPSource.Cut();
     }
 
-    private void mnuECopyVBASP_Click(object sender, EventArgs e)
+    private void mnuASPSourceCopy_Click(object sender, EventArgs e)
     {
-        rtbCSharpConvertedASP.Copy();
+        txtASPSource.Copy();
     }
 
     private void mnuEConvertASP_Click(object sender, EventArgs e)
     {
-        ConvertSelectedCSharpTextToVBASP();
+        ConvertSelectedVBTextToCSharpASP();
     }
 
-    private void mnuECopyCSharpASP_Click(object sender, EventArgs e)
+    private void mnuASPTargetSelectAll_Click(object sender, EventArgs e)
     {
-        rtbVBSourceASP.SelectAll();
-        rtbVBSourceASP.Copy();
+        txtASPTarget.SelectAll();
+        txtASPTarget.Copy();
     }
 
-    private void mnuEClearCSharp_Click(object sender, EventArgs e)
+    private void mnuASPTargetClear_Click(object sender, EventArgs e)
     {
-        rtbVBSourceASP.Clear();
-        UpdateASPVBSourceColumnStatistics();
+        txtASPTarget.Clear();
+        EnableButtons2();
     }
 
-    private void mnuECopyASP_Click(object sender, EventArgs e)
+    private void mnuASPTargetCopy_Click(object sender, EventArgs e)
     {
-        rtbVBSourceASP.Copy();
+        txtASPTarget.Copy();
     }
 
     private void rbWebApp_CheckedChanged(object sender, EventArgs e)
     {
     }
 
-    private void rbVBFolderToCSharpFolder_CheckedChanged(object sender, EventArgs e)
+    private void mnuConvertFolder_Click(object sender, EventArgs e)
     {
         ConvertVBFolderToCSharpFolder(false);
     }
 
-    private void btnConvertVBFolder_Click(object sender, EventArgs e)
+    private void cmdConvertFolder_Click(object sender, EventArgs e)
     {
         ConvertVBFolderToCSharpFolder(false);
     }
@@ -846,20 +844,20 @@ internal partial class frmMain : System.Windows.Forms.Form
     /// </summary>
     private void ConvertVBFolderToCSharpFolder(bool bExitWhenDone)
     {
-        SaveUpTextFromRegistry();
+        ResetLastConvertedInfo();
 
         string sourceFolderPath = txtSourceFolder.Text.Trim();
         if (sourceFolderPath.Length == 0)
         {
             MessageBox.Show(this, "Select a source folder.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
-            btnSourceFolder.Focus();
+            cmdSourceFolder.Focus();
             return;
         }
 
         if (!Directory.Exists(sourceFolderPath))
         {
             MessageBox.Show(this, "The source folder specified does not exist.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
-            btnSourceFolder.Focus();
+            cmdSourceFolder.Focus();
             return;
         }
 
@@ -867,7 +865,7 @@ internal partial class frmMain : System.Windows.Forms.Form
         if (targetFolderPath.Length == 0)
         {
             MessageBox.Show(this, "Select a target folder.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
-            btnTargetFolder.Focus();
+            cmdTargetFolder.Focus();
             return;
         }
 
@@ -877,7 +875,7 @@ internal partial class frmMain : System.Windows.Forms.Form
             return;
         }
 
-        if (StringHelper.InCount(targetFolderPath, sourceFolderPath + "\\", 0, true, false) == 0)
+        if (strings_CS.InStr(targetFolderPath, sourceFolderPath + "\\", 0, true, false) == 0)
         {
             MessageBox.Show(this, "The target folder cannot be within the source folder.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
             return;
@@ -896,38 +894,38 @@ internal partial class frmMain : System.Windows.Forms.Form
             if (!Directory.Exists(targetFolderPath))
             {
                 MessageBox.Show(this, "The target folder specified could not be created.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning);
-                btnTargetFolder.Focus();
+                cmdTargetFolder.Focus();
                 return;
             }
         }
 
-        EnableDisableWithinConvert(false);
+        z_b453(false);
 
         try
         {
-            WaitCursor.Add();
+            BusyCursor.Add();
 
             // The chosen folders are saved before the size checks, so they are remembered even
             // when the run is refused.
-            Registry.SourceFolder = sourceFolderPath;
-            Registry.TargetFolder = targetFolderPath;
+            z_a266.SourceFolder = sourceFolderPath;
+            z_a266.TargetFolder = targetFolderPath;
 
-            lnkOpenTargetFolder.Enabled = false;
-            lnkOpenSourceFolder.Enabled = false;
+            linkViewTargetFolder.Enabled = false;
+            linkFolderNotesWarningsAndTasks.Enabled = false;
 
-            m_sSaveTargetFilePath = targetFolderPath;
+            z_b16 = targetFolderPath;
 
-            if (Globals.EditionID == Editions.Demo)
+            if (Conversion.Mode == Conversion.eMode.Demo)
             {
-                new frmDemoNotice(DemoNoticeText);
+                new DemoNagForm(z_b12);
             }
 
             int depth = 0;
 
-            ConversionSettings.Initialize();
+            frmConversionWizard.Initialize();
             // The cancel flag and statistics are reset per run. Without this, a Cancel pressed
             // during an earlier conversion or its counts would carry into this one.
-            InstantVBClasses.ResetConversionCancelled();
+            Instant_VB_CS.Project.IsConversionCanceled = false;
             ConversionStatistics.Reset();
 
             int nASPLines = 0;
@@ -936,84 +934,85 @@ internal partial class frmMain : System.Windows.Forms.Form
             // Lines are counted before anything is written, so a run refused for size leaves the
             // target untouched apart from a folder created above. The counts come back through the
             // two ref locals, which both start at zero.
-            FileHelper.CountLinesInFolderStructure(sourceFolderPath, targetFolderPath, sourceFolderPath, targetFolderPath, ref nASPLines, ref nCodeLines);
+            WebDirectoryConverter.CountLines(sourceFolderPath, targetFolderPath, sourceFolderPath, targetFolderPath, ref nASPLines, ref nCodeLines);
 
-            if (Globals.EditionID == Editions.Demo)
+            if (Conversion.Mode == Conversion.eMode.Demo)
             {
                 // Demo runs go ahead only while DemoLineLimit is exactly 1000. Any other value
                 // ends the program through UnlicensedFinalExit, before any file is copied or
                 // converted.
-                if (ConversionSettings.DemoLineLimit != 1000)
+                if (Conversion.DemoLineLimit != 1000)
                 {
                     Licensing.UnlicensedFinalExit(Licensing.UnlicensedMessage);
                     // The finally block only restores the convert controls. So every early return
                     // inside the try must drop the wait cursor it added, or the cursor stays busy.
-                    WaitCursor.Remove();
+                    BusyCursor.Remove();
                     return;
                 }
 
                 // ASP.NET lines and code lines are each checked against the limit on their own,
                 // not summed. With a limit of 1000, a folder with 900 page lines and 900 code
                 // lines converts, but one with 1001 code lines is refused.
-                if (nASPLines > ConversionSettings.DemoLineLimit || nCodeLines > ConversionSettings.DemoLineLimit)
+                if (nASPLines > Conversion.DemoLineLimit || nCodeLines > Conversion.DemoLineLimit)
                 {
-                    new frmDemoNotice("The Demo Edition of Instant VB doesn't allow conversion of more than " + ConversionSettings.DemoLineLimit.ToString() + " lines in ASP.NET pages and " + ConversionSettings.DemoLineLimit.ToString() + " lines in C# code files.");
-                    WaitCursor.Remove();
+                    new DemoNagForm("The Demo Edition of Instant VB doesn't allow conversion of more than " + Conversion.DemoLineLimit.ToString() + " lines in ASP.NET pages and " + Conversion.DemoLineLimit.ToString() + " lines in C# code files.");
+                    BusyCursor.Remove();
                     return;
                 }
             }
-            else if (Globals.IsEvaluation && ConversionSettings.EvaluationLineLimit < 10000)
+            else if (Conversion.ModeSet && Conversion.EvaluationLineLimit < 10000)
             {
-                if (nASPLines > ConversionSettings.EvaluationLineLimit || nCodeLines > ConversionSettings.EvaluationLineLimit)
+                if (nASPLines > Conversion.EvaluationLineLimit || nCodeLines > Conversion.EvaluationLineLimit)
                 {
-                    new frmDemoNotice("The Evaluation Edition of Instant VB doesn't allow conversion of more than " + ConversionSettings.EvaluationLineLimit.ToString() + " lines in ASP.NET pages and " + ConversionSettings.EvaluationLineLimit.ToString() + " lines in C# code files.");
-                    WaitCursor.Remove();
+                    new DemoNagForm("The Evaluation Edition of Instant VB doesn't allow conversion of more than " + Conversion.EvaluationLineLimit.ToString() + " lines in ASP.NET pages and " + Conversion.EvaluationLineLimit.ToString() + " lines in C# code files.");
+                    BusyCursor.Remove();
                     return;
                 }
             }
 
-            pgbSubtaskProgress.Visible = true;
-            lblOverallProgress.Visible = true;
-            lblOverallProgress.Refresh();
-            lblSubtaskProgress.Visible = true;
+            prgFolderProgress.Visible = true;
+            lblFolderStatus.Visible = true;
+            lblFolderStatus.Refresh();
+            lblFolderProgress.Visible = true;
 
             // The folder tree is copied before any file is converted, and project files are
             // handled only after all folders are done. Headers are inserted last, so they land on
             // converted output. The same depth counter is passed by ref to both the copy and the
             // convert pass.
-            FileHelper.CopyFolderStructure(sourceFolderPath, targetFolderPath, sourceFolderPath, targetFolderPath, ref depth, pgbSubtaskProgress, lblSubtaskProgress, bExitWhenDone);
+            WebDirectoryConverter.ConvertSolutionsAndProjects(sourceFolderPath, targetFolderPath, sourceFolderPath, targetFolderPath, ref depth, prgFolderProgress, lblFolderProgress, bExitWhenDone);
 
             bool bCancelled = false;
 
-            FileHelper.ConvertFolder(
+            WebDirectoryConverter.ConvertAppCode(
                 sourceFolderPath,
                 targetFolderPath,
                 sourceFolderPath,
                 targetFolderPath,
                 ref depth,
-                pgbSubtaskProgress,
-                lblSubtaskProgress,
+                prgFolderProgress,
+                lblFolderProgress,
                 ref bCancelled,
                 new List<string>(),
                 new List<string>());
 
-            FileHelper.ConvertProjectFiles(sourceFolderPath, targetFolderPath, sourceFolderPath, targetFolderPath, pgbSubtaskProgress, lblSubtaskProgress);
+            WebDirectoryConverter.ConvertDirectory(sourceFolderPath, targetFolderPath, sourceFolderPath, targetFolderPath, prgFolderProgress, lblFolderProgress);
 
             // Headers are added only when the options hold header text. An empty header leaves the
             // files as the converter wrote them.
-            if (Options.FileHeaderText.Length > 0)
+            if (frmConversionWizard.FileHeaderText.Length > 0)
             {
-                FileHelper.InsertFileHeaders(targetFolderPath);
+                InsertFileHeaders(targetFolderPath);
             }
 
-            pgbSubtaskProgress.Visible = false;
-            lblOverallProgress.Visible = false;
-            lblSubtaskProgress.Visible = false;
-            lblSubtaskProgress.Text = "";
+            prgFolderProgress.Visible = false;
+            lblFolderStatus.Visible = false;
+            lblFolderProgress.Visible = false;
+            lblFolderProgress.Text = "";
 
-            WaitCursor.Remove();
+            BusyCursor.Remove();
 
-            Registry.AddRecentlyConvertedFolderToList(targetFolderPath, ConversionStatistics.FileCount, ConversionStatistics.LineCount, ConversionStatistics.WarningCount);
+            ConversionStatistics.LineCount = depth;
+            z_a266.AddRecentlyConvertedFolderToList(targetFolderPath, ConversionStatistics.FileCount, ConversionStatistics.LineCount, ConversionStatistics.WarningCount);
 
             // An unattended run started from the command line exits as soon as the recent-folder
             // list is updated. It skips the completion message, and the finally block skips
@@ -1025,13 +1024,13 @@ internal partial class frmMain : System.Windows.Forms.Form
             }
 
             MessageBox.Show(this, "The conversion to VB.NET is complete.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
-            lnkOpenTargetFolder.Enabled = true;
-            lnkOpenSourceFolder.Enabled = true;
+            linkViewTargetFolder.Enabled = true;
+            linkFolderNotesWarningsAndTasks.Enabled = true;
 
-            WaitCursor.Add();
-            Registry.LoadRecentlyConvertedFoldersFromRegistry(lstSmartFolderList);
-            Registry.LoadQuickLinksFromRegistry(lstSmartFolderList);
-            WaitCursor.Remove();
+            BusyCursor.Add();
+            z_a266.LoadRecentlyConvertedFoldersFromRegistry(lsvFolders);
+            z_a266.LoadQuickLinksFromRegistry(lsvFolders);
+            BusyCursor.Remove();
         }
         finally
         {
@@ -1039,12 +1038,12 @@ internal partial class frmMain : System.Windows.Forms.Form
             // requested above.
             if ( !bExitWhenDone )
             {
-                EnableDisableWithinConvert(true);
+                z_b453(true);
             }
         }
     }
 
-    private void btnSourceFolder_Click(object sender, System.EventArgs e)
+    private void cmdSourceFolder_Click(object sender, System.EventArgs e)
     {
         FolderBrowserDialog folderBrowserDialog1;
         folderBrowserDialog1 = new FolderBrowserDialog();
@@ -1056,13 +1055,13 @@ internal partial class frmMain : System.Windows.Forms.Form
         {
             folderBrowserDialog1.SelectedPath = sSourceFolder;
         }
-        else if (Options.LastSourceFolder.Length > 0)
+        else if (frmConversionWizard.LastSourceFolder.Length > 0)
         {
-            folderBrowserDialog1.SelectedPath = Options.LastSourceFolder;
+            folderBrowserDialog1.SelectedPath = frmConversionWizard.LastSourceFolder;
         }
-        else if (Registry.SourceFolder.Length > 0)
+        else if (z_a266.SourceFolder.Length > 0)
         {
-            folderBrowserDialog1.SelectedPath = Registry.SourceFolder;
+            folderBrowserDialog1.SelectedPath = z_a266.SourceFolder;
         }
         else
         {
@@ -1079,7 +1078,7 @@ internal partial class frmMain : System.Windows.Forms.Form
         }
     }
 
-    private void btnTargetFolder_Click(object sender, System.EventArgs e)
+    private void cmdTargetFolder_Click(object sender, System.EventArgs e)
     {
         FolderBrowserDialog folderBrowserDialog1;
         folderBrowserDialog1 = new FolderBrowserDialog();
@@ -1089,13 +1088,13 @@ internal partial class frmMain : System.Windows.Forms.Form
         {
             folderBrowserDialog1.SelectedPath = sTargetFolder;
         }
-        else if (Options.LastTargetFolder.Length > 0)
+        else if (frmConversionWizard.LastTargetFolder.Length > 0)
         {
-            folderBrowserDialog1.SelectedPath = Options.LastTargetFolder;
+            folderBrowserDialog1.SelectedPath = frmConversionWizard.LastTargetFolder;
         }
-        else if (Registry.TargetFolder.Length > 0)
+        else if (z_a266.TargetFolder.Length > 0)
         {
-            folderBrowserDialog1.SelectedPath = Registry.TargetFolder;
+            folderBrowserDialog1.SelectedPath = z_a266.TargetFolder;
         }
         else
         {
@@ -1110,42 +1109,42 @@ internal partial class frmMain : System.Windows.Forms.Form
         }
     }
 
-    private void Main_Closing(System.Object sender, System.ComponentModel.CancelEventArgs e)
+    private void frmMain_Closing(System.Object sender, System.ComponentModel.CancelEventArgs e)
     {
         // Runs started with arguments never save window layout, so scripted conversions leave the
         // interactive user's layout as it was.
-        if ( s_commandLine.Length > 0 )
+        if ( g_sArguments.Length > 0 )
         {
             return;
         }
 
         string sWindowState = WindowState.ToString();
-        RegistryAccess.WriteValueToRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_MAIN_WINDOW_STATE, sWindowState);
+        RegistryStore.SetSetting("Instant VB", RegSection, RegMainWindowState, sWindowState);
         // Position, size and pane width are stored only in the Normal state, so the bounds of a
         // maximized or minimized window never replace the restorable ones.
         if (sWindowState == "Normal")
         {
-            RegistryAccess.WriteValueToRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_MAIN_WINDOW_LEFT, Left.ToString());
-            RegistryAccess.WriteValueToRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_MAIN_WINDOW_TOP, Top.ToString());
-            RegistryAccess.WriteValueToRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_MAIN_WINDOW_WIDTH, Width.ToString());
-            RegistryAccess.WriteValueToRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_MAIN_WINDOW_HEIGHT, Height.ToString());
-            RegistryAccess.WriteValueToRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_CSHARP_PANE_WIDTH, rtbCSharpConverted.Width.ToString());
+            RegistryStore.SetSetting("Instant VB", RegSection, RegMainWindowLeft, Left.ToString());
+            RegistryStore.SetSetting("Instant VB", RegSection, RegMainWindowTop, Top.ToString());
+            RegistryStore.SetSetting("Instant VB", RegSection, RegMainWindowWidth, Width.ToString());
+            RegistryStore.SetSetting("Instant VB", RegSection, RegMainWindowHeight, Height.ToString());
+            RegistryStore.SetSetting("Instant VB", RegSection, RegCSharpPaneWidth, txtCSharpSource.Width.ToString());
         }
     }
 
-    private void Main_Load(System.Object sender, System.EventArgs e)
+    private void frmMain_Load(System.Object sender, System.EventArgs e)
     {
-        Registry.LoadQuickLinksFromRegistry(lstSmartFileListVB);
-        Registry.LoadQuickLinksFromRegistry(lstSmartFolderList);
+        z_a266.LoadQuickLinksFromRegistry(lsvProjects);
+        z_a266.LoadQuickLinksFromRegistry(lsvFolders);
 
-        UpdateVBSourceColumnStatistics();
-        UpdateASPVBSourceColumnStatistics();
+        EnableButtons();
+        EnableButtons2();
 
         // Set once the lists and statistics are loaded and before any command-line conversion
         // starts.
-        Globals.MainForm = this;
+        Conversion.MainForm = this;
 
-        string sWindowState = RegistryAccess.GetValueFromRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_MAIN_WINDOW_STATE, "Normal");
+        string sWindowState = RegistryStore.GetSetting("Instant VB", RegSection, RegMainWindowState, "Normal");
         // Only Maximized is reapplied. Any other saved state, including Minimized, restores the
         // stored bounds, so the window never opens minimized. Missing values default to the
         // current bounds.
@@ -1155,48 +1154,48 @@ internal partial class frmMain : System.Windows.Forms.Form
         }
         else
         {
-            int iLeft = StringHelper.LongFromString(RegistryAccess.GetValueFromRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_MAIN_WINDOW_LEFT, Left.ToString()));
+            int iLeft = StringHelper.LongFromString(RegistryStore.GetSetting("Instant VB", RegSection, RegMainWindowLeft, Left.ToString()));
             Left = iLeft;
-            int iTop = StringHelper.LongFromString(RegistryAccess.GetValueFromRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_MAIN_WINDOW_TOP, Top.ToString()));
+            int iTop = StringHelper.LongFromString(RegistryStore.GetSetting("Instant VB", RegSection, RegMainWindowTop, Top.ToString()));
             Top = iTop;
-            int iWidth = StringHelper.LongFromString(RegistryAccess.GetValueFromRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_MAIN_WINDOW_WIDTH, Width.ToString()));
+            int iWidth = StringHelper.LongFromString(RegistryStore.GetSetting("Instant VB", RegSection, RegMainWindowWidth, Width.ToString()));
             Width = iWidth;
-            int iHeight = StringHelper.LongFromString(RegistryAccess.GetValueFromRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_MAIN_WINDOW_HEIGHT, Height.ToString()));
+            int iHeight = StringHelper.LongFromString(RegistryStore.GetSetting("Instant VB", RegSection, RegMainWindowHeight, Height.ToString()));
             Height = iHeight;
-            int iCSharpPaneWidth = StringHelper.LongFromString(RegistryAccess.GetValueFromRegistry("Instant VB", REGISTRY_KEY_PATH, REGISTRY_KEY_CSHARP_PANE_WIDTH, rtbCSharpConverted.Width.ToString()));
+            int iCSharpPaneWidth = StringHelper.LongFromString(RegistryStore.GetSetting("Instant VB", RegSection, RegCSharpPaneWidth, txtCSharpSource.Width.ToString()));
             // A stored pane width is applied only if it is narrower than the restored window, so
             // the converted pane cannot exceed the form.
             if (iCSharpPaneWidth < Width) 
-                rtbCSharpConverted.Width = iCSharpPaneWidth;
+                txtCSharpSource.Width = iCSharpPaneWidth;
         }
 
         // Two arguments mean an unattended conversion. A first argument ending in .csproj converts
         // a project, one ending in .sln converts a solution, and anything else is taken as a
         // source and target folder pair. The true passed in each call marks the command-line run.
-        if (s_commandLine.Length == 2)
+        if (g_sArguments.Length == 2)
         {
-            if (StringHelper.EndsWith(s_commandLine[0].Trim(), ".csproj"))
+            if (strings_CS.EndsWith(g_sArguments[0].Trim(), ".csproj"))
             {
-                string sExistingVBProjFilePath = s_commandLine[0].Trim();
-                string sVBProjFilePath = s_commandLine[1].Trim();
-                txtExistingVBFile.Text = sExistingVBProjFilePath;
-                txtNewCSharpFile.Text = sVBProjFilePath;
-                ConvertVBProject(sExistingVBProjFilePath, sVBProjFilePath, false, true);
+                string sExistingVBProjFilePath = g_sArguments[0].Trim();
+                string sVBProjFilePath = g_sArguments[1].Trim();
+                txtCSharpProjectFile.Text = sExistingVBProjFilePath;
+                txtVBProjectDirectory.Text = sVBProjFilePath;
+                ProjectFileConversion(sExistingVBProjFilePath, sVBProjFilePath, false, true);
             }
             else
             {
-                if (StringHelper.EndsWith(s_commandLine[0].Trim(), ".sln"))
+                if (strings_CS.EndsWith(g_sArguments[0].Trim(), ".sln"))
                 {
-                    string sExistingVBSolutionFilePath = s_commandLine[0].Trim();
-                    string sVBSolutionFilePath = s_commandLine[1].Trim();
-                    txtExistingVBFile.Text = sExistingVBSolutionFilePath;
-                    txtNewCSharpFile.Text = sVBSolutionFilePath;
-                    ConvertSolution(sExistingVBSolutionFilePath, sVBSolutionFilePath, true);
+                    string sExistingVBSolutionFilePath = g_sArguments[0].Trim();
+                    string sVBSolutionFilePath = g_sArguments[1].Trim();
+                    txtCSharpProjectFile.Text = sExistingVBSolutionFilePath;
+                    txtVBProjectDirectory.Text = sVBSolutionFilePath;
+                    SolutionConversion(sExistingVBSolutionFilePath, sVBSolutionFilePath, true);
                 }
                 else
                 {
-                    string sVBFolderPath = s_commandLine[0].Trim();
-                    string sCSharpFolderPath = s_commandLine[1].Trim();
+                    string sVBFolderPath = g_sArguments[0].Trim();
+                    string sCSharpFolderPath = g_sArguments[1].Trim();
                     txtSourceFolder.Text = sVBFolderPath;
                     txtTargetFolder.Text = sCSharpFolderPath;
                     ConvertVBFolderToCSharpFolder(true);
@@ -1207,13 +1206,13 @@ internal partial class frmMain : System.Windows.Forms.Form
         {
             // A single argument is taken as a project group name and opened only if that group
             // exists. Any other argument count just shows the form.
-            if (s_commandLine.Length == 1)
+            if (g_sArguments.Length == 1)
             {
-                string sProjectName = s_commandLine[0].Trim();
+                string sProjectName = g_sArguments[0].Trim();
 
                 if ( ProjectGroups.GroupExists ( sProjectName ) )
                 {
-                    OpenFromProjectGroup( sProjectName, true );
+                    UpgradeProjectGroup( sProjectName, true );
                 }
                 else
                 {
@@ -1223,30 +1222,30 @@ internal partial class frmMain : System.Windows.Forms.Form
         }
     }
 
-    private void mnuEditSelectAllMainSelectionTextBoxVB_Click(object sender, EventArgs e)
+    private void txtVBTarget_Enter(object sender, EventArgs e)
     {
-        rtbCSharpConverted.SelectionLength = 0;
-        pbgMainTextBox = rtbVBSource;
+        txtCSharpSource.SelectionLength = 0;
+        z_b432 = txtVBTarget;
     }
 
-    private void mnuEditCutVB_Click(object sender, EventArgs e)
+    private void mnuSourceCut_Click(object sender, EventArgs e)
     {
-        rtbCSharpConverted.Cut();
+        txtCSharpSource.Cut();
     }
 
-    private void mnuEditCopyVB_Click(object sender, EventArgs e)
+    private void mnuSourceCopy_Click(object sender, EventArgs e)
     {
-        rtbCSharpConverted.Copy();
+        txtCSharpSource.Copy();
     }
 
     private void toolBarCSharpConvert_Click(object sender, EventArgs e)
     {
-        ConvertSelectedCSharpTextToVB();
+        ConvertSnippetController();
     }
 
-    private void mnuConvertToVB_Click(object sender, EventArgs e)
+    private void mnuTargetCopy_Click(object sender, EventArgs e)
     {
-        rtbVBSource.Copy();
+        txtVBTarget.Copy();
     }
 
     private void mnuESourceFolderText_Click(object sender, EventArgs e)

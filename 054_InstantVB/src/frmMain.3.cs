@@ -12,6 +12,20 @@ using System.Collections.Generic;
 partial class frmMain : Form {
 	private static long z_b10=633565548761810000L;
 	private static string z_b12="This is the Demo Edition of Instant VB.  We hope you enjoy our fully supported Demo Edition and find it useful.";
+	// Purchase date (ticks) of the registered copy; 0 while none is registered.
+	private static long z_b11=0;
+	// Original and converted files of the last project conversion, for the compare dialog.
+	private List<string> z_b14=new List<string>();
+	private List<string> z_b15=new List<string>();
+	// Target folder of the last folder conversion.
+	private string z_b16="";
+	// Last find term and options, and the box searched.
+	private string z_b429="";
+	private bool z_b430;
+	private bool z_b431;
+	private RichTextBox z_b432;
+	// First double-click on the toolbar seen (diagnostics mode).
+	private bool z_b458;
 	
 	private enum z_b17 {
 		Project,
@@ -26,21 +40,21 @@ partial class frmMain : Form {
 	private void z_b400(string folder) {
 		// A missing folder only shows a message, and neither z_a36 call is made.
 		if (Directory.Exists(folder)) {
-			z_a36.Add();
+			BusyCursor.Add();
 
 			List<string> files = new List<string>();
-			// All patterns append into one shared list in this order before a single z_a20 run
+			// All patterns append into one shared list in this order before a single frmNotesAndWarnings run
 			// handles them all.
-			z_a259.z_a260(folder, "*.vb", files);
-			z_a259.z_a260(folder, "*.aspx", files);
-			z_a259.z_a260(folder, "*.asax", files);
-			z_a259.z_a260(folder, "*.ashx", files);
-			z_a259.z_a260(folder, "*.asmx", files);
-			z_a259.z_a260(folder, "*.ascx", files);
+			WebDirectoryConverter.CollectFiles(folder, "*.vb", files);
+			WebDirectoryConverter.CollectFiles(folder, "*.aspx", files);
+			WebDirectoryConverter.CollectFiles(folder, "*.asax", files);
+			WebDirectoryConverter.CollectFiles(folder, "*.ashx", files);
+			WebDirectoryConverter.CollectFiles(folder, "*.asmx", files);
+			WebDirectoryConverter.CollectFiles(folder, "*.ascx", files);
 			
-			new z_a20(this, files);
+			new frmNotesAndWarnings(this, files);
 
-			z_a36.Remove();
+			BusyCursor.Remove();
 		} else {
 			MessageBox.Show(this, "The folder " + folder + " could not be found.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 		}
@@ -49,9 +63,9 @@ partial class frmMain : Form {
 	///<summary>
 	///Converts all the files in the selected folder item.
 	///</summary>
-	private void z_b401(object sender, EventArgs e) {
-		if (z_b60.SelectedItems.Count > 0) {
-			string folder = z_b60.SelectedItems[0].Text;
+	private void mnuFolderNotesWarningsAndTasks_Click(object sender, EventArgs e) {
+		if (lsvFolders.SelectedItems.Count > 0) {
+			string folder = lsvFolders.SelectedItems[0].Text;
 			z_b400(folder);
 		}
 	}
@@ -59,39 +73,39 @@ partial class frmMain : Form {
 	///<summary>
 	///Removes the selected folder item.
 	///</summary>
-	private void z_b402(object sender, EventArgs e) {
-		if (z_b60.SelectedItems.Count > 0) {
-			// Removes the entry, then calls z_a276 and z_a277 on z_b60.
-			z_a266.z_a281(z_b60.SelectedItems[0].Text);
-			z_a266.z_a276(z_b60);
-			z_a266.z_a277(z_b60);
+	private void mnuFolderDeleteFromList_Click(object sender, EventArgs e) {
+		if (lsvFolders.SelectedItems.Count > 0) {
+			// Removes the entry, then calls z_a276 and z_a277 on lsvFolders.
+			z_a266.z_a281(lsvFolders.SelectedItems[0].Text);
+			z_a266.LoadRecentlyConvertedFoldersFromRegistry(lsvFolders);
+			z_a266.LoadQuickLinksFromRegistry(lsvFolders);
 		}
 	}
 	
 	///<summary>
 	///Removes all the folder items.
 	///</summary>
-	private void z_b403(object sender, EventArgs e) {
-		z_a36.Add();
+	private void mnuFolderClearEntireList_Click(object sender, EventArgs e) {
+		BusyCursor.Add();
 		
 		// Every entry is removed first and z_a276 refreshes the list once afterwards. Calling it
-		// inside the loop would change z_b60.Items while indexing through it.
-		for (int index=0; index<z_b60.Items.Count; index++) {
-			z_a266.z_a281(z_b60.Items[index].Text);
+		// inside the loop would change lsvFolders.Items while indexing through it.
+		for (int index=0; index<lsvFolders.Items.Count; index++) {
+			z_a266.z_a281(lsvFolders.Items[index].Text);
 		}
 		
-		z_a266.z_a276(z_b60);
+		z_a266.LoadRecentlyConvertedFoldersFromRegistry(lsvFolders);
 		
-		z_a36.Remove();
+		BusyCursor.Remove();
 	}
 
 	///<summary>
 	///Adds ignore warning comment marks.
 	///</summary>
 	private void z_b404(string text) {
-		z_a112.z_a135(z_b31, text, z_a282.z_a289, z_a282.z_a290, "'", false);
+		TextHelper.HighlightSyntax(txtVBTarget, text, Conversion.VBKeywords, Conversion.PreprocessorDirectives, "'", false);
 		
-		z_b265();
+		EnableButtons();
 	}
 	
 	private void z_b405(object sender, EventArgs e) {
@@ -102,7 +116,7 @@ partial class frmMain : Form {
 	///gets .NET Framework Type Information.
 	///</summary>
 	private void z_b406() {
-		if (!z_a282.z_a286) {
+		if (!Conversion.IsConverting) {
 			// The wait dialog is shown only when the type information is not yet extracted. z_a17
 			// is the delegate it is given.
 			z_a34 waitForm=new z_a34("Extracting .NET Framework Type Information...", "Please wait for the extraction of .NET framework type information", new z_a34.WaitCompletedDelegate(z_a17));
@@ -115,20 +129,20 @@ partial class frmMain : Form {
 	///Checks if .NET Framework Type Information has been extracted.
 	///</summary>
 	internal bool z_a17() {
-		return z_a282.z_a286;
+		return Conversion.IsConverting;
 	}
 
 	///<summary>
 	///Saves the converted code.
 	///</summary>
-	private void z_b407(object sender, EventArgs e) {
+	private void mnuTargetSave_Click(object sender, EventArgs e) {
 		z_b409();
 	}
 
 	///<summary>
 	///Saves the converted code.
 	///</summary>
-	private void z_b408(object sender, EventArgs e) {
+	private void mnuMainMenuSave_Click(object sender, EventArgs e) {
 		z_b409();
 	}
 
@@ -137,7 +151,7 @@ partial class frmMain : Form {
 	///</summary>
 	private void z_b409() {
 		// Whitespace-only results count as nothing to save.
-		if (z_b31.Text.Trim().Length == 0) {
+		if (txtVBTarget.Text.Trim().Length == 0) {
 			MessageBox.Show(this, "There are no conversion results to save at this time", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
 		} else {
 			SaveFileDialog dialog=new SaveFileDialog();
@@ -182,9 +196,9 @@ partial class frmMain : Form {
 				FileStream f=new FileStream(fileName, FileMode.Create, FileAccess.Write);
 				StreamWriter w=new StreamWriter(f, Encoding.Default);
 				// The RichTextBox keeps line breaks as bare '\n', so each one becomes
-				// z_a474.z_a480 before writing. Encoding.Default is the system ANSI code page, not
+				// strings_CS.NewLine before writing. Encoding.Default is the system ANSI code page, not
 				// UTF-8.
-				w.Write(z_b31.Text.Trim().Replace('\n'.ToString(), z_a474.z_a480));
+				w.Write(txtVBTarget.Text.Trim().Replace('\n'.ToString(), strings_CS.NewLine));
 				w.Close();
 				
 				FileInfo fileInfo=new FileInfo(fileName);
@@ -217,9 +231,9 @@ partial class frmMain : Form {
 	///<summary>
 	///Shows the folder for a project file.
 	///</summary>
-	private void z_b411(object sender, EventArgs e) {
-		if (z_b52.SelectedItems.Count > 0) {
-			string projectFile=z_b52.SelectedItems[0].SubItems[0].Text;
+	private void mnuViewProjectFolder_Click(object sender, EventArgs e) {
+		if (lsvProjects.SelectedItems.Count > 0) {
+			string projectFile=lsvProjects.SelectedItems[0].SubItems[0].Text;
 			z_b410(projectFile);
 		}
 	}
@@ -240,41 +254,41 @@ partial class frmMain : Form {
 	///<summary>
 	///Shows the selected folder item.
 	///</summary>
-	private void z_b413(object sender, EventArgs e) {
-		if (z_b60.SelectedItems.Count > 0) {
-			string folder=z_b60.SelectedItems[0].SubItems[0].Text;
+	private void mnuViewFolder_Click(object sender, EventArgs e) {
+		if (lsvFolders.SelectedItems.Count > 0) {
+			string folder=lsvFolders.SelectedItems[0].SubItems[0].Text;
 			z_b412(folder);
 		}
 	}
 	
-	private void z_b414(object sender, EventArgs e) {
-		if (z_b28.Text.Trim().Length == 0) {
+	private void txtVBProjectDirectory_Enter(object sender, EventArgs e) {
+		if (txtVBProjectDirectory.Text.Trim().Length == 0) {
 			// The output name is filled only while empty, and only for an existing .csproj or .sln
 			// file. For example, C:\Src\App.sln gives "C:\Src - VB".
-			if (z_a474.z_a489(z_b27.Text.Trim(), ".csproj") || z_a474.z_a489(z_b27.Text.Trim(), ".sln")) {
-				string projectFile=z_b27.Text.Trim();
+			if (strings_CS.EndsWith(txtCSharpProjectFile.Text.Trim(), ".csproj") || strings_CS.EndsWith(txtCSharpProjectFile.Text.Trim(), ".sln")) {
+				string projectFile=txtCSharpProjectFile.Text.Trim();
 				
 				if (File.Exists(projectFile)) {
 					FileInfo fileInfo=new FileInfo(projectFile);
-					z_b28.Text=fileInfo.DirectoryName + " - VB";
+					txtVBProjectDirectory.Text=fileInfo.DirectoryName + " - VB";
 				}
 			}
 		}
 	}
 
-	private void z_b415(object sender, EventArgs e) {
+	private void txtTargetFolder_Enter(object sender, EventArgs e) {
 		// Same rule for folders. An existing input C:\Src with an empty output gives "C:\Src -
 		// VB".
-		if (z_b42.Text.Trim().Length == 0 && z_b41.Text.Trim().Length > 0 && Directory.Exists(z_b41.Text.Trim())) {
-			z_b42.Text=z_b41.Text.Trim() + " - VB";
+		if (txtTargetFolder.Text.Trim().Length == 0 && txtSourceFolder.Text.Trim().Length > 0 && Directory.Exists(txtSourceFolder.Text.Trim())) {
+			txtTargetFolder.Text=txtSourceFolder.Text.Trim() + " - VB";
 		}
 	}
 	
-	private void z_b416(object sender, EventArgs e) {
+	private void txtCSharpProjectFile_Enter(object sender, EventArgs e) {
 
 	}
 
-	private void z_b417(object sender, EventArgs e) {
+	private void txtSourceFolder_Enter(object sender, EventArgs e) {
 
 	}
 
@@ -290,60 +304,60 @@ partial class frmMain : Form {
 
 	}
 
-	private void z_b421(object sender, EventArgs e) {
-		z_b32.Focus();
-		z_b32.SelectAll();
-		z_b32.Copy();
+	private void mnuSourceSelectAll_Click(object sender, EventArgs e) {
+		txtCSharpSource.Focus();
+		txtCSharpSource.SelectAll();
+		txtCSharpSource.Copy();
 	}
 
-	private void z_b422(object sender, EventArgs e) {
-		z_b36.Focus();
-		z_b36.SelectAll();
-		z_b36.Copy();
+	private void mnuASPSourceSelectAll_Click(object sender, EventArgs e) {
+		txtASPSource.Focus();
+		txtASPSource.SelectAll();
+		txtASPSource.Copy();
 	}
 
-	private void z_b423(object sender, EventArgs e) {
-		if (z_b31.Text.Length > 0 && z_b32.Text.Length > 0) {
-			// Moves the caret in z_b32 to the same relative position as in z_b31. For example,
+	private void mnuCompareToOriginal_Click(object sender, EventArgs e) {
+		if (txtVBTarget.Text.Length > 0 && txtCSharpSource.Text.Length > 0) {
+			// Moves the caret in txtCSharpSource to the same relative position as in txtVBTarget. For example,
 			// caret 250 of 1000 gives 0.25, so with 2000 characters the target is 500. Both
 			// lengths must be non-zero, which keeps the division valid.
-			double ratio=(double)z_b31.SelectionStart / (double)z_b31.Text.Length;
+			double ratio=(double)txtVBTarget.SelectionStart / (double)txtVBTarget.Text.Length;
 
-			z_b32.SelectionStart=(int)(Math.Floor(ratio * z_b32.Text.Length));
+			txtCSharpSource.SelectionStart=(int)(Math.Floor(ratio * txtCSharpSource.Text.Length));
 
-			z_b32.Focus();
-			z_b32.ScrollToCaret();
+			txtCSharpSource.Focus();
+			txtCSharpSource.ScrollToCaret();
 		}
 	}
 
-	private void z_b424(object sender, LinkLabelLinkClickedEventArgs e) {
-		z_b49.LinkVisited = true;
+	private void linkCompare_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
+		linkCompare.LinkVisited = true;
 		
-		new z_a0(this, z_b14, z_b15, z_a861.z_a865, z_a282.z_a289, "//", "'", z_a861.z_a866, z_a282.z_a290, true, false);
+		new z_a0(this, z_b14, z_b15, "C#", Conversion.VBKeywords, "//", "'", "VB", Conversion.PreprocessorDirectives, true, false);
 	}
 
-	private void z_b425(object sender, LinkLabelLinkClickedEventArgs e) {
-		z_b65.LinkVisited=true;
-		string projectFile=z_b57.Tag.ToString();
+	private void linkViewConvertedProjectFolder_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
+		linkViewConvertedProjectFolder.LinkVisited=true;
+		string projectFile=linkConvertedProject.Tag.ToString();
 		
 		z_b410(projectFile);
 	}
 
-	private void z_b426(object sender, LinkLabelLinkClickedEventArgs e) {
-		z_b66.LinkVisited=true;
-		string projectFile=z_b57.Tag.ToString();
+	private void linkNotesWarningsAndTasks_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
+		linkNotesWarningsAndTasks.LinkVisited=true;
+		string projectFile=linkConvertedProject.Tag.ToString();
 		
-		z_b352(projectFile);
+		OpenVBFileInApp(projectFile);
 	}
 
-	private void z_b427(object sender, LinkLabelLinkClickedEventArgs e) {
-		z_b67.LinkVisited=true;
+	private void linkViewTargetFolder_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
+		linkViewTargetFolder.LinkVisited=true;
 		
 		z_b412(z_b16);
 	}
 
-	private void z_b428(object sender, LinkLabelLinkClickedEventArgs e) {
-		z_b68.LinkVisited=true;
+	private void linkFolderNotesWarningsAndTasks_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
+		linkFolderNotesWarningsAndTasks.LinkVisited=true;
 		
 		z_b400(z_b16);
 	}
@@ -387,47 +401,47 @@ partial class frmMain : Form {
 		}
 		
 		// Find Next is enabled only while a non-empty term is stored.
-		z_b84.Enabled=(z_b429.Length > 0);
+		mnuMainMenuFindAgain.Enabled=(z_b429.Length > 0);
 	}
 
 	///<summary>
 	///Find in converted code.
 	///</summary>
-	private void z_b433(object sender, EventArgs e) {
-		z_b440(z_b31);
+	private void mnuTargetFind_Click(object sender, EventArgs e) {
+		z_b440(txtVBTarget);
 	}
 	
 	///<summary>
 	///Find in original code.
 	///</summary>
-	private void z_b434(object sender, EventArgs e) {
-		z_b440(z_b32);
+	private void mnuSourceFind_Click(object sender, EventArgs e) {
+		z_b440(txtCSharpSource);
 	}
 	
 	///<summary>
 	///Find in original code.
 	///</summary>
-	private void z_b435(object sender, EventArgs e) {
-		z_b440(z_b36);
+	private void mnuASPSourceFind_Click(object sender, EventArgs e) {
+		z_b440(txtASPSource);
 	}
 	
 	///<summary>
 	///Find in converted code.
 	///</summary>
-	private void z_b436(object sender, EventArgs e) {
-		z_b440(z_b35);
+	private void mnuASPTargetFind_Click(object sender, EventArgs e) {
+		z_b440(txtASPTarget);
 	}
 
-	private void z_b437(object sender, EventArgs e) {
-		z_b432=z_b36;
+	private void txtASPSource_Enter(object sender, EventArgs e) {
+		z_b432=txtASPSource;
 	}
 
-	private void z_b438(object sender, EventArgs e) {
-		z_b432=z_b35;
+	private void txtASPTarget_Enter(object sender, EventArgs e) {
+		z_b432=txtASPTarget;
 	}
 
-	private void z_b439(object sender, EventArgs e) {
-		z_b432=z_b32;
+	private void txtCSharpSource_Enter(object sender, EventArgs e) {
+		z_b432=txtCSharpSource;
 	}
 	
 	///<summary>
@@ -437,21 +451,21 @@ partial class frmMain : Form {
 		// Only tabs 1 and 3 hold searchable text, and any other tab does nothing. With a null
 		// target, the focused original-code box is searched, otherwise the converted box of that
 		// tab.
-		switch (z_b18.SelectedIndex) {
+		switch (tabMain.SelectedIndex) {
 			case 1:
 			case 3:
 				if (target == null) {
-					if (z_b18.SelectedIndex == 1) {
-						if (z_b32.Focused) {
-							z_b432=z_b32;
+					if (tabMain.SelectedIndex == 1) {
+						if (txtCSharpSource.Focused) {
+							z_b432=txtCSharpSource;
 						} else {
-							z_b432=z_b31;
+							z_b432=txtVBTarget;
 						}
-					} else if (z_b18.SelectedIndex == 3) {
-						if (z_b36.Focused) {
-							z_b432=z_b36;
+					} else if (tabMain.SelectedIndex == 3) {
+						if (txtASPSource.Focused) {
+							z_b432=txtASPSource;
 						} else {
-							z_b432=z_b35;
+							z_b432=txtASPTarget;
 						}
 					}
 				} else {
@@ -461,7 +475,7 @@ partial class frmMain : Form {
 				// Empty text shows a message and returns without opening the dialog. Focus still
 				// moves to the chosen box.
 				if (z_b432.Text.Trim().Length == 0) {
-					if (z_b432 == z_b32 || z_b432 == z_b36) {
+					if (z_b432 == txtCSharpSource || z_b432 == txtASPSource) {
 						MessageBox.Show(this, "There is no original code to search.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
 					} else {
 						MessageBox.Show(this, "There is no converted code to search.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
@@ -473,7 +487,7 @@ partial class frmMain : Form {
 				
 				string title;
 				
-				if (z_b432 == z_b32 || z_b432 == z_b36) {
+				if (z_b432 == txtCSharpSource || z_b432 == txtASPSource) {
 					title="Find in Original Code";
 				} else {
 					title="Find in Converted Code";
@@ -491,14 +505,14 @@ partial class frmMain : Form {
 	///<summary>
 	///Shows the find dialog for the current code.
 	///</summary>
-	private void z_b441(object sender, EventArgs e) {
+	private void mnuMainMenuFind_Click(object sender, EventArgs e) {
 		z_b440(null);
 	}
 
 	///<summary>
 	///Finds next instance of search term.
 	///</summary>
-	private void z_b442(object sender, EventArgs e) {
+	private void mnuMainMenuFindAgain_Click(object sender, EventArgs e) {
 		if (z_b429.Length > 0) {
 			z_a2(z_b429, z_b430, z_b431);
 		}
@@ -507,138 +521,138 @@ partial class frmMain : Form {
 	///<summary>
 	///Shows help.
 	///</summary>
-	private void z_b443(object sender, EventArgs e) {
-		Help.ShowHelp(this, z_b69.HelpNamespace);
+	private void mnuHelpContents_Click(object sender, EventArgs e) {
+		Help.ShowHelp(this, HelpProvider1.HelpNamespace);
 	}
 	
 	///<summary>
 	///Copies converted code to clipboard.
 	///</summary>
-	private void z_b444(object sender, EventArgs e) {
-		z_b31.SelectAll();
+	private void mnuTargetSelectAndCopyAllPlainText_Click(object sender, EventArgs e) {
+		txtVBTarget.SelectAll();
 
 		// SelectAll only highlights the text. The clipboard receives the full text with converted
 		// line breaks, not the selection.
-		Clipboard.SetDataObject(z_b31.Text.Replace('\n'.ToString(), z_a474.z_a480));
+		Clipboard.SetDataObject(txtVBTarget.Text.Replace('\n'.ToString(), strings_CS.NewLine));
 	}
 
 	///<summary>
 	///Copies selected text to clipboard.
 	///</summary>
-	private void z_b445(object sender, EventArgs e) {
-		Clipboard.SetDataObject(z_b31.SelectedText.Replace('\n'.ToString(), z_a474.z_a480));
+	private void mnuTargetCopyPlain_Click(object sender, EventArgs e) {
+		Clipboard.SetDataObject(txtVBTarget.SelectedText.Replace('\n'.ToString(), strings_CS.NewLine));
 	}
 
 	///<summary>
 	///Enables or disables file context menu items.
 	///</summary>
-	private void z_b446(object sender, CancelEventArgs e) {
-		bool hasSelection=(z_b52.SelectedItems.Count > 0);
+	private void contextMenuStrip1_Opening(object sender, CancelEventArgs e) {
+		bool hasSelection=(lsvProjects.SelectedItems.Count > 0);
 
-		z_b136.Enabled=hasSelection;
-		z_b133.Enabled=hasSelection;
-		z_b135.Enabled=hasSelection;
-		z_b134.Enabled=hasSelection;
+		mnuProjectDeleteFromList.Enabled=hasSelection;
+		mnuLaunchProject.Enabled=hasSelection;
+		mnuNotesWarningsAndTasks.Enabled=hasSelection;
+		mnuViewProjectFolder.Enabled=hasSelection;
 
-		z_b137.Enabled=(z_b52.Items.Count > 0);
+		mnuClearEntireList.Enabled=(lsvProjects.Items.Count > 0);
 	}
 	
 	///<summary>
 	///Enables or disables folder context menu items.
 	///</summary>
-	private void z_b447(object sender, CancelEventArgs e) {
-		bool hasSelection=(z_b60.SelectedItems.Count > 0);
+	private void contextMenuStrip2_Opening(object sender, CancelEventArgs e) {
+		bool hasSelection=(lsvFolders.SelectedItems.Count > 0);
 
-		z_b141.Enabled=hasSelection;
-		z_b140.Enabled=hasSelection;
-		z_b139.Enabled=hasSelection;
+		mnuFolderDeleteFromList.Enabled=hasSelection;
+		mnuFolderNotesWarningsAndTasks.Enabled=hasSelection;
+		mnuViewFolder.Enabled=hasSelection;
 
-		z_b142.Enabled=(z_b60.Items.Count > 0);
+		mnuFolderClearEntireList.Enabled=(lsvFolders.Items.Count > 0);
 	}
 
 	///<summary>
 	///Converts Snippet.
 	///</summary>
-	private void z_b448(object sender, EventArgs e) {
-		z_b361();
+	private void mnuConvertSnippet_Click(object sender, EventArgs e) {
+		ConvertSnippetController();
 	}
 	
-	private void z_b449(object sender, EventArgs e) {
-		if (z_b18.SelectedIndex == 1) {
+	private void mnuPasteAndConvert_Click(object sender, EventArgs e) {
+		if (tabMain.SelectedIndex == 1) {
 			z_b460();
 			
 			// The conversion runs only if the paste left any text.
-			if (z_b32.Text.Length > 0) {
-				z_b264();
+			if (txtCSharpSource.Text.Length > 0) {
+				ConvertSnippetController();
 			}
 		}
 	}
 
-	private void z_b450(object sender, EventArgs e) {
-		if (z_b18.SelectedIndex == 3) {
+	private void mnuASPPasteAndConvert_Click(object sender, EventArgs e) {
+		if (tabMain.SelectedIndex == 3) {
 			z_b461();
 
-			if (z_b36.Text.Length > 0) {
-				z_b377();
+			if (txtASPSource.Text.Length > 0) {
+				ConvertSelectedVBTextToCSharpASP();
 			}
 		}
 	}
 
 	private void z_b451(bool enabled) {
-		z_b122.Enabled=enabled;
-		z_b92.Enabled=enabled;
-		z_b144.Enabled=enabled;
+		tbConvert.Enabled=enabled;
+		mnuConvertSnippet.Enabled=enabled;
+		mnuSourceConvert.Enabled=enabled;
 	}
 
 	private void z_b452(bool enabled) {
-		z_b122.Enabled=enabled;
+		tbConvert.Enabled=enabled;
 		
 		// While disabled, the convert button's caption reads "Cancel".
 		if (enabled) {
-			z_b37.Text="Con&vert";
+			cmdConvertProject.Text="Con&vert";
 		} else {
-			z_b37.Text="Cancel";
+			cmdConvertProject.Text="Cancel";
 		}
 
-		z_b89.Enabled=enabled;
+		mnuConvertProject.Enabled=enabled;
 	}
 
 	private void z_b453(bool enabled) {
-		z_b122.Enabled=enabled;
-		z_b40.Enabled=enabled;
-		z_b91.Enabled=enabled;
+		tbConvert.Enabled=enabled;
+		cmdConvertFolder.Enabled=enabled;
+		mnuConvertFolder.Enabled=enabled;
 	}
 
 	private void z_b454(bool enabled) {
-		z_b122.Enabled=enabled;
-		z_b90.Enabled=enabled;
-		z_b170.Enabled=enabled;
+		tbConvert.Enabled=enabled;
+		mnuConvertASPSnippet.Enabled=enabled;
+		mnuASPSourceConvert.Enabled=enabled;
 	}
 
-	private void z_b455(object sender, EventArgs e) {
-		z_b32.Undo();
+	private void mnuSourceUndo_Click(object sender, EventArgs e) {
+		txtCSharpSource.Undo();
 	}
 
-	private void z_b456(object sender, EventArgs e) {
-		if (z_b18.SelectedIndex == 1) {
-			z_b32.Undo();
-		} else if (z_b18.SelectedIndex == 3) {
-			z_b36.Undo();
+	private void mnuUndo_Click(object sender, EventArgs e) {
+		if (tabMain.SelectedIndex == 1) {
+			txtCSharpSource.Undo();
+		} else if (tabMain.SelectedIndex == 3) {
+			txtASPSource.Undo();
 		}
 	}
 
-	private void z_b457(object sender, EventArgs e) {
-		z_b36.Undo();
+	private void mnuASPSourceUndo_Click(object sender, EventArgs e) {
+		txtASPSource.Undo();
 	}
 
-	private void z_b459(object sender, EventArgs e) {
-		if (z_a218.z_a245) {
+	private void toolStrip1_DoubleClick(object sender, EventArgs e) {
+		if (frmConversionWizard.CreateLogFiles) {
 			if (MessageBox.Show(this, "Leave diagnostics mode?", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) == DialogResult.Yes) {
-				z_a218.z_a245=false;
+				frmConversionWizard.CreateLogFiles=false;
 			}
 		} else if (z_b458) {
-			if (MessageBox.Show(this, "Enter diagnostics mode? (running on .NET version: " + z_a282.z_a314 + ")", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) == DialogResult.Yes) {
-				z_a218.z_a245=true;
+			if (MessageBox.Show(this, "Enter diagnostics mode? (running on .NET version: " + Conversion.RuntimeVersion + ")", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) == DialogResult.Yes) {
+				frmConversionWizard.CreateLogFiles=true;
 			}
 		} else {
 			z_b458=true;
@@ -648,26 +662,39 @@ partial class frmMain : Form {
 	private void z_b460() {
 		// Pasting as Unicode text drops any rich formatting from the clipboard.
 		DataFormats.Format format=DataFormats.GetFormat(DataFormats.UnicodeText);
-		z_b32.Paste(format);
+		txtCSharpSource.Paste(format);
 	}
 	
 	private void z_b461() {
 		DataFormats.Format format=DataFormats.GetFormat(DataFormats.UnicodeText);
-		z_b36.Paste(format);
+		txtASPSource.Paste(format);
 	}
 
-	private void z_b462(object sender, EventArgs e) {
+	private void mnuUpdates_Click(object sender, EventArgs e) {
 		z_b463();
 	}
 
 	private static void z_b463() {
-		new z_a6(z_a282.z_a316, Application.ProductName, z_b11, z_b9, "http://www.updates.example/Updates/Instant_VB_Update.htm", "http://www.updates.example/Order/Instant_VB/Order_Upgrade.htm");
+		new frmUpdateAndUpgrade(Conversion.MainForm, Application.ProductName, z_b11, z_b9, "http://www.updates.example/Updates/Instant_VB_Update.htm", "http://www.updates.example/Order/Instant_VB/Order_Upgrade.htm");
+	}
+
+	///<summary>
+	///True when the stored registration code (z_b9) verifies and, with checkForExpiry, the update
+	///period of the purchase has not run out. A code that doesn't verify registers nothing.
+	///</summary>
+	private static bool z_b277(bool checkForExpiry) {
+		int licenseType=Registration.VerifyCode(z_b9 ?? "");
+		if (licenseType == 0) {
+			return false;
+		}
+		Registration.LicenseType=licenseType;
+		return !checkForExpiry || z_b11 == 0 || DateTime.Now.Ticks - z_b11 < TimeSpan.FromDays(365).Ticks;
 	}
 
 	///<summary>
 	///Checks if software is registered and the trial period has expired.
 	///</summary>
-	internal static void z_a19(string value, bool checkForUpdates) {
+	internal static void ApplyRegistrationCode(string value, bool checkForUpdates) {
 		// The value is stored before the check because the update dialog in z_b463 reads z_b9.
 		z_b9=value;
 		

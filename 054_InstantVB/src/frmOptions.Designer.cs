@@ -887,22 +887,22 @@ class frmOptions : System.Windows.Forms.Form
 
 	private void linkMiscHelp_Click(System.Object sender, System.EventArgs e)
 	{
-		Utils.LaunchHelp("html\\hs70.htm");
+		TextHelper.ShowHelpTopic("html\\hs70.htm");
 	}
 
 	private void linkProjectOptionsHelp_Click(System.Object sender, System.EventArgs e)
 	{
-		Utils.LaunchHelp("html\\hs50.htm");
+		TextHelper.ShowHelpTopic("html\\hs50.htm");
 	}
 
 	private void linkFormattingHelp_Click(System.Object sender, System.EventArgs e)
 	{
-		Utils.LaunchHelp("html\\hs60.htm");
+		TextHelper.ShowHelpTopic("html\\hs60.htm");
 	}
 
 	private void linkPostConversion_Click(System.Object sender, System.EventArgs e)
 	{
-		Utils.LaunchHelp("html\\hs55.htm");
+		TextHelper.ShowHelpTopic("html\\hs55.htm");
 	}
 
 	private void InitGridColumn(string sHeaderText, int iWidth, int iMaxLength)

@@ -29,7 +29,7 @@ class frmSplash : Form
 		string sBuildDate = "September-09-08";
 
 		lblVersion.Text = "Instant VB  Version " + sVersion + "       " + "Build Date: " + sBuildDate;
-        if (utils.TargetVersion == utils.enumTargetVersion.Demo || utils.LicenseIsEvaluation)
+        if (Conversion.Mode == Conversion.eMode.Demo || Conversion.ModeSet)
         {
             lblRegistrationNumberLabel.Visible = false;
             lblRegistrationNumber.Visible = false;
@@ -37,11 +37,11 @@ class frmSplash : Form
         else
             lblRegistrationNumber.Text = iRegNum;
 
-        if (utils.TargetVersion == utils.enumTargetVersion.Demo)
+        if (Conversion.Mode == Conversion.eMode.Demo)
             lblUser.Text = "This is the Demo Edition of Instant VB";
-        else if (utils.TargetVersion == utils.enumTargetVersion.Standard)
+        else if (Conversion.Mode == Conversion.eMode.Standard)
         {
-            if (utils.LicenseIsEvaluation)
+            if (Conversion.ModeSet)
                 lblUser.Text = "This is an Evaluation Edition of Instant VB";
             else
                 lblUser.Text = "This is the Standard Edition of Instant VB";

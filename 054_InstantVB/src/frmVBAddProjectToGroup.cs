@@ -267,13 +267,13 @@ class frmVBAddProjectToGroup : System.Windows.Forms.Form
         {
             openDialog.InitialDirectory = currentPath;
         }
-        else if (DefaultFolders.CSharpSourceFolder.Length > 0)
+        else if (frmConversionWizard.t_sDefaultCSharpProjectDirectory.Length > 0)
         {
-            openDialog.InitialDirectory = DefaultFolders.CSharpSourceFolder;
+            openDialog.InitialDirectory = frmConversionWizard.t_sDefaultCSharpProjectDirectory;
         }
-        else if (RecentFolders.CSharpProjectFolder.Length > 0)
+        else if (z_a266.RecentlyOpenedVBFolder.Length > 0)
         {
-            openDialog.InitialDirectory = RecentFolders.CSharpProjectFolder;
+            openDialog.InitialDirectory = z_a266.RecentlyOpenedVBFolder;
         }
         else
         {
@@ -293,7 +293,7 @@ class frmVBAddProjectToGroup : System.Windows.Forms.Form
             txtCSharpProjectFile.Text = openDialog.FileName;
             FileInfo selectedFile = new FileInfo(openDialog.FileName);
             // Remembers the chosen folder as the recent C# project folder.
-            RecentFolders.CSharpProjectFolder = selectedFile.DirectoryName;
+            z_a266.RecentlyOpenedVBFolder = selectedFile.DirectoryName;
         }
     }
 
@@ -306,9 +306,9 @@ class frmVBAddProjectToGroup : System.Windows.Forms.Form
         {
             startFolder = txtVBProjectDirectory.Text.Trim();
         }
-        else if (DefaultFolders.VBTargetFolder.Length > 0)
+        else if (frmConversionWizard.t_sDefaultVBProjectDirectory.Length > 0)
         {
-            startFolder = DefaultFolders.VBTargetFolder;
+            startFolder = frmConversionWizard.t_sDefaultVBProjectDirectory;
         }
         else if (RecentFolders.VBProjectFolder.Length > 0)
         {

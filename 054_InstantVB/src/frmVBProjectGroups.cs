@@ -390,6 +390,6 @@ class frmVBProjectGroups : System.Windows.Forms.Form
 
     private void linkHelp_Click(object sender, System.EventArgs e)
     {
-        HelpLauncher.ShowHelp("html\\hs110.htm");
+        TextHelper.ShowHelpTopic("html\\hs110.htm");
     }
 }

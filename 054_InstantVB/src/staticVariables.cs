@@ -43,7 +43,7 @@ internal class frmNotesAndWarnings : System.Windows.Forms.Form
 			str_reader = new StreamReader(file_to_parse, Encoding.Default);
 			string file_contents = str_reader.ReadToEnd();
 			str_reader.Close();
-			string[] lines = TextUtilities.SplitIntoLines(file_contents);
+			string[] lines = strings_CS.Split(file_contents);
 			for (int j = 0; j < lines.Length; j++)
 			{
 				// A line holding more than one marker is still listed only once.
@@ -205,10 +205,10 @@ internal class frmNotesAndWarnings : System.Windows.Forms.Form
 			// Items come out in the list's ascending sort order by file path, not in scan order.
 			foreach (ListViewItem item in this.lsvMessages.Items)
 			{
-				fileNameContents += file + ": " + item.SubItems[0].Text + TextUtilities.LineBreak +
-				line + ": " + item.SubItems[1].Text + TextUtilities.LineBreak +
-				comment + ": " + item.SubItems[2].Text + TextUtilities.LineBreak +
-				"--------------------------------------------------------------------------------------" + TextUtilities.LineBreak;
+				fileNameContents += file + ": " + item.SubItems[0].Text + strings_CS.NewLine +
+				line + ": " + item.SubItems[1].Text + strings_CS.NewLine +
+				comment + ": " + item.SubItems[2].Text + strings_CS.NewLine +
+				"--------------------------------------------------------------------------------------" + strings_CS.NewLine;
 			}
 
 			// FileMode.Create truncates an existing file; the overwrite prompt above has already

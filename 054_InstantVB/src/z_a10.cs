@@ -227,10 +227,10 @@ internal class z_a10 : Form
 		{
 			try
 			{
-				// Every path below, including the catch, calls z_a36.Remove to pair with this Add.
-				z_a36.Add();
+				// Every path below, including the catch, calls BusyCursor.Remove to pair with this Add.
+				BusyCursor.Add();
 				ListViewItem item = this.unresolvedList.SelectedItems[0];
-				if (z_a282.z_a288.z_a110(dialog.FileName, (bool)item.Tag))
+				if (Conversion.ReferenceData.LoadAssembly(dialog.FileName, (bool)item.Tag))
 				{
 					this.assemblyPathText.Text = dialog.FileName;
 					this.unresolvedList.Items.Remove(item);
@@ -238,10 +238,10 @@ internal class z_a10 : Form
 					// Backslashes in the path become slashes, keeping it one segment:
 					// "C:\Proj\App.csproj" gives "Resolved Assembly Files\C:/Proj/App.csproj".
 					string settingsKey = "Resolved Assembly Files\\" + this.projectPath.Replace("\\", "/");
-					z_a46.z_a47("Instant VB", settingsKey, item.Text, this.assemblyPathText.Text);
+					RegistryStore.SetSetting("Instant VB", settingsKey, item.Text, this.assemblyPathText.Text);
 					System.IO.FileInfo fileInfo = new System.IO.FileInfo(dialog.FileName);
 					z_a266.z_a274 = fileInfo.DirectoryName;
-					z_a36.Remove();
+					BusyCursor.Remove();
 					if (this.unresolvedList.Items.Count == 0)
 					{
 						MessageBox.Show(this, "All assemblies have been resolved.", Application.ProductName);
@@ -253,14 +253,14 @@ internal class z_a10 : Form
 				}
 				else
 				{
-					z_a36.Remove();
+					BusyCursor.Remove();
 					MessageBox.Show(this, "The file selected could not be loaded as an assembly.", Application.ProductName);
 				}
 				return;
 			}
 			catch
 			{
-				z_a36.Remove();
+				BusyCursor.Remove();
 				MessageBox.Show(this, "The file selected could not be loaded as an assembly.", Application.ProductName);
 			}
 		}
@@ -268,6 +268,6 @@ internal class z_a10 : Form
 
 	private void HelpLink_Click(object sender, EventArgs e)
 	{
-		z_a112.z_a132("html\\hs100.htm");
+		TextHelper.ShowHelpTopic("html\\hs100.htm");
 	}
 }

@@ -12,8 +12,6 @@ using System.Runtime.CompilerServices;
 
 #pragma warning disable 1591
 
-namespace InstantVB
-{
 internal partial class frmMain : System.Windows.Forms.Form
 {
 	/// <summary>
@@ -507,7 +505,7 @@ internal partial class frmMain : System.Windows.Forms.Form
 		this.txtVBProjectDirectory.Name = "txtVBProjectDirectory";
 		this.txtVBProjectDirectory.Size = new System.Drawing.Size(530, 20);
 		this.txtVBProjectDirectory.TabIndex = 4;
-			this.txtVBProjectDirectory.DoubleClick += new System.EventHandler(this.txtVBProjectDirectory_DoubleClick);
+			this.txtVBProjectDirectory.DoubleClick += new System.EventHandler(this.txtVBProjectDirectory_Enter);
 		this.txtVBProjectDirectory.Enter += new System.EventHandler(this.txtVBProjectDirectory_Enter);
 		//
 		// lblStatus
@@ -756,7 +754,7 @@ internal partial class frmMain : System.Windows.Forms.Form
 		this.mnuSourceConvert.ShortcutKeys = (System.Windows.Forms.Keys)((System.Windows.Forms.Keys.S | System.Windows.Forms.Keys.Control));
 		this.mnuSourceConvert.Size = new System.Drawing.Size(199, 22);
 		this.mnuSourceConvert.Text = "Con&vert Snippet";
-		this.mnuSourceConvert.Click += new System.EventHandler(this.mnuConvert_Click);
+		this.mnuSourceConvert.Click += new System.EventHandler(this.mnuConvertSnippet_Click);
 		//
 		// mnuSourceInsertFile
 		//
@@ -1493,7 +1491,7 @@ internal partial class frmMain : System.Windows.Forms.Form
 		this.txtTargetFolder.Name = "txtTargetFolder";
 		this.txtTargetFolder.Size = new System.Drawing.Size(530, 20);
 		this.txtTargetFolder.TabIndex = 30;
-			this.txtTargetFolder.DoubleClick += new System.EventHandler(this.txtTarget_DoubleClick);
+			this.txtTargetFolder.DoubleClick += new System.EventHandler(this.txtTargetFolder_Enter);
 		this.txtTargetFolder.Enter += new System.EventHandler(this.txtTargetFolder_Enter);
 		//
 		// lblFolderProgress
@@ -1892,7 +1890,7 @@ internal partial class frmMain : System.Windows.Forms.Form
 		this.mnuSelectVB.Name = "mnuSelectVB";
 		this.mnuSelectVB.Size = new System.Drawing.Size(255, 22);
 		this.mnuSelectVB.Text = "Select && Copy &All Converted Code";
-		this.mnuSelectVB.Click += new System.EventHandler(this.mnuSelectVB_Click);
+		this.mnuSelectVB.Click += new System.EventHandler(this.mnuTargetSelectAndCopyAllRichText_Click);
 		//
 		// toolStripSeparator10
 		//
@@ -1905,7 +1903,7 @@ internal partial class frmMain : System.Windows.Forms.Form
 		this.mnuMainMenuInsertFile.Name = "mnuMainMenuInsertFile";
 		this.mnuMainMenuInsertFile.Size = new System.Drawing.Size(255, 22);
 		this.mnuMainMenuInsertFile.Text = "&Insert File...";
-		this.mnuMainMenuInsertFile.Click += new System.EventHandler(this.mnuMainMenuInsertFile_Click);
+		this.mnuMainMenuInsertFile.Click += new System.EventHandler(this.mnuInsertFile_Click);
 		//
 		// toolStripSeparator20
 		//
@@ -2380,6 +2378,5 @@ internal partial class frmMain : System.Windows.Forms.Form
 
 	}
 
-}
 }
 #pragma warning restore 1591

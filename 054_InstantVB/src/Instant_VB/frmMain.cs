@@ -7,10 +7,16 @@ using System.Text;
 using System.Threading;
 using System.Windows.Forms;
 
-namespace Instant_VB
-{
 	internal partial class frmMain : System.Windows.Forms.Form
 	{
+		// Trial state Main reads and keeps in the registry (section g_sRegKeyDate).
+		private static string g_sRegKeyDate = "Trial";
+		private static string g_sRegKeyDateValue = "First Run";
+		private static string g_sRegKeyDateUsage = "Usage";
+		private static string g_sInitialMessageInClipboard = "";
+		private static long g_lInitialMessageMSecs = 0;
+		private static long g_lInstantTotalUsage = 0;
+
 		/// <summary>
 		/// Windows Forms dialogs and the clipboard need the main thread to be a single-threaded
 		/// apartment.
@@ -22,16 +28,16 @@ namespace Instant_VB
 			// look.
 			Application.EnableVisualStyles();
 
-			Program.g_eProductMode = Program.ProductMode.Demo;
+			Conversion.Mode = Conversion.eMode.Demo;
 
 			bool bNoTrialCheck = GUIUtilities.EmbeddedToClipboardMain();
 
-			if (!Program.g_bNoTrialMode && Program.g_eProductMode == Program.ProductMode.Standard)
+			if (!Program.g_bNoTrialMode && Conversion.Mode == Conversion.eMode.Standard)
 			{
-				g_sInitialMessageInClipboard = RegistryHelper.GetRegistryString("Instant VB", g_sRegKeyDate, g_sRegKeyDateValue, "missing");
+				g_sInitialMessageInClipboard = RegistryStore.GetSetting("Instant VB", g_sRegKeyDate, g_sRegKeyDateValue, "missing");
 			}
 
-			if (!Program.g_bNoTrialMode && Program.g_eProductMode != Program.ProductMode.Demo)
+			if (!Program.g_bNoTrialMode && Conversion.Mode != Conversion.eMode.Demo)
 			{
 				bool bFoundInClipboard = false;
 				if (g_sInitialMessageInClipboard == "missing")
@@ -63,10 +69,10 @@ namespace Instant_VB
 
 				if (!bFoundInClipboard)
 				{
-					g_lInstantTotalUsage = StringHelper.DecryptLong(RegistryHelper.GetRegistryString("Instant VB", g_sRegKeyDate, g_sRegKeyDateUsage, "0"));
+					g_lInstantTotalUsage = StringHelper.DecryptLong(RegistryStore.GetSetting("Instant VB", g_sRegKeyDate, g_sRegKeyDateUsage, "0"));
 					if (g_lInstantTotalUsage == 0)
 					{
-						RegistryHelper.SetRegistryString("Instant VB", g_sRegKeyDate, g_sRegKeyDateUsage, g_lInitialMessageMSecs.ToString());
+						RegistryStore.SetSetting("Instant VB", g_sRegKeyDate, g_sRegKeyDateUsage, g_lInitialMessageMSecs.ToString());
 						g_lInstantTotalUsage = g_lInitialMessageMSecs;
 					}
 				}
@@ -119,40 +125,40 @@ namespace Instant_VB
 
 			Samples.GetSourceAndTarget(eSample, ref sCSharp, ref sVB);
 
-			C2VBConverter.Empty();
+			TextHelper.Reset();
 			// Saved here and restored after styling, because the conversion may change this
 			// switch.
-			bool bRemovedUnneededUsingDirectives = BitOperations.RemovedUnneededUsingDirectives;
+			bool bRemovedUnneededUsingDirectives = frmConversionWizard.RemovedUnneededUsingDirectives;
 
 			// The converter reads the delimiter while parsing C#. It is switched back to the VB
 			// delimiter before the post-processing steps that work on VB text.
-			Program.g_sLineCommentDelimiter = @"//";
+			Conversion.CurrentFile = @"//";
 
 			int l_lLinesConverted;
-			string sCode = Converter.Convert(
+			string sCode = SourceCleanup.Cleanup(
 			sCSharp, 
 			out l_lLinesConverted, 
 			true, 
 			false, 
 			true, 
-			new Converter.RemoveConstructorCallsFromConstructorHeaderMethod(C2VBConverter.RemoveBaseAndThisCallsInConstructorHeaders), 
-			new Converter.DetermineASPScriptStatusMethod(ASPmacro2.ConvertASPcode), 
-			new Converter.InsertASPContentEmissionSegmentMethod(ASPmacro2.InjectASPCodeForConversion),
-			new Converter.MiscCharacterCleanupMethod(C2VBConverter.CSharpImproveConvertedCode), 
-			new Converter.ConvertPostfixAndPrefixIncrementsMethod(PostfixTransformer2.Transform));
+			new SourceCleanup.RemoveConstructorCallsFromConstructorHeaderMethod(TextHelper.MoveConstructorCall), 
+			new SourceCleanup.DetermineASPScriptStatusMethod(AspNetPageConverter.DetermineAspScriptStatus), 
+			new SourceCleanup.InsertASPContentEmissionSegmentMethod(AspNetPageConverter.InsertContentEmissionSegment),
+			new SourceCleanup.MiscCharacterCleanupMethod(TextHelper.ConvertStringLiterals), 
+			new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(PostfixTransformer2.Transform));
 
-			Program.g_sLineCommentDelimiter = @"'";
+			Conversion.CurrentFile = @"'";
 
 			List<string> lArrayData = new List<string>();
-			lArrayData.AddRange(StringHelper.SeparateCommaList(sCode));
+			lArrayData.AddRange(strings_CS.Split(sCode));
 
-			bool bHasConditionals = (Converter.HasConditionalCompilationSymbols(sCode, "#Const"));
+			bool bHasConditionals = (HasConditionalCompilationSymbols(sCode, "#Const"));
 
 			FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Types, bHasConditionals);
 			// A fresh list is built, so the Members pass starts from the same items as the Types
 			// pass rather than from whatever the first pass left behind.
 			lArrayData = new List<string>();
-			lArrayData.AddRange(StringHelper.SeparateCommaList(sCode));
+			lArrayData.AddRange(strings_CS.Split(sCode));
 			FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Members, bHasConditionals);
 
 			sCode = StylizeCode.BeautifyAndStylizeSourceCode(sCode, true, false, bHasConditionals, false);
@@ -162,24 +168,57 @@ namespace Instant_VB
 			string sFinal = StylizeCode.EliminateExtraBlankLines(sCode, out l_l, true, false).TrimStart('\n', '\r');
 
 			//Restore possibly altered switch
-			BitOperations.RemovedUnneededUsingDirectives = bRemovedUnneededUsingDirectives;
+			frmConversionWizard.RemovedUnneededUsingDirectives = bRemovedUnneededUsingDirectives;
 
 			if (bRefreshUI)
 			{
-				this.CSharpEditText.Text = sCSharp;
-				this.CSharpEditText.SelectionStart = 0;
+				this.txtCSharpSource.Text = sCSharp;
+				this.txtCSharpSource.SelectionStart = 0;
 			}
 			if (bRefreshUI)
 			{
-				TextToConvert(sFinal);
+				z_b404(sFinal);
 			}
 		}
 
-		private void btnOpenCSharp_Click(object sender, System.EventArgs e)
+		/// <summary>
+		/// Clears what the previous conversion left for the links and the compare dialog.
+		/// </summary>
+		private void ResetLastConvertedInfo()
+		{
+			this.linkConvertedProject.Tag = "";
+			this.z_b14.Clear();
+			this.z_b15.Clear();
+		}
+
+		/// <summary>
+		/// True when the code defines a conditional compilation symbol (VB "#Const").
+		/// </summary>
+		private static bool HasConditionalCompilationSymbols(string sCode, string sDirective)
+		{
+			foreach (string sLine in strings_CS.Split(sCode))
+			{
+				if (sLine.TrimStart().StartsWith(sDirective, StringComparison.OrdinalIgnoreCase))
+				{
+					return true;
+				}
+			}
+			return false;
+		}
+
+		/// <summary>
+		/// Drops a backslash left at the end of a rewritten solution line.
+		/// </summary>
+		private static void TrimBackslash(ref string sLine)
+		{
+			sLine = sLine.TrimEnd('\\');
+		}
+
+		private void cmdCSharpProjectFile_Click(object sender, System.EventArgs e)
 		{
 			OpenFileDialog ofd = new OpenFileDialog();
 
-			string q = EditCSproj.Text.Trim();
+			string q = txtCSharpProjectFile.Text.Trim();
 			// Fallback order: an existing file in the box, then an existing folder in the box,
 			// then the configured active folder, then the last folder opened.
 			if (q.Length > 0 && File.Exists(q))
@@ -190,13 +229,13 @@ namespace Instant_VB
 			{
 				ofd.InitialDirectory = q;
 			}
-			else if (BitOperations.SetActiveFolderTo3FoldersDown.Length > 0)
+			else if (frmConversionWizard.t_sDefaultCSharpProjectDirectory.Length > 0)
 			{
-				ofd.InitialDirectory = BitOperations.SetActiveFolderTo3FoldersDown;
+				ofd.InitialDirectory = frmConversionWizard.t_sDefaultCSharpProjectDirectory;
 			}
-			else if (SessionState.g_sLastOpenFolder.Length > 0)
+			else if (z_a266.RecentlyOpenedVBFolder.Length > 0)
 			{
-				ofd.InitialDirectory = SessionState.g_sLastOpenFolder;
+				ofd.InitialDirectory = z_a266.RecentlyOpenedVBFolder;
 			}
 			else
 			{
@@ -214,7 +253,7 @@ namespace Instant_VB
 
 			if (ofd.ShowDialog(this) == DialogResult.OK)
 			{
-				EditCSproj.Text = ofd.FileName;
+				txtCSharpProjectFile.Text = ofd.FileName;
 			}
 		}
 
@@ -226,53 +265,53 @@ namespace Instant_VB
 		private void ConvertSnippetController()
 		{
 			// Whitespace-only input counts as empty.
-			if (CSharpEditText.Text.Trim().Length == 0)
+			if (txtCSharpSource.Text.Trim().Length == 0)
 			{
 				MessageBox.Show(this, "Enter some C# code to convert.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
-				this.CSharpEditText.Focus();
+				this.txtCSharpSource.Focus();
 				return;
 			}
 
-			if (Program.g_eProductMode == Program.ProductMode.Demo)
+			if (Conversion.Mode == Conversion.eMode.Demo)
 			{
-				new ConvertSnipOption(this.pictureBox1);
+				new DemoNagForm(z_b12);
 			}
 
-			this.EnableConversionUI(false);
+			this.z_b451(false);
 			try
 			{
 				ResetLastConvertedInfo();
 
-				TimerUtilities.Add();
+				BusyCursor.Add();
 
-				C2VBConverter.Empty();
-				Program.g_sLineCommentDelimiter = @"//";
+				TextHelper.Reset();
+				Conversion.CurrentFile = @"//";
 
 				int l_l;
-				string sVBCode = Converter.Convert(
-				this.CSharpEditText.Text, 
+				string sVBCode = SourceCleanup.Cleanup(
+				this.txtCSharpSource.Text, 
 				out l_l, 
 				true, 
 				false, 
 				false, 
-				new Converter.RemoveConstructorCallsFromConstructorHeaderMethod(C2VBConverter.RemoveBaseAndThisCallsInConstructorHeaders), 
-				new Converter.DetermineASPScriptStatusMethod(ASPmacro2.ConvertASPcode), 
-				new Converter.InsertASPContentEmissionSegmentMethod(ASPmacro2.InjectASPCodeForConversion),
-				new Converter.MiscCharacterCleanupMethod(C2VBConverter.CSharpImproveConvertedCode), 
-				new Converter.ConvertPostfixAndPrefixIncrementsMethod(PostfixTransformer2.Transform));
+				new SourceCleanup.RemoveConstructorCallsFromConstructorHeaderMethod(TextHelper.MoveConstructorCall), 
+				new SourceCleanup.DetermineASPScriptStatusMethod(AspNetPageConverter.DetermineAspScriptStatus), 
+				new SourceCleanup.InsertASPContentEmissionSegmentMethod(AspNetPageConverter.InsertContentEmissionSegment),
+				new SourceCleanup.MiscCharacterCleanupMethod(TextHelper.ConvertStringLiterals), 
+				new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(PostfixTransformer2.Transform));
 
-				Program.g_sLineCommentDelimiter = "'";
+				Conversion.CurrentFile = "'";
 
 				// An empty result clears the VB pane and skips the styling steps.
 				if (sVBCode.Length > 0)
 				{
 					List<string> lArrayData = new List<string>();
-					lArrayData.AddRange(StringHelper.SeparateCommaList(sVBCode));
+					lArrayData.AddRange(strings_CS.Split(sVBCode));
 
-					bool bHasConditionals = (Converter.HasConditionalCompilationSymbols(sVBCode, "#Const"));
+					bool bHasConditionals = (HasConditionalCompilationSymbols(sVBCode, "#Const"));
 					FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Types, bHasConditionals);
 					lArrayData = new List<string>();
-					lArrayData.AddRange(StringHelper.SeparateCommaList(sVBCode));
+					lArrayData.AddRange(strings_CS.Split(sVBCode));
 					FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Members, bHasConditionals);
 
 					sVBCode = StylizeCode.BeautifyAndStylizeSourceCode(sVBCode, true, false, bHasConditionals, false);
@@ -280,74 +319,74 @@ namespace Instant_VB
 					string sFinalText = StylizeCode.EliminateExtraBlankLines(sVBCode, out l_l2, true, false).TrimStart('\n', '\r');
 
 					// Imports are appended only when the option holds some text.
-					if (BitOperations.AppendImports.Length > 0)
+					if (frmConversionWizard.AppendImports.Length > 0)
 					{
 						sFinalText = StylizeCode.AppendImportsTo(sFinalText);
 					}
 
-					TextToConvert(sFinalText);
+					z_b404(sFinalText);
 				}
 				else
 				{
-					this.VBEditText.Text = string.Empty;
+					this.txtVBTarget.Text = string.Empty;
 				}
 
-				TimerUtilities.Remove();
+				BusyCursor.Remove();
 			}
 			finally
 			{
-				this.EnableConversionUI(true);
+				this.z_b451(true);
 			}
 		}
 
 		private void EnableButtons()
 		{
-			bool bTemp2 = this.VBEditText.Text.Trim().Length > 0;
+			bool bTemp2 = this.txtVBTarget.Text.Trim().Length > 0;
 			this.mnuCopy.Enabled = bTemp2;
-			this.btnCopySub.Enabled = bTemp2;
-			this.btnSaveAsText.Enabled = bTemp2;
-			this.mnuSave.Enabled = bTemp2;
-			this.mnuSaveAs.Enabled = bTemp2;
-			this.mnuSaveAsSln.Enabled = bTemp2;
-			this.btnCopy.Enabled = bTemp2;
-			this.btnNew.Enabled = bTemp2;
-			this.btnClipboard.Enabled = bTemp2;
-			this.btnHTML.Enabled = bTemp2;
-			this.mnuCopyHTML.Enabled = bTemp2;
-			this.btnSetActiveFolder.Enabled = bTemp2;
+			this.mnuSelectVB.Enabled = bTemp2;
+			this.tbSave.Enabled = bTemp2;
+			this.mnuMainMenuSave.Enabled = bTemp2;
+			this.mnuTargetSave.Enabled = bTemp2;
+			this.mnuMainMenuFind.Enabled = bTemp2;
+			this.tbSelectAll.Enabled = bTemp2;
+			this.tbClear.Enabled = bTemp2;
+			this.mnuTargetClear.Enabled = bTemp2;
+			this.mnuTargetCopyPlain.Enabled = bTemp2;
+			this.mnuTargetSelectAndCopyAllPlainText.Enabled = bTemp2;
+			this.mnuTargetSelectAndCopyAllRichText.Enabled = bTemp2;
 		}
 
 		/// <summary>
-		/// Works on the ASP.NET tab's output box (VBEditText1), while EnableButtons works on the
+		/// Works on the ASP.NET tab's output box (txtASPTarget), while EnableButtons works on the
 		/// snippet tab's box.
 		/// </summary>
 		private void EnableButtons2()
 		{
-			bool bShowButtons = this.VBEditText1.Text.Trim().Length > 0;
+			bool bShowButtons = this.txtASPTarget.Text.Trim().Length > 0;
 
-			this.btnCopy1.Enabled = bShowButtons;
-			this.mnuSaveAsSln.Enabled = bShowButtons;
-			this.btnCopy.Enabled = bShowButtons;
-			this.btnSaveAsText1.Enabled = bShowButtons;
-			this.btnSaveAs1.Enabled = bShowButtons;
-			this.btnClipboard1.Enabled = bShowButtons;
+			this.mnuASPTargetCopy.Enabled = bShowButtons;
+			this.mnuMainMenuFind.Enabled = bShowButtons;
+			this.tbSelectAll.Enabled = bShowButtons;
+			this.mnuASPTargetSelectAll.Enabled = bShowButtons;
+			this.mnuSelectVB.Enabled = bShowButtons;
+			this.mnuASPTargetClear.Enabled = bShowButtons;
 		}
 
-		private void btnNew_Click(object sender, System.EventArgs e)
+		private void mnuSourceClear_Click(object sender, System.EventArgs e)
 		{
-			this.CSharpEditText.Clear();
-			this.CSharpEditText.Focus();
+			this.txtCSharpSource.Clear();
+			this.txtCSharpSource.Focus();
 		}
 
 		private void btnCopy_Click(object sender, System.EventArgs e)
 		{
-			this.VBEditText.SelectAll();
-			this.VBEditText.Copy();
+			this.txtVBTarget.SelectAll();
+			this.txtVBTarget.Copy();
 		}
 
-		private void btnClipboard_Click(object sender, System.EventArgs e)
+		private void mnuTargetClear_Click(object sender, System.EventArgs e)
 		{
-			this.VBEditText.Clear();
+			this.txtVBTarget.Clear();
 			EnableButtons();
 		}
 
@@ -358,36 +397,36 @@ namespace Instant_VB
 
 			// Rebuilt after the dialog closes, because the options may have changed the width. For
 			// example, 4 gives four spaces.
-			C2VBConverter.g_sSingleIndent = "".PadLeft(BitOperations.numberOfSpacesPerIndent, ' ');
+			TextHelper.IndentString = "".PadLeft(frmConversionWizard.t_iTabIndent, ' ');
 		}
 
-		private void btnConvertOptions_Click(object sender, System.EventArgs e)
+		private void mnuOptions_Click(object sender, System.EventArgs e)
 		{
 			ConversionOptions();
 		}
 
-		private void btnExit_Click(object sender, System.EventArgs e)
+		private void mnuExit_Click(object sender, System.EventArgs e)
 		{
 			Close();
 		}
 
-		private void btnCSETbrowse_Click(object sender, System.EventArgs e)
+		private void cmdVBTargetDirectory_Click(object sender, System.EventArgs e)
 		{
 			string q = "";
 			// Fallback order: a folder in the box that exists, then the active target folder, then
 			// the last save folder. If none apply, the path stays empty and the dialog uses its
 			// default.
-			if (Directory.Exists(this.EditCSETprojectDirectory.Text.Trim()))
+			if (Directory.Exists(this.txtVBProjectDirectory.Text.Trim()))
 			{
-				q = this.EditCSETprojectDirectory.Text.Trim();
+				q = this.txtVBProjectDirectory.Text.Trim();
 			}
-			else if (BitOperations.ActiveTargetFolder.Length > 0)
+			else if (frmConversionWizard.t_sDefaultVBProjectDirectory.Length > 0)
 			{
-				q = BitOperations.ActiveTargetFolder;
+				q = frmConversionWizard.t_sDefaultVBProjectDirectory;
 			}
-			else if (SessionState.g_sLastSaveFolder.Length > 0)
+			else if (RecentFolders.VBProjectFolder.Length > 0)
 			{
-				q = SessionState.g_sLastSaveFolder;
+				q = RecentFolders.VBProjectFolder;
 			}
 
 			FolderBrowserDialog fbrDlg = new FolderBrowserDialog();
@@ -397,7 +436,7 @@ namespace Instant_VB
 
 			if (fbrDlg.ShowDialog(this) == DialogResult.OK)
 			{
-				this.EditCSETprojectDirectory.Text = fbrDlg.SelectedPath;
+				this.txtVBProjectDirectory.Text = fbrDlg.SelectedPath;
 			}
 		}
 
@@ -476,7 +515,7 @@ namespace Instant_VB
 
 							lProjectNames.Add(sOriginalPath);
 							lProjectFolders.Add(sProjectFolderForSub);
-							C2VBConverter.TrimBackslash(ref inputLine);
+							TrimBackslash(ref inputLine);
 						}
 					}
 
@@ -486,14 +525,14 @@ namespace Instant_VB
 					}
 					else
 					{
-						l_sb.Append(StringHelper.CRLF + inputLine);
+						l_sb.Append(strings_CS.NewLine + inputLine);
 					}
 				}
 				catch
 				{
 					// If anything throws, the line is written out unchanged instead of stopping
 					// the whole solution.
-					l_sb.Append(StringHelper.CRLF + cVB);
+					l_sb.Append(strings_CS.NewLine + cVB);
 				}
 			}
 
@@ -507,19 +546,19 @@ namespace Instant_VB
 			if (sSolutionFileCS.Length == 0)
 			{
 				MessageBox.Show(this, "Select a solution to convert.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
-				btnOpenCSharp.Focus();
+				cmdCSharpProjectFile.Focus();
 				return;
 			}
 			if (!File.Exists(sSolutionFileCS))
 			{
 				MessageBox.Show(this, "The solution specified does not exist.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning);
-				btnOpenCSharp.Focus();
+				cmdCSharpProjectFile.Focus();
 				return;
 			}
 			if (sNewTargetDirectory.Length == 0)
 			{
 				MessageBox.Show(this, "Select a folder for the new VB solution.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
-				btnCSETbrowse.Focus();
+				cmdVBTargetDirectory.Focus();
 				return;
 			}
 			if (!Directory.Exists(sNewTargetDirectory))
@@ -535,7 +574,7 @@ namespace Instant_VB
 				if (!Directory.Exists(sNewTargetDirectory))
 				{
 					MessageBox.Show(this, "The VB solution directory specified could not be created.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning);
-					btnCSETbrowse.Focus();
+					cmdVBTargetDirectory.Focus();
 					return;
 				}
 			}
@@ -565,13 +604,13 @@ namespace Instant_VB
 				}
 			}
 
-			EnableUI(false);
+			z_b452(false);
 
 			try
 			{
-				if (Program.g_eProductMode == Program.ProductMode.Demo && g_sArguments.Length == 0)
+				if (Conversion.Mode == Conversion.eMode.Demo && g_sArguments.Length == 0)
 				{
-					new ConvertSnipOption(this.pictureBox1);
+					new DemoNagForm(z_b12);
 				}
 
 				FileStream fs = new FileStream(sSolutionFileCS, FileMode.Open, FileAccess.Read);
@@ -608,23 +647,21 @@ namespace Instant_VB
 				sw.Close();
 
 				//Convert all of the referenced .CSPROJ/.CSDPROJ files
-				this.pictureBox2.Visible = true;
-				this.ConversionStatus.Visible = true;
-				this.ConversionStatus.Refresh();
-				this.ConvertingProjectFile.Visible = true;
+				this.prgConvertProgress.Visible = true;
+				this.lblStatus.Visible = true;
+				this.lblStatus.Refresh();
+				this.lblProgress.Visible = true;
 
-				this.btnLaunch.Enabled = false;
-				this.btnLaunch.Tag = "";
-				this.btnLaunchSub.Enabled = false;
-				this.ErrorLog1.Clear();
-				this.ErrorLog.Clear();
-				this.btnView1.Enabled = false;
-				this.btnView.Enabled = false;
+				this.linkConvertedProject.Enabled = false;
+				this.linkConvertedProject.Tag = "";
+				this.linkCompare.Enabled = false;
+				this.z_b14.Clear();
+				this.z_b15.Clear();
+				this.linkNotesWarningsAndTasks.Enabled = false;
+				this.linkViewConvertedProjectFolder.Enabled = false;
 
 				int l_tStartTime = Environment.TickCount;
 
-				CSProjectConverter.ClearReferenceTree();
-				FormNodeHelper.BuildImageLists();
 
 				int l_lConvertedLines = 0;
 				for (int i = 0; i < l_lProjectNames.Count; i ++)
@@ -644,7 +681,7 @@ namespace Instant_VB
 						string sVBProjectPath = sNewProjectDirectory + StringHelper.ReplaceEx(finf.Name, ".csproj", ".vbproj", false);
 						sVBProjectPath = StringHelper.ReplaceEx(sVBProjectPath, ".csdproj", ".vbdproj", false);
 
-						C2VBConverter.Empty();
+						TextHelper.Reset();
 
 						string sNewFileNamePath = "";
 						if (!Directory.Exists(sNewProjectDirectory))
@@ -654,7 +691,7 @@ namespace Instant_VB
 
 						bool bConversionCancelled;
 						int l_l;
-						CSProjectConverter.ConvertProject(finf.DirectoryName, sFile, sNewProjectDirectory, sVBProjectPath, false, this.pictureBox2, this.ConvertingProjectFile, out l_l, out sNewFileNamePath, bDoNotAskAboutOverwrite, this.ErrorLog1, this.ErrorLog, out bConversionCancelled);
+						Instant_VB_CS.Project.convertProject(finf.DirectoryName, sFile, sNewProjectDirectory, sVBProjectPath, false, this.prgConvertProgress, this.lblProgress, out l_l, out sNewFileNamePath, bDoNotAskAboutOverwrite, this.z_b14, this.z_b15, out bConversionCancelled);
 
 						l_lConvertedLines += l_l;
 
@@ -671,13 +708,13 @@ namespace Instant_VB
 					}
 				}
 
-				SessionState.g_sLastSaveFolder = sNewTargetDirectory;
-				SessionState.g_sLastOpenFolder = sCSSolutionDirectory;
+				RecentFolders.VBProjectFolder = sNewTargetDirectory;
+				z_a266.RecentlyOpenedVBFolder = sCSSolutionDirectory;
 
-				this.pictureBox2.Visible = false;
-				this.ConversionStatus.Visible = false;
-				this.ConvertingProjectFile.Visible = false;
-				this.ConvertingProjectFile.Text = "";
+				this.prgConvertProgress.Visible = false;
+				this.lblStatus.Visible = false;
+				this.lblProgress.Visible = false;
+				this.lblProgress.Text = "";
 				if (l_lConvertedLines > 0)
 				{
 					//If we're in REGASM (internal mode) then close the UI
@@ -687,18 +724,18 @@ namespace Instant_VB
 						return;
 					}
 
-					this.btnLaunch.Tag = sNewSolutionFileName;
-					this.btnLaunch.Enabled = true;
-					this.btnLaunch.Text = "Launch converted solution";
-					this.btnLaunchSub.Enabled = true;
-					this.btnView1.Enabled = true;
-					this.btnView.Enabled = true;
-					this.btnView.Text = "View converted solution folder";
+					this.linkConvertedProject.Tag = sNewSolutionFileName;
+					this.linkConvertedProject.Enabled = true;
+					this.linkConvertedProject.Text = "Launch converted solution";
+					this.linkCompare.Enabled = true;
+					this.linkNotesWarningsAndTasks.Enabled = true;
+					this.linkViewConvertedProjectFolder.Enabled = true;
+					this.linkViewConvertedProjectFolder.Text = "View converted solution folder";
 
-					TimerUtilities.Add();
-					SessionState.TopTimerPaintRoutines(this.ReferenceTree);
-					SessionState.TopTimerTreeDisplay(this.ReferenceTree);
-					TimerUtilities.Remove();
+					BusyCursor.Add();
+					z_a266.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
+					z_a266.LoadQuickLinksFromRegistry(this.lsvProjects);
+					BusyCursor.Remove();
 
 					// Integer division truncates, so 2,999 ms reports as 2 seconds. The int
 					// subtraction still gives the right span if TickCount wraps during the run.
@@ -714,7 +751,7 @@ namespace Instant_VB
 			{
 				if (!bDoNotAskAboutOverwrite)
 				{
-					EnableUI(true);
+					z_b452(true);
 				}
 			}
 		}
@@ -730,19 +767,19 @@ namespace Instant_VB
 			if (sProjectFile.Length == 0)
 			{
 				MessageBox.Show(this, "Select a C# project to convert.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
-				this.btnOpenCSharp.Focus();
+				this.cmdCSharpProjectFile.Focus();
 				return;
 			}
 			if (!File.Exists(sProjectFile))
 			{
 				MessageBox.Show(this, "The C# project specified does not exist.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning);
-				this.btnOpenCSharp.Focus();
+				this.cmdCSharpProjectFile.Focus();
 				return;
 			}
 			if (sTargetDirectory.Length == 0)
 			{
 				MessageBox.Show(this, "Select a folder for the new VB project.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
-				this.btnCSETbrowse.Focus();
+				this.cmdVBTargetDirectory.Focus();
 				return;
 			}
 			if (!Directory.Exists(sTargetDirectory))
@@ -758,7 +795,7 @@ namespace Instant_VB
 				if (!Directory.Exists(sTargetDirectory))
 				{
 					MessageBox.Show(this, "The VB project directory specified could not be created.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning);
-					this.btnCSETbrowse.Focus();
+					this.cmdVBTargetDirectory.Focus();
 					return;
 				}
 			}
@@ -790,43 +827,41 @@ namespace Instant_VB
 				}
 			}
 
-			EnableUI(false);
+			z_b452(false);
 
 			try
 			{
-				this.pictureBox2.Visible = true;
-				this.ConversionStatus.Visible = true;
-				this.ConversionStatus.Refresh();
-				this.ConvertingProjectFile.Visible = true;
+				this.prgConvertProgress.Visible = true;
+				this.lblStatus.Visible = true;
+				this.lblStatus.Refresh();
+				this.lblProgress.Visible = true;
 
-				this.btnLaunch.Enabled = false;
-				this.btnLaunch.Tag = "";
-				this.btnLaunchSub.Enabled = false;
-				this.ErrorLog1.Clear();
-				this.ErrorLog.Clear();
-				this.btnView1.Enabled = false;
-				this.btnView.Enabled = false;
+				this.linkConvertedProject.Enabled = false;
+				this.linkConvertedProject.Tag = "";
+				this.linkCompare.Enabled = false;
+				this.z_b14.Clear();
+				this.z_b15.Clear();
+				this.linkNotesWarningsAndTasks.Enabled = false;
+				this.linkViewConvertedProjectFolder.Enabled = false;
 
-				if (Program.g_eProductMode == Program.ProductMode.Demo && g_sArguments.Length == 0)
+				if (Conversion.Mode == Conversion.eMode.Demo && g_sArguments.Length == 0)
 				{
-					new ConvertSnipOption(this.pictureBox1);
+					new DemoNagForm(z_b12);
 				}
 
 				int l_tStartTime = Environment.TickCount;
 
-				C2VBConverter.Empty();
-				CSProjectConverter.ClearReferenceTree();
-				FormNodeHelper.BuildImageLists();
+				TextHelper.Reset();
 
 				string sLaunchFile = "";
 				int l_lConvertedLines;
 				bool bConversionCancelled;
-				CSProjectConverter.ConvertProject(sCSProjectDirectory, sProjectFile, sTargetDirectory, sNewProjectFileName, false, this.pictureBox2, this.ConvertingProjectFile, out l_lConvertedLines, out sLaunchFile, bSuppressMessages || bRegAsmMode, this.ErrorLog1, this.ErrorLog, out bConversionCancelled);
+				Instant_VB_CS.Project.convertProject(sCSProjectDirectory, sProjectFile, sTargetDirectory, sNewProjectFileName, false, this.prgConvertProgress, this.lblProgress, out l_lConvertedLines, out sLaunchFile, bSuppressMessages || bRegAsmMode, this.z_b14, this.z_b15, out bConversionCancelled);
 
-				this.pictureBox2.Visible = false;
-				this.ConversionStatus.Visible = false;
-				this.ConvertingProjectFile.Visible = false;
-				this.ConvertingProjectFile.Text = "";
+				this.prgConvertProgress.Visible = false;
+				this.lblStatus.Visible = false;
+				this.lblProgress.Visible = false;
+				this.lblProgress.Text = "";
 
 				// A cancelled run that converted no lines reports "No lines of code were
 				// converted", not the cancellation.
@@ -848,25 +883,25 @@ namespace Instant_VB
 						// project file.
 						if (sLaunchFile.Length > 0)
 						{
-							this.btnLaunch.Tag = sLaunchFile;
+							this.linkConvertedProject.Tag = sLaunchFile;
 						}
 						else
 						{
-							this.btnLaunch.Tag = sNewProjectFileName;
+							this.linkConvertedProject.Tag = sNewProjectFileName;
 						}
-						this.btnLaunch.Enabled = true;
-						this.btnLaunch.Text = "Launch converted project";
-						this.btnLaunchSub.Enabled = true;
-						this.btnView1.Enabled = true;
-						this.btnView.Enabled = true;
-						this.btnView.Text = "View converted project folder";
+						this.linkConvertedProject.Enabled = true;
+						this.linkConvertedProject.Text = "Launch converted project";
+						this.linkCompare.Enabled = true;
+						this.linkNotesWarningsAndTasks.Enabled = true;
+						this.linkViewConvertedProjectFolder.Enabled = true;
+						this.linkViewConvertedProjectFolder.Text = "View converted project folder";
 
 						if (!bSuppressMessages)
 						{
-							TimerUtilities.Add();
-							SessionState.TopTimerPaintRoutines(this.ReferenceTree);
-							SessionState.TopTimerTreeDisplay(this.ReferenceTree);
-							TimerUtilities.Remove();
+							BusyCursor.Add();
+							z_a266.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
+							z_a266.LoadQuickLinksFromRegistry(this.lsvProjects);
+							BusyCursor.Remove();
 
 							int l_seconds = (Environment.TickCount - l_tStartTime) / 1000;
 							MessageBox.Show(this, "The conversion to VB is complete: Instant VB converted " + l_lConvertedLines + " lines in " + l_seconds + " seconds.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
@@ -882,7 +917,7 @@ namespace Instant_VB
 			{
 				if (!bRegAsmMode)
 				{
-					EnableUI(true);
+					z_b452(true);
 				}
 			}
 		}
@@ -898,17 +933,16 @@ namespace Instant_VB
 			// Tab index 1 is the snippet tab. Only the snippet and ASP.NET tabs pass true, so the
 			// else branch covers the ASP.NET tab.
 			bool bSnippetTab = this.tabMain.SelectedIndex == 1;
-			this.btnSaveAs.Visible = bEnable;
-			this.btnCopy.Visible = bEnable;
-			this.btnSaveAsText.Visible = bEnable && bSnippetTab;
-			this.btnSaveAsSln.Visible = bEnable;
-			this.mnuOpen.Enabled = bEnable;
+			this.tbInsertFile.Visible = bEnable;
+			this.tbSelectAll.Visible = bEnable;
+			this.tbSave.Visible = bEnable && bSnippetTab;
+			this.tbFind.Visible = bEnable;
+			this.mnuMainMenuInsertFile.Enabled = bEnable;
 			// These two stay disabled here even when enabling, and EnableButtons or EnableButtons2
 			// below may turn them on again.
-			this.mnuSaveAsSln.Enabled = false;
-			this.btnCopySub.Enabled = false;
-			this.mnuConvert.Enabled = bEnable;
-			this.mnuRepeatLastConversion.Enabled = bEnable && m_sLastConvertedFile.Length > 0;
+			this.mnuMainMenuFind.Enabled = false;
+			this.mnuSelectVB.Enabled = false;
+			this.mnuUndo.Enabled = bEnable;
 			if (bEnable)
 			{
 				if (bSnippetTab)
@@ -920,23 +954,13 @@ namespace Instant_VB
 					EnableButtons2();
 				}
 			}
-			this.mnuFile.Enabled = bEnable;
-			this.mnuEdit.Enabled = bEnable;
-			this.mnuView.Enabled = bEnable;
-			this.mnuHelp.Enabled = bEnable;
+			this.mnuCut.Enabled = bEnable;
+			this.mnuPaste.Enabled = bEnable;
 		}
 
 		private void EnableProjectItems(bool bEnable)
 		{
-			this.btnMoreOptions.Visible = bEnable;
-			this.OptionsMenu.Enabled = bEnable;
-			if (bEnable)
-			{
-				// The launch menu is enabled only when it has entries.
-				this.LaunchMenu.Enabled = this.LaunchMenu.DropDownItems.Count > 0;
-				return;
-			}
-			this.LaunchMenu.Enabled = false;
+			this.tbGroups.Visible = bEnable;
 		}
 
 		private void EnableMenusForProjectConversion()
@@ -944,8 +968,8 @@ namespace Instant_VB
 			this.mnuConvertProject.Enabled = true;
 			this.mnuConvertSnippet.Enabled = false;
 			this.mnuConvertFolder.Enabled = false;
-			this.mnuConvertAspNet.Enabled = false;
-			this.btnConvert.ToolTipText = "Convert Project or Solution";
+			this.mnuConvertASPSnippet.Enabled = false;
+			this.tbConvert.ToolTipText = "Convert Project or Solution";
 			EnableToolbarItems(false);
 			EnableProjectItems(true);
 		}
@@ -955,8 +979,8 @@ namespace Instant_VB
 			this.mnuConvertProject.Enabled = false;
 			this.mnuConvertSnippet.Enabled = true;
 			this.mnuConvertFolder.Enabled = false;
-			this.mnuConvertAspNet.Enabled = false;
-			this.btnConvert.ToolTipText = "Convert Snippet";
+			this.mnuConvertASPSnippet.Enabled = false;
+			this.tbConvert.ToolTipText = "Convert Snippet";
 			EnableToolbarItems(true);
 			EnableProjectItems(false);
 		}
@@ -966,8 +990,8 @@ namespace Instant_VB
 			this.mnuConvertProject.Enabled = false;
 			this.mnuConvertSnippet.Enabled = false;
 			this.mnuConvertFolder.Enabled = true;
-			this.mnuConvertAspNet.Enabled = false;
-			this.btnConvert.ToolTipText = "Convert Folder";
+			this.mnuConvertASPSnippet.Enabled = false;
+			this.tbConvert.ToolTipText = "Convert Folder";
 			EnableToolbarItems(false);
 			EnableProjectItems(false);
 		}
@@ -977,8 +1001,8 @@ namespace Instant_VB
 			this.mnuConvertProject.Enabled = false;
 			this.mnuConvertSnippet.Enabled = false;
 			this.mnuConvertFolder.Enabled = false;
-			this.mnuConvertAspNet.Enabled = true;
-			this.btnConvert.ToolTipText = "Convert ASP.NET";
+			this.mnuConvertASPSnippet.Enabled = true;
+			this.tbConvert.ToolTipText = "Convert ASP.NET";
 			EnableToolbarItems(true);
 			EnableProjectItems(false);
 		}
@@ -1007,21 +1031,21 @@ namespace Instant_VB
 			}
 		}
 
-		private void ToolStripButtons_Click(object sender, ToolStripItemClickedEventArgs e)
+		private void toolStrip1_ItemClicked(object sender, ToolStripItemClickedEventArgs e)
 		{
-			if (e.ClickedItem == this.btnConvert)
+			if (e.ClickedItem == this.tbConvert)
 			{
 				if (this.tabMain.SelectedIndex == 0)
 				{
 					// Only a path ending in ".sln" (in any case) goes to solution conversion.
 					// Everything else, including an empty box, goes to project conversion, which
 					// reports the missing input.
-					if (EditCSproj.Text.Trim().ToUpper().EndsWith(".SLN"))
+					if (txtCSharpProjectFile.Text.Trim().ToUpper().EndsWith(".SLN"))
 					{
-						SolutionConversion(this.EditCSproj.Text.Trim(), EditCSETprojectDirectory.Text.Trim(), false);
+						SolutionConversion(this.txtCSharpProjectFile.Text.Trim(), txtVBProjectDirectory.Text.Trim(), false);
 						return;
 					}
-					ProjectFileConversion(this.EditCSproj.Text.Trim(), this.EditCSETprojectDirectory.Text.Trim(), false, false);
+					ProjectFileConversion(this.txtCSharpProjectFile.Text.Trim(), this.txtVBProjectDirectory.Text.Trim(), false, false);
 					return;
 				}
 				if (this.tabMain.SelectedIndex == 1)
@@ -1031,87 +1055,86 @@ namespace Instant_VB
 				}
 				if (this.tabMain.SelectedIndex == 2)
 				{
-					FolderConversion(false);
+					ConvertVBFolderToCSharpFolder(false);
 					return;
 				}
 				if (this.tabMain.SelectedIndex == 3)
 				{
-					AspNetConversion();
+					ConvertSelectedVBTextToCSharpASP();
 					return;
 				}
 			}
-			else if (e.ClickedItem == this.btnCopy)
+			else if (e.ClickedItem == this.tbSelectAll)
 			{
 				// Copy acts only on tabs that have an output box (1 and 3). On other tabs it does
 				// nothing.
 				if (this.tabMain.SelectedIndex == 1)
 				{
-					this.VBEditText.SelectAll();
-					this.VBEditText.Copy();
+					this.txtVBTarget.SelectAll();
+					this.txtVBTarget.Copy();
 					return;
 				}
 				if (this.tabMain.SelectedIndex == 3)
 				{
-					this.VBEditText1.SelectAll();
-					this.VBEditText1.Copy();
+					this.txtASPTarget.SelectAll();
+					this.txtASPTarget.Copy();
 					return;
 				}
 			}
-			else if (e.ClickedItem == this.btnHelp)
+			else if (e.ClickedItem == this.tbHelp)
 			{
 				if (this.tabMain.SelectedIndex == 0)
 				{
-					C2VBConverter.ShowHTMLResourceTopic("html\\hs85.htm");
+					TextHelper.ShowHelpTopic("html\\hs85.htm");
 					return;
 				}
 				if (this.tabMain.SelectedIndex == 1)
 				{
-					C2VBConverter.ShowHTMLResourceTopic("html\\hs95.htm");
+					TextHelper.ShowHelpTopic("html\\hs95.htm");
 					return;
 				}
 				if (this.tabMain.SelectedIndex == 2)
 				{
-					C2VBConverter.ShowHTMLResourceTopic("html\\hs90.htm");
+					TextHelper.ShowHelpTopic("html\\hs90.htm");
 					return;
 				}
 				if (this.tabMain.SelectedIndex == 3)
 				{
-					C2VBConverter.ShowHTMLResourceTopic("html\\hs97.htm");
+					TextHelper.ShowHelpTopic("html\\hs97.htm");
 					return;
 				}
 			}
 			else
 			{
-				if (e.ClickedItem == this.btnMoreOptions)
+				if (e.ClickedItem == this.tbGroups)
 				{
-					CommandLineConverter();
+					ShowConversionGroups();
 					return;
 				}
-				if (e.ClickedItem == this.btnSave)
+				if (e.ClickedItem == this.tbSave)
 				{
-					SaveProject();
+					z_b409();
 					return;
 				}
-				if (e.ClickedItem == this.btnSaveAs)
+				if (e.ClickedItem == this.tbClear)
 				{
-					this.SaveProjectAs();
+					ClearTabTextFields();
 					return;
 				}
-				if (e.ClickedItem == this.btnSaveAsText)
+				if (e.ClickedItem == this.tbInsertFile)
 				{
-					SaveAsText();
+					ConvertSelectedVBFileToCSharp();
 					return;
 				}
-				if (e.ClickedItem == this.btnSaveAsSln)
+				if (e.ClickedItem == this.tbFind)
 				{
-					SaveProjectAsSlnMenu(null);
+					z_b440(null);
 					return;
 				}
-				if (e.ClickedItem == this.btnConvertOptions)
+				if (e.ClickedItem == this.tbOptions)
 				{
 					ConversionOptions();
 				}
 			}
 		}
 	}
-}
