@@ -63,6 +63,18 @@ internal class frmConversionWizard
 	internal static bool RemovedUnneededUsingDirectives = false;
 
 	/// <summary>
+	/// The project's root namespace is kept in converted names unless the common namespace is
+	/// removed.
+	/// </summary>
+	internal static bool UseRootNamespace
+	{
+		get
+		{
+			return !t_bRemoveCommonNamespace;
+		}
+	}
+
+	/// <summary>
 	/// Diagnostics mode (toolbar double-click): trace files of each pass. Not saved.
 	/// </summary>
 	internal static bool CreateLogFiles = false;
