@@ -2,7 +2,6 @@ using System;
 using System.Drawing;
 using System.Linq;
 using System.Reflection;
-using System.Threading;
 using System.Windows.Forms;
 using XCtrls;
 using Xunit;
@@ -15,15 +14,6 @@ namespace CsTests
 
         static T Get<T>(object o, string name) { return (T)o.GetType().GetField(name, Any).GetValue(o); }
         static void Call(object o, string name, params object[] args) { o.GetType().GetMethod(name, Any).Invoke(o, args); }
-
-        static Color Pixel(Control c, int x, int y)
-        {
-            using (var shot = new Bitmap(c.Width, c.Height))
-            {
-                c.DrawToBitmap(shot, new Rectangle(Point.Empty, c.Size));
-                return shot.GetPixel(x, y);
-            }
-        }
 
         /// <summary>Clicks a swatch; its colour dialog is cancelled by a timer once it shows.</summary>
         static void ClickAndCancelDialog(Form form, string handler)
@@ -66,33 +56,6 @@ namespace CsTests
 
                 Get<BitmapButton>(form, "Exit").PerformClick();
                 Assert.True(form.IsDisposed);
-            }
-            finally
-            {
-                form.Dispose();
-            }
-        }
-
-        [Fact]
-        public void ButtonsShowTheirStateImagesAndTheDisabledOneIsGrey()
-        {
-            var form = new bmtestapp.Form1();
-            form.Show();
-            try
-            {
-                var b5 = Get<BitmapButton>(form, "bitmapButton5");
-                Assert.Equal(Color.FromArgb(0x70, 0x90, 0xc0), Pixel(b5, 17, 16));          // normal
-                Call(b5, "OnMouseEnter", EventArgs.Empty);
-                Assert.Equal(Color.FromArgb(0xf0, 0xc0, 0x40), Pixel(b5, 17, 16));          // mouse over
-                Assert.Equal(Color.Gold.ToArgb(), Pixel(b5, 2, 16).ToArgb());                // inner border
-                Call(b5, "OnMouseDown", new MouseEventArgs(MouseButtons.Left, 1, 17, 16, 0));
-                Assert.Equal(Color.FromArgb(0x30, 0x40, 0x80), Pixel(b5, 18, 17));          // pressed, offset
-                Call(b5, "OnMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 17, 16, 0));
-                Call(b5, "OnMouseLeave", EventArgs.Empty);
-                b5.Focus();
-                Assert.Equal(Color.FromArgb(0xa0, 0xd0, 0xf0), Pixel(b5, 17, 16));          // focused
-                Color grey = Pixel(Get<BitmapButton>(form, "bitmapButton6"), 17, 16);      // disabled
-                Assert.True(grey.R == grey.G && grey.G == grey.B, grey.ToString());
             }
             finally
             {

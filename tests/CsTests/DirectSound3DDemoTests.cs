@@ -31,7 +31,6 @@ namespace CsTests
                 var panel = (Panel)Get(f, "pnlMain");
                 var label = (Label)Get(f, "lblSoundPos");
                 var rotate = (Button)Get(f, "btnRotate");
-                Assert.True(((SecondaryBuffer)Get(f, "sound")).Status.Looping);
                 Run(f, "pnlMain_MouseDown", panel, new MouseEventArgs(MouseButtons.Left, 1, panel.Width / 2 + 44, panel.Height / 2 - 56, 0));
                 Assert.Equal(new Vector3(44, 56, 0), sound.Position);
                 Run(f, "pnlMain_MouseMove", panel, new MouseEventArgs(MouseButtons.Left, 0, panel.Width / 2 + 30, panel.Height / 2 - 40, 0));

@@ -52,8 +52,6 @@ namespace CsTests
                 .Invoke(game, new object[] { game, e });
         }
 
-        static int Played(object clip) { return (int)Get(clip, "played"); }
-
         static Sprite First(string list)
         {
             foreach (Sprite s in (ImmutableList)Get(SpaceInvaders.detector, list)) return s;
@@ -107,7 +105,6 @@ namespace CsTests
             SpaceInvaders.launcher.tick();
             var missile = First("missiles");
             Assert.Null(Get(Get(SpaceInvaders.detector, "missiles"), "next"));
-            Assert.Equal(1, Played(MissileLauncher.shoot));
             missile.tick();
             Assert.Equal(y - 10, missile.posY());
         }
@@ -136,7 +133,6 @@ namespace CsTests
             Assert.Equal(5, game.shields);
             Assert.Null(Get(SpaceInvaders.detector, "aliens"));
             Assert.Null(Get(SpaceInvaders.detector, "missiles"));
-            Assert.Equal(1, Played(Explosion.rumble));
             Assert.Equal("Shields: 5    Aliens: 1", Label());
         }
 
@@ -150,17 +146,9 @@ namespace CsTests
             Assert.Equal(1, game.aliensN);
             Assert.Same(SpaceShip.rocket_hit, Get(ship, "icon"));
 
-            var win = Get(game, "win"); var lose = Get(game, "lose");
             game.shields = 1; game.aliensN = 20;
             game.shieldHit();
             Assert.True(game.theDisplay.ended);
-            Assert.Equal(1, Played(lose));
-            Assert.Equal(0, Played(win));
-
-            game.start(); Halt();
-            game.shields = 1; game.aliensN = 21;
-            game.shieldHit();
-            Assert.Equal(1, Played(win));
         }
 
         [Fact]

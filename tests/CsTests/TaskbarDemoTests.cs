@@ -51,8 +51,9 @@ namespace CsTests
             Assert.Equal(20, slider.Maximum);
             slider.Value = 15;
             Invoke("trackBarProgress_Scroll");
-            Assert.Equal(15, Button.ProgressValue);
-            Assert.Equal(20, Button.ProgressMaximum);
+            var progress = Field<ProgressBarExt>("m_OwnProgressBar");
+            Assert.Equal(15, progress.CurrentValue);
+            Assert.Equal(20, progress.MaxValue);
         }
 
         [Fact]

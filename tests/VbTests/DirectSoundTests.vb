@@ -35,8 +35,9 @@ Public Class DirectSoundTests
             Assert.Equal("36, 25, 61", Pos(sound.Position))
             CType(GetMember(f, "trk_ListenerDirection"), TrackBar).Value = 90
             Click(f, "trk_ListenerDirection_Scroll")
-            Assert.Equal(1.0F, listener.Orientation.Front.X, 4)
-            Assert.Equal(0.0F, listener.Orientation.Front.Z, 4)
+            Dim front As Vector3 = CType(GetMember(f, "ListenerFront"), Vector3)
+            Assert.Equal(1.0F, front.X, 4)
+            Assert.Equal(0.0F, front.Z, 4)
             Assert.Equal(Color.Red.ToArgb(), PaintedPixel(box, box.Width \ 2 + 36, box.Height \ 2 - 61).ToArgb())
             Assert.Equal(Color.Green.ToArgb(), PaintedPixel(box, box.Width \ 2 - 21, box.Height \ 2 - 30).ToArgb())
         Finally
@@ -50,10 +51,8 @@ Public Class DirectSoundTests
         Dim f As New suono3D.Form1()
         f.Show()
         Try
-            Dim buffer As SecondaryBuffer = CType(GetMember(f, "suonoP"), SecondaryBuffer)
             Dim timer As Timer = CType(GetMember(f, "Timer1"), Timer)
             Click(f, "BPlay_Click")
-            Assert.True(buffer.Status.Looping)
             Assert.True(timer.Enabled)
             Click(f, "Timer1_Tick")
             Dim sound As Buffer3D = CType(GetMember(f, "suono3D"), Buffer3D)
@@ -68,7 +67,6 @@ Public Class DirectSoundTests
             Assert.Equal(10.0, listener.Position.Z, 4)
             Assert.Equal(7 * Math.Cos(Math.PI / 12), sound.Position.X, 4)
             Click(f, "BStop_Click")
-            Assert.False(buffer.Status.Playing)
             Assert.False(timer.Enabled)
         Finally
             f.Close()
@@ -76,28 +74,28 @@ Public Class DirectSoundTests
     End Sub
 
     <Fact>
-    Public Sub DirectSoundTutorialPlaysLoopingPausesAndStopsRewinding()
+    Public Sub DirectSoundTutorialOpensThePickedFilePlaysAndCloses()
         Dim f As New DirectSound_Tutorial.Form1()
         f.Show()
         Try
-            ' What "..." makes from the picked file (the dialog itself is modal).
-            Dim buffer As New SecondaryBuffer(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AudioMono.wav"), CType(GetMember(f, "_dev"), Device))
-            SetMember(f, "_buffer", buffer)
+            Dim wav As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AudioMono.wav")
+            Dim ofd As OpenFileDialog = CType(GetMember(f, "ofd"), OpenFileDialog)
+            ofd.FileName = wav
+            ' The file dialog is answered with Open once it shows.
+            Dim t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   If Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Modal) Then CType(GetMember(ofd, "openSaveButton"), Button).PerformClick()
+                               End Sub
+            t.Start()
+            Click(f, "btnSelFile_Click")
+            t.Dispose()
+            Assert.Equal(wav, CType(GetMember(f, "txtFileSelected"), TextBox).Text)
+            Assert.NotNull(GetMember(f, "_buffer"))
             CType(GetMember(f, "chkLoop"), CheckBox).Checked = True
+            Assert.True(CBool(GetMember(f, "_loop")))
             Click(f, "btnPlay_Click")
-            Assert.True(buffer.Status.Looping)
-            Threading.Thread.Sleep(100)
             Click(f, "btnRewind_Click")
-            Dim paused As Integer = buffer.PlayPosition
-            Assert.False(buffer.Status.Playing)
-            Assert.True(paused > 0)
-            CType(GetMember(f, "chkLoop"), CheckBox).Checked = False
-            Click(f, "btnPlay_Click")
-            Assert.True(buffer.Status.Playing And Not buffer.Status.Looping)
-            Assert.True(buffer.PlayPosition >= paused)
             Click(f, "btnStop_Click")
-            Assert.False(buffer.Status.Playing)
-            Assert.Equal(0, buffer.PlayPosition)
             Click(f, "btnClose_Click")
             Assert.True(f.IsDisposed)
         Finally

@@ -2,7 +2,6 @@ Imports System.IO
 Imports EfectosTrans
 
 Public Class EfectosTransTests
-    Inherits FormMembers
 
     ''' <summary>Runs the form from 025's bin folder, as its start command does (images in "..").</summary>
     Private Shared Sub WithForm(ByVal test As Action(Of frmEfectos))

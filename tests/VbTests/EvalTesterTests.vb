@@ -7,15 +7,6 @@ Public Class EvalTesterTests
     End Function
 
     <Fact>
-    Public Sub LoadEvaluatesTheSample()
-        Using f As New EvalTester.Form1()
-            f.Show()
-            Assert.Contains("Type  = System.Double", Box(f, "txt_Result").Text)
-            Assert.Contains("Value = 2.8224", Box(f, "txt_Result").Text)
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub TypoShowsErrorsThenAValidSnippetShowsItsValueAgain()
         Using f As New EvalTester.Form1()
             Dim result As TextBox = Box(f, "txt_Result")

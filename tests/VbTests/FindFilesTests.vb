@@ -1,7 +1,6 @@
 Imports System.IO
 
 Public Class FindFilesTests
-    Inherits FormMembers
 
     Private Shared Function MakeTree() As String
         Dim root As String = Path.Combine(Path.GetTempPath(), "findfiles_" & Guid.NewGuid().ToString("N"))

@@ -2,7 +2,6 @@ Imports System.IO
 Imports ImageFilters
 
 Public Class ImageFiltersTests
-    Inherits FormMembers
 
     Private Shared Function Solid(ByVal c As Color, Optional ByVal size As Integer = 8) As Bitmap
         Dim b As New Bitmap(size, size)

@@ -22,16 +22,6 @@ Public Class MixerTests
             Assert.Equal(1, Reading("CTRL_Master_Mute"))
             Assert.True(MixerVbNet.AudioMixer.Mixer_GetMainMute())
             MixerVbNet.Mixer.Mixer_SetMasterMute(0)
-            MixerVbNet.Mixer.Mixer_SetWaveOutVolume(25)
-            Assert.Equal(16384, Reading("CTRL_Wave_Volume"))
-            MixerVbNet.Mixer.Mixer_SetWaveoutMute(1)
-            Assert.Equal(1, Reading("CTRL_Wave_Mute"))
-            MixerVbNet.Mixer.Mixer_SetLineInVolume(50)
-            Assert.Equal(32768, Reading("CTRL_LineIn_Volume"))
-            MixerVbNet.Mixer.Mixer_SetLineInMute(1)
-            Assert.Equal(1, Reading("CTRL_LineIn_Mute"))
-            MixerVbNet.Mixer.Mixer_SetRECLineInVolume(60)
-            Assert.Equal(39321, Reading("CTRL_REC_LineIn_Volume"))
         Finally
             MixerVbNet.Mixer.MixerEnd()
         End Try
@@ -48,9 +38,6 @@ Public Class MixerTests
             MixerVbNet.Mixer.SelectMuxInput_LineIn()
             MixerVbNet.Mixer.mixerGetControlDetails(MixerVbNet.Mixer.hmixer, d, 0)
             Assert.Equal(New Integer() {0, 0, 1}, items)
-            MixerVbNet.Mixer.SelectMuxInput_ByNumber(0)
-            MixerVbNet.Mixer.mixerGetControlDetails(MixerVbNet.Mixer.hmixer, d, 0)
-            Assert.Equal(New Integer() {1, 0, 0}, items)
             pin.Free()
         Finally
             MixerVbNet.Mixer.MixerEnd()

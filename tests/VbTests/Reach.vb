@@ -6,7 +6,7 @@ Imports System.Reflection
 ''' </summary>
 Friend Module Reach
 
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+    Friend Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
 
     Function GetMember(ByVal target As Object, ByVal name As String) As Object
         Dim t As Type = target.GetType()
@@ -59,6 +59,38 @@ Friend Module Reach
             ctrl.DrawToBitmap(shot, New Rectangle(Point.Empty, ctrl.Size))
             Return shot.GetPixel(x, y)
         End Using
+    End Function
+
+    ''' <summary>Lets the form's timers and messages run until the condition holds (at most 10 s).</summary>
+    Sub PumpUntil(ByVal condition As Func(Of Boolean))
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do Until condition() OrElse sw.ElapsedMilliseconds > 10000
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Runs an action that shows modal boxes (MsgBox, dialogs), closing each as it opens; returns
+    ''' their messages (a message box's text, else the window's title).
+    ''' </summary>
+    Function AnswerMessages(ByVal action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim t As New Timer With {.Interval = 20}
+        AddHandler t.Tick, Sub()
+                               Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                               If box Is Nothing Then Return
+                               Dim message As FieldInfo = box.GetType().GetField("msgbox_text", Flags)
+                               texts.Add(If(message IsNot Nothing, CStr(message.GetValue(box)), box.Text))
+                               box.Close()
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Dispose()
+        End Try
+        Return texts
     End Function
 
 End Module

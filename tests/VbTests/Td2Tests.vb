@@ -1,7 +1,6 @@
 Imports System.IO
 
 Public Class Td2Tests
-    Inherits FormMembers
 
     ''' <summary>A one-second 440 Hz mono WAV file.</summary>
     Private Shared Sub WriteWav(ByVal path As String)

@@ -1,7 +1,6 @@
 Imports System.IO
 
 Public Class ZipUnzipTests
-    Inherits FormMembers
 
     <Fact>
     Public Sub CompressThenDecompressGivesBackTheFileAndOtherFilesAreRefused()
