@@ -7,14 +7,13 @@ namespace ADODB
 {
   public enum StreamTypeEnum
   {
-    adTypeBinary = 1,
-    adTypeText = 2
+    adTypeBinary = 1
   }
 
   public class Stream
   {
     private MemoryStream data;
-    private StreamTypeEnum type = StreamTypeEnum.adTypeText;
+    private StreamTypeEnum type;   // a new stream holds text
 
     public void Open()
     {
@@ -24,7 +23,6 @@ namespace ADODB
 
     public StreamTypeEnum Type
     {
-      get { return type; }
       set { type = value; }
     }
 

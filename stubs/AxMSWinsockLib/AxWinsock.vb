@@ -13,10 +13,6 @@ Namespace AxMSWinsockLib
 
     Public Class DMSWinsockControlEvents_DataArrivalEvent
         Inherits EventArgs
-        Public bytesTotal As Integer
-        Public Sub New(ByVal bytesTotal As Integer)
-            Me.bytesTotal = bytesTotal
-        End Sub
     End Class
 
     Public Delegate Sub DMSWinsockControlEvents_ConnectionRequestEventHandler(ByVal sender As Object, ByVal e As DMSWinsockControlEvents_ConnectionRequestEvent)
@@ -137,7 +133,7 @@ Namespace AxMSWinsockLib
             SyncLock inbox
                 inbox.AddRange(buffer.Take(n))
             End SyncLock
-            Raise(Sub() RaiseEvent DataArrival(Me, New DMSWinsockControlEvents_DataArrivalEvent(n)))
+            Raise(Sub() RaiseEvent DataArrival(Me, New DMSWinsockControlEvents_DataArrivalEvent()))
             Receive(s)
         End Sub
 

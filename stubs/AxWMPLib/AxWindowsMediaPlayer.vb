@@ -1,6 +1,6 @@
 ' Stand-in for AxWMPLib.AxWindowsMediaPlayer (the Windows Media Player ActiveX control), which is not
 ' to be had here. A plain player device: it opens the file it is given and keeps the player's state
-' (media, play state, position, full screen, volume, mute); it plays nothing. Like the real control,
+' (media, play state, full screen, volume, mute); it plays nothing. Like the real control,
 ' full screen can only be entered while media plays.
 
 Imports System.ComponentModel
@@ -16,44 +16,27 @@ Namespace WMPLib
         wmppsReady = 10
     End Enum
 
-    ''' <summary>Play, pause and stop, and the position they move.</summary>
+    ''' <summary>Play, pause and stop.</summary>
     Public Class IWMPControls
         Private ReadOnly mc_Player As AxWMPLib.AxWindowsMediaPlayer
-        Private ReadOnly mc_Clock As New Stopwatch()
 
         Friend Sub New(ByVal player As AxWMPLib.AxWindowsMediaPlayer)
             mc_Player = player
         End Sub
 
-        ''' <summary>Seconds played of the open media.</summary>
-        Public Property currentPosition As Double
-            Get
-                Return mc_Clock.Elapsed.TotalSeconds + mc_Offset
-            End Get
-            Set(ByVal value As Double)
-                mc_Offset = value - mc_Clock.Elapsed.TotalSeconds
-            End Set
-        End Property
-        Private mc_Offset As Double
-
         ''' <summary>Plays the open media; without one (none given, or it could not be opened) nothing happens.</summary>
         Public Sub play()
             If Not mc_Player.MediaOpen Then Return
-            mc_Clock.Start()
             mc_Player.SetPlayState(WMPPlayState.wmppsPlaying)
         End Sub
 
         Public Sub pause()
             If mc_Player.playState <> WMPPlayState.wmppsPlaying Then Return
-            mc_Clock.Stop()
             mc_Player.SetPlayState(WMPPlayState.wmppsPaused)
         End Sub
 
-        ''' <summary>Stops and rewinds.</summary>
         Public Sub [stop]()
             If Not mc_Player.MediaOpen Then Return
-            mc_Clock.Reset()
-            mc_Offset = 0
             mc_Player.SetPlayState(WMPPlayState.wmppsStopped)
         End Sub
     End Class
@@ -77,14 +60,10 @@ Namespace WMPLib
         End Property
         Private mc_Volume As Integer = 50
 
-        Public Property mute As Boolean
+        Public ReadOnly Property mute As Boolean
             Get
                 Return mc_Mute
             End Get
-            Set(ByVal value As Boolean)
-                mc_Mute = value
-                mc_Player.Invalidate()
-            End Set
         End Property
         Private mc_Mute As Boolean
     End Class
@@ -135,29 +114,22 @@ Namespace AxWMPLib
         ''' read is ready to play; an empty or unreadable one leaves no media.
         ''' </summary>
         <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-        Public Property URL As String
-            Get
-                Return mc_URL
-            End Get
+        Public WriteOnly Property URL As String
             Set(ByVal value As String)
-                mc_URL = If(value, "")
                 mc_Media = Nothing
                 fullScreen = False
                 mc_State = WMPLib.WMPPlayState.wmppsUndefined
-                If mc_URL <> "" AndAlso File.Exists(mc_URL) Then
-                    Using fs As FileStream = File.OpenRead(mc_URL)
+                If value <> "" AndAlso File.Exists(value) Then
+                    Using fs As FileStream = File.OpenRead(value)
                     End Using
-                    mc_Media = New FileInfo(mc_URL)
+                    mc_Media = New FileInfo(value)
                     mc_State = WMPLib.WMPPlayState.wmppsReady
                 End If
-                mc_Controls.currentPosition = 0
                 Invalidate()
             End Set
         End Property
-        Private mc_URL As String = ""
 
-        <Browsable(False)>
-        Public ReadOnly Property playState As WMPLib.WMPPlayState
+        Friend ReadOnly Property playState As WMPLib.WMPPlayState
             Get
                 Return mc_State
             End Get
@@ -165,10 +137,7 @@ Namespace AxWMPLib
 
         ''' <summary>Full screen; entering it needs media that plays, as with the real control.</summary>
         <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-        Public Property fullScreen As Boolean
-            Get
-                Return mc_FullScreen
-            End Get
+        Public WriteOnly Property fullScreen As Boolean
             Set(ByVal value As Boolean)
                 If value AndAlso mc_State <> WMPLib.WMPPlayState.wmppsPlaying Then
                     Throw New InvalidOperationException("Full screen needs media that plays.")

@@ -1,7 +1,6 @@
 ' Stand-in for the "DirectX 8 for Visual Basic" type library (DxVBLibA): DirectMusic with 3D audio paths.
-' A plain device: it loads the segment files (a WAV or a standard MIDI file), keeps which segments are
-' downloaded to and playing on which audio path and the 3D positions of the buffers and the listener,
-' and plays nothing.
+' A plain device: it loads the segment files (a WAV or a standard MIDI file), gives each 3D audio path
+' its own 3D buffer and all of them the performance's listener, and plays nothing.
 Imports System.IO
 Imports System.Runtime.InteropServices
 
@@ -26,16 +25,8 @@ Public Enum CONST_DS3DAPPLYFLAGS
     DS3D_IMMEDIATE = 0
 End Enum
 
-Public Structure DMUS_AUDIOPARAMS
-    Public fValid As Boolean
-    Public lFeatures As Integer
-End Structure
-
-Public Structure D3DVECTOR
-    Public x As Single
-    Public y As Single
-    Public z As Single
-End Structure
+Public Class DMUS_AUDIOPARAMS
+End Class
 
 Public Class DirectX8
 
@@ -49,18 +40,15 @@ Public Class DirectX8
 
 End Class
 
-''' <summary>Keeps the audio paths and which segment plays on which path.</summary>
+''' <summary>Keeps the default audio path and the listener.</summary>
 Public Class DirectMusicPerformance8
 
     Private defaultPath As DirectMusicAudioPath8
     Friend Listener As DirectSound3DListener8
-    Private ReadOnly playing As New List(Of KeyValuePair(Of DirectMusicSegment8, DirectMusicAudioPath8))
 
     Public Sub InitAudio(ByVal hWnd As Integer, ByVal flags As CONST_DMUS_AUDIO, ByRef audioParams As DMUS_AUDIOPARAMS, ByVal directSound As Object, ByVal defaultPathType As CONST_DMUSIC_STANDARD_AUDIO_PATH, ByVal pChannelCount As Integer)
         Listener = New DirectSound3DListener8()
         defaultPath = New DirectMusicAudioPath8(Me, defaultPathType, pChannelCount)
-        audioParams.fValid = True
-        audioParams.lFeatures = flags
     End Sub
 
     Public Function GetDefaultAudioPath() As DirectMusicAudioPath8
@@ -73,18 +61,10 @@ Public Class DirectMusicPerformance8
     End Function
 
     Public Sub PlaySegmentEx(ByVal segment As DirectMusicSegment8, ByVal flags As CONST_DMUS_SEGF_FLAGS, ByVal startTime As Integer, ByVal from As Object, ByVal audioPath As DirectMusicAudioPath8)
-        If audioPath Is Nothing Then audioPath = defaultPath
-        playing.Add(New KeyValuePair(Of DirectMusicSegment8, DirectMusicAudioPath8)(segment, audioPath))
     End Sub
 
     Public Sub StopEx(ByVal segment As DirectMusicSegment8, ByVal stopTime As Integer, ByVal flags As Integer)
-        playing.RemoveAll(Function(p) p.Key Is segment)
     End Sub
-
-    ''' <summary>True while the segment plays (on any path); a segment plays until it is stopped.</summary>
-    Public Function IsPlaying(ByVal segment As DirectMusicSegment8, ByVal segmentState As Object) As Boolean
-        Return playing.Exists(Function(p) p.Key Is segment)
-    End Function
 
 End Class
 
@@ -94,8 +74,7 @@ Public Class DirectMusicLoader8
     Public Function LoadSegment(ByVal fileName As String) As DirectMusicSegment8
         Dim data() As Byte = File.ReadAllBytes(fileName)
         Dim head As String = Text.Encoding.ASCII.GetString(data, 0, Math.Min(12, data.Length))
-        If head.StartsWith("RIFF") AndAlso head.EndsWith("WAVE") Then Return New DirectMusicSegment8(fileName, False)
-        If head.StartsWith("MThd") Then Return New DirectMusicSegment8(fileName, True)
+        If (head.StartsWith("RIFF") AndAlso head.EndsWith("WAVE")) OrElse head.StartsWith("MThd") Then Return New DirectMusicSegment8()
         Throw New COMException(fileName & " is neither a wave nor a MIDI file.")
     End Function
 
@@ -103,21 +82,13 @@ End Class
 
 Public Class DirectMusicSegment8
 
-    Friend ReadOnly FileName As String
-    Friend ReadOnly IsMidi As Boolean
-    Friend ReadOnly DownloadedTo As New List(Of DirectMusicAudioPath8)
-
-    Friend Sub New(ByVal fileName As String, ByVal isMidi As Boolean)
-        Me.FileName = fileName
-        Me.IsMidi = isMidi
+    Friend Sub New()
     End Sub
 
     Public Sub Download(ByVal audioPath As DirectMusicAudioPath8)
-        If Not DownloadedTo.Contains(audioPath) Then DownloadedTo.Add(audioPath)
     End Sub
 
     Public Sub Unload(ByVal audioPath As DirectMusicAudioPath8)
-        DownloadedTo.Remove(audioPath)
     End Sub
 
 End Class
@@ -143,28 +114,14 @@ End Class
 
 Public Class DirectSound3DBuffer8
 
-    Private position As D3DVECTOR
-
     Public Sub SetPosition(ByVal x As Single, ByVal y As Single, ByVal z As Single, ByVal applyFlag As CONST_DS3DAPPLYFLAGS)
-        position.x = x : position.y = y : position.z = z
-    End Sub
-
-    Public Sub GetPosition(ByRef v As D3DVECTOR)
-        v = position
     End Sub
 
 End Class
 
 Public Class DirectSound3DListener8
 
-    Private position As D3DVECTOR
-
     Public Sub SetPosition(ByVal x As Single, ByVal y As Single, ByVal z As Single, ByVal applyFlag As CONST_DS3DAPPLYFLAGS)
-        position.x = x : position.y = y : position.z = z
-    End Sub
-
-    Public Sub GetPosition(ByRef v As D3DVECTOR)
-        v = position
     End Sub
 
 End Class

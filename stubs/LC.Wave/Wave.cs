@@ -32,14 +32,12 @@ namespace LC.Wave
 
         public byte this[int index]
         {
-            get { Check(index); return Marshal.ReadByte(Data, index); }
-            set { Check(index); Marshal.WriteByte(Data, index, value); }
-        }
-
-        void Check(int index)
-        {
-            if (Data == IntPtr.Zero) throw new ObjectDisposedException("WaveformBuffer");
-            if (index < 0 || index >= Length) throw new IndexOutOfRangeException();
+            set
+            {
+                if (Data == IntPtr.Zero) throw new ObjectDisposedException("WaveformBuffer");
+                if (index < 0 || index >= Length) throw new IndexOutOfRangeException();
+                Marshal.WriteByte(Data, index, value);
+            }
         }
 
         /// <summary>Waits until the device has played the buffer, then frees it.</summary>
@@ -96,8 +94,8 @@ namespace LC.Wave
             return new LC.Timers.Time { samples = t.value };
         }
 
-        /// <summary>Queues the buffer and returns at once; the result completes when it has been played.</summary>
-        public IAsyncResult Send(WaveformBuffer buffer)
+        /// <summary>Queues the buffer and returns at once.</summary>
+        public void Send(WaveformBuffer buffer)
         {
             IntPtr hdr = Marshal.AllocHGlobal(Marshal.SizeOf(typeof(WAVEHDR)));
             Marshal.StructureToPtr(new WAVEHDR { lpData = buffer.Data, dwBufferLength = buffer.Length }, hdr, false);
@@ -112,7 +110,6 @@ namespace LC.Wave
                 buffer.Played.Set();
                 throw new InvalidOperationException("The buffer could not be sent (error " + r + ").");
             }
-            return new Sent(buffer);
         }
 
         // Runs on the device's thread with the device's copy of the header.
@@ -141,16 +138,6 @@ namespace LC.Wave
             }
             headers.Clear();
             waveOutClose(handle);
-        }
-
-        sealed class Sent : IAsyncResult
-        {
-            readonly WaveformBuffer buffer;
-            public Sent(WaveformBuffer buffer) { this.buffer = buffer; }
-            public object AsyncState { get { return buffer; } }
-            public WaitHandle AsyncWaitHandle { get { return buffer.Played; } }
-            public bool CompletedSynchronously { get { return false; } }
-            public bool IsCompleted { get { return buffer.Played.WaitOne(0); } }
         }
     }
 }

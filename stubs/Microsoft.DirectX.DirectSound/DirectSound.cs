@@ -1,21 +1,20 @@
 // Stand-in for Managed DirectX DirectSound (Microsoft.DirectX.DirectSound), which is not to be had here.
-// A plain sound device: it reads the WAV file (format, length), keeps play, loop, position, volume
-// and 3D state, and plays nothing.
+// A plain sound device: it reads the WAV file (format, length), keeps the 3D positions and the
+// deferred 3D settings, and plays nothing.
 using System;
 using System.Collections.Generic;
-using System.Diagnostics;
 using System.IO;
 using System.Windows.Forms;
 using Microsoft.DirectX;
 
 namespace Microsoft.DirectX.DirectSound
 {
-    public enum CooperativeLevel { Normal = 1, Priority = 2, WritePrimary = 3 }
+    public enum CooperativeLevel { Priority = 2 }
 
     [Flags]
     public enum BufferPlayFlags { Default = 0, Looping = 1 }
 
-    public enum Mode3D { Normal = 0, HeadRelative = 1, Disable = 2 }
+    public enum Mode3D { Normal = 0, HeadRelative = 1 }
 
     public static class DSoundHelper
     {
@@ -23,18 +22,13 @@ namespace Microsoft.DirectX.DirectSound
         public static readonly Guid Guid3DAlgorithmHrtfFull = new Guid("5e0c3b1a-44d2-4f0e-9a55-0c5d2b7f3a11");
     }
 
-    /// <summary>The sound device: its cooperative level and the 3D settings waiting for a commit.</summary>
+    /// <summary>The sound device: the 3D settings waiting for a commit.</summary>
     public class Device
     {
         internal readonly List<Action> Deferred = new List<Action>();
 
-        private IntPtr owner;
-        private CooperativeLevel level;
-
         public void SetCooperativeLevel(IntPtr owner, CooperativeLevel level)
         {
-            this.owner = owner;
-            this.level = level;
         }
 
         public void SetCooperativeLevel(Control owner, CooperativeLevel level)
@@ -72,87 +66,42 @@ namespace Microsoft.DirectX.DirectSound
         public Guid Guid3DAlgorithm;
     }
 
-    public struct BufferStatus
-    {
-        public bool Playing;
-        public bool Looping;
-    }
-
-    /// <summary>A sound buffer. Its play cursor runs with the clock while it plays, at the data's byte rate.</summary>
+    /// <summary>A sound buffer.</summary>
     public class Buffer
     {
         internal readonly Device Device;
-        internal readonly BufferDescription Description;
-        protected int DataLength;
-        protected int BytesPerSecond;
-        private int startPosition;
-        private readonly Stopwatch clock = new Stopwatch();
-        private bool looping;
 
         public Buffer(BufferDescription description, Device device)
         {
-            Description = description;
             Device = device;
         }
 
-        public int Volume { get; set; }
+        public int Volume { set { } }
 
         public void Play(int priority, BufferPlayFlags flags)
         {
-            startPosition = PlayPosition;
-            looping = (flags & BufferPlayFlags.Looping) != 0;
-            clock.Restart();
         }
 
         public void Stop()
         {
-            startPosition = PlayPosition;
-            clock.Reset();
         }
 
         public void SetCurrentPosition(int newPosition)
         {
-            startPosition = newPosition;
-            if (clock.IsRunning) clock.Restart();
-        }
-
-        public int PlayPosition
-        {
-            get
-            {
-                if (!clock.IsRunning || DataLength == 0) return startPosition;
-                long pos = startPosition + clock.ElapsedMilliseconds * BytesPerSecond / 1000;
-                if (looping) return (int)(pos % DataLength);
-                if (pos < DataLength) return (int)pos;
-                clock.Reset();
-                startPosition = DataLength;
-                return startPosition;
-            }
-        }
-
-        public BufferStatus Status
-        {
-            get
-            {
-                _ = PlayPosition; // ends a play that has run out
-                return new BufferStatus { Playing = clock.IsRunning, Looping = clock.IsRunning && looping };
-            }
         }
     }
 
     /// <summary>A buffer holding the sound of a WAV file.</summary>
     public class SecondaryBuffer : Buffer
     {
-        internal short Channels { get; private set; }
-        internal int SamplesPerSecond { get; private set; }
-        internal short BitsPerSample { get; private set; }
-
         public SecondaryBuffer(string fileName, Device device) : this(fileName, new BufferDescription(), device)
         {
         }
 
         public SecondaryBuffer(string fileName, BufferDescription description, Device device) : base(description, device)
         {
+            short channels = 0;
+            int dataLength = 0;
             using (var reader = new BinaryReader(File.OpenRead(fileName)))
             {
                 if (new string(reader.ReadChars(4)) != "RIFF") throw new InvalidDataException(fileName + " is not a RIFF file.");
@@ -166,21 +115,17 @@ namespace Microsoft.DirectX.DirectSound
                     if (id == "fmt ")
                     {
                         reader.ReadInt16();
-                        Channels = reader.ReadInt16();
-                        SamplesPerSecond = reader.ReadInt32();
-                        BytesPerSecond = reader.ReadInt32();
-                        reader.ReadInt16();
-                        BitsPerSample = reader.ReadInt16();
+                        channels = reader.ReadInt16();
                     }
                     else if (id == "data")
                     {
-                        DataLength = (int)Math.Min(size, reader.BaseStream.Length - reader.BaseStream.Position);
+                        dataLength = (int)Math.Min(size, reader.BaseStream.Length - reader.BaseStream.Position);
                     }
                     reader.BaseStream.Position = next;
                 }
             }
-            if (Channels == 0 || DataLength == 0) throw new InvalidDataException(fileName + " has no wave format or data.");
-            if (description.Control3D && Channels != 1) throw new ArgumentException("A buffer with 3D control needs mono wave data.");
+            if (channels == 0 || dataLength == 0) throw new InvalidDataException(fileName + " has no wave format or data.");
+            if (description.Control3D && channels != 1) throw new ArgumentException("A buffer with 3D control needs mono wave data.");
         }
     }
 
@@ -189,8 +134,6 @@ namespace Microsoft.DirectX.DirectSound
     {
         private readonly Device device;
         private Vector3 position;
-        private Mode3D mode;
-        private float minDistance = 1, maxDistance = 1e9f;
 
         public Buffer3D(SecondaryBuffer buffer)
         {
@@ -205,23 +148,11 @@ namespace Microsoft.DirectX.DirectSound
             set { device.Apply(Deferred, () => position = value); }
         }
 
-        public Mode3D Mode
-        {
-            get { return mode; }
-            set { device.Apply(Deferred, () => mode = value); }
-        }
+        public Mode3D Mode { set { } }
 
-        public float MinDistance
-        {
-            get { return minDistance; }
-            set { device.Apply(Deferred, () => minDistance = value); }
-        }
+        public float MinDistance { set { } }
 
-        public float MaxDistance
-        {
-            get { return maxDistance; }
-            set { device.Apply(Deferred, () => maxDistance = value); }
-        }
+        public float MaxDistance { set { } }
     }
 
     public struct Listener3DOrientation
@@ -235,14 +166,10 @@ namespace Microsoft.DirectX.DirectSound
     {
         private readonly Device device;
         private Vector3 position;
-        private Listener3DOrientation orientation;
-        private float dopplerFactor = 1;
 
         public Listener3D(Buffer primaryBuffer)
         {
             device = primaryBuffer.Device;
-            orientation.Front = new Vector3(0, 0, 1);
-            orientation.Top = new Vector3(0, 1, 0);
         }
 
         public bool Deferred { get; set; }
@@ -253,17 +180,9 @@ namespace Microsoft.DirectX.DirectSound
             set { device.Apply(Deferred, () => position = value); }
         }
 
-        public Listener3DOrientation Orientation
-        {
-            get { return orientation; }
-            set { device.Apply(Deferred, () => orientation = value); }
-        }
+        public Listener3DOrientation Orientation { set { } }
 
-        public float DopplerFactor
-        {
-            get { return dopplerFactor; }
-            set { device.Apply(Deferred, () => dopplerFactor = value); }
-        }
+        public float DopplerFactor { set { } }
 
         public void CommitDeferredSettings()
         {

@@ -14,10 +14,5 @@ namespace Microsoft.DirectX
             Y = y;
             Z = z;
         }
-
-        public override string ToString()
-        {
-            return X + ", " + Y + ", " + Z;
-        }
     }
 }

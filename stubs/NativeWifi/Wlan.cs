@@ -5,7 +5,7 @@
 //
 // File format, one entry a line ('#' starts a comment):
 //   interface[|<label>]
-//   network|<SSID>|<auth: open, shared, wpa, wpa_psk, rsna, rsna_psk>|<rssi dBm>[|<profile name>]
+//   network|<SSID>|<auth: open, wpa, rsna_psk>|<rssi dBm>[|<profile name>]
 // Each network belongs to the interface above it.
 using System;
 using System.Collections.Generic;
@@ -23,8 +23,7 @@ namespace NativeWifi
 
     public enum DOT11_AUTH_ALGORITHM : uint
     {
-      DOT11_AUTH_ALGO_80211_OPEN = 1, DOT11_AUTH_ALGO_80211_SHARED_KEY = 2, DOT11_AUTH_ALGO_WPA = 3,
-      DOT11_AUTH_ALGO_WPA_PSK = 4, DOT11_AUTH_ALGO_RSNA = 6, DOT11_AUTH_ALGO_RSNA_PSK = 7
+      DOT11_AUTH_ALGO_80211_OPEN = 1, DOT11_AUTH_ALGO_WPA = 3, DOT11_AUTH_ALGO_RSNA_PSK = 7
     }
 
     [Flags]
@@ -94,10 +93,7 @@ namespace NativeWifi
       switch (name.ToLowerInvariant())
       {
         case "open": return DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_80211_OPEN;
-        case "shared": return DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_80211_SHARED_KEY;
         case "wpa": return DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_WPA;
-        case "wpa_psk": return DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_WPA_PSK;
-        case "rsna": return DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_RSNA;
         case "rsna_psk": return DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_RSNA_PSK;
         default: throw new InvalidDataException("WLAN_NETWORKS: unknown authentication " + name);
       }
@@ -213,9 +209,8 @@ namespace NativeWifi
 
     public struct WLAN_INTERFACE_INFO_LIST
     {
-      public int dwNumberOfItems;
       public WLAN_INTERFACE_INFO[] InterfaceInfo;
-      public WLAN_INTERFACE_INFO_LIST(IntPtr list) { InterfaceInfo = Read<WLAN_INTERFACE_INFO>(list); dwNumberOfItems = InterfaceInfo.Length; }
+      public WLAN_INTERFACE_INFO_LIST(IntPtr list) { InterfaceInfo = Read<WLAN_INTERFACE_INFO>(list); }
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]

@@ -23,7 +23,7 @@ namespace System.Speech.Recognition
   {
     internal readonly Choices Choices;
     public GrammarBuilder(Choices alternateChoices) { Choices = alternateChoices; }
-    public CultureInfo Culture { get; set; }
+    public CultureInfo Culture { set { } }
   }
 
   public class Grammar
@@ -68,7 +68,6 @@ namespace System.Speech.Recognition
 
     public bool Enabled
     {
-      get { return enabled; }
       set
       {
         enabled = value;

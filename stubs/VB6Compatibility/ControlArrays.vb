@@ -75,12 +75,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
             MyBase.New(container)
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Short) As ComboBox
-            Get
-                Return CType(GetItem(index), ComboBox)
-            End Get
-        End Property
-
         Protected Overrides Sub HookUpEvents(ByVal o As Object)
             AddHandler CType(o, ComboBox).SelectedIndexChanged, Sub(sender, e) RaiseEvent SelectedIndexChanged(sender, e)
         End Sub

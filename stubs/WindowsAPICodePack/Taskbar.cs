@@ -1,6 +1,6 @@
 // Stand-in for the Windows API Code Pack's taskbar support: there is no Windows taskbar here.
-// Each window's taskbar button is plain state (progress state, value and maximum, overlay icon),
-// kept by window handle, so what a program sets can be read back.
+// Each window's taskbar button is plain state (progress state, overlay icon), kept by window handle,
+// so what a program sets can be read back; the progress value is taken and not shown.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -32,14 +32,10 @@ namespace Microsoft.WindowsAPICodePack.Shell.Taskbar
     }
 
     public TaskbarButtonProgressState ProgressState { get; set; }
-    public int ProgressValue { get; private set; }
-    public int ProgressMaximum { get; private set; }
     public Icon OverlayIcon { get; private set; }
 
     public void SetProgressValue(int value, int maximum)
     {
-      ProgressValue = value;
-      ProgressMaximum = maximum;
     }
 
     // null clears the overlay.

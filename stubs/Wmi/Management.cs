@@ -17,7 +17,7 @@ namespace System.Management
   {
     private readonly string path;
     public ManagementScope(string path) { this.path = path; }
-    public bool IsConnected { get; private set; }
+    internal bool IsConnected { get; private set; }
 
     public void Connect()
     {
@@ -56,20 +56,17 @@ namespace System.Management
     public void Dispose() { }
   }
 
-  public class ManagementObjectCollection : IEnumerable, IDisposable
+  public class ManagementObjectCollection : IEnumerable
   {
     private readonly List<ManagementObject> items;
     internal ManagementObjectCollection(List<ManagementObject> items) { this.items = items; }
-    public int Count { get { return items.Count; } }
     public IEnumerator GetEnumerator() { return items.GetEnumerator(); }
-    public void Dispose() { }
   }
 
   public class ManagementBaseObject
   {
     internal ManagementBaseObject(IDictionary<string, object> props) { Properties = new PropertyDataCollection(props); }
     public PropertyDataCollection Properties { get; private set; }
-    public object this[string propertyName] { get { return Properties[propertyName].Value; } }
   }
 
   public class ManagementObject : ManagementBaseObject
@@ -84,18 +81,6 @@ namespace System.Management
     internal PropertyDataCollection(IDictionary<string, object> props)
     {
       foreach (KeyValuePair<string, object> p in props) items.Add(new PropertyData(p.Key, p.Value));
-    }
-
-    public int Count { get { return items.Count; } }
-
-    public PropertyData this[string propertyName]
-    {
-      get
-      {
-        foreach (PropertyData p in items)
-          if (string.Equals(p.Name, propertyName, StringComparison.OrdinalIgnoreCase)) return p;
-        throw new ManagementException("Not found " + propertyName);
-      }
     }
 
     public IEnumerator GetEnumerator() { return items.GetEnumerator(); }
