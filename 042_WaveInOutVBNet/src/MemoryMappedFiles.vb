@@ -1,34 +1,21 @@
 ''' <summary>
-''' The slots shared with other programs: one Single every 4 bytes in a memory-mapped file of
-''' 4080 bytes named Pribevel1, in the temporary folder.
+''' The slots shared with other programs: one Single every 4 bytes, slot N at byte offset N * 4,
+''' the same slots the other programs reach through PribevelSlots.
 ''' </summary>
 Module MemoryMappedFiles
 
-	Friend MMF1 As New SharedSlots("Pribevel1", 4080)
+	Friend MMF1 As New SharedSlots
 
 	Friend Class SharedSlots
 
-		Private View As Global.System.IO.MemoryMappedFiles.MemoryMappedViewAccessor
-		Private Length As Integer
+		Private Slots As New PribevelSlots
 
-		Friend Sub New(ByVal Name As String, ByVal Length As Integer)
-			Me.Length = Length
-			Dim map As Global.System.IO.MemoryMappedFiles.MemoryMappedFile = Global.System.IO.MemoryMappedFiles.MemoryMappedFile.CreateFromFile( _
-				IO.Path.Combine(IO.Path.GetTempPath(), Name), IO.FileMode.OpenOrCreate, Nothing, Length)
-			View = map.CreateViewAccessor(0, Length)
-		End Sub
-
-		''' <summary>
-		''' Outside the file a slot reads as 0 and a write is dropped.
-		''' </summary>
 		Friend Function ReadSingle(ByVal Offset As Integer) As Single
-			If Offset < 0 OrElse Offset + 4 > Length Then Return 0
-			Return View.ReadSingle(Offset)
+			Return Slots.ReadSlot(Offset \ 4)
 		End Function
 
 		Friend Sub WriteSingle(ByVal Offset As Integer, ByVal Value As Single)
-			If Offset < 0 OrElse Offset + 4 > Length Then Exit Sub
-			View.Write(Offset, Value)
+			Slots.WriteSlot(Offset \ 4, Value)
 		End Sub
 
 	End Class

@@ -151,21 +151,15 @@ Public Class WaveInOutTests
     <Fact>
     Public Sub SlotsAndTheChangeToTheNextFileRunOnTimer1()
         Dim f As Form = OpenForm(Nothing)
-        Dim slots As String = IO.Path.Combine(IO.Path.GetTempPath(), "Pribevel1")
+        ' The slots as another part reaches them: 020's PribevelSlots.
+        Dim slots As Object = GetType(Test_Internet.Form1).Assembly.GetType("Test_Internet.Module_Slots").GetField("Slots", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
         Try
             Ctl(f, "txt_SlotIn").Text = "5"
             Ctl(f, "txt_SlotOut").Text = "6"
-            Using w As New IO.FileStream(slots, IO.FileMode.Open, IO.FileAccess.Write, IO.FileShare.ReadWrite)
-                w.Position = 20
-                w.Write(BitConverter.GetBytes(1500.0F), 0, 4)
-            End Using
+            slots.GetType().GetMethod("WriteSlot", Flags).Invoke(slots, New Object() {5, 1500.0F})
             Raise(f, "Timer1_Tick")
             Assert.Equal(5000, Ctl(f, "tk_Position").Value)
-            Using r As New IO.FileStream(slots, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
-                Dim b(27) As Byte
-                r.Read(b, 0, 28)
-                Assert.Equal(500.0F, BitConverter.ToSingle(b, 24))
-            End Using
+            Assert.Equal(500.0F, slots.GetType().GetMethod("ReadSlot", Flags).Invoke(slots, New Object() {6}))
             Ctl(f, "txt_SlotIn").Text = "-1"
             Ctl(f, "chk_Follow").Checked = False
             Ctl(f, "chk_Change").Checked = True
