@@ -154,12 +154,12 @@ using System.Windows.Forms;
 
 			bool bHasConditionals = (HasConditionalCompilationSymbols(sCode, "#Const"));
 
-			FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Types, bHasConditionals);
+			Members.AcquireMemberNameStatusAndQualifyMemberReferencesPass1(lArrayData, false, Members.AcquireMembersType.Types, bHasConditionals);
 			// A fresh list is built, so the Members pass starts from the same items as the Types
 			// pass rather than from whatever the first pass left behind.
 			lArrayData = new List<string>();
 			lArrayData.AddRange(strings_CS.Split(sCode));
-			FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Members, bHasConditionals);
+			Members.AcquireMemberNameStatusAndQualifyMemberReferencesPass1(lArrayData, false, Members.AcquireMembersType.Members, bHasConditionals);
 
 			sCode = StylizeCode.BeautifyAndStylizeSourceCode(sCode, true, false, bHasConditionals, false);
 			int l_l;
@@ -309,10 +309,10 @@ using System.Windows.Forms;
 					lArrayData.AddRange(strings_CS.Split(sVBCode));
 
 					bool bHasConditionals = (HasConditionalCompilationSymbols(sVBCode, "#Const"));
-					FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Types, bHasConditionals);
+					Members.AcquireMemberNameStatusAndQualifyMemberReferencesPass1(lArrayData, false, Members.AcquireMembersType.Types, bHasConditionals);
 					lArrayData = new List<string>();
 					lArrayData.AddRange(strings_CS.Split(sVBCode));
-					FindCommonKeywords.AddFCKeywords(lArrayData, false, FindCommonKeywords.FCKeywords.Members, bHasConditionals);
+					Members.AcquireMemberNameStatusAndQualifyMemberReferencesPass1(lArrayData, false, Members.AcquireMembersType.Members, bHasConditionals);
 
 					sVBCode = StylizeCode.BeautifyAndStylizeSourceCode(sVBCode, true, false, bHasConditionals, false);
 					int l_l2;
