@@ -45,7 +45,7 @@ internal static class CastConversionFunctions
 				if (intEndingTemplateBracketIdx > - 1 && (_g1152._g1235(line, intEndingTemplateBracketIdx + 1) == '('))
 				{ //find the end of the parentheses
 					int intStartingBracketIdx = line.IndexOf('(', intEndingTemplateBracketIdx + 1);
-					int intEndingBracketIdx = _g1152._g1216(line, intStartingBracketIdx, _g1151.Round);
+					int intEndingBracketIdx = _g1152._g1216(line, intStartingBracketIdx, ArgumentGrouping.Round);
 					if (intEndingBracketIdx > - 1)
 					{
 						int intCurrPos = intEndingBracketIdx + 1;
@@ -81,7 +81,7 @@ internal static class CastConversionFunctions
 			{
 				break;
 			} //end if
-			int intEndingExpressionCastingBracketIdx = _g1152._g1216(line, intSearchStartingIdx, _g1151.Round);
+			int intEndingExpressionCastingBracketIdx = _g1152._g1216(line, intSearchStartingIdx, ArgumentGrouping.Round);
 			if (intEndingExpressionCastingBracketIdx == - 1)
 			{
 				return;
@@ -95,7 +95,7 @@ internal static class CastConversionFunctions
 			} //end if
 			
 			int intStartingTemplateBracketIdx = line.IndexOf('<', intSearchStartingIdx);
-			string strInBetweenText = _g1152._g1248(line, intStartingTemplateBracketIdx, _g1151.Angle).Trim();
+			string strInBetweenText = _g1152._g1248(line, intStartingTemplateBracketIdx, ArgumentGrouping.Angle).Trim();
 			bool blnIsPointer = strInBetweenText.EndsWith("*");
 			bool blnIsZCHandle = strInBetweenText.EndsWith("^");
 			
@@ -106,7 +106,7 @@ internal static class CastConversionFunctions
 			} //end if
 			string strPointedType, strPointedNamespace, strPointedVariable;
 			_g1407._g1469(strInBetweenText, out strPointedType, out strPointedNamespace, out strPointedVariable);
-			_g1639 objInfo = new _g1639(strPointedType, false, blnIsPointer, blnIsZCHandle, _g174.ClassicType, false, strPointedNamespace, strPointedVariable, false, 0, - 1, false);
+			_g1639 objInfo = new _g1639(strPointedType, false, blnIsPointer, blnIsZCHandle, ParameterType.ClassicType, false, strPointedNamespace, strPointedVariable, false, 0, - 1, false);
 			if (objInfo._g327 || objInfo._g328)
 			{
 				objInfo._g1694(ref line, "", ref intSearchStartingIdx, ref intEndingExpressionBracketIdx, ref changed, false, true);

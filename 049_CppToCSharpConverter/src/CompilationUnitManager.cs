@@ -22,7 +22,7 @@ internal static class CompilationUnitManager
 	
 	private static Dictionary<string, bool> _dctPureInterfaceCache = new Dictionary<string, bool>();
 	private static Dictionary<string, int> _dctAttributeCountCache = new Dictionary<string, int>();
-	private static Dictionary<string, _g174> _dctTypeKindCache = new Dictionary<string, _g174>();
+	private static Dictionary<string, ParameterType> _dctTypeKindCache = new Dictionary<string, ParameterType>();
 	internal static void Reset()
 	{
 		//most things are kept
@@ -61,7 +61,7 @@ internal static class CompilationUnitManager
 			string strFunctionName = _g176._g237(line);
 			if (strFunctionName.Length > 0)
 			{
-				int intStartingSquaredBracketIdx = _g1152._g1217(line, intEndingSquaredBracketIdx, _g1151.Square);
+				int intStartingSquaredBracketIdx = _g1152._g1217(line, intEndingSquaredBracketIdx, ArgumentGrouping.Square);
 				if (intStartingSquaredBracketIdx > -1)
 				{
 					string strParameters = _g1152._g1248(line, intStartingSquaredBracketIdx, intEndingSquaredBracketIdx).Trim();
@@ -97,7 +97,7 @@ internal static class CompilationUnitManager
 		if (intEndingSquaredBracketIdx + 1 < line.Length && _g1152._g1235(line, intEndingSquaredBracketIdx + 1) == '(')
 		{
 			int intStartingBracketIdx = line.IndexOf('(', intEndingSquaredBracketIdx + 1);
-			int intEndingBracketIdx = _g1152._g1216(line, intStartingBracketIdx, _g1151.Round);
+			int intEndingBracketIdx = _g1152._g1216(line, intStartingBracketIdx, ArgumentGrouping.Round);
 			if (intEndingBracketIdx > -1)
 			{
 				string strParameters = _g1152._g1248(line, intStartingBracketIdx, intEndingBracketIdx).Trim();
@@ -194,7 +194,7 @@ internal static class CompilationUnitManager
 			return _lstValueStructNames;
 		}
 	}
-	internal static void AddStructure(string name, string fullName, string aliasDefinition, _g174 kind, List<string> baseTypes, string context)
+	internal static void AddStructure(string name, string fullName, string aliasDefinition, ParameterType kind, List<string> baseTypes, string context)
 	{
 		//If the type already exists, then only update the underlying type
 		if (_dctStructures.ContainsKey(fullName))
@@ -244,7 +244,7 @@ internal static class CompilationUnitManager
 	internal static bool IsFunctionPointerType(string typeName)
 	{
 		_g313 objInfo = _g1271._g1283(typeName, _dctStructures, _dctStructureNames);
-		return objInfo != null && objInfo._g316 == _g174.FunctionPointerType;
+		return objInfo != null && objInfo._g316 == ParameterType.FunctionPointerType;
 	}
 	
 	private static _g313 GetStructureInfo(string typeName)
@@ -463,7 +463,7 @@ internal static class CompilationUnitManager
 		_g313 objInfo = GetStructureInfo(typeName);
 		if (objInfo != null)
 		{
-			bool blnIsIt = (objInfo._g316 == _g174.Value2003Type || objInfo._g316 == _g174.ValueCLIType);
+			bool blnIsIt = (objInfo._g316 == ParameterType.Value2003Type || objInfo._g316 == ParameterType.ValueCLIType);
 			_dctValueTypeCache.Add(typeName, blnIsIt);
 			return blnIsIt;
 		} //end if
@@ -626,7 +626,7 @@ internal static class CompilationUnitManager
 		string strName;
 		foreach (string key in _dctStructures.Keys)
 		{
-			if (_dctStructures[key]._g316 == _g174.ClassicType || _dctStructures[key]._g316 == _g174.Ref2003Type || _dctStructures[key]._g316 == _g174.RefCLIType)
+			if (_dctStructures[key]._g316 == ParameterType.ClassicType || _dctStructures[key]._g316 == ParameterType.Ref2003Type || _dctStructures[key]._g316 == ParameterType.RefCLIType)
 			{
 				strName = _g1152._g1244(key);
 				intStartingBracketIdx = - 1;
@@ -712,7 +712,7 @@ internal static class CompilationUnitManager
 		_dctAttributeCountCache.Add(typeName, 0);
 		return 0;
 	}
-	internal static _g174 GetTypeKind(string typeName)
+	internal static ParameterType GetTypeKind(string typeName)
 	{
 		if (_dctTypeKindCache.ContainsKey(typeName))
 		{
@@ -720,8 +720,8 @@ internal static class CompilationUnitManager
 		} 
 		if (_g1350._g1380(typeName) != _g904._g1375)
 		{
-			_dctTypeKindCache.Add(typeName, _g174.None);
-			return _g174.None;
+			_dctTypeKindCache.Add(typeName, ParameterType.None);
+			return ParameterType.None;
 		} //end if
 		
 		switch (typeName)
@@ -738,20 +738,20 @@ internal static class CompilationUnitManager
 			case "ClassicQueueIterator" :
 			case "ClassicLinkedListIterator" :
 			case "ClassicSetIterator" : 
-				return _g174.ClassicType;
+				return ParameterType.ClassicType;
 			default: 
 				_g313 objInfo = GetStructureInfo(typeName);
 				if (objInfo != null)
 				{
-					_g174 typ = objInfo._g316;
+					ParameterType typ = objInfo._g316;
 					_dctTypeKindCache.Add(typeName, typ);
 					return typ;
 				} break;
 		}
-		_dctTypeKindCache.Add(typeName, _g174.None);
-		return _g174.None;
+		_dctTypeKindCache.Add(typeName, ParameterType.None);
+		return ParameterType.None;
 	}
-	internal static bool HasSingleParameterDefinition(string name, Dictionary<string, List<_g1717>> currentDefinitions, _g1259<_g1717> otherDefinitions)
+	internal static bool HasSingleParameterDefinition(string name, Dictionary<string, List<MethodDetail>> currentDefinitions, KeyedLists<MethodDetail> otherDefinitions)
 	{
 		if (_g1407._g1446(name))
 		{ //currently maintained entries
@@ -762,22 +762,22 @@ internal static class CompilationUnitManager
 			}
 			if (currentDefinitions.ContainsKey(currStructure))
 			{
-				List<_g1717> defsAll = currentDefinitions[currStructure];
+				List<MethodDetail> defsAll = currentDefinitions[currStructure];
 				for (int i = 0; i < defsAll.Count; i++)
 				{
-					if (defsAll[i]._g1734 != null && defsAll[i]._g1734.Length == 1 && defsAll[i]._g1734[0]._g1715 && defsAll[i]._g82 == name)
+					if (defsAll[i].Parameters != null && defsAll[i].Parameters.Length == 1 && defsAll[i].Parameters[0]._g1715 && defsAll[i]._g82 == name)
 					{
 						return true;
 					} //end if
 				}
 			} //end if
 			//other files maintained entries
-			List<_g1717> defsList = otherDefinitions._g1265(name);
+			List<MethodDetail> defsList = otherDefinitions.Get(name);
 			if (defsList != null)
 			{
-				foreach (_g1717 objInfo in defsList)
+				foreach (MethodDetail objInfo in defsList)
 				{
-					if (objInfo._g1734 != null && objInfo._g1734.Length == 1 && objInfo._g1734[0]._g1715)
+					if (objInfo.Parameters != null && objInfo.Parameters.Length == 1 && objInfo.Parameters[0]._g1715)
 					{
 						return true;
 					} //end if
@@ -829,7 +829,7 @@ internal static class CompilationUnitManager
 					int intStartingBracketIdx = line.IndexOf('(', intIdxOfOperator);
 					if (intStartingBracketIdx > - 1)
 					{
-						string strParams = _g1152._g1248(line, intStartingBracketIdx, _g1151.Round).Trim();
+						string strParams = _g1152._g1248(line, intStartingBracketIdx, ArgumentGrouping.Round).Trim();
 						if (strParams.Length == 0)
 						{
 							_dctStructures[strCurrStructure]._g327 = true;

@@ -10,7 +10,7 @@ internal class ConversionJob {
 	internal _g1639 settings;
 	private ConversionJob() {
 	}
-	internal ConversionJob(string source, string target, string extra, bool first, bool second, bool third, bool fourth, bool unusedFlagA, bool unusedFlagB, string unusedText, int limitValue, int secondLimitValue, _g1712[] itemList, bool settingsFlag, bool primary, bool secondary, string settingsText, string settingsSecondText, string settingsThirdText, _g174 settingsKind, bool settingsFirstFlag, bool settingsSecondFlag, bool skipThirdText, int settingsNumber, bool last, int settingsSecondNumber, bool settingsLastFlag) {
+	internal ConversionJob(string source, string target, string extra, bool first, bool second, bool third, bool fourth, bool unusedFlagA, bool unusedFlagB, string unusedText, int limitValue, int secondLimitValue, _g1712[] itemList, bool settingsFlag, bool primary, bool secondary, string settingsText, string settingsSecondText, string settingsThirdText, ParameterType settingsKind, bool settingsFirstFlag, bool settingsSecondFlag, bool skipThirdText, int settingsNumber, bool last, int settingsSecondNumber, bool settingsLastFlag) {
 		sourcePath = source;
 		targetPath = target;
 		extraPath = extra;

@@ -36,8 +36,8 @@ internal static class CPPdefs
 
 	internal static IsExtensionAttribute GetExtensionAttribute => (p) => AttributeHelper.IsExtensionAttribute(p);
 
-	internal static Language TargetLanguage => Language.CSharpCode;
-	internal static Language SourceLanguage => Language.CPlusCode;
+	internal static CodeType TargetLanguage => CodeType.CSharpCode;
+	internal static CodeType SourceLanguage => CodeType.CPlusCode;
 
 	internal static IsLanguageKeywordFunction GetIsLanguageKeyword => (p) => Keyword.IsLanguageKeyword(p);
 

@@ -68,7 +68,12 @@ internal enum LineCodeType
 	AccessRedeclaration,
 	UnionHeader,
 	ExternHeader,
-	FracturedBraceInitializer
+	FracturedBraceInitializer,
+	OperatorHeader,
+	Constructor,
+	NotApplicable,
+	// Named only by number where _g1497 reads it.
+	_g192
 }
 
 /// <summary>
@@ -121,7 +126,8 @@ internal enum TypeNameClassMemberLevel
 {
 	Types,
 	Members,
-	BaseClassMembers
+	BaseClassMembers,
+	PointerTypeIdentification
 }
 
 internal enum BaseClassAccessSpecifier
@@ -171,5 +177,6 @@ internal enum equivalenttype
 	UnsignedLong,
 	UnsignedShort,
 	IntPtr,
-	UIntPtr
+	UIntPtr,
+	Unknown
 }

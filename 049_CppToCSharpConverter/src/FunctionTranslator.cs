@@ -13,7 +13,7 @@ internal static class FunctionTranslator
 	// Translates sprintf and wsprintf calls to String.Format.
 	private static void TranslateSprintf(ref string line, string functionName, List<string> lines, ref int outputLineIndex, ref bool convertedSomething, StringBuilder output, ref bool needsBraces, bool allowAnyTarget) {
 		// Java is skipped here. Its sprintf is renamed to String.format with the specifiers kept.
-		if (LanguageDifferences.Language == Language.JavaCode) return;
+		if (LanguageDifferences.Language == CodeType.JavaCode) return;
 		int index = ConverterUtility.IndexOfOutsideStrings(line, functionName, 0, false, true);
 		if (index > - 1) {
 			bool firstIsFunc = ConverterUtility.MainStatementIsFunctionCall(line.TrimStart(null), functionName, false, true);
@@ -57,14 +57,14 @@ internal static class FunctionTranslator
 					// If they include '%%', convert each '%%' to a '%'.
 					// If they include '%c' or '%s' style usage, convert to '{0}', '{1}', etc.
 					int index2 = line.IndexOf('(', index);
-					string s3 = ConverterUtility.ContentInsideBrackets(line, index2, BracketType.Round).Trim();
+					string s3 = ConverterUtility.ContentInsideBrackets(line, index2, ArgumentGrouping.Round).Trim();
 					if (s3.Length == 0) return;
 					string[] args = ConverterUtility.SplitCommaDelimited(s3, ',');
 					// With only a buffer and a literal, a plain call becomes an assignment:
 					// 'sprintf(buf, "hi");' gives 'buf = "hi";'.
 					if (args.Length == 2) {
 						if (firstIsFunc) {
-							if (LanguageDifferences.Language == Language.VBCode) {
+							if (LanguageDifferences.Language == CodeType.VBCode) {
 								line = ConverterUtility.GetLeadingWhitespace(line) + args[0].Trim() + " = " + args[1].Trim();
 								return;
 							}
@@ -74,7 +74,7 @@ internal static class FunctionTranslator
 							}
 						}
 					}
-					int closingBracket3 = ConverterUtility.IndexOfClosingBracket(line, index2, BracketType.Round);
+					int closingBracket3 = ConverterUtility.IndexOfClosingBracket(line, index2, ArgumentGrouping.Round);
 					if (closingBracket3 == - 1) return;
 					bool isPrintf;
 					// With fewer than three arguments and no '%%' in the first, the arguments
@@ -93,7 +93,7 @@ internal static class FunctionTranslator
 						if (!arg1.StartsWith("\"", StringComparison.Ordinal)) {
 							// In VB a leading vbLf is accepted as a literal, since endl is written
 							// as vbLf.
-							if (LanguageDifferences.Language == Language.VBCode && arg1.StartsWith("vbLf", StringComparison.Ordinal)) {}
+							if (LanguageDifferences.Language == CodeType.VBCode && arg1.StartsWith("vbLf", StringComparison.Ordinal)) {}
 							else {
 								// Can't convert because we don't know at this point
 								// what kind of variable it is.
@@ -167,7 +167,7 @@ internal static class FunctionTranslator
 						string firstWord = var2.Substring(0, idx).Trim();
 						if (UtilityClass.IsIdentifier(firstWord)) {
 							string opertand2 = var2.Substring(idx + 1).Trim();
-							if (LanguageDifferences.Language == Language.VBCode) {
+							if (LanguageDifferences.Language == CodeType.VBCode) {
 								addToStart = firstWord + " = " + firstWord +  ".Substring(0, " + opertand2 +  ") + String.Format";
 							}
 							else {
@@ -179,7 +179,7 @@ internal static class FunctionTranslator
 					// Worked example: 'sprintf(buf, "%d items", n);' ends up as 'buf =
 					// string.Format("{0:D} items", n);'.
 					if (addToStart.Length == 0) {
-						if (LanguageDifferences.Language == Language.VBCode) {
+						if (LanguageDifferences.Language == CodeType.VBCode) {
 							addToStart = var2 + " = String.Format";
 						}
 						else {
@@ -198,7 +198,7 @@ internal static class FunctionTranslator
 						// statements stay in the body: the opening brace goes straight to output,
 						// the closing one into lines after the new statement.
 						if (StatementBlocks.IsSingleStatementBody(lines, outputLineIndex, out bracketLaterStr)) needsBraces = true;
-						if (needsBraces && LanguageDifferences.Language != Language.VBCode) output.Append(ConverterUtility.CurrentIndent + bracketLaterStr + "{");
+						if (needsBraces && LanguageDifferences.Language != CodeType.VBCode) output.Append(ConverterUtility.CurrentIndent + bracketLaterStr + "{");
 						outputLineIndex++;
 						// For 'len = sprintf(buf, ...)' this adds 'len = buf.Length;' on the next
 						// line, in place of sprintf's count of characters written.
@@ -217,15 +217,15 @@ internal static class FunctionTranslator
 	private static bool TranslatePrintf(ref string line, string functionName, bool allowAnyTarget) {
 		// A line already turned into System.out.printf is left alone, so it is not translated a
 		// second time.
-		if (LanguageDifferences.Language == Language.JavaCode && line.TrimStart(null).StartsWith("System.out.printf", StringComparison.Ordinal)) return false;
+		if (LanguageDifferences.Language == CodeType.JavaCode && line.TrimStart(null).StartsWith("System.out.printf", StringComparison.Ordinal)) return false;
 		int index = ConverterUtility.IndexOfOutsideStrings(line, functionName, 0, false, true);
 		if (index > - 1) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				// Java only needs the function name changed; the format
 				// specifiers are the same.
 				if (ConverterUtility.NextCharInLine(line, index + functionName.Length) == '(') {
 					int index2 = line.IndexOf('(', index);
-					string s3 = ConverterUtility.ContentInsideBrackets(line, index2, BracketType.Round).Trim();
+					string s3 = ConverterUtility.ContentInsideBrackets(line, index2, ArgumentGrouping.Round).Trim();
 					if (s3.Length == 0) return false;
 					string[] args = ConverterUtility.SplitCommaDelimited(s3, ',');
 					// A call with only a format literal has no items to fill in, so print is used
@@ -243,7 +243,7 @@ internal static class FunctionTranslator
 					if (!arg1.StartsWith("\"", StringComparison.Ordinal)) {
 						return false;
 					}
-					int closingBracket3 = ConverterUtility.IndexOfClosingBracket(line, index2, BracketType.Round);
+					int closingBracket3 = ConverterUtility.IndexOfClosingBracket(line, index2, ArgumentGrouping.Round);
 					if (closingBracket3 == - 1) return false;
 					ConverterUtility.ReplaceAt(ref line, index, functionName.Length, "System.out.printf");
 					return true;
@@ -269,7 +269,7 @@ internal static class FunctionTranslator
 					// If they include '%%', convert each '%%' to a '%'.
 					// If they include '%c' or '%s' style usage, convert to '{0}', '{1}', etc.
 					int index2 = line.IndexOf('(', index);
-					string s3 = ConverterUtility.ContentInsideBrackets(line, index2, BracketType.Round).Trim();
+					string s3 = ConverterUtility.ContentInsideBrackets(line, index2, ArgumentGrouping.Round).Trim();
 					if (s3.Length == 0) return false;
 					string[] args = ConverterUtility.SplitCommaDelimited(s3, ',');
 					// A single argument needs no format items, so only the name changes:
@@ -286,7 +286,7 @@ internal static class FunctionTranslator
 					}
 					string arg1 = args[0].Trim();
 					if (!arg1.StartsWith("\"", StringComparison.Ordinal)) {
-						if (LanguageDifferences.Language == Language.VBCode) {
+						if (LanguageDifferences.Language == CodeType.VBCode) {
 							// Might be the VB newline constant used for translating endl.
 							if (!arg1.StartsWith("vbLf", StringComparison.Ordinal)) return false;
 						}
@@ -311,7 +311,7 @@ internal static class FunctionTranslator
 							currFormatSpecNum2++;
 						}
 					}
-					int closingBracket3 = ConverterUtility.IndexOfClosingBracket(line, index2, BracketType.Round);
+					int closingBracket3 = ConverterUtility.IndexOfClosingBracket(line, index2, ArgumentGrouping.Round);
 					if (closingBracket3 == - 1) return false;
 					// The literal is swapped by its text and the name by its position. The literal
 					// lies after index, so index stays valid for the rename.
@@ -331,7 +331,7 @@ internal static class FunctionTranslator
 	// Replaces the C format specifier starting at the given position with a .NET format item.
 	private static void TranslateFormatSpecifier(ref string text, int position, int argumentIndex) {
 		// Java keeps the C specifiers, so nothing is rewritten for it.
-		if (LanguageDifferences.Language == Language.JavaCode) return;
+		if (LanguageDifferences.Language == CodeType.JavaCode) return;
 		// Parses '%[-][0][width][.precision][l|L|h]type'. For example, '%-8.2f' gives leftAlign,
 		// width "8", precision "2" and type 'f', and for argument 0 becomes '{0,-8:f2}'.
 		bool readingFlags = true;
@@ -426,7 +426,7 @@ internal static class FunctionTranslator
 					// Other types, such as 'o', are logged and the specifier stays in the text
 					// unchanged.
 					default:
-						ErrorLog.Add(ErrorKind.ToDo, "The following line has a C format specifier which cannot be directly translated to " + LanguageDifferences.OutputLanguageName + ":");
+						ErrorLog.Add(MessageTypes.ToDo, "The following line has a C format specifier which cannot be directly translated to " + LanguageDifferences.OutputLanguageName + ":");
 						ErrorLog.PrintLine();
 						return;
 				}
@@ -462,7 +462,7 @@ internal static class FunctionTranslator
 		// maximum length in C, which a .NET format item cannot express, so it is only logged.
 		if (precision.Length > 0) {
 			if (isString) {
-				ErrorLog.Add(ErrorKind.ToDo, LanguageDifferences.OutputLanguageName + " does not allow setting maximum string width in format specifiers:");
+				ErrorLog.Add(MessageTypes.ToDo, LanguageDifferences.OutputLanguageName + " does not allow setting maximum string width in format specifiers:");
 				ErrorLog.PrintLine();
 			}
 			else {
@@ -495,7 +495,7 @@ internal static class FunctionTranslator
 		}
 		if (precision.Length > 0) {
 			if (isString) {
-				ErrorLog.Add(ErrorKind.ToDo, "Java does not allow setting maximum string width in format specifiers:");
+				ErrorLog.Add(MessageTypes.ToDo, "Java does not allow setting maximum string width in format specifiers:");
 				ErrorLog.PrintLine();
 			}
 			else {
@@ -517,14 +517,14 @@ internal static class FunctionTranslator
 		while ((transPos = ConverterUtility.IndexOfTextOutsideStrings(line, "cin.getline", transPos + 1, false, true)) > - 1) {
 			if (ConverterUtility.NextCharInLine(line, transPos + "cin.getline".Length) == '(') {
 				int transPos2 = line.IndexOf('(', transPos);
-				string s3 = ConverterUtility.ContentInsideBrackets(line, transPos2, BracketType.Round).Trim();
+				string s3 = ConverterUtility.ContentInsideBrackets(line, transPos2, ArgumentGrouping.Round).Trim();
 				if (s3.Length == 0) continue;
 				string[] args = ConverterUtility.SplitCommaDelimited(s3, ',');
 				// Only 'cin.getline(buf, n)', or the same with an explicit '\n' delimiter, is
 				// converted. 'cin.getline(buf, 80)' becomes 'buf = in.readLine()', and the size
 				// limit is dropped.
 				if (args.Length == 2 || (args.Length == 3 && args[2].Trim() == "'\\n'")) {
-					int transPos3 = ConverterUtility.IndexOfClosingBracket(line, transPos2, BracketType.Round);
+					int transPos3 = ConverterUtility.IndexOfClosingBracket(line, transPos2, ArgumentGrouping.Round);
 					if (transPos3 > - 1) {
 						ConverterUtility.ReplaceAt(ref line, transPos, 1 + transPos3 - transPos, args[0].Trim() + " = in.readLine()");
 						needsInputReader = true;
@@ -539,7 +539,7 @@ internal static class FunctionTranslator
 
 	// Translates calls to console input and output functions, math and string
 	// functions to Java.
-	internal static void TranslateJavaIO(ref string line, StringBuilder output, List<string> lines, int lineIndex, Stack<Statement> statements, bool isSingleLineBody, bool allowAnyTarget, ref int outputLineIndex, ref bool needsInputReader, ref bool usesStringHelpers, ref bool usesRandomHelper, out bool handled) {
+	internal static void TranslateJavaIO(ref string line, StringBuilder output, List<string> lines, int lineIndex, Stack<Block> statements, bool isSingleLineBody, bool allowAnyTarget, ref int outputLineIndex, ref bool needsInputReader, ref bool usesStringHelpers, ref bool usesRandomHelper, out bool handled) {
 		handled = false;
 		// Wide streams are folded into the narrow names, so the cout and cin handling below covers
 		// both.
@@ -568,9 +568,9 @@ internal static class FunctionTranslator
 			if (isSingleLineBody && statements.Count > 0) {
 				// This must be added in case the call is inside a single-line "if"
 				// statement or similar.
-				Statement lastSta = statements.Peek();
-				if (lastSta.headerState == HeaderState.WaitingForStatement) {
-					lastSta.headerState = HeaderState.HeaderState;
+				Block lastSta = statements.Peek();
+				if (lastSta.State == StabilizeState.WaitingForStatement) {
+					lastSta.State = StabilizeState.HeaderState;
 				}
 			}
 			handled = true;
@@ -584,7 +584,7 @@ internal static class FunctionTranslator
 
 	// Translates calls to console input and output functions, math and string
 	// functions to .NET.
-	internal static void TranslateDotNetIO(ref string line, StringBuilder output, List<string> lines, int lineIndex, Stack<Statement> statements, bool allowAnyTarget, ref bool convertedSomething, ref bool isSingleLineBody, ref int outputLineIndex, ref bool usesStringHelpers, ref bool usesRandomHelper, out bool handled) {
+	internal static void TranslateDotNetIO(ref string line, StringBuilder output, List<string> lines, int lineIndex, Stack<Block> statements, bool allowAnyTarget, ref bool convertedSomething, ref bool isSingleLineBody, ref int outputLineIndex, ref bool usesStringHelpers, ref bool usesRandomHelper, out bool handled) {
 		handled = false;
 		ConverterUtility.ReplaceIdentifier(ref line, "wcout", "cout", true, false, true);
 		ConverterUtility.ReplaceIdentifier(ref line, "std::wcout", "cout", true, false, true);
@@ -607,9 +607,9 @@ internal static class FunctionTranslator
 			if (isSingleLineBody && statements.Count > 0) {
 				// This must be added in case the call is inside a single-line "if"
 				// statement or similar.
-				Statement lastSta = statements.Peek();
-				if (lastSta.headerState == HeaderState.WaitingForStatement) {
-					lastSta.headerState = HeaderState.HeaderState;
+				Block lastSta = statements.Peek();
+				if (lastSta.State == StabilizeState.WaitingForStatement) {
+					lastSta.State = StabilizeState.HeaderState;
 				}
 			}
 			convertedSomething = true;
@@ -623,7 +623,7 @@ internal static class FunctionTranslator
 		// Braces were written around that body, so the enclosing statement now waits for a closing
 		// brace and the line no longer counts as a single-line body.
 		if (needsBraces && statements.Count > 0) {
-			statements.Peek().headerState = HeaderState.WaitingForClosingBrace;
+			statements.Peek().State = StabilizeState.WaitingForClosingBrace;
 			isSingleLineBody = false;
 		}
 		TranslateStringFunctions(ref line, ref usesStringHelpers);
@@ -644,7 +644,7 @@ internal static class FunctionTranslator
 		while ((transPos = ConverterUtility.IndexOfTextOutsideStrings(line, "cin.getline", transPos + 1, false, true)) > - 1) {
 			if (ConverterUtility.NextCharInLine(line, transPos + "cin.getline".Length) == '(') {
 				int transPos2 = line.IndexOf('(', transPos);
-				string s3 = ConverterUtility.ContentInsideBrackets(line, transPos2, BracketType.Round).Trim();
+				string s3 = ConverterUtility.ContentInsideBrackets(line, transPos2, ArgumentGrouping.Round).Trim();
 				// An empty call is skipped, and the loop continues from transPos + 1.
 				if (s3.Length == 0) continue;
 				string[] args = ConverterUtility.SplitCommaDelimited(s3, ',');
@@ -654,7 +654,7 @@ internal static class FunctionTranslator
 				}
 				else if (args.Length == 3) {
 					// The third argument must be the newline delimiter.
-					if (LanguageDifferences.Language == Language.VBCode) {
+					if (LanguageDifferences.Language == CodeType.VBCode) {
 						// In VB output the newline delimiter is expected as ControlChars.Lf.
 						if (args[2].Trim() == "ControlChars.Lf") {
 							canConvert = true;
@@ -665,7 +665,7 @@ internal static class FunctionTranslator
 					}
 				}
 				if (canConvert) {
-					int transPos3 = ConverterUtility.IndexOfClosingBracket(line, transPos2, BracketType.Round);
+					int transPos3 = ConverterUtility.IndexOfClosingBracket(line, transPos2, ArgumentGrouping.Round);
 					if (transPos3 > - 1) {
 						// 'cin.getline(name, 50)' becomes 'name = Console.ReadLine()'. The length
 						// limit has no counterpart and is dropped.
@@ -696,11 +696,11 @@ internal static class FunctionTranslator
 		string funcName = ConverterUtility.GetFirstWord(line.Substring(pos + "cout.".Length));
 		int bStart = ConverterUtility.IndexOfOutsideStrings(line, '(', pos, false);
 		if (bStart == -1) return false;
-		string s5 = ConverterUtility.ContentInsideBrackets(line, bStart, BracketType.Round).Trim();
+		string s5 = ConverterUtility.ContentInsideBrackets(line, bStart, ArgumentGrouping.Round).Trim();
 		string[] args = ConverterUtility.SplitCommaDelimited(s5, ',');
 		// The two-argument setf(flags, mask) is logged and not handled.
 		if (args.Length == 2 && funcName == "setf") {
-			ErrorLog.Add(ErrorKind.ToDo, "Calls to 'setf' using two arguments are not converted by " + Application.ProductName);
+			ErrorLog.Add(MessageTypes.ToDo, "Calls to 'setf' using two arguments are not converted by " + Application.ProductName);
 			return false;
 		}
 		// Every member handled below takes exactly one argument.
@@ -742,7 +742,7 @@ internal static class FunctionTranslator
 				break;
 			// fill is logged but still reported as handled, so the call produces no output line.
 			case "fill":
-				ErrorLog.Add(ErrorKind.ToDo, "The 'cout.fill' function is not converted by " + Application.ProductName + ":");
+				ErrorLog.Add(MessageTypes.ToDo, "The 'cout.fill' function is not converted by " + Application.ProductName + ":");
 				ErrorLog.PrintLine();
 				break;
 			default:
@@ -779,11 +779,11 @@ internal static class FunctionTranslator
 					// Only turning a flag on clears the others. Turning one off, as unsetf and
 					// resetiosflags do, affects just that flag.
 					if (value) ClearBaseFlags();
-					if (LanguageDifferences.Language == Language.JavaCode) {
+					if (LanguageDifferences.Language == CodeType.JavaCode) {
 						format.BoolAlpha = value;
 					}
 					else {
-						ErrorLog.Add(ErrorKind.ToDo, "The cout 'boolalpha' manipulator is not converted by " + Application.ProductName + ":");
+						ErrorLog.Add(MessageTypes.ToDo, "The cout 'boolalpha' manipulator is not converted by " + Application.ProductName + ":");
 						ErrorLog.PrintLine();
 					}
 					break;
@@ -804,7 +804,7 @@ internal static class FunctionTranslator
 					break;
 				case "ios::internal":
 				case "std::ios::internal":
-					ErrorLog.Add(ErrorKind.ToDo, "The cout 'internal' manipulator is not converted by " + Application.ProductName + ":");
+					ErrorLog.Add(MessageTypes.ToDo, "The cout 'internal' manipulator is not converted by " + Application.ProductName + ":");
 					ErrorLog.PrintLine();
 					break;
 				case "ios::left":
@@ -814,11 +814,11 @@ internal static class FunctionTranslator
 				case "ios::oct":
 				case "std::ios::oct":
 					if (value) ClearBaseFlags();
-					if (LanguageDifferences.Language == Language.JavaCode) {
+					if (LanguageDifferences.Language == CodeType.JavaCode) {
 						format.Octal = value;
 					}
 					else {
-						ErrorLog.Add(ErrorKind.ToDo, "The cout 'oct' manipulator is not converted by " + Application.ProductName + ":");
+						ErrorLog.Add(MessageTypes.ToDo, "The cout 'oct' manipulator is not converted by " + Application.ProductName + ":");
 						ErrorLog.PrintLine();
 					}
 					break;
@@ -835,29 +835,29 @@ internal static class FunctionTranslator
 					break;
 				case "ios::showbase":
 				case "std::ios::showbase":
-					ErrorLog.Add(ErrorKind.ToDo, "The cout 'showbase' manipulator is not converted by " + Application.ProductName + ":");
+					ErrorLog.Add(MessageTypes.ToDo, "The cout 'showbase' manipulator is not converted by " + Application.ProductName + ":");
 					ErrorLog.PrintLine();
 					break;
 				case "ios::showpoint":
 				case "std::ios::showpoint":
-					ErrorLog.Add(ErrorKind.ToDo, "The cout 'showpoint' manipulator is not converted by " + Application.ProductName + ":");
+					ErrorLog.Add(MessageTypes.ToDo, "The cout 'showpoint' manipulator is not converted by " + Application.ProductName + ":");
 					ErrorLog.PrintLine();
 					break;
 				case "ios::showpos":
 				case "std::ios::showpos":
-					ErrorLog.Add(ErrorKind.ToDo, "The cout 'showpos' manipulator is not converted by " + Application.ProductName + ":");
+					ErrorLog.Add(MessageTypes.ToDo, "The cout 'showpos' manipulator is not converted by " + Application.ProductName + ":");
 					ErrorLog.PrintLine();
 					break;
 				case "ios::unitbuf":
 				case "std::ios::unitbuf":
-					ErrorLog.Add(ErrorKind.ToDo, "The cout 'unitbuf' manipulator is not converted by " + Application.ProductName + ":");
+					ErrorLog.Add(MessageTypes.ToDo, "The cout 'unitbuf' manipulator is not converted by " + Application.ProductName + ":");
 					ErrorLog.PrintLine();
 					break;
 				case "ios::uppercase":
 				case "std::ios::uppercase":
 					// uppercase is logged but still recorded, because it selects the upper-case
 					// type letter for hex output.
-					ErrorLog.Add(ErrorKind.ToDo, "The cout 'uppercase' manipulator is not converted by " + Application.ProductName + ":");
+					ErrorLog.Add(MessageTypes.ToDo, "The cout 'uppercase' manipulator is not converted by " + Application.ProductName + ":");
 					ErrorLog.PrintLine();
 					format.Uppercase = value;
 					break;
@@ -884,7 +884,7 @@ internal static class FunctionTranslator
 			// A single-statement body becomes several statements, so braces are inserted around
 			// them. In C# and Java the braces sit one indent to the left of the statements.
 			if (isSingleLineBody) {
-				if (LanguageDifferences.Language == Language.VBCode) {
+				if (LanguageDifferences.Language == CodeType.VBCode) {
 					lines.Insert(lineIndex + linesCounter, leadingWhitespace + "{");
 				}
 				else {
@@ -911,14 +911,14 @@ internal static class FunctionTranslator
 				}
 				// A '<<' inside parentheses, such as the shift in 'cout << (a << 2)', is part of
 				// an argument and not a separator.
-				if (! ConverterUtility.IsCharInsideBrackets(line, pos, BracketType.Round)) {
+				if (! ConverterUtility.IsCharInsideBrackets(line, pos, ArgumentGrouping.Round)) {
 					// << is not inside a function call.
 					int tmpPos = pos;
 					// Finds the next '<<' at the top level, which ends the current argument.
 					// Without one, the argument runs to the end of the line, minus the ';'.
 					do {
 						tmpPos = ConverterUtility.IndexOfOutsideStrings(line, "<<", tmpPos + 1, false, true);
-					} while (tmpPos > - 1 && ConverterUtility.IsCharInsideBrackets(line, tmpPos, BracketType.Round));
+					} while (tmpPos > - 1 && ConverterUtility.IsCharInsideBrackets(line, tmpPos, ArgumentGrouping.Round));
 					if (tmpPos > - 1) {
 						currArg = line.Substring(pos + 2, tmpPos - pos - 2).Trim();
 					} else {
@@ -933,7 +933,7 @@ internal static class FunctionTranslator
 						case "cout.endl":
 						case "std::cout.endl":
 						case "std::endl":
-							if (LanguageDifferences.Language != Language.VBCode) {
+							if (LanguageDifferences.Language != CodeType.VBCode) {
 								currArg = "\"\\n\"";
 							}
 							else {
@@ -945,7 +945,7 @@ internal static class FunctionTranslator
 						case "cout.ends":
 						case "std::cout.ends":
 						case "std::ends":
-							if (LanguageDifferences.Language != Language.VBCode) {
+							if (LanguageDifferences.Language != CodeType.VBCode) {
 								currArg = "\"\\0\"";
 							}
 							else {
@@ -958,12 +958,12 @@ internal static class FunctionTranslator
 						case "std::cout.boolalpha":
 						case "std::boolalpha":
 							ClearBaseFlags();
-							if (LanguageDifferences.Language == Language.JavaCode) {
+							if (LanguageDifferences.Language == CodeType.JavaCode) {
 								format.BoolAlpha = true;
 								format.IsSet = true;
 							}
 							else {
-								ErrorLog.Add(ErrorKind.ToDo, "The cout 'boolalpha' manipulator is not converted by " + Application.ProductName + ":");
+								ErrorLog.Add(MessageTypes.ToDo, "The cout 'boolalpha' manipulator is not converted by " + Application.ProductName + ":");
 								ErrorLog.PrintLine();
 							}
 							break;
@@ -971,12 +971,12 @@ internal static class FunctionTranslator
 						case "cout.noboolalpha":
 						case "std::cout.noboolalpha":
 						case "std::noboolalpha":
-							if (LanguageDifferences.Language == Language.JavaCode) {
+							if (LanguageDifferences.Language == CodeType.JavaCode) {
 								format.BoolAlpha = false;
 								format.IsSet = true;
 							}
 							else {
-								ErrorLog.Add(ErrorKind.ToDo, "The cout 'noboolalpha' manipulator is not converted by " + Application.ProductName + ":");
+								ErrorLog.Add(MessageTypes.ToDo, "The cout 'noboolalpha' manipulator is not converted by " + Application.ProductName + ":");
 								ErrorLog.PrintLine();
 							}
 							break;
@@ -1000,7 +1000,7 @@ internal static class FunctionTranslator
 						case "cout.flush":
 						case "std::cout.flush":
 						case "std::flush":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'flush' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'flush' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							break;
 						case "hex":
@@ -1015,7 +1015,7 @@ internal static class FunctionTranslator
 						case "cout.internal":
 						case "std::cout.internal":
 						case "std::internal":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'internal' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'internal' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							break;
 						case "left":
@@ -1029,35 +1029,35 @@ internal static class FunctionTranslator
 						case "cout.noshowbase":
 						case "std::cout.noshowbase":
 						case "std::noshowbase":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'noshowbase' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'noshowbase' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							break;
 						case "noshowpoint":
 						case "cout.noshowpoint":
 						case "std::cout.noshowpoint":
 						case "std::noshowpoint":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'noshowpoint' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'noshowpoint' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							break;
 						case "noshowpos":
 						case "cout.noshowpos":
 						case "std::cout.noshowpos":
 						case "std::noshowpos":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'noshowpos' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'noshowpos' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							break;
 						case "nounitbuf":
 						case "cout.nounitbuf":
 						case "std::cout.nounitbuf":
 						case "std::nounitbuf":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'nounitbuf' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'nounitbuf' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							break;
 						case "nouppercase":
 						case "cout.nouppercase":
 						case "std::cout.nouppercase":
 						case "std::nouppercase":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'nouppercase' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'nouppercase' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							format.Uppercase = false;
 							break;
@@ -1066,12 +1066,12 @@ internal static class FunctionTranslator
 						case "std::cout.oct":
 						case "std::oct":
 							ClearBaseFlags();
-							if (LanguageDifferences.Language == Language.JavaCode) {
+							if (LanguageDifferences.Language == CodeType.JavaCode) {
 								format.Octal = true;
 								format.IsSet = true;
 							}
 							else {
-								ErrorLog.Add(ErrorKind.ToDo, "The cout 'oct' manipulator is not converted by " + Application.ProductName + ":");
+								ErrorLog.Add(MessageTypes.ToDo, "The cout 'oct' manipulator is not converted by " + Application.ProductName + ":");
 								ErrorLog.PrintLine();
 							}
 							break;
@@ -1094,35 +1094,35 @@ internal static class FunctionTranslator
 						case "cout.showbase":
 						case "std::cout.showbase":
 						case "std::showbase":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'showbase' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'showbase' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							break;
 						case "showpoint":
 						case "cout.showpoint":
 						case "std::cout.showpoint":
 						case "std::showpoint":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'showpoint' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'showpoint' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							break;
 						case "showpos":
 						case "cout.showpos":
 						case "std::cout.showpos":
 						case "std::showpos":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'showpos' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'showpos' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							break;
 						case "unitbuf":
 						case "cout.unitbuf":
 						case "std::cout.unitbuf":
 						case "std::unitbuf":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'unitbuf' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'unitbuf' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							break;
 						case "uppercase":
 						case "cout.uppercase":
 						case "std::cout.uppercase":
 						case "std::uppercase":
-							ErrorLog.Add(ErrorKind.ToDo, "The cout 'uppercase' manipulator is not converted by " + Application.ProductName + ":");
+							ErrorLog.Add(MessageTypes.ToDo, "The cout 'uppercase' manipulator is not converted by " + Application.ProductName + ":");
 							ErrorLog.PrintLine();
 							format.Uppercase = true;
 							break;
@@ -1159,12 +1159,12 @@ internal static class FunctionTranslator
 							}
 							if (isSetBase)
 							{
-								ErrorLog.Add(ErrorKind.ToDo, "The cout 'setbase' manipulator is not converted by " + Application.ProductName + ":");
+								ErrorLog.Add(MessageTypes.ToDo, "The cout 'setbase' manipulator is not converted by " + Application.ProductName + ":");
 								ErrorLog.PrintLine();
 							}
 							else if (isSetFill)
 							{
-								ErrorLog.Add(ErrorKind.ToDo, "The cout 'setfill' manipulator is not converted by " + Application.ProductName + ":");
+								ErrorLog.Add(MessageTypes.ToDo, "The cout 'setfill' manipulator is not converted by " + Application.ProductName + ":");
 								ErrorLog.PrintLine();
 							}
 							else if (isKnownManipulator)
@@ -1173,7 +1173,7 @@ internal static class FunctionTranslator
 								string strVal = "";
 								int parenPos = ConverterUtility.IndexOfOutsideStrings(currArg, '(', 0, false);
 								if (parenPos > - 1) {
-									string args = ConverterUtility.ContentInsideBrackets(currArg, parenPos, BracketType.Round).Trim();
+									string args = ConverterUtility.ContentInsideBrackets(currArg, parenPos, ArgumentGrouping.Round).Trim();
 									string[] tempArgs = ConverterUtility.SplitCommaDelimited(args, ',');
 									// A call with other than one argument ends the switch with
 									// isManipulator still true, so nothing is written for it.
@@ -1215,7 +1215,7 @@ internal static class FunctionTranslator
 					}
 					// For Java the flags choose a printf conversion, checked in this order:
 					// decimal, fixed, hex, scientific, boolalpha, octal.
-					if (LanguageDifferences.Language == Language.JavaCode) {
+					if (LanguageDifferences.Language == CodeType.JavaCode) {
 						string tempStrVal = "";
 						if (format.IsSet) {
 							char type;
@@ -1278,7 +1278,7 @@ internal static class FunctionTranslator
 			// Closes the brace opened for a single-statement body, one indent to the left in C#
 			// and Java.
 			if (isSingleLineBody) {
-				if (LanguageDifferences.Language == Language.VBCode)
+				if (LanguageDifferences.Language == CodeType.VBCode)
 				{
 					lines.Insert(lineIndex + linesCounter, leadingWhitespace + "}");
 				}
@@ -1297,19 +1297,19 @@ internal static class FunctionTranslator
 
 	// Translates stricmp calls to a case-insensitive String.Compare.
 	private static void TranslateStricmp(ref string line) {
-		if (LanguageDifferences.Language == Language.JavaCode) return;
+		if (LanguageDifferences.Language == CodeType.JavaCode) return;
 		int j = - 1;
 		while ((j = ConverterUtility.IndexOfTextOutsideStrings(line, "stricmp", j + 1, false, true)) > - 1) {
 			if (ConverterUtility.NextCharInLine(line, j + "stricmp".Length) == '(') {
 				int k = line.IndexOf('(', j);
-				string funcCallArgs = ConverterUtility.ContentInsideBrackets(line, k, BracketType.Round).Trim();
+				string funcCallArgs = ConverterUtility.ContentInsideBrackets(line, k, ArgumentGrouping.Round).Trim();
 				if (funcCallArgs.Length == 0) continue;
 				string[] args = ConverterUtility.SplitCommaDelimited(funcCallArgs, ',');
 				// Only the two-argument form maps onto String.Compare(a, b, ignoreCase).
 				if (args.Length != 2) continue;
-				int m = ConverterUtility.IndexOfClosingBracket(line, k, BracketType.Round);
+				int m = ConverterUtility.IndexOfClosingBracket(line, k, ArgumentGrouping.Round);
 				if (m == - 1) continue;
-				if (LanguageDifferences.Language == Language.VBCode) {
+				if (LanguageDifferences.Language == CodeType.VBCode) {
 					// The flag is inserted at the closing parenthesis before the name is replaced;
 					// j lies before m, so it stays valid. 'stricmp(a, b)' becomes
 					// 'string.Compare(a, b, true)'.
@@ -1327,16 +1327,16 @@ internal static class FunctionTranslator
 
 	// Translates strncmp calls to String.Compare.
 	private static void TranslateStrncmp(ref string line) {
-		if (LanguageDifferences.Language == Language.JavaCode) return;
+		if (LanguageDifferences.Language == CodeType.JavaCode) return;
 		int i = - 1;
 		while ((i = ConverterUtility.IndexOfTextOutsideStrings(line, "strncmp", i + 1, false, true)) > - 1) {
 			if (ConverterUtility.NextCharInLine(line, i + "strncmp".Length) == '(') {
 				int j = line.IndexOf('(', i);
-				string funcCallArgs = ConverterUtility.ContentInsideBrackets(line, j, BracketType.Round).Trim();
+				string funcCallArgs = ConverterUtility.ContentInsideBrackets(line, j, ArgumentGrouping.Round).Trim();
 				if (funcCallArgs.Length == 0) continue;
 				string[] args = ConverterUtility.SplitCommaDelimited(funcCallArgs, ',');
 				if (args.Length != 3) continue;
-				int k = ConverterUtility.IndexOfClosingBracket(line, j, BracketType.Round);
+				int k = ConverterUtility.IndexOfClosingBracket(line, j, ArgumentGrouping.Round);
 				if (k == - 1) continue;
 				// The outer parentheses are removed so that '(a + 2)' can be split into a string
 				// and an offset.
@@ -1362,7 +1362,7 @@ internal static class FunctionTranslator
 				// 2, b, n)' becomes 'string.Compare(a, 2, b, 0, n)'; an argument without '+' gets
 				// index 0.
 				string trans = s1 + ", " + s2a + ", " + s3a + ", " + s4 + ", " + args[2].Trim();
-				if (LanguageDifferences.Language == Language.VBCode) {
+				if (LanguageDifferences.Language == CodeType.VBCode) {
 					ConverterUtility.ReplaceAt(ref line, i, 1 + k - i, "String.Compare(" + trans + ')');
 				}
 				else {
@@ -1375,10 +1375,10 @@ internal static class FunctionTranslator
 	// Replaces the method name at the given position and turns
 	// the first argument into a character array.
 	private static void TranslateCharArrayMethod(ref string line, int position, string oldName, string newName) {
-		if (LanguageDifferences.Language == Language.JavaCode) return;
+		if (LanguageDifferences.Language == CodeType.JavaCode) return;
 		if (ConverterUtility.NextCharInLine(line, position + oldName.Length) == '(') {
 			int i = line.IndexOf('(', position);
-			string s6 = ConverterUtility.ContentInsideBrackets(line, i, BracketType.Round).Trim();
+			string s6 = ConverterUtility.ContentInsideBrackets(line, i, ArgumentGrouping.Round).Trim();
 			if (s6.Length == 0) return;
 			string[] args = ConverterUtility.SplitCommaDelimited(s6, ',');
 			// Only up to three arguments are converted: the characters, then an optional start and
@@ -1405,7 +1405,7 @@ internal static class FunctionTranslator
 				}
 				// The arguments are replaced before the name, which lies to their left, so
 				// position stays valid.
-				int end = ConverterUtility.IndexOfClosingBracket(line, i, BracketType.Round);
+				int end = ConverterUtility.IndexOfClosingBracket(line, i, ArgumentGrouping.Round);
 				if (end > - 1) {
 					ConverterUtility.ReplaceAt(ref line, i + 1, end - i - 1, arg1);
 					// Get the new replacement for the function name.
@@ -1417,7 +1417,7 @@ internal static class FunctionTranslator
 
 	// Replaces a call such as getch() with a call to Console.ReadKey.
 	private static bool TranslateGetch(ref string line, string functionName) {
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			return false;
 		}
 		bool convertedSomething = false;
@@ -1425,10 +1425,10 @@ internal static class FunctionTranslator
 		while ((index = ConverterUtility.IndexOfTextOutsideStrings(line, functionName, index + 1, false, true)) > - 1) {
 			if (ConverterUtility.NextCharInLine(line, index + functionName.Length) == '(') {
 				int transPos = line.IndexOf('(', index);
-				string s3 = ConverterUtility.ContentInsideBrackets(line, transPos, BracketType.Round).Trim();
+				string s3 = ConverterUtility.ContentInsideBrackets(line, transPos, ArgumentGrouping.Round).Trim();
 				// Only calls with no arguments are converted.
 				if (s3.Length != 0) continue;
-				int end = ConverterUtility.IndexOfClosingBracket(line, transPos, BracketType.Round);
+				int end = ConverterUtility.IndexOfClosingBracket(line, transPos, ArgumentGrouping.Round);
 				if (end == -1) continue;
 				// The edits run right to left: '.KeyChar' goes after the closing parenthesis, then
 				// the argument goes inside, then the name is replaced, so each earlier position
@@ -1438,7 +1438,7 @@ internal static class FunctionTranslator
 				// screen; getche echoes and gets ReadKey(). 'getch()' becomes
 				// 'Console.ReadKey(true).KeyChar'.
 				if (functionName == "getch") {
-					if (LanguageDifferences.Language == Language.VBCode) {
+					if (LanguageDifferences.Language == CodeType.VBCode) {
 						line = line.Insert(transPos + 1, "True");
 					}
 					else {
@@ -1595,12 +1595,12 @@ internal static class FunctionTranslator
 		if (ConverterUtility.MainStatementIsFunctionCall(line.TrimStart(null), "gets", false, true)) {
 			int i = ConverterUtility.IndexOfTextOutsideStrings(line, "gets", 0, false, true);
 			int j = ConverterUtility.IndexOfOutsideStrings(line, '(', i, false);
-			string s6 = ConverterUtility.ContentInsideBrackets(line, j, BracketType.Round).Trim();
+			string s6 = ConverterUtility.ContentInsideBrackets(line, j, ArgumentGrouping.Round).Trim();
 			if (s6.Length > 0) {
 				string[] args = ConverterUtility.SplitCommaDelimited(s6, ',');
 				if (args.Length == 1) {
-					int k = ConverterUtility.IndexOfClosingBracket(line, j, BracketType.Round);
-					if (LanguageDifferences.Language == Language.JavaCode) {
+					int k = ConverterUtility.IndexOfClosingBracket(line, j, ArgumentGrouping.Round);
+					if (LanguageDifferences.Language == CodeType.JavaCode) {
 						ConverterUtility.ReplaceAt(ref line, i, 1 + k - i, args[0].Trim() + " = in.readLine()");
 					}
 					else {
@@ -1620,12 +1620,12 @@ internal static class FunctionTranslator
 		if (ConverterUtility.MainStatementIsFunctionCall(line.TrimStart(null), "cgets", false, true)) {
 			int i = ConverterUtility.IndexOfTextOutsideStrings(line, "cgets", 0, false, true);
 			int j = ConverterUtility.IndexOfOutsideStrings(line, '(', i, false);
-			string s6 = ConverterUtility.ContentInsideBrackets(line, j, BracketType.Round).Trim();
+			string s6 = ConverterUtility.ContentInsideBrackets(line, j, ArgumentGrouping.Round).Trim();
 			if (s6.Length > 0) {
 				string[] argsDiv = ConverterUtility.SplitCommaDelimited(s6, ',');
 				if (argsDiv.Length == 1) {
-					int k = ConverterUtility.IndexOfClosingBracket(line, j, BracketType.Round);
-					if (LanguageDifferences.Language == Language.JavaCode) {
+					int k = ConverterUtility.IndexOfClosingBracket(line, j, ArgumentGrouping.Round);
+					if (LanguageDifferences.Language == CodeType.JavaCode) {
 						ConverterUtility.ReplaceAt(ref line, i, 1 + k - i, argsDiv[0].Trim() + " = in.readLine()");
 					}
 					else {
@@ -1652,7 +1652,7 @@ internal static class FunctionTranslator
 			ConverterUtility.ReplaceIdentifier(ref line, "M_PI", "Math.PI", true, false, true);
 			convertedSomething = true;
 		}
-		if (LanguageDifferences.Language != Language.JavaCode
+		if (LanguageDifferences.Language != CodeType.JavaCode
 			&& ConverterUtility.IndexOfTextOutsideStrings(line, "DBL_MAX", 0, false, true) > - 1)
 		{
 			ConverterUtility.ReplaceIdentifier(ref line, "DBL_MAX", "double.MaxValue", true, false, true);
@@ -1662,7 +1662,7 @@ internal static class FunctionTranslator
 		// Each function is replaced only when the user defines none with that name and number of
 		// arguments. Java names are lower case, .NET names capitalized.
 		if (! UserFunctions.IsUserDefined("abs", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.abs";
 			}
 			else {
@@ -1673,7 +1673,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("acos", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.acos";
 			}
 			else {
@@ -1683,7 +1683,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("asin", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.asin";
 			}
 			else {
@@ -1693,7 +1693,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("atan", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.atan";
 			}
 			else {
@@ -1703,7 +1703,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("atan2", 2)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.atan2";
 			}
 			else {
@@ -1713,7 +1713,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("ceil", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.ceil";
 			}
 			else {
@@ -1723,7 +1723,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("cos", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.cos";
 			}
 			else {
@@ -1734,7 +1734,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("cosh", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.cosh";
 			}
 			else {
@@ -1745,7 +1745,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("exp", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.exp";
 			}
 			else {
@@ -1756,7 +1756,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("fabs", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.abs";
 			}
 			else {
@@ -1766,7 +1766,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("floor", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.floor";
 			}
 			else {
@@ -1776,7 +1776,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("fmod", 2)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.IEEEremainder";
 			}
 			else {
@@ -1786,7 +1786,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("labs", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.abs";
 			}
 			else {
@@ -1796,7 +1796,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("log", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.log";
 			}
 			else {
@@ -1807,7 +1807,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("log10", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.log10";
 			}
 			else {
@@ -1820,7 +1820,7 @@ internal static class FunctionTranslator
 		// __max and std::max share the user-function check on '__max'; __min and std::min likewise
 		// below.
 		if (! UserFunctions.IsUserDefined("__max", 2)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.max";
 			}
 			else {
@@ -1831,7 +1831,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("__min", 2)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.min";
 			}
 			else {
@@ -1842,7 +1842,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("pow", 2)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.pow";
 			}
 			else {
@@ -1853,7 +1853,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("sin", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.sin";
 			}
 			else {
@@ -1864,7 +1864,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("sinh", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.sinh";
 			}
 			else {
@@ -1875,7 +1875,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("sqrt", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.sqrt";
 			}
 			else {
@@ -1886,7 +1886,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("tan", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.tan";
 			}
 			else {
@@ -1897,7 +1897,7 @@ internal static class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("tanh", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				theirMath = "Math.tanh";
 			}
 			else {
@@ -1920,7 +1920,7 @@ internal static class FunctionTranslator
 			// output needs no C constants.
 			ConverterUtility.ReplaceIdentifier(ref line, "exit(EXIT_FAILURE", "exit(1", true, false, true);
 			ConverterUtility.ReplaceIdentifier(ref line, "exit(EXIT_SUCCESS", "exit(0", true, false, true);
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				FunctionReplacer.ReplaceFunctionCall(ref line, "exit", "System.exit", 1);
 			}
 			else {
@@ -1928,7 +1928,7 @@ internal static class FunctionTranslator
 			}
 		}
 		if (! UserFunctions.IsUserDefined("atof", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				FunctionReplacer.ReplaceFunctionCall(ref line, "atof", "Double.parseDouble", 1);
 			}
 			else {
@@ -1936,7 +1936,7 @@ internal static class FunctionTranslator
 			}
 		}
 		if (! UserFunctions.IsUserDefined("atoi", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				FunctionReplacer.ReplaceFunctionCall(ref line, "atoi", "Integer.parseInt", 1);
 			}
 			else {
@@ -1944,7 +1944,7 @@ internal static class FunctionTranslator
 			}
 		}
 		if (! UserFunctions.IsUserDefined("atol", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				FunctionReplacer.ReplaceFunctionCall(ref line, "atol", "Long.parseLong", 1);
 			}
 			else {
@@ -1952,7 +1952,7 @@ internal static class FunctionTranslator
 			}
 		}
 		if (! UserFunctions.IsUserDefined("delay", 1)) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				FunctionReplacer.ReplaceFunctionCall(ref line, "delay", "Thread.sleep", 1);
 			}
 			else {
@@ -2004,10 +2004,10 @@ internal static class FunctionTranslator
 			if (ConverterUtility.NextCharInLine(line, i + functionName.Length) == '(')
 			{
 				int index = line.IndexOf('(', i);
-				int end = ConverterUtility.IndexOfClosingBracket(line, index, BracketType.Round);
+				int end = ConverterUtility.IndexOfClosingBracket(line, index, ArgumentGrouping.Round);
 				if (end == -1) continue;
 				string[] args = ConverterUtility.SplitCommaDelimited(
-					ConverterUtility.ContentInsideBrackets(line, index, BracketType.Round),
+					ConverterUtility.ContentInsideBrackets(line, index, ArgumentGrouping.Round),
 					',');
 				// 'strtok_s(str, delim, &context)' becomes '(str, delim)'. The context is dropped
 				// so that the two-argument StrTok replacement can match.
@@ -2030,7 +2030,7 @@ internal static class FunctionTranslator
 		Dictionary<string, string> dict1 = new Dictionary<string, string>();
 		// The output language's char type name is the receiver for the classification functions,
 		// so 'isdigit(c)' becomes that name followed by '.IsDigit(c)'.
-		string stringName = TypeUtility.FilterTypeName(VariableType.Char);
+		string stringName = TypeUtility.FilterTypeName(equivalenttype.Char);
 		dict1.Add("isalnum", stringName + ".IsLetterOrDigit");
 		dict1.Add("iswalnum", stringName + ".IsLetterOrDigit");
 		dict1.Add("isalpha", stringName + ".IsLetter");
@@ -2083,7 +2083,7 @@ internal static class FunctionTranslator
 				haveConvertedStrings = true;
 			}
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (!UserFunctions.IsUserDefined("strcmp", 1)) {
 				FunctionReplacer.ReplaceFunctionWithMember(ref transLine, "strcmp", "compareTo", "String.valueOf", true);
 			}
@@ -2091,7 +2091,7 @@ internal static class FunctionTranslator
 				FunctionReplacer.ReplaceFunctionWithMember(ref transLine, "wcscmp", "compareTo", "String.valueOf", true);
 			}
 		}
-		else if (LanguageDifferences.Language == Language.VBCode) {
+		else if (LanguageDifferences.Language == CodeType.VBCode) {
 			if (!UserFunctions.IsUserDefined("strcmp", 2)) {
 				FunctionReplacer.ReplaceFunctionCall(ref transLine, "strcmp", "String.Compare", 2);
 			}
@@ -2126,7 +2126,7 @@ internal static class FunctionTranslator
 		}
 
 		// stricmp and strncmp are only converted for .NET output.
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (! UserFunctions.IsUserDefined("stricmp", 2)) {
 				TranslateStricmp(ref transLine);
 			}
@@ -2202,17 +2202,17 @@ internal static class FunctionTranslator
 		if (ConverterUtility.MainStatementIsFunctionCall(line.TrimStart(null), functionName, false, true)) {
 			int i = ConverterUtility.IndexOfTextOutsideStrings(line, functionName, 0, false, true);
 			int j = ConverterUtility.IndexOfOutsideStrings(line, '(', i, false);
-			string s6 = ConverterUtility.ContentInsideBrackets(line, j, BracketType.Round).Trim();
+			string s6 = ConverterUtility.ContentInsideBrackets(line, j, ArgumentGrouping.Round).Trim();
 			if (s6.Length > 0) {
 				string[] args = ConverterUtility.SplitCommaDelimited(s6, ',');
 				int k;
 				int m;
 				if (args.Length == 2) {
 					if (! UserFunctions.IsUserDefined(functionName, 2)) {
-						k = ConverterUtility.IndexOfClosingBracket(line, j, BracketType.Round);
+						k = ConverterUtility.IndexOfClosingBracket(line, j, ArgumentGrouping.Round);
 						// It has only two parameters, it's the non-
 						// secure version. Can convert.
-						if (LanguageDifferences.Language == Language.VBCode) {
+						if (LanguageDifferences.Language == CodeType.VBCode) {
 							// VB gets a marker token in place of '+='.
 							ConverterUtility.ReplaceAt(ref line, i, 1 + k - i,
 								args[0].Trim() + " ConverterTempAmpersandEquals " + args[1].Trim().TrimStart('&', ' '));
@@ -2228,10 +2228,10 @@ internal static class FunctionTranslator
 					// argument is the buffer size: 'strcat_s(a, size, b)' becomes 'a += b'.
 					if (functionName.EndsWith("_s", StringComparison.Ordinal)) {
 						if (! UserFunctions.IsUserDefined(functionName, 3)) {
-							m = ConverterUtility.IndexOfClosingBracket(line, j, BracketType.Round);
+							m = ConverterUtility.IndexOfClosingBracket(line, j, ArgumentGrouping.Round);
 							// It has three parameters, it's the
 							// secure version. Can convert.
-							if (LanguageDifferences.Language == Language.VBCode) {
+							if (LanguageDifferences.Language == CodeType.VBCode) {
 								ConverterUtility.ReplaceAt(ref line, i, 1 + m - i,
 									args[0].Trim() + " ConverterTempAmpersandEquals " + args[2].Trim().TrimStart('&', ' '));
 							}
@@ -2252,11 +2252,11 @@ internal static class FunctionTranslator
 		while ((i = ConverterUtility.IndexOfTextOutsideStrings(line, "strdup", i + 1, false, true)) > - 1) {
 			if (ConverterUtility.NextCharInLine(line, i + "strdup".Length) == '(') {
 				int j = line.IndexOf('(', i);
-				string s6 = ConverterUtility.ContentInsideBrackets(line, j, BracketType.Round).Trim();
+				string s6 = ConverterUtility.ContentInsideBrackets(line, j, ArgumentGrouping.Round).Trim();
 				if (s6.Length > 0) {
 					string[] args = ConverterUtility.SplitCommaDelimited(s6, ',');
 					if (args.Length == 1) {
-						int k = ConverterUtility.IndexOfClosingBracket(line, j, BracketType.Round);
+						int k = ConverterUtility.IndexOfClosingBracket(line, j, ArgumentGrouping.Round);
 						// The parts are removed right to left (closing parenthesis, opening
 						// parenthesis, then the name), so j and i stay valid. 'strdup(s)' becomes
 						// 's'.
@@ -2274,7 +2274,7 @@ internal static class FunctionTranslator
 		if (ConverterUtility.MainStatementIsFunctionCall(line.TrimStart(null), functionName, false, true)) {
 			int i = ConverterUtility.IndexOfTextOutsideStrings(line, functionName, 0, false, true);
 			int j = ConverterUtility.IndexOfOutsideStrings(line, '(', i, false);
-			string s3 = ConverterUtility.ContentInsideBrackets(line, j, BracketType.Round).Trim();
+			string s3 = ConverterUtility.ContentInsideBrackets(line, j, ArgumentGrouping.Round).Trim();
 			// 'strcpy(a, b)' becomes 'a = b', and 'strcpy_s(a, size, b)' becomes 'a = b' with the
 			// size dropped.
 			if (s3.Length <= 0) return;
@@ -2285,7 +2285,7 @@ internal static class FunctionTranslator
 				if (! UserFunctions.IsUserDefined(functionName, 2)) {
 					// It has only two parameters, it's the non-
 					// secure version. Can convert.
-					end = ConverterUtility.IndexOfClosingBracket(line, j, BracketType.Round);
+					end = ConverterUtility.IndexOfClosingBracket(line, j, ArgumentGrouping.Round);
 					ConverterUtility.ReplaceAt(ref line, i, 1 + end - i,
 						args[0].Trim() + " = " + args[1].Trim().TrimStart('&', ' '));
 				}
@@ -2296,7 +2296,7 @@ internal static class FunctionTranslator
 					if (! UserFunctions.IsUserDefined(functionName, 3)) {
 						// It has three parameters, it's the
 						// secure version. Can convert.
-						k = ConverterUtility.IndexOfClosingBracket(line, j, BracketType.Round);
+						k = ConverterUtility.IndexOfClosingBracket(line, j, ArgumentGrouping.Round);
 						ConverterUtility.ReplaceAt(ref line, i, 1 + k - i,
 							args[0].Trim() + " = " + args[2].Trim().TrimStart('&', ' '));
 					}
@@ -2310,7 +2310,7 @@ internal static class FunctionTranslator
 		if (ConverterUtility.MainStatementIsFunctionCall(line.TrimStart(null), functionName, false, true)) {
 			int i = ConverterUtility.IndexOfTextOutsideStrings(line, functionName, 0, false, true);
 			int j = ConverterUtility.IndexOfOutsideStrings(line, '(', i, false);
-			string s1a = ConverterUtility.ContentInsideBrackets(line, j, BracketType.Round).Trim();
+			string s1a = ConverterUtility.ContentInsideBrackets(line, j, ArgumentGrouping.Round).Trim();
 			if (s1a.Length > 0) {
 				string[] args = ConverterUtility.SplitCommaDelimited(s1a, ',');
 				if (args.Length == 3) {
@@ -2331,15 +2331,15 @@ internal static class FunctionTranslator
 					// in Java.
 					if (!UtilityClass.IsIdentifier(newVal)
 						&& !ConverterUtility.IsNumeric(newVal)) {
-						if (LanguageDifferences.Language == Language.JavaCode) {
+						if (LanguageDifferences.Language == CodeType.JavaCode) {
 							newVal = "String.valueOf(" + newVal + ')';
 						}
 						else {
 							newVal = "Convert.ToString(" + newVal + ')';
 						}
 					}
-					int k = ConverterUtility.IndexOfClosingBracket(line, j, BracketType.Round);
-					if (LanguageDifferences.Language == Language.JavaCode) {
+					int k = ConverterUtility.IndexOfClosingBracket(line, j, ArgumentGrouping.Round);
+					if (LanguageDifferences.Language == CodeType.JavaCode) {
 						ConverterUtility.ReplaceAt(ref line, i, 1 + k - i,
 							args[0].Trim() + " = " +
 							newVal + ".substring(" +
@@ -2384,12 +2384,12 @@ internal static class FunctionTranslator
 		// A statement that is a free or hfree call gets one warning, and nothing else is checked.
 		if (ConverterUtility.MainStatementIsFunctionCall(line.Trim(), "free", false, true)) {
 			if (line.Trim().Replace(" ", "").StartsWith("free(", StringComparison.Ordinal)) {
-				ErrorLog.Add(ErrorKind.ToDo, "The memory management function 'free' has no equivalent in " + LanguageDifferences.OutputLanguageName + ":");
+				ErrorLog.Add(MessageTypes.ToDo, "The memory management function 'free' has no equivalent in " + LanguageDifferences.OutputLanguageName + ":");
 				return;
 			}
 		}
 		else if (ConverterUtility.MainStatementIsFunctionCall(line.Trim(), "hfree", false, true) && line.Trim().Replace(" ", "").StartsWith("hfree(", StringComparison.Ordinal)) {
-			ErrorLog.Add(ErrorKind.ToDo, "The memory management function 'hfree' has no equivalent in " + LanguageDifferences.OutputLanguageName + ":");
+			ErrorLog.Add(MessageTypes.ToDo, "The memory management function 'hfree' has no equivalent in " + LanguageDifferences.OutputLanguageName + ":");
 			return;
 		}
 		foreach(string s1a in MemoryFunctions) {
@@ -2397,7 +2397,7 @@ internal static class FunctionTranslator
 			// Each listed name is searched for once, giving at most one warning per name. The
 			// length test makes sure a character follows the name before looking for '('.
 			if (startIdx > -1 && startIdx + s1a.Length < line.Length && ConverterUtility.NextCharInLine(line, startIdx + s1a.Length) == '(') {
-				ErrorLog.Add(ErrorKind.ToDo, "The memory management function '" + s1a + "' has no equivalent in " + LanguageDifferences.OutputLanguageName + ":");
+				ErrorLog.Add(MessageTypes.ToDo, "The memory management function '" + s1a + "' has no equivalent in " + LanguageDifferences.OutputLanguageName + ":");
 			}
 		}
 	}
@@ -2413,17 +2413,17 @@ internal static class FunctionTranslator
 	private static void TranslateStringAt(ref string line, int position) {
 		if (ConverterUtility.NextCharInLine(line, position + "at".Length) == '(') {
 			int start = line.IndexOf('(', position);
-			string content = ConverterUtility.ContentInsideBrackets(line, start, BracketType.Round).Trim();
+			string content = ConverterUtility.ContentInsideBrackets(line, start, ArgumentGrouping.Round).Trim();
 			if (content.Length == 0) return;
-			int end = ConverterUtility.IndexOfClosingBracket(line, start, BracketType.Round);
+			int end = ConverterUtility.IndexOfClosingBracket(line, start, ArgumentGrouping.Round);
 			if (end == -1) return;
 			string[] args = ConverterUtility.SplitCommaDelimited(content, ',');
 			if (args.Length == 1) {
-				if (LanguageDifferences.Language == Language.VBCode) {
+				if (LanguageDifferences.Language == CodeType.VBCode) {
 					ConverterUtility.ReplaceAt(ref line, position, "at".Length, "Chars");
 					return;
 				}
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					ConverterUtility.ReplaceAt(ref line, position, "at".Length, "charAt");
 					return;
 				}
@@ -2454,22 +2454,22 @@ internal static class FunctionTranslator
 			string argLine = line.Trim().Replace(" ", "").TrimEnd(';');
 			string funcName = "std.transform(" + arg1 + ".begin()," + arg1 + ".end()," + arg1 + ".begin(),tolower)";
 			if (argLine == funcName) {
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					line = ConverterUtility.GetLeadingWhitespace(line) + varName + " = " + varName + ".toLowerCase();";
 					return;
 				}
 				line = ConverterUtility.GetLeadingWhitespace(line) + varName + " = " + varName + ".ToLower()";
-				if (LanguageDifferences.Language != Language.VBCode) line += ";";
+				if (LanguageDifferences.Language != CodeType.VBCode) line += ";";
 				return;
 			}
 			funcName = "std.transform(" + arg1 + ".begin()," + arg1 + ".end()," + arg1 + ".begin(),toupper)";
 			if (argLine == funcName) {
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					line = ConverterUtility.GetLeadingWhitespace(line) + varName + " = " + varName + ".toUpperCase();";
 					return;
 				}
 				line = ConverterUtility.GetLeadingWhitespace(line) + varName + " = " + varName + ".ToUpper()";
-				if (LanguageDifferences.Language != Language.VBCode) line += ";";
+				if (LanguageDifferences.Language != CodeType.VBCode) line += ";";
 				return;
 			}
 		}
@@ -2490,7 +2490,7 @@ internal static class FunctionTranslator
 					break;
 				}
 				int bracketStart = line.IndexOf('(', varEnd);
-				string tmpStr = ConverterUtility.ContentInsideBrackets(line, bracketStart, BracketType.Round).Trim();
+				string tmpStr = ConverterUtility.ContentInsideBrackets(line, bracketStart, ArgumentGrouping.Round).Trim();
 				string[] args = ConverterUtility.SplitCommaDelimited(tmpStr, ',');
 				if (args.Length != 2) {
 					break;
@@ -2499,7 +2499,7 @@ internal static class FunctionTranslator
 				string arg2 = args[1].Trim();
 
 				string funcName;
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					funcName = "substring";
 				}
 				else {
@@ -2510,7 +2510,7 @@ internal static class FunctionTranslator
 				line = ConverterUtility.GetLeadingWhitespace(line) + varName + " = " + varName +
 					"." + funcName + "(0, " + arg1 + ") + " + arg2 + " + " +
 					varName + "." + funcName + '(' + arg1 + " + 1)";
-				if (LanguageDifferences.Language != Language.VBCode) line += ";";
+				if (LanguageDifferences.Language != CodeType.VBCode) line += ";";
 				varStart = line.IndexOf(varName, varEnd, StringComparison.Ordinal);
 				varEnd = varStart + varName.Length;
 			}
@@ -2542,13 +2542,13 @@ internal static class FunctionTranslator
 				if (line.Trim().TrimEnd(';') != varName + ".MakeLower()") {
 					break;
 				}
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					line = ConverterUtility.GetLeadingWhitespace(line) + varName + " = " + varName + ".toLowerCase()";
 				}
 				else {
 					line = ConverterUtility.GetLeadingWhitespace(line) + varName + " = " + varName + ".ToLower()";
 				}
-				if (LanguageDifferences.Language != Language.VBCode) line += ";";
+				if (LanguageDifferences.Language != CodeType.VBCode) line += ";";
 				varStart = line.IndexOf(varName, varEnd, StringComparison.Ordinal);
 				varEnd = varStart + varName.Length;
 				return;
@@ -2556,13 +2556,13 @@ internal static class FunctionTranslator
 				if (line.Trim().TrimEnd(';') != varName + ".MakeUpper()") {
 					break;
 				}
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					line = ConverterUtility.GetLeadingWhitespace(line) + varName + " = " + varName + ".toUpperCase()";
 				}
 				else {
 					line = ConverterUtility.GetLeadingWhitespace(line) + varName + " = " + varName + ".ToUpper()";
 				}
-				if (LanguageDifferences.Language != Language.VBCode) line += ";";
+				if (LanguageDifferences.Language != CodeType.VBCode) line += ";";
 				varStart = line.IndexOf(varName, varEnd, StringComparison.Ordinal);
 				varEnd = varStart + varName.Length;
 				return;
@@ -2571,7 +2571,7 @@ internal static class FunctionTranslator
 					break;
 				}
 				line = ConverterUtility.GetLeadingWhitespace(line) + varName + " = \"\"";
-				if (LanguageDifferences.Language != Language.VBCode) line += ";";
+				if (LanguageDifferences.Language != CodeType.VBCode) line += ";";
 				varStart = line.IndexOf(varName, StringComparison.Ordinal);
 				varEnd = varStart + varName.Length;
 				return;
@@ -2579,7 +2579,7 @@ internal static class FunctionTranslator
 				if (!line.TrimStart(null).StartsWith(varName + ".Replace(", StringComparison.Ordinal)) {
 					break;
 				}
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					FunctionReplacer.ReplaceMethodAt(ref line, varEnd, cFunction, "replace", 2);
 				}
 				// CString::Replace changes the string in place, while the output method returns a
@@ -2610,7 +2610,7 @@ internal static class FunctionTranslator
 				return;
 			// Mid(first, count) and Substring(start, length) take the same arguments.
 			case "Mid":
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					ConverterUtility.ReplaceAt(ref line, varEnd + 1, cFunction.Length, "substring");
 				}
 				else {
@@ -2622,13 +2622,13 @@ internal static class FunctionTranslator
 					break;
 				}
 				int start = line.IndexOf('(', varEnd);
-				string s3 = ConverterUtility.ContentInsideBrackets(line, start, BracketType.Round).Trim();
+				string s3 = ConverterUtility.ContentInsideBrackets(line, start, ArgumentGrouping.Round).Trim();
 				if (s3.Length <= 0) break;
 				string[] args = ConverterUtility.SplitCommaDelimited(line, ',');
 				if (args.Length != 1) break;
 				// 's.Left(n)' becomes 's.Substring(0, n)'.
 				line = line.Insert(start + 1, "0, ");
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					ConverterUtility.ReplaceAt(ref line, varEnd + 1, cFunction.Length, "substring");
 				}
 				else {
@@ -2641,18 +2641,18 @@ internal static class FunctionTranslator
 					break;
 				}
 				int start = line.IndexOf('(', varEnd);
-				string s3 = ConverterUtility.ContentInsideBrackets(line, start, BracketType.Round).Trim();
+				string s3 = ConverterUtility.ContentInsideBrackets(line, start, ArgumentGrouping.Round).Trim();
 				if (s3.Length <= 0) break;
 				string[] args = ConverterUtility.SplitCommaDelimited(line, ',');
 				if (args.Length != 1) break;
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					// 's.Right(n)' becomes 's.Substring(s.Length - n)'.
 					line = line.Insert(start + 1, varName + ".length() - ");
 				}
 				else {
 					line = line.Insert(start + 1, varName + ".Length - ");
 				}
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					ConverterUtility.ReplaceAt(ref line, varEnd + 1, cFunction.Length, "substring");
 				}
 				else {
@@ -2686,11 +2686,11 @@ internal static class FunctionTranslator
 					varEnd = varStart + varName.Length;
 					currPos = varEnd + 1;
 				}
-				if (LanguageDifferences.Language == Language.JavaCode) break;
+				if (LanguageDifferences.Language == CodeType.JavaCode) break;
 				FunctionReplacer.ReplaceMethodAt(ref line, varEnd, cFunction, "Remove", 2);
 				break;
 			case "find":
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					// find is tried with one argument and with two, the second being the start
 					// position, matching IndexOf(value, startIndex).
 					FunctionReplacer.ReplaceMethodAt(ref line, varEnd, cFunction, "indexOf", 1);
@@ -2702,15 +2702,15 @@ internal static class FunctionTranslator
 				}
 				break;
 			case "find_first_of":
-				if (LanguageDifferences.Language == Language.JavaCode) break;
+				if (LanguageDifferences.Language == CodeType.JavaCode) break;
 				TranslateCharArrayMethod(ref line, currPos, "find_first_of", "IndexOfAny");
 				break;
 			case "find_last_of":
-				if (LanguageDifferences.Language == Language.JavaCode) break;
+				if (LanguageDifferences.Language == CodeType.JavaCode) break;
 				TranslateCharArrayMethod(ref line, currPos, "find_last_of", "LastIndexOfAny");
 				break;
 			case "insert":
-				if (LanguageDifferences.Language == Language.JavaCode) break;
+				if (LanguageDifferences.Language == CodeType.JavaCode) break;
 				FunctionReplacer.ReplaceMethodAt(ref line, varEnd, cFunction, "Insert", 2);
 				if (!line.TrimStart(null).StartsWith(varName + ".Insert(", StringComparison.Ordinal)) {
 					break;
@@ -2722,7 +2722,7 @@ internal static class FunctionTranslator
 				break;
 			case "length":
 			case "size":
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					FunctionReplacer.ReplaceMethodAt(ref line, varEnd, cFunction, "length", 0);
 				}
 				else {
@@ -2731,7 +2731,7 @@ internal static class FunctionTranslator
 				}
 				break;
 			case "rfind":
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					FunctionReplacer.ReplaceMethodAt(ref line, varEnd, cFunction, "lastIndexOf", 1);
 					FunctionReplacer.ReplaceMethodAt(ref line, varEnd, cFunction, "lastIndexOf", 2);
 				}
@@ -2741,7 +2741,7 @@ internal static class FunctionTranslator
 				}
 				break;
 			case "substr":
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					FunctionReplacer.ReplaceMethodAt(ref line, varEnd, cFunction, "substring", 1);
 					FunctionReplacer.ReplaceMethodAt(ref line, varEnd, cFunction, "substring", 2);
 				}
@@ -2751,7 +2751,7 @@ internal static class FunctionTranslator
 				}
 				break;
 			case "begin":
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					FunctionReplacer.ReplaceMethodAt(ref line, varEnd, cFunction, "iterator", 0);
 				}
 				else {
@@ -2785,7 +2785,7 @@ internal static class FunctionTranslator
 				// real, imag and arg become properties: 'real(z)' gives 'z.Real' and 'arg(z)'
 				// gives 'z.Phase'. varStart then points where the call began.
 				if (isImag || isReal || isArg) {
-					int closeParen = ConverterUtility.IndexOfClosingBracket(line, openParen, BracketType.Round);
+					int closeParen = ConverterUtility.IndexOfClosingBracket(line, openParen, ArgumentGrouping.Round);
 					if (closeParen > -1) {
 						string arg = ConverterUtility.ContentInsideBrackets(line, openParen, closeParen).Trim();
 						if (arg.Length > 0 && ConverterUtility.SplitCommaDelimited(arg, ',').Length == 1) {
@@ -2892,15 +2892,15 @@ internal static class FunctionTranslator
 	private static void TranslateStringCompare(ref string line, int position, string varName, ref int varStart, ref int varEnd) {
 		if (ConverterUtility.NextCharInLine(line, position + "compare".Length) == '(') {
 			int lParen2 = line.IndexOf('(', position);
-			string s3 = ConverterUtility.ContentInsideBrackets(line, lParen2, BracketType.Round).Trim();
+			string s3 = ConverterUtility.ContentInsideBrackets(line, lParen2, ArgumentGrouping.Round).Trim();
 			if (s3.Length == 0) return;
-			int end = ConverterUtility.IndexOfClosingBracket(line, lParen2, BracketType.Round);
+			int end = ConverterUtility.IndexOfClosingBracket(line, lParen2, ArgumentGrouping.Round);
 			if (end == - 1) return;
 			string[] args = ConverterUtility.SplitCommaDelimited(s3, ',');
 			string arg1, arg1pos, len1, arg2;
 			string newFunc;
 			// Java output only handles 'a.compare(b)', which becomes 'a.compareTo(b)'.
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				int len = args.Length;
 				if (len != 1) {
 					return;
@@ -2916,7 +2916,7 @@ internal static class FunctionTranslator
 				arg1pos = args[1].Trim();
 				len1 = args[2].Trim();
 			}
-			string typeNameString = TypeUtility.FilterTypeName(VariableType.String);
+			string typeNameString = TypeUtility.FilterTypeName(equivalenttype.String);
 			bool replaced = false;
 			// The target is String.Compare(strA, indexA, strB, indexB, length). Here arg1 holds
 			// the position, arg1pos the length and len1 the other string, so 's.compare(p, n, t)'
@@ -2979,17 +2979,17 @@ internal static class FunctionTranslator
 	private static void TranslateStringEmpty(ref string argString, int position, string varName, ref int varStart, ref int varEnd) {
 		if (ConverterUtility.NextCharInLine(argString, position + "empty".Length) == '(') {
 			int lBracket = argString.IndexOf('(', position);
-			string funcArgs = ConverterUtility.ContentInsideBrackets(argString, lBracket, BracketType.Round).Trim();
+			string funcArgs = ConverterUtility.ContentInsideBrackets(argString, lBracket, ArgumentGrouping.Round).Trim();
 			// Only 'empty()' with no arguments is converted: 's.empty()' becomes
 			// 'string.IsNullOrEmpty(s)', or 's.length() == 0' in Java.
 			if (funcArgs.Length != 0) return;
-			int rBracket = ConverterUtility.IndexOfClosingBracket(argString, lBracket, BracketType.Round);
+			int rBracket = ConverterUtility.IndexOfClosingBracket(argString, lBracket, ArgumentGrouping.Round);
 			if (rBracket == - 1) return;
 			string s4;
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				s4 = varName + ".length() == 0";
 			}
-			else if (LanguageDifferences.Language == Language.VBCode) {
+			else if (LanguageDifferences.Language == CodeType.VBCode) {
 				s4 = "String.IsNullOrEmpty(" + varName + ')';
 			}
 			else {
@@ -2998,7 +2998,7 @@ internal static class FunctionTranslator
 			ConverterUtility.ReplaceAt(ref argString, varStart, 1 + rBracket - varStart, s4);
 			varStart = argString.IndexOf(varName, varStart, StringComparison.Ordinal);
 			varEnd = varStart + varName.Length;
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				ExpressionSimplifier.SimplifyBoolOperations(ref argString, ref varStart, ref varEnd);
 			}
 		}
@@ -3009,10 +3009,10 @@ internal static class FunctionTranslator
 		// The output queue types have no accessor for the last element, so back is only logged.
 		if (transLineEnd < transLine.Length && transLine.Substring(transLineEnd).StartsWith(".back", StringComparison.Ordinal))
 		{
-			ErrorLog.Add(ErrorKind.ToDo, "There is no direct equivalent to the STL queue 'back' method in " + LanguageDifferences.OutputLanguageName + ":");
+			ErrorLog.Add(MessageTypes.ToDo, "There is no direct equivalent to the STL queue 'back' method in " + LanguageDifferences.OutputLanguageName + ":");
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			// At most one member is rewritten per call; each successful step returns.
 			if (FunctionReplacer.ReplaceMemberAt(ref transLine, transLineEnd, "push", "offer"))
 				return;
@@ -3020,25 +3020,25 @@ internal static class FunctionTranslator
 		else if (FunctionReplacer.ReplaceMemberAt(ref transLine, transLineEnd, "push", "Enqueue")) {
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref transLine, transLineEnd, "pop()", "poll()"))
 				return;
 		}
 		else if (FunctionReplacer.ReplaceMemberAt(ref transLine, transLineEnd, "pop()", "Dequeue()")) {
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref transLine, transLineEnd, "front()", "peek()"))
 				return;
 		}
 		else if (FunctionReplacer.ReplaceMemberAt(ref transLine, transLineEnd, "front()", "Peek()")) {
 			return;
 		}
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref transLine, transLineEnd, "size()", "Count"))
 				return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref transLine, transLineEnd, "empty()", "isEmpty()"))
 				return;
 		}
@@ -3051,26 +3051,26 @@ internal static class FunctionTranslator
 	internal static void TranslateStackMethods(ref string line, ref int varStart, ref int varEnd) {
 		// Java's Stack keeps push, pop, size and empty under the same names, so for Java only top
 		// is renamed, to peek.
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "push", "Push"))
 				return;
 		}
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "pop()", "Pop()"))
 				return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "top()", "peek()"))
 				return;
 		}
 		else if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "top()", "Peek()")) {
 			return;
 		}
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "size()", "Count"))
 				return;
 		}
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "empty()", "Count == 0")) {
 				ExpressionSimplifier.SimplifyBoolOperations(ref line, ref varStart, ref varEnd);
 			}
@@ -3080,7 +3080,7 @@ internal static class FunctionTranslator
 	// Changes the 'what' method of standard exceptions to the exception message.
 	internal static void TranslateExceptionMethods(ref string line, int varEnd) {
 		// 'e.what()' becomes the Message property, or getMessage() in Java.
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "what()", "getMessage()"))
 				return;
 		}
@@ -3092,64 +3092,64 @@ internal static class FunctionTranslator
 	// Changes std::list methods to their equivalents in the target language.
 	internal static void TranslateListMethods(ref string line, ref int varStart, ref int varEnd) {
 		if (varEnd < line.Length && line.Substring(varEnd).StartsWith(".erase", StringComparison.Ordinal)) {
-			ErrorLog.Add(ErrorKind.ToDo, "There is no direct equivalent to the STL list 'erase' method in " + LanguageDifferences.OutputLanguageName + ":");
+			ErrorLog.Add(MessageTypes.ToDo, "There is no direct equivalent to the STL list 'erase' method in " + LanguageDifferences.OutputLanguageName + ":");
 			return;
 		}
 		if (varEnd < line.Length && line.Substring(varEnd).StartsWith(".insert", StringComparison.Ordinal)) {
-			ErrorLog.Add(ErrorKind.ToDo, "There is no direct equivalent to the STL list 'insert' method in " + LanguageDifferences.OutputLanguageName + ":");
+			ErrorLog.Add(MessageTypes.ToDo, "There is no direct equivalent to the STL list 'insert' method in " + LanguageDifferences.OutputLanguageName + ":");
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "push_back", "addLast"))
 				return;
 		}
 		else if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "push_back", "AddLast")) {
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "push_front", "addFirst"))
 				return;
 		}
 		else if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "push_front", "AddFirst")) {
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "pop_back()", "removeLast()"))
 				return;
 		}
 		else if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "pop_back()", "RemoveLast()")) {
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "pop_front()", "removeFirst()"))
 				return;
 		}
 		else if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "pop_front()", "RemoveFirst()")) {
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "back()", "getLast()"))
 				return;
 		}
 		else if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "back()", "Last.Value")) {
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "front()", "getFirst()"))
 				return;
 		}
 		else if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "front()", "First.Value")) {
 			return;
 		}
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "remove", "Remove"))
 				return;
 		}
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "size()", "Count"))
 				return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "empty()", "isEmpty()"))
 				return;
 		}
@@ -3157,11 +3157,11 @@ internal static class FunctionTranslator
 			ExpressionSimplifier.SimplifyBoolOperations(ref line, ref varStart, ref varEnd);
 			return;
 		}
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "clear()", "Clear()"))
 				return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "begin()", "iterator()"))
 				return;
 		}
@@ -3173,7 +3173,7 @@ internal static class FunctionTranslator
 
 	// Changes std::set methods and algorithms applied to sets.
 	internal static void TranslateSetMethods(ref string line, string varName, string typeArguments, ref int varStart, ref int varEnd) {
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "empty()", "isEmpty()")) return;
 		}
 		else {
@@ -3182,13 +3182,13 @@ internal static class FunctionTranslator
 				return;
 			}
 		}
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "clear()", "Clear()")) return;
 		}
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "size()", "Count")) return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMethodAt(ref line, varEnd, "insert", "add", 1)) return;
 		}
 		else {
@@ -3201,7 +3201,7 @@ internal static class FunctionTranslator
 			// call.
 			if (varStart - 1 > 0 && ConverterUtility.PreviousCharInLine(line, varStart - 1) == '(') {
 				int subIndex9 = line.LastIndexOf('(', varStart);
-				int rParen93 = ConverterUtility.IndexOfClosingBracket(line, subIndex9, BracketType.Round);
+				int rParen93 = ConverterUtility.IndexOfClosingBracket(line, subIndex9, ArgumentGrouping.Round);
 				if (rParen93 > - 1) {
 					int currPos2 = varEnd + ".begin()".Length;
 					if (ConverterUtility.NextCharInLine(line, currPos2) == ',') {
@@ -3285,7 +3285,7 @@ internal static class FunctionTranslator
 					}
 				}
 			}
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "begin()", "iterator()")) return;
 			}
 			else {
@@ -3298,21 +3298,21 @@ internal static class FunctionTranslator
 	internal static void TranslateMapMethods(ref string line, string varName, string typeArguments, ref int varStart, ref int varEnd) {
 		// An assignment to the map is handled as an initializer and nothing else.
 		if (TranslateCollectionInitializer(ref line, varName, typeArguments, varEnd, "ClassicMap")) return;
-		if (LanguageDifferences.Language == Language.VBCode) {
+		if (LanguageDifferences.Language == CodeType.VBCode) {
 			if (varEnd < line.Length && line.Substring(varEnd).StartsWith(".at(", StringComparison.Ordinal)) {
 				// VB indexes with parentheses, so removing '.at' turns 'm.at(k)' into 'm(k)'.
 				line = line.Remove(varEnd, ".at".Length);
 			}
 		}
 		else if (FunctionReplacer.ReplaceMethodWithIndexer(ref line, varName, varStart, "at")) {
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				// Java maps have no indexer, so the indexer just produced is turned into get or
 				// put calls.
 				FunctionReplacer.ReplaceIndexerAt(ref line, varEnd, 1, "get", "put");
 			}
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "empty()", "isEmpty()"))
 				return;
 			FunctionReplacer.ReplaceIndexerAt(ref line, varEnd, 1, "get", "put");
@@ -3330,18 +3330,18 @@ internal static class FunctionTranslator
 		// In C# and VB, a statement that starts with an index into this map skips the insert, find
 		// and erase rewrites below. '&&' binds tighter than '||', so the last two tests form one
 		// operand.
-		if (LanguageDifferences.Language == Language.JavaCode
+		if (LanguageDifferences.Language == CodeType.JavaCode
 				|| line.Substring(0, varStart).Trim().Length != 0
 				|| !line.TrimStart(null).StartsWith(varName + "[", StringComparison.Ordinal)
 				&& !line.TrimStart(null).StartsWith(varName + " [", StringComparison.Ordinal))
 		{
 			if (varEnd < line.Length && line.Substring(varEnd).StartsWith(".insert(", StringComparison.Ordinal)) {
 				int sPos = line.IndexOf('(', varEnd);
-				int rParen93 = ConverterUtility.IndexOfClosingBracket(line, sPos, BracketType.Round);
+				int rParen93 = ConverterUtility.IndexOfClosingBracket(line, sPos, ArgumentGrouping.Round);
 				if (rParen93 == - 1) return;
-				string pairDecl = ConverterUtility.ContentInsideBrackets(line, sPos, BracketType.Round).Trim();
+				string pairDecl = ConverterUtility.ContentInsideBrackets(line, sPos, ArgumentGrouping.Round).Trim();
 				bool isPair;
-				if (LanguageDifferences.Language == Language.VBCode) {
+				if (LanguageDifferences.Language == CodeType.VBCode) {
 					isPair = pairDecl.StartsWith("pair(Of ", StringComparison.Ordinal) || pairDecl.StartsWith("pair (Of ", StringComparison.Ordinal);
 				}
 				else {
@@ -3354,9 +3354,9 @@ internal static class FunctionTranslator
 					int e1;
 					// VB writes the type arguments as '(Of K, V)', so their closing bracket is a
 					// round one.
-					if (LanguageDifferences.Language == Language.VBCode) {
+					if (LanguageDifferences.Language == CodeType.VBCode) {
 						s1 = line.IndexOf("(Of ", sPos + 1);
-						e1 = ConverterUtility.IndexOfClosingBracket(line, s1, BracketType.Round);
+						e1 = ConverterUtility.IndexOfClosingBracket(line, s1, ArgumentGrouping.Round);
 					}
 					else {
 						s1 = line.IndexOf('<', sPos + 1);
@@ -3364,9 +3364,9 @@ internal static class FunctionTranslator
 					}
 					if (e1 > - 1 && ConverterUtility.NextCharInLine(line, e1 + 1) == '(') {
 						int s2 = line.IndexOf('(', e1);
-						string s3 = ConverterUtility.ContentInsideBrackets(line, s2, BracketType.Round).Trim();
+						string s3 = ConverterUtility.ContentInsideBrackets(line, s2, ArgumentGrouping.Round).Trim();
 						ConverterUtility.ReplaceAt(ref line, sPos + 1, rParen93 - sPos - 1, s3);
-						if (LanguageDifferences.Language == Language.JavaCode) {
+						if (LanguageDifferences.Language == CodeType.JavaCode) {
 							FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "insert", "put");
 							return;
 						}
@@ -3378,9 +3378,9 @@ internal static class FunctionTranslator
 				}
 				else if (pairDecl.StartsWith("make_pair(", StringComparison.Ordinal)) {
 					int s2 = line.IndexOf('(', sPos + 1);
-					string s3 = ConverterUtility.ContentInsideBrackets(line, s2, BracketType.Round).Trim();
+					string s3 = ConverterUtility.ContentInsideBrackets(line, s2, ArgumentGrouping.Round).Trim();
 					ConverterUtility.ReplaceAt(ref line, sPos + 1, rParen93 - sPos - 1, s3);
-					if (LanguageDifferences.Language == Language.JavaCode) {
+					if (LanguageDifferences.Language == CodeType.JavaCode) {
 						FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "insert", "put");
 						return;
 					}
@@ -3393,7 +3393,7 @@ internal static class FunctionTranslator
 			}
 			if (varEnd < line.Length && line.Substring(varEnd).StartsWith(".find(", StringComparison.Ordinal)) {
 				int startBracket5 = line.IndexOf('(', varEnd);
-				int endBracket9 = ConverterUtility.IndexOfClosingBracket(line, startBracket5, BracketType.Round);
+				int endBracket9 = ConverterUtility.IndexOfClosingBracket(line, startBracket5, ArgumentGrouping.Round);
 				if (endBracket9 == -1) return;
 
 				if (endBracket9 + 1 < line.Length) {
@@ -3402,23 +3402,23 @@ internal static class FunctionTranslator
 					// becomes 'm.get(k)'; otherwise it becomes 'm[k]'.
 					if (line.Substring(endBracket9 + 1).StartsWith(".Current.Value")) {
 						string key = ConverterUtility.ContentInsideBrackets(line, startBracket5,
-							BracketType.Round).Trim();
+							ArgumentGrouping.Round).Trim();
 						int theOtherEnd = endBracket9 + 1 + ".Current.Value".Length;
 						ConverterUtility.ReplaceAt(ref line, varStart, theOtherEnd - varStart, varName + '[' + key + ']');
 						return;
 					}
 					if (line.Substring(endBracket9 + 1).StartsWith(".MoveNext()")) {
 						string key = ConverterUtility.ContentInsideBrackets(line, startBracket5,
-							BracketType.Round).Trim();
+							ArgumentGrouping.Round).Trim();
 						int theOtherEnd = endBracket9 + 1 + ".MoveNext()".Length;
 						ConverterUtility.ReplaceAt(ref line, varStart, theOtherEnd - varStart, varName + ".ContainsKey(" + key + ')');
 						return;
 					}
 					if (line.Substring(endBracket9 + 1).StartsWith(".second", StringComparison.Ordinal)) {
 						string key = ConverterUtility.ContentInsideBrackets(line, startBracket5,
-							BracketType.Round).Trim();
+							ArgumentGrouping.Round).Trim();
 						int theOtherEnd = endBracket9 + 1 + ".second".Length;
-						if (LanguageDifferences.Language == Language.JavaCode) {
+						if (LanguageDifferences.Language == CodeType.JavaCode) {
 							ConverterUtility.ReplaceAt(ref line, varStart, theOtherEnd - varStart, varName + ".get(" + key + ')');
 							return;
 						}
@@ -3430,9 +3430,9 @@ internal static class FunctionTranslator
 					if (line.Substring(endBracket9 + 1).TrimStart(null).StartsWith("== " + varName + ".end()", StringComparison.Ordinal) ||
 					    line.Substring(endBracket9 + 1).TrimStart(null).StartsWith("==" + varName + ".end()", StringComparison.Ordinal)) {
 						string key = ConverterUtility.ContentInsideBrackets(line, startBracket5,
-							BracketType.Round).Trim();
+							ArgumentGrouping.Round).Trim();
 						int theOtherEnd = line.IndexOf(".end()", endBracket9) + ".end()".Length;
-						if (LanguageDifferences.Language == Language.JavaCode) {
+						if (LanguageDifferences.Language == CodeType.JavaCode) {
 							ConverterUtility.ReplaceAt(ref line, varStart, theOtherEnd - varStart, " ! " + varName + ".containsKey(" + key + ')');
 						}
 						else {
@@ -3445,9 +3445,9 @@ internal static class FunctionTranslator
 					if (line.Substring(endBracket9 + 1).TrimStart(null).StartsWith("!= " + varName + ".end()", StringComparison.Ordinal) ||
 					    line.Substring(endBracket9 + 1).TrimStart(null).StartsWith("!=" + varName + ".end()", StringComparison.Ordinal)) {
 						string key = ConverterUtility.ContentInsideBrackets(line, startBracket5,
-							BracketType.Round).Trim();
+							ArgumentGrouping.Round).Trim();
 						int theOtherEnd = line.IndexOf(".end()", endBracket9) + ".end()".Length;
-						if (LanguageDifferences.Language == Language.JavaCode) {
+						if (LanguageDifferences.Language == CodeType.JavaCode) {
 							ConverterUtility.ReplaceAt(ref line, varStart, theOtherEnd - varStart, varName + ".containsKey(" + key + ')');
 							return;
 						}
@@ -3458,20 +3458,20 @@ internal static class FunctionTranslator
 			}
 			else if (varEnd < line.Length && line.Substring(varEnd).StartsWith(".erase(", StringComparison.Ordinal)) {
 				int Start = line.IndexOf('(', varEnd);
-				int theEnd2 = ConverterUtility.IndexOfClosingBracket(line, Start, BracketType.Round);
+				int theEnd2 = ConverterUtility.IndexOfClosingBracket(line, Start, ArgumentGrouping.Round);
 				if (theEnd2 == -1) return;
-				string funcArgs = ConverterUtility.ContentInsideBrackets(line, Start, BracketType.Round).Trim();
+				string funcArgs = ConverterUtility.ContentInsideBrackets(line, Start, ArgumentGrouping.Round).Trim();
 				// 'm.erase(m.find(k))' becomes 'm.Remove(k)' only when the find call makes up the
 				// whole argument; any other erase is just renamed.
 				if (funcArgs.StartsWith(varName + ".find(", StringComparison.Ordinal)) {
 					int findStart = line.IndexOf('(', Start + varName.Length);
-					int findEnd = ConverterUtility.IndexOfClosingBracket(line, findStart, BracketType.Round);
+					int findEnd = ConverterUtility.IndexOfClosingBracket(line, findStart, ArgumentGrouping.Round);
 					if (findEnd > - 1) {
 						int realThingEnd = line.IndexOf(')', findEnd + 1);
 						if (realThingEnd == theEnd2) {
 							string realThing = ConverterUtility.ContentInsideBrackets(line, findStart,
-								BracketType.Round).Trim();
-							if (LanguageDifferences.Language == Language.JavaCode) {
+								ArgumentGrouping.Round).Trim();
+							if (LanguageDifferences.Language == CodeType.JavaCode) {
 								ConverterUtility.ReplaceAt(ref line, varStart, 1 + theEnd2 - varStart, varName + ".remove(" + realThing + ')');
 								return;
 							}
@@ -3482,7 +3482,7 @@ internal static class FunctionTranslator
 				}
 				else
 				{
-					if (LanguageDifferences.Language == Language.JavaCode) {
+					if (LanguageDifferences.Language == CodeType.JavaCode) {
 						FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "erase", "remove");
 						return;
 					}
@@ -3491,7 +3491,7 @@ internal static class FunctionTranslator
 				}
 			}
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "begin()", "iterator()"))
 				return;
 		}
@@ -3525,7 +3525,7 @@ internal static class FunctionTranslator
 				if (line.TrimEnd(';').EndsWith("}")) {
 					if (ConverterUtility.NextCharInLine(line, sPos + 1) == '{') {
 						int argNum2 = line.IndexOf('{', sPos + 1);
-						string s3 = ConverterUtility.ContentInsideBrackets(line, argNum2, BracketType.Curly).Trim();
+						string s3 = ConverterUtility.ContentInsideBrackets(line, argNum2, ArgumentGrouping.Curly).Trim();
 						if (s3.Length == 0) {
 							line = line.Substring(0, argNum2).TrimEnd() + " new " + replaceWith + typeArguments + "();";
 						} else {
@@ -3542,11 +3542,11 @@ internal static class FunctionTranslator
 					int argNum2 = ConverterUtility.IndexOfClosingAngleBracket(line, startIdx);
 					if (argNum2 > - 1 && argNum2 < line.Length - 1 && ConverterUtility.NextCharInLine(line, argNum2 + 1) == '(') {
 						int Start = line.IndexOf('(', argNum2 + 1);
-						string arrayInit = ConverterUtility.ContentInsideBrackets(line, Start, BracketType.Round).Trim();
+						string arrayInit = ConverterUtility.ContentInsideBrackets(line, Start, ArgumentGrouping.Round).Trim();
 						if (arrayInit.StartsWith("{")) {
-							string listVals = ConverterUtility.ContentInsideBrackets(arrayInit, 0, BracketType.Curly).Trim();
+							string listVals = ConverterUtility.ContentInsideBrackets(arrayInit, 0, ArgumentGrouping.Curly).Trim();
 							int listStart = line.IndexOf('{', Start);
-							int listEnd = ConverterUtility.IndexOfClosingBracket(line, listStart, BracketType.Curly);
+							int listEnd = ConverterUtility.IndexOfClosingBracket(line, listStart, ArgumentGrouping.Curly);
 							line = line.Remove(listStart, 1 + listEnd - listStart);
 							if (listVals.Length != 0) {
 								line = line.TrimEnd(';', ' ') + " " + arrayInit + ";";
@@ -3566,21 +3566,21 @@ internal static class FunctionTranslator
 	internal static void TranslateVectorMethods(ref string line, string varName, string typeArguments, ref int varStart, ref int varEnd) {
 		if (TranslateCollectionInitializer(ref line, varName, typeArguments, varEnd, "ClassicVector")) return;
 		if (varEnd < line.Length && line.Substring(varEnd).StartsWith(".erase", StringComparison.Ordinal)) {
-			ErrorLog.Add(ErrorKind.ToDo, "There is no direct equivalent to the STL vector 'erase' method in " + LanguageDifferences.OutputLanguageName + ":");
+			ErrorLog.Add(MessageTypes.ToDo, "There is no direct equivalent to the STL vector 'erase' method in " + LanguageDifferences.OutputLanguageName + ":");
 			return;
 		}
 		if (varEnd < line.Length && line.Substring(varEnd).StartsWith(".insert", StringComparison.Ordinal)) {
-			ErrorLog.Add(ErrorKind.ToDo, "There is no direct equivalent to the STL vector 'insert' method in " + LanguageDifferences.OutputLanguageName + ":");
+			ErrorLog.Add(MessageTypes.ToDo, "There is no direct equivalent to the STL vector 'insert' method in " + LanguageDifferences.OutputLanguageName + ":");
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "push_back", "add"))
 				return;
 		}
 		else if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "push_back", "Add")) {
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			// pop_back removes the last element by index: 'v.RemoveAt(v.Count - 1)'.
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "pop_back()", "remove(" + varName + ".size() - 1)"))
 				return;
@@ -3588,50 +3588,50 @@ internal static class FunctionTranslator
 		else if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "pop_back()", "RemoveAt(" + varName + ".Count - 1)")) {
 			return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "at", "get"))
 				return;
 		}
-		else if (LanguageDifferences.Language == Language.CSharpCode) {
+		else if (LanguageDifferences.Language == CodeType.CSharpCode) {
 			if (FunctionReplacer.ReplaceMethodWithIndexer(ref line, varName, varStart, "at")) return;
 		}
-		else if (LanguageDifferences.Language == Language.VBCode && varEnd < line.Length && line.Substring(varEnd).StartsWith(".at(", StringComparison.Ordinal)) {
+		else if (LanguageDifferences.Language == CodeType.VBCode && varEnd < line.Length && line.Substring(varEnd).StartsWith(".at(", StringComparison.Ordinal)) {
 			line = line.Remove(varEnd, ".at".Length);
 		}
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "size()", "Count"))
 				return;
 		}
 		// Java lists have no indexer, so indexing becomes get or set calls.
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			FunctionReplacer.ReplaceIndexerAt(ref line, varEnd, 1, "get", "set");
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "back()", "get(" + varName + ".size() - 1)"))
 				return;
 		}
-		else if (LanguageDifferences.Language == Language.CSharpCode) {
+		else if (LanguageDifferences.Language == CodeType.CSharpCode) {
 			if (varEnd < line.Length && line.Substring(varEnd).StartsWith(".back()", StringComparison.Ordinal)) {
 				// 'v.back()' becomes 'v[v.Count - 1]' in C#, and 'v(v.Count - 1)' in VB.
 				ConverterUtility.ReplaceAt(ref line, varEnd, ".back()".Length, "[" + varName + ".Count - 1]");
 			}
 		}
-		else if (LanguageDifferences.Language == Language.VBCode && varEnd < line.Length && line.Substring(varEnd).StartsWith(".back()", StringComparison.Ordinal)) {
+		else if (LanguageDifferences.Language == CodeType.VBCode && varEnd < line.Length && line.Substring(varEnd).StartsWith(".back()", StringComparison.Ordinal)) {
 			ConverterUtility.ReplaceAt(ref line, varEnd, ".back()".Length, "(" + varName + ".Count - 1)");
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "front()", "get(0)"))
 				return;
 		}
-		else if (LanguageDifferences.Language == Language.CSharpCode) {
+		else if (LanguageDifferences.Language == CodeType.CSharpCode) {
 			if (varEnd < line.Length && line.Substring(varEnd).StartsWith(".front()", StringComparison.Ordinal)) {
 				ConverterUtility.ReplaceAt(ref line, varEnd, ".front()".Length, "[0]");
 			}
 		}
-		else if (LanguageDifferences.Language == Language.VBCode && varEnd < line.Length && line.Substring(varEnd).StartsWith(".front()", StringComparison.Ordinal)) {
+		else if (LanguageDifferences.Language == CodeType.VBCode && varEnd < line.Length && line.Substring(varEnd).StartsWith(".front()", StringComparison.Ordinal)) {
 			ConverterUtility.ReplaceAt(ref line, varEnd, ".front()".Length, "(0)");
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "empty()", "isEmpty()"))
 				return;
 		}
@@ -3639,11 +3639,11 @@ internal static class FunctionTranslator
 			ExpressionSimplifier.SimplifyBoolOperations(ref line, ref varStart, ref varEnd);
 			return;
 		}
-		if (LanguageDifferences.Language != Language.JavaCode) {
+		if (LanguageDifferences.Language != CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "clear()", "Clear()"))
 				return;
 		}
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "capacity()", "getCapacity()"))
 				return;
 			if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "reserve", "ensureCapacity"))
@@ -3659,7 +3659,7 @@ internal static class FunctionTranslator
 		if (varEnd < line.Length && line.Substring(varEnd).StartsWith(".begin()", StringComparison.Ordinal)) {
 			if (varStart - 1 > 0 && ConverterUtility.PreviousCharInLine(line, varStart - 1) == '(') {
 				int subIndex9 = line.LastIndexOf('(', varStart);
-				int rParen93 = ConverterUtility.IndexOfClosingBracket(line, subIndex9, BracketType.Round);
+				int rParen93 = ConverterUtility.IndexOfClosingBracket(line, subIndex9, ArgumentGrouping.Round);
 				if (rParen93 > - 1) {
 					int currPos2 = varEnd + ".begin()".Length;
 					if (ConverterUtility.NextCharInLine(line, currPos2) == ',') {
@@ -3789,7 +3789,7 @@ internal static class FunctionTranslator
 					}
 				}
 			}
-			if (LanguageDifferences.Language == Language.JavaCode) {
+			if (LanguageDifferences.Language == CodeType.JavaCode) {
 				if (FunctionReplacer.ReplaceMemberAt(ref line, varEnd, "begin()", "iterator()")) return;
 			}
 			else {
@@ -3808,7 +3808,7 @@ internal static class FunctionTranslator
 			varStart = varStart - 1;
 			varEnd = varEnd - 1;
 			if (!isDereferenceHandled) {
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					line = line.Insert(varEnd, ".next()");
 				}
 				else
@@ -3823,7 +3823,7 @@ internal static class FunctionTranslator
 		{
 			string cFunction = ConverterUtility.GetFirstWord(line.Substring(varEnd + 1));
 			if (cFunction == "first") {
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					ConverterUtility.ReplaceAt(ref line, varEnd + 1, "first".Length, "next().getKey()");
 					return;
 				}
@@ -3831,7 +3831,7 @@ internal static class FunctionTranslator
 				return;
 			}
 			if (cFunction == "second") {
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					ConverterUtility.ReplaceAt(ref line, varEnd + 1, "second".Length, "next().getValue()");
 					return;
 				}
@@ -3842,7 +3842,7 @@ internal static class FunctionTranslator
 		// An increment statement on its own, such as 'it++;' (in VB, without the ';'), is replaced
 		// by the marker text "ignore". Advancing is done by MoveNext in the loop condition.
 		string argLine = line.Trim().Replace(" ", "");
-		if (LanguageDifferences.Language == Language.VBCode) {
+		if (LanguageDifferences.Language == CodeType.VBCode) {
 			if (argLine == varName + "+=1" || argLine == varName + '=' + varName + "+1") {
 				line = "ignore";
 				return;
@@ -3853,7 +3853,7 @@ internal static class FunctionTranslator
 			line = "ignore";
 			return;
 		}
-		if (LanguageDifferences.Language == Language.VBCode && varEnd < line.Length && line.Substring(varEnd).TrimStart(null).StartsWith("IsNot", StringComparison.Ordinal)) {
+		if (LanguageDifferences.Language == CodeType.VBCode && varEnd < line.Length && line.Substring(varEnd).TrimStart(null).StartsWith("IsNot", StringComparison.Ordinal)) {
 			int neqIndex = line.IndexOf("IsNot", varEnd, StringComparison.Ordinal);
 			string typeName = ConverterUtility.GetNextMainToken(line, neqIndex + "IsNot".Length, true, false);
 			if (typeName.EndsWith(".end()", StringComparison.Ordinal)) {
@@ -3871,13 +3871,13 @@ internal static class FunctionTranslator
 			if (typeName.EndsWith(".end()", StringComparison.Ordinal)) {
 				int typeNameStart = line.IndexOf(typeName, bCIndex + 1);
 				int typeNameEnd = typeNameStart + typeName.Length;
-				if (LanguageDifferences.Language == Language.JavaCode) {
+				if (LanguageDifferences.Language == CodeType.JavaCode) {
 					ConverterUtility.ReplaceAt(ref line, varEnd, typeNameEnd - varEnd, ".hasNext()");
 				}
 				else {
 					ConverterUtility.ReplaceAt(ref line, varEnd, typeNameEnd - varEnd, ".MoveNext()");
 				}
-				if (LanguageDifferences.Language != Language.VBCode && (line.Replace(" ", "").EndsWith(";" + varName.Replace(" ", "") + "++)", StringComparison.Ordinal)
+				if (LanguageDifferences.Language != CodeType.VBCode && (line.Replace(" ", "").EndsWith(";" + varName.Replace(" ", "") + "++)", StringComparison.Ordinal)
 				                          || line.Replace(" ", "").EndsWith(";" + varName.Replace(" ", "") + "+=1)", StringComparison.Ordinal)
 				                          || line.Replace(" ", "").EndsWith(";++" + varName.Replace(" ", "") + ')', StringComparison.Ordinal)
 								)) {
@@ -3966,7 +3966,7 @@ internal static class FunctionTranslator
 				}
 				con2x += unsupportedMessageBoxConstants[i];
 			}
-			ErrorLog.Add(ErrorKind.ToDo, "There is no equivalent in " + LanguageDifferences.OutputLanguageName + " to the Win32 value" +
+			ErrorLog.Add(MessageTypes.ToDo, "There is no equivalent in " + LanguageDifferences.OutputLanguageName + " to the Win32 value" +
 				(unsupportedMessageBoxConstants.Count > 1 ? "s" : "") + " " + con2x + ":");
 			return;
 		}
@@ -4044,18 +4044,18 @@ internal static class FunctionTranslator
 		}
 		if (Start == -1) return;
 		int lParen2 = line.IndexOf('(', Start);
-		string tmpStr = ConverterUtility.ContentInsideBrackets(line, lParen2, BracketType.Round).Trim();
+		string tmpStr = ConverterUtility.ContentInsideBrackets(line, lParen2, ArgumentGrouping.Round).Trim();
 		if (tmpStr.Length == 0) return;
 		string[] args = ConverterUtility.SplitCommaDelimited(tmpStr, ',');
 		// Only the four-argument Win32 form (hwnd, text, caption, type) is converted.
 		if (args.Length != 4) return;
 		converted = true;
 		if (args[0].Trim() != LanguageKeywords.NullKeyword && args[0].Trim() != "0") {
-			ErrorLog.Add(ErrorKind.ToDo, "The HWND argument or the MessageBox call is ignored:");
+			ErrorLog.Add(MessageTypes.ToDo, "The HWND argument or the MessageBox call is ignored:");
 			ErrorLog.PrintLine();
 		}
 		string newCall;
-		if (LanguageDifferences.Language == Language.JavaCode) {
+		if (LanguageDifferences.Language == CodeType.JavaCode) {
 			// JOptionPane.showConfirmDialog takes the parent component first, so Java output
 			// starts with null.
 			newCall = "null, ";
@@ -4180,9 +4180,9 @@ internal static class FunctionTranslator
 		}
 		// The arguments are replaced before the name; Start lies before lParen2, so both positions
 		// stay valid.
-		int rParen2 = ConverterUtility.IndexOfClosingBracket(line, lParen2, BracketType.Round);
+		int rParen2 = ConverterUtility.IndexOfClosingBracket(line, lParen2, ArgumentGrouping.Round);
 		ConverterUtility.ReplaceAt(ref line, lParen2 + 1, rParen2 - lParen2 - 1, newCall);
-		if (LanguageDifferences.Language == Language.JavaCode)
+		if (LanguageDifferences.Language == CodeType.JavaCode)
 		{
 			ConverterUtility.ReplaceAt(ref line, Start, lParen2 - Start, "JOptionPane.showConfirmDialog");
 		}
@@ -4190,7 +4190,7 @@ internal static class FunctionTranslator
 		{
 			ConverterUtility.ReplaceAt(ref line, Start, lParen2 - Start, "MessageBox.Show");
 		}
-		if (LanguageDifferences.Language == Language.CSharpCode) {
+		if (LanguageDifferences.Language == CodeType.CSharpCode) {
 			// A declaration 'int r = MessageBox(...)' gets the result type in place of int.
 			if (line.TrimStart(null).StartsWith("int ", StringComparison.Ordinal)) {
 				if (ProjectSettings.UseWindowsForms) {
@@ -4201,7 +4201,7 @@ internal static class FunctionTranslator
 				return;
 			}
 		}
-		else if (LanguageDifferences.Language == Language.VBCode && line.TrimStart(null).StartsWith("Dim ", StringComparison.Ordinal) && line.Contains(" As Integer")) {
+		else if (LanguageDifferences.Language == CodeType.VBCode && line.TrimStart(null).StartsWith("Dim ", StringComparison.Ordinal) && line.Contains(" As Integer")) {
 			if (ProjectSettings.UseWindowsForms)
 			{
 				ConverterUtility.ReplaceText(ref line, " As Integer", " As DialogResult", false, false, true);

@@ -4,26 +4,26 @@
 internal class StatementState
 {
 	internal StatementInfo Statement;
-	internal ParseState State;
+	internal StabilizeState State;
 	internal string Tag = "";
 
 	internal StatementState(StatementInfo statement)
 	{
 		Statement = statement;
-		State = ParseState.HeaderState;
+		State = StabilizeState.HeaderState;
 	}
 
 	internal StatementState(StatementInfo statement, string tag)
 	{
 		Statement = statement;
-		State = ParseState.HeaderState;
+		State = StabilizeState.HeaderState;
 		Tag = tag;
 	}
 
 	/// <summary>
 	/// Tag stays empty with this constructor.
 	/// </summary>
-	internal StatementState(StatementInfo statement, ParseState state)
+	internal StatementState(StatementInfo statement, StabilizeState state)
 	{
 		Statement = statement;
 		State = state;

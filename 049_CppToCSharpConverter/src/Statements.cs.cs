@@ -13,7 +13,7 @@ static class Statements
     /// Holds the inheritance kind set by the last class or struct header that
     /// AcquireCodeDetailsPass met. It is reset to NotApplicable at the start of each pass.
     /// </summary>
-    public static GlobalInheritance ClassGlobalInheritance
+    public static BaseClassAccessSpecifier ClassGlobalInheritance
     {
         get {
             return classGlobalInheritance;
@@ -27,7 +27,7 @@ static class Statements
     /// structLevel true, the pass starts inside a type body, so lines are skipped until the first
     /// unmatched closing brace.
     /// </summary>
-    public static void AcquireCodeDetailsPass(List<string> generatedCSharpFileData, StatementsPass statementsPass, bool structLevel, List<MethodReturningAddressSpecifierWhenParameterized> methodsReturningAddressSpecifier, bool isOptimizedMethodCollectionParsing, Dictionary<string, string> defines, string currentNamespace)
+    public static void AcquireCodeDetailsPass(List<string> generatedCSharpFileData, TypeNameClassMemberLevel statementsPass, bool structLevel, List<MethodReturningAddressSpecifierWhenParameterized> methodsReturningAddressSpecifier, bool isOptimizedMethodCollectionParsing, Dictionary<string, string> defines, string currentNamespace)
     {
         // chkFile stays empty unless debug output is on, and only then is it written or deleted.
         string chkFile = "";
@@ -58,13 +58,13 @@ static class Statements
         string precedingStructName = "";
         List<string> friendFunctions = null;
         // This is reset so that a file without class headers reports NotApplicable.
-        classGlobalInheritance = GlobalInheritance.NotApplicable;
+        classGlobalInheritance = BaseClassAccessSpecifier.NotApplicable;
         Stack<string> classHeaderStack = new Stack<string>();
         string currentClassHeader = "";
 
         // Only the pointer-type pass clears the non-statement lines. The Members pass adds to them
         // while it skips member bodies.
-        if (statementsPass == StatementsPass.PointerTypeIdentification) {
+        if (statementsPass == TypeNameClassMemberLevel.PointerTypeIdentification) {
             CodeConverter.ClearNonStatementLines();
         }
 
@@ -136,7 +136,7 @@ static class Statements
                     // records the name; nothing else is done with the line.
                     if (lineCSharp.TrimStart().StartsWith("friend class") || (lineCSharp.TrimStart().StartsWith("friend ") && SymbolSearcher.CountOf(lineCSharp.Trim(), ' ', false) == 1))
                     {
-                        if (statementsPass == StatementsPass.PointerTypeIdentification)
+                        if (statementsPass == TypeNameClassMemberLevel.PointerTypeIdentification)
                         {
                             TypeConverter.RecordPointerIdentifierName(lineCSharp);
                         }
@@ -153,7 +153,7 @@ static class Statements
                 }
 
                 if (StatementDetection.IsDelegateStatement(lineCSharp)) {
-                    if (statementsPass == StatementsPass.PointerTypeIdentification) {
+                    if (statementsPass == TypeNameClassMemberLevel.PointerTypeIdentification) {
                         CodeConverter.RecordDelegateDeclaration(lineCSharp);
                     }
                     continue;
@@ -285,7 +285,7 @@ static class Statements
 
                 // In the Members pass, enum value lines are only blanked and go no further. Other
                 // passes let them fall through to classification.
-                if (isEnum && statementsPass == StatementsPass.Members) {
+                if (isEnum && statementsPass == TypeNameClassMemberLevel.Members) {
                     CodeConverter.BlankOutUnnecessaryPortionsOfEnumValues(ref lineCSharp, currentEnumType, isAnonymousEnum);
                     continue;
                 }
@@ -318,19 +318,19 @@ static class Statements
                 // in the Members pass.
                 if (ignoreMembers && !isStatement)
                 {
-                    if (statementsPass == StatementsPass.Members) {
+                    if (statementsPass == TypeNameClassMemberLevel.Members) {
                         TypeConverter.RecordNonStatementLine(lineCSharp);
                     }
                     continue;
                 }
 
                 string currentClassName = CurrentContext.GetCurrentClassName();
-                StatementTypes statementType = StatementTypes.NotApplicable;
+                LineCodeType statementType = LineCodeType.NotApplicable;
                 if (isStatement)
                 {
                     // FunctionPointer has no case in either switch below, so statement lines reach
                     // no recording in this pass.
-                    statementType = StatementTypes.FunctionPointer;
+                    statementType = LineCodeType.FunctionPointer;
                 }
                 else
                 {
@@ -340,7 +340,7 @@ static class Statements
                 // precedingStructName survives only until the next classified line. Any type other
                 // than FileLevelDeclaration drops the link, including NotApplicable, because this
                 // check runs before the switch.
-                if (statementType != StatementTypes.FileLevelDeclaration) {
+                if (statementType != LineCodeType.FileLevelDeclaration) {
                     precedingStructName = "";
                 }
 
@@ -348,28 +348,28 @@ static class Statements
                 switch (statementType)
                 {
                     // This also skips the second switch.
-                    case StatementTypes.NotApplicable:
+                    case LineCodeType.NotApplicable:
                         continue;
-                    case StatementTypes.APIDeclaration:
-                    case StatementTypes.Property2003:
-                    case StatementTypes.ConvertibleIndexer2005:
-                    case StatementTypes.NonConvertibleIndexer2005:
-                    case StatementTypes.AbstractMethodHeader:
-                    case StatementTypes.MethodHeader:
-                    case StatementTypes.MethodHeaderDeclaration:
-                    case StatementTypes.Constructor:
-                    case StatementTypes.Property2005:
+                    case LineCodeType.APIDeclaration:
+                    case LineCodeType.Property2003:
+                    case LineCodeType.ConvertibleIndexer2005:
+                    case LineCodeType.NonConvertibleIndexer2005:
+                    case LineCodeType.AbstractMethodHeader:
+                    case LineCodeType.MethodHeader:
+                    case LineCodeType.MethodHeaderDeclaration:
+                    case LineCodeType.Constructor:
+                    case LineCodeType.Property2005:
                         // The first switch runs only in the Members pass, on member-like headers
                         // that do not contain the InternalString and InterProcess keyword pair. It
                         // converts the line so that the declaration gets recorded.
-                        if (statementsPass == StatementsPass.Members && SymbolSearcher.IndexOfKeyword(lineCSharp, SymbolSearcherStringConstants.InternalString + " " + SymbolSearcherStringConstants.InterProcess, 0, false, true) <= -1)
+                        if (statementsPass == TypeNameClassMemberLevel.Members && SymbolSearcher.IndexOfKeyword(lineCSharp, SymbolSearcherStringConstants.InternalString + " " + SymbolSearcherStringConstants.InterProcess, 0, false, true) <= -1)
                         {
                             switch (statementType) {
-                                case StatementTypes.Property2003:
-                                case StatementTypes.ConvertibleIndexer2005:
-                                case StatementTypes.NonConvertibleIndexer2005:
-                                case StatementTypes.MethodHeader:
-                                case StatementTypes.Property2005:
+                                case LineCodeType.Property2003:
+                                case LineCodeType.ConvertibleIndexer2005:
+                                case LineCodeType.NonConvertibleIndexer2005:
+                                case LineCodeType.MethodHeader:
+                                case LineCodeType.Property2005:
                                     // Only these header types are tested for being an event. Other
                                     // types keep isEvent false.
                                     isEvent = StatementDetection.IsOnlyEventValue(lineCSharp, structTypeSkipMembersStack.Count);
@@ -421,30 +421,30 @@ static class Statements
                 }
 
                 switch (statementType) {
-                    case StatementTypes.DelegateDeclaration: {
-                            if (statementsPass == StatementsPass.PointerTypeIdentification) {
+                    case LineCodeType.DelegateDeclaration: {
+                            if (statementsPass == TypeNameClassMemberLevel.PointerTypeIdentification) {
                                 string funcPointerName = StatementDetection.RetrieveFunctionPointerName(lineCSharp);
                                 TypeConverter.RecordNonStructuralDeclaration(funcPointerName);
                             }
                             break;
                         }
-                    case StatementTypes.AbstractMethodHeader: {
-                            if (statementsPass == StatementsPass.Members) {
+                    case LineCodeType.AbstractMethodHeader: {
+                            if (statementsPass == TypeNameClassMemberLevel.Members) {
                                 TypeConverter.RecordAbstractMethodHeader(lineCSharp);
                             }
                             break;
                         }
-                    case StatementTypes.Property2003:
-                    case StatementTypes.ConvertibleIndexer2005:
-                    case StatementTypes.NonConvertibleIndexer2005:
-                    case StatementTypes.Property2005: {
+                    case LineCodeType.Property2003:
+                    case LineCodeType.ConvertibleIndexer2005:
+                    case LineCodeType.NonConvertibleIndexer2005:
+                    case LineCodeType.Property2005: {
                             // Interface properties have no body to skip.
                             if (isInterface) {
                                 ignoreMembers = false;
                             }
                             else {
                                 bool containsGetAndSet = false;
-                                if (statementType == StatementTypes.Property2005 || statementType == StatementTypes.ConvertibleIndexer2005) {
+                                if (statementType == LineCodeType.Property2005 || statementType == LineCodeType.ConvertibleIndexer2005) {
                                     // When the property body contains separate get and set lines,
                                     // those lines are scanned. Otherwise the whole body is skipped
                                     // and a member context is entered.
@@ -452,19 +452,19 @@ static class Statements
                                 }
                                 if (containsGetAndSet) {
                                     ignoreMembers = false;
-                                    if (statementsPass == StatementsPass.Members && !isEvent) {
+                                    if (statementsPass == TypeNameClassMemberLevel.Members && !isEvent) {
                                         TypeConverter.RecordNonStatementLine();
                                     }
                                 }
                                 else {
                                     ignoreMembers = true;
-                                    if (statementsPass == StatementsPass.Members && !isEvent) {
+                                    if (statementsPass == TypeNameClassMemberLevel.Members && !isEvent) {
                                         TypeConverter.EnterMemberContext();
                                     }
                                 }
                             }
-                            if (statementsPass == StatementsPass.PointerTypeIdentification) {
-                                bool isIndexer = statementType == StatementTypes.ConvertibleIndexer2005 || statementType == StatementTypes.NonConvertibleIndexer2005;
+                            if (statementsPass == TypeNameClassMemberLevel.PointerTypeIdentification) {
+                                bool isIndexer = statementType == LineCodeType.ConvertibleIndexer2005 || statementType == LineCodeType.NonConvertibleIndexer2005;
                                 // Indexers are recorded with their class only inside a class. At
                                 // file level the class name is empty and nothing is recorded.
                                 if (isIndexer && currentClassName.Length > 0) {
@@ -473,7 +473,7 @@ static class Statements
                             }
                             break;
                         }
-                    case StatementTypes.MethodHeader: {
+                    case LineCodeType.MethodHeader: {
                             // Method bodies are skipped. In an interface, only static methods are
                             // assumed to have a body.
                             if (!isInterface) {
@@ -490,7 +490,7 @@ static class Statements
                             // It is only counted while ignoreMembers is true.
                             braceLevel = 0;
 
-                            if (statementsPass == StatementsPass.PointerTypeIdentification) {
+                            if (statementsPass == TypeNameClassMemberLevel.PointerTypeIdentification) {
                                 // Only the exact spelling "operator []" is recorded as an indexer.
                                 // Any other header goes to the parameter list record.
                                 int indexerIndex = lineCSharp.IndexOf("operator []");
@@ -501,7 +501,7 @@ static class Statements
                                     TypeConverter.RecordMethodHeaderFullParametersList(lineCSharp);
                                 }
                             }
-                            else if (statementsPass == StatementsPass.Members && !isEvent) {
+                            else if (statementsPass == TypeNameClassMemberLevel.Members && !isEvent) {
                                 string methodName = StatementDetection.RetrieveFunctionPointerName(lineCSharp);
                                 // Operator methods are not recorded in the Members pass.
                                 if (methodName != SymbolSearcherStringConstants.OperatorString) {
@@ -542,23 +542,23 @@ static class Statements
                             break;
                         }
                     // A method declaration has no body, so ignoreMembers is left unchanged.
-                    case StatementTypes.MethodHeaderDeclaration:
-                        if (statementsPass == StatementsPass.PointerTypeIdentification)
+                    case LineCodeType.MethodHeaderDeclaration:
+                        if (statementsPass == TypeNameClassMemberLevel.PointerTypeIdentification)
                         {
                             TypeConverter.RecordMethodHeaderFullParametersList(lineCSharp);
                         }
-                        else if (statementsPass == StatementsPass.Members)
+                        else if (statementsPass == TypeNameClassMemberLevel.Members)
                         {
                             string declaredMethodName = StatementDetection.RetrieveFunctionPointerName(lineCSharp);
                             TypeConverter.RecordMethodHeaderFullParametersList(declaredMethodName, lineCSharp);
                         }
                         break;
-                    case StatementTypes.ClassHeader:
-                    case StatementTypes.StructureHeader:
-                    case StatementTypes.UnionHeader: {
+                    case LineCodeType.ClassHeader:
+                    case LineCodeType.StructureHeader:
+                    case LineCodeType.UnionHeader: {
                             // The default access is pushed for the new type and replaced by any
                             // access specifier inside its body.
-                            if (statementType == StatementTypes.ClassHeader) {
+                            if (statementType == LineCodeType.ClassHeader) {
                                 currentClassHeader = SymbolSearcherStringConstants.DefaultClassAccessString;
                             }
                             else {
@@ -577,7 +577,7 @@ static class Statements
                             // "AnonymousStruct", the second "AnonymousStruct2". The counters are
                             // local to this call, so each pass over the same lines gives the same
                             // names.
-                            if (SymbolSearcher.IndexOf(lineCSharp, SymbolSearcherStringConstants.UnionString + " " + typeOrAccessor, 0) > -1 || statementType == StatementTypes.UnionHeader) {
+                            if (SymbolSearcher.IndexOf(lineCSharp, SymbolSearcherStringConstants.UnionString + " " + typeOrAccessor, 0) > -1 || statementType == LineCodeType.UnionHeader) {
                                 isUnion = true;
 
                                 if (blockName.Length == 0) {
@@ -611,18 +611,18 @@ static class Statements
                             List<string> baseClassTemplateParameters = new List<string>();
                             string templateClauses = "";
 
-                            if (statementType == StatementTypes.ClassHeader || statementType == StatementTypes.StructureHeader) {
+                            if (statementType == LineCodeType.ClassHeader || statementType == LineCodeType.StructureHeader) {
                                 // This overwrites the static inheritance value for each class or
                                 // struct header. Union headers leave it unchanged.
-                                CodeConverter.AcquireBaseClassName(ref lineCSharp, statementType == StatementTypes.StructureHeader, baseClassTemplateParameters, out classGlobalInheritance);
+                                CodeConverter.AcquireBaseClassName(ref lineCSharp, statementType == LineCodeType.StructureHeader, baseClassTemplateParameters, out classGlobalInheritance);
 
                                 if (baseClassTemplateParameters.Count > 0) {
                                     // Only the first base class is used.
                                     baseClassName = baseClassTemplateParameters[0];
-                                    if (statementsPass == StatementsPass.PointerTypeIdentification) {
+                                    if (statementsPass == TypeNameClassMemberLevel.PointerTypeIdentification) {
                                         // Private inheritance is not recorded as a base class.
                                         // this, base and the vtable link below still use it.
-                                        if (classGlobalInheritance != GlobalInheritance.PrivateInheritance) {
+                                        if (classGlobalInheritance != BaseClassAccessSpecifier.PrivateInheritance) {
                                             // The recorded base name still carries its template
                                             // arguments. They are split off only afterwards.
                                             TypeConverter.RecordBaseClassName(blockName, baseClassName);
@@ -632,7 +632,7 @@ static class Statements
                                     // example, "List<int>" gives baseClassName "List" and
                                     // templateClauses "<int>".
                                     if (baseClassName.EndsWith(">", StringComparison.Ordinal)) {
-                                        int pos = SymbolSearcher.IndexOfBalancingParentheses(baseClassName, baseClassName.Length - 1, ParenthesesType.Angle);
+                                        int pos = SymbolSearcher.IndexOfBalancingParentheses(baseClassName, baseClassName.Length - 1, ArgumentGrouping.Angle);
                                         if (pos > -1) {
                                             templateClauses = baseClassName.Substring(pos);
                                             baseClassName = baseClassName.Substring(0, pos);
@@ -647,21 +647,21 @@ static class Statements
                                 CurrentContext.CurrentBaseClassName = baseClassName;
                             }
 
-                            if (statementsPass == StatementsPass.PointerTypeIdentification) {
-                                AccessorVisibility membersDefaultVisibility = StatementDetection.ConvertCPPAccessorType(isStaticConstructor, isStaticTypeConstructor, isUnion);
+                            if (statementsPass == TypeNameClassMemberLevel.PointerTypeIdentification) {
+                                ParameterType membersDefaultVisibility = StatementDetection.ConvertCPPAccessorType(isStaticConstructor, isStaticTypeConstructor, isUnion);
 
-                                if (statementType == StatementTypes.ClassHeader || statementType == StatementTypes.StructureHeader) {
+                                if (statementType == LineCodeType.ClassHeader || statementType == LineCodeType.StructureHeader) {
                                     TypeConverter.RecordTypeOrNamespaceDefinition(blockName, CurrentContext.QualifiedClassName, baseClassName, membersDefaultVisibility, baseClassTemplateParameters, templateClauses);
                                 }
                                 else {
                                     TypeConverter.RecordTypeOrNamespaceDefinition(blockName, CurrentContext.QualifiedClassName, "", membersDefaultVisibility, null, "");
                                 }
                             }
-                            else if (statementsPass == StatementsPass.Members) {
+                            else if (statementsPass == TypeNameClassMemberLevel.Members) {
                                 StructureId.PushStructureId(CurrentContext.CurrentDeclarationKind, blockName);
 
-                                if (statementType != StatementTypes.UnionHeader) {
-                                    AccessorVisibility accessor;
+                                if (statementType != LineCodeType.UnionHeader) {
+                                    ParameterType accessor;
 
                                     accessor = StatementDetection.ConvertCPPAccessorType(isStaticConstructor, isStaticTypeConstructor, isUnion);
 
@@ -675,8 +675,8 @@ static class Statements
                                     }
                                 }
                             }
-                            else if (statementsPass == StatementsPass.BaseClassMembers) {
-                                if (statementType == StatementTypes.ClassHeader || statementType == StatementTypes.StructureHeader) {
+                            else if (statementsPass == TypeNameClassMemberLevel.BaseClassMembers) {
+                                if (statementType == LineCodeType.ClassHeader || statementType == LineCodeType.StructureHeader) {
                                     if (baseClassName.Length > 0) {
                                         string baseClassNameOnly = SymbolSearcher.GetNameOnly(baseClassName);
                                         try {
@@ -695,7 +695,7 @@ static class Statements
                             }
                             break;
                         }
-                    case StatementTypes.EnumHeader: {
+                    case LineCodeType.EnumHeader: {
                             isEnum = true;
                             CPreProcessor.DeleteCPPStatementTerm(ref lineCSharp, generatedCSharpFileData, lineIndex, SymbolSearcherStringConstants.EnumString, defines);
                             currentEnumType = StatementDetection.RetrieveEnumClassOrStructBlockName(lineCSharp);
@@ -710,10 +710,10 @@ static class Statements
                                 }
                             }
 
-                            if (statementsPass == StatementsPass.PointerTypeIdentification) {
+                            if (statementsPass == TypeNameClassMemberLevel.PointerTypeIdentification) {
                                 TypeConverter.RecordAnonymousEnumName(currentEnumType);
                             }
-                            else if (statementsPass == StatementsPass.Members) {
+                            else if (statementsPass == TypeNameClassMemberLevel.Members) {
                                 StructureId.PushStructureId(CurrentContext.CurrentDeclarationKind, currentEnumType);
                             }
 
@@ -726,7 +726,7 @@ static class Statements
                             }
                             break;
                         }
-                    case StatementTypes.InterfaceHeader:
+                    case LineCodeType.InterfaceHeader:
                         isInterface = true;
 
                         CPreProcessor.DeleteCPPStatementTerm(ref lineCSharp, generatedCSharpFileData, lineIndex, SymbolSearcherStringConstants.InterfaceString, defines);
@@ -741,10 +741,10 @@ static class Statements
                                 interfaceName += anonymousInterfaceCount.ToString();
                             }
                         }
-                        else if (statementsPass == StatementsPass.PointerTypeIdentification) {
+                        else if (statementsPass == TypeNameClassMemberLevel.PointerTypeIdentification) {
                             TypeConverter.RecordInterfaceName(interfaceName);
                         }
-                        else if (statementsPass == StatementsPass.Members) {
+                        else if (statementsPass == TypeNameClassMemberLevel.Members) {
                             StructureId.PushStructureId(CurrentContext.CurrentDeclarationKind, interfaceName);
                         }
 
@@ -756,7 +756,7 @@ static class Statements
                         currentClassHeader = SymbolSearcherStringConstants.DefaultStructAccessString;
                         classHeaderStack.Push(currentClassHeader);
                         break;
-                    case StatementTypes.EventDeclaration: {
+                    case LineCodeType.EventDeclaration: {
                             if (IsExternBlock) {
                                 // An event that opens an extern block has its following lines
                                 // skipped.
@@ -764,15 +764,15 @@ static class Statements
                             }
                             break;
                         }
-                    case StatementTypes.NamespaceStatement: {
+                    case LineCodeType.NamespaceStatement: {
                             namespaceName = StatementDetection.RetrieveNamespaceName(lineCSharp);
                             CurrentContext.EnteringNamespace(namespaceName);
                             // The new entry's count is raised by the namespace's "{" line.
                             namespaceSpecifierStack.Push(new NamespaceDefinition());
                             break;
                         }
-                    case StatementTypes.FileLevelDeclaration: {
-                            if (statementsPass == StatementsPass.Members) {
+                    case LineCodeType.FileLevelDeclaration: {
+                            if (statementsPass == TypeNameClassMemberLevel.Members) {
                                 // Extern declarations are not recorded.
                                 if (SymbolSearcher.IndexOf(lineCSharp, SymbolSearcherStringConstants.ExternString, 0) <= -1) {
                                     bool isPotentialOperatorOverload = false;
@@ -869,7 +869,7 @@ static class Statements
                     // ConvertMethodCall moves callIndex to the closing parenthesis of the
                     // converted call. Each search therefore resumes after the call just rewritten
                     // instead of matching it again.
-                    while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, method.Name, MemberScope.ClassLevel, callIndex, method.IsGlobal, method.NamespaceName, method.QualifiedClassName, method.TemplateArguments, false, out matchedText, searchClassName, out matchStart, out matchEnd, method.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
+                    while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, method.Name, ResultIdentifierType.ClassLevel, callIndex, method.IsGlobal, method.NamespaceName, method.QualifiedClassName, method.TemplateArguments, false, out matchedText, searchClassName, out matchStart, out matchEnd, method.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
                         ConvertMethodCall(ref statement, method, matchedText, ref callIndex, ref matchStart, ref matchEnd, excludedArguments, isPointerPass);
                     }
                 }
@@ -910,7 +910,7 @@ static class Statements
                         int callIndex = -1;
                         int matchStart, matchEnd;
                         string matchedText;
-                        while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, method.Name, MemberScope.Global, callIndex, method.IsGlobal, method.NamespaceName, method.QualifiedClassName, method.TemplateArguments, false, out matchedText, className, out matchStart, out matchEnd, method.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
+                        while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, method.Name, ResultIdentifierType.Global, callIndex, method.IsGlobal, method.NamespaceName, method.QualifiedClassName, method.TemplateArguments, false, out matchedText, className, out matchStart, out matchEnd, method.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
                             ConvertMethodCall(ref statement, method, matchedText, ref callIndex, ref matchStart, ref matchEnd, excludedArguments, isPointerPass);
                         }
                     }
@@ -937,7 +937,7 @@ static class Statements
                                 int callIndex = -1;
                                 int matchStart, matchEnd;
                                 string matchedText;
-                                while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, method.Name, MemberScope.ClassLevel, callIndex, method.IsGlobal, method.NamespaceName, method.QualifiedClassName, method.TemplateArguments, false, out matchedText, className, out matchStart, out matchEnd, method.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
+                                while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, method.Name, ResultIdentifierType.ClassLevel, callIndex, method.IsGlobal, method.NamespaceName, method.QualifiedClassName, method.TemplateArguments, false, out matchedText, className, out matchStart, out matchEnd, method.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
                                     ConvertMethodCall(ref statement, method, matchedText, ref callIndex, ref matchStart, ref matchEnd, excludedArguments, isPointerPass);
                                 }
                             }
@@ -969,14 +969,14 @@ static class Statements
         // "this(" is treated as a constructor call only when the statement does not also contain
         // the class name. Constructors are matched by the class name and an exact ClassName match.
         if (className.Length > 0 && !isPointerPass && SymbolSearcher.IndexOfKeyword(statement, SymbolSearcherStringConstants.ThisString + "(", 0, false, true) > -1 && SymbolSearcher.IndexOf(statement, className, 0, false, true) == -1) {
-            List<MethodDetail> constructors = methodsByName.Lookup(className);
+            List<MethodDetail> constructors = methodsByName.Get(className);
             if (constructors != null) {
                 foreach (MethodDetail constructor in constructors) {
                     if (constructor.ClassName == className) {
                         int callIndex = -1;
                         int matchStart, matchEnd;
                         string matchedText;
-                        while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, SymbolSearcherStringConstants.ThisString, MemberScope.ClassLevel, callIndex, constructor.IsGlobal, constructor.NamespaceName, constructor.QualifiedClassName, constructor.TemplateArguments, false, out matchedText, searchClassName, out matchStart, out matchEnd, constructor.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
+                        while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, SymbolSearcherStringConstants.ThisString, ResultIdentifierType.ClassLevel, callIndex, constructor.IsGlobal, constructor.NamespaceName, constructor.QualifiedClassName, constructor.TemplateArguments, false, out matchedText, searchClassName, out matchStart, out matchEnd, constructor.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
                             ConvertMethodCall(ref statement, constructor, matchedText, ref callIndex, ref matchStart, ref matchEnd, excludedArguments, false);
                         }
                     }
@@ -985,14 +985,14 @@ static class Statements
         }
 
         if (baseClassName.Length > 0 && !isPointerPass && SymbolSearcher.IndexOfKeyword(statement, SymbolSearcherStringConstants.BaseString + "(", 0, false, true) > -1 && SymbolSearcher.IndexOf(statement, baseClassName, 0, false, true) == -1) {
-            List<MethodDetail> baseConstructors = methodsByName.Lookup(baseClassName);
+            List<MethodDetail> baseConstructors = methodsByName.Get(baseClassName);
             if (baseConstructors != null) {
                 foreach (MethodDetail baseConstructor in baseConstructors) {
                     if (baseConstructor.ClassName == baseClassName) {
                         int callIndex = -1;
                         int matchStart, matchEnd;
                         string matchedText;
-                        while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, SymbolSearcherStringConstants.BaseString, MemberScope.ClassLevel, callIndex, baseConstructor.IsGlobal, baseConstructor.NamespaceName, baseConstructor.QualifiedClassName, baseConstructor.TemplateArguments, false, out matchedText, searchClassName, out matchStart, out matchEnd, baseConstructor.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
+                        while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, SymbolSearcherStringConstants.BaseString, ResultIdentifierType.ClassLevel, callIndex, baseConstructor.IsGlobal, baseConstructor.NamespaceName, baseConstructor.QualifiedClassName, baseConstructor.TemplateArguments, false, out matchedText, searchClassName, out matchStart, out matchEnd, baseConstructor.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
                             ConvertMethodCall(ref statement, baseConstructor, matchedText, ref callIndex, ref matchStart, ref matchEnd, excludedArguments, false);
                         }
                     }
@@ -1009,14 +1009,14 @@ static class Statements
                 string createdTypeName = SymbolSearcher.GetLeadingTypeName(statement.Substring(typeStartIndex));
                 if (createdTypeName.Length > 0) {
                     string createdClassName = SymbolSearcher.GetNameOnly(createdTypeName);
-                    List<MethodDetail> createdTypeMethods = methodsByName.Lookup(createdClassName);
+                    List<MethodDetail> createdTypeMethods = methodsByName.Get(createdClassName);
                     if (createdTypeMethods != null) {
                         foreach (MethodDetail createdTypeMethod in createdTypeMethods) {
                             if (createdTypeMethod.IsConstructor) {
                                 int callIndex = -1;
                                 int matchStart, matchEnd;
                                 string matchedText;
-                                while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, createdTypeMethod.Name, MemberScope.ClassLevel, callIndex, createdTypeMethod.IsGlobal, createdTypeMethod.NamespaceName, createdTypeMethod.QualifiedClassName, createdTypeMethod.TemplateArguments, false, out matchedText, searchClassName, out matchStart, out matchEnd, createdTypeMethod.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
+                                while ((callIndex = MemberReferenceFinder.FindMethodCall(statement, createdTypeMethod.Name, ResultIdentifierType.ClassLevel, callIndex, createdTypeMethod.IsGlobal, createdTypeMethod.NamespaceName, createdTypeMethod.QualifiedClassName, createdTypeMethod.TemplateArguments, false, out matchedText, searchClassName, out matchStart, out matchEnd, createdTypeMethod.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
                                     ConvertMethodCall(ref statement, createdTypeMethod, matchedText, ref callIndex, ref matchStart, ref matchEnd, excludedArguments, false);
                                 }
                             }
@@ -1035,7 +1035,7 @@ static class Statements
             int memberStartIndex = dotIndex + 1;
             string memberName = SymbolSearcher.GetLeadingIdentifier(statement.Substring(memberStartIndex));
             if (memberName.Length != 0) {
-                List<MethodDetail> memberMethods = methodsByName.Lookup(memberName);
+                List<MethodDetail> memberMethods = methodsByName.Get(memberName);
                 if (memberMethods != null) {
                     foreach (MethodDetail memberMethod in memberMethods) {
                         if (!memberMethod.IsConstructor) {
@@ -1045,7 +1045,7 @@ static class Statements
                                 // The search starts at the dot and must hit exactly
                                 // memberStartIndex. Only the member directly after this dot is
                                 // converted, and only the first matching candidate.
-                                if ((callIndex = MemberReferenceFinder.FindMethodCall(statement, memberMethod.Name, MemberScope.Global, memberStartIndex - 1, memberMethod.IsGlobal, memberMethod.NamespaceName, memberMethod.QualifiedClassName, memberMethod.TemplateArguments, false, out matchedText, searchClassName, out matchStart, out matchEnd, memberMethod.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) == memberStartIndex) {
+                                if ((callIndex = MemberReferenceFinder.FindMethodCall(statement, memberMethod.Name, ResultIdentifierType.Global, memberStartIndex - 1, memberMethod.IsGlobal, memberMethod.NamespaceName, memberMethod.QualifiedClassName, memberMethod.TemplateArguments, false, out matchedText, searchClassName, out matchStart, out matchEnd, memberMethod.OverloadKey, false, isDeclaration, CodeOrigin.UserCode)) == memberStartIndex) {
                                     ConvertMethodCall(ref statement, memberMethod, matchedText, ref callIndex, ref matchStart, ref matchEnd, excludedArguments, isPointerPass);
                                     break;
                                 }
@@ -1075,13 +1075,13 @@ static class Statements
         }
 
         int openIndex = statement.IndexOf('(', callIndex);
-        int closeIndex = SymbolSearcher.IndexOfMatchingParenthesis(statement, openIndex, ParenthesesType.Round);
+        int closeIndex = SymbolSearcher.IndexOfMatchingParenthesis(statement, openIndex, ArgumentGrouping.Round);
         // With no matching closing parenthesis, nothing is converted, including the return type.
         if (closeIndex == -1) {
             return;
         }
 
-        string argumentsString = SymbolSearcher.GetParenthesesContents(statement, openIndex, ParenthesesType.Round).Trim();
+        string argumentsString = SymbolSearcher.GetParenthesesContents(statement, openIndex, ArgumentGrouping.Round).Trim();
         // Empty argument lists skip rewriting. Rebuilt arguments are always joined with ", ".
         if (argumentsString.Length > 0) {
             string[] arguments = SymbolSearcher.SplitArguments(argumentsString, ',');
@@ -1092,7 +1092,7 @@ static class Statements
                 }
                 arguments[argumentIndex] = arguments[argumentIndex].Trim();
                 // Each argument position needs a recorded parameter at the same index.
-                ParameterDetail parameter = method.Parameters[argumentIndex];
+                _g1712 parameter = method.Parameters[argumentIndex];
 
                 if (parameter.IsInitializerList && arguments[argumentIndex].StartsWith("{")) {
                     // A brace initializer passed to an initializer-list parameter becomes "new
@@ -1117,7 +1117,7 @@ static class Statements
                 }
                 else {
                     string argument = arguments[argumentIndex];
-                    VariableDetail variable;
+                    _g1695 variable;
                     // An object passed by value is wrapped in a copy, for example "p" of type
                     // Point becomes "new Point(p)". This is skipped for pointer or reference
                     // parameters, for a method named like the variable's type, for the copy method
@@ -1126,7 +1126,7 @@ static class Statements
                         // excludedArguments maps a method name to the argument positions that must
                         // not be copied. A null dictionary excludes nothing.
                         if (excludedArguments == null || !excludedArguments.ContainsKey(method.Name) || !excludedArguments[method.Name].Contains(argumentIndex)) {
-                            ConversionNotes.AddNote(NoteType.Warning, CodeConverter.ObjectCopyWarning);
+                            ConversionNotes.AddNote(MessageTypes.Warning, CodeConverter.ObjectCopyWarning);
                             ConversionNotes.RecordNoteLine();
                             convertedArguments = convertedArguments + SymbolSearcherStringConstants.NewString + " " + variable.TypeInfo.TypeName + "(" + argument + ")";
                             // This skips the plain append below, because the wrapped argument has
@@ -1143,7 +1143,7 @@ static class Statements
             // moves it by 4.
             SymbolSearcher.ReplaceRange(ref statement, openIndex + 1, closeIndex - openIndex - 1, convertedArguments);
             int previousCloseIndex = closeIndex;
-            closeIndex = SymbolSearcher.IndexOfMatchingParenthesis(statement, openIndex, ParenthesesType.Round);
+            closeIndex = SymbolSearcher.IndexOfMatchingParenthesis(statement, openIndex, ArgumentGrouping.Round);
             if (closeIndex < previousCloseIndex) {
                 matchEnd = matchEnd - (previousCloseIndex - closeIndex);
             }
@@ -1188,7 +1188,7 @@ static class Statements
             if (openIndex == -1) {
                 return;
             }
-            closeIndex = SymbolSearcher.IndexOfMatchingParenthesis(statement, openIndex, ParenthesesType.Round);
+            closeIndex = SymbolSearcher.IndexOfMatchingParenthesis(statement, openIndex, ArgumentGrouping.Round);
             if (closeIndex == -1) {
                 return;
             }
@@ -1206,7 +1206,7 @@ static class Statements
     /// the variable under the global class and forces isGlobal. Every non-local name is also passed
     /// to RecordMemberName.
     /// </summary>
-    public static void RecordMemberDetail(string name, bool isLocal, bool isStatic, bool isConst, string className, bool isTemplateContext, string typeName, bool isArray, int arrayRank, bool isGlobal, bool isPointer, bool isDoublePointer, AccessorVisibility accessibility, bool isFunctionPointer, bool isFunctionPointerArray, int functionPointerArrayRank, bool isVolatile, string defaultValue, string memberNamespace, bool isTemplateParameter, string templateArguments, int declarationLineIndex, bool isExtern, bool useClassNameAsIs)
+    public static void RecordMemberDetail(string name, bool isLocal, bool isStatic, bool isConst, string className, bool isTemplateContext, string typeName, bool isArray, int arrayRank, bool isGlobal, bool isPointer, bool isDoublePointer, ParameterType accessibility, bool isFunctionPointer, bool isFunctionPointerArray, int functionPointerArrayRank, bool isVolatile, string defaultValue, string memberNamespace, bool isTemplateParameter, string templateArguments, int declarationLineIndex, bool isExtern, bool useClassNameAsIs)
     {
         string classKey, qualifiedClassName;
         if (isLocal) {
@@ -1229,7 +1229,7 @@ static class Statements
             qualifiedClassName = CurrentContext.QualifiedClassName;
         }
 
-        VariableDetail variable = new VariableDetail(name, classKey, qualifiedClassName, isTemplateContext, isStatic, isConst, typeName, isGlobal, isPointer, isDoublePointer, accessibility, isArray, arrayRank, memberNamespace, defaultValue, isFunctionPointer, isFunctionPointerArray, functionPointerArrayRank, isVolatile, isTemplateParameter, templateArguments, declarationLineIndex, isExtern);
+        _g1695 variable = new _g1695(name, classKey, qualifiedClassName, isTemplateContext, isStatic, isConst, typeName, isGlobal, isPointer, isDoublePointer, accessibility, isArray, arrayRank, memberNamespace, defaultValue, isFunctionPointer, isFunctionPointerArray, functionPointerArrayRank, isVolatile, isTemplateParameter, templateArguments, declarationLineIndex, isExtern);
 
         if (isLocal) {
             localVariables.Add(variable);
@@ -1240,7 +1240,7 @@ static class Statements
         // classVariables. Per-class lookups never see it.
         if (!useClassNameAsIs) {
             if (!classVariables.ContainsKey(qualifiedClassName)) {
-                classVariables.Add(qualifiedClassName, new List<VariableDetail>());
+                classVariables.Add(qualifiedClassName, new List<_g1695>());
             }
             classVariables[qualifiedClassName].Add(variable);
         }
@@ -1255,7 +1255,7 @@ static class Statements
     /// <summary>
     /// Records a method, keyed like RecordMemberDetail except that there are no locals.
     /// </summary>
-    public static void RecordMethodDetail(string methodName, string className, bool isTemplateContext, bool isStatic, bool isConst, bool isGlobal, bool isVariadic, bool hasDefaultArguments, string returnType, int minimumArgumentCount, int maximumArgumentCount, ParameterDetail[] parameters, bool isAbstract, bool isOperator, bool isDestructor, string templateClause, string methodNamespace, string signature, AccessorVisibility accessibility, bool isPointerReturn, bool isReferenceReturn, bool isFunctionPointerArray, int functionPointerArrayRank, bool isInline, int declarationLineIndex, bool isExtern, bool useClassNameAsIs)
+    public static void RecordMethodDetail(string methodName, string className, bool isTemplateContext, bool isStatic, bool isConst, bool isGlobal, bool isVariadic, bool hasDefaultArguments, string returnType, int minimumArgumentCount, int maximumArgumentCount, _g1712[] parameters, bool isAbstract, bool isOperator, bool isDestructor, string templateClause, string methodNamespace, string signature, ParameterType accessibility, bool isPointerReturn, bool isReferenceReturn, bool isFunctionPointerArray, int functionPointerArrayRank, bool isInline, int declarationLineIndex, bool isExtern, bool useClassNameAsIs)
     {
         string classKey, qualifiedClassName;
         if (useClassNameAsIs) {
@@ -1308,7 +1308,7 @@ static class Statements
     /// ReplaceClassLevelMethodCalls. A name must appear in both statement and searchableStatement,
     /// except "base", which only has to appear in statement.
     /// </summary>
-    public static void ReplaceClassLevelVariables(ref string statement, string className, bool isClassNameQualified, string searchableStatement, ref bool isChanged, StatementTypes statementType, bool isAssignmentTarget, bool isDeclaration, bool isPointerPass)
+    public static void ReplaceClassLevelVariables(ref string statement, string className, bool isClassNameQualified, string searchableStatement, ref bool isChanged, LineCodeType statementType, bool isAssignmentTarget, bool isDeclaration, bool isPointerPass)
     {
         if (classVariables.Count == 0) {
             return;
@@ -1329,13 +1329,13 @@ static class Statements
             searchClassName = className;
         }
 
-        List<VariableDetail> variables;
+        List<_g1695> variables;
         if (!classVariables.TryGetValue(lookupClassName, out variables)) {
             return;
         }
 
         for (int variableIndex = 0; variableIndex < variables.Count; variableIndex++) {
-            VariableDetail variable = variables[variableIndex];
+            _g1695 variable = variables[variableIndex];
             // Unlike methods, variables always carry TypeInfo, so it is read without a null check.
             if (!isPointerPass || variable.TypeInfo.RequiresPointerConversion || variable.TypeInfo.RequiresReferenceConversion) {
                 if (SymbolSearcher.IndexOf(statement, variable.Name, 0, false, true) != -1) {
@@ -1343,7 +1343,7 @@ static class Statements
                         int referenceIndex = -1;
                         int matchStart, matchEnd;
                         string matchedText;
-                        while ((referenceIndex = MemberReferenceFinder.FindMemberReference(statement, variable.Name, MemberScope.ClassLevel, referenceIndex, variable.IsGlobal, variable.NamespaceName, variable.QualifiedClassName, variable.TemplateArguments, out matchedText, searchClassName, out matchStart, out matchEnd, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
+                        while ((referenceIndex = MemberReferenceFinder.FindMemberReference(statement, variable.Name, ResultIdentifierType.ClassLevel, referenceIndex, variable.IsGlobal, variable.NamespaceName, variable.QualifiedClassName, variable.TemplateArguments, out matchedText, searchClassName, out matchStart, out matchEnd, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
                             ConvertVariableReference(ref statement, variable, matchedText, ref referenceIndex, ref matchStart, ref matchEnd, ref isChanged, statementType, isAssignmentTarget, isPointerPass);
                         }
                     }
@@ -1357,7 +1357,7 @@ static class Statements
     /// directly enclosing class. The enclosing key is the qualified class name without its last
     /// segment.
     /// </summary>
-    public static void ReplaceEnclosingClassVariables(ref string statement, string className, string searchableStatement, ref bool isChanged, StatementTypes statementType, bool isAssignmentTarget, bool isDeclaration, bool isPointerPass)
+    public static void ReplaceEnclosingClassVariables(ref string statement, string className, string searchableStatement, ref bool isChanged, LineCodeType statementType, bool isAssignmentTarget, bool isDeclaration, bool isPointerPass)
     {
         if (classVariables.Count == 0) {
             return;
@@ -1372,20 +1372,20 @@ static class Statements
         }
         enclosingClassName = enclosingClassName.Substring(0, enclosingClassName.LastIndexOf('.'));
 
-        List<VariableDetail> variables;
+        List<_g1695> variables;
         if (!classVariables.TryGetValue(enclosingClassName, out variables)) {
             return;
         }
 
         for (int variableIndex = 0; variableIndex < variables.Count; variableIndex++) {
-            VariableDetail variable = variables[variableIndex];
+            _g1695 variable = variables[variableIndex];
             if ((variable.IsStatic || variable.IsConst) && !variable.IsGlobal) {
                 if (!isPointerPass || variable.TypeInfo.RequiresPointerConversion || variable.TypeInfo.RequiresReferenceConversion) {
                     if (SymbolSearcher.IndexOf(statement, variable.Name, 0, false, true) != -1 && SymbolSearcher.IndexOf(searchableStatement, variable.Name, 0, false, true) != -1) {
                         int referenceIndex = -1;
                         int matchStart, matchEnd;
                         string matchedText;
-                        while ((referenceIndex = MemberReferenceFinder.FindMemberReference(statement, variable.Name, MemberScope.Global, referenceIndex, variable.IsGlobal, variable.NamespaceName, variable.QualifiedClassName, variable.TemplateArguments, out matchedText, className, out matchStart, out matchEnd, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
+                        while ((referenceIndex = MemberReferenceFinder.FindMemberReference(statement, variable.Name, ResultIdentifierType.Global, referenceIndex, variable.IsGlobal, variable.NamespaceName, variable.QualifiedClassName, variable.TemplateArguments, out matchedText, className, out matchStart, out matchEnd, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
                             ConvertVariableReference(ref statement, variable, matchedText, ref referenceIndex, ref matchStart, ref matchEnd, ref isChanged, statementType, isAssignmentTarget, isPointerPass);
                         }
                     }
@@ -1394,23 +1394,23 @@ static class Statements
         }
     }
 
-    public static void ReplaceEnclosingClassGlobalVariables(ref string statement, string className, string searchableStatement, ref bool isChanged, StatementTypes statementType, bool isAssignmentTarget, bool isDeclaration, bool isPointerPass)
+    public static void ReplaceEnclosingClassGlobalVariables(ref string statement, string className, string searchableStatement, ref bool isChanged, LineCodeType statementType, bool isAssignmentTarget, bool isDeclaration, bool isPointerPass)
     {
         if (CurrentContext.QualifiedContextName.IndexOf('.') > -1) {
             string qualifiedClassName = CurrentContext.QualifiedClassName;
             int lastDotIndex = qualifiedClassName.LastIndexOf('.');
             string enclosingClassName = qualifiedClassName.Substring(0, lastDotIndex);
             if (classVariables.ContainsKey(enclosingClassName)) {
-                List<VariableDetail> variables = classVariables[enclosingClassName];
+                List<_g1695> variables = classVariables[enclosingClassName];
                 for (int variableIndex = 0; variableIndex < variables.Count; variableIndex++) {
-                    VariableDetail variable = variables[variableIndex];
+                    _g1695 variable = variables[variableIndex];
                     if (variable.IsGlobal) {
                         if (!isPointerPass || variable.TypeInfo.RequiresPointerConversion || variable.TypeInfo.RequiresReferenceConversion) {
                             if (SymbolSearcher.IndexOf(statement, variable.Name, 0, false, true) != -1 && SymbolSearcher.IndexOf(searchableStatement, variable.Name, 0, false, true) != -1) {
                                 int referenceIndex = -1;
                                 int matchStart, matchEnd;
                                 string matchedText;
-                                while ((referenceIndex = MemberReferenceFinder.FindMemberReference(statement, variable.Name, MemberScope.ClassLevel, referenceIndex, variable.IsGlobal, variable.NamespaceName, variable.QualifiedClassName, variable.TemplateArguments, out matchedText, className, out matchStart, out matchEnd, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
+                                while ((referenceIndex = MemberReferenceFinder.FindMemberReference(statement, variable.Name, ResultIdentifierType.ClassLevel, referenceIndex, variable.IsGlobal, variable.NamespaceName, variable.QualifiedClassName, variable.TemplateArguments, out matchedText, className, out matchStart, out matchEnd, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
                                     ConvertVariableReference(ref statement, variable, matchedText, ref referenceIndex, ref matchStart, ref matchEnd, ref isChanged, statementType, isAssignmentTarget, isPointerPass);
                                 }
                             }
@@ -1425,17 +1425,17 @@ static class Statements
     /// Locals are matched as whole keywords in both texts, within scopeName, with no template
     /// arguments.
     /// </summary>
-    public static void ReplaceLocalVariables(ref string statement, string scopeName, string searchableStatement, ref bool isChanged, StatementTypes statementType, bool isAssignmentTarget, bool isDeclaration, bool isPointerPass)
+    public static void ReplaceLocalVariables(ref string statement, string scopeName, string searchableStatement, ref bool isChanged, LineCodeType statementType, bool isAssignmentTarget, bool isDeclaration, bool isPointerPass)
     {
         for (int variableIndex = 0; variableIndex < localVariables.Count; variableIndex++) {
-            VariableDetail variable = localVariables[variableIndex];
+            _g1695 variable = localVariables[variableIndex];
             if (!isPointerPass || variable.TypeInfo.RequiresPointerConversion || variable.TypeInfo.RequiresReferenceConversion) {
                 string variableName = variable.Name;
                 if (SymbolSearcher.IndexOfKeyword(statement, variableName, 0, false, true) != -1 && SymbolSearcher.IndexOfKeyword(searchableStatement, variableName, 0, false, true) != -1) {
                     int referenceIndex = -1;
                     int matchStart, matchEnd;
                     string matchedText;
-                    while ((referenceIndex = MemberReferenceFinder.FindMemberReference(statement, variable.Name, MemberScope.Local, referenceIndex, variable.IsGlobal, variable.NamespaceName, variable.QualifiedClassName, "", out matchedText, scopeName, out matchStart, out matchEnd, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
+                    while ((referenceIndex = MemberReferenceFinder.FindMemberReference(statement, variable.Name, ResultIdentifierType.Local, referenceIndex, variable.IsGlobal, variable.NamespaceName, variable.QualifiedClassName, "", out matchedText, scopeName, out matchStart, out matchEnd, false, isDeclaration, CodeOrigin.UserCode)) > -1) {
                         ConvertVariableReference(ref statement, variable, matchedText, ref referenceIndex, ref matchStart, ref matchEnd, ref isChanged, statementType, isAssignmentTarget, isPointerPass);
                     }
                 }
@@ -1447,7 +1447,7 @@ static class Statements
     /// Rewrites a variable directly after each dot. The first candidate whose match starts exactly
     /// at the member is converted, and the scan then moves past the identifier.
     /// </summary>
-    public static void ReplaceMemberAccessVariables(ref string statement, string className, string searchableStatement, ref bool isChanged, StatementTypes statementType, bool isAssignmentTarget, bool isDeclaration, bool isPointerPass)
+    public static void ReplaceMemberAccessVariables(ref string statement, string className, string searchableStatement, ref bool isChanged, LineCodeType statementType, bool isAssignmentTarget, bool isDeclaration, bool isPointerPass)
     {
         if (variablesByName.Count == 0) {
             return;
@@ -1469,13 +1469,13 @@ static class Statements
             int memberStartIndex = dotIndex + 1;
             string memberName = SymbolSearcher.GetLeadingIdentifier(statement.Substring(memberStartIndex));
             if (memberName.Length != 0) {
-                List<VariableDetail> variables = variablesByName.Lookup(memberName);
+                List<_g1695> variables = variablesByName.Get(memberName);
                 if (variables != null) {
                     int referenceIndex, matchStart, matchEnd;
                     string matchedText;
-                    foreach (VariableDetail variable in variables) {
+                    foreach (_g1695 variable in variables) {
                         if (!isPointerPass || variable.TypeInfo.RequiresPointerConversion || variable.TypeInfo.RequiresReferenceConversion) {
-                            if ((referenceIndex = MemberReferenceFinder.FindMemberReference(statement, variable.Name, MemberScope.Global, memberStartIndex - 1, variable.IsGlobal, variable.NamespaceName, variable.QualifiedClassName, variable.TemplateArguments, out matchedText, searchClassName, out matchStart, out matchEnd, false, isDeclaration, CodeOrigin.UserCode)) == memberStartIndex) {
+                            if ((referenceIndex = MemberReferenceFinder.FindMemberReference(statement, variable.Name, ResultIdentifierType.Global, memberStartIndex - 1, variable.IsGlobal, variable.NamespaceName, variable.QualifiedClassName, variable.TemplateArguments, out matchedText, searchClassName, out matchStart, out matchEnd, false, isDeclaration, CodeOrigin.UserCode)) == memberStartIndex) {
                                 ConvertVariableReference(ref statement, variable, matchedText, ref referenceIndex, ref matchStart, ref matchEnd, ref isChanged, statementType, isAssignmentTarget, isPointerPass);
                                 break;
                             }
@@ -1487,7 +1487,7 @@ static class Statements
         }
     }
 
-    private static void ConvertVariableReference(ref string statement, VariableDetail variable, string matchedText, ref int referenceIndex, ref int matchStart, ref int matchEnd, ref bool isChanged, StatementTypes statementType, bool isAssignmentTarget, bool isPointerPass)
+    private static void ConvertVariableReference(ref string statement, _g1695 variable, string matchedText, ref int referenceIndex, ref int matchStart, ref int matchEnd, ref bool isChanged, LineCodeType statementType, bool isAssignmentTarget, bool isPointerPass)
     {
         int originalMatchStart = matchStart;
         variable.TypeInfo.ApplyConversion(ref statement, matchedText, ref matchStart, ref matchEnd, ref isChanged, false, isPointerPass);
@@ -1625,10 +1625,10 @@ static class Statements
     /// Locals are removed by brace level through RemoveLocalVariables. The class tables are keyed
     /// by dot-qualified class name. The name indexes hold only non-static, non-const entries.
     /// </summary>
-    private static List<VariableDetail> localVariables = new List<VariableDetail>();
-    private static Dictionary<string, List<VariableDetail>> classVariables = new Dictionary<string, List<VariableDetail>>();
-    private static NameIndex<VariableDetail> variablesByName = new NameIndex<VariableDetail>();
+    private static List<_g1695> localVariables = new List<_g1695>();
+    private static Dictionary<string, List<_g1695>> classVariables = new Dictionary<string, List<_g1695>>();
+    private static KeyedLists<_g1695> variablesByName = new KeyedLists<_g1695>();
     private static Dictionary<string, List<MethodDetail>> classMethods = new Dictionary<string, List<MethodDetail>>();
-    private static NameIndex<MethodDetail> methodsByName = new NameIndex<MethodDetail>();
-    private static GlobalInheritance classGlobalInheritance = GlobalInheritance.NotApplicable;
+    private static KeyedLists<MethodDetail> methodsByName = new KeyedLists<MethodDetail>();
+    private static BaseClassAccessSpecifier classGlobalInheritance = BaseClassAccessSpecifier.NotApplicable;
 }

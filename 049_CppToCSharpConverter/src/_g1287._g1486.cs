@@ -1,8 +1,8 @@
 internal static class _g1486 {
     internal const string _g1487 = "ConverterTempAmpersandEquals";
     internal static void _g1488() {
-        _g1741._g335();
-        _g334._g335();
+        Statements.Reset();
+        CompilationUnitManager.Reset();
         _g724._g97();
         _g75._g97();
         _g466._g335();
@@ -12,12 +12,12 @@ internal static class _g1486 {
         _g466._g467();
     }
     internal static void _g336() {
-        _g334._g336();
+        CompilationUnitManager.ResetCaches();
         _g1271._g336();
     }
     internal static void _g1491() {
-        _g1741._g1750();
-        _g247._g261();
+        Statements.ClearLocalVariables();
+        FunctionTranslator.ResetCoutFormatting();
         _g1407._g1474();
     }
     internal static void _g1492(System.Collections.Generic.List<string> lines, int methodLineIndex, System.Text.StringBuilder movedDeclarations, bool keepStaticModifier, System.Collections.Generic.List<_g900> conversionItems, System.Collections.Generic.Dictionary<string, string> typeMappings, System.Collections.Generic.List<string> staticLocalNames, string methodName) {
@@ -43,9 +43,9 @@ internal static class _g1486 {
                 if (_g176._g197(line, out declarationFlag) && _g1152._g1164(line.Trim(), _g1560._g1617 + " ", false, true))
                 {
                     lines[i] = _g1407._g1438(lines[i]);
-                    _g823._g840(lines, i, _g822.Note, "This static local variable declaration (not allowed in C#) has been moved just prior to the method:");
+                    _g823._g840(lines, i, MessageTypes.Note, "This static local variable declaration (not allowed in C#) has been moved just prior to the method:");
                     i++;
-                    _g823._g839(movedDeclarations, _g822.Note, "This was formerly a static local variable declaration (not allowed in C#):");
+                    _g823._g839(movedDeclarations, MessageTypes.Note, "This was formerly a static local variable declaration (not allowed in C#):");
                     _g1152._g1196(ref line, _g1560._g1617 + " ", "", false);
                     string typeText = _g1152._g1185(line, -1, true, false);
                     // Drops trailing pointer stars and spaces, so " int **" gives the base type
@@ -80,7 +80,7 @@ internal static class _g1486 {
     /// Pops the block that the closing brace at lineIndex ends, then keeps popping enclosing blocks
     /// that are still waiting for a statement. The flags reflect only the last block examined.
     /// </summary>
-    internal static void _g1493(System.Collections.Generic.Stack<_g1539> blocks, System.Collections.Generic.List<string> lines, int lineIndex, bool requireClosingBrace, out bool blockClosed, out bool classClosed, out bool interfaceClosed, out bool methodClosed, out bool enumClosed, out bool namespaceClosed) {
+    internal static void _g1493(System.Collections.Generic.Stack<Block> blocks, System.Collections.Generic.List<string> lines, int lineIndex, bool requireClosingBrace, out bool blockClosed, out bool classClosed, out bool interfaceClosed, out bool methodClosed, out bool enumClosed, out bool namespaceClosed) {
         blockClosed = false;
         classClosed = false;
         interfaceClosed = false;
@@ -93,8 +93,8 @@ internal static class _g1486 {
                 break;
             // && binds tighter than ||, so the first pop is always made. A DoWhileBlock stops the
             // chain.
-            if (first || blocks.Peek()._g1541 == _g398.WaitingForStatement && blocks.Peek()._g1540 != _g1538.DoWhileBlock) {
-                _g1539 block = blocks.Pop();
+            if (first || blocks.Peek().State == StabilizeState.WaitingForStatement && blocks.Peek().Kind != BlockType.DoWhileBlock) {
+                Block block = blocks.Pop();
                 bool continuePopping;
                 // requireClosingBrace applies only to the first pop.
                 ExamineClosedBlock(block, lines, lineIndex, !first ? false : requireClosingBrace, out classClosed, out interfaceClosed, out methodClosed, out enumClosed, out namespaceClosed, out continuePopping);
@@ -108,7 +108,7 @@ internal static class _g1486 {
             first = false;
         }
     }
-    private static void ExamineClosedBlock(_g1539 block, System.Collections.Generic.List<string> lines, int lineIndex, bool requireClosingBrace, out bool classClosed, out bool interfaceClosed, out bool methodClosed, out bool enumClosed, out bool namespaceClosed, out bool continuePopping) {
+    private static void ExamineClosedBlock(Block block, System.Collections.Generic.List<string> lines, int lineIndex, bool requireClosingBrace, out bool classClosed, out bool interfaceClosed, out bool methodClosed, out bool enumClosed, out bool namespaceClosed, out bool continuePopping) {
         classClosed = false;
         interfaceClosed = false;
         methodClosed = false;
@@ -116,12 +116,12 @@ internal static class _g1486 {
         namespaceClosed = false;
         continuePopping = true;
         // This returns with continuePopping still true and every flag false.
-        if (requireClosingBrace && block._g1541 != _g398.WaitingForClosingBrace)
+        if (requireClosingBrace && block.State != StabilizeState.WaitingForClosingBrace)
             return;
         int nextLine;
-        switch (block._g1540) {
-        case _g1538.IfBlock:
-        case _g1538.ElseIfBlock:
+        switch (block.Kind) {
+        case BlockType.IfBlock:
+        case BlockType.ElseIfBlock:
             nextLine = _g1407._g1454(lines, lineIndex + 1, false);
             // When the next line found starts with the _g1560._g1577 token, popping stops so the
             // enclosing blocks stay open. A result of -1 or below means no line was found.
@@ -129,27 +129,27 @@ internal static class _g1486 {
                 return;
             continuePopping = false;
             return;
-        case _g1538.TryBlock:
-        case _g1538.CatchBlock:
+        case BlockType.TryBlock:
+        case BlockType.CatchBlock:
             nextLine = _g1407._g1454(lines, lineIndex + 1, false);
             // Same rule as above, with either of two following tokens.
             if (nextLine <= -1 || !_g1152._g1164(lines[nextLine].Trim(), _g1560._g1569, false, true) && !_g1152._g1164(lines[nextLine].Trim(), _g1560._g1585, false, true))
                 return;
             continuePopping = false;
             return;
-        case _g1538.MethodBlock:
+        case BlockType.MethodBlock:
             methodClosed = true;
             return;
-        case _g1538.EnumBlock:
+        case BlockType.EnumBlock:
             enumClosed = true;
             return;
-        case _g1538.InterfaceBlock:
+        case BlockType.InterfaceBlock:
             interfaceClosed = true;
             return;
-        case _g1538.ClassBlock:
+        case BlockType.ClassBlock:
             classClosed = true;
             return;
-        case _g1538.NamespaceBlock:
+        case BlockType.NamespaceBlock:
             namespaceClosed = true;
             break;
         }
@@ -189,7 +189,7 @@ internal static class _g1486 {
         _g908._g955(ref declaration, lines, ref endIndex, false, false, true, sourceName);
         string pointerName = _g176._g237(declaration);
         bool firstFlag, secondFlag, thirdFlag;
-        _g1497._g1502(ref declaration, lines, ref lineIndex, ref endIndex, output, pointerName, false, out firstFlag, new System.Collections.Generic.List<string>(), "", null, false, false, "", "", out secondFlag, out thirdFlag, false, null, sourceName, false, _g175.FunctionPointer, null);
+        _g1497._g1502(ref declaration, lines, ref lineIndex, ref endIndex, output, pointerName, false, out firstFlag, new System.Collections.Generic.List<string>(), "", null, false, false, "", "", out secondFlag, out thirdFlag, false, null, sourceName, false, LineCodeType.FunctionPointer, null);
         int parenIndex = declaration.IndexOf('(');
         if (parenIndex > -1) {
             // Removing one space before '(' makes the "Delegate" suffix join the name, so "int
@@ -214,9 +214,9 @@ internal static class _g1486 {
             } else {
                 qualifiedName = delegateName;
             }
-            _g334._g346(delegateName, qualifiedName, "", _g174.FunctionPointerType, null, "");
+            CompilationUnitManager.AddStructure(delegateName, qualifiedName, "", ParameterType.FunctionPointerType, null, "");
             int openIndex = line.IndexOf('(');
-            int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+            int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
             // The line is left unchanged when no matching round bracket is found.
             if (closeIndex > -1) {
                 _g1152._g1195(ref line, 0, closeIndex + 1, _g1152._g1168(line) + delegateName + " " + pointerName);

@@ -22,7 +22,7 @@ static class _g1497
         bool hasFixedSize;
         int dimensionCount;
         string arrayBrackets;
-        _g174 typeKind = _g334._g374(typeName);
+        ParameterType typeKind = CompilationUnitManager.GetTypeKind(typeName);
         ConvertDeclaration(ref line, identifier, typeName, lines, ref insertIndex, out isPointer, out isReference, out hasArray, out isString, out isStringArray, typeKind, out genericArguments, isConst, isInitOnly, isStatic, isVolatile, out hasFixedSize, out dimensionCount, out isHandle, out arrayBrackets, true);
 
         // Each modifier below is put in front of the trimmed line, so the one applied last ends
@@ -32,7 +32,7 @@ static class _g1497
         {
             if (typeName == "double")
             {
-                _g823._g838(_g822.Warning, "'volatile' cannot be used on fields of type 'double' in C#:");
+                _g823._g838(MessageTypes.Warning, "'volatile' cannot be used on fields of type 'double' in C#:");
                 _g823._g844();
             }
             else
@@ -100,7 +100,7 @@ static class _g1497
                 // compared constants leaves both access flags false.
                 isPrivate = accessModifier == _g1560._g1606;
                 isProtected = accessModifier == _g1560._g1608;
-                _g1741._g1748(identifier, false, isPrivate, isProtected, className, _g1031._g1046, typeName, false, 0, isStatic, isPointer, isHandle, typeKind, isString, hasFixedSize, dimensionCount,
+                Statements.RecordMemberDetail(identifier, false, isPrivate, isProtected, className, _g1031._g1046, typeName, false, 0, isStatic, isPointer, isHandle, typeKind, isString, hasFixedSize, dimensionCount,
                     false, arrayBrackets, genericArguments, isConst, "", _g1031._g1045(typeName), false, false);
             }
         }
@@ -111,7 +111,7 @@ static class _g1497
     /// insertIndex, and line is rebuilt from the indent, type, generic arguments and fixed size,
     /// followed by the first declarator. The out flags describe that first declarator only.
     /// </summary>
-    private static void ConvertDeclaration(ref string line, string identifier, string typeName, List<string> lines, ref int insertIndex, out bool isPointer, out bool isReference, out bool hasArray, out bool isString, out bool isStringArray, _g174 typeKind,
+    private static void ConvertDeclaration(ref string line, string identifier, string typeName, List<string> lines, ref int insertIndex, out bool isPointer, out bool isReference, out bool hasArray, out bool isString, out bool isStringArray, ParameterType typeKind,
         out string genericArguments, bool isConst, bool isInitOnly, bool isStatic, bool isVolatile, out bool hasFixedSize, out int dimensionCount, out bool isHandle, out string arrayBrackets, bool isField)
     {
         isString = false;
@@ -149,7 +149,7 @@ static class _g1497
             // grid;" yields "[2][3]", leaves "int grid;" and finds one "][", so dimensionCount is
             // 2.
             openBracket = line.IndexOf('[');
-            closeBracket = _g1152._g1256(line, openBracket, _g1151.Square);
+            closeBracket = _g1152._g1256(line, openBracket, ArgumentGrouping.Square);
             bracketLength = 1 + closeBracket - openBracket;
             fixedSize = line.Substring(openBracket, bracketLength);
             line = line.Remove(openBracket, bracketLength);
@@ -167,7 +167,7 @@ static class _g1497
 
         if (typeName == "pin_ptr")
         {
-            _g823._g838(_g822.ToDo, "C++/CLI pin_ptr variables are not converted (rewrite using the C# 'fixed' keyword):");
+            _g823._g838(MessageTypes.ToDo, "C++/CLI pin_ptr variables are not converted (rewrite using the C# 'fixed' keyword):");
         }
 
         // There may be multiple declarations on one line;
@@ -278,7 +278,7 @@ static class _g1497
                 pointerPrefix = "";
                 isPointer = false;
 
-                _g823._g838(_g822.ToDo, "Pointer arithmetic is detected on this variable, so pointers on this variable are left unchanged.");
+                _g823._g838(MessageTypes.ToDo, "Pointer arithmetic is detected on this variable, so pointers on this variable are left unchanged.");
             }
             else
             {
@@ -329,8 +329,8 @@ static class _g1497
             // Only an exact trailing "= null" matches; the declarator carries no ';' because it
             // was split off the trimmed text. Numeric types other than SByte, plus Double, Float
             // and Decimal, get "= 0", so "count = null" becomes "count = 0".
-            _g1345 primitiveType = _g1350._g1380(typeName);
-            if ((_g1350._g1362(primitiveType) && primitiveType != _g1345.SByte) || primitiveType == _g1345.Double || primitiveType == _g1345.Float || primitiveType == _g1345.Decimal)
+            equivalenttype primitiveType = _g1350._g1380(typeName);
+            if ((_g1350._g1362(primitiveType) && primitiveType != equivalenttype.SByte) || primitiveType == equivalenttype.Double || primitiveType == equivalenttype.Float || primitiveType == equivalenttype.Decimal)
             {
                 declaration = declaration.Substring(0, declaration.Length - "= null".Length) + "= 0";
             }
@@ -353,7 +353,7 @@ static class _g1497
             }
         }
 
-        if (!isPointer && equalsIndex > -1 && typeKind == _g174.ClassicType)
+        if (!isPointer && equalsIndex > -1 && typeKind == ParameterType.ClassicType)
         {
             string initialValue = declaration.Substring(equalsIndex + 1).TrimStart(new char[0]).TrimEnd(new char[] { ';', ' ' });
             // This needs the _g275._g278 switch, an initial value that _g1407._g1446 accepts, and
@@ -363,7 +363,7 @@ static class _g1497
             {
                 declaration = declaration.Substring(0, equalsIndex).TrimEnd(new char[0]) + " = new " + typeName + "(" + initialValue + ")";
 
-                _g823._g838(_g822.Warning, _g908._g925);
+                _g823._g838(MessageTypes.Warning, _g908._g925);
                 _g823._g844();
             }
         }
@@ -383,7 +383,7 @@ static class _g1497
         bool initializesSameType = equalsIndex > -1 && _g1152._g1241(declaration.Substring(equalsIndex + 1)).Trim() == typeName;
         if (initializesSameType && declaration.EndsWith(">"))
         {
-            int angleIndex = _g1152._g1217(declaration, declaration.Length - 1, _g1151.Angle);
+            int angleIndex = _g1152._g1217(declaration, declaration.Length - 1, ArgumentGrouping.Angle);
             if (angleIndex > -1 && declaration.Substring(equalsIndex + 1, angleIndex - equalsIndex - 1).Trim() == typeName)
             {
                 // e.g. vector<int> listSum = vector<int>
@@ -401,7 +401,7 @@ static class _g1497
             {
                 // A whole call needs the first '(' to close at the last character. "x(1, 2)"
                 // qualifies; "x = f(a) + g(b)" does not and is appended as written.
-                isWholeCall = _g1152._g1216(declaration, parenIndex, _g1151.Round) == declaration.Length - 1;
+                isWholeCall = _g1152._g1216(declaration, parenIndex, ArgumentGrouping.Round) == declaration.Length - 1;
             }
             else
             {
@@ -419,7 +419,7 @@ static class _g1497
                 parenIndex = declaration.IndexOf('(');
                 if (parenIndex > -1)
                 {
-                    string arguments = _g1152._g1248(declaration, parenIndex, _g1151.Round).Trim();
+                    string arguments = _g1152._g1248(declaration, parenIndex, ArgumentGrouping.Round).Trim();
 
                     if (arrayBrackets.Length > 0)
                     {
@@ -631,8 +631,8 @@ static class _g1497
                         equalsIndex = _g1152._g1207(declaration, '=', 0, false);
 
                         int braceOpen = declaration.IndexOf('{', equalsIndex);
-                        int braceClose = _g1152._g1216(declaration, braceOpen, _g1151.Curly);
-                        string characters = _g1152._g1248(declaration, braceOpen, _g1151.Curly);
+                        int braceClose = _g1152._g1216(declaration, braceOpen, ArgumentGrouping.Curly);
+                        string characters = _g1152._g1248(declaration, braceOpen, ArgumentGrouping.Curly);
 
                         int separatorIndex = -1;
                         int quoteCount = 0, previousIndex = 0;
@@ -874,7 +874,7 @@ static class _g1497
         bool hasFixedSize;
         int dimensionCount;
         string arrayBrackets;
-        _g174 typeKind = _g334._g374(typeName);
+        ParameterType typeKind = CompilationUnitManager.GetTypeKind(typeName);
         // Locals pass as neither static nor init-only, with isField false.
         ConvertDeclaration(ref line, identifier, typeName, lines, ref insertIndex, out isPointer, out isReference, out hasArray, out isString, out isStringArray, typeKind, out genericArguments, isConst, false, false, isVolatile, out hasFixedSize, out dimensionCount, out isHandle, out arrayBrackets, false);
 
@@ -892,13 +892,13 @@ static class _g1497
 
             string initializerText = "";
 
-            _g1741._g1748(identifier, true, false, false, "", false, typeName, false, nestingLevel, false, isPointer, isHandle, typeKind, isString, hasFixedSize, dimensionCount, false, arrayBrackets, genericArguments, isConst, initializerText, _g1031._g1045(typeName), false, false);
+            Statements.RecordMemberDetail(identifier, true, false, false, "", false, typeName, false, nestingLevel, false, isPointer, isHandle, typeKind, isString, hasFixedSize, dimensionCount, false, arrayBrackets, genericArguments, isConst, initializerText, _g1031._g1045(typeName), false, false);
         }
 
         if (isVolatile)
         {
             // C# has no volatile locals, so the modifier is dropped with a warning.
-            _g823._g838(_g822.Warning, "'volatile' cannot be used on local variables in C#:");
+            _g823._g838(MessageTypes.Warning, "'volatile' cannot be used on local variables in C#:");
             _g823._g844();
         }
 
@@ -962,7 +962,7 @@ static class _g1497
 
         if (bracketIndex > -1)
         {
-            int closeBracket = _g1152._g1216(line, bracketIndex, _g1151.Square);
+            int closeBracket = _g1152._g1216(line, bracketIndex, ArgumentGrouping.Square);
             if (closeBracket > -1)
             {
                 arrayBrackets = line.Substring(bracketIndex, 1 + closeBracket - bracketIndex);
@@ -1046,7 +1046,7 @@ static class _g1497
     internal static void _g1502(ref string line, List<string> lines, ref int lineIndex, ref int insertIndex, StringBuilder extraCode, string
         methodName, bool isIndexer, out bool hasParamArray, List<string> defaultValues, string className, List<string> baseClassNames, bool isPrototype, bool omitThisQualifier, string genericParameters, string
         genericConstraints, out bool returnsArray, out bool isExplicitImplementation, bool isOperator, Dictionary<string, _g905>
-        functionPointers, string accessModifier, bool isPreScan, _g175 declarationKind, _g1792 context)
+        functionPointers, string accessModifier, bool isPreScan, LineCodeType declarationKind, _g1792 context)
     {
         hasParamArray = false;
         returnsArray = false;
@@ -1059,7 +1059,7 @@ static class _g1497
         // The entry is created before the parameters are parsed. That way the rebuild at the end
         // of _g1503 finds the key and stores the parameter list in it; the return type is stored
         // further down.
-        if (declarationKind == _g175.FunctionPointer && functionPointers != null)
+        if (declarationKind == LineCodeType.FunctionPointer && functionPointers != null)
         {
             if (!functionPointers.ContainsKey(methodName))
             {
@@ -1079,13 +1079,13 @@ static class _g1497
             // The clause is removed from its keyword through the matching ')'. The warning is
             // logged only outside the pre-scan.
             int throwOpen = line.IndexOf('(', throwIndex);
-            int throwClose = _g1152._g1216(line, throwOpen, _g1151.Round);
+            int throwClose = _g1152._g1216(line, throwOpen, ArgumentGrouping.Round);
             if (throwClose > -1)
             {
                 _g1152._g1195(ref line, throwIndex, throwClose - throwIndex + 1, "");
                 if (!isPreScan)
                 {
-                    _g823._g838(_g822.Warning, "Throw clauses are not available in C#:");
+                    _g823._g838(MessageTypes.Warning, "Throw clauses are not available in C#:");
                     _g823._g844();
                 }
             }
@@ -1098,7 +1098,7 @@ static class _g1497
         {
             // For an indexer, the parameter list is the first '[' pair.
             openIndex = line.IndexOf('[');
-            parameterText = _g1152._g1248(line, openIndex, _g1151.Square);
+            parameterText = _g1152._g1248(line, openIndex, ArgumentGrouping.Square);
         }
         else if (line.Replace(" ", "").IndexOf(_g1560._g1604 + "()") > -1)
         {
@@ -1108,8 +1108,8 @@ static class _g1497
             // parenthesis pair on the line.
             if (closeIndex > -1)
             {
-                openIndex = _g1152._g1217(line, closeIndex, _g1151.Round);
-                parameterText = _g1152._g1248(line, openIndex, _g1151.Round);
+                openIndex = _g1152._g1217(line, closeIndex, ArgumentGrouping.Round);
+                parameterText = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
             }
             else
             {
@@ -1122,7 +1122,7 @@ static class _g1497
 
             if (openIndex > -1)
             {
-                parameterText = _g1152._g1248(line, openIndex, _g1151.Round);
+                parameterText = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
 
                 // Check for a typedef function type:
                 if (_g908._g932(ref line, openIndex))
@@ -1187,7 +1187,7 @@ static class _g1497
         int scopeIndex = line.IndexOf("::");
 
         // Special case for delegate with class identifier:
-        if (scopeIndex > -1 && _g1152._g1230(line, scopeIndex, _g1151.Round))
+        if (scopeIndex > -1 && _g1152._g1230(line, scopeIndex, ArgumentGrouping.Round))
         {
             scopeIndex = -1;
         }
@@ -1279,10 +1279,10 @@ static class _g1497
                             int qualifierIndex = implementedMembers[memberIndex].LastIndexOf("::");
                             string qualifierName = _g1152._g1245(implementedMembers[memberIndex].Substring(0, qualifierIndex));
 
-                            if (_g334._g348(qualifierName))
+                            if (CompilationUnitManager.TypeExists(qualifierName))
                             {
                                 targetName = memberName;
-                                // A qualifier that _g334._g348 accepts makes the wrapper an
+                                // A qualifier that CompilationUnitManager.TypeExists accepts makes the wrapper an
                                 // override named after the bare member: _g1630 becomes _g1605 and
                                 // accessModifier is applied.
                                 isOverride = true;
@@ -1324,7 +1324,7 @@ static class _g1497
             _g908._g962(ref line, ref openIndex);
 
             // Check whether this is a constructor with initializers:
-            int closeParen = _g1152._g1216(line, openIndex, _g1151.Round);
+            int closeParen = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
             int colonIndex;
             if (closeParen > -1)
             {
@@ -1343,7 +1343,7 @@ static class _g1497
             }
 
             // Constructor initializers:
-            if (colonIndex > -1 && declarationKind != _g175.MethodHeaderDeclaration)
+            if (colonIndex > -1 && declarationKind != LineCodeType.MethodHeaderDeclaration)
             {
                 // Find the '{' of the constructor body:
                 int braceIndex;
@@ -1490,7 +1490,7 @@ static class _g1497
                                     {
                                         if (!isPreScan)
                                         {
-                                            _g823._g838(_g822.ToDo, "The original C++ constructor header had calls to multiple base class constructors.");
+                                            _g823._g838(MessageTypes.ToDo, "The original C++ constructor header had calls to multiple base class constructors.");
                                             _g823._g844();
                                         }
 
@@ -1563,12 +1563,12 @@ static class _g1497
                                 // The value is the text inside the parentheses, and a brace list
                                 // inside them is split into its elements: "data({1,2})" has the
                                 // values 1 and 2.
-                                string value = _g1152._g1248(initializers[index], parenPosition, _g1151.Round).Trim();
+                                string value = _g1152._g1248(initializers[index], parenPosition, ArgumentGrouping.Round).Trim();
                                 bool isBraceList = value.StartsWith("{");
                                 string[] values;
                                 if (isBraceList)
                                 {
-                                    values = _g1152._g1205(_g1152._g1248(value, 0, _g1151.Curly), ',');
+                                    values = _g1152._g1205(_g1152._g1248(value, 0, ArgumentGrouping.Curly), ',');
                                 }
                                 else
                                 {
@@ -1576,7 +1576,7 @@ static class _g1497
                                 }
 
                                 string memberType, memberGenerics, memberArray;
-                                _g1741._g1762(memberName, out memberType, out memberGenerics, out memberArray);
+                                Statements.GetClassLevelVariableDetails(memberName, out memberType, out memberGenerics, out memberArray);
 
                                 if (isBraceList && memberArray.Length > 0)
                                 {
@@ -1601,14 +1601,14 @@ static class _g1497
                                     if (values.Length == 1 && value.Length > 0)
                                     {
                                         // A single non-empty value is assigned directly. It is
-                                        // passed to a construction only when _g1741._g1311 rejects
-                                        // the member, _g334._g349 rejects its type and _g334._g348
+                                        // passed to a construction only when Statements._g1311 rejects
+                                        // the member, CompilationUnitManager.IsFunctionPointerType rejects its type and CompilationUnitManager.TypeExists
                                         // accepts it.
-                                        if (_g1741._g1311(memberName) || memberType.Length > 0 && _g334._g349(memberType))
+                                        if (Statements._g1311(memberName) || memberType.Length > 0 && CompilationUnitManager.IsFunctionPointerType(memberType))
                                         {
                                             lines.Insert(braceIndex + 1 + insertedCount, bodyIndent + memberName + " = " + value + ";");
                                         }
-                                        else if (memberType.Length > 0 && _g334._g348(memberType))
+                                        else if (memberType.Length > 0 && CompilationUnitManager.TypeExists(memberType))
                                         {
                                             lines.Insert(braceIndex + 1 + insertedCount, bodyIndent + memberName + " = " + _g1560._g1601 + " " + memberType + memberGenerics + "(" + value + ");");
                                         }
@@ -1767,7 +1767,7 @@ static class _g1497
                         }
                         else if (_g1521._g363(returnType))
                         {
-                            _g823._g838(_g822.Warning, "C# has no equivalent to methods returning pointers to value types:");
+                            _g823._g838(MessageTypes.Warning, "C# has no equivalent to methods returning pointers to value types:");
                             _g823._g844();
                         }
                     }
@@ -1794,7 +1794,7 @@ static class _g1497
 
                     _g1152._g1218(ref line);
 
-                    _g823._g838(_g822.Warning, _g1521._g1532 + " does not allow returning a 'tracking reference':");
+                    _g823._g838(MessageTypes.Warning, _g1521._g1532 + " does not allow returning a 'tracking reference':");
                     _g823._g844();
                 }
                 else if (previousChar == ']')
@@ -1804,7 +1804,7 @@ static class _g1497
                     returnsFixedArray = true;
 
                     int closeBracket = line.LastIndexOf(']', namePosition);
-                    int openBracket = _g1152._g1257(line, closeBracket, _g1151.Square);
+                    int openBracket = _g1152._g1257(line, closeBracket, ArgumentGrouping.Square);
 
                     if (openBracket > -1)
                     {
@@ -1822,7 +1822,7 @@ static class _g1497
                 if (returnType.EndsWith(">"))
                 {
                     // Remove pointers from the generic arguments of the return type:
-                    int angleIndex = _g1152._g1217(returnType, returnType.Length - 1, _g1151.Angle);
+                    int angleIndex = _g1152._g1217(returnType, returnType.Length - 1, ArgumentGrouping.Angle);
 
                     if (angleIndex > -1)
                     {
@@ -1847,7 +1847,7 @@ static class _g1497
             }
         }
 
-        if (declarationKind == _g175.FunctionPointer && functionPointers != null)
+        if (declarationKind == LineCodeType.FunctionPointer && functionPointers != null)
         {
             if (functionPointers.ContainsKey(methodName))
             {
@@ -1872,7 +1872,7 @@ static class _g1497
             }
         }
 
-        if (line.EndsWith("]") && !isIndexer && declarationKind != _g175._g192 && declarationKind != _g175.Property2005)
+        if (line.EndsWith("]") && !isIndexer && declarationKind != LineCodeType._g192 && declarationKind != LineCodeType.Property2005)
         {
             // Move the array brackets from the identifier to the return type:
             _g1152._g1196(ref line, " * " + methodName, " " + methodName, false);
@@ -1881,7 +1881,7 @@ static class _g1497
             _g1152._g1196(ref line, "*" + methodName, " " + methodName, false);
 
             int bracketStart;
-            bracketStart = _g1152._g1217(line, line.Length - 1, _g1151.Square);
+            bracketStart = _g1152._g1217(line, line.Length - 1, ArgumentGrouping.Square);
             arraySuffix = line.Substring(bracketStart);
 
             line = _g1152._g1168(line) + line.Substring(0, bracketStart).Trim();
@@ -1899,36 +1899,36 @@ static class _g1497
                 // "(int a, int b = 1, ...)" has 3 parameters, 2 defaults and 1 required.
                 int requiredCount = parameterCount - defaultValues.Count;
 
-                bool isProperty = declarationKind == _g175.Property2003 || declarationKind == _g175.Property2005;
+                bool isProperty = declarationKind == LineCodeType.Property2003 || declarationKind == LineCodeType.Property2005;
 
                 // A property never counts as having a return type, even when one is present.
                 bool hasReturnType = returnType.Length > 0 && !isProperty;
 
-                _g174 returnKind;
+                ParameterType returnKind;
 
                 if (returnType.Length > 0)
                 {
-                    returnKind = _g334._g374(returnType);
+                    returnKind = CompilationUnitManager.GetTypeKind(returnType);
                 }
                 else
                 {
-                    returnKind = _g174.None;
+                    returnKind = ParameterType.None;
                 }
 
                 bool isPrivate = accessModifier == _g1560._g1606;
                 bool isProtected = accessModifier == _g1560._g1608;
-                _g1741._g1749(methodName, className, _g1031._g1046, isPrivate, isProtected, omitThisQualifier, false, false, "", parameterCount, requiredCount, parameterInfos, returnsString, hasReturnType, isProperty,
+                Statements.RecordMethodDetail(methodName, className, _g1031._g1046, isPrivate, isProtected, omitThisQualifier, false, false, "", parameterCount, requiredCount, parameterInfos, returnsString, hasReturnType, isProperty,
                     returnType, genericSuffix, arraySuffix, returnKind, returnsArray, hadHandle,
-                    returnsFixedArray, rank, declarationKind == _g175.AbstractMethodHeader, _g1031._g1045(returnType), false, false);
+                    returnsFixedArray, rank, declarationKind == LineCodeType.AbstractMethodHeader, _g1031._g1045(returnType), false, false);
             }
         }
 
-        if (declarationKind == _g175.FunctionPointer)
+        if (declarationKind == LineCodeType.FunctionPointer)
         {
             line = _g1152._g1168(line) + _g1560._g1574 + " " + line.TrimStart(new char[0]);
         }
 
-        if (declarationKind == _g175.APIDeclaration)
+        if (declarationKind == LineCodeType.APIDeclaration)
         {
             // API declarations get the word that was stripped before "C" above added after
             // _g1560._g1617.
@@ -1947,7 +1947,7 @@ static class _g1497
     /// Rewrites each entry of parameters, fills parameterInfos and defaultValues, and replaces the
     /// list in line only when some parameter changed. parameterInfos must be as long as parameters.
     /// </summary>
-    internal static void _g1503(ref string line, int openIndex, string parameterText, string[] parameters, _g1712[] parameterInfos, string methodName, StringBuilder extraCode, List<string> lines, int lineIndex, ref int insertIndex, List<string> defaultValues, string className, List<string> baseClassNames, string accessModifier, bool isPreScan, bool isPrototype, _g175 declarationKind, bool isIndexer, ref bool hasParamArray, Dictionary<string, _g905> functionPointers)
+    internal static void _g1503(ref string line, int openIndex, string parameterText, string[] parameters, _g1712[] parameterInfos, string methodName, StringBuilder extraCode, List<string> lines, int lineIndex, ref int insertIndex, List<string> defaultValues, string className, List<string> baseClassNames, string accessModifier, bool isPreScan, bool isPrototype, LineCodeType declarationKind, bool isIndexer, ref bool hasParamArray, Dictionary<string, _g905> functionPointers)
     {
         string[] attributes = new string[parameters.Length];
 
@@ -1986,7 +1986,7 @@ static class _g1497
                 bool nestedParamArray, nestedReturnsArray, nestedExplicit;
                 // The nested header is converted with a null function pointer map, so it records
                 // no entry of its own.
-                _g1502(ref parameters[index], lines, ref lineIndex, ref insertIndex, extraCode, pointerName, false, out nestedParamArray, defaultValues, className, baseClassNames, false, false, "", "", out nestedReturnsArray, out nestedExplicit, false, null, accessModifier, isPreScan, _g175.FunctionPointer, null);
+                _g1502(ref parameters[index], lines, ref lineIndex, ref insertIndex, extraCode, pointerName, false, out nestedParamArray, defaultValues, className, baseClassNames, false, false, "", "", out nestedReturnsArray, out nestedExplicit, false, null, accessModifier, isPreScan, LineCodeType.FunctionPointer, null);
 
                 int parenIndex = parameters[index].IndexOf('(');
                 if (parenIndex > -1)
@@ -2017,7 +2017,7 @@ static class _g1497
                         fullName = delegateName;
                     }
 
-                    _g334._g346(delegateName, fullName, "", _g174.FunctionPointerType, null, "");
+                    CompilationUnitManager.AddStructure(delegateName, fullName, "", ParameterType.FunctionPointerType, null, "");
                     parameters[index] = delegateName + " " + pointerName;
 
                     changed = true;
@@ -2029,7 +2029,7 @@ static class _g1497
             if (parameters[index].StartsWith("["))
             {
                 // The parameter has an attribute:
-                int attributeEnd = _g1152._g1216(parameters[index], 0, _g1151.Square);
+                int attributeEnd = _g1152._g1216(parameters[index], 0, ArgumentGrouping.Square);
 
                 if (attributeEnd > -1)
                 {
@@ -2048,7 +2048,7 @@ static class _g1497
                     {
                         string paramArrayName = _g1152._g1245(parameters[index].TrimEnd(new char[] { ']', '[' }));
                         int angleIndex = parameters[index].IndexOf('<');
-                        string elementType = _g1152._g1248(parameters[index], angleIndex, _g1151.Angle);
+                        string elementType = _g1152._g1248(parameters[index], angleIndex, ArgumentGrouping.Angle);
                         parameters[index] = "params " + elementType + "[] " + paramArrayName;
                         changed = true;
                     }
@@ -2136,7 +2136,7 @@ static class _g1497
                 }
             }
 
-            if (isPrototype || declarationKind == _g175.FunctionPointer)
+            if (isPrototype || declarationKind == LineCodeType.FunctionPointer)
             {
                 // Name unnamed prototype parameters:
                 string bareType = parameters[index].TrimEnd(new char[] { '*', '&', ' ' });
@@ -2188,7 +2188,7 @@ static class _g1497
             {
                 string paramArrayName = _g1152._g1245(parameters[index].TrimEnd(new char[] { ']', '[' }));
                 int angleIndex = parameters[index].IndexOf('<');
-                string elementType = _g1152._g1248(parameters[index], angleIndex, _g1151.Angle);
+                string elementType = _g1152._g1248(parameters[index], angleIndex, ArgumentGrouping.Angle);
                 // Spaces are ignored, so "... array<int>^ rest" becomes "params int[] rest".
                 parameters[index] = "params " + elementType + "[] " + paramArrayName;
                 changed = true;
@@ -2256,7 +2256,7 @@ static class _g1497
                     int firstBracket = parameters[index].IndexOf('[');
 
                     int matchingBracket;
-                    matchingBracket = _g1152._g1256(parameters[index], firstBracket, _g1151.Square);
+                    matchingBracket = _g1152._g1256(parameters[index], firstBracket, ArgumentGrouping.Square);
 
                     int bracketLength;
                     bracketLength = 1 + matchingBracket - firstBracket;
@@ -2327,7 +2327,7 @@ static class _g1497
                         if (parameters[index].EndsWith(")"))
                         {
                             // e.g. int (name[]) (int)
-                            int parenOpen = _g1152._g1217(parameters[index], parameters[index].Length - 1, _g1151.Round);
+                            int parenOpen = _g1152._g1217(parameters[index], parameters[index].Length - 1, ArgumentGrouping.Round);
                             if (parenOpen > -1)
                             {
                                 parameterInfos[index]._g1713 = false;
@@ -2417,7 +2417,7 @@ static class _g1497
                         // marks this, and _g1716 keeps the element type from inside the angle
                         // brackets.
                         parameterInfos[index]._g1715 = true;
-                        parameterInfos[index]._g1716 = _g1152._g1248(genericArguments, 0, _g1151.Angle).Trim();
+                        parameterInfos[index]._g1716 = _g1152._g1248(genericArguments, 0, ArgumentGrouping.Angle).Trim();
 
                         string vectorType = "ClassicVector";
                         if (typeName == "std::initializer_list")
@@ -2463,9 +2463,9 @@ static class _g1497
             {
                 if (typeName.Length != 0)
                 {
-                    _g174 typeKind;
+                    ParameterType typeKind;
 
-                    typeKind = _g334._g374(typeName);
+                    typeKind = CompilationUnitManager.GetTypeKind(typeName);
 
                     bool isPrimitive;
 
@@ -2486,7 +2486,7 @@ static class _g1497
 
                     // A '*' inside angle brackets belongs to a generic argument and is not a
                     // pointer.
-                    if (starIndex > -1 && !_g1152._g1230(parameters[index], starIndex, _g1151.Angle))
+                    if (starIndex > -1 && !_g1152._g1230(parameters[index], starIndex, ArgumentGrouping.Angle))
                     {
                         isPointer = true;
                     }
@@ -2553,11 +2553,11 @@ static class _g1497
                         }
                     }
 
-                    if (!isPrototype && !isPreScan && declarationKind != _g175.FunctionPointer)
+                    if (!isPrototype && !isPreScan && declarationKind != LineCodeType.FunctionPointer)
                     {
                         // Parameters are registered only for real bodies: not for prototypes, not
                         // in the pre-scan and not for function pointer headers.
-                        _g1741._g1748(argumentName, true, false, false, "", false, typeName, true, 0, false, isPointer || isDoublePointer, hadHandle,
+                        Statements.RecordMemberDetail(argumentName, true, false, false, "", false, typeName, true, 0, false, isPointer || isDoublePointer, hadHandle,
                             typeKind, isCharString, isMultiDimensional, rank, false, isArray ? arrayBrackets : "", genericArguments, false, "", _g1031._g1045(typeName), false, false);
                     }
 
@@ -2590,7 +2590,7 @@ static class _g1497
 
         // A function pointer entry needs the list even when nothing changed, so the list is built
         // then too. line itself is rewritten only when something changed.
-        bool isFunctionPointerEntry = declarationKind == _g175.FunctionPointer && functionPointers != null && functionPointers.ContainsKey(methodName);
+        bool isFunctionPointerEntry = declarationKind == LineCodeType.FunctionPointer && functionPointers != null && functionPointers.ContainsKey(methodName);
 
         if (changed || isFunctionPointerEntry)
         {
@@ -2644,7 +2644,7 @@ static class _g1497
 
         // Turn the parameter parentheses into indexer brackets:
         int closeParen = line.LastIndexOf(')');
-        int openParen = _g1152._g1217(line, closeParen, _g1151.Round);
+        int openParen = _g1152._g1217(line, closeParen, ArgumentGrouping.Round);
         if (closeParen > -1 && openParen > -1)
         {
             // Both are one-character swaps, so replacing the '(' does not shift closeParen.
@@ -2799,12 +2799,12 @@ static class _g1497
 
                     if (parenIndex > -1)
                     {
-                        string getterParameters = _g1152._g1248(text, parenIndex, _g1151.Round).Trim();
+                        string getterParameters = _g1152._g1248(text, parenIndex, ArgumentGrouping.Round).Trim();
 
                         int closeBracket = line.LastIndexOf(']');
                         if (closeBracket > -1)
                         {
-                            int openBracket = _g1152._g1217(line, closeBracket, _g1151.Square);
+                            int openBracket = _g1152._g1217(line, closeBracket, ArgumentGrouping.Square);
 
                             if (openBracket > -1)
                             {
@@ -2831,7 +2831,7 @@ static class _g1497
 
                 if (closeBracket > -1)
                 {
-                    int openBracket = _g1152._g1217(line, closeBracket, _g1151.Square);
+                    int openBracket = _g1152._g1217(line, closeBracket, ArgumentGrouping.Square);
 
                     if (openBracket > -1)
                     {
@@ -3079,12 +3079,12 @@ static class _g1497
 
                         if (parenIndex > -1)
                         {
-                            string getterParameters = _g1152._g1248(text, parenIndex, _g1151.Round);
+                            string getterParameters = _g1152._g1248(text, parenIndex, ArgumentGrouping.Round);
 
                             int closeBracket = line.LastIndexOf(']');
                             if (closeBracket > -1)
                             {
-                                int openBracket = _g1152._g1217(line, closeBracket, _g1151.Square);
+                                int openBracket = _g1152._g1217(line, closeBracket, ArgumentGrouping.Square);
 
                                 if (openBracket > -1)
                                 {
@@ -3234,7 +3234,7 @@ static class _g1497
         // Turn the indexer brackets into parentheses:
         int closeBracket = line.LastIndexOf(']');
 
-        int openBracket = _g1152._g1217(line, closeBracket, _g1151.Square);
+        int openBracket = _g1152._g1217(line, closeBracket, ArgumentGrouping.Square);
 
         // Both are one-character swaps, so neither index shifts. The getter's parameters are later
         // written between these two positions.
@@ -3307,7 +3307,7 @@ static class _g1497
                     int parenIndex = text.IndexOf('(');
                     if (parenIndex > -1)
                     {
-                        setterParameters = _g1152._g1248(text, parenIndex, _g1151.Round);
+                        setterParameters = _g1152._g1248(text, parenIndex, ArgumentGrouping.Round);
                     }
 
                     lines.RemoveAt(index);
@@ -3320,7 +3320,7 @@ static class _g1497
                     int parenIndex = text.IndexOf('(');
                     if (parenIndex > -1)
                     {
-                        string getterParameters = _g1152._g1248(text, parenIndex, _g1151.Round);
+                        string getterParameters = _g1152._g1248(text, parenIndex, ArgumentGrouping.Round);
                         _g1152._g1196(ref getterParameters, "^", " ", true);
 
                         _g1152._g1218(ref getterParameters);
@@ -3664,13 +3664,13 @@ static class _g1497
             }
             else
             {
-                _g823._g838(_g822.ToDo, "There is no equivalent to most " + _g1521._g1534 + " 'pragma' directives in C#:");
+                _g823._g838(MessageTypes.ToDo, "There is no equivalent to most " + _g1521._g1534 + " 'pragma' directives in C#:");
                 line = "//" + line;
             }
         }
         else if (line.TrimStart(new char[0]).StartsWith("#using "))
         {
-            _g823._g838(_g822.ToDo, "Instead of '#using', in C# add a project reference:");
+            _g823._g838(MessageTypes.ToDo, "Instead of '#using', in C# add a project reference:");
             line = "//" + line;
         }
         else
@@ -3687,7 +3687,7 @@ static class _g1497
                     int openParen = line.IndexOf('(', definedIndex);
                     if (openParen > -1)
                     {
-                        int closeParen = _g1152._g1216(line, openParen, _g1151.Round);
+                        int closeParen = _g1152._g1216(line, openParen, ArgumentGrouping.Round);
                         if (closeParen > -1)
                         {
                             // The ')' is removed before the '(' so openParen stays valid; "#if
@@ -3723,7 +3723,7 @@ static class _g1497
 
                 if (line.IndexOf("==") > -1 || line.IndexOf("!=") > -1 || line.IndexOf('>') > -1 || line.IndexOf('<') > -1)
                 {
-                    _g823._g838(_g822.ToDo, "C# does not allow setting or comparing #define constants:");
+                    _g823._g838(MessageTypes.ToDo, "C# does not allow setting or comparing #define constants:");
                 }
             }
         }
@@ -3742,7 +3742,7 @@ static class _g1497
                 int angleClose = _g1152._g1253(line, angleOpen);
                 if (angleClose != -1)
                 {
-                    string targetType = _g1152._g1248(line, angleOpen, _g1151.Angle).Trim();
+                    string targetType = _g1152._g1248(line, angleOpen, ArgumentGrouping.Angle).Trim();
 
                     bool isPointerCast;
                     if (targetType.EndsWith("*"))
@@ -3759,10 +3759,10 @@ static class _g1497
                     int parenOpen = line.IndexOf('(', angleClose);
                     if (parenOpen != -1)
                     {
-                        int parenClose = _g1152._g1216(line, parenOpen, _g1151.Round);
+                        int parenClose = _g1152._g1216(line, parenOpen, ArgumentGrouping.Round);
                         if (parenClose != -1)
                         {
-                            string operand = _g1152._g1248(line, parenOpen, _g1151.Round).Trim();
+                            string operand = _g1152._g1248(line, parenOpen, ArgumentGrouping.Round).Trim();
 
                             if (isPointerCast)
                             {
@@ -3959,7 +3959,7 @@ static class _g1497
 
         int parenIndex = line.IndexOf('(');
 
-        string header = _g1152._g1248(line, parenIndex, _g1151.Round).Trim();
+        string header = _g1152._g1248(line, parenIndex, ArgumentGrouping.Round).Trim();
 
         if (header.Length == 0)
         {
@@ -4000,7 +4000,7 @@ static class _g1497
                 {
                     if (isAuto)
                     {
-                        string elements = _g1152._g1248(collection, 0, _g1151.Curly).Trim();
+                        string elements = _g1152._g1248(collection, 0, ArgumentGrouping.Curly).Trim();
                         if (elements.Length > 0)
                         {
                             string[] elementList = _g1152._g1205(elements, ',');
@@ -4071,7 +4071,7 @@ static class _g1497
         // Convert string iteration with begin()/end() to foreach:
         if (parts.Length == 3)
         {
-            if (isCharEnumerator || (parts[0].Trim().Length > 0 && _g1741._g1759(_g1152._g1241(parts[0].Trim())) == "CharEnumerator"))
+            if (isCharEnumerator || (parts[0].Trim().Length > 0 && Statements.GetVariableTypeName(_g1152._g1241(parts[0].Trim())) == "CharEnumerator"))
             {
                 // begin(), end() and ++ must refer to the same string and iterator: "for
                 // (CharEnumerator it = s.begin(); it != s.end(); it++)" becomes "foreach (char it
@@ -4101,7 +4101,7 @@ static class _g1497
 
                         // The iterator is registered one nesting level deeper, as a variable of
                         // the loop body.
-                        _g1741._g1748(iteratorName, true, false, false, "", false, "CharEnumerator", false, nestingLevel + 1, false, false, false, _g174.None, false, false, 0, true, "", "", false, "", -1, false, false);
+                        Statements.RecordMemberDetail(iteratorName, true, false, false, "", false, "CharEnumerator", false, nestingLevel + 1, false, false, false, ParameterType.None, false, false, 0, true, "", "", false, "", -1, false, false);
 
                         return;
                     }
@@ -4191,12 +4191,12 @@ static class _g1497
                     int angleIndex;
                     // Stars and carets are stripped from the generic arguments, and line is
                     // updated to match.
-                    angleIndex = _g1152._g1217(variableType, variableType.Length - 1, _g1151.Angle);
+                    angleIndex = _g1152._g1217(variableType, variableType.Length - 1, ArgumentGrouping.Angle);
 
                     if (angleIndex > -1)
                     {
                         string typeArguments;
-                        typeArguments = _g1152._g1248(variableType, angleIndex, _g1151.Angle).Trim();
+                        typeArguments = _g1152._g1248(variableType, angleIndex, ArgumentGrouping.Angle).Trim();
 
                         typeArguments = typeArguments.Replace("*", "").Replace("^", "");
                         _g1152._g1218(ref typeArguments);
@@ -4238,7 +4238,7 @@ static class _g1497
 
                 _g1407._g1469(firstType, out baseType, out genericText, out arrayText);
 
-                _g1741._g1748(variableName, true, false, false, "", false, baseType, false, nestingLevel + 1, false, isPointer, isHandle, _g174.None, false, false, 0, false, arrayText, genericText, false, "", _g1031._g1045(baseType), false, false);
+                Statements.RecordMemberDetail(variableName, true, false, false, "", false, baseType, false, nestingLevel + 1, false, isPointer, isHandle, ParameterType.None, false, false, 0, false, arrayText, genericText, false, "", _g1031._g1045(baseType), false, false);
             }
         }
 

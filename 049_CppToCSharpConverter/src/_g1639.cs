@@ -7,13 +7,13 @@ using System.Windows.Forms;
 /// Holds the type facts for one declared variable. _g1694 uses them to rewrite each use of that
 /// variable in a line.
 /// </summary>
-class _g1639 {
+partial class _g1639 {
 	internal _g1639() {
 	}
-	internal _g1639(string typeName, bool iteratorFlag, bool isPointer, bool isReference, _g174 typeKind, bool isNullable, string templateArguments, string arrayBrackets, bool isArray, int arrayRank, int templateArgumentIndex, bool resolveFromTemplate) {
+	internal _g1639(string typeName, bool iteratorFlag, bool isPointer, bool isReference, ParameterType typeKind, bool isNullable, string templateArguments, string arrayBrackets, bool isArray, int arrayRank, int templateArgumentIndex, bool resolveFromTemplate) {
 		// The name returned by _g376 is used only when it is longer than the given name. Otherwise
 		// the given name is kept.
-		string expandedName = _g334._g376(typeName);
+		string expandedName = CompilationUnitManager.GetBaseTypeName(typeName);
 		if (expandedName.Length > typeName.Length) {
 			_g1640 = expandedName;
 		} else {
@@ -48,39 +48,39 @@ class _g1639 {
 		if (_g1673) {
 			_g1675 = true;
 		}
-		_g1345 basicType = _g1350._g1380(typeName);
+		equivalenttype basicType = _g1350._g1380(typeName);
 		_g1665 = _g1350._g1362(basicType);
 		if (_g1665) {
-			_g1666 = basicType == _g1345.Byte || basicType == _g1345.SByte;
+			_g1666 = basicType == equivalenttype.Byte || basicType == equivalenttype.SByte;
 			// _g1667 is only evaluated for non-byte integers, so it stays false for Byte and
 			// SByte.
 			if (!_g1666) {
-				_g1667 = basicType == _g1345.Long || basicType == _g1345.UnsignedLong || basicType == _g1345.UnsignedInt;
+				_g1667 = basicType == equivalenttype.Long || basicType == equivalenttype.UnsignedLong || basicType == equivalenttype.UnsignedInt;
 			}
 		} else {
 			switch (basicType) {
-			case _g1345.Double:
+			case equivalenttype.Double:
 				_g1669 = true;
 				break;
-			case _g1345.Float:
+			case equivalenttype.Float:
 				_g1670 = true;
 				break;
 			// String sets both _g1668 and _g1675.
-			case _g1345.String:
+			case equivalenttype.String:
 				_g1668 = true;
 				_g1675 = true;
 				break;
-			case _g1345.Boolean:
+			case equivalenttype.Boolean:
 				_g1671 = true;
 				break;
 			default:
 				if (typeName == "System.Numerics.Complex") {
 					_g1672 = true;
 				} else if (!_g1673) {
-					_g1676 = _g334._g362(typeName);
+					_g1676 = CompilationUnitManager.IsValueStruct(typeName);
 					if (!_g1676) {
 						_g1675 = !_g1521._g363(typeName);
-						_g334._g379(typeName, out _g326, out _g327, out _g328);
+						CompilationUnitManager.GetOperatorFlags(typeName, out _g326, out _g327, out _g328);
 					}
 				}
 				break;
@@ -90,20 +90,20 @@ class _g1639 {
 
 		// IntPtr and UIntPtr count as pointers even without isPointer. The step after this clears
 		// any _g327 or _g328 that _g379 set.
-		_g1677 = isPointer || basicType == _g1345.IntPtr || basicType == _g1345.UIntPtr;
+		_g1677 = isPointer || basicType == equivalenttype.IntPtr || basicType == equivalenttype.UIntPtr;
 		_g1678 = isReference;
 		if (_g1677) {
 			_g327 = false;
 			_g328 = false;
 		}
-		if (basicType == _g1345.Unknown) {
+		if (basicType == equivalenttype.Unknown) {
 			string resolvedName;
 			// Names starting with "System." are matched as they are. Other names go through _g370,
 			// and an empty result falls back to the original name.
 			if (typeName.StartsWith("System.")) {
 				resolvedName = typeName;
 			} else {
-				string mappedName = _g334._g370(typeName);
+				string mappedName = CompilationUnitManager.ResolveTypeName(typeName);
 				if (mappedName.Length > 0) {
 					resolvedName = mappedName;
 				} else {
@@ -150,15 +150,15 @@ class _g1639 {
 			// _g1661 is only assigned when the basic type is Unknown. Otherwise it keeps its
 			// default of false.
 			_g1661 = iteratorFlag;
-			// StringBuilder gets one indexer named "Item" of type char, even when _g334 lists
+			// StringBuilder gets one indexer named "Item" of type char, even when CompilationUnitManager lists
 			// none.
 			if (typeName == "System.Text.StringBuilder" || typeName == "StringBuilder") {
 				_g1687 = true;
 				_g1686 = new List<_g303>();
 				_g1686.Add(new _g303("Item", 1, "char"));
-			} else if (_g334._g340(typeName)) {
+			} else if (CompilationUnitManager.HasIndexer(typeName)) {
 				_g1687 = true;
-				List<_g303> indexers = _g334._g341(typeName);
+				List<_g303> indexers = CompilationUnitManager.GetIndexers(typeName);
 				if (indexers != null) {
 					_g1686 = new List<_g303>();
 					foreach (_g303 indexer in indexers) {
@@ -180,7 +180,7 @@ class _g1639 {
 			// indexer's item type names this same type, the nested instance skips this branch, so
 			// the recursion stops after one level.
 			_resolvingItemType = itemTypeName == shortName || itemTypeName.EndsWith("." + shortName);
-			_g174 itemKind = _g334._g374(itemTypeName);
+			ParameterType itemKind = CompilationUnitManager.GetTypeKind(itemTypeName);
 			_g1688 = new _g1639(itemTypeName, false, false, false, itemKind, false, itemTemplateArguments, itemArrayBrackets, false, 0, -1, false);
 			_resolvingItemType = false;
 		}
@@ -222,7 +222,7 @@ class _g1639 {
 	internal bool _g1671;
 	internal bool _g1672;
 	internal bool _g1673;
-	internal _g174 _g1674;
+	internal ParameterType _g1674;
 	internal bool _g1675;
 	internal bool _g1676;
 	internal bool _g1677;
@@ -252,7 +252,7 @@ class _g1639 {
 			string elementTemplateArguments;
 			string elementArrayBrackets;
 			_g1407._g1469(elementType, out elementTypeName, out elementTemplateArguments, out elementArrayBrackets);
-			_g174 elementKind = _g334._g374(elementTypeName);
+			ParameterType elementKind = CompilationUnitManager.GetTypeKind(elementTypeName);
 			_g1690 = new _g1639(elementTypeName, false, false, false, elementKind, false, elementTemplateArguments, elementArrayBrackets, false, 0, -1, false);
 		}
 	}
@@ -266,13 +266,13 @@ class _g1639 {
 		// that index leaves the line unchanged. With no template arguments, this instance is used.
 		if (_g1648 > -1) {
 			if (templateArguments.Length > 0) {
-				string argument = _g1741._g1321(templateArguments, _g1648);
+				string argument = Statements.GetExpressionType(templateArguments, _g1648);
 				if (argument.Length > 0) {
 					string argumentTypeName;
 					string argumentTemplateArguments;
 					string argumentArrayBrackets;
 					_g1407._g1469(argument, out argumentTypeName, out argumentTemplateArguments, out argumentArrayBrackets);
-					_g174 argumentKind = _g334._g374(argumentTypeName);
+					ParameterType argumentKind = CompilationUnitManager.GetTypeKind(argumentTypeName);
 					info = new _g1639(argumentTypeName, false, false, false, argumentKind, false, argumentTemplateArguments, argumentArrayBrackets, false, 0, -1, false);
 				} else {
 					return;
@@ -281,7 +281,7 @@ class _g1639 {
 				info = this;
 			}
 		} else if (_g1649) {
-			string resolvedArguments = _g1741._g1321(templateArguments);
+			string resolvedArguments = Statements.GetExpressionType(templateArguments);
 			info = new _g1639(_g1640, _g1661, _g1677, _g1678, _g1674, _g1673, resolvedArguments, _g1645, false, 0, -1, false);
 		} else {
 			info = this;
@@ -307,7 +307,7 @@ class _g1639 {
 					// written back over the original span.
 					if (info._g1647 && _g1152._g1235(line, end) == '[') {
 						int openIndex = line.IndexOf('[', end);
-						int closeIndex = _g1152._g1256(line, openIndex, _g1151.Square);
+						int closeIndex = _g1152._g1256(line, openIndex, ArgumentGrouping.Square);
 						if (closeIndex > -1) {
 							string brackets = line.Substring(openIndex, 1 + closeIndex - openIndex);
 							string replacement = brackets;
@@ -317,7 +317,7 @@ class _g1639 {
 					}
 					if (info._g1673 && !info._g1677 && _g1152._g1235(line, end) == '[') {
 						int openIndex = line.IndexOf('[', end);
-						int closeIndex = _g1152._g1216(line, openIndex, _g1151.Square);
+						int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Square);
 						// The closing bracket must be followed by "=". Then _g114 takes over the
 						// whole statement.
 						if (closeIndex > -1 && closeIndex < line.Length - 1 && _g1152._g1238(line.Substring(closeIndex + 1)) == "=") {
@@ -335,7 +335,7 @@ class _g1639 {
 					break;
 				}
 				int openIndex = line.IndexOf('[', end);
-				int closeIndex = _g1152._g1216(line, openIndex, _g1151.Square);
+				int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Square);
 				if (closeIndex <= -1) {
 					break;
 				}
@@ -351,7 +351,7 @@ class _g1639 {
 				if (_g1152._g1235(line, openIndex + 1) == ']') {
 					break;
 				}
-				int closeIndex = _g1152._g1216(line, openIndex, _g1151.Square);
+				int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Square);
 				if (closeIndex <= -1) {
 					break;
 				}
@@ -369,7 +369,7 @@ class _g1639 {
 					}
 				}
 			} else {
-				if (info._g1674 == _g174.RefCLIType) {
+				if (info._g1674 == ParameterType.RefCLIType) {
 					_g106._g115(ref line, expression, ref start, ref end);
 				} else {
 					_convertValue(ref line, info, expression, ref start, ref end);
@@ -390,7 +390,7 @@ class _g1639 {
 					}
 					// _g1471 gets the rank, so the closing bracket found can span several
 					// dimensions.
-					int closeIndex = _g1407._g1471(line, openIndex, _g1151.Square, info._g1644);
+					int closeIndex = _g1407._g1471(line, openIndex, ArgumentGrouping.Square, info._g1644);
 					if (closeIndex <= -1) {
 						break;
 					}
@@ -434,7 +434,7 @@ class _g1639 {
 					_g106._g142(ref line, expression, "null", "", false, ref start, ref end);
 				}
 				if (!skipStatementChecks) {
-					if (info._g1674 == _g174.RefCLIType || info._g1674 == _g174.ClassicType) {
+					if (info._g1674 == ParameterType.RefCLIType || info._g1674 == ParameterType.ClassicType) {
 						// A bare "delete x;" becomes a null check plus Dispose. start and end are
 						// moved to the last occurrence of the expression.
 						if (line.Trim() == "delete " + expression + ";") {
@@ -449,25 +449,25 @@ class _g1639 {
 				if (info._g1671) {
 					_g106._g117(ref line, expression, end);
 				} else if (info._g1672) {
-					_g247._g264(ref line, expression, ref start, ref end);
+					FunctionTranslator.TranslateComplexFunctions(ref line, expression, ref start, ref end);
 				} else if (info._g1668) {
-					_g247._g263(ref line, expression, ref start, ref end);
+					FunctionTranslator.TranslateStringMethods(ref line, expression, ref start, ref end);
 				} else if (info._g1650) {
-					_g247._g271(ref line, expression, info._g1641, ref start, ref end);
+					FunctionTranslator.TranslateVectorMethods(ref line, expression, info._g1641, ref start, ref end);
 				} else if (info._g1652) {
-					_g247._g268(ref line, ref start, ref end);
+					FunctionTranslator.TranslateListMethods(ref line, ref start, ref end);
 				} else if (info._g1653) {
-					_g247._g265(ref line, ref start, ref end);
+					FunctionTranslator.TranslateQueueMethods(ref line, ref start, ref end);
 				} else if (info._g1654) {
-					_g247._g266(ref line, ref start, ref end);
+					FunctionTranslator.TranslateStackMethods(ref line, ref start, ref end);
 				} else if (info._g1655) {
-					_g247._g270(ref line, expression, info._g1641, ref start, ref end);
+					FunctionTranslator.TranslateMapMethods(ref line, expression, info._g1641, ref start, ref end);
 				} else if (info._g1657) {
-					_g247._g269(ref line, expression, info._g1641, ref start, ref end);
+					FunctionTranslator.TranslateSetMethods(ref line, expression, info._g1641, ref start, ref end);
 				} else if (info._g1659 || info._g1660) {
-					_g247._g272(ref line, expression, info._g1661, info._g1662, ref start, ref end);
+					FunctionTranslator.TranslateIteratorUsage(ref line, expression, info._g1661, info._g1662, ref start, ref end);
 				} else if (info._g1664) {
-					_g247._g267(ref line, end);
+					FunctionTranslator.TranslateExceptionMethods(ref line, end);
 				}
 			}
 		}

@@ -2,10 +2,10 @@ using System.Windows.Forms;
 /// <summary>
 /// One declared variable, with its scope flags and type info.
 /// </summary>
-class _g1695 {
+partial class _g1695 {
 	private _g1695() {
 	}
-	internal _g1695(string name, string qualifiedName, string declaration, bool isStatic, bool isMember, bool isConst, string typeName, bool isParameter, bool isPointer, bool isReference, _g174 typeKind, bool isLocal, int depth, string templateArguments, string arrayBrackets, bool isNullable, bool isArray, int arrayRank, bool iteratorFlag, bool isGlobal, string extra, int templateArgumentIndex, bool resolveFromTemplate) {
+	internal _g1695(string name, string qualifiedName, string declaration, bool isStatic, bool isMember, bool isConst, string typeName, bool isParameter, bool isPointer, bool isReference, ParameterType typeKind, bool isLocal, int depth, string templateArguments, string arrayBrackets, bool isNullable, bool isArray, int arrayRank, bool iteratorFlag, bool isGlobal, string extra, int templateArgumentIndex, bool resolveFromTemplate) {
 		_g82 = name;
 		_g314 = qualifiedName;
 		_g1402 = declaration;

@@ -22,9 +22,9 @@ internal static class _g75
 	private const string VerbatimLineJoin = "DorbevoTempVerbatimStringLiteralLineJoin";
 
 	private static Dictionary<string, List<_g71>> methodInfos;
-	private static _g1098 declarationHandler;
+	private static CppToCSharpConverter.TypedefConverter declarationHandler;
 	private static List<string> variableNames;
-	private static _g1073 macroHandler;
+	private static CppToCSharpConverter.MacroConverter macroHandler;
 	private static _g1069 defineHandler;
 	private static List<string> macroNames;
 	private static List<PropertyAccessors> properties;
@@ -109,7 +109,7 @@ internal static class _g75
 		return variableNames.Contains(name);
 	}
 
-	internal static Dictionary<string, List<_g1064>> _g91
+	internal static Dictionary<string, List<DefineVariant>> _g91
 	{
 		get
 		{
@@ -220,9 +220,9 @@ internal static class _g75
 	/// </summary>
 	internal static void _g97()
 	{
-		declarationHandler = new _g1098();
+		declarationHandler = new CppToCSharpConverter.TypedefConverter();
 		variableNames = new List<string>();
-		macroHandler = new _g1073();
+		macroHandler = new CppToCSharpConverter.MacroConverter();
 		macroNames = new List<string>();
 		defineHandler = new _g1069();
 		propertyAttributesFound = false;
@@ -282,7 +282,7 @@ internal static class _g75
 
 		_g908._g980(filePath);
 
-		macroHandler = new _g1073();
+		macroHandler = new CppToCSharpConverter.MacroConverter();
 		macroNames = new List<string>();
 
 		string errorFile = "";
@@ -544,7 +544,7 @@ internal static class _g75
 							if (line.Substring(attributeIndex + "__attribute__".Length).TrimStart().StartsWith("(("))
 							{
 								int openParen = line.IndexOf('(', attributeIndex);
-								int closeParen = _g1152._g1216(line, openParen, _g1151.Round);
+								int closeParen = _g1152._g1216(line, openParen, ArgumentGrouping.Round);
 								if (closeParen > -1)
 								{
 									line = line.Remove(attributeIndex, 1 + closeParen - attributeIndex);
@@ -701,7 +701,7 @@ internal static class _g75
 								// Macros in an include line are expanded first. Defined constants
 								// are then substituted, unless the expansion produced several
 								// lines.
-								macroHandler._g1097(ref line, true, out changed, out expandedLines, out multiLined, macroNames, false);
+								macroHandler.ReplaceMacros(ref line, true, out changed, out expandedLines, out multiLined, macroNames, false);
 
 								if (!multiLined)
 								{
@@ -934,7 +934,7 @@ internal static class _g75
 											// checked). The backslash is removed, and
 											// continuedInString makes the next line join without a
 											// space.
-											if ((_g1521._g1529 == _g0.VBCode && _g1152._g1227(line, line.Length - 1)) || _g1152._g1226(line, line.Length - 1))
+											if ((_g1521._g1529 == CodeType.VBCode && _g1152._g1227(line, line.Length - 1)) || _g1152._g1226(line, line.Length - 1))
 											{
 												continuedInString = true;
 												line = line.Substring(0, line.Length - 1);
@@ -1013,7 +1013,7 @@ internal static class _g75
 						{
 							if (_g1407._g1417(line, zeroIndex))
 							{
-								_g823._g838(_g822.ToDo, "Octal literals cannot be represented in C#:");
+								_g823._g838(MessageTypes.ToDo, "Octal literals cannot be represented in C#:");
 								break;
 							}
 						}
@@ -1026,7 +1026,7 @@ internal static class _g75
 							bool changed;
 							bool multiLined;
 							List<string> expandedLines;
-							macroHandler._g1097(ref line, false, out changed, out expandedLines, out multiLined, macroNames, false);
+							macroHandler.ReplaceMacros(ref line, false, out changed, out expandedLines, out multiLined, macroNames, false);
 
 							if (!multiLined)
 							{
@@ -1072,37 +1072,37 @@ internal static class _g75
 							if (line.TrimStart().StartsWith(sIf, StringComparison.Ordinal))
 							{
 								ifDepth++;
-								macroHandler._g1087();
-								macroHandler._g1089();
-								declarationHandler._g1106();
+								macroHandler.PushMacroScope();
+								macroHandler.PushDefineScope();
+								declarationHandler.PushScope();
 							}
 							else if (line.TrimStart().StartsWith(sElif, StringComparison.Ordinal) || line.Trim() == sElse)
 							{
-								declarationHandler._g1108(ifDepth);
-								macroHandler._g1093(ifDepth);
-								macroHandler._g1095(ifDepth);
-								macroHandler._g1088();
-								macroHandler._g1087();
+								declarationHandler.DisableTypedefs(ifDepth);
+								macroHandler.DisableDefines(ifDepth);
+								macroHandler.DisableMacros(ifDepth);
+								macroHandler.PopMacroScope();
+								macroHandler.PushMacroScope();
 
-								macroHandler._g1090();
-								macroHandler._g1089();
+								macroHandler.PopDefineScope();
+								macroHandler.PushDefineScope();
 
-								declarationHandler._g1107();
+								declarationHandler.PopScope();
 
-								declarationHandler._g1106();
+								declarationHandler.PushScope();
 							}
 							else if (line.TrimStart().StartsWith(sEndif, StringComparison.Ordinal))
 							{
-								declarationHandler._g1109(ifDepth);
-								macroHandler._g1094(ifDepth);
-								macroHandler._g1096(ifDepth);
+								declarationHandler.EnableTypedefs(ifDepth);
+								macroHandler.EnableDefines(ifDepth);
+								macroHandler.EnableMacros(ifDepth);
 								ifDepth--;
 
-								macroHandler._g1088();
+								macroHandler.PopMacroScope();
 
-								macroHandler._g1090();
+								macroHandler.PopDefineScope();
 
-								declarationHandler._g1107();
+								declarationHandler.PopScope();
 							}
 
 							if (line.TrimStart().StartsWith("#define ", StringComparison.Ordinal))
@@ -1118,7 +1118,7 @@ internal static class _g75
 								if (nameIndex + name.Length < rest.Length && _g1152._g1235(rest, nameIndex + name.Length) == '(')
 								{
 									int openIndex = rest.IndexOf('(');
-									int closeIndex = _g1152._g1216(rest, openIndex, _g1151.Round);
+									int closeIndex = _g1152._g1216(rest, openIndex, ArgumentGrouping.Round);
 									if (closeIndex > -1)
 									{
 										if (closeIndex + 1 < rest.Length)
@@ -1167,7 +1167,7 @@ internal static class _g75
 														// further down.
 														_g1152._g1198(ref body, name, name + "DorbevoTempFlag_", true, false, true);
 
-														macroHandler._g1092(name, args, body, hasEllipsis, processOnly, macroNames, ifDepth);
+														macroHandler.AddMacro(name, args, body, hasEllipsis, processOnly, macroNames, ifDepth);
 
 														// The directive is output as saved in _g823._g843
 														// before this step.
@@ -1178,7 +1178,7 @@ internal static class _g75
 											}
 											else
 											{
-												_g823._g838(_g822.ToDo, "The following #define macro was ignored, as specified on the Options dialog:");
+												_g823._g838(MessageTypes.ToDo, "The following #define macro was ignored, as specified on the Options dialog:");
 												handled = true;
 											}
 										}
@@ -1204,7 +1204,7 @@ internal static class _g75
 								// line is kept.
 								if (rest == name)
 								{
-									macroHandler._g1091(name, "", processOnly, macroNames, ifDepth, false);
+									macroHandler.AddDefine(name, "", processOnly, macroNames, ifDepth, false);
 									FinishLine(result, line, ref comment, pendingCommentLines, ref processOnly, endProcessOnly);
 									continue;
 								}
@@ -1243,7 +1243,7 @@ internal static class _g75
 								bool useOriginal;
 								// The value first goes through the declaration handler. If the
 								// handler asks for the original, the untouched text is used.
-								declarationHandler._g1110(ref value, variableNames, out unusedLines, out useOriginal, false, false);
+								declarationHandler.ReplaceTypedefs(ref value, variableNames, out unusedLines, out useOriginal, false, false);
 
 								if (useOriginal)
 								{
@@ -1256,7 +1256,7 @@ internal static class _g75
 
 									if (isPrivate)
 									{
-										if (_g1521._g1529 == _g0.CSharpCode)
+										if (_g1521._g1529 == CodeType.CSharpCode)
 										{
 											localDeclaration = "const string " + name + " = " + value + ";";
 										}
@@ -1265,15 +1265,15 @@ internal static class _g75
 											localDeclaration = "const String " + name + " = " + value + ";";
 										}
 									}
-									else if (_g1521._g1529 == _g0.CSharpCode)
+									else if (_g1521._g1529 == CodeType.CSharpCode)
 									{
 										declaration = modifier + " const string " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == _g0.VBCode)
+									else if (_g1521._g1529 == CodeType.VBCode)
 									{
 										declaration = modifier + " Const " + name + " As String = " + value;
 									}
-									else if (_g1521._g1529 == _g0.JavaCode)
+									else if (_g1521._g1529 == CodeType.JavaCode)
 									{
 										declaration = modifier + " static final String " + name + " = " + value + ";";
 									}
@@ -1284,7 +1284,7 @@ internal static class _g75
 
 									if (isPrivate)
 									{
-										if (_g1521._g1529 == _g0.VBCode)
+										if (_g1521._g1529 == CodeType.VBCode)
 										{
 											localDeclaration = "const Char " + name + " = " + value + ";";
 										}
@@ -1293,15 +1293,15 @@ internal static class _g75
 											localDeclaration = "const char " + name + " = " + value + ";";
 										}
 									}
-									else if (_g1521._g1529 == _g0.CSharpCode)
+									else if (_g1521._g1529 == CodeType.CSharpCode)
 									{
 										declaration = modifier + " const char " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == _g0.VBCode)
+									else if (_g1521._g1529 == CodeType.VBCode)
 									{
 										declaration = modifier + " Const " + name + " As Char = " + value;
 									}
-									else if (_g1521._g1529 == _g0.JavaCode)
+									else if (_g1521._g1529 == CodeType.JavaCode)
 									{
 										declaration = modifier + " static final char " + name + " = " + value + ";";
 									}
@@ -1315,30 +1315,30 @@ internal static class _g75
 									// the long type; otherwise the int type is used.
 									if (value.EndsWith("L", StringComparison.Ordinal) || value.EndsWith("l", StringComparison.Ordinal))
 									{
-										typeName = _g1350._g1383(_g1345.Long);
+										typeName = _g1350._g1383(equivalenttype.Long);
 									}
 									else if (_g1152._g1187(value, 0))
 									{
-										typeName = _g1350._g1383(_g1345.Long);
+										typeName = _g1350._g1383(equivalenttype.Long);
 									}
 									else
 									{
-										typeName = _g1350._g1383(_g1345.Int);
+										typeName = _g1350._g1383(equivalenttype.Int);
 									}
 
 									if (isPrivate)
 									{
 										localDeclaration = "const " + typeName + " " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == _g0.CSharpCode)
+									else if (_g1521._g1529 == CodeType.CSharpCode)
 									{
 										declaration = modifier + " const " + typeName + " " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == _g0.VBCode)
+									else if (_g1521._g1529 == CodeType.VBCode)
 									{
 										declaration = modifier + " Const " + name + " As " + typeName + " = " + value;
 									}
-									else if (_g1521._g1529 == _g0.JavaCode)
+									else if (_g1521._g1529 == CodeType.JavaCode)
 									{
 										declaration = modifier + " static final " + typeName + " " + name + " = " + value + ";";
 									}
@@ -1450,7 +1450,7 @@ internal static class _g75
 									{
 										// A number with no recognised type is kept as a plain
 										// macro. The directive is output as saved earlier.
-										macroHandler._g1091(name, value, processOnly, macroNames, ifDepth, true);
+										macroHandler.AddDefine(name, value, processOnly, macroNames, ifDepth, true);
 										line = _g823._g843;
 									}
 									else if (isFloat)
@@ -1459,7 +1459,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == _g0.VBCode)
+											if (_g1521._g1529 == CodeType.VBCode)
 											{
 												localDeclaration = "const Single " + name + " = " + value + ";";
 											}
@@ -1468,15 +1468,15 @@ internal static class _g75
 												localDeclaration = "const float " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == _g0.CSharpCode)
+										else if (_g1521._g1529 == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const float " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == _g0.VBCode)
+										else if (_g1521._g1529 == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Single = " + value;
 										}
-										else if (_g1521._g1529 == _g0.JavaCode)
+										else if (_g1521._g1529 == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final float " + name + " = " + value + ";";
 										}
@@ -1488,7 +1488,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == _g0.VBCode)
+											if (_g1521._g1529 == CodeType.VBCode)
 											{
 												localDeclaration = "const Double " + name + " = " + value + ";";
 											}
@@ -1497,15 +1497,15 @@ internal static class _g75
 												localDeclaration = "const double " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == _g0.CSharpCode)
+										else if (_g1521._g1529 == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const double " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == _g0.VBCode)
+										else if (_g1521._g1529 == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Double = " + value;
 										}
-										else if (_g1521._g1529 == _g0.JavaCode)
+										else if (_g1521._g1529 == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final double " + name + " = " + value + ";";
 										}
@@ -1516,11 +1516,11 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == _g0.VBCode)
+											if (_g1521._g1529 == CodeType.VBCode)
 											{
 												localDeclaration = "const ULong " + name + " = " + value + ";";
 											}
-											else if (_g1521._g1529 == _g0.JavaCode)
+											else if (_g1521._g1529 == CodeType.JavaCode)
 											{
 												localDeclaration = "const long " + name + " = " + value + ";";
 											}
@@ -1529,15 +1529,15 @@ internal static class _g75
 												localDeclaration = "const ulong " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == _g0.CSharpCode)
+										else if (_g1521._g1529 == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const ulong " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == _g0.VBCode)
+										else if (_g1521._g1529 == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As ULong = " + value;
 										}
-										else if (_g1521._g1529 == _g0.JavaCode)
+										else if (_g1521._g1529 == CodeType.JavaCode)
 										{
 											// Java has no unsigned integer types, so the signed
 											// type of the same width is used: long for ulong, int
@@ -1551,11 +1551,11 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == _g0.VBCode)
+											if (_g1521._g1529 == CodeType.VBCode)
 											{
 												localDeclaration = "const UInteger " + name + " = " + value + ";";
 											}
-											else if (_g1521._g1529 == _g0.JavaCode)
+											else if (_g1521._g1529 == CodeType.JavaCode)
 											{
 												localDeclaration = "const int " + name + " = " + value + ";";
 											}
@@ -1564,15 +1564,15 @@ internal static class _g75
 												localDeclaration = "const uint " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == _g0.CSharpCode)
+										else if (_g1521._g1529 == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const uint " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == _g0.VBCode)
+										else if (_g1521._g1529 == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As UInteger = " + value;
 										}
-										else if (_g1521._g1529 == _g0.JavaCode)
+										else if (_g1521._g1529 == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final int " + name + " = " + value + ";";
 										}
@@ -1583,7 +1583,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == _g0.VBCode)
+											if (_g1521._g1529 == CodeType.VBCode)
 											{
 												localDeclaration = "const Long " + name + " = " + value + ";";
 											}
@@ -1592,15 +1592,15 @@ internal static class _g75
 												localDeclaration = "const long " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == _g0.CSharpCode)
+										else if (_g1521._g1529 == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const long " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == _g0.VBCode)
+										else if (_g1521._g1529 == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Long = " + value;
 										}
-										else if (_g1521._g1529 == _g0.JavaCode)
+										else if (_g1521._g1529 == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final long " + name + " = " + value + ";";
 										}
@@ -1611,7 +1611,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == _g0.VBCode)
+											if (_g1521._g1529 == CodeType.VBCode)
 											{
 												localDeclaration = "const Integer " + name + " = " + value + ";";
 											}
@@ -1620,15 +1620,15 @@ internal static class _g75
 												localDeclaration = "const int " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == _g0.CSharpCode)
+										else if (_g1521._g1529 == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const int " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == _g0.VBCode)
+										else if (_g1521._g1529 == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Integer = " + value;
 										}
-										else if (_g1521._g1529 == _g0.JavaCode)
+										else if (_g1521._g1529 == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final int " + name + " = " + value + ";";
 										}
@@ -1661,17 +1661,17 @@ internal static class _g75
 								// define sits inside a conditional block. The line becomes a
 								// marker: "#define name" in C#, "#Const name = ..." in VB, and in
 								// Java the saved text with "#Const ".
-								defineHandler._g1070(name, new _g1064(name, declaration, (ifDepth > 0)));
+								defineHandler._g1070(name, new DefineVariant(name, declaration, (ifDepth > 0)));
 
-								if (_g1521._g1529 == _g0.CSharpCode)
+								if (_g1521._g1529 == CodeType.CSharpCode)
 								{
 									line = _g1152._g1168(line) + "#define " + name;
 								}
-								else if (_g1521._g1529 == _g0.VBCode)
+								else if (_g1521._g1529 == CodeType.VBCode)
 								{
 									line = _g1152._g1168(line) + "#Const " + name + " = " + _g1152._g1178(_g1560._g1623);
 								}
-								else if (_g1521._g1529 == _g0.JavaCode)
+								else if (_g1521._g1529 == CodeType.JavaCode)
 								{
 									line = _g823._g843.Replace("#define ", "#Const ");
 								}
@@ -1686,11 +1686,11 @@ internal static class _g75
 						// Each [[...]] attribute is removed with a note.
 						while ((attributeStart = _g1152._g1207(line, "[[", attributeStart + 1, false, true)) > -1)
 						{
-							int attributeEnd = _g1152._g1216(line, attributeStart, _g1151.Square);
+							int attributeEnd = _g1152._g1216(line, attributeStart, ArgumentGrouping.Square);
 							if (attributeEnd > -1)
 							{
 								_g823._g844();
-								_g823._g838(_g822.ToDo, "C++11 attributes are not converted to " + _g1521._g1532 + ":");
+								_g823._g838(MessageTypes.ToDo, "C++11 attributes are not converted to " + _g1521._g1532 + ":");
 								line = line.Remove(attributeStart, 1 + attributeEnd - attributeStart);
 							}
 						}
@@ -1787,12 +1787,12 @@ internal static class _g75
 
 									// Several declarators are split. The first stays here, ending
 									// with ';'. Each other one is inserted below, after the text
-									// of the first up to the token from _g1098._g1113.
+									// of the first up to the token from CppToCSharpConverter.TypedefConverter.GetTypedefName.
 									string[] parts = _g1152._g1205(line.Trim().TrimEnd(';'), ',');
 									if (parts.Length > 1)
 									{
 										line = parts[0] + ";";
-										string lastToken = _g1098._g1113(parts[0]);
+										string lastToken = CppToCSharpConverter.TypedefConverter.GetTypedefName(parts[0]);
 										int lastTokenIndex = parts[0].LastIndexOf(lastToken);
 										string prefix = parts[0].Substring(0, lastTokenIndex);
 
@@ -1829,7 +1829,7 @@ internal static class _g75
 									bool nameMatches;
 									bool isInitializer;
 									List<string> extraLines;
-									declarationHandler._g1111(line, scopePrefix, out firstName, out nameMatches, variableNames, out extraLines, out isInitializer, processOnly, ifDepth);
+									declarationHandler.AddTypedef(line, scopePrefix, out firstName, out nameMatches, variableNames, out extraLines, out isInitializer, processOnly, ifDepth);
 
 									// In process-only sections, matched declarations and
 									// initializers produce no output.
@@ -1944,7 +1944,7 @@ internal static class _g75
 						// When the declaration handler splits the line, its lines are inserted
 						// below and the line itself is not output. In process-only sections the
 						// line goes on unchanged.
-						declarationHandler._g1110(ref line, variableNames, out insertLines, out foundMatch, false, false);
+						declarationHandler.ReplaceTypedefs(ref line, variableNames, out insertLines, out foundMatch, false, false);
 						if (foundMatch && !processOnly)
 						{
 							for (int j = 0; j < insertLines.Count; j++)
@@ -1961,7 +1961,7 @@ internal static class _g75
 
 						if (!processOnly && line.IndexOf("\\?") > -1)
 						{
-							_g823._g838(_g822.ToDo, "There is no equivalent to escaping the '?' character in " + _g1521._g1532 + ":");
+							_g823._g838(MessageTypes.ToDo, "There is no equivalent to escaping the '?' character in " + _g1521._g1532 + ":");
 						}
 
 						// With a file path every line sets hasDeclarations; without one only
@@ -1996,7 +1996,7 @@ internal static class _g75
 
 				if (!processOnly)
 				{
-					_g823._g839(result, _g822.ToDo, "The following line could not be converted:");
+					_g823._g839(result, MessageTypes.ToDo, "The following line could not be converted:");
 				}
 
 				if (!processOnly)
@@ -2050,7 +2050,7 @@ internal static class _g75
 		while ((index = _g1152._g1207(line, "array<", index + 1, false, true)) > -1)
 		{
 			int opener = line.IndexOf('<', index);
-			string args = _g1152._g1248(line, opener, _g1151.Angle).Trim();
+			string args = _g1152._g1248(line, opener, ArgumentGrouping.Angle).Trim();
 			if (_g1152._g1205(args, ',').Length == 1)
 			{
 				arrayKind = ArrayKind.CPlusCLI;
@@ -2179,7 +2179,7 @@ internal static class _g75
 
 							if (line.Trim() == "main()")
 							{
-								if (_g1521._g1529 == _g0.VBCode)
+								if (_g1521._g1529 == CodeType.VBCode)
 								{
 									line = _g1152._g1168(line) + "Integer main()";
 								}
@@ -2247,20 +2247,20 @@ internal static class _g75
 							}
 							else if (_g1152._g1209(line, "array<", 0, false, true) > -1)
 							{
-								_g823._g838(_g822.ToDo, "C++11 std::array is not converted since " + _g1521._g1532 + " does not allow fixed-size arrays for method return types or parameters:");
+								_g823._g838(MessageTypes.ToDo, "C++11 std::array is not converted since " + _g1521._g1532 + " does not allow fixed-size arrays for method return types or parameters:");
 							}
 
 							if (_g1152._g1209(line, "static_assert(", 0, false, true) > -1 || _g1152._g1209(line, "static_assert (", 0, false, true) > -1)
 							{
 								line = _g1407._g1438(line);
-								_g823._g838(_g822.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'static_assert':");
+								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'static_assert':");
 							}
 
 							int inlineIndex = _g1152._g1209(line, "inline namespace ", 0, false, true);
 							if (inlineIndex > -1)
 							{
 								line = line.Remove(inlineIndex, "inline ".Length);
-								_g823._g838(_g822.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'inline' namespaces:");
+								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'inline' namespaces:");
 								_g823._g844();
 							}
 
@@ -2268,11 +2268,11 @@ internal static class _g75
 							if (alignasIndex > -1)
 							{
 								int openIndex = line.IndexOf('(', alignasIndex);
-								int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+								int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
 								if (closeIndex > -1)
 								{
 									line = line.Remove(alignasIndex, 1 + closeIndex - alignasIndex);
-									_g823._g838(_g822.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'alignas':");
+									_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'alignas':");
 									_g823._g844();
 								}
 							}
@@ -2281,10 +2281,10 @@ internal static class _g75
 							if (alignofIndex > -1)
 							{
 								int openIndex = line.IndexOf('(', alignofIndex);
-								int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+								int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
 								if (closeIndex > -1)
 								{
-									_g823._g838(_g822.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'alignof':");
+									_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'alignof':");
 								}
 							}
 
@@ -2338,7 +2338,7 @@ internal static class _g75
 										if (prevchar == ')')
 										{
 											int lastClosingIndex = line.LastIndexOf(')', scopeIndex - 1);
-											int matchingOpener = _g1152._g1217(line, lastClosingIndex, _g1151.Round);
+											int matchingOpener = _g1152._g1217(line, lastClosingIndex, ArgumentGrouping.Round);
 
 											if (matchingOpener > -1 && matchingOpener > 0)
 											{
@@ -2362,15 +2362,15 @@ internal static class _g75
 
 								if (isGlobal)
 								{
-									if (_g1521._g1529 == _g0.VBCode)
+									if (_g1521._g1529 == CodeType.VBCode)
 									{
 										_g1152._g1195(ref line, scopeIndex, 2, "Global.");
 									}
-									else if (_g1521._g1529 == _g0.CSharpCode)
+									else if (_g1521._g1529 == CodeType.CSharpCode)
 									{
 										_g1152._g1195(ref line, scopeIndex, 2, _g76 + ".");
 									}
-									else if (_g1521._g1529 == _g0.JavaCode)
+									else if (_g1521._g1529 == CodeType.JavaCode)
 									{
 										_g1152._g1195(ref line, scopeIndex, 2, "");
 									}
@@ -2425,7 +2425,7 @@ internal static class _g75
 										if (bracketCloseIndex < line.Length - 1 && _g1152._g1235(line, bracketCloseIndex + 1) == '(')
 										{
 											int openParenIndex = line.IndexOf('(', bracketCloseIndex + 1);
-											int closeParenIndex = _g1152._g1216(line, openParenIndex, _g1151.Round);
+											int closeParenIndex = _g1152._g1216(line, openParenIndex, ArgumentGrouping.Round);
 
 											if (closeParenIndex > -1)
 											{
@@ -2504,7 +2504,7 @@ internal static class _g75
 			catch
 			{
 				_g823._g830 = false;
-				_g823._g839(result, _g822.ToDo, "The following line could not be converted:");
+				_g823._g839(result, MessageTypes.ToDo, "The following line could not be converted:");
 				result.Append(_g1152._g1157 + _g823._g843);
 			}
 		}
@@ -2521,7 +2521,7 @@ internal static class _g75
 	{
 		bool foundMatch;
 		List<string> insertLines;
-		declarationHandler._g1110(ref line, variableNames, out insertLines, out foundMatch, false, true);
+		declarationHandler.ReplaceTypedefs(ref line, variableNames, out insertLines, out foundMatch, false, true);
 
 		line = line.Replace("DorbevoTempFlag_", "");
 	}
@@ -2539,14 +2539,14 @@ internal static class _g75
 			return;
 		}
 
-		int openIndex = _g1152._g1217(line, index, _g1151.Round);
+		int openIndex = _g1152._g1217(line, index, ArgumentGrouping.Round);
 		if (openIndex > -1)
 		{
 			char c = _g1152._g1235(line, openIndex + 1);
 			if (c == '&' || c == '*')
 			{
 				int bracketIndex = line.IndexOf('[', index);
-				int closerBracket = _g1152._g1216(line, bracketIndex, _g1151.Square);
+				int closerBracket = _g1152._g1216(line, bracketIndex, ArgumentGrouping.Square);
 
 				if (closerBracket > -1)
 				{
@@ -2583,7 +2583,7 @@ internal static class _g75
 			if (openCheck < line.Length && _g1152._g1235(line, openCheck) == '{')
 			{
 				int open = line.IndexOf('{', openCheck);
-				int close = _g1152._g1216(line, open, _g1151.Curly);
+				int close = _g1152._g1216(line, open, ArgumentGrouping.Curly);
 
 				if (close > -1)
 				{
@@ -2601,7 +2601,7 @@ internal static class _g75
 		// alone.
 		while ((index = _g1152._g1207(line, '(', index + 1, false)) > -1)
 		{
-			int closingParen = _g1152._g1216(line, index, _g1151.Round);
+			int closingParen = _g1152._g1216(line, index, ArgumentGrouping.Round);
 			int braceIndex = index + 1;
 
 			while ((braceIndex = _g1152._g1207(line, '{', braceIndex + 1, false)) > -1 && braceIndex < closingParen)
@@ -2614,7 +2614,7 @@ internal static class _g75
 						break;
 					}
 
-					int closingBrace = _g1152._g1216(line, braceIndex, _g1151.Curly);
+					int closingBrace = _g1152._g1216(line, braceIndex, ArgumentGrouping.Curly);
 					if (closingBrace > -1 && closingBrace < closingParen)
 					{
 						line = line.Insert(closingBrace + 1, ")");
@@ -2645,7 +2645,7 @@ internal static class _g75
 
 		if (_g1152._g1207(line, _g1560._g1608 + " " + _g1560._g1606, 0, false, true) > -1 || _g1152._g1207(line, _g1560._g1606 + " " + _g1560._g1608, 0, false, true) > -1)
 		{
-			_g823._g838(_g822.ToDo, "The 'protected private' C++ modifier does not translate to any " + _g1521._g1532 + " access modifier:");
+			_g823._g838(MessageTypes.ToDo, "The 'protected private' C++ modifier does not translate to any " + _g1521._g1532 + " access modifier:");
 			_g823._g844();
 
 			_g1152._g1196(ref line, _g1560._g1608 + " " + _g1560._g1606 + ":", protectedReplacement + ":", true, false, true);
@@ -2734,7 +2734,7 @@ internal static class _g75
 		if (line.TrimStart().StartsWith("BOOST_FOREACH("))
 		{
 			int start = line.IndexOf('(');
-			int closingParen = _g1152._g1216(line, start, _g1151.Round);
+			int closingParen = _g1152._g1216(line, start, ArgumentGrouping.Round);
 			if (closingParen == line.Length - 1)
 			{
 				string argumentText = _g1152._g1248(line, start, closingParen).Trim();
@@ -2799,44 +2799,44 @@ internal static class _g75
 		{
 			if (_g1152._g1209(line, "__LINE__", 0, false, true) > -1)
 			{
-				_g823._g838(_g822.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __LINE__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __LINE__ macro:");
 			}
 
 			if (_g1152._g1209(line, "__FILE__", 0, false, true) > -1)
 			{
-				_g823._g838(_g822.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FILE__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FILE__ macro:");
 			}
 
 			if (_g1152._g1209(line, "__DATE__", 0, false, true) > -1)
 			{
-				_g823._g838(_g822.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __DATE__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __DATE__ macro:");
 			}
 
 			if (_g1152._g1209(line, "__TIME__", 0, false, true) > -1)
 			{
-				_g823._g838(_g822.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __TIME__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __TIME__ macro:");
 			}
 
 			if (_g1152._g1209(line, "__STDC__", 0, false, true) > -1)
 			{
-				_g823._g838(_g822.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __STDC__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __STDC__ macro:");
 			}
 
 			if (_g1152._g1209(line, "__cplusplus", 0, false, true) > -1)
 			{
-				_g823._g838(_g822.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __cplusplus macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __cplusplus macro:");
 			}
 
 			if (_g1152._g1209(line, "__FUNCSIG__", 0, false, true) > -1)
 			{
-				_g823._g838(_g822.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FUNCSIG__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FUNCSIG__ macro:");
 			}
 
 			if (_g1152._g1209(line, "__FUNCTION__", 0, false, true) > -1)
 			{
-				if (_g1521._g1529 == _g0.JavaCode)
+				if (_g1521._g1529 == CodeType.JavaCode)
 				{
-					_g823._g838(_g822.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FUNCTION__ macro:");
+					_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FUNCTION__ macro:");
 				}
 				else
 				{
@@ -2850,7 +2850,7 @@ internal static class _g75
 			while ((boxIndex = _g1152._g1209(line, "__box(", boxIndex + 1, false, true)) > -1)
 			{
 				int openIndex = boxIndex + 5;
-				int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+				int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
 
 				// Removing the ')' before "__box(" keeps closeIndex valid. boxIndex + 5 is the
 				// '('.
@@ -2867,7 +2867,7 @@ internal static class _g75
 				if (_g1152._g1235(line, identifierIndex + "__identifier".Length) == '(')
 				{
 					int start = line.IndexOf('(', identifierIndex);
-					int end = _g1152._g1216(line, start, _g1151.Round);
+					int end = _g1152._g1216(line, start, ArgumentGrouping.Round);
 
 					if (end > -1)
 					{
@@ -2880,7 +2880,7 @@ internal static class _g75
 			}
 		}
 
-		_g1152._g1196(ref line, _g1560._g1601 + " " + _g1560._g1584 + " ", _g1560._g1637 + " ", true, false, _g1521._g1529 != _g0.VBCode);
+		_g1152._g1196(ref line, _g1560._g1601 + " " + _g1560._g1584 + " ", _g1560._g1637 + " ", true, false, _g1521._g1529 != CodeType.VBCode);
 
 		if (line.StartsWith("typename ", StringComparison.Ordinal))
 		{
@@ -2918,7 +2918,7 @@ internal static class _g75
 			}
 		}
 
-		if (_g1521._g1529 == _g0.VBCode)
+		if (_g1521._g1529 == CodeType.VBCode)
 		{
 			_g1152._g1198(ref line, "endl", "ControlChars.Lf", true, false, true);
 		}
@@ -2927,7 +2927,7 @@ internal static class _g75
 			_g1152._g1198(ref line, "endl", "\"\\n\"", true, false, true);
 		}
 
-		if (_g1521._g1529 == _g0.VBCode)
+		if (_g1521._g1529 == CodeType.VBCode)
 		{
 			_g1152._g1198(ref line, "null", "Nothing", true, false, true);
 		}
@@ -2987,7 +2987,7 @@ internal static class _g75
 		if (declspecIndex > -1 && _g1152._g1235(line, declspecIndex + "__declspec".Length) == '(')
 		{
 			int openIndex = line.IndexOf('(', declspecIndex);
-			int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
@@ -3011,13 +3011,13 @@ internal static class _g75
 						string withoutDeclspec = line.Remove(declspecIndex, fullRange);
 						if (_g176._g214(withoutDeclspec, "", false))
 						{
-							if (_g1521._g1529 == _g0.JavaCode)
+							if (_g1521._g1529 == CodeType.JavaCode)
 							{
-								_g823._g838(_g822.ToDo, "Enter the dll name in the loadLibrary call for the dll containing this method:");
+								_g823._g838(MessageTypes.ToDo, "Enter the dll name in the loadLibrary call for the dll containing this method:");
 							}
 							else
 							{
-								_g823._g838(_g822.ToDo, "Enter the dll name in the following attribute:");
+								_g823._g838(MessageTypes.ToDo, "Enter the dll name in the following attribute:");
 							}
 							_g823._g844();
 
@@ -3043,7 +3043,7 @@ internal static class _g75
 					if (propertyName.Length > 0)
 					{
 						int start = line.IndexOf('(', openIndex + 1);
-						string accessors = _g1152._g1248(line, start, _g1151.Round).Replace(" ", "");
+						string accessors = _g1152._g1248(line, start, ArgumentGrouping.Round).Replace(" ", "");
 
 						int getIndex = accessors.IndexOf("get=", StringComparison.Ordinal);
 						int putIndex = accessors.IndexOf("put=", StringComparison.Ordinal);
@@ -3084,7 +3084,7 @@ internal static class _g75
 					string argument;
 					if (argumentIndex > -1 && argumentIndex < closeIndex)
 					{
-						argument = _g1152._g1248(line, argumentIndex, _g1151.Round).Trim();
+						argument = _g1152._g1248(line, argumentIndex, ArgumentGrouping.Round).Trim();
 					}
 					else
 					{
@@ -3102,7 +3102,7 @@ internal static class _g75
 					// __declspec(...) is removed.
 					_g823._g843 = line;
 					line = line.Remove(declspecIndex, fullRange);
-					_g823._g838(_g822.Warning, "Most '__declspec' modifiers cannot be converted to " + _g1521._g1532 + ".");
+					_g823._g838(MessageTypes.Warning, "Most '__declspec' modifiers cannot be converted to " + _g1521._g1532 + ".");
 					_g823._g844();
 				}
 			}
@@ -3195,7 +3195,7 @@ internal static class _g75
 			// starts with '[' where _g1152._g1230 holds for its final character.
 			if (trimmed.EndsWith(",", StringComparison.Ordinal))
 			{
-				if (!trimmed.StartsWith("[", StringComparison.Ordinal) || !_g1152._g1230(trimmed, trimmed.Length - 1, _g1151.Square))
+				if (!trimmed.StartsWith("[", StringComparison.Ordinal) || !_g1152._g1230(trimmed, trimmed.Length - 1, ArgumentGrouping.Square))
 				{
 					return;
 				}
@@ -3426,7 +3426,7 @@ internal static class _g75
 			int parenIndex = line.IndexOf('(');
 			if (parenIndex > -1)
 			{
-				int closingParen = _g1152._g1216(line, parenIndex, _g1151.Round);
+				int closingParen = _g1152._g1216(line, parenIndex, ArgumentGrouping.Round);
 				if (closingParen > -1 && closingParen < line.Length)
 				{
 					firstBrace = closingParen;
@@ -3532,7 +3532,7 @@ internal static class _g75
 					}
 
 					int openIndex = scanIndex;
-					scanIndex = _g1152._g1216(line, scanIndex, _g1151.Curly);
+					scanIndex = _g1152._g1216(line, scanIndex, ArgumentGrouping.Curly);
 
 					if (scanIndex == -1)
 					{
@@ -3545,7 +3545,7 @@ internal static class _g75
 				}
 				else if (line[scanIndex] == '[')
 				{
-					scanIndex = _g1152._g1256(line, scanIndex, _g1151.Square);
+					scanIndex = _g1152._g1256(line, scanIndex, ArgumentGrouping.Square);
 
 					if (scanIndex == -1)
 					{
@@ -3555,7 +3555,7 @@ internal static class _g75
 				}
 				else if (line[scanIndex] == '(')
 				{
-					scanIndex = _g1152._g1216(line, scanIndex, _g1151.Round);
+					scanIndex = _g1152._g1216(line, scanIndex, ArgumentGrouping.Round);
 
 					if (scanIndex == -1)
 					{
@@ -3619,7 +3619,7 @@ internal static class _g75
 		// starts its element list.
 		if (last == ']')
 		{
-			int openLoc = _g1152._g1217(text, text.Length - 1, _g1151.Square);
+			int openLoc = _g1152._g1217(text, text.Length - 1, ArgumentGrouping.Square);
 			if (openLoc > -1)
 			{
 				int checkIndex = -1;
@@ -3628,7 +3628,7 @@ internal static class _g75
 				{
 					int templateClose = text.LastIndexOf('>', openLoc - 1);
 
-					int templateOpen = _g1152._g1217(text, templateClose, _g1151.Angle);
+					int templateOpen = _g1152._g1217(text, templateClose, ArgumentGrouping.Angle);
 
 					if (templateOpen > -1)
 					{
@@ -3672,7 +3672,7 @@ internal static class _g75
 
 			if (index > -1)
 			{
-				int closerParen = _g1152._g1216(text, index, _g1151.Round);
+				int closerParen = _g1152._g1216(text, index, ArgumentGrouping.Round);
 
 				if (closerParen > -1)
 				{
@@ -3765,7 +3765,7 @@ internal static class _g75
 		_g1152._g1196(ref line, "__sealed temp2003ref struct ", "temp2003sealed ref struct ", true, false, true);
 		_g1152._g1196(ref line, "__sealed __nogc class ", "sealed class ", true, false, true);
 		_g1152._g1196(ref line, "__sealed __nogc struct ", "sealed struct ", true, false, true);
-		if (_g1521._g1529 == _g0.JavaCode)
+		if (_g1521._g1529 == CodeType.JavaCode)
 		{
 			_g1152._g1196(ref line, "__sealed ", "final ", true, false, true);
 		}
@@ -3805,7 +3805,7 @@ internal static class _g75
 	internal static void _g102(List<string> lines)
 	{
 		bool usePrefix;
-		if (_g1521._g1529 == _g0.JavaCode)
+		if (_g1521._g1529 == CodeType.JavaCode)
 		{
 			usePrefix = false;
 		}
@@ -4033,7 +4033,7 @@ internal static class _g75
 		{
 			int macroIndex = line.IndexOf("STDMETHOD(", StringComparison.Ordinal);
 			int openIndex = line.IndexOf('(');
-			int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
@@ -4048,7 +4048,7 @@ internal static class _g75
 		{
 			int macroIndex = line.IndexOf("STDMETHOD_(", StringComparison.Ordinal);
 			int openIndex = line.IndexOf('(');
-			int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
@@ -4067,7 +4067,7 @@ internal static class _g75
 		{
 			int macroIndex = line.IndexOf("STDMETHODIMP_(", StringComparison.Ordinal);
 			int openIndex = line.IndexOf('(');
-			int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
@@ -4105,7 +4105,7 @@ internal static class _g75
 		{
 			int openIndex = line.IndexOf('(');
 
-			int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
 			if (closeIndex > -1)
 			{
 				string arguments = _g1152._g1248(line, openIndex, closeIndex);
@@ -4124,11 +4124,11 @@ internal static class _g75
 		{
 			int openIndex = line.IndexOf('(');
 
-			string arguments = _g1152._g1248(line, openIndex, _g1151.Round);
+			string arguments = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
 
 			if (_g1152._g1205(arguments, ',').Length == 1)
 			{
-				if (_g1521._g1529 == _g0.JavaCode)
+				if (_g1521._g1529 == CodeType.JavaCode)
 				{
 					line = _g1152._g1168(line) + _g1560._g1569 + " (Exception " + arguments + ")";
 					return;
@@ -4147,7 +4147,7 @@ internal static class _g75
 		{
 			int openIndex = line.IndexOf('(');
 
-			string arguments = _g1152._g1248(line, openIndex, _g1151.Round);
+			string arguments = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
 
 			if (_g1152._g1205(arguments, ',').Length == 1)
 			{
@@ -4164,7 +4164,7 @@ internal static class _g75
 	{
 		int searchStart = 0;
 		int index;
-		while ((index = _g1152._g1209(line, _g1560._g1601 + " array", searchStart, false, _g1521._g1529 != _g0.VBCode)) > -1)
+		while ((index = _g1152._g1209(line, _g1560._g1601 + " array", searchStart, false, _g1521._g1529 != CodeType.VBCode)) > -1)
 		{
 			int templateOpener = line.IndexOf('<', index);
 			if (templateOpener == -1)
@@ -4195,9 +4195,9 @@ internal static class _g75
 			if (((closer + 1) < line.Length) && _g1152._g1235(line, closer + 1) == '(')
 			{
 				int parenIndex = _g1152._g1207(line, '(', closer, false);
-				if (_g1521._g1529 == _g0.JavaCode)
+				if (_g1521._g1529 == CodeType.JavaCode)
 				{
-					string sizes = _g1152._g1248(line, parenIndex, _g1151.Round);
+					string sizes = _g1152._g1248(line, parenIndex, ArgumentGrouping.Round);
 					string[] sizeParts = _g1152._g1205(sizes, ',');
 					dimensions = "[";
 					for (int i = 0; i < sizeParts.Length; i++)
@@ -4212,10 +4212,10 @@ internal static class _g75
 				}
 				else
 				{
-					dimensions = "[" + _g1152._g1248(line, parenIndex, _g1151.Round) + "]";
+					dimensions = "[" + _g1152._g1248(line, parenIndex, ArgumentGrouping.Round) + "]";
 				}
 
-				typeEnd = _g1152._g1216(line, parenIndex, _g1151.Round);
+				typeEnd = _g1152._g1216(line, parenIndex, ArgumentGrouping.Round);
 			}
 			else
 			{
@@ -4231,7 +4231,7 @@ internal static class _g75
 
 					if (rank > 0)
 					{
-						if (_g1521._g1529 == _g0.JavaCode)
+						if (_g1521._g1529 == CodeType.JavaCode)
 						{
 							dimensions = _g1152._g1251(rank, "[]");
 						}
@@ -4254,7 +4254,7 @@ internal static class _g75
 			if (_g1152._g1235(line, typeEnd + 1) == '[')
 			{
 				int arrayOpen = line.IndexOf('[', typeEnd + 1);
-				int arrayClose = _g1152._g1256(line, arrayOpen, _g1151.Square);
+				int arrayClose = _g1152._g1256(line, arrayOpen, ArgumentGrouping.Square);
 
 				line = line.Insert(arrayClose + 1, dimensions);
 
@@ -4266,7 +4266,7 @@ internal static class _g75
 				if ((dimensions.IndexOf('0') > -1) && dimensions.IndexOf(',') > -1 && !_g1152._g1181(dimensions, "[] ,0") && _g1152._g1235(line, typeEnd + 1) == '{')
 				{
 					int curlyOpen = line.IndexOf('{', typeEnd);
-					int curlyClose = _g1152._g1216(line, curlyOpen, _g1151.Curly);
+					int curlyClose = _g1152._g1216(line, curlyOpen, ArgumentGrouping.Curly);
 					if (curlyClose > -1)
 					{
 						string bracedValues = line.Substring(curlyOpen, 1 + curlyClose - curlyOpen);
@@ -4295,7 +4295,7 @@ internal static class _g75
 		if (text.TrimStart().StartsWith("[", StringComparison.Ordinal))
 		{
 			int start = text.IndexOf('[');
-			int closing = _g1152._g1256(text, start, _g1151.Square);
+			int closing = _g1152._g1256(text, start, ArgumentGrouping.Square);
 			attributePrefix = text.Substring(0, closing + 1).Trim();
 			text = text.Substring(closing + 1);
 		}
@@ -4354,7 +4354,7 @@ internal static class _g75
 				string convertedType;
 				if (elementType.EndsWith("]", StringComparison.Ordinal))
 				{
-					int bracketIndex = _g1152._g1257(elementType, elementType.Length - 1, _g1151.Square);
+					int bracketIndex = _g1152._g1257(elementType, elementType.Length - 1, ArgumentGrouping.Square);
 					if (bracketIndex > -1)
 					{
 						convertedType = elementType.Substring(0, bracketIndex) + rankSuffix + elementType.Substring(bracketIndex);
@@ -4398,7 +4398,7 @@ internal static class _g75
 		while ((macroIndex = _g1152._g1209(line, "_T(", macroIndex + 1, false, true)) > -1)
 		{
 			int openIndex = line.IndexOf('(', macroIndex);
-			int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
 			if (closeIndex > -1)
 			{
 				string argument = _g1152._g1248(line, openIndex, closeIndex).Trim();
@@ -4413,7 +4413,7 @@ internal static class _g75
 		while ((textIndex = _g1152._g1209(line, "TEXT(", textIndex + 1, false, true)) > -1)
 		{
 			int openIndex = line.IndexOf('(', textIndex);
-			int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
 			if (closeIndex > -1)
 			{
 				string argument = _g1152._g1248(line, openIndex, closeIndex).Trim();
@@ -4623,7 +4623,7 @@ internal static class _g75
 				if (_g1152._g1235(trimmed, index + "defined".Length) == '(' && _g1152._g1237(trimmed, index - 1) != '!')
 				{
 					int openIndex = trimmed.IndexOf('(', index + "defined".Length);
-					string defineName = _g1152._g1248(trimmed, openIndex, _g1151.Round).Trim();
+					string defineName = _g1152._g1248(trimmed, openIndex, ArgumentGrouping.Round).Trim();
 					bool found = false;
 
 					for (int def = 0; def < defines.Length; def++)
@@ -4666,10 +4666,10 @@ internal static class _g75
 	{
 		if (value.EndsWith(")"))
 		{
-			int splitIndex = _g1152._g1217(value, value.Length - 1, _g1151.Round);
+			int splitIndex = _g1152._g1217(value, value.Length - 1, ArgumentGrouping.Round);
 			if (splitIndex > -1)
 			{
-				string inner = _g1152._g1248(value, splitIndex, _g1151.Round).Trim();
+				string inner = _g1152._g1248(value, splitIndex, ArgumentGrouping.Round).Trim();
 
 				if (_g1152._g1173(inner))
 				{

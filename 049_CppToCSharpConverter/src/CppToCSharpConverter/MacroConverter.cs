@@ -418,10 +418,10 @@ namespace CppToCSharpConverter
                 }
 
                 int openIndex = position + name.Length;
-                int closeIndex = _g1152._g1216(line, openIndex, _g1151.Round);
+                int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
                 // A call without its closing parenthesis is left as is.
                 if (closeIndex <= -1) continue;
-                string argumentText = _g1152._g1248(line, openIndex, _g1151.Round);
+                string argumentText = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
                 // An empty argument list on a parameterless macro is replaced by the body with
                 // every ## removed. The replacement runs from the name through the closing
                 // parenthesis.

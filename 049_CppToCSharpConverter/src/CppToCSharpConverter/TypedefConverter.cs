@@ -71,7 +71,7 @@ namespace CppToCSharpConverter
         {
             if (name.EndsWith("]", StringComparison.Ordinal))
             {
-                var endIndex = _g1152._g1257(name, name.Length - 1, _g1151.Square);
+                var endIndex = _g1152._g1257(name, name.Length - 1, ArgumentGrouping.Square);
                 var squareSection = name.Substring(endIndex, name.Length - endIndex);
                 var baseName = name.Substring(0, endIndex).TrimEnd(new char[0]);
 
@@ -181,7 +181,7 @@ namespace CppToCSharpConverter
                 // For array keys the occurrence test uses the name without its bracket section.
                 if (item.EndsWith("]", StringComparison.Ordinal))
                 {
-                    var bracketIndex = _g1152._g1217(item, item.Length - 1, _g1151.Square);
+                    var bracketIndex = _g1152._g1217(item, item.Length - 1, ArgumentGrouping.Square);
                     if (bracketIndex > -1)
                         baseName = item.Substring(0, bracketIndex).TrimEnd(new char[0]);
                     else
@@ -218,8 +218,8 @@ namespace CppToCSharpConverter
                     if (alternativeCount == 1)
                     {
                         // Basic directive forms are used only when useBasicDirectives is set and
-                        // _g1521._g1529 is _g0.VBCode.
-                        if (useBasicDirectives && _g1521._g1529 == _g0.VBCode)
+                        // _g1521._g1529 is CodeType.VBCode.
+                        if (useBasicDirectives && _g1521._g1529 == CodeType.VBCode)
                         {
                             alternativeLines.Add("#If " + _g908._g920(baseName, index) + " Then");
                         }
@@ -228,7 +228,7 @@ namespace CppToCSharpConverter
                             alternativeLines.Add("#if " + _g908._g920(baseName, index));
                         }
                     }
-                    else if (useBasicDirectives && _g1521._g1529 == _g0.VBCode)
+                    else if (useBasicDirectives && _g1521._g1529 == CodeType.VBCode)
                     {
                         alternativeLines.Add("#ElseIf " + _g908._g920(baseName, index) + " Then");
                     }
@@ -241,7 +241,7 @@ namespace CppToCSharpConverter
                 if (!hasAlternatives) continue;
                 var elseLine = line;
                 _g1152._g1196(ref elseLine, item, item + "DorbevoTempImmunity", true, false, true);
-                if (useBasicDirectives && _g1521._g1529 == _g0.VBCode)
+                if (useBasicDirectives && _g1521._g1529 == CodeType.VBCode)
                 {
                     alternativeLines.Add("#Else");
                 }
@@ -250,7 +250,7 @@ namespace CppToCSharpConverter
                     alternativeLines.Add("#else");
                 }
                 alternativeLines.Add(elseLine);
-                if (useBasicDirectives && _g1521._g1529 == _g0.VBCode)
+                if (useBasicDirectives && _g1521._g1529 == CodeType.VBCode)
                 {
                     alternativeLines.Add("#End If");
                 }
@@ -290,7 +290,7 @@ namespace CppToCSharpConverter
                 // and conditional ones yield alternatives.
                 ReplaceTypedefs(ref tempLine, lines, out alternativeLines, out hasAlternatives, true, false);
                 line = tempLine.Replace("DorbevoFooTemp", name);
-                if (hasAlternatives && !removeIfConditional && _g1521._g1529 != _g0.JavaCode)
+                if (hasAlternatives && !removeIfConditional && _g1521._g1529 != CodeType.JavaCode)
                 {
                     // Update a cached set of lines that will be used later.
                     for (var i = 0; i < alternativeLines.Count; i++)
@@ -391,7 +391,7 @@ namespace CppToCSharpConverter
             var trimmed = line.TrimEnd(';').TrimEnd(new char[0]);
             if (trimmed.EndsWith("]", StringComparison.Ordinal))
             {
-                var bracketIndex = _g1152._g1257(trimmed, trimmed.Length - 1, _g1151.Square);
+                var bracketIndex = _g1152._g1257(trimmed, trimmed.Length - 1, ArgumentGrouping.Square);
                 if (bracketIndex > -1)
                 {
                     var squareSection = trimmed.Substring(bracketIndex, trimmed.Length - bracketIndex);
@@ -504,7 +504,7 @@ namespace CppToCSharpConverter
                     string baseName;
                     if (name.EndsWith("]", StringComparison.Ordinal))
                     {
-                        var bracketIndex = _g1152._g1217(name, name.Length - 1, _g1151.Square);
+                        var bracketIndex = _g1152._g1217(name, name.Length - 1, ArgumentGrouping.Square);
                         if (bracketIndex > -1)
                             baseName = name.Substring(0, bracketIndex).TrimEnd(new char[0]);
                         else
@@ -512,13 +512,13 @@ namespace CppToCSharpConverter
                     }
                     else
                         baseName = name;
-                    if (_g1521._g1529 == _g0.CSharpCode)
+                    if (_g1521._g1529 == CodeType.CSharpCode)
                     {
                         output.Add(_g1152._g1168(line) + "#define " + _g908._g920(baseName, count));
                     }
                     else
                     {
-                        if (_g1521._g1529 == _g0.VBCode)
+                        if (_g1521._g1529 == CodeType.VBCode)
                         {
                             output.Add(_g1152._g1168(line) + "#Const " + _g908._g920(baseName, count) + " = True");
                         }

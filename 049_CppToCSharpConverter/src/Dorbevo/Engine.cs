@@ -44,10 +44,10 @@ namespace Dorbevo
         {
             int lineCount;
             bool hasGlobalMembers = false;
-            string text = Preprocessor.Prepare(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
+            string text = _g75._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
             if (text.Length > 0)
             {
-                text = Preprocessor.ExpandMacros(text, fullConversion);
+                text = _g75._g99(text, fullConversion);
                 bool statementsOnly;
                 if (fullConversion)
                     statementsOnly = Analyzer.IsStatementsOnly(text);
@@ -63,13 +63,13 @@ namespace Dorbevo
                 // then base class members. They share renamedTypes and globalVariables with
                 // MainPass. Because each scan gets its own list, nothing one scan does to its list
                 // reaches the next.
-                MemberResolver.Scan(lines, ScanKind.Types, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
+                (lines, TypeNameClassMemberLevel.Types, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
                 lines = new List<string>();
                 lines.AddRange(Strings.SplitLines(text));
-                MemberResolver.Scan(lines, ScanKind.Members, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
+                (lines, TypeNameClassMemberLevel.Members, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
                 lines = new List<string>();
                 lines.AddRange(Strings.SplitLines(text));
-                MemberResolver.Scan(lines, ScanKind.BaseClassMembers, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
+                (lines, TypeNameClassMemberLevel.BaseClassMembers, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
 
                 // The anonymous type counters restart for every file, so numbering begins again at
                 // the unsuffixed name.
@@ -167,11 +167,11 @@ namespace Dorbevo
             if (!convertingMethodBody)
             {
                 Scope.Reset();
-                Preprocessor.CollectDefines(lines);
+                _g75.CollectDefines(lines);
                 CodeBlocks.Initialize();
                 CodeBlocks.ClearLocalVariables();
                 CodeBlocks.ClearMethodState();
-                Preprocessor.CollectConditionalDefines(lines);
+                _g75.CollectConditionalDefines(lines);
             }
 
             while (index < lines.Count - 1)
@@ -246,7 +246,7 @@ namespace Dorbevo
                             // warning.
                             if (Analyzer.IsFriendDeclaration(line))
                             {
-                                Messages.AddWarning(WarningType.ToDo, "C# has no concept of a 'friend' class:");
+                                Messages.AddWarning(MessageTypes.ToDo, "C# has no concept of a 'friend' class:");
                                 line = StringServices.CommentOut(line);
                             }
                             else if (Analyzer.IsTemplateHeader(line))
@@ -363,10 +363,10 @@ namespace Dorbevo
                                             if (context.Blocks.Count > 0 && !convertingMethodBody)
                                             {
                                                 Block currentBlock = context.Blocks.Peek();
-                                                if (currentBlock.State == BlockState.HeaderState)
-                                                    currentBlock.State = BlockState.WaitingForStatement;
-                                                if (currentBlock.State == BlockState.WaitingForStatement && line.TrimEnd().EndsWith(";") &&
-                                                    currentBlock.Kind != BlockKind.DoWhileBlock)
+                                                if (currentBlock.State == StabilizeState.HeaderState)
+                                                    currentBlock.State = StabilizeState.WaitingForStatement;
+                                                if (currentBlock.State == StabilizeState.WaitingForStatement && line.TrimEnd().EndsWith(";") &&
+                                                    currentBlock.Kind != BlockType.DoWhileBlock)
                                                     closeStatementBlock = true;
                                             }
 
@@ -379,16 +379,16 @@ namespace Dorbevo
                                             else
                                                 isFunctionPointer = Analyzer.IsFunctionPointerDeclaration(line);
 
-                                            StatementType statementType;
+                                            LineCodeType statementType;
                                             // Inside a method body, every line is an ordinary
                                             // statement except a function pointer declaration,
                                             // which still becomes a delegate.
                                             if (context.InMethodBody && !isFunctionPointer)
-                                                statementType = StatementType.Other;
+                                                statementType = LineCodeType.Other;
                                             else
                                             {
                                                 if (isFunctionPointer)
-                                                    statementType = StatementType.FunctionPointer;
+                                                    statementType = LineCodeType.FunctionPointer;
                                                 else
                                                     statementType = Analyzer.GetStatementType(line, isMethodDefinition, context.CurrentClassName, lines, index,
                                                                                               context.InInterface, context.ClosedTypeName.Length > 0, attributes);
@@ -396,14 +396,14 @@ namespace Dorbevo
                                                 // declaration right after a type's closing brace,
                                                 // e.g. the 'p' in 'struct Point {...} p;'. Any other
                                                 // statement kind clears it.
-                                                if (statementType != StatementType.FileLevelDeclaration)
+                                                if (statementType != LineCodeType.FileLevelDeclaration)
                                                     context.ClosedTypeName = "";
 
                                                 switch (statementType)
                                                 {
-                                                    case StatementType.FracturedBraceInitializer:
+                                                    case LineCodeType.FracturedBraceInitializer:
                                                         break;
-                                                    case StatementType.DelegateDeclaration:
+                                                    case LineCodeType.DelegateDeclaration:
                                                         {
                                                             activeText = mainText;
                                                             List<string> delegateOverloads = new List<string>();
@@ -427,29 +427,29 @@ namespace Dorbevo
                                                         break;
                                                     // ConvertShorthandProperty is given activeText; this
                                                     // loop does not append the line itself.
-                                                    case StatementType.ShorthandProperty:
+                                                    case LineCodeType.ShorthandProperty:
                                                         activeText = mainText;
                                                         context.DeclarationsStarted = true;
                                                         Conversion.ConvertMemberAccess(ref line, false, true);
                                                         MemberConverter.ConvertShorthandProperty(line, context.CurrentAccess, activeText, context.InInterface);
                                                         continue;
-                                                    case StatementType.ExternHeader:
+                                                    case LineCodeType.ExternHeader:
                                                         activeText = mainText;
                                                         // The ExternBlock entry lets the brace handling
                                                         // match the block's braces.
-                                                        Messages.AddWarning(WarningType.ToDo, "Extern blocks are not supported in C#.");
-                                                        context.Blocks.Push(new Block(BlockKind.ExternBlock));
+                                                        Messages.AddWarning(MessageTypes.ToDo, "Extern blocks are not supported in C#.");
+                                                        context.Blocks.Push(new Block(BlockType.ExternBlock));
                                                         break;
-                                                    case StatementType.APIDeclaration:
-                                                    case StatementType.FunctionPointer:
-                                                    case StatementType.Property2003:
-                                                    case StatementType.ConvertibleIndexer2005:
-                                                    case StatementType.NonConvertibleIndexer2005:
-                                                    case StatementType.AbstractMethodHeader:
-                                                    case StatementType.MethodHeader:
-                                                    case StatementType.MethodHeaderDeclaration:
-                                                    case StatementType.OperatorHeader:
-                                                    case StatementType.Property2005:
+                                                    case LineCodeType.APIDeclaration:
+                                                    case LineCodeType.FunctionPointer:
+                                                    case LineCodeType.Property2003:
+                                                    case LineCodeType.ConvertibleIndexer2005:
+                                                    case LineCodeType.NonConvertibleIndexer2005:
+                                                    case LineCodeType.AbstractMethodHeader:
+                                                    case LineCodeType.MethodHeader:
+                                                    case LineCodeType.MethodHeaderDeclaration:
+                                                    case LineCodeType.OperatorHeader:
+                                                    case LineCodeType.Property2005:
                                                         {
                                                             context.DeclarationsStarted = true;
                                                             List<string> insertedLines = new List<string>();
@@ -478,21 +478,21 @@ namespace Dorbevo
                                                                 emitNow = true;
                                                         }
                                                         break;
-                                                    case StatementType.ClassHeader:
-                                                    case StatementType.StructureHeader:
-                                                    case StatementType.UnionHeader:
+                                                    case LineCodeType.ClassHeader:
+                                                    case LineCodeType.StructureHeader:
+                                                    case LineCodeType.UnionHeader:
                                                         activeText = mainText;
                                                         context.DeclarationsStarted = true;
                                                         CodeBlocks.ClearLocalVariables();
                                                         ConvertTypeHeader(ref line, context, statementType, lines, index, renamedTypes, conflictingTypeNames, usings,
                                                                           typeRegistry, ref hasAttributes, ref attributes, ref interopUsingAdded, templateParameters);
                                                         break;
-                                                    case StatementType.InterfaceHeader:
+                                                    case LineCodeType.InterfaceHeader:
                                                         activeText = mainText;
                                                         context.DeclarationsStarted = true;
                                                         ConvertInterfaceHeader(ref line, context, lines, index, renamedTypes, templateParameters);
                                                         break;
-                                                    case StatementType.EnumHeader:
+                                                    case LineCodeType.EnumHeader:
                                                         activeText = mainText;
                                                         context.InEnum = true;
                                                         context.DeclarationsStarted = true;
@@ -525,12 +525,12 @@ namespace Dorbevo
                                                             AnonymousNames.EnumCount++;
                                                             if (AnonymousNames.EnumCount > 1)
                                                                 context.CurrentEnumName += AnonymousNames.EnumCount.ToString();
-                                                            Messages.AddWarning(WarningType.Note, "Enums must be named in C#, so the following enum has been named " + context.CurrentEnumName + ":");
+                                                            Messages.AddWarning(MessageTypes.Note, "Enums must be named in C#, so the following enum has been named " + context.CurrentEnumName + ":");
                                                             Strings.ReplaceKeyword(ref line, Keywords.Enum, Keywords.Enum + " " + context.CurrentEnumName, false);
                                                         }
-                                                        context.Blocks.Push(new Block(BlockKind.EnumBlock, context.CurrentEnumName));
+                                                        context.Blocks.Push(new Block(BlockType.EnumBlock, context.CurrentEnumName));
                                                         break;
-                                                    case StatementType.EventDeclaration:
+                                                    case LineCodeType.EventDeclaration:
                                                         {
                                                             bool eventHandled;
                                                             ConvertEventDeclaration(ref line, context, lines, index, ref lastIndex, isMethodDefinition, out eventHandled);
@@ -538,12 +538,12 @@ namespace Dorbevo
                                                                 continue;
                                                         }
                                                         break;
-                                                    case StatementType.AccessRedeclaration:
-                                                        Messages.AddWarning(WarningType.Note, "Access declarations are not available in C#:");
+                                                    case LineCodeType.AccessRedeclaration:
+                                                        Messages.AddWarning(MessageTypes.Note, "Access declarations are not available in C#:");
                                                         line = StringServices.CommentOut(line);
                                                         emitNow = true;
                                                         break;
-                                                    case StatementType.FileLevelDeclaration:
+                                                    case LineCodeType.FileLevelDeclaration:
                                                         context.DeclarationsStarted = true;
                                                         // Every field of a union simulated with explicit
                                                         // layout gets offset 0, so all fields overlap at the
@@ -564,7 +564,7 @@ namespace Dorbevo
                                                         // comments.
                                                         if (Strings.IndexOfKeyword(line, Keywords.Extern, 0, false, true) > -1)
                                                         {
-                                                            Messages.AddWarning(WarningType.Note, "'extern' variable declarations are not required in C#:");
+                                                            Messages.AddWarning(MessageTypes.Note, "'extern' variable declarations are not required in C#:");
                                                             line = StringServices.CommentOut(line);
                                                             emitNow = true;
                                                         }
@@ -598,20 +598,20 @@ namespace Dorbevo
                                                             context.ClosedTypeName = "";
                                                         }
                                                         break;
-                                                    case StatementType.NamespaceAlias:
+                                                    case LineCodeType.NamespaceAlias:
                                                         activeText = mainText;
                                                         // 'namespace A = B::C;' becomes 'using A = B.C;'.
                                                         Strings.ReplaceKeyword(ref line, "namespace", "using", false, false, true);
                                                         line = line.Replace("::", ".");
                                                         emitNow = true;
                                                         break;
-                                                    case StatementType.NamespaceStatement:
+                                                    case LineCodeType.NamespaceStatement:
                                                         activeText = mainText;
                                                         context.DeclarationsStarted = true;
                                                         context.CurrentNamespace = Analyzer.GetNamespaceName(line);
                                                         if (context.CurrentNamespace.Length == 0)
                                                         {
-                                                            Messages.AddWarning(WarningType.Note, "C# does not allow anonymous namespaces:");
+                                                            Messages.AddWarning(MessageTypes.Note, "C# does not allow anonymous namespaces:");
                                                             line = StringServices.CommentOut(line);
                                                             // An anonymous namespace's header is commented out
                                                             // and its opening brace slot set to "ignore". Its
@@ -633,7 +633,7 @@ namespace Dorbevo
                                                         {
                                                             // Named namespaces are tracked both on the block
                                                             // stack and in Scope; the closing brace exits both.
-                                                            context.Blocks.Push(new Block(BlockKind.NamespaceBlock));
+                                                            context.Blocks.Push(new Block(BlockType.NamespaceBlock));
                                                             Scope.EnterNamespace(context.CurrentNamespace);
                                                         }
                                                         emitNow = true;
@@ -645,17 +645,17 @@ namespace Dorbevo
                                                         if (BlockHelper.IsMethodImplementation(line, lines, index))
                                                         {
                                                             context.InMethodBody = true;
-                                                            context.Blocks.Push(new Block(BlockKind.MethodBlock));
-                                                            Messages.AddWarning(WarningType.ToDo, "The following method format was not recognized, possibly due to an unrecognized macro:");
+                                                            context.Blocks.Push(new Block(BlockType.MethodBlock));
+                                                            Messages.AddWarning(MessageTypes.ToDo, "The following method format was not recognized, possibly due to an unrecognized macro:");
                                                         }
                                                         else
-                                                            Messages.AddWarning(WarningType.ToDo, "The following statement was not recognized, possibly due to an unrecognized macro:");
+                                                            Messages.AddWarning(MessageTypes.ToDo, "The following statement was not recognized, possibly due to an unrecognized macro:");
                                                         emitNow = true;
                                                         break;
                                                 }
                                             }
 
-                                            if (!emitNow && statementType == StatementType.Other)
+                                            if (!emitNow && statementType == LineCodeType.Other)
                                             {
                                                 context.ClosedTypeName = "";
                                                 // The remaining lines are ordinary statements.
@@ -678,13 +678,13 @@ namespace Dorbevo
                                                 {
                                                     if (Strings.IndexOfKeyword(line, Keywords.Extern, 0, false, true) > -1)
                                                     {
-                                                        Messages.AddWarning(WarningType.Note, "'extern' variable declarations are not required in C#:");
+                                                        Messages.AddWarning(MessageTypes.Note, "'extern' variable declarations are not required in C#:");
                                                         line = StringServices.CommentOut(line);
                                                         emitNow = true;
                                                     }
                                                     else if (isDataMemberPointer)
                                                     {
-                                                        Messages.AddWarning(WarningType.Note, "Data member pointers are not available in C#:");
+                                                        Messages.AddWarning(MessageTypes.Note, "Data member pointers are not available in C#:");
                                                         line = StringServices.CommentOut(line);
                                                         emitNow = true;
                                                     }
@@ -707,18 +707,18 @@ namespace Dorbevo
                                                 else if (BlockHelper.IsIfStatement(line))
                                                 {
                                                     context.InMethodBody = true;
-                                                    context.Blocks.Push(new Block(BlockKind.IfBlock));
+                                                    context.Blocks.Push(new Block(BlockType.IfBlock));
                                                 }
                                                 else if (BlockHelper.IsElseIfStatement(line))
                                                 {
                                                     context.InMethodBody = true;
-                                                    context.Blocks.Push(new Block(BlockKind.ElseIfBlock));
+                                                    context.Blocks.Push(new Block(BlockType.ElseIfBlock));
                                                 }
                                                 else if (line.TrimStart().StartsWith(Keywords.For + " (") || line.TrimStart().StartsWith(Keywords.For + "("))
                                                 {
                                                     context.InMethodBody = true;
                                                     MemberConverter.ConvertForStatement(ref line, context.Blocks.Count, lines, ref lastIndex, out variableComment);
-                                                    context.Blocks.Push(new Block(BlockKind.ForBlock));
+                                                    context.Blocks.Push(new Block(BlockType.ForBlock));
                                                 }
                                                 else if (line.TrimStart().StartsWith(Keywords.For + " " + Keywords.Each + " (") ||
                                                          line.TrimStart().StartsWith(Keywords.For + " " + Keywords.Each + "("))
@@ -746,7 +746,7 @@ namespace Dorbevo
                                                             Strings.ReplaceRange(ref line, openParen + 1, inIndex - openParen - 1, declaration);
                                                         }
                                                     }
-                                                    context.Blocks.Push(new Block(BlockKind.ForEachBlock));
+                                                    context.Blocks.Push(new Block(BlockType.ForEachBlock));
                                                 }
                                                 else if (BlockHelper.IsWhileStatement(line))
                                                 {
@@ -756,18 +756,18 @@ namespace Dorbevo
                                                     // do-while is on top of the stack.
                                                     if (line.EndsWith(";"))
                                                     {
-                                                        if (context.Blocks.Count > 0 && context.Blocks.Peek().Kind == BlockKind.DoWhileBlock)
+                                                        if (context.Blocks.Count > 0 && context.Blocks.Peek().Kind == BlockType.DoWhileBlock)
                                                             closeStatementBlock = true;
                                                     }
                                                     else
-                                                        context.Blocks.Push(new Block(BlockKind.WhileBlock));
+                                                        context.Blocks.Push(new Block(BlockType.WhileBlock));
                                                 }
                                                 else if (line.Trim().Replace(" ", "").StartsWith("}" + Keywords.While))
                                                 {
                                                     // '} while (...)' on one line also closes an open
                                                     // do-while.
                                                     context.InMethodBody = true;
-                                                    if (context.Blocks.Count > 0 && context.Blocks.Peek().Kind == BlockKind.DoWhileBlock)
+                                                    if (context.Blocks.Count > 0 && context.Blocks.Peek().Kind == BlockType.DoWhileBlock)
                                                         closeStatementBlock = true;
                                                 }
                                                 else if (Strings.StartsWithKeyword(line.Trim(), Keywords.Catch, false, true))
@@ -785,8 +785,8 @@ namespace Dorbevo
                                                         int openParen = line.IndexOf('(');
                                                         if (openParen > -1)
                                                         {
-                                                            int closeParen = Strings.GetClosingIndex(line, openParen, BracketType.Round);
-                                                            string exceptionDeclaration = Strings.GetInnerText(line, openParen, BracketType.Round).Trim().TrimEnd('^', '&', '*', ' ');
+                                                            int closeParen = Strings.GetClosingIndex(line, openParen, ArgumentGrouping.Round);
+                                                            string exceptionDeclaration = Strings.GetInnerText(line, openParen, ArgumentGrouping.Round).Trim().TrimEnd('^', '&', '*', ' ');
                                                             if (exceptionDeclaration.IndexOf(' ') > -1)
                                                             {
                                                                 string declaration = exceptionDeclaration + ";";
@@ -797,12 +797,12 @@ namespace Dorbevo
                                                                 Strings.ReplaceRange(ref line, openParen + 1, closeParen - openParen - 1, exceptionDeclaration);
                                                         }
                                                     }
-                                                    context.Blocks.Push(new Block(BlockKind.CatchBlock));
+                                                    context.Blocks.Push(new Block(BlockType.CatchBlock));
                                                 }
                                                 else if (line.TrimStart().StartsWith("__except"))
                                                 {
-                                                    Messages.AddWarning(WarningType.ToDo, "Except blocks are not supported in C#:");
-                                                    context.Blocks.Push(new Block(BlockKind.ExceptBlock));
+                                                    Messages.AddWarning(MessageTypes.ToDo, "Except blocks are not supported in C#:");
+                                                    context.Blocks.Push(new Block(BlockType.ExceptBlock));
                                                     emitNow = true;
                                                 }
                                                 else if (Strings.StartsWithKeyword(line.Trim(), Keywords.Case, false, true))
@@ -811,34 +811,34 @@ namespace Dorbevo
                                                     // C# does not allow a non-empty case to fall
                                                     // through, so such cases get a warning.
                                                     if (Analyzer.HasFallThrough(line, lines, index))
-                                                        Messages.AddWarning(WarningType.ToDo, "C# does not allow fall-through from a non-empty 'case':");
+                                                        Messages.AddWarning(MessageTypes.ToDo, "C# does not allow fall-through from a non-empty 'case':");
                                                 }
                                                 else if (Strings.StartsWithKeyword(line.Trim(), Keywords.Switch, false, true))
                                                 {
                                                     context.InMethodBody = true;
-                                                    context.Blocks.Push(new Block(BlockKind.SwitchBlock));
+                                                    context.Blocks.Push(new Block(BlockType.SwitchBlock));
                                                 }
                                                 else if (line.Trim().Replace(" ", "") == Keywords.Default + ":")
                                                 {
                                                     context.InMethodBody = true;
                                                     if (Analyzer.HasFallThrough(line, lines, index))
-                                                        Messages.AddWarning(WarningType.ToDo, "C# does not allow fall-through from a non-empty 'case':");
+                                                        Messages.AddWarning(MessageTypes.ToDo, "C# does not allow fall-through from a non-empty 'case':");
                                                 }
                                                 else if (context.InMethodBody && Analyzer.IsLocalTypeDeclaration(line))
                                                 {
                                                     // Types declared inside a method are commented out
                                                     // as a block under a warning.
-                                                    Messages.AddWarning(WarningType.ToDo, "C# does not allow declaring types within methods:");
+                                                    Messages.AddWarning(MessageTypes.ToDo, "C# does not allow declaring types within methods:");
                                                     BlockHelper.CommentOutBlock(ref line, lines, index);
                                                 }
                                                 else if (context.InMethodBody && Analyzer.IsLocalClassDeclaration(line))
                                                 {
-                                                    Messages.AddWarning(WarningType.ToDo, "C# does not allow declaring types within methods:");
+                                                    Messages.AddWarning(MessageTypes.ToDo, "C# does not allow declaring types within methods:");
                                                     BlockHelper.CommentOutBlock(ref line, lines, index);
                                                 }
                                                 else if (context.InMethodBody && Analyzer.IsLocalUnionDeclaration(line))
                                                 {
-                                                    Messages.AddWarning(WarningType.ToDo, "Unions are not supported in C#.");
+                                                    Messages.AddWarning(MessageTypes.ToDo, "Unions are not supported in C#.");
                                                     BlockHelper.CommentOutBlock(ref line, lines, index);
                                                 }
                                                 else
@@ -880,13 +880,13 @@ namespace Dorbevo
                                                                 index--;
                                                                 continue;
                                                             }
-                                                            Messages.AddWarning(WarningType.ToDo, "The implementation of the following event 'add' could not be found.");
+                                                            Messages.AddWarning(MessageTypes.ToDo, "The implementation of the following event 'add' could not be found.");
                                                         }
                                                         else
                                                         {
                                                             Conversion.ConvertMemberAccess(ref line, false, true);
                                                             line = Strings.GetIndent(line) + Keywords.Add;
-                                                            context.Blocks.Push(new Block(BlockKind.EventAddHandlerBlock));
+                                                            context.Blocks.Push(new Block(BlockType.EventAddHandlerBlock));
                                                         }
                                                     }
                                                     else if (context.InEventDeclaration && Strings.IndexOfWord(line, Keywords.Void + " " + Keywords.Remove, 0, false, true) > -1)
@@ -902,13 +902,13 @@ namespace Dorbevo
                                                                 index--;
                                                                 continue;
                                                             }
-                                                            Messages.AddWarning(WarningType.ToDo, "The implementation of the following event 'remove' could not be found.");
+                                                            Messages.AddWarning(MessageTypes.ToDo, "The implementation of the following event 'remove' could not be found.");
                                                         }
                                                         else
                                                         {
                                                             Conversion.ConvertMemberAccess(ref line, false, true);
                                                             line = Strings.GetIndent(line) + Keywords.Remove;
-                                                            context.Blocks.Push(new Block(BlockKind.EventRemoveHandlerBlock));
+                                                            context.Blocks.Push(new Block(BlockType.EventRemoveHandlerBlock));
                                                         }
                                                     }
                                                     else if (context.InEventDeclaration && Strings.IndexOfWord(line, Keywords.Void + " raise", 0, false, true) > -1)
@@ -953,7 +953,7 @@ namespace Dorbevo
                                                     {
                                                         if (waitForClosingBrace && context.Blocks.Count > 0)
                                                         {
-                                                            context.Blocks.Peek().State = BlockState.WaitingForClosingBrace;
+                                                            context.Blocks.Peek().State = StabilizeState.WaitingForClosingBrace;
                                                             closeStatementBlock = false;
                                                         }
                                                         continue;
@@ -963,7 +963,7 @@ namespace Dorbevo
                                                     Converters.ConvertNewStatements(ref line);
                                                     bool systemUsingNeeded = false;
                                                     bool consoleLineHandled;
-                                                    ConsoleConverter.Convert(ref line, activeText, lines, index, context.Blocks, isVariableDeclaration,
+                                                    FunctionTranslator.TranslateDotNetIO(ref line, activeText, lines, index, context.Blocks, isVariableDeclaration,
                                                         ref systemUsingNeeded, ref closeStatementBlock, ref lastIndex, ref stringFunctionsRequired,
                                                         ref randomNumbersRequired, out consoleLineHandled);
                                                     if (systemUsingNeeded && !systemUsingAdded)
@@ -983,7 +983,7 @@ namespace Dorbevo
                                                     // Any typeid that ReplaceOperatorKeyword left in
                                                     // place gets a warning.
                                                     if (Strings.IndexOfWord(line, Keywords.Typeid, 0, false, true) > -1)
-                                                        Messages.AddWarning(WarningType.ToDo, "There is no C# equivalent to the classic " + SourceLanguage.Name + " 'typeid' operator:");
+                                                        Messages.AddWarning(MessageTypes.ToDo, "There is no C# equivalent to the classic " + SourceLanguage.Name + " 'typeid' operator:");
 
                                                     // ConvertInitializerList writes out a constructor's
                                                     // initializer list. Once initializersDone is set,
@@ -1000,9 +1000,9 @@ namespace Dorbevo
 
                                             if (!emitNow)
                                             {
-                                                if (statementType == StatementType.Other || statementType == StatementType.MethodHeader ||
-                                                    statementType == StatementType.FileLevelDeclaration)
-                                                    Converters.ExpandMacroCalls(ref line, Preprocessor.Macros, statementType == StatementType.MethodHeader,
+                                                if (statementType == LineCodeType.Other || statementType == LineCodeType.MethodHeader ||
+                                                    statementType == LineCodeType.FileLevelDeclaration)
+                                                    Converters.ExpandMacroCalls(ref line, _g75.Macros, statementType == LineCodeType.MethodHeader,
                                                                                 context.ClassStack, context.CurrentNamespace, "");
 
                                                 Conversion.CountMethodCalls(ref line, methodCounts);
@@ -1012,13 +1012,13 @@ namespace Dorbevo
                                                 // twice around the '::' and '->' rewriting. The
                                                 // first round sees the source form; the second, with
                                                 // firstRound false, sees the form using '.'.
-                                                if (statementType == StatementType.Other || statementType == StatementType.FileLevelDeclaration)
+                                                if (statementType == LineCodeType.Other || statementType == LineCodeType.FileLevelDeclaration)
                                                 {
                                                     Converters.QualifyStaticCalls(ref line, context.QualifiedClassName, context.CurrentMethodIsStatic, "");
                                                     Converters.ConvertThisReferences(ref line, context.CurrentClassName, context.CurrentMethodIsStatic);
                                                 }
 
-                                                if (statementType == StatementType.Other)
+                                                if (statementType == LineCodeType.Other)
                                                 {
                                                     int lambdaIndex = -1;
                                                     // Handles every lambda on the line; each search
@@ -1034,17 +1034,17 @@ namespace Dorbevo
                                                             if (line.Substring(lambdaIndex).TrimStart().StartsWith("("))
                                                             {
                                                                 int openParen = line.IndexOf('(', lambdaIndex);
-                                                                string parameters = Strings.GetInnerText(line, openParen, BracketType.Round).Trim();
+                                                                string parameters = Strings.GetInnerText(line, openParen, ArgumentGrouping.Round).Trim();
                                                                 if (parameters.Length > 0)
                                                                 {
                                                                     string[] parameterList = Strings.SplitArguments(parameters, ',');
                                                                     Parameter[] convertedParameters = new Parameter[parameterList.Length];
                                                                     bool parametersChanged = false;
-                                                                    MemberConverter.ConvertParameters(ref line, openParen, Strings.GetInnerText(line, openParen, BracketType.Round),
+                                                                    MemberConverter.ConvertParameters(ref line, openParen, Strings.GetInnerText(line, openParen, ArgumentGrouping.Round),
                                                                         parameterList, convertedParameters, "", mainText, lines, index, ref lastIndex, new List<string>(), "",
-                                                                        new List<string>(), "", false, false, StatementType.Other, false, ref parametersChanged, null);
+                                                                        new List<string>(), "", false, false, LineCodeType.Other, false, ref parametersChanged, null);
                                                                 }
-                                                                int closeParen = Strings.GetClosingIndex(line, openParen, BracketType.Round);
+                                                                int closeParen = Strings.GetClosingIndex(line, openParen, ArgumentGrouping.Round);
                                                                 LambdaConverter.RemoveReturnType(ref line, closeParen);
                                                                 // A parameter list ending the line means the body
                                                                 // follows on a later line, so ' => ' is appended. A
@@ -1066,13 +1066,13 @@ namespace Dorbevo
                                                             }
                                                             // The lambda body is tracked as a block in header
                                                             // state so its braces are matched.
-                                                            context.Blocks.Push(new Block(BlockKind.LambdaBlock, BlockState.HeaderState));
+                                                            context.Blocks.Push(new Block(BlockType.LambdaBlock, StabilizeState.HeaderState));
                                                             Strings.CollapseSpaces(ref line);
                                                         }
                                                     }
                                                 }
 
-                                                if (statementType == StatementType.Other || statementType == StatementType.FileLevelDeclaration)
+                                                if (statementType == LineCodeType.Other || statementType == LineCodeType.FileLevelDeclaration)
                                                 {
                                                     bool ignoreLine;
                                                     ConvertLibraryCalls(ref line, context, statementType, isVariableDeclaration, ref stringFunctionsRequired, out ignoreLine, true);
@@ -1088,7 +1088,7 @@ namespace Dorbevo
                                                 Converters.ConvertArrowOperators(ref line);
                                                 Converters.ConvertConstructorCalls(ref line, context.CurrentClassName);
 
-                                                if (statementType == StatementType.Other || statementType == StatementType.FileLevelDeclaration)
+                                                if (statementType == LineCodeType.Other || statementType == LineCodeType.FileLevelDeclaration)
                                                 {
                                                     TypeCasts.ConvertCStyleCasts(ref line);
                                                     bool ignoreSecondRound;
@@ -1103,9 +1103,9 @@ namespace Dorbevo
                                                 }
 
                                                 Converters.ConvertStringLiterals(ref line);
-                                                ConsoleConverter.TrackStreams(line);
+                                                FunctionTranslator.TrackStreams(line);
                                                 bool messageBoxUsed;
-                                                ConsoleConverter.ConvertMessageBox(ref line, out messageBoxUsed);
+                                                FunctionTranslator.TranslateMessageBox(ref line, out messageBoxUsed);
                                                 if (messageBoxUsed)
                                                 {
                                                     // MessageBox calls take their using from Windows
@@ -1215,17 +1215,17 @@ namespace Dorbevo
                 // numbered names (1, 2, ...), with the last non-conditional variant under #else.
                 // Example: variants A and B (conditional) and C (plain) give '#if name1 A #elif
                 // name2 B #else C #endif'. A single variant is written without directives.
-                if (!Preprocessor.DefinesWritten && Preprocessor.ConditionalDefines.Count > 0)
+                if (!_g75._g92 && _g75._g91.Count > 0)
                 {
-                    Preprocessor.MarkDefinesWritten();
+                    _g75._g93();
                     mainText.Append(Strings.NewLine + Strings.NewLine + "internal static partial class " + Conversion.DefinesClassName);
                     mainText.Append(Strings.NewLine + "{");
-                    foreach (string defineName in Preprocessor.ConditionalDefines.Keys)
+                    foreach (string defineName in _g75._g91.Keys)
                     {
-                        bool hasVariants = Preprocessor.ConditionalDefines[defineName].Count > 1;
+                        bool hasVariants = _g75._g91[defineName].Count > 1;
                         int variantNumber = 0;
                         string fallbackText = "";
-                        foreach (DefineVariant variant in Preprocessor.ConditionalDefines[defineName])
+                        foreach (DefineVariant variant in _g75._g91[defineName])
                         {
                             if (variant.IsConditional)
                             {
@@ -1439,10 +1439,10 @@ namespace Dorbevo
         /// class, static members, nested types, then the base class named in the context. Lines
         /// declaring variables or fields are flagged as declarations.
         /// </summary>
-        private static void ConvertMemberReferences(ref string line, BlockStructure context, StatementType statementType,
+        private static void ConvertMemberReferences(ref string line, BlockStructure context, LineCodeType statementType,
             bool isVariableDeclaration, Dictionary<string, List<int>> methodCounts, bool firstRound)
         {
-            bool isDeclaration = isVariableDeclaration || statementType == StatementType.FileLevelDeclaration;
+            bool isDeclaration = isVariableDeclaration || statementType == LineCodeType.FileLevelDeclaration;
             MemberResolver.QualifyMembers(ref line, context.CurrentClassName, false, isDeclaration, methodCounts, firstRound);
             if (context.CurrentClassName.Length > 0)
             {
@@ -1462,10 +1462,10 @@ namespace Dorbevo
         /// Runs the MemberResolver call conversions in a fixed order. Any of them can replace the
         /// line with "ignore", and ignoreLine reports that.
         /// </summary>
-        private static void ConvertLibraryCalls(ref string line, BlockStructure context, StatementType statementType,
+        private static void ConvertLibraryCalls(ref string line, BlockStructure context, LineCodeType statementType,
             bool isVariableDeclaration, ref bool stringFunctionsRequired, out bool ignoreLine, bool firstRound)
         {
-            bool isDeclaration = isVariableDeclaration || statementType == StatementType.FileLevelDeclaration;
+            bool isDeclaration = isVariableDeclaration || statementType == LineCodeType.FileLevelDeclaration;
             MemberResolver.ConvertMethodCalls(ref line, context.CurrentClassName, false, Messages.CurrentLine, ref stringFunctionsRequired,
                                               statementType, isVariableDeclaration, isDeclaration, firstRound);
             if (context.CurrentClassName.Length > 0)
@@ -1539,7 +1539,7 @@ namespace Dorbevo
                         if (line.Trim().Length != 0)
                         {
                             bool isDefine;
-                            Preprocessor.ConvertDefineDirective(ref line, out isDefine);
+                            _g75.ConvertDefineDirective(ref line, out isDefine);
                             if (!isDefine)
                             {
                                 if (line.Trim().Length > 1 && !line.TrimStart().StartsWith("//") && !line.TrimStart().StartsWith("#"))
@@ -1584,7 +1584,7 @@ namespace Dorbevo
                                         }
                                     }
 
-                                    ConsoleConverter.FinalizeStreams(ref line);
+                                    FunctionTranslator.FinalizeStreams(ref line);
 
                                     // Each C# keyword found as a substring is escaped with '@'
                                     // where it stands as a name: after 'class ', in 'new K(', in
@@ -1790,7 +1790,7 @@ namespace Dorbevo
 
                         // Placeholders are restored on every line, including blank and unformatted
                         // ones.
-                        Preprocessor.RestorePlaceholders(ref line);
+                        _g75.RestorePlaceholders(ref line);
                         if (result.Length == 0 || appendToPrevious)
                             result.Append(line);
                         else
@@ -1878,7 +1878,7 @@ namespace Dorbevo
         /// where the header goes (globals class or main text), opens its method block, and sets
         /// modifiers such as static, abstract, override, new and the access level.
         /// </summary>
-        private static void ConvertMethodHeader(ref string line, BlockStructure context, ref StatementType statementType, bool hasGlobalMembers,
+        private static void ConvertMethodHeader(ref string line, BlockStructure context, ref LineCodeType statementType, bool hasGlobalMembers,
             ref StringBuilder activeText, StringBuilder globalsText, StringBuilder mainText, List<string> lines, ref int index, ref int lastIndex,
             bool isMethodDefinition, string attributes, bool isFunctionPointer, Dictionary<string, string> renamedTypes,
             Dictionary<string, MethodSignature> methodSignatures, ref string comment, List<GlobalVariable> globalVariables,
@@ -1927,7 +1927,7 @@ namespace Dorbevo
             if (!isPrototype && !isFunctionPointer && !suppressModifiers)
             {
                 context.InMethodBody = true;
-                context.Blocks.Push(new Block(BlockKind.MethodBlock));
+                context.Blocks.Push(new Block(BlockType.MethodBlock));
             }
 
             // Nothing more is done to a forward declaration here. When its implementation was not
@@ -1936,7 +1936,7 @@ namespace Dorbevo
             {
                 if (implementationMissing)
                 {
-                    Messages.AddWarning(WarningType.ToDo, "The implementation of the following method could not be found:");
+                    Messages.AddWarning(MessageTypes.ToDo, "The implementation of the following method could not be found:");
                     line = StringServices.CommentOut(line);
                     emitLine = true;
                 }
@@ -1979,7 +1979,7 @@ namespace Dorbevo
 
             if (implementationMissing)
             {
-                Messages.AddWarning(WarningType.ToDo, "The implementation of the following method could not be found:");
+                Messages.AddWarning(MessageTypes.ToDo, "The implementation of the following method could not be found:");
                 line = StringServices.CommentOut(line);
                 emitLine = true;
                 return;
@@ -2018,7 +2018,7 @@ namespace Dorbevo
                 }
             }
 
-            bool isIndexer = statementType == StatementType.ConvertibleIndexer2005;
+            bool isIndexer = statementType == LineCodeType.ConvertibleIndexer2005;
             if (isPrototype && !context.InInterface && Analyzer.IsPropertyAccessor(line))
             {
                 MemberConverter.ConvertPropertyDeclaration(ref line, lines, index, context.CurrentMethodName, false);
@@ -2026,7 +2026,7 @@ namespace Dorbevo
                 return;
             }
 
-            if (statementType == StatementType.Property2003)
+            if (statementType == LineCodeType.Property2003)
             {
                 if (context.InInterface)
                     MemberConverter.ConvertPropertyDeclaration(ref line, lines, index, context.CurrentMethodName, true);
@@ -2042,9 +2042,9 @@ namespace Dorbevo
                     Strings.ReplaceKeyword(ref line, "__" + Keywords.Property + " ", "", false);
                 }
             }
-            else if (statementType == StatementType.NonConvertibleIndexer2005)
+            else if (statementType == LineCodeType.NonConvertibleIndexer2005)
                 MemberConverter.ConvertIndexer(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText, context.SetAccessorText, isPrototype);
-            else if (statementType == StatementType.Property2005 || isIndexer)
+            else if (statementType == LineCodeType.Property2005 || isIndexer)
             {
                 if (isPrototype)
                     MemberConverter.ConvertPropertyPrototype(ref line, context.CurrentMethodName, lines, index, context.InInterface, isIndexer);
@@ -2109,7 +2109,7 @@ namespace Dorbevo
                     }
                     if (!Conversion.CanOverloadOperator(operatorSymbol, line))
                     {
-                        Messages.AddWarning(WarningType.ToDo, "The " + operatorSymbol + " operator cannot be overloaded in C#:");
+                        Messages.AddWarning(MessageTypes.ToDo, "The " + operatorSymbol + " operator cannot be overloaded in C#:");
                         cannotOverload = true;
                     }
                 }
@@ -2157,10 +2157,10 @@ namespace Dorbevo
                 // operator '()' is excluded.
                 if (isOperatorMethod && !isStatic && !cannotOverload && line.EndsWith(")") && className.Length > 0)
                 {
-                    int openParen = Strings.GetOpeningIndex(line, line.Length - 1, BracketType.Round);
+                    int openParen = Strings.GetOpeningIndex(line, line.Length - 1, ArgumentGrouping.Round);
                     if (openParen > -1 && operatorSymbol != "()")
                     {
-                        string parameters = Strings.GetInnerText(line, openParen, BracketType.Round);
+                        string parameters = Strings.GetInnerText(line, openParen, ArgumentGrouping.Round);
                         int parameterCount;
                         if (parameters.Length > 0)
                         {
@@ -2234,7 +2234,7 @@ namespace Dorbevo
             // and sealed virtual becomes 'sealed override'. A non-virtual method gets override
             // when the base one is virtual; otherwise it hides the base method and gets the new
             // modifier.
-            if (!isPrototype && !isFunctionPointer && statementType == StatementType.MethodHeader && !isOverride && !isDestructor &&
+            if (!isPrototype && !isFunctionPointer && statementType == LineCodeType.MethodHeader && !isOverride && !isDestructor &&
                 ClassRegistry.FindBaseMethod(context.CurrentMethodName, context.CurrentClassName, out baseIsVirtual, out baseIsSealed) && !baseIsSealed)
             {
                 if (isVirtual)
@@ -2255,7 +2255,7 @@ namespace Dorbevo
             if (!context.InInterface || isStatic)
             {
                 if (context.InInterface && isStatic)
-                    Messages.AddWarning(WarningType.ToDo, "C# does not allow static methods within interfaces.");
+                    Messages.AddWarning(MessageTypes.ToDo, "C# does not allow static methods within interfaces.");
 
                 if (!isStatic)
                 {
@@ -2287,7 +2287,7 @@ namespace Dorbevo
             // unless OmitOverloadNotes is set.
             if (defaultParameterOverloads.Count > 0 && !UserSettings.OmitOverloadNotes)
             {
-                Messages.AddWarning(WarningType.Note, "Overloaded method(s) are created above to convert the following method having default parameters:");
+                Messages.AddWarning(MessageTypes.Note, "Overloaded method(s) are created above to convert the following method having default parameters:");
                 Messages.IncludeOriginalLine();
                 Converters.WriteDefaultParameterOverloads(context.CurrentMethodName, line, defaultParameterOverloads, activeText, isConstructor,
                     Strings.IndexOfWord(line, Keywords.Void, 0, false, true) == -1, context.ClassStack, context.CurrentNamespace, "");
@@ -2316,8 +2316,8 @@ namespace Dorbevo
                 // conditional variant, also gets a numbered define. The first such line for X uses
                 // number 1 and the next uses 2. These are the numbers the #if/#elif chain in the
                 // defines class uses.
-                if (definition == symbol && outerContexts.Count > 0 && Preprocessor.ConditionalDefines.ContainsKey(symbol) &&
-                    Preprocessor.ConditionalDefines[symbol].Count > 1)
+                if (definition == symbol && outerContexts.Count > 0 && _g75._g91.ContainsKey(symbol) &&
+                    _g75._g91[symbol].Count > 1)
                 {
                     int defineNumber;
                     if (defineCounters.ContainsKey(symbol))
@@ -2341,7 +2341,7 @@ namespace Dorbevo
                 // conditional variants above.
                 if (Options.RenameDuplicateDefines)
                 {
-                    if (outerContexts.Count > 0 && Preprocessor.RenamedDefines.Contains(symbol))
+                    if (outerContexts.Count > 0 && _g75.RenamedDefines.Contains(symbol))
                     {
                         int defineNumber;
                         if (renamedDefineCounters.ContainsKey(symbol))
@@ -2366,12 +2366,12 @@ namespace Dorbevo
                         string note = "The following #define macro was replaced in-line:";
                         if (context.DeclarationsStarted)
                         {
-                            Messages.AddWarning(WarningType.Note, note);
+                            Messages.AddWarning(MessageTypes.Note, note);
                             Messages.IncludeOriginalLine();
                         }
                         else
                         {
-                            Messages.AddWarning(headerText, WarningType.Note, note);
+                            Messages.AddWarning(headerText, MessageTypes.Note, note);
                             Messages.IncludeOriginalLine(headerText);
                         }
                     }
@@ -2405,19 +2405,19 @@ namespace Dorbevo
         /// base list and type parameters. It pushes the type's block, access level and ClassInfo,
         /// and records name conflicts.
         /// </summary>
-        private static void ConvertTypeHeader(ref string line, BlockStructure context, StatementType statementType, List<string> lines, int index,
+        private static void ConvertTypeHeader(ref string line, BlockStructure context, LineCodeType statementType, List<string> lines, int index,
             Dictionary<string, string> renamedTypes, List<string> conflictingTypeNames, StringBuilder usings,
             Dictionary<string, string> typeRegistry, ref bool hasAttributes, ref string attributes, ref bool interopUsingAdded,
             List<string> templateParameters)
         {
-            if (statementType == StatementType.UnionHeader)
+            if (statementType == LineCodeType.UnionHeader)
             {
                 int foundIndex;
                 // A union that contains a nested union, struct or class only gets a warning.
                 // Otherwise it becomes a struct with explicit layout, and each field declared in
                 // it gets [FieldOffset(0)].
                 if (BlockHelper.FindInFollowingLines(lines, new string[] { Keywords.Union, Keywords.Struct, Keywords.Class }, index + 1, false, false, out foundIndex))
-                    Messages.AddWarning(WarningType.ToDo, "Unions are not supported in C#.");
+                    Messages.AddWarning(MessageTypes.ToDo, "Unions are not supported in C#.");
                 else
                 {
                     hasAttributes = true;
@@ -2428,7 +2428,7 @@ namespace Dorbevo
                         AddUsingInteropServices(usings);
                         interopUsingAdded = true;
                     }
-                    Messages.AddWarning(WarningType.ToDo, "Unions are not supported in C#, but the following union can be simulated with the StructLayout and FieldOffset attributes.");
+                    Messages.AddWarning(MessageTypes.ToDo, "Unions are not supported in C#, but the following union can be simulated with the StructLayout and FieldOffset attributes.");
                 }
                 Messages.IncludeOriginalLine();
             }
@@ -2441,10 +2441,10 @@ namespace Dorbevo
                                              context.CurrentAccess, context.IsManagedRefType, context.IsManagedValueType);
 
             List<string> baseTypes = new List<string>();
-            if (statementType == StatementType.ClassHeader || statementType == StatementType.StructureHeader)
+            if (statementType == LineCodeType.ClassHeader || statementType == LineCodeType.StructureHeader)
             {
                 InheritanceKind inheritance;
-                Conversion.ConvertBaseList(ref line, statementType == StatementType.StructureHeader, baseTypes, out inheritance);
+                Conversion.ConvertBaseList(ref line, statementType == LineCodeType.StructureHeader, baseTypes, out inheritance);
                 if (baseTypes.Count > 0)
                     Scope.CurrentBaseClass = baseTypes[0];
             }
@@ -2453,10 +2453,10 @@ namespace Dorbevo
             string typeWord;
             // 'value class', 'value struct' and unions become structs. Anything else becomes a
             // class, with 'ref' dropped and a plain 'struct' keyword rewritten to 'class'.
-            if (Strings.IndexOfKeyword(line, Keywords.Value + " " + typeKeyword, 0, false, true) > -1 || statementType == StatementType.UnionHeader)
+            if (Strings.IndexOfKeyword(line, Keywords.Value + " " + typeKeyword, 0, false, true) > -1 || statementType == LineCodeType.UnionHeader)
             {
                 isStruct = true;
-                if (statementType == StatementType.UnionHeader)
+                if (statementType == LineCodeType.UnionHeader)
                     Strings.ReplaceKeyword(ref line, Keywords.Union, Keywords.Struct, false, false, true);
                 else
                     Strings.ReplaceKeyword(ref line, Keywords.Value + " " + typeKeyword, Keywords.Struct, false, false, true);
@@ -2469,7 +2469,7 @@ namespace Dorbevo
                     AnonymousNames.StructCount++;
                     if (AnonymousNames.StructCount > 1)
                         typeName += AnonymousNames.StructCount.ToString();
-                    Messages.AddWarning(WarningType.Note, "Structs must be named in C#, so the following struct has been named " + typeName + ":");
+                    Messages.AddWarning(MessageTypes.Note, "Structs must be named in C#, so the following struct has been named " + typeName + ":");
                     Strings.ReplaceKeyword(ref line, Keywords.Struct, Keywords.Struct + " " + typeName, false);
                     Converters.SeparateOpeningBrace(ref line);
                 }
@@ -2487,7 +2487,7 @@ namespace Dorbevo
                     AnonymousNames.ClassCount++;
                     if (AnonymousNames.ClassCount > 1)
                         typeName += AnonymousNames.ClassCount.ToString();
-                    Messages.AddWarning(WarningType.Note, "Classes must be named in C#, so the following class has been named " + typeName + ":");
+                    Messages.AddWarning(MessageTypes.Note, "Classes must be named in C#, so the following class has been named " + typeName + ":");
                     Strings.ReplaceKeyword(ref line, typeKeyword, typeKeyword + " " + typeName, false);
                     Converters.SeparateOpeningBrace(ref line);
                 }
@@ -2514,7 +2514,7 @@ namespace Dorbevo
             Strings.ReplaceKeyword(ref line, Keywords.Abstract + " " + Keywords.Sealed, Keywords.Static, false, false, true);
 
             // Class members default to private and struct members to public, as in C++.
-            if (statementType == StatementType.ClassHeader)
+            if (statementType == LineCodeType.ClassHeader)
                 context.CurrentAccess = Keywords.Private;
             else
                 context.CurrentAccess = Keywords.Public;
@@ -2536,9 +2536,9 @@ namespace Dorbevo
             }
 
             if (isInterface)
-                context.Blocks.Push(new Block(BlockKind.InterfaceBlock, typeName));
+                context.Blocks.Push(new Block(BlockType.InterfaceBlock, typeName));
             else
-                context.Blocks.Push(new Block(BlockKind.ClassBlock, typeName));
+                context.Blocks.Push(new Block(BlockType.ClassBlock, typeName));
 
             if (baseTypes.Count > 0)
             {
@@ -2552,7 +2552,7 @@ namespace Dorbevo
                     classBaseCount++;
                     if (classBaseCount > 1)
                     {
-                        Messages.AddWarning(WarningType.ToDo, "Multiple inheritance is not available in C#:");
+                        Messages.AddWarning(MessageTypes.ToDo, "Multiple inheritance is not available in C#:");
                         break;
                     }
                 }
@@ -2633,7 +2633,7 @@ namespace Dorbevo
                 AnonymousNames.InterfaceCount++;
                 if (AnonymousNames.InterfaceCount > 1)
                     interfaceName += AnonymousNames.InterfaceCount.ToString();
-                Messages.AddWarning(WarningType.Note, "Interfaces must be named in C#, so the following interface has been named " + interfaceName + ":");
+                Messages.AddWarning(MessageTypes.Note, "Interfaces must be named in C#, so the following interface has been named " + interfaceName + ":");
                 Strings.ReplaceKeyword(ref line, Keywords.Interface, Keywords.Interface + " " + interfaceName, false);
             }
 
@@ -2642,7 +2642,7 @@ namespace Dorbevo
             Conversion.ConvertBaseList(ref line, false, baseTypes, out inheritance);
             context.CurrentAccess = Keywords.Public;
             context.AccessStack.Push(context.CurrentAccess);
-            context.Blocks.Push(new Block(BlockKind.InterfaceBlock, interfaceName));
+            context.Blocks.Push(new Block(BlockType.InterfaceBlock, interfaceName));
             Scope.EnterType(interfaceName, templateParameters);
 
             if (context.PendingTypeParameters.Length > 0)
@@ -2678,7 +2678,7 @@ namespace Dorbevo
                 context.InEventDeclaration = true;
                 context.CurrentEventName = Analyzer.GetEventName(line);
                 Converters.AddAccessModifier(ref line, context.CurrentAccess, context.IsManagedRefType, context.IsManagedValueType);
-                context.Blocks.Push(new Block(BlockKind.MethodBlock));
+                context.Blocks.Push(new Block(BlockType.MethodBlock));
                 return;
             }
 
@@ -2742,26 +2742,26 @@ namespace Dorbevo
                 if (context.Blocks.Count > 0)
                     currentBlock = context.Blocks.Peek();
                 else
-                    currentBlock = new Block(BlockKind.UnknownBlock);
+                    currentBlock = new Block(BlockType.UnknownBlock);
 
                 if (context.Blocks.Count > 0)
                 {
                     // Braces of extern and except blocks mark the block as waiting for its closing
                     // brace; the brace line itself is still emitted.
-                    if (currentBlock.Kind == BlockKind.ExternBlock || currentBlock.Kind == BlockKind.ExceptBlock)
+                    if (currentBlock.Kind == BlockType.ExternBlock || currentBlock.Kind == BlockType.ExceptBlock)
                     {
-                        currentBlock.State = BlockState.WaitingForClosingBrace;
+                        currentBlock.State = StabilizeState.WaitingForClosingBrace;
                         return;
                     }
                 }
                 // An opening brace belongs to a block whose header is still pending. Any other '{'
                 // gets an UnknownBlock, so every brace has a stack entry to close.
-                if (context.Blocks.Count == 0 || currentBlock.State != BlockState.HeaderState)
+                if (context.Blocks.Count == 0 || currentBlock.State != StabilizeState.HeaderState)
                 {
-                    context.Blocks.Push(new Block(BlockKind.UnknownBlock, BlockState.WaitingForClosingBrace));
+                    context.Blocks.Push(new Block(BlockType.UnknownBlock, StabilizeState.WaitingForClosingBrace));
                     return;
                 }
-                currentBlock.State = BlockState.WaitingForClosingBrace;
+                currentBlock.State = StabilizeState.WaitingForClosingBrace;
                 return;
             }
 
@@ -2772,7 +2772,7 @@ namespace Dorbevo
                     // A lambda's closing brace takes in a next line that starts with ')' or '(',
                     // so the call around the lambda stays on one line. For a do-while block, the
                     // brace returns here and the block stays open until its while line.
-                    if (context.Blocks.Peek().Kind == BlockKind.LambdaBlock)
+                    if (context.Blocks.Peek().Kind == BlockType.LambdaBlock)
                     {
                         if (index + 1 < lines.Count && (lines[index + 1].TrimStart().StartsWith(")") || lines[index + 1].TrimStart().StartsWith("(")))
                         {
@@ -2780,7 +2780,7 @@ namespace Dorbevo
                             lines[index + 1] = "ignore";
                         }
                     }
-                    else if (context.Blocks.Peek().Kind == BlockKind.DoWhileBlock)
+                    else if (context.Blocks.Peek().Kind == BlockType.DoWhileBlock)
                         return;
 
                     if (isTrailingDeclaration)
@@ -2789,14 +2789,14 @@ namespace Dorbevo
                     {
                         switch (context.Blocks.Peek().Kind)
                         {
-                            case BlockKind.ClassBlock:
-                            case BlockKind.EnumBlock:
-                            case BlockKind.InterfaceBlock:
+                            case BlockType.ClassBlock:
+                            case BlockType.EnumBlock:
+                            case BlockType.InterfaceBlock:
                                 // Remembers the type just closed, so a declaration right after its
                                 // brace can refer to it.
                                 context.ClosedTypeName = context.Blocks.Peek().Name;
                                 break;
-                            case BlockKind.SwitchBlock:
+                            case BlockType.SwitchBlock:
                                 // C# forbids falling out of a switch section. When the last case
                                 // would fall into the closing brace, 'break;' is written before
                                 // the brace at the indent of the previous non-empty line.
@@ -2912,9 +2912,9 @@ namespace Dorbevo
             if (context.Blocks.Count > 0)
             {
                 Block currentBlock = context.Blocks.Peek();
-                if (currentBlock.State == BlockState.HeaderState)
-                    currentBlock.State = BlockState.WaitingForStatement;
-                if (currentBlock.State == BlockState.WaitingForStatement)
+                if (currentBlock.State == StabilizeState.HeaderState)
+                    currentBlock.State = StabilizeState.WaitingForStatement;
+                if (currentBlock.State == StabilizeState.WaitingForStatement)
                 {
                     if (endsStatement)
                         closeStatementBlock = true;
@@ -2925,41 +2925,41 @@ namespace Dorbevo
             if (isElse)
             {
                 context.InMethodBody = true;
-                context.Blocks.Push(new Block(BlockKind.ElseBlock));
+                context.Blocks.Push(new Block(BlockType.ElseBlock));
                 return;
             }
             if (isTry)
             {
                 context.InMethodBody = true;
-                context.Blocks.Push(new Block(BlockKind.TryBlock));
+                context.Blocks.Push(new Block(BlockType.TryBlock));
                 return;
             }
             if (isCatch)
             {
-                context.Blocks.Push(new Block(BlockKind.CatchBlock));
+                context.Blocks.Push(new Block(BlockType.CatchBlock));
                 return;
             }
             if (isFinally)
             {
-                context.Blocks.Push(new Block(BlockKind.FinallyBlock));
+                context.Blocks.Push(new Block(BlockType.FinallyBlock));
                 return;
             }
             if (isGet)
             {
                 context.InMethodBody = true;
-                context.Blocks.Push(new Block(BlockKind.GetBlock));
+                context.Blocks.Push(new Block(BlockType.GetBlock));
                 return;
             }
             if (isSet)
             {
                 context.InMethodBody = true;
-                context.Blocks.Push(new Block(BlockKind.SetBlock));
+                context.Blocks.Push(new Block(BlockType.SetBlock));
                 return;
             }
             if (isDo)
             {
                 context.InMethodBody = true;
-                context.Blocks.Push(new Block(BlockKind.DoWhileBlock));
+                context.Blocks.Push(new Block(BlockType.DoWhileBlock));
             }
         }
     }

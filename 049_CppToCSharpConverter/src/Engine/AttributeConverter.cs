@@ -1,0 +1,13 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Text;
+
+internal static class AttributeConverter
+{
+	internal static void GetAndRemoveFirstAttribute(ref string p0, out string p1)
+	{
+		p1 = "";
+	}
+	internal static string RetrieveAndConvertFunctionPointerReturnType = "";
+}

@@ -1,0 +1,9 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Text;
+
+internal static class Globals
+{
+	internal static string DefaultEntryType = "";
+}

@@ -1,0 +1,50 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Text;
+
+internal class Keywords
+{
+	internal static string Static = "";
+	internal static string Enum = "";
+	internal static string Public = "";
+	internal static string Class = "";
+	internal static string Struct = "";
+	internal static string Extern = "";
+	internal static object Const = default(object);
+	internal static object Internal = default(object);
+	internal static string Assert = "";
+	internal static string For = "";
+	internal static string Each = "";
+	internal static string While = "";
+	internal static string Catch = "";
+	internal static object Case = default(object);
+	internal static object Switch = default(object);
+	internal static string Default = "";
+	internal static string Void = "";
+	internal static string Add = "";
+	internal static string Remove = "";
+	internal static string ParameterModifier = "";
+	internal static object Typeid = default(object);
+	internal static string Typeof = "";
+	internal static object This = default(object);
+	internal static string New = "";
+	internal static string Virtual = "";
+	internal static string Abstract = "";
+	internal static string Property = "";
+	internal static string Operator = "";
+	internal static string Explicit = "";
+	internal static string Implicit = "";
+	internal static string Sealed = "";
+	internal static string Override = "";
+	internal static string NewModifier = "";
+	internal static string Union = "";
+	internal static string Value = "";
+	internal static string Ref = "";
+	internal static string Private = "";
+	internal static string Interface = "";
+	internal static string Event = "";
+	internal static string Delegate = "";
+	internal static string Break = "";
+	internal static string DisposeTarget = "";
+}

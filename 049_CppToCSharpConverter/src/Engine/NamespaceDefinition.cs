@@ -1,0 +1,12 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Text;
+
+internal class NamespaceDefinition
+{
+	internal NamespaceDefinition()
+	{
+	}
+	internal int BraceCount = 0;
+}

@@ -1,0 +1,20 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Text;
+
+internal static class _g1031
+{
+	internal static string _g1056()
+	{
+		return "";
+	}
+	internal static object _g1047 = default(object);
+	internal static string _g1062 = "";
+	internal static bool _g1038 = false;
+	internal static bool _g1046 = false;
+	internal static int _g1045(string p0)
+	{
+		return 0;
+	}
+}

@@ -1,0 +1,78 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Text;
+
+internal static class _g1407
+{
+	internal static void _g1469(string p0, out string p1, out string p2, out string p3)
+	{
+		p1 = p0;
+		p2 = p0;
+		p3 = p0;
+	}
+	internal static string _g1467(string p0)
+	{
+		return p0;
+	}
+	internal static int _g1471(string p0, int p1, ArgumentGrouping p2, int p3)
+	{
+		return 0;
+	}
+	internal static void _g1439(ref string p0, string p1)
+	{
+	}
+	internal static string _g1435 = "";
+	internal static bool _g1446(string p0)
+	{
+		return false;
+	}
+	internal static void _g1474()
+	{
+	}
+	internal static void _g1447(ref string p0, out string p1)
+	{
+		p1 = "";
+	}
+	internal static string _g1438(string p0)
+	{
+		return p0;
+	}
+	internal static int _g1454(List<string> p0, int p1, bool p2)
+	{
+		return 0;
+	}
+	internal static void _g1475(ref string p0)
+	{
+	}
+	internal static int _g1452(List<string> p0, int p1)
+	{
+		return 0;
+	}
+	internal static void _g1466(ref string p0)
+	{
+	}
+	internal static bool _g1417(string p0, int p1)
+	{
+		return false;
+	}
+	internal static string _g1484(string p0)
+	{
+		return p0;
+	}
+	internal static void _g1418(ref string p0, int p1)
+	{
+	}
+	internal static bool _g1445(List<string> p0, string p1, int p2, int p3, bool p4, bool p5, out int p6)
+	{
+		p6 = 0;
+		return false;
+	}
+	internal static void _g1444(ref string p0, int p1)
+	{
+	}
+	internal static string _g1442(string p0, string p1)
+	{
+		return p0;
+	}
+}

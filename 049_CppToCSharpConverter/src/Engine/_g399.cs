@@ -1,0 +1,78 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Text;
+
+internal static class _g399
+{
+	internal static bool _g465(string p0, int p1, int p2, out int p3, out int p4)
+	{
+		p3 = 0;
+		p4 = 0;
+		return false;
+	}
+	internal static void _g447(ref string p0)
+	{
+	}
+	internal static bool _g413(string p0)
+	{
+		return false;
+	}
+	internal static void _g408(ref string p0, out string p1)
+	{
+		p1 = "";
+	}
+	internal static void _g403(List<string> p0)
+	{
+	}
+	internal static bool _g457(string p0, List<string> p1, int p2)
+	{
+		return false;
+	}
+	internal static int _g453(List<string> p0, int p1)
+	{
+		return 0;
+	}
+	internal static void _g441(List<string> p0, int p1, StabilizeLineMethod p2)
+	{
+	}
+	internal static bool _g404(ref string p0, List<string> p1, ref int p2, int p3, bool p4, out bool p5)
+	{
+		p5 = false;
+		return false;
+	}
+	internal static void _g452(List<string> p0, string p1, int p2)
+	{
+	}
+	internal static bool _g411(string p0, List<string> p1, int p2)
+	{
+		return false;
+	}
+	internal static void _g460(ref string p0, List<string> p1, ref int p2)
+	{
+	}
+	internal static void _g459(bool p0, List<string> p1, int p2, ref bool p3)
+	{
+	}
+	internal static void _g448(ref string p0, out string p1)
+	{
+		p1 = "";
+	}
+	internal static bool _g417(List<string> p0, string p1, int p2, bool p3, bool p4, out int p5, string p6, bool p7)
+	{
+		p5 = 0;
+		return false;
+	}
+	internal static void _g432(string p0, bool p1, bool p2, out string p3, out string p4, out string p5, out bool p6, out bool p7)
+	{
+		p3 = p0;
+		p4 = p0;
+		p5 = p0;
+		p6 = false;
+		p7 = false;
+	}
+	internal static string _g414(List<string> p0, int p1)
+	{
+		return "";
+	}
+}

@@ -1,0 +1,8 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Text;
+
+internal class _g776
+{
+}

@@ -1,0 +1,164 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Text;
+
+internal static class _g908
+{
+	internal static string _g993(string p0, string p1, out bool p2, out bool p3, out bool p4, out bool p5)
+	{
+		p2 = false;
+		p3 = false;
+		p4 = false;
+		p5 = false;
+		return p0;
+	}
+	internal static bool _g972(string p0)
+	{
+		return false;
+	}
+	internal static void _g997(ref string p0, string p1, string p2, string p3, bool p4, ref int p5, ref int p6)
+	{
+	}
+	internal static void _g998(ref string p0, string p1, string p2, string p3, ref int p4, ref int p5)
+	{
+	}
+	internal static void _g927(ref string p0, string p1, int p2)
+	{
+	}
+	internal static void _g928(ref string p0, string p1, ref int p2, ref int p3)
+	{
+	}
+	internal static bool _g940(ref string p0, string p1, ref int p2, ref int p3)
+	{
+		return false;
+	}
+	internal static bool _g940(ref string p0, string p1)
+	{
+		return false;
+	}
+	internal static void _g942(ref string p0, string p1, ref int p2, ref int p3)
+	{
+	}
+	internal static void _g926(ref string p0, ParameterType p1, string p2, string p3)
+	{
+	}
+	internal static bool _g958(object p0, string p1)
+	{
+		return false;
+	}
+	internal static string _g981 = "";
+	internal static void _g933(ref string p0)
+	{
+	}
+	internal static void _g955(ref string p0, List<string> p1, ref int p2, bool p3, bool p4, bool p5, string p6)
+	{
+	}
+	internal static void _g980(string p0)
+	{
+	}
+	internal static void _g923(List<string> p0, int p1)
+	{
+	}
+	internal static void _g991(ref string p0, string p1, string p2, List<string> p3, int p4, out string p5, out string p6, out string p7, out bool p8, out bool p9, out bool p10, out bool p11, out bool p12)
+	{
+		p5 = p1;
+		p6 = p1;
+		p7 = p1;
+		p8 = false;
+		p9 = false;
+		p10 = false;
+		p11 = false;
+		p12 = false;
+	}
+	internal static void _g944(ref string p0, string p1, string p2, bool p3, bool p4, bool p5, bool p6)
+	{
+	}
+	internal static bool _g974(string p0, string p1, bool p2, bool p3, bool p4, bool p5, bool p6, string p7)
+	{
+		return false;
+	}
+	internal static bool _g946(ref string p0, bool p1, bool p2)
+	{
+		return false;
+	}
+	internal static string _g953(string p0)
+	{
+		return p0;
+	}
+	internal static string _g925 = "";
+	internal static void _g954(ref string p0, out string p1, out string p2)
+	{
+		p1 = "";
+		p2 = "";
+	}
+	internal static string _g919 = "";
+	internal static void _g947(ref string p0, string p1, string p2)
+	{
+	}
+	internal static void _g990(ref string p0, out bool p1, out bool p2)
+	{
+		p1 = false;
+		p2 = false;
+	}
+	internal static void _g956(ref string p0, int p1, out bool p2)
+	{
+		p2 = false;
+	}
+	internal static void _g922(ref string p0)
+	{
+	}
+	internal static void _g921(ref string p0)
+	{
+	}
+	internal static void _g930(ref string p0)
+	{
+	}
+	internal static void _g995(ref string p0, bool p1, bool p2)
+	{
+	}
+	internal static bool _g932(ref string p0, int p1)
+	{
+		return false;
+	}
+	internal static void _g962(ref string p0, ref int p1)
+	{
+	}
+	internal static string _g952(int p0)
+	{
+		return "";
+	}
+	internal static bool _g971(string p0)
+	{
+		return false;
+	}
+	internal static bool _g929(string p0, out string p1)
+	{
+		p1 = p0;
+		return false;
+	}
+	internal static bool _g951(ref string p0, out string p1)
+	{
+		p1 = "";
+		return false;
+	}
+	internal static void _g959(List<string> p0, string p1, string p2, int p3, string p4, string p5, string p6, Stack<_g1547> p7, StringBuilder p8, Dictionary<string, string> p9)
+	{
+	}
+	internal static void _g960(List<string> p0, string p1, string p2, int p3, string p4, string p5, string p6, Stack<_g1547> p7, StringBuilder p8, Dictionary<string, string> p9)
+	{
+	}
+	internal static void _g937(ref string p0)
+	{
+	}
+	internal static void _g992(string p0, out string p1, out string p2, out string p3)
+	{
+		p1 = p0;
+		p2 = p0;
+		p3 = p0;
+	}
+	internal static string _g920(string p0, int p1)
+	{
+		return p0;
+	}
+}
