@@ -77,6 +77,9 @@ internal class CompareConvertToOriginalCode : Form
 		Controls.Add(split);
 		Controls.Add(cboFiles);
 		cboFiles.SelectedIndex = 0;
+		KeyPreview = true;
+		KeyDown += delegate(object sender, KeyEventArgs e) { if (e.KeyCode == Keys.Escape) Close(); };
+		Load += delegate { split.SplitterDistance = split.Width / 2; };
 
 		if (modal)
 		{

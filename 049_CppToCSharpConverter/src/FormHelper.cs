@@ -48,9 +48,15 @@ internal static class FormHelper
 	/// </summary>
 	internal static void SetCodeText(RichTextBox box, string text, SyntaxLanguage language, SyntaxLanguage sourceLanguage, string commentStart, bool colourCode)
 	{
+		// Mono's RichTextBox takes no colour while it is read-only.
+		bool readOnly = box.ReadOnly;
+		box.ReadOnly = false;
 		box.Text = text.Replace("\r\n", "\n");
 		if (!colourCode)
+		{
+			box.ReadOnly = readOnly;
 			return;
+		}
 		string code = box.Text;
 		box.SuspendLayout();
 		string pattern = Regex.Escape(commentStart) + "[^\n]*|/\\*[\\s\\S]*?\\*/|\"(?:\\\\.|[^\"\\\\\n])*\"|'(?:\\\\.|[^'\\\\\n])*'|\\b[A-Za-z_]\\w*\\b";
@@ -70,6 +76,7 @@ internal static class FormHelper
 		}
 		box.Select(0, 0);
 		box.ResumeLayout();
+		box.ReadOnly = readOnly;
 	}
 
 	/// <summary>

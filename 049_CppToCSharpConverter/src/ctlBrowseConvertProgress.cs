@@ -25,6 +25,7 @@ internal class ctlBrowseConvertProgress : UserControl
 
 	internal ctlBrowseConvertProgress()
 	{
+		Size = new Size(725, 107);
 		lblSource.SetBounds(0, 6, 130, 20);
 		txtSource.SetBounds(134, 3, 420, 20);
 		cmdBrowseSource.SetBounds(560, 2, 75, 23);

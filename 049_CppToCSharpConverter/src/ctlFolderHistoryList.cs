@@ -13,6 +13,7 @@ internal class ctlFolderHistoryList : UserControl
 
 	internal ctlFolderHistoryList()
 	{
+		Size = new System.Drawing.Size(725, 221);
 		Label caption = new Label();
 		caption.Text = "Folder history (double-click to use):";
 		caption.SetBounds(0, 0, 300, 18);

@@ -78,6 +78,11 @@ internal class ctlMenuAndToolbar : UserControl
 		toolStrip.Items.Add(new ToolStripButton("Options", null, delegate { Raise(MainShowOptions); }));
 		toolStrip.Items.Add(new ToolStripButton("Help", null, delegate { Raise(MainHelpTopic); }));
 
+		menuStrip.Font = toolStrip.Font = Font;
+		// Menu and toolbar share the control's height.
+		menuStrip.AutoSize = toolStrip.AutoSize = false;
+		menuStrip.Height = Height / 2;
+		toolStrip.Height = Height - menuStrip.Height;
 		toolStrip.Dock = DockStyle.Top;
 		menuStrip.Dock = DockStyle.Top;
 		Controls.Add(toolStrip);

@@ -25,9 +25,10 @@ internal class ctlSnippetConverter : UserControl
 
 	internal ctlSnippetConverter()
 	{
+		Size = new Size(736, 376);
 		Panel buttons = new Panel();
+		buttons.Size = new Size(736, 30);
 		buttons.Dock = DockStyle.Top;
-		buttons.Height = 30;
 		cmdOpen.SetBounds(4, 3, 90, 23);
 		cmdConvert.SetBounds(100, 3, 90, 23);
 		cmdCopy.SetBounds(196, 3, 90, 23);
@@ -42,8 +43,7 @@ internal class ctlSnippetConverter : UserControl
 		cmdCopy.Click += delegate { CopyMethod(); RefreshMenuItems(); };
 		LinkLabel linkUpdate = new LinkLabel();
 		linkUpdate.Text = "Check for updates";
-		linkUpdate.TextAlign = ContentAlignment.MiddleRight;
-		linkUpdate.SetBounds(530, 3, 200, 23);
+		linkUpdate.SetBounds(620, 8, 110, 18);
 		linkUpdate.Anchor = AnchorStyles.Top | AnchorStyles.Right;
 		linkUpdate.LinkClicked += delegate { if (MainHelpUpdate != null) MainHelpUpdate(); };
 		buttons.Controls.AddRange(new Control[] { cmdOpen, cmdConvert, cmdCopy, linkUpdate });
