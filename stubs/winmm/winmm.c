@@ -3,7 +3,9 @@
  * caller's callback with MM_WOM_DONE. WINMM_WAVEOUT_FILE names a file that receives the bytes of
  * every played buffer (raw PCM in the opened format). Wave input fills each added buffer after its
  * recording time from what WINMM_WAVEIN names: "tone:HZ" (a sine at half scale) or a PCM .wav file
- * (played in a loop); silence otherwise. Multimedia timers run on their own threads. The mixer is
+ * (played in a loop); silence otherwise. Multimedia timers run on their own threads. Each callback
+ * runs on a thread of its own that ends with it: Mono waits at shutdown for every thread that has
+ * run managed code, so the device and timer threads never run any. The mixer is
  * a plain one: a speakers line (volume, mute, peak meter of the last played buffer) with wave and
  * line-in sources, and a recording line (source select) with microphone, CD and line-in sources.
  * Structure layouts follow the callers' declarations (64-bit Mono). */
@@ -44,6 +46,36 @@ typedef struct {
 } WAVEHDR;
 
 typedef void (*WaveProc)(intptr_t h, int32_t msg, int32_t user, WAVEHDR *hdr, int32_t p2);
+typedef void (*TimeProc)(int32_t id, int32_t msg, int32_t user, int32_t dw1, int32_t dw2);
+
+typedef struct {
+    WaveProc wave;              /* else time */
+    TimeProc time;
+    intptr_t h;
+    int32_t msg, user;
+    WAVEHDR *hdr;
+    pthread_t *self;            /* set to the calling thread while it runs */
+} Call;
+
+static void *call_thread(void *arg)
+{
+    Call *c = arg;
+    *c->self = pthread_self();
+    if (c->wave)
+        c->wave(c->h, c->msg, c->user, c->hdr, 0);
+    else
+        c->time((int32_t)c->h, c->msg, c->user, 0, 0);
+    return NULL;
+}
+
+/* Runs the callback on a new thread and waits until it ends. */
+static void call_apart(Call c)
+{
+    pthread_t th;
+    if (pthread_create(&th, NULL, call_thread, &c) == 0)
+        pthread_join(th, NULL);
+    *c.self = 0;
+}
 
 #define QMAX 64
 #define NDEV 16
@@ -52,7 +84,7 @@ typedef struct {
     int used, in, stop, paused, gen, playing;
     pthread_mutex_t mu;
     pthread_cond_t cv;
-    pthread_t th;
+    pthread_t th, caller;
     WaveProc cb;
     int32_t user;
     WAVEFORMATEX fmt;
@@ -195,7 +227,7 @@ static void *dev_thread(void *arg)
         done.dwFlags = (done.dwFlags & ~WHDR_INQUEUE) | WHDR_DONE;
         pthread_mutex_unlock(&d->mu);
         if (d->cb)
-            d->cb(h, d->in ? MM_WIM_DATA : MM_WOM_DONE, d->user, &done, 0);
+            call_apart((Call){ d->cb, NULL, h, d->in ? MM_WIM_DATA : MM_WOM_DONE, d->user, &done, &d->caller });
         pthread_mutex_lock(&d->mu);
     }
     pthread_mutex_unlock(&d->mu);
@@ -395,7 +427,7 @@ int32_t waveOutClose(intptr_t h)
     d->stop = 1;
     pthread_cond_broadcast(&d->cv);
     pthread_mutex_unlock(&d->mu);
-    if (!pthread_equal(d->th, pthread_self()))
+    if (!pthread_equal(d->caller, pthread_self()))
         pthread_join(d->th, NULL);
     else
         pthread_detach(d->th);
@@ -428,13 +460,11 @@ int32_t waveInClose(intptr_t h) { return waveOutClose(h); }
 
 /* ---- multimedia timers ---- */
 
-typedef void (*TimeProc)(int32_t id, int32_t msg, int32_t user, int32_t dw1, int32_t dw2);
-
 typedef struct {
     int used, stop;
     int32_t delay, user, periodic;
     TimeProc cb;
-    pthread_t th;
+    pthread_t th, caller;
     pthread_mutex_t mu;
     pthread_cond_t cv;
 } Timer;
@@ -457,7 +487,7 @@ static void *timer_thread(void *arg)
         if (t->stop)
             break;
         pthread_mutex_unlock(&t->mu);
-        t->cb(id, 0, t->user, 0, 0);
+        call_apart((Call){ NULL, t->cb, id, 0, t->user, NULL, &t->caller });
         pthread_mutex_lock(&t->mu);
         if (!t->periodic)
             break;
@@ -506,7 +536,7 @@ int32_t timeKillEvent(int32_t id)
     t->stop = 1;
     pthread_cond_broadcast(&t->cv);
     pthread_mutex_unlock(&t->mu);
-    if (!pthread_equal(t->th, pthread_self()))
+    if (!pthread_equal(t->caller, pthread_self()))
         pthread_join(t->th, NULL);
     else
         pthread_detach(t->th);

@@ -7,7 +7,7 @@ Imports System.Runtime.InteropServices
 Public Class AudioInTestTests
 
     <StructLayout(LayoutKind.Explicit, Size:=192)>
-    Private Structure XClientMessageEvent
+    Friend Structure XClientMessageEvent
         <FieldOffset(0)> Dim type As Integer
         <FieldOffset(32)> Dim window As IntPtr
         <FieldOffset(40)> Dim messageType As IntPtr
@@ -15,29 +15,34 @@ Public Class AudioInTestTests
         <FieldOffset(56)> Dim data0 As IntPtr
     End Structure
 
-    <DllImport("libX11.so.6")> Private Shared Function XOpenDisplay(ByVal name As IntPtr) As IntPtr
+    <DllImport("libX11.so.6")> Friend Shared Function XOpenDisplay(ByVal name As IntPtr) As IntPtr
     End Function
     <DllImport("libX11.so.6")> Private Shared Function XDefaultRootWindow(ByVal dpy As IntPtr) As IntPtr
     End Function
-    <DllImport("libX11.so.6")> Private Shared Function XQueryTree(ByVal dpy As IntPtr, ByVal w As IntPtr, ByRef root As IntPtr, ByRef parent As IntPtr, ByRef children As IntPtr, ByRef n As Integer) As Integer
+    <DllImport("libX11.so.6")> Friend Shared Function XQueryTree(ByVal dpy As IntPtr, ByVal w As IntPtr, ByRef root As IntPtr, ByRef parent As IntPtr, ByRef children As IntPtr, ByRef n As Integer) As Integer
     End Function
     <DllImport("libX11.so.6")> Private Shared Function XFetchName(ByVal dpy As IntPtr, ByVal w As IntPtr, ByRef name As IntPtr) As Integer
     End Function
-    <DllImport("libX11.so.6")> Private Shared Function XInternAtom(ByVal dpy As IntPtr, ByVal name As String, ByVal onlyIfExists As Boolean) As IntPtr
+    <DllImport("libX11.so.6")> Friend Shared Function XInternAtom(ByVal dpy As IntPtr, ByVal name As String, ByVal onlyIfExists As Boolean) As IntPtr
     End Function
     <DllImport("libX11.so.6")> Private Shared Function XResizeWindow(ByVal dpy As IntPtr, ByVal w As IntPtr, ByVal width As Integer, ByVal height As Integer) As Integer
     End Function
-    <DllImport("libX11.so.6")> Private Shared Function XSendEvent(ByVal dpy As IntPtr, ByVal w As IntPtr, ByVal propagate As Boolean, ByVal mask As IntPtr, ByRef e As XClientMessageEvent) As Integer
+    <DllImport("libX11.so.6")> Friend Shared Function XSendEvent(ByVal dpy As IntPtr, ByVal w As IntPtr, ByVal propagate As Boolean, ByVal mask As IntPtr, ByRef e As XClientMessageEvent) As Integer
     End Function
-    <DllImport("libX11.so.6")> Private Shared Function XFlush(ByVal dpy As IntPtr) As Integer
+    <DllImport("libX11.so.6")> Friend Shared Function XFlush(ByVal dpy As IntPtr) As Integer
     End Function
 
-    Private Shared Function FindWindow(ByVal dpy As IntPtr, ByVal title As String) As IntPtr
+    ''' <summary>
+    ''' A window named title among the root window's descendants, or the given window's.
+    ''' </summary>
+    Friend Shared Function FindWindow(ByVal dpy As IntPtr, ByVal title As String, Optional ByVal under As IntPtr = Nothing) As IntPtr
         Dim root, parent, children As IntPtr, n As Integer
-        XQueryTree(dpy, XDefaultRootWindow(dpy), root, parent, children, n)
+        XQueryTree(dpy, If(under = IntPtr.Zero, XDefaultRootWindow(dpy), under), root, parent, children, n)
         For i As Integer = 0 To n - 1
             Dim w As IntPtr = Marshal.ReadIntPtr(children, i * IntPtr.Size), name As IntPtr
             If XFetchName(dpy, w, name) <> 0 AndAlso Marshal.PtrToStringAnsi(name) = title Then Return w
+            w = FindWindow(dpy, title, w)
+            If w <> IntPtr.Zero Then Return w
         Next
         Return IntPtr.Zero
     End Function
