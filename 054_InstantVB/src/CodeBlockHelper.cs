@@ -281,7 +281,7 @@ class CodeBlockHelper
                     if (line.Substring(end + 2).Trim().Length > 0)
                     {//Cannot maintain if there is stuff after the end comment mark
 
-                        if (z_a218.z_a244 == false)
+                        if (frmConversionWizard.t_bSuppressCommentsNotesAndWarnings == false)
                         {
                             comment_tag.AddErrorComment(comment_tag.Type.Note, "Beginning of line comments are not maintained by " + Application.ProductName);
                             comment_tag.AddFirstComment();
@@ -369,7 +369,7 @@ class CodeBlockHelper
                                     comment_tag.AddErrorComment(comment_tag.Type.Note, "Embedded comments are not maintained by " + Application.ProductName);
                                 }
 
-                                if (z_a218.z_a244 == false)
+                                if (frmConversionWizard.t_bSuppressCommentsNotesAndWarnings == false)
                                 {
                                     comment_tag.AddFirstComment();
                                 }

@@ -183,6 +183,14 @@ internal class Constants
 	internal static readonly string Using = "using";
 	internal static readonly string Value = "value";
 	internal static readonly string Var = "var";
+	internal static readonly string AsOperator = "as";
+	internal static readonly string CSharpObject = "object";
+	internal static readonly string ComListener = "new _";
+	internal static readonly string NewOperator = "new";
+	internal static readonly string SizeOf = "sizeof";
+	internal static readonly string StackAlloc = "stackalloc";
+	internal static readonly string Unsafe = "unsafe";
+	internal static readonly string VBObject = "Object";
 	internal static readonly string VbAs = "As";
 	internal static readonly string VbClass = "Class";
 	internal static readonly string VbNew = "New";

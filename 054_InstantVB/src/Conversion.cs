@@ -30,6 +30,59 @@ class Conversion
     /// </summary>
     private static Dictionary<string, string> s_linqKeywords = new Dictionary<string, string>();
     internal static eMode Mode;
+
+    /// <summary>
+    /// The project and folder line limits of the editions. The demo limit is read from the
+    /// hidden string table (TextHelper.SecondDecodedNumber), as the snippet limit is.
+    /// </summary>
+    internal static int DemoLineLimit
+    {
+        get { return TextHelper.SecondDecodedNumber; }
+    }
+
+    internal static int EvaluationLineLimit
+    {
+        get { return TextHelper.LargeLimit; }
+    }
+
+    /// <summary>
+    /// The assemblies referenced so far by the projects of this conversion session.
+    /// </summary>
+    internal static AssemblyReferenceList AssemblyReferences = new AssemblyReferenceList();
+
+    /// <summary>
+    /// A framework assembly (mscorlib, System.*, Microsoft.*), found without a path.
+    /// </summary>
+    internal static bool IsKnownAssembly(string assemblyName)
+    {
+        string name = assemblyName.Split(',')[0].Trim();
+        return name == "mscorlib" || name.StartsWith("System", StringComparison.OrdinalIgnoreCase) || name.StartsWith("Microsoft.", StringComparison.OrdinalIgnoreCase);
+    }
+
+    /// <summary>
+    /// The number of members of this name in a framework or referenced type.
+    /// </summary>
+    internal static int GetMemberCount(string typeName, string memberName, bool includeFinal)
+    {
+        int count = FrameworkData.GetMemberCount(typeName, memberName, includeFinal);
+        return count > 0 ? count : ReferenceData.GetMemberCount(typeName, memberName, includeFinal);
+    }
+
+    /// <summary>
+    /// "key=value" and "key  =  value" become "key = value" (the form the project readers look for).
+    /// </summary>
+    internal static void normalizeEqualsSpacing(ref string content, string key)
+    {
+        content = System.Text.RegularExpressions.Regex.Replace(content, @"\b" + key + @"[ \t]*=[ \t]*", key + " = ", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+    }
+
+    /// <summary>
+    /// "key = value" becomes "key=value" (the form of XML attributes).
+    /// </summary>
+    internal static void normalizeAttributeSpacing(ref string content, string key)
+    {
+        content = System.Text.RegularExpressions.Regex.Replace(content, @"\b" + key + @"\s*=\s*", key + "=");
+    }
     internal static bool ModeSet = false;
     private static string s_runtimeVersion;
 
@@ -125,7 +178,7 @@ class Conversion
         #region find out if we're targeting .NET 3.x
         string[] versions;
         // A "v3.5" subkey under NDP sets IsNet35Installed. A null result leaves the flag false.
-        RegistryHelper.GetSubKeyNames(@"SOFTWARE\Microsoft\NET Framework Setup\NDP", out versions);
+        RegistryStore.GetLocalMachineSubKeyNames(@"SOFTWARE\Microsoft\NET Framework Setup\NDP", out versions);
         s_isNet35Installed = false;
         if (versions != null)
         {
@@ -373,10 +426,10 @@ class Conversion
     {
         // http://msdn.microsoft.com/en-us/library/wf9yfahf.aspx
         return
-            (StringTools.IndexOfWord(line, Keywords.Unsafe, 0, false, true) > -1) ||
-            (StringTools.IndexOfWord(line, Keywords.StackAlloc, 0, false, true) > -1) ||
-            (StringTools.IndexOfWord(line, Keywords.Fixed, 0, false, true) > -1) ||
-            (StringTools.IndexOfWord(line, Keywords.SizeOf, 0, false, true) > -1);
+            (strings_CS.IndexOfWord(line, Constants.Unsafe, 0, false, true) > -1) ||
+            (strings_CS.IndexOfWord(line, Constants.StackAlloc, 0, false, true) > -1) ||
+            (strings_CS.IndexOfWord(line, Constants.Fixed, 0, false, true) > -1) ||
+            (strings_CS.IndexOfWord(line, Constants.SizeOf, 0, false, true) > -1);
     }
 
     /// <summary>
@@ -443,25 +496,25 @@ class Conversion
     /// </summary>
     internal static string GetPropertyName(string line)
     {
-        if ((StringTools.IndexOfWord(line, Keywords.Void, 0, false, true) > -1) || (StringTools.IndexOfWord(line, Keywords.Operator, 0, false, true) > -1))
+        if ((strings_CS.IndexOfWord(line, Constants.Void, 0, false, true) > -1) || (strings_CS.IndexOfWord(line, Constants.Operator, 0, false, true) > -1))
             return "";
 
         bool searching = true;
         string[] modifiers =
             {
-                Keywords.Public,
-                Keywords.Private,
-                Keywords.Internal,
-                Keywords.Protected,
-                Keywords.Static,
-                Keywords.Virtual,
-                Keywords.Override,
-                Keywords.Abstract,
-                Keywords.Sealed,
-                StringTools.Capitalize(Keywords.New)
+                Constants.Public,
+                Constants.Private,
+                Constants.Internal,
+                Constants.Protected,
+                Constants.Static,
+                Constants.Virtual,
+                Constants.Override,
+                Constants.Abstract,
+                Constants.Sealed,
+                strings_CS.Capitalize(Constants.New)
             };
 
-        int position = StringTools.GetIndent(line).Length;
+        int position = strings_CS.GetIndent(line).Length;
         // Passes repeat until one finds no modifier, so modifiers in any order are consumed.
         while (searching)
         {
@@ -479,18 +532,18 @@ class Conversion
                 searching = false;
         }
 
-        if (StringTools.CharAt(line, position) == '~')   // This is a destructor
+        if (strings_CS.CharAt(line, position) == '~')   // This is a destructor
             return "";
 
-        string name = StringTools.GetFirstWord(line.Substring(position));
+        string name = strings_CS.GetFirstWord(line.Substring(position));
         int nameStart = line.IndexOf(name, position);
         position = nameStart + name.Length;
 
         // If the angle bracket has no match, only the bare name is returned.
-        if (StringTools.CharAt(line, position) == '<')   // generic
+        if (strings_CS.CharAt(line, position) == '<')   // generic
         {
             int angleStart = line.IndexOf("<", nameStart);  // potential problem
-            int angleEnd = StringTools.FindClosingBracket(line, angleStart, StringTools.BracketType.Angle);
+            int angleEnd = strings_CS.FindClosingBracket(line, angleStart, strings_CS.inputType.Angle);
             if (angleEnd > -1)
                 position = angleEnd + 1;
             else
@@ -502,19 +555,19 @@ class Conversion
         {
             // this is likely VB.NET
             int ofStart = line.IndexOf("(Of ", position);  // potential problem
-            int ofEnd = StringTools.FindClosingBracket(line, ofStart, StringTools.BracketType.Round);
+            int ofEnd = strings_CS.FindClosingBracket(line, ofStart, strings_CS.inputType.Round);
             if (ofEnd > -1)
                 position = ofEnd + 1;
             else
                 return line.Substring(nameStart, position - nameStart).Trim();
         }
-        else if (StringTools.CharAt(line, position) == '(')
+        else if (strings_CS.CharAt(line, position) == '(')
             return "";
         if (line.Substring(position).TrimStart(new char[] { }).StartsWith("["))
         {
             // this is C# indexer
             int squareStart = line.IndexOf("[", position);  // potential problem
-            int squareEnd = BracketMatcher.FindClosingSquareBracket(line, squareStart);
+            int squareEnd = CodeBlockHelper.FindClosingSquareBracket(line, squareStart);
             if (squareEnd > -1)
                 position = squareEnd + 1;
             else
@@ -532,11 +585,11 @@ class Conversion
         // is, and the search moves on past it.
         while ((ofPosition = result.IndexOf("(Of ", ofPosition + 1)) > -1)
         {
-            int closing = StringTools.FindClosingBracket(result, ofPosition, StringTools.BracketType.Round);
+            int closing = strings_CS.FindClosingBracket(result, ofPosition, strings_CS.inputType.Round);
             if (closing > -1)
             {
-                StringTools.ReplaceAt(ref result, closing, 1, ">");
-                StringTools.ReplaceAt(ref result, ofPosition, "(Of ".Length, "<");
+                strings_CS.ReplaceAt(ref result, closing, 1, ">");
+                strings_CS.ReplaceAt(ref result, ofPosition, "(Of ".Length, "<");
             }
         }
 
@@ -551,20 +604,20 @@ class Conversion
     internal static void SplitMemberAccess(string expression, out string memberName, out string qualifier, out bool isQualified)
     {
         expression = expression.Trim();
-        int dot = StringTools.LastIndexOfCode(expression, ".", expression.Length - 1);
+        int dot = strings_CS.LastIndexOfCode(expression, ".", expression.Length - 1);
         if (dot > -1)
         {
-            memberName = StringTools.GetIdentifier(expression.Substring(dot + 1));
-            if (StringTools.GetTextAfter(expression, dot, false) == expression.Substring(dot + 1))
+            memberName = strings_CS.GetIdentifier(expression.Substring(dot + 1));
+            if (strings_CS.GetTextAfter(expression, dot, false) == expression.Substring(dot + 1))
             {
                 isQualified = true;
-                qualifier = StringTools.GetTextBefore(expression, dot, false);
+                qualifier = strings_CS.GetTextBefore(expression, dot, false);
                 // A qualifier that opens with a parenthesised group followed by more text keeps
                 // only that text, so "(Foo)bar" gives "bar". A qualifier that is only "(...)" is
                 // left whole.
                 if (qualifier.StartsWith("("))
                 {
-                    int closing = StringTools.FindClosingBracket(qualifier, 0, StringTools.BracketType.Round);
+                    int closing = strings_CS.FindClosingBracket(qualifier, 0, strings_CS.inputType.Round);
                     if ((closing > -1) && (closing != qualifier.Length - 1) && (closing + 1 < qualifier.Length))
                     {
                         qualifier = qualifier.Substring(closing + 1).Trim();
@@ -580,10 +633,10 @@ class Conversion
         }
         else
         {
-            if (StringTools.GetTextAfter("." + expression, 0, false) != expression)
+            if (strings_CS.GetTextAfter("." + expression, 0, false) != expression)
                 memberName = "";
             else
-                memberName = StringTools.GetIdentifier(expression);
+                memberName = strings_CS.GetIdentifier(expression);
             isQualified = false;
             qualifier = "";
         }
@@ -599,23 +652,23 @@ class Conversion
 
         typeName = typeName.Trim();
 
-        if (StringTools.IsBuiltInType(typeName))
+        if (strings_CS.IsBuiltInType(typeName))
             return true;
 
-        if (typeName == Keywords.CSharpObject)
+        if (typeName == Constants.CSharpObject)
             return true;
 
-        if (StringTools.IsSystemType(typeName))
+        if (strings_CS.IsSystemType(typeName))
             return true;
 
-        if (StringTools.IsFrameworkType(typeName))
+        if (strings_CS.IsFrameworkType(typeName))
             return true;
 
         if (TypeParser.IsTypeName(typeName))
             return true;
 
         // this is a class that was defined by a partial class
-        if (TypeIndex.IsPartialClassType(typeName))
+        if (Members.IsPartialClass(typeName))
             return true;
 
         return false;
@@ -634,9 +687,9 @@ class Conversion
             (typeName == "UShort") ||
             (typeName == "Long") ||
             (typeName == "ULong") ||
-            (StringTools.ContainsText(typeName, "INT16", true, false)) ||
-            (StringTools.ContainsText(typeName, "INT32", true, false)) ||
-            (StringTools.ContainsText(typeName, "INT64", true, false))
+            (strings_CS.ContainsText(typeName, "INT16", true, false)) ||
+            (strings_CS.ContainsText(typeName, "INT32", true, false)) ||
+            (strings_CS.ContainsText(typeName, "INT64", true, false))
            )
             return true;
 
@@ -645,7 +698,7 @@ class Conversion
 
     internal static bool IsStructure(string typeName)
     {
-        return TypeIndex.IsStructure(typeName) || ReferenceData.IsStructure(typeName) || FrameworkData.IsStructure(typeName);
+        return Members.IsStructureType(typeName) || ReferenceData.IsStructure(typeName) || FrameworkData.IsStructure(typeName);
     }
 
     /// <summary>
@@ -707,7 +760,7 @@ class Conversion
             return true;
         else if (FrameworkData.IsStructure(typeName) || FrameworkData.IsEnum(typeName))
             return true;
-        else if (TypeIndex.IsStructure(typeName) || TypeIndex.IsEnum(typeName))
+        else if (Members.IsStructureType(typeName) || Members.IsEnumType(typeName))
             return true;
 
         return false;
@@ -822,12 +875,12 @@ class Conversion
     /// </summary>
     internal static void ParseParameter(string parameter, out string name, out string genericArguments, out string typeName, out string modifiers, out bool isVoidPointer)
     {
-        name = StringTools.GetLastWord(parameter);
+        name = strings_CS.GetLastWord(parameter);
         string declaration = parameter.Substring(0, parameter.Length - name.Length).Trim();
-        int ofStart = StringTools.IndexOfCode(declaration, "(" + Keywords.Of, 0);
+        int ofStart = strings_CS.IndexOfCode(declaration, "(" + Constants.Of, 0);
         if (ofStart > -1)
         {
-            int ofEnd = StringTools.FindClosingBracket(declaration, ofStart, StringTools.BracketType.Round);
+            int ofEnd = strings_CS.FindClosingBracket(declaration, ofStart, strings_CS.inputType.Round);
             genericArguments = declaration.Substring(ofStart, 1 + ofEnd - ofStart);
             if (ofEnd != declaration.Length - 1)
                 declaration = declaration.Substring(0, ofStart) + declaration.Substring(ofEnd + 1);
@@ -838,10 +891,10 @@ class Conversion
             genericArguments = "";
         // Both "void *" and "void*" match because spaces are removed. Such a parameter becomes
         // Object, and isVoidPointer tells the caller to report it.
-        if (declaration.Replace(" ", "") == Keywords.Void + "*")
+        if (declaration.Replace(" ", "") == Constants.Void + "*")
         {
-            typeName = StringTools.Capitalize(Keywords.VBObject);
-            declaration = Keywords.VBObject;
+            typeName = strings_CS.Capitalize(Constants.VBObject);
+            declaration = Constants.VBObject;
             isVoidPointer = true;
         }
         else
@@ -1067,7 +1120,7 @@ class Conversion
             case "ulong":
                 return "UInt64" + arraySuffix;
             default:
-                return StringTools.GetRootName(baseType) + arraySuffix;
+                return strings_CS.GetRootName(baseType) + arraySuffix;
         }
     }
 
@@ -1081,20 +1134,20 @@ class Conversion
         RemoveGenericArguments(ref call);
         int bracket = call.IndexOf("(");
         if (bracket > -1)
-            return StringTools.GetRootName(call.Substring(0, bracket));
+            return strings_CS.GetRootName(call.Substring(0, bracket));
         else
         {
             if (call.EndsWith("}"))
             {
-                int curlyStart = StringTools.FindOpeningBracket(call, call.Length - 1, StringTools.BracketType.Curly);
+                int curlyStart = strings_CS.FindOpeningBracket(call, call.Length - 1, strings_CS.inputType.Curly);
                 if (call.Substring(0, curlyStart).TrimEnd(new char[] { }).EndsWith("]"))
                     return "get_Item";
-                return StringTools.GetRootName(call.Substring(0, curlyStart));
+                return strings_CS.GetRootName(call.Substring(0, curlyStart));
             }
             else if (call.EndsWith("]"))
                 return "get_Item";
             else
-                return StringTools.GetRootName(call);
+                return strings_CS.GetRootName(call);
         }
     }
 
@@ -1111,17 +1164,17 @@ class Conversion
         // name to look for
         int bracket = call.IndexOf("(");
         // A parenthesis inside a curly initializer does not start the argument list.
-        if ((bracket > -1) && !StringTools.IsInsideBrackets(call, bracket, StringTools.BracketType.Curly))
+        if ((bracket > -1) && !strings_CS.IsInsideBrackets(call, bracket, strings_CS.inputType.Curly))
         {
-            methodName = StringTools.GetRootName(call.Substring(0, bracket));
-            namePosition = StringTools.LastIndexOfCode(call, methodName, bracket);
+            methodName = strings_CS.GetRootName(call.Substring(0, bracket));
+            namePosition = strings_CS.LastIndexOfCode(call, methodName, bracket);
 
         }
         else if (call.EndsWith("}"))
         {
-            int curlyStart = StringTools.FindOpeningBracket(call, call.Length - 1, StringTools.BracketType.Curly);
-            methodName = StringTools.GetRootName(call.Substring(0, curlyStart));
-            namePosition = StringTools.LastIndexOfCode(call, methodName, curlyStart);
+            int curlyStart = strings_CS.FindOpeningBracket(call, call.Length - 1, strings_CS.inputType.Curly);
+            methodName = strings_CS.GetRootName(call.Substring(0, curlyStart));
+            namePosition = strings_CS.LastIndexOfCode(call, methodName, curlyStart);
         }
         else
         {
@@ -1129,8 +1182,8 @@ class Conversion
             if (call.IndexOf("Me[") > -1)
                 methodName = "Me";
             else
-                methodName = StringTools.GetRootName(call);
-            namePosition = StringTools.LastIndexOfCode(call, methodName, call.Length - 1);
+                methodName = strings_CS.GetRootName(call);
+            namePosition = strings_CS.LastIndexOfCode(call, methodName, call.Length - 1);
         }
 
         if (namePosition > -1)
@@ -1142,17 +1195,17 @@ class Conversion
             string beforeName = call.Substring(0, namePosition).TrimEnd(new char[] { });
             if (beforeName.EndsWith("]"))
             {
-                int squareStart = StringTools.FindOpeningBracket(beforeName, beforeName.Length - 1, StringTools.BracketType.Square);
+                int squareStart = strings_CS.FindOpeningBracket(beforeName, beforeName.Length - 1, strings_CS.inputType.Square);
                 if (squareStart > -1)
                 {
                     // The qualifier keeps the indexed word together with its brackets.
-                    qualifier = StringTools.GetLastWord(beforeName.Substring(0, squareStart).TrimEnd(new char[] { })) + beforeName.Substring(squareStart).TrimEnd(new char[] { });
+                    qualifier = strings_CS.GetLastWord(beforeName.Substring(0, squareStart).TrimEnd(new char[] { })) + beforeName.Substring(squareStart).TrimEnd(new char[] { });
                     foundIndexer = true;
                 }
             }
 
             if (!foundIndexer)
-                qualifier = StringTools.GetLastWord(call.Substring(0, namePosition));
+                qualifier = strings_CS.GetLastWord(call.Substring(0, namePosition));
 
             // VB shoves the "Of" and "(" and ")" on after a generic method name - we assume this won't happen 
             // without C# doing it too ie that the syntax is exactly the same
@@ -1161,7 +1214,7 @@ class Conversion
             // call is the one followed by "(Of ". The Replace above joins "name (Of " into
             // "name(Of " so spaced and unspaced forms compare alike. The method returns at once
             // with qualifier already set.
-            if (StringTools.IndexOfWord(originalCall, qualifier, 0) == StringTools.IndexOfWord(originalCall, qualifier + "(Of ", 0))
+            if (strings_CS.IndexOfWord(originalCall, qualifier, 0) == strings_CS.IndexOfWord(originalCall, qualifier + "(Of ", 0))
             {
                 isGeneric = true;
                 return;
@@ -1179,14 +1232,14 @@ class Conversion
     {
         get
         {
-            if (ProjectSettings.Schema == ProjectSettings.SchemaVersion.None)
+            if (Instant_VB_CS.Project.ProjFileSchema == Instant_VB_CS.Project.ProjectFileSchema.None)
             {
-                if (Options.TargetVB2003)
+                if (frmConversionWizard.t_b2003Target)
                     return false;
                 else
                     return true;
             }
-            else if (ProjectSettings.Schema == ProjectSettings.SchemaVersion.Schema2005 || ProjectSettings.Schema == ProjectSettings.SchemaVersion.Schema2008)
+            else if (Instant_VB_CS.Project.ProjFileSchema == Instant_VB_CS.Project.ProjectFileSchema.Schema2005 || Instant_VB_CS.Project.ProjFileSchema == Instant_VB_CS.Project.ProjectFileSchema.Schema2008)
                 return true;
             return false;
         }
@@ -1200,15 +1253,15 @@ class Conversion
     {
         get
         {
-            if (ProjectSettings.Schema == ProjectSettings.SchemaVersion.None)
+            if (Instant_VB_CS.Project.ProjFileSchema == Instant_VB_CS.Project.ProjectFileSchema.None)
             {
-                if (Options.TargetVB2008)
+                if (frmConversionWizard.t_b2008Target)
                     return true;
-                else if (Options.TargetVB2005 || Options.TargetVB2003)
+                else if (frmConversionWizard.t_b2005Target || frmConversionWizard.t_b2003Target)
                     return false;
                 return s_isNet35Installed;
             }
-            else if (ProjectSettings.Schema == ProjectSettings.SchemaVersion.Schema2008)
+            else if (Instant_VB_CS.Project.ProjFileSchema == Instant_VB_CS.Project.ProjectFileSchema.Schema2008)
                 return true;
             return false;
         }
@@ -1229,7 +1282,7 @@ class Conversion
     {
         if (name.EndsWith("EventHandler"))
             return true;
-        else if (TypeIndex.IsEventHandler(name))
+        else if (Members.IsEventHandler(name))
             return true;
         else if (ReferenceData.EventHandlers.ContainsKey(name))
             return true;
@@ -1259,19 +1312,19 @@ class Conversion
     /// </summary>
     internal static bool IsEventAttach(string line)
     {
-        if (StringTools.IndexOfCode(line, "+=", 0) == -1)
+        if (strings_CS.IndexOfCode(line, "+=", 0) == -1)
             return false;
 
-        int operatorPosition = StringTools.IndexOfCode(line, "+= " + Keywords.New, 0);
+        int operatorPosition = strings_CS.IndexOfCode(line, "+= " + Constants.New, 0);
         if (operatorPosition == -1)
-            operatorPosition = StringTools.IndexOfCode(line, "+=" + Keywords.New, 0);
+            operatorPosition = strings_CS.IndexOfCode(line, "+=" + Constants.New, 0);
         if (operatorPosition > -1)
         {
-            int newPosition = StringTools.IndexOfWord(line, Keywords.New, operatorPosition);
+            int newPosition = strings_CS.IndexOfWord(line, Constants.New, operatorPosition);
 
             // get the name of the handler and a guess at its name - not perfect but good enough
-            string handlerType = StringTools.GetFirstWord(line.Substring(newPosition + Keywords.New.Length));
-            string handlerName = StringTools.GetRootName(handlerType);
+            string handlerType = strings_CS.GetFirstWord(line.Substring(newPosition + Constants.New.Length));
+            string handlerName = strings_CS.GetRootName(handlerType);
 
             // if it's not a C#.NET method there may not be parentheses.  Let's get them anyway - but ignore any Of
             int bracket = line.IndexOf("(", operatorPosition + 1);
@@ -1280,7 +1333,7 @@ class Conversion
                 // what if a generic was passed in - let's strip off any [ Of]
                 if (line.Substring(bracket).StartsWith("(Of "))
                 {
-                    int ofEnd = StringTools.FindClosingBracket(line, bracket, StringTools.BracketType.Round);
+                    int ofEnd = strings_CS.FindClosingBracket(line, bracket, strings_CS.inputType.Round);
                     if (ofEnd > -1)
                         bracket = line.IndexOf("(", ofEnd + 1);
                 }
@@ -1293,7 +1346,7 @@ class Conversion
                 else
                 {
                     // well, does it look like an anonymous method?
-                    string methodName = StringTools.GetBracketContents(line, bracket, StringTools.BracketType.Round);
+                    string methodName = strings_CS.GetBracketContents(line, bracket, strings_CS.inputType.Round);
                     // if it's on this type it'll be called in its event attach method
                     if (TypeIndex.IsMethodDefined(methodName))
                         return true;
@@ -1302,18 +1355,18 @@ class Conversion
         }
         else
         {
-            operatorPosition = StringTools.IndexOfCode(line, "+=", 0);
+            operatorPosition = strings_CS.IndexOfCode(line, "+=", 0);
             if (operatorPosition > -1)
             {
                 // Guards the Substring when "+=" ends the line.
                 if ((operatorPosition + 2) < line.Length)
                 {
                     string rightSide = line.Substring(operatorPosition + 2).Trim();
-                    if (rightSide.StartsWith(Keywords.AddressOf + " AnonymousMethod"))  //explicit delegate construction
+                    if (rightSide.StartsWith(Constants.AddressOf + " AnonymousMethod"))  //explicit delegate construction
                         return true;
-                    else if (TypeIndex.IsMethodDefined(StringTools.GetFirstWord(rightSide)))    // defined method - but out of our index.  Check it out
+                    else if (TypeIndex.IsMethodDefined(strings_CS.GetFirstWord(rightSide)))    // defined method - but out of our index.  Check it out
                         return true;
-                    else if (StringTools.StartsWithText(rightSide, Keywords.ComListener))    // COM listener - we assume that this is an event
+                    else if (strings_CS.StartsWithText(rightSide, Constants.ComListener))    // COM listener - we assume that this is an event
                         // Yes, I know there's a conversion at goload to allow for this
                         // being on the declaration, but the conversion routines are
                         // supposed to be isolated entities that are independent of the
@@ -1331,19 +1384,19 @@ class Conversion
     /// </summary>
     internal static bool IsEventDetach(string line)
     {
-        if (StringTools.IndexOfCode(line, "-=", 0) == -1)
+        if (strings_CS.IndexOfCode(line, "-=", 0) == -1)
             return false;
 
-        int operatorPosition = StringTools.IndexOfCode(line, "-= " + Keywords.New, 0);
+        int operatorPosition = strings_CS.IndexOfCode(line, "-= " + Constants.New, 0);
         if (operatorPosition == -1)
-            operatorPosition = StringTools.IndexOfCode(line, "-=" + Keywords.New, 0);
+            operatorPosition = strings_CS.IndexOfCode(line, "-=" + Constants.New, 0);
         if (operatorPosition > -1)
         {
-            int newPosition = StringTools.IndexOfWord(line, Keywords.New, operatorPosition);
+            int newPosition = strings_CS.IndexOfWord(line, Constants.New, operatorPosition);
 
             // get the name of the handler and a guess at its name - not perfect but good enough
-            string handlerType = StringTools.GetFirstWord(line.Substring(newPosition + Keywords.New.Length));
-            string handlerName = StringTools.GetRootName(handlerType);
+            string handlerType = strings_CS.GetFirstWord(line.Substring(newPosition + Constants.New.Length));
+            string handlerName = strings_CS.GetRootName(handlerType);
 
             // if it's not a C#.NET method there may not be parentheses.  Let's get them anyway - but ignore any Of
             int bracket = line.IndexOf("(", operatorPosition + 1);
@@ -1352,7 +1405,7 @@ class Conversion
                 // what if a generic was passed in - let's strip off any [ Of]
                 if (line.Substring(bracket).StartsWith("(Of "))
                 {
-                    int ofEnd = StringTools.FindClosingBracket(line, bracket, StringTools.BracketType.Round);
+                    int ofEnd = strings_CS.FindClosingBracket(line, bracket, strings_CS.inputType.Round);
                     if (ofEnd > -1)
                         bracket = line.IndexOf("(", ofEnd + 1);
                 }
@@ -1365,7 +1418,7 @@ class Conversion
                 else
                 {
                     // well, does it look like an anonymous method?
-                    string methodName = StringTools.GetBracketContents(line, bracket, StringTools.BracketType.Round);
+                    string methodName = strings_CS.GetBracketContents(line, bracket, strings_CS.inputType.Round);
                     // if it's on this type it'll be called in its event attach method
                     if (TypeIndex.IsMethodDefined(methodName))
                         return true;
@@ -1374,15 +1427,15 @@ class Conversion
         }
         else
         {
-            operatorPosition = StringTools.IndexOfCode(line, "-=", 0);
+            operatorPosition = strings_CS.IndexOfCode(line, "-=", 0);
             if (operatorPosition > -1)
             {
                 if ((operatorPosition + 2) < line.Length)
                 {
                     string rightSide = line.Substring(operatorPosition + 2).Trim();
-                    if (rightSide.StartsWith(Keywords.AddressOf + " AnonymousMethod"))  //explicit delegate construction
+                    if (rightSide.StartsWith(Constants.AddressOf + " AnonymousMethod"))  //explicit delegate construction
                         return true;
-                    else if (TypeIndex.IsMethodDefined(StringTools.GetFirstWord(rightSide)))    // defined method - but out of our index.  Check it out
+                    else if (TypeIndex.IsMethodDefined(strings_CS.GetFirstWord(rightSide)))    // defined method - but out of our index.  Check it out
                         return true;
                 }
             }
@@ -1398,7 +1451,7 @@ class Conversion
     internal static string GetUsingStatement(string line)
     {
         if (line.Trim().StartsWith("using "))
-            return StringTools.GetLastWord(line.TrimEnd(new char[] { ';' }));
+            return strings_CS.GetLastWord(line.TrimEnd(new char[] { ';' }));
         else
             return "";
     }
@@ -1409,7 +1462,7 @@ class Conversion
     /// </summary>
     internal static string SplitGenericArguments(string typeName, out bool isGeneric, out string genericArguments)
     {
-        int ofStart = StringTools.IndexOfCode(typeName, "(" + Keywords.Of, 0);
+        int ofStart = strings_CS.IndexOfCode(typeName, "(" + Constants.Of, 0);
         if (ofStart > -1)
         {
             isGeneric = true;
@@ -1431,7 +1484,7 @@ class Conversion
     internal static bool IsDelegateAssignment(string line, out string variableName, out string delegateCreation)
     {
         // we need to make sure it's a delegate - make sure name got created in class scope.  We'll assume the kiddy's got this right.
-        if (line.Trim().StartsWith(Keywords.Var + " "))    // use string instead of int because name may be "delegate int..."
+        if (line.Trim().StartsWith(Constants.Var + " "))    // use string instead of int because name may be "delegate int..."
         {
             int equalsPosition = line.IndexOf("=");
             if (equalsPosition > -1)
@@ -1450,7 +1503,7 @@ class Conversion
                 {
                     // Drops the var keyword and the space after it from the left side, so "var
                     // handler = ..." gives "handler".
-                    variableName = line.Substring(0, equalsPosition).Trim().Substring(Keywords.Var.Length + 1).Trim();
+                    variableName = line.Substring(0, equalsPosition).Trim().Substring(Constants.Var.Length + 1).Trim();
                     delegateCreation = creation;
                     return true;
                 }
@@ -1475,7 +1528,7 @@ class Conversion
             return true;
         else
         {
-            string rootName = StringTools.GetRootName(typeName.TrimEnd(new char[] { '`' }));
+            string rootName = strings_CS.GetRootName(typeName.TrimEnd(new char[] { '`' }));
             if (rootName.Length > 2 && rootName.StartsWith("I") && char.IsUpper(rootName[1]) && !char.IsUpper(rootName[2]))
                 return true;
         }
@@ -1491,9 +1544,9 @@ class Conversion
         // group is followed directly by something other than a space or a dot, a space is inserted
         // first so the two sides cannot fuse: "Foo(Of T)(x)" ends up as "Foo (x)". The length
         // check keeps the search index inside the text once it has shrunk.
-        while (ofStart < text.Length - 1 && (ofStart = StringTools.IndexOfCode(text, "(" + Keywords.Of + " ", ofStart + 1)) > -1)
+        while (ofStart < text.Length - 1 && (ofStart = strings_CS.IndexOfCode(text, "(" + Constants.Of + " ", ofStart + 1)) > -1)
         {
-            int ofEnd = StringTools.FindClosingBracket(text, ofStart, StringTools.BracketType.Round);
+            int ofEnd = strings_CS.FindClosingBracket(text, ofStart, strings_CS.inputType.Round);
             if (ofEnd > -1)
             {
                 if (ofEnd + 1 < text.Length)
@@ -1502,7 +1555,7 @@ class Conversion
                         text = text.Insert(ofEnd + 1, " ");
                 }
                 text = text.Remove(ofStart, 1 + ofEnd - ofStart);
-                StringTools.CollapseSpaces(ref text);
+                strings_CS.CollapseSpaces(ref text);
             }
         }
     }
@@ -1595,7 +1648,7 @@ class Conversion
     internal static string ConvertParameterList(string parameters, bool addVariables, List<string> addedVariables, List<string> parameterTypes, out int parameterCount, string memberName, string typeName, bool isDeclarationOnly, string returnType, bool escapeKeywords)
     {
         string result = "";
-        string[] parts = StringTools.SplitOutsideBrackets(parameters, ',');
+        string[] parts = strings_CS.SplitOutsideBrackets(parameters, ',');
         parameterCount = parts.Length;
         for (int i = 0; i < parameterCount; i++)
         {
@@ -1606,26 +1659,26 @@ class Conversion
             bool isVoidPointer;
             ParseParameter(parts[i], out name, out genericArguments, out type, out modifiers, out isVoidPointer);
             if (isVoidPointer)    // void*?
-                ConversionMessages.Add(ConversionMessages.MessageType.ToDo, "There is no equivalent to the 'void*' type in VB.NET");
+                comment_tag.AddErrorComment(comment_tag.Type.ToDo, "There is no equivalent to the 'void*' type in VB.NET");
             string outAttribute;
             // An out parameter becomes ByRef and gains an InteropServices Out() attribute, unless
             // an Out attribute is already written. The attribute joins an existing bracket list
             // when there is one. ref becomes ByRef, and any other parameter gets ByVal appended.
-            if (StringTools.IndexOfWord(modifiers, Keywords.Out, 0, false, true) > -1 && !StringTools.StartsWithText(modifiers, "[Out", true, false) && !StringTools.StartsWithText(modifiers, "[System.Runtime.InteropServices.Out", true, false))    // out
+            if (strings_CS.IndexOfWord(modifiers, Constants.Out, 0, false, true) > -1 && !strings_CS.StartsWithText(modifiers, "[Out", true, false) && !strings_CS.StartsWithText(modifiers, "[System.Runtime.InteropServices.Out", true, false))    // out
             {
-                StringTools.ReplaceWord(ref modifiers, Keywords.Out, Keywords.ByRef, false);
+                strings_CS.ReplaceWord(ref modifiers, Constants.Out, Constants.ByRef, false);
                 outAttribute = "System.Runtime.InteropServices.Out()";
                 if (modifiers.StartsWith("["))
                     modifiers = modifiers.Insert(1, outAttribute + ", ");
                 else
                     modifiers = "[" + outAttribute + "] " + modifiers;
             }
-            else if (StringTools.IndexOfWord(modifiers, Keywords.Ref, 0, false, true) > -1)    // ref
-                StringTools.ReplaceWord(ref modifiers, Keywords.Ref, Keywords.ByRef, false);
+            else if (strings_CS.IndexOfWord(modifiers, Constants.Ref, 0, false, true) > -1)    // ref
+                strings_CS.ReplaceWord(ref modifiers, Constants.Ref, Constants.ByRef, false);
             else    // in
-                modifiers = (modifiers.Length > 0 ? modifiers + " " : "") + Keywords.ByVal;
+                modifiers = (modifiers.Length > 0 ? modifiers + " " : "") + Constants.ByVal;
 
-            StringTools.ReplaceWord(ref modifiers, Keywords.Params, Keywords.ParamArray, false);
+            strings_CS.ReplaceWord(ref modifiers, Constants.Params, Constants.ParamArray, false);
             string attributes;
             if (modifiers.StartsWith("["))
             {
@@ -1636,7 +1689,7 @@ class Conversion
 
                 // A "param:" attribute target is dropped, and the rest of the attribute list is
                 // kept.
-                if (StringTools.StartsWithText(attributes.Replace(" ", ""), "<param:", true, false))
+                if (strings_CS.StartsWithText(attributes.Replace(" ", ""), "<param:", true, false))
                     attributes = "<" + attributes.Substring(attributes.IndexOf(":") + 1).Trim();
 
                 // A bare Optional or Optional() is written fully qualified, since "optional" is
@@ -1644,7 +1697,7 @@ class Conversion
                 // brackets again.
                 if (attributes.IndexOf("Optional") > -1)
                 {
-                    string[] attributeParts = StringTools.SplitOutsideBrackets(attributes.TrimStart(new char[] { '<' }).TrimEnd(new char[] { '>' }), ',');
+                    string[] attributeParts = strings_CS.SplitOutsideBrackets(attributes.TrimStart(new char[] { '<' }).TrimEnd(new char[] { '>' }), ',');
                     for (int j = 0; j < attributeParts.Length; j++)
                     {
                         if (attributeParts[j].Trim() == "Optional")
@@ -1680,15 +1733,15 @@ class Conversion
                 string arrayBrackets = vbType.Substring(bracketPosition);
                 string elementType = vbType.Substring(0, bracketPosition);
                 // Array brackets go after the element type or after the name, depending on
-                // Options.ArrayBracketsAfterType. "int[] values" gives "values As Integer[]" or
+                // frmConversionWizard.t_bArraySpecifierAfterType. "int[] values" gives "values As Integer[]" or
                 // "values[] As Integer".
-                if (Options.ArrayBracketsAfterType)
-                    parameter = modifiers + " " + name + " " + Keywords.As + " " + elementType + genericArguments + arrayBrackets;
+                if (frmConversionWizard.t_bArraySpecifierAfterType)
+                    parameter = modifiers + " " + name + " " + Constants.VbAs + " " + elementType + genericArguments + arrayBrackets;
                 else
-                    parameter = modifiers + " " + name + arrayBrackets + " " + Keywords.As + " " + elementType + genericArguments;
+                    parameter = modifiers + " " + name + arrayBrackets + " " + Constants.VbAs + " " + elementType + genericArguments;
             }
             else
-                parameter = modifiers + " " + name + " " + Keywords.As + " " + vbType + genericArguments;
+                parameter = modifiers + " " + name + " " + Constants.VbAs + " " + vbType + genericArguments;
 
             if (i == 0)
                 result = parameter;
@@ -1701,7 +1754,7 @@ class Conversion
             if (addVariables)
             {
                 bool added;
-                TypeIndex.AddVariable(name, TypeIndex.VariableScope.Local, memberName, vbType, true, 0, false, false, genericArguments.Length > 0, true, out added, typeName, !isDeclarationOnly && returnType != Keywords.Void);
+                Members.AddVariable(name, Members.VariableScope.Local, memberName, vbType, true, 0, false, false, genericArguments.Length > 0, true, out added, typeName, !isDeclarationOnly && returnType != Constants.Void);
                 if (added)
                     addedVariables.Add(name);
             }
@@ -1729,7 +1782,7 @@ class Conversion
     /// </summary>
     internal static bool IsImported(string name, Dictionary<string, List<string>> importsByNamespace)
     {
-        string currentNamespace = ConversionState.CurrentNamespace;
+        string currentNamespace = Context.currentNamespace;
         bool searching = true;
         do
         {
@@ -1759,7 +1812,7 @@ class Conversion
         if (text[start] != '<')
             return -1;
 
-        int end = StringTools.FindClosingBracket(text, start, StringTools.BracketType.Angle);
+        int end = strings_CS.FindClosingBracket(text, start, strings_CS.inputType.Angle);
         if (end == -1)
             return -1;
 
@@ -1783,7 +1836,7 @@ class Conversion
         if (text[end] != '>')
             return -1;
 
-        int start = StringTools.FindOpeningBracket(text, end, StringTools.BracketType.Angle);
+        int start = strings_CS.FindOpeningBracket(text, end, strings_CS.inputType.Angle);
         if (start == -1)
             return -1;
 

@@ -30,7 +30,7 @@ class Members
     private static System.Collections.Generic.Dictionary<string, System.Collections.Generic.List<FunctionInfo>> m_Functions = new System.Collections.Generic.Dictionary<string, System.Collections.Generic.List<FunctionInfo>>();
     private static System.Collections.Generic.Dictionary<string, System.Collections.Generic.List<FunctionInfo>> m_PrivateFunctions = new System.Collections.Generic.Dictionary<string, System.Collections.Generic.List<FunctionInfo>>();
     private static System.Collections.Generic.List<FunctionInfo> m_GlobalFunctions = new System.Collections.Generic.List<FunctionInfo>();
-    private static System.Collections.Generic.Dictionary<string, Utilities.InterfaceInfo> m_Interfaces = new System.Collections.Generic.Dictionary<string, Utilities.InterfaceInfo>();
+    private static System.Collections.Generic.Dictionary<string, TypeRegistry.InterfaceInfo> m_Interfaces = new System.Collections.Generic.Dictionary<string, TypeRegistry.InterfaceInfo>();
     private static System.Collections.Generic.Dictionary<string, System.Collections.Generic.List<EventInfo>> m_PrivateEvents = new System.Collections.Generic.Dictionary<string, System.Collections.Generic.List<EventInfo>>();
     private static System.Collections.Generic.List<EventInfo> m_GlobalEvents = new System.Collections.Generic.List<EventInfo>();
     private static System.Collections.Generic.Dictionary<string, DelegateInfo> m_UserDelegateTypeInfo = new System.Collections.Generic.Dictionary<string, DelegateInfo>();
@@ -93,14 +93,14 @@ class Members
             System.Collections.Generic.List<string> l = m_AllEnumNamespaces[currentNamespace];
             for (int i = 0; (i < l.Count); i++)
             {
-                if (StringFunctions.IndexOfIdentifier(memberName, l[i] + ".", 0, false, true) > -1 && Utilities.IsValidIdentifier(memberName))
+                if (strings_CS.IndexOfIdentifier(memberName, l[i] + ".", 0, false, true) > -1 && Utilities.IsValidIdentifier(memberName))
                     return true;
             }
         }
 
         for (int i = 0; (i < m_EnumNames.Count); i++)
         {
-            if (StringFunctions.IndexOfIdentifier(memberName, m_EnumNames[i] + ".", 0, false, true) > -1 && Utilities.IsValidIdentifier(memberName))
+            if (strings_CS.IndexOfIdentifier(memberName, m_EnumNames[i] + ".", 0, false, true) > -1 && Utilities.IsValidIdentifier(memberName))
                 return true;
         }
 
@@ -147,11 +147,11 @@ class Members
         string name;
         bool isQualified;
         string qualifier;
-        Utilities.SplitQualifiedName(expression, out name, out qualifier, out isQualified);
+        Conversion.SplitMemberAccess(expression, out name, out qualifier, out isQualified);
         if (name.Length == 0)
             return false;
 
-        if (!isQualified || qualifier == Keywords.Me)
+        if (!isQualified || qualifier == Constants.Me)
         {
             string currentNamespace = Context.currentNamespace;
             if (m_Functions.ContainsKey(currentNamespace))
@@ -172,11 +172,11 @@ class Members
         string name;
         bool isQualified;
         string qualifier;
-        Utilities.SplitQualifiedName(expression, out name, out qualifier, out isQualified);
+        Conversion.SplitMemberAccess(expression, out name, out qualifier, out isQualified);
         if (name.Length == 0)
             return false;
 
-        if (!isQualified || qualifier == Keywords.Me)
+        if (!isQualified || qualifier == Constants.Me)
         {
             string currentNamespace = Context.currentNamespace;
             if (m_Functions.ContainsKey(currentNamespace))
@@ -304,7 +304,7 @@ class Members
         if (FunctionNameDiffersOnlyInCase(name, className) || EnumNameDiffersOnlyInCase(name))
         {
             isRenamed = true;
-            ConversionNotes.AddNote(ConversionNotes.NoteType.Note, "The event " + name + " was renamed since Visual Basic does not allow class members with the same name:");
+            comment_tag.AddErrorComment(comment_tag.Type.Note, "The event " + name + " was renamed since Visual Basic does not allow class members with the same name:");
         }
         if (isPrivate)
         {
@@ -340,32 +340,32 @@ class Members
                 if (FunctionNameDiffersOnlyInCase(name, className) || EnumNameDiffersOnlyInCase(name))
                 {
                     isRenamed = true;
-                    ConversionNotes.AddNote(ConversionNotes.NoteType.Note, "The variable " + name + " was renamed since Visual Basic does not allow class members with the same name:");
+                    comment_tag.AddErrorComment(comment_tag.Type.Note, "The variable " + name + " was renamed since Visual Basic does not allow class members with the same name:");
                 }
             }
             else
             {
                 // A local or parameter may not share its enclosing member's name. That check comes
                 // before the check for case-only clashes with other locals.
-                if (checkEnclosingMember && StringFunctions.IsSame(name, enclosingMemberName))
+                if (checkEnclosingMember && strings_CS.IsSame(name, enclosingMemberName))
                 {
                     isRenamed = true;
                     if (isParameter)
-                        ConversionNotes.AddNote(ConversionNotes.NoteType.Note, "The parameter " + name + " was renamed since Visual Basic will not allow parameters with the same name as their enclosing function or property:");
+                        comment_tag.AddErrorComment(comment_tag.Type.Note, "The parameter " + name + " was renamed since Visual Basic will not allow parameters with the same name as their enclosing function or property:");
                     else
-                        ConversionNotes.AddNote(ConversionNotes.NoteType.Note, "The local variable " + name + " was renamed since Visual Basic will not allow local variables with the same name as their enclosing function or property:");
+                        comment_tag.AddErrorComment(comment_tag.Type.Note, "The local variable " + name + " was renamed since Visual Basic will not allow local variables with the same name as their enclosing function or property:");
                 }
                 else if (LocalVariableDiffersOnlyInCase(name))
                 {
                     isRenamed = true;
-                    ConversionNotes.AddNote(ConversionNotes.NoteType.Note, "The variable " + name + " was renamed since Visual Basic will not allow local variables with the same name as parameters or other local variables:");
+                    comment_tag.AddErrorComment(comment_tag.Type.Note, "The variable " + name + " was renamed since Visual Basic will not allow local variables with the same name as parameters or other local variables:");
                 }
             }
         }
 
         // A renamed variable needs no escaping, because the suffix means the name is no longer a
         // keyword.
-        bool needsEscaping = !isRenamed && Utilities.IsVbKeyword(name);
+        bool needsEscaping = !isRenamed && Conversion.IsVBKeyword(name);
         VariableInfo info = new VariableInfo(name, className, typeName, isRenamed, needsEscaping, scopeDepth, isConstant, isStatic, isGenericType);
         switch (scope)
         {
@@ -407,30 +407,30 @@ class Members
             // A ")" before the period means a generic interface in "(Of ...)" form. The interface
             // name is the expression before "(" and the type argument is the expression before
             // ")". Any other parenthesised form leaves interfaceName empty.
-            if (StringFunctions.PreviousNonSpaceChar(header, periodIndex - 1) == ')')
+            if (strings_CS.PreviousNonSpaceChar(header, periodIndex - 1) == ')')
             {
                 int closeIndex = header.LastIndexOf(")", periodIndex);
-                int openIndex = StringFunctions.FindMatchingOpen(header, closeIndex, StringFunctions.BracketType.Round);
+                int openIndex = strings_CS.FindMatchingOpen(header, closeIndex, strings_CS.inputType.Round);
                 if (openIndex > -1 && header.Substring(openIndex + 1).TrimStart().StartsWith("Of "))
                 {
-                    interfaceName = StringFunctions.GetPrecedingExpression(header.Substring(0, openIndex));
-                    interfaceTypeArgument = StringFunctions.GetPrecedingExpression(header.Substring(0, closeIndex));
+                    interfaceName = strings_CS.GetPrecedingExpression(header.Substring(0, openIndex));
+                    interfaceTypeArgument = strings_CS.GetPrecedingExpression(header.Substring(0, closeIndex));
                 }
                 else
                     interfaceName = "";
             }
             else
-                interfaceName = StringFunctions.GetPrecedingExpression(header.Substring(0, periodIndex));
+                interfaceName = strings_CS.GetPrecedingExpression(header.Substring(0, periodIndex));
         }
         else
             interfaceName = "";
 
-        bool needsEscaping = Utilities.IsVbKeyword(name);
+        bool needsEscaping = Conversion.IsVBKeyword(name);
         // A function returns a value. Its header ends with ")" and contains neither void nor
         // operator.
         bool isFunction = header.EndsWith(")")
-            && StringFunctions.IndexOfCode(header, Keywords.Void, 0, false, true) == -1
-            && StringFunctions.IndexOfCode(header, Keywords.Operator, 0, false, true) == -1;
+            && strings_CS.IndexOfCode(header, Constants.Void, 0, false, true) == -1
+            && strings_CS.IndexOfCode(header, Constants.Operator, 0, false, true) == -1;
         string returnType = Utilities.GetReturnType(header);
         FunctionInfo info = new FunctionInfo(name, className, isPrivate, returnType, isFunction, needsEscaping, isProperty, isStatic,
             isExplicitImplementation, interfaceName, interfaceTypeArgument, parameterCount, parameterTypes);
@@ -515,7 +515,7 @@ class Members
         }
     }
 
-    internal static System.Collections.Generic.Dictionary<string, Utilities.InterfaceInfo.InterfaceMemberInfo> GetInterfaceMembers(string interfaceName)
+    internal static System.Collections.Generic.Dictionary<string, TypeRegistry.InterfaceInfo.InterfaceMember> GetInterfaceMembers(string interfaceName)
     {
         foreach (string key in GetMatchingInterfaceKeys(interfaceName))
         {
@@ -550,8 +550,8 @@ class Members
                     if (!isRecursive || interfaceName != baseInterface)
                     {
                         if (FindInterfaceMember(baseInterface, memberName, parameterCount, parameterTypes, returnType, out foundInterface, true)
-                            || Utilities.FrameworkTypes.FindInterfaceMember(baseInterface, memberName, parameterCount, parameterTypes, returnType, out foundInterface, true)
-                            || Utilities.ReferencedTypes.FindInterfaceMember(baseInterface, memberName, parameterCount, parameterTypes, returnType, out foundInterface, true))
+                            || Conversion.FrameworkData.InterfaceHasMember(baseInterface, memberName, parameterCount, parameterTypes, returnType, out foundInterface, true)
+                            || Conversion.ReferenceData.InterfaceHasMember(baseInterface, memberName, parameterCount, parameterTypes, returnType, out foundInterface, true))
                             return true;
                     }
                 }
@@ -577,8 +577,8 @@ class Members
                     if (!isRecursive || interfaceName != baseInterface)
                     {
                         if (FindInterfaceEvent(baseInterface, eventName, out foundInterface, true)
-                            || Utilities.FrameworkTypes.FindInterfaceEvent(baseInterface, eventName, out foundInterface, true)
-                            || Utilities.ReferencedTypes.FindInterfaceEvent(baseInterface, eventName, out foundInterface, true))
+                            || Conversion.FrameworkData.InterfaceHasEvent(baseInterface, eventName, out foundInterface, true)
+                            || Conversion.ReferenceData.InterfaceHasEvent(baseInterface, eventName, out foundInterface, true))
                             return true;
                     }
                 }
@@ -851,7 +851,7 @@ class Members
         // When logging is on, each processed line is appended to this file. The file is deleted
         // when the scan finishes.
         string tempLogFile = "";
-        if (Options.CreateLogFiles)
+        if (frmConversionWizard.CreateLogFiles)
             tempLogFile = System.IO.Directory.GetCurrentDirectory() + "\\Instant VB AcquireMembersPass.txt";
 
         Context.SetStatus(Context.StatusType.UserListContext);
@@ -876,7 +876,7 @@ class Members
 
         // Notes raised by AddEvent and AddVariable are suppressed during the scan and turned back
         // on after the loop.
-        ConversionNotes.Suppressed = true;
+        comment_tag.IgnoreErrors = true;
         for (int ln = 0; ln < fileLines.Count; ln++)
         {
             // A line that throws is skipped by the empty catch below. Whatever it recorded before
@@ -890,7 +890,7 @@ class Members
 
                 line = line.TrimEnd(new char[] { '\r' });
 
-                if (Options.CreateLogFiles)
+                if (frmConversionWizard.CreateLogFiles)
                 {
                     System.IO.FileStream fs = new System.IO.FileStream(tempLogFile, System.IO.FileMode.Append, System.IO.FileAccess.Write);
                     System.IO.StreamWriter sw = new System.IO.StreamWriter(fs, System.Text.Encoding.Default);
@@ -908,10 +908,10 @@ class Members
                     if (!inServerScript)
                     {
                         skipLine = true;
-                        if (StringFunctions.StartsWithText(line.Trim(), "<script ") && StringFunctions.IndexOfIdentifier(line.Replace(" ", ""), "runat=", 0, true, false) > -1)
+                        if (strings_CS.StartsWithText(line.Trim(), "<script ") && strings_CS.IndexOfIdentifier(line.Replace(" ", ""), "runat=", 0, true, false) > -1)
                             inServerScript = true;
                     }
-                    else if (StringFunctions.StartsWithText(line.Trim().Replace(" ", ""), "</script"))
+                    else if (strings_CS.StartsWithText(line.Trim().Replace(" ", ""), "</script"))
                     {
                         skipLine = true;
                         inServerScript = false;
@@ -927,14 +927,14 @@ class Members
                     continue;
 
                 string comment;
-                ConversionHelpers.StripComment(ref line, out comment);
+                TextHelper.SplitOffComment(ref line, out comment);
                 string trimmedLine = line.Trim();
                 if (line.Trim().StartsWith("["))
                 {
                     string attributes;
                     string attributeTarget;
                     bool isAssemblyAttribute;
-                    ConversionHelpers.StripAttributes(ref line, out attributes, out attributeTarget, out isAssemblyAttribute);
+                    TextHelper.ConvertAttributes(ref line, out attributes, out attributeTarget, out isAssemblyAttribute);
                     if (line.Trim().Length == 0)
                         continue;
                 }
@@ -1024,10 +1024,10 @@ class Members
                     {
                         // Accessor lines that stand alone are skipped. The property line carries
                         // the accessors.
-                        if (trimmedLine == Keywords.Get || trimmedLine == Keywords.Set)
+                        if (trimmedLine == Constants.Get || trimmedLine == Constants.Set)
                             continue;
 
-                        if (LineClassifier.IsEventDeclaration(line))
+                        if (SourceCleanup.IsEventDeclaration(line))
                         {
                             if (m_Interfaces.ContainsKey(interfaceKey))
                             {
@@ -1064,14 +1064,14 @@ class Members
                             string memberType;
                             bool isGeneric;
                             Utilities.ParseMemberHeader(line, out memberName, out memberType, out isGeneric);
-                            // An indexer parses as a member named Keywords.Me and is stored as
+                            // An indexer parses as a member named Constants.Me and is stored as
                             // get_Item.
-                            if (memberName == Keywords.Me)
+                            if (memberName == Constants.Me)
                                 memberName = "get_Item";
 
                             string convertedType;
-                            if (memberType == Keywords.Void)
-                                convertedType = StringFunctions.Capitalize(Keywords.Void);
+                            if (memberType == Constants.Void)
+                                convertedType = strings_CS.Capitalize(Constants.Void);
                             else
                             {
                                 // Generic member types get "`" appended, the same convention used
@@ -1092,33 +1092,33 @@ class Members
                     continue;
                 }
 
-                LineClassifier.LineType lineType;
+                SourceCleanup.LineType lineType;
                 if (inMethodBody)
                 {
                     // Inside a method body, line classification is skipped. Every line counts as
                     // Other, which only the += and event-wiring checks below use.
-                    lineType = LineClassifier.LineType.Other;
+                    lineType = SourceCleanup.LineType.Other;
                 }
                 else
                 {
                     bool hasBody = LineAnalysis.HasBody(line, fileLines, ln);
-                    lineType = LineClassifier.GetLineType(line, hasBody, GetEnclosingTypeName(typeStack));
+                    lineType = SourceCleanup.GetLineType(line, hasBody, GetEnclosingTypeName(typeStack));
 
                     // Root namespace detection runs only in the Members pass, and only until a
                     // second root is found. A type outside any namespace means there is no common
                     // root.
-                    if (!ProjectInfo.HasMultipleRootNamespaces && type == AcquireMembersType.Members)
+                    if (!Instant_VB_CS.Project.HasMultipleRootNamespaces && type == AcquireMembersType.Members)
                     {
-                        if (lineType == LineClassifier.LineType.DelegateDeclaration
-                            || lineType == LineClassifier.LineType.ClassHeader
-                            || lineType == LineClassifier.LineType.StructureHeader
-                            || lineType == LineClassifier.LineType.InterfaceHeader
-                            || lineType == LineClassifier.LineType.EnumHeader)
+                        if (lineType == SourceCleanup.LineType.DelegateDeclaration
+                            || lineType == SourceCleanup.LineType.ClassHeader
+                            || lineType == SourceCleanup.LineType.StructureHeader
+                            || lineType == SourceCleanup.LineType.InterfaceHeader
+                            || lineType == SourceCleanup.LineType.EnumHeader)
                         {
                             if (m_Namespaces.Count == 0)
                             {
-                                ProjectInfo.HasMultipleRootNamespaces = true;
-                                ProjectInfo.RootNamespace = "";
+                                Instant_VB_CS.Project.HasMultipleRootNamespaces = true;
+                                Instant_VB_CS.Project.RootNamespace = "";
                             }
                             else
                             {
@@ -1127,12 +1127,12 @@ class Members
                                 // root, while a type in Baz sets HasMultipleRootNamespaces and
                                 // clears the root.
                                 string rootNamespace = m_Namespaces.ToArray()[m_Namespaces.Count - 1];
-                                if (ProjectInfo.RootNamespace.Length == 0)
-                                    ProjectInfo.RootNamespace = rootNamespace;
-                                else if (rootNamespace != ProjectInfo.RootNamespace && !rootNamespace.StartsWith(ProjectInfo.RootNamespace + "."))
+                                if (Instant_VB_CS.Project.RootNamespace.Length == 0)
+                                    Instant_VB_CS.Project.RootNamespace = rootNamespace;
+                                else if (rootNamespace != Instant_VB_CS.Project.RootNamespace && !rootNamespace.StartsWith(Instant_VB_CS.Project.RootNamespace + "."))
                                 {
-                                    ProjectInfo.HasMultipleRootNamespaces = true;
-                                    ProjectInfo.RootNamespace = "";
+                                    Instant_VB_CS.Project.HasMultipleRootNamespaces = true;
+                                    Instant_VB_CS.Project.RootNamespace = "";
                                 }
                             }
                         }
@@ -1140,7 +1140,7 @@ class Members
 
                     switch (lineType)
                     {
-                        case LineClassifier.LineType.DelegateDeclaration:
+                        case SourceCleanup.LineType.DelegateDeclaration:
                             if (type == AcquireMembersType.Types)
                             {
                                 DeclarationConverter.NormalizeHeader(ref line);
@@ -1152,19 +1152,19 @@ class Members
                                 int parenIndex = LineClassifier.IndexOfParameterList(convertedHeader);
                                 string parameters;
                                 if (parenIndex > -1)
-                                    parameters = StringFunctions.GetBracketContents(convertedHeader, parenIndex, StringFunctions.BracketType.Round);
+                                    parameters = strings_CS.GetBracketContents(convertedHeader, parenIndex, strings_CS.inputType.Round);
                                 else
                                     parameters = "";
-                                int delegateIndex = StringFunctions.IndexOfCode(line, Keywords.Delegate, 0, false, true);
+                                int delegateIndex = strings_CS.IndexOfCode(line, Constants.Delegate, 0, false, true);
                                 // The return type is the expression just after the delegate
                                 // keyword.
-                                string returnType = StringFunctions.GetLeadingExpression(line.Substring(delegateIndex + Keywords.Delegate.Length));
+                                string returnType = strings_CS.GetLeadingExpression(line.Substring(delegateIndex + Constants.Delegate.Length));
                                 DelegateInfo info = new DelegateInfo(parameters, returnType);
                                 // A public delegate has no private keyword and sits at top level
                                 // or is accessible outside its type; it goes into the shared
                                 // dictionary. All other delegates go under the current scope key.
                                 // In both cases the first declaration of a name wins.
-                                if (StringFunctions.IndexOfCode(line, Keywords.Private, 0) == -1
+                                if (strings_CS.IndexOfCode(line, Constants.Private, 0) == -1
                                     && (typeStack.Count == 0 || LineClassifier.IsAccessibleOutsideType(line)))
                                 {
                                     if (!m_UserDelegateTypeInfo.ContainsKey(delegateName))
@@ -1183,23 +1183,23 @@ class Members
                             }
                             break;
 
-                        case LineClassifier.LineType.AbstractMethodHeader:
-                        case LineClassifier.LineType.MethodHeader:
+                        case SourceCleanup.LineType.AbstractMethodHeader:
+                        case SourceCleanup.LineType.MethodHeader:
                             if (type == AcquireMembersType.Members)
                             {
                                 // Only a void InitializeComponent() header turns on event-wiring
                                 // capture. Capture ends when that method's closing brace is
                                 // reached.
-                                if (lineType == LineClassifier.LineType.MethodHeader && trimmedLine.EndsWith("InitializeComponent()")
-                                    && StringFunctions.IndexOfCode(trimmedLine, Keywords.Void, 0, false, true) > -1)
+                                if (lineType == SourceCleanup.LineType.MethodHeader && trimmedLine.EndsWith("InitializeComponent()")
+                                    && strings_CS.IndexOfCode(trimmedLine, Constants.Void, 0, false, true) > -1)
                                     inInitializeComponent = true;
 
                                 DeclarationConverter.NormalizeHeader(ref line);
-                                if (lineType == LineClassifier.LineType.MethodHeader && LineClassifier.IsOperatorOverload(line))
+                                if (lineType == SourceCleanup.LineType.MethodHeader && LineClassifier.IsOperatorOverload(line))
                                 {
                                     // Only == is recorded, for HasEqualityOperator. Operator
                                     // overloads are not added as functions.
-                                    if (StringFunctions.IndexOfCode(line, Keywords.Operator + " ==", 0) > -1 && typeStack.Count > 0)
+                                    if (strings_CS.IndexOfCode(line, Constants.Operator + " ==", 0) > -1 && typeStack.Count > 0)
                                         m_TypesWithEqualityOperator.Add(GetEnclosingTypeName(typeStack));
                                 }
                                 else
@@ -1216,20 +1216,20 @@ class Members
                                         GetParameterInfo(line, out parameterCount, out parameterTypes, out isProperty, out parameterList, out parameterNames);
                                         // A header that does not start with public, internal or
                                         // protected is treated as private.
-                                        bool isPrivate = !(line.Trim().StartsWith(Keywords.Public) || line.Trim().StartsWith(Keywords.Internal)
-                                            || line.Trim().StartsWith(Keywords.Protected));
+                                        bool isPrivate = !(line.Trim().StartsWith(Constants.Public) || line.Trim().StartsWith(Constants.Internal)
+                                            || line.Trim().StartsWith(Constants.Protected));
                                         AddFunction(line, functionName, namespaceName, GetEnclosingTypeName(typeStack), isPrivate,
-                                            LineClassifier.IsPropertyHeader(line), (StringFunctions.IndexOfCode(line, Keywords.Static, 0) > -1),
+                                            LineClassifier.IsPropertyHeader(line), (strings_CS.IndexOfCode(line, Constants.Static, 0) > -1),
                                             parameterCount, parameterTypes);
 
                                         // Overloads are counted only for methods with bodies and
                                         // only under a non-empty scope key. A repeated name raises
                                         // Count, while IsVirtual and IsOverride keep the values
                                         // from the first overload.
-                                        if (lineType == LineClassifier.LineType.MethodHeader && currentNamespace.Length > 0)
+                                        if (lineType == SourceCleanup.LineType.MethodHeader && currentNamespace.Length > 0)
                                         {
-                                            bool isVirtual = StringFunctions.IndexOfCode(line, Keywords.Virtual, 0) > -1;
-                                            bool isOverride = StringFunctions.IndexOfCode(line, Keywords.Override, 0) > -1;
+                                            bool isVirtual = strings_CS.IndexOfCode(line, Constants.Virtual, 0) > -1;
+                                            bool isOverride = strings_CS.IndexOfCode(line, Constants.Override, 0) > -1;
                                             AddClassMethod(currentNamespace, functionName, isVirtual, isOverride);
                                         }
                                     }
@@ -1237,35 +1237,35 @@ class Members
                             }
                             // Abstract headers have no body, so only MethodHeader enters body
                             // mode. The depth is reset to 0 so that the next "{" makes it 1.
-                            if (lineType == LineClassifier.LineType.MethodHeader)
+                            if (lineType == SourceCleanup.LineType.MethodHeader)
                             {
                                 inMethodBody = true;
                                 methodBraceDepth = 0;
                             }
                             break;
 
-                        case LineClassifier.LineType.ClassHeader:
+                        case SourceCleanup.LineType.ClassHeader:
                             {
-                                string className = LineClassifier.GetClassName(line);
+                                string className = SourceCleanup.GetClassName(line);
                                 // The class is pushed in both passes so that nesting stays
                                 // correct, but it is recorded only in the Types pass.
                                 typeStack.Push(new EnclosingTypeInfo(className, false));
                                 m_ClassNames.Push(className);
                                 if (type == AcquireMembersType.Types)
-                                    AddClass(Context.currentNamespace, className, (StringFunctions.IndexOfCode(line, Keywords.Partial + " ", 0) > -1),
+                                    AddClass(Context.currentNamespace, className, (strings_CS.IndexOfCode(line, Constants.Partial + " ", 0) > -1),
                                         LineClassifier.GetBaseTypeName(line));
                             }
                             break;
 
-                        case LineClassifier.LineType.StructureHeader:
+                        case SourceCleanup.LineType.StructureHeader:
                             {
-                                string structureName = LineClassifier.GetStructureName(line);
+                                string structureName = SourceCleanup.GetStructName(line);
                                 // A structure header whose name cannot be read is not pushed.
                                 if (structureName.Length > 0)
                                 {
                                     if (type == AcquireMembersType.Types)
                                     {
-                                        if (StringFunctions.IndexOfCode(line, Keywords.Private, 0) == -1
+                                        if (strings_CS.IndexOfCode(line, Constants.Private, 0) == -1
                                             && (typeStack.Count == 0 || LineClassifier.IsAccessibleOutsideType(line)))
                                         {
                                             m_StructureTypeNames.Add(structureName);
@@ -1284,15 +1284,15 @@ class Members
                             }
                             break;
 
-                        case LineClassifier.LineType.InterfaceHeader:
+                        case SourceCleanup.LineType.InterfaceHeader:
                             // inInterface is set for every interface so that its body is skipped.
                             // Only accessible interfaces get a key, so the members of other
                             // interfaces are not recorded.
                             inInterface = true;
-                            if (type == AcquireMembersType.Types && StringFunctions.IndexOfCode(line, Keywords.Private, 0) == -1
+                            if (type == AcquireMembersType.Types && strings_CS.IndexOfCode(line, Constants.Private, 0) == -1
                                 && (typeStack.Count == 0 || LineClassifier.IsAccessibleOutsideType(line)))
                             {
-                                string interfaceName = LineClassifier.GetInterfaceName(line);
+                                string interfaceName = SourceCleanup.GetInterfaceName(line);
                                 string currentTypeName = CurrentTypeName;
                                 // The key is CurrentTypeName followed by the interface name, so
                                 // nested interfaces of different types do not collide.
@@ -1304,28 +1304,28 @@ class Members
                                     if (colonIndex > -1)
                                     {
                                         string baseList = line.Substring(colonIndex + 1).TrimStart();
-                                        string[] baseNames = StringFunctions.SplitTopLevel(baseList, ',');
+                                        string[] baseNames = strings_CS.SplitTopLevel(baseList, ',');
                                         for (int i = 0; i < baseNames.Length; i++)
                                         {
                                             // Only the last segment of each base name is kept. The
                                             // top-level split keeps generic arguments with their
                                             // base.
-                                            baseInterfaces.Add(StringFunctions.GetLastSegment(baseNames[i].Trim()));
+                                            baseInterfaces.Add(strings_CS.GetLastSegment(baseNames[i].Trim()));
                                         }
                                     }
-                                    m_Interfaces.Add(interfaceKey, new Utilities.InterfaceInfo(interfaceName, baseInterfaces));
+                                    m_Interfaces.Add(interfaceKey, new TypeRegistry.InterfaceInfo(interfaceName, baseInterfaces));
                                 }
                             }
                             break;
 
-                        case LineClassifier.LineType.EnumHeader:
+                        case SourceCleanup.LineType.EnumHeader:
                             inEnum = true;
                             if (type == AcquireMembersType.Types)
                             {
                                 string enumName = LineClassifier.GetEnumName(line);
                                 if (enumName.Length > 0)
                                 {
-                                    if (StringFunctions.IndexOfCode(line, Keywords.Private, 0) == -1
+                                    if (strings_CS.IndexOfCode(line, Constants.Private, 0) == -1
                                         && (typeStack.Count == 0 || LineClassifier.IsAccessibleOutsideType(line)))
                                     {
                                         m_EnumNames.Add(enumName);
@@ -1341,7 +1341,7 @@ class Members
                             }
                             break;
 
-                        case LineClassifier.LineType.EventDeclaration:
+                        case SourceCleanup.LineType.EventDeclaration:
                             if (type == AcquireMembersType.Members)
                             {
                                 string eventName = LineClassifier.GetEventName(line);
@@ -1349,19 +1349,19 @@ class Members
                                 {
                                     // An event is private when it has the private keyword or is
                                     // not accessible outside its type.
-                                    bool isPrivate = !(StringFunctions.IndexOfCode(line, Keywords.Private, 0) == -1 && LineClassifier.IsAccessibleOutsideType(line));
+                                    bool isPrivate = !(strings_CS.IndexOfCode(line, Constants.Private, 0) == -1 && LineClassifier.IsAccessibleOutsideType(line));
                                     AddEvent(eventName, false, GetEnclosingTypeName(typeStack), isPrivate);
                                 }
                             }
                             break;
 
-                        case LineClassifier.LineType.ExplicitEventHeader:
+                        case SourceCleanup.LineType.ExplicitEventHeader:
                             // Event accessor blocks are skipped in the same way as method bodies.
                             inMethodBody = true;
                             methodBraceDepth = 0;
                             break;
 
-                        case LineClassifier.LineType.FileLevelDeclaration:
+                        case SourceCleanup.LineType.FileLevelDeclaration:
                             if (type == AcquireMembersType.Members)
                             {
                                 DeclarationConverter.NormalizeHeader(ref line);
@@ -1372,7 +1372,7 @@ class Members
                             }
                             break;
 
-                        case LineClassifier.LineType.NamespaceStatement:
+                        case SourceCleanup.LineType.NamespaceStatement:
                             namespaceName = line.Trim().Substring("namespace".Length).Trim();
                             m_Namespaces.Push(namespaceName);
                             // A nested namespace restarts the shared namespace brace count.
@@ -1381,14 +1381,14 @@ class Members
                     }
                 }
 
-                if (lineType == LineClassifier.LineType.Other)
+                if (lineType == SourceCleanup.LineType.Other)
                 {
                     if (type == AcquireMembersType.Types)
                     {
-                        int plusEqualsIndex = StringFunctions.IndexOfIdentifier(line, "+=", 0, false, true);
+                        int plusEqualsIndex = strings_CS.IndexOfIdentifier(line, "+=", 0, false, true);
                         if (plusEqualsIndex > -1)
                         {
-                            string target = StringFunctions.GetExpressionBefore(line, plusEqualsIndex, false).Trim();
+                            string target = strings_CS.GetExpressionBefore(line, plusEqualsIndex, false).Trim();
                             // Only statements that begin with the target, such as "x += y", are
                             // recorded, and each target is recorded once.
                             if ((line.TrimStart().StartsWith(target + " +=") || line.TrimStart().StartsWith(target + "+="))
@@ -1406,7 +1406,7 @@ class Members
                                 string eventName;
                                 string handlerName;
                                 bool isLambda;
-                                ConversionHelpers.ParseEventWiring(line, out eventName, out handlerName, out isLambda);
+                                TextHelper.ParseEventSubscription(line, out eventName, out handlerName, out isLambda);
                                 // Lambda handlers and empty handler names are not recorded.
                                 if (handlerName != null && handlerName.Length > 0 && !isLambda)
                                 {
@@ -1428,7 +1428,7 @@ class Members
                                     // field together with the class that does the wiring.
                                     if (eventName.IndexOf(".") > -1)
                                     {
-                                        string fieldName = StringFunctions.GetFirstWord(eventName);
+                                        string fieldName = strings_CS.GetFirstWord(eventName);
                                         string fieldKey = Context.currentNamespace + fieldName;
                                         if (!m_EventFields.ContainsKey(fieldKey))
                                             m_EventFields.Add(fieldKey, className);
@@ -1443,8 +1443,8 @@ class Members
             {
             }
         }
-        ConversionNotes.Suppressed = false;
-        if (Options.CreateLogFiles)
+        comment_tag.IgnoreErrors = false;
+        if (frmConversionWizard.CreateLogFiles)
             System.IO.File.Delete(tempLogFile);
     }
 
@@ -1457,7 +1457,7 @@ class Members
         for (int i = 0; (i < m_GlobalVariables.Count); i++)
         {
             string name = m_GlobalVariables[i].Name;
-            if (StringFunctions.IndexOfIdentifier(line, name, 0, false, true) != -1 && StringFunctions.IndexOfIdentifier(originalLine, name, 0, false, true) != -1)
+            if (strings_CS.IndexOfIdentifier(line, name, 0, false, true) != -1 && strings_CS.IndexOfIdentifier(originalLine, name, 0, false, true) != -1)
             {
                 // A variable of the same class is accessed bare, like a private one. One of the
                 // base class may appear bare or qualified, so both forms are converted. Any other
@@ -1487,7 +1487,7 @@ class Members
             System.Collections.Generic.List<VariableInfo> l = m_PrivateVariables[currentNamespace];
             for (int i = 0; (i < l.Count); i++)
             {
-                if (StringFunctions.IndexOfIdentifier(line, l[i].Name, 0, false, true) != -1 && StringFunctions.IndexOfIdentifier(originalLine, l[i].Name, 0, false, true) != -1)
+                if (strings_CS.IndexOfIdentifier(line, l[i].Name, 0, false, true) != -1 && strings_CS.IndexOfIdentifier(originalLine, l[i].Name, 0, false, true) != -1)
                 {
                     QualifyCaseCollision(ref line, l[i].Name, l[i].IsStatic, inSharedMember, className);
                     ConvertVariableReferences(ref line, l[i], VariableScope.Private);
@@ -1500,11 +1500,11 @@ class Members
     {
         for (int i = 0; (i < m_LocalVariables.Count); i++)
         {
-            if (StringFunctions.IndexOfCode(line, m_LocalVariables[i].Name, 0, false, true) != -1)
+            if (strings_CS.IndexOfCode(line, m_LocalVariables[i].Name, 0, false, true) != -1)
             {
-                // A local whose lower-cased name equals Keywords.Value is converted even when the
+                // A local whose lower-cased name equals Constants.Value is converted even when the
                 // original line does not contain it.
-                if (StringFunctions.IndexOfCode(originalLine, m_LocalVariables[i].Name, 0, false, true) != -1 || m_LocalVariables[i].Name.ToLower() == Keywords.Value)
+                if (strings_CS.IndexOfCode(originalLine, m_LocalVariables[i].Name, 0, false, true) != -1 || m_LocalVariables[i].Name.ToLower() == Constants.Value)
                     ConvertVariableReferences(ref line, m_LocalVariables[i], VariableScope.Local);
             }
         }
@@ -1523,23 +1523,23 @@ class Members
             System.Collections.Generic.List<FunctionInfo> functions = m_Functions[currentNamespace];
             for (int i = 0; (i < functions.Count); i++)
             {
-                if (StringFunctions.IndexOfIdentifier(line, functions[i].Name, 0, false, true) != -1)
+                if (strings_CS.IndexOfIdentifier(line, functions[i].Name, 0, false, true) != -1)
                 {
                     string name = functions[i].Name;
                     QualifyCaseCollision(ref line, name, functions[i].IsStatic, inSharedMember, className);
                     FunctionInfo info = functions[i];
                     if (info.UsesReferenceEquality)
                     {
-                        ConversionHelpers.ConvertReferenceEquality(ref line, name, false, false, info.IsFunction, info.IsArrayReturn, "");
-                        ConversionHelpers.ConvertReferenceEquality(ref line, Keywords.Me + "." + name, false, false, info.IsFunction, info.IsArrayReturn, "");
+                        TextHelper.ConvertComparisonsToIs(ref line, name, false, false, info.IsFunction, info.IsArrayReturn, "");
+                        TextHelper.ConvertComparisonsToIs(ref line, Constants.Me + "." + name, false, false, info.IsFunction, info.IsArrayReturn, "");
                     }
                     else if (info.UsesIntegerDivision)
                     {
                         ConversionHelpers.ConvertIntegerDivision(ref line, name, false, false, info.IsFunction, info.IsArrayReturn);
-                        ConversionHelpers.ConvertIntegerDivision(ref line, Keywords.Me + "." + name, false, false, info.IsFunction, info.IsArrayReturn);
+                        ConversionHelpers.ConvertIntegerDivision(ref line, Constants.Me + "." + name, false, false, info.IsFunction, info.IsArrayReturn);
                     }
                     if (info.IsObjectType)
-                        ConversionHelpers.ConvertObjectUsage(ref line, name);
+                        TextHelper.CastToObjectForObjectMembers(ref line, name);
 
                     // Constructors, whose name equals the class name, and properties get no call
                     // parentheses.
@@ -1551,11 +1551,11 @@ class Members
                         // The bare name is left when a local with the same name shadows it.
                         // Me.name is renamed in every case.
                         if (!IsLocalVariable(name))
-                            StringFunctions.ReplaceWholeWord(ref line, name, name + Renamed_Suffix, true, false, true);
+                            strings_CS.ReplaceWholeWord(ref line, name, name + Renamed_Suffix, true, false, true);
 
-                        StringFunctions.ReplaceWholeWord(ref line, Keywords.Me + "." + name, Keywords.Me + "." + name + Renamed_Suffix, true, false, true);
+                        strings_CS.ReplaceWholeWord(ref line, Constants.Me + "." + name, Constants.Me + "." + name + Renamed_Suffix, true, false, true);
                     }
-                    else if (info.NeedsEscaping && StringFunctions.IndexOfIdentifier(originalLine, name, 0, false, true) > -1 && !StringFunctions.IsSame(name, Keywords.New))
+                    else if (info.NeedsEscaping && strings_CS.IndexOfIdentifier(originalLine, name, 0, false, true) > -1 && !strings_CS.IsSame(name, Constants.New))
                     {
                         string searchText;
                         // A method is escaped only where "(" follows it, and a property at every
@@ -1567,9 +1567,9 @@ class Members
                             searchText = name + "(";
 
                         int index = -1;
-                        while ((index = StringFunctions.IndexOfCode(line, searchText, index + 1, false, true)) > -1)
+                        while ((index = strings_CS.IndexOfCode(line, searchText, index + 1, false, true)) > -1)
                         {
-                            StringFunctions.ReplaceAt(ref line, index, name.Length, "@" + name);
+                            strings_CS.ReplaceAt(ref line, index, name.Length, "@" + name);
                         }
                     }
                 }
@@ -1588,7 +1588,7 @@ class Members
         if (LocalVariableDiffersOnlyInCase(name) && !IsClassName(name))
         {
             int index = -1;
-            while ((index = StringFunctions.IndexOfCode(line, name, index + 1, false, true)) > -1)
+            while ((index = strings_CS.IndexOfCode(line, name, index + 1, false, true)) > -1)
             {
                 // After an insert the name moves to the right and the next search finds it again.
                 // IsQualifiedAt prevents a second qualifier from being added.
@@ -1601,7 +1601,7 @@ class Members
                             line = line.Insert(index, className + ".");
                     }
                     else
-                        line = line.Insert(index, Keywords.Me + ".");
+                        line = line.Insert(index, Constants.Me + ".");
                 }
             }
 
@@ -1609,14 +1609,14 @@ class Members
             if (isStatic || inSharedMember)
                 qualifier = className;
             else
-                qualifier = Keywords.Me;
+                qualifier = Constants.Me;
 
             // Qualification after For, Using, As and New is taken back, because in those places
             // the name is a declaration or a type rather than a member reference.
-            StringFunctions.ReplaceWholeWord(ref line, Keywords.For + " " + qualifier + "." + name, Keywords.For + " " + name, true);
-            StringFunctions.ReplaceWholeWord(ref line, Keywords.Using + " " + qualifier + "." + name, Keywords.Using + " " + name, true);
-            StringFunctions.ReplaceWholeWord(ref line, Keywords.AsOperator + " " + qualifier + "." + name, Keywords.As + " " + name, true);
-            StringFunctions.ReplaceWholeWord(ref line, Keywords.New + " " + qualifier + "." + name, Keywords.NewOperator + " " + name, true);
+            strings_CS.ReplaceWholeWord(ref line, Constants.For + " " + qualifier + "." + name, Constants.For + " " + name, true);
+            strings_CS.ReplaceWholeWord(ref line, Constants.Using + " " + qualifier + "." + name, Constants.Using + " " + name, true);
+            strings_CS.ReplaceWholeWord(ref line, Constants.AsOperator + " " + qualifier + "." + name, Constants.VbAs + " " + name, true);
+            strings_CS.ReplaceWholeWord(ref line, Constants.New + " " + qualifier + "." + name, Constants.NewOperator + " " + name, true);
         }
     }
 
@@ -1624,7 +1624,7 @@ class Members
     {
         for (int i = 0; (i < m_GlobalFunctions.Count); i++)
         {
-            if (StringFunctions.IndexOfIdentifier(line, m_GlobalFunctions[i].Name, 0, false, true) != -1)
+            if (strings_CS.IndexOfIdentifier(line, m_GlobalFunctions[i].Name, 0, false, true) != -1)
             {
                 string name = m_GlobalFunctions[i].Name;
                 if (m_GlobalFunctions[i].ClassName == className || m_GlobalFunctions[i].ClassName == baseClassName)
@@ -1641,24 +1641,24 @@ class Members
                         qualifier = info.ClassName;
                     else
                         qualifier = "";
-                    ConversionHelpers.ConvertReferenceEquality(ref line, name, true, true, info.IsFunction, info.IsArrayReturn, qualifier);
+                    TextHelper.ConvertComparisonsToIs(ref line, name, true, true, info.IsFunction, info.IsArrayReturn, qualifier);
                 }
                 else if (info.UsesIntegerDivision)
                     ConversionHelpers.ConvertIntegerDivision(ref line, name, true, true, info.IsFunction, info.IsArrayReturn);
 
                 if (info.IsObjectType)
-                    ConversionHelpers.ConvertObjectUsage(ref line, name);
+                    TextHelper.CastToObjectForObjectMembers(ref line, name);
 
                 // Only a member named New is escaped, only after a period, and not after MyBase or
                 // Me, where .New is a constructor call.
-                if (info.NeedsEscaping && StringFunctions.IndexOfIdentifier(originalLine, name, 0, false, true) > -1 && StringFunctions.IsSame(name, Keywords.New))
+                if (info.NeedsEscaping && strings_CS.IndexOfIdentifier(originalLine, name, 0, false, true) > -1 && strings_CS.IsSame(name, Constants.New))
                 {
                     int index = -1;
-                    while ((index = StringFunctions.IndexOfIdentifier(line, "." + name, index + 1, false, true)) > -1)
+                    while ((index = strings_CS.IndexOfIdentifier(line, "." + name, index + 1, false, true)) > -1)
                     {
-                        string qualifier = StringFunctions.GetPrecedingExpression(line.Substring(0, index));
-                        if (!StringFunctions.IsSame(qualifier, Keywords.MyBase) && !StringFunctions.IsSame(qualifier, Keywords.Me))
-                            StringFunctions.ReplaceAt(ref line, index + 1, name.Length, "@" + name);
+                        string qualifier = strings_CS.GetPrecedingExpression(line.Substring(0, index));
+                        if (!strings_CS.IsSame(qualifier, Constants.MyBase) && !strings_CS.IsSame(qualifier, Constants.Me))
+                            strings_CS.ReplaceAt(ref line, index + 1, name.Length, "@" + name);
                     }
                 }
             }
@@ -1673,7 +1673,7 @@ class Members
             System.Collections.Generic.List<FunctionInfo> functions = m_PrivateFunctions[currentNamespace];
             for (int i = 0; (i < functions.Count); i++)
             {
-                if (StringFunctions.IndexOfIdentifier(line, functions[i].Name, 0, false, true) != -1)
+                if (strings_CS.IndexOfIdentifier(line, functions[i].Name, 0, false, true) != -1)
                 {
                     string name = functions[i].Name;
                     QualifyCaseCollision(ref line, name, functions[i].IsStatic, inSharedMember, className);
@@ -1683,16 +1683,16 @@ class Members
 
                     if (info.UsesReferenceEquality)
                     {
-                        ConversionHelpers.ConvertReferenceEquality(ref line, name, false, false, info.IsFunction, info.IsArrayReturn, "");
-                        ConversionHelpers.ConvertReferenceEquality(ref line, Keywords.Me + "." + name, false, false, info.IsFunction, info.IsArrayReturn, "");
+                        TextHelper.ConvertComparisonsToIs(ref line, name, false, false, info.IsFunction, info.IsArrayReturn, "");
+                        TextHelper.ConvertComparisonsToIs(ref line, Constants.Me + "." + name, false, false, info.IsFunction, info.IsArrayReturn, "");
                     }
                     else if (info.UsesIntegerDivision)
                     {
                         ConversionHelpers.ConvertIntegerDivision(ref line, name, false, false, info.IsFunction, info.IsArrayReturn);
-                        ConversionHelpers.ConvertIntegerDivision(ref line, Keywords.Me + "." + name, false, false, info.IsFunction, info.IsArrayReturn);
+                        ConversionHelpers.ConvertIntegerDivision(ref line, Constants.Me + "." + name, false, false, info.IsFunction, info.IsArrayReturn);
                     }
                     if (info.IsObjectType)
-                        ConversionHelpers.ConvertObjectUsage(ref line, name);
+                        TextHelper.CastToObjectForObjectMembers(ref line, name);
                 }
             }
         }
@@ -1726,15 +1726,15 @@ class Members
         {
             string parameters;
             if (isIndexer)
-                parameters = StringFunctions.GetBracketContents(header, parenIndex, StringFunctions.BracketType.Square).Trim();
+                parameters = strings_CS.GetBracketContents(header, parenIndex, strings_CS.inputType.Square).Trim();
             else
-                parameters = StringFunctions.GetBracketContents(header, parenIndex, StringFunctions.BracketType.Round).Trim();
+                parameters = strings_CS.GetBracketContents(header, parenIndex, strings_CS.inputType.Round).Trim();
 
             if (parameters.Length > 0)
             {
                 // Splitting at top-level commas means a generic type containing commas counts as
                 // one parameter.
-                string[] parameterArray = StringFunctions.SplitTopLevel(parameters, ',');
+                string[] parameterArray = strings_CS.SplitTopLevel(parameters, ',');
                 parameterCount = parameterArray.Length;
                 for (int i = 0; i < parameterCount; i++)
                 {
@@ -1743,7 +1743,7 @@ class Members
                     string typeName;
                     string modifier;
                     bool isParamArray;
-                    Utilities.ParseParameter(parameterArray[i], out name, out genericSuffix, out typeName, out modifier, out isParamArray);
+                    Conversion.ParseParameter(parameterArray[i], out name, out genericSuffix, out typeName, out modifier, out isParamArray);
                     string matchingType = Utilities.GetTypeNameForMatching(typeName);
                     if (genericSuffix.Length > 0)
                         matchingType += "`";
@@ -1755,12 +1755,12 @@ class Members
                         parameterNames = parameterNames + ", ";
                     }
                     parameterNames = parameterNames + name;
-                    if (modifier == Keywords.Ref)
-                        parameterList = parameterList + Keywords.ByRef;
+                    if (modifier == Constants.Ref)
+                        parameterList = parameterList + Constants.ByRef;
                     else
-                        parameterList = parameterList + Keywords.ByVal;
+                        parameterList = parameterList + Constants.ByVal;
 
-                    parameterList = parameterList + " " + name + " " + Keywords.As + " " + matchingType;
+                    parameterList = parameterList + " " + name + " " + Constants.VbAs + " " + matchingType;
                 }
                 return;
             }
@@ -1777,7 +1777,7 @@ class Members
     {
         foreach (string key in m_Classes.Keys)
         {
-            if (StringFunctions.GetLastSegment(key) == name)
+            if (strings_CS.GetLastSegment(key) == name)
                 return true;
         }
         return false;
@@ -1788,7 +1788,7 @@ class Members
         System.Collections.Generic.List<VariableInfo> result = new System.Collections.Generic.List<VariableInfo>();
         foreach (VariableInfo v in m_GlobalVariables)
         {
-            if (StringFunctions.IsSame(v.ClassName, className))
+            if (strings_CS.IsSame(v.ClassName, className))
                 result.Add(v);
         }
         return result;
@@ -1799,7 +1799,7 @@ class Members
         System.Collections.Generic.List<FunctionInfo> result = new System.Collections.Generic.List<FunctionInfo>();
         foreach (FunctionInfo f in m_GlobalFunctions)
         {
-            if (f.IsProperty && StringFunctions.IsSame(f.ClassName, className))
+            if (f.IsProperty && strings_CS.IsSame(f.ClassName, className))
                 result.Add(f);
         }
         return result;
@@ -1816,7 +1816,7 @@ class Members
 
         for (int i = 0; (i < m_StructureTypeNames.Count); i++)
         {
-            if (StringFunctions.IndexOfIdentifier(name, m_StructureTypeNames[i], 0, false, true) > -1 && Utilities.IsValidIdentifier(name))
+            if (strings_CS.IndexOfIdentifier(name, m_StructureTypeNames[i], 0, false, true) > -1 && Utilities.IsValidIdentifier(name))
                 return true;
         }
         return false;
@@ -1829,7 +1829,7 @@ class Members
 
         for (int i = 0; (i < m_EnumNames.Count); i++)
         {
-            if (StringFunctions.IndexOfIdentifier(name, m_EnumNames[i], 0, false, true) > -1 && Utilities.IsValidIdentifier(name))
+            if (strings_CS.IndexOfIdentifier(name, m_EnumNames[i], 0, false, true) > -1 && Utilities.IsValidIdentifier(name))
                 return true;
         }
         return false;
@@ -1865,13 +1865,13 @@ class Members
         string name;
         bool isQualified;
         string qualifier;
-        Utilities.SplitQualifiedName(expression, out name, out qualifier, out isQualified);
+        Conversion.SplitMemberAccess(expression, out name, out qualifier, out isQualified);
         if (name.Length == 0)
             return "";
 
         // Private functions are searched for bare names or Me., and globals only for qualified
         // names. The first entry with the name wins, and overloads are not told apart.
-        if (!isQualified || qualifier == Keywords.Me)
+        if (!isQualified || qualifier == Constants.Me)
         {
             string currentNamespace = Context.currentNamespace;
             if (m_PrivateFunctions.ContainsKey(currentNamespace))
@@ -1902,7 +1902,7 @@ class Members
         string name;
         bool isQualified;
         string qualifier;
-        Utilities.SplitQualifiedName(expression, out name, out qualifier, out isQualified);
+        Conversion.SplitMemberAccess(expression, out name, out qualifier, out isQualified);
         if (name.Length == 0)
             return "";
 
@@ -1918,7 +1918,7 @@ class Members
             }
         }
 
-        if (!isQualified || qualifier == Keywords.Me)
+        if (!isQualified || qualifier == Constants.Me)
         {
             string currentNamespace = Context.currentNamespace;
             if (m_PrivateVariables.ContainsKey(currentNamespace))
@@ -1946,7 +1946,7 @@ class Members
         string name;
         bool isQualified;
         string qualifier;
-        Utilities.SplitQualifiedName(expression, out name, out qualifier, out isQualified);
+        Conversion.SplitMemberAccess(expression, out name, out qualifier, out isQualified);
         if (name.Length == 0)
             return null;
 
@@ -1959,7 +1959,7 @@ class Members
             }
         }
 
-        if (!isQualified || qualifier == Keywords.Me)
+        if (!isQualified || qualifier == Constants.Me)
         {
             string currentNamespace = Context.currentNamespace;
             if (m_PrivateVariables.ContainsKey(currentNamespace))
@@ -2007,13 +2007,13 @@ class Members
                     qualifier = variable.ClassName;
                 else
                     qualifier = "";
-                ConversionHelpers.ConvertReferenceEquality(ref line, variable.Name, true, true, false, variable.IsArray, qualifier);
+                TextHelper.ConvertComparisonsToIs(ref line, variable.Name, true, true, false, variable.IsArray, qualifier);
             }
             else
             {
-                ConversionHelpers.ConvertReferenceEquality(ref line, variable.Name, false, false, false, variable.IsArray, "");
+                TextHelper.ConvertComparisonsToIs(ref line, variable.Name, false, false, false, variable.IsArray, "");
                 if (scope == VariableScope.Private)
-                    ConversionHelpers.ConvertReferenceEquality(ref line, Keywords.Me + "." + variable.Name, false, false, false, variable.IsArray, "");
+                    TextHelper.ConvertComparisonsToIs(ref line, Constants.Me + "." + variable.Name, false, false, false, variable.IsArray, "");
             }
         }
 
@@ -2046,7 +2046,7 @@ class Members
             {
                 ConversionHelpers.ConvertIntegerDivision(ref line, variable.Name, false, false, false, variable.IsArray);
                 if (scope == VariableScope.Private)
-                    ConversionHelpers.ConvertIntegerDivision(ref line, Keywords.Me + "." + variable.Name, false, false, false, variable.IsArray);
+                    ConversionHelpers.ConvertIntegerDivision(ref line, Constants.Me + "." + variable.Name, false, false, false, variable.IsArray);
             }
         }
 
@@ -2054,30 +2054,30 @@ class Members
             ConvertNullableReferences(ref line, variable.Name, scope);
 
         if (variable.IsObjectType)
-            ConversionHelpers.ConvertObjectUsage(ref line, variable.Name);
+            TextHelper.CastToObjectForObjectMembers(ref line, variable.Name);
 
         if (variable.NeedsEscaping && !variable.IsRenamed)
         {
             if (scope == VariableScope.Global)
             {
                 // A global named New is escaped only after a period.
-                if (StringFunctions.IsSame(variable.Name, Keywords.New))
-                    StringFunctions.ReplaceOccurrences(ref line, "." + variable.Name, ".@" + variable.Name, true, false, true);
+                if (strings_CS.IsSame(variable.Name, Constants.New))
+                    strings_CS.ReplaceOccurrences(ref line, "." + variable.Name, ".@" + variable.Name, true, false, true);
             }
-            else if (StringFunctions.IsSame(variable.Name, Keywords.New))
+            else if (strings_CS.IsSame(variable.Name, Constants.New))
             {
                 // A local or private New is escaped only where it is declared or assigned.
-                StringFunctions.ReplaceWholeWord(ref line, variable.Name + " " + Keywords.As, "@" + variable.Name + " " + Keywords.As, true, false, true);
-                StringFunctions.ReplaceWholeWord(ref line, variable.Name + " =", "@" + variable.Name + " =", true, false, true);
+                strings_CS.ReplaceWholeWord(ref line, variable.Name + " " + Constants.VbAs, "@" + variable.Name + " " + Constants.VbAs, true, false, true);
+                strings_CS.ReplaceWholeWord(ref line, variable.Name + " =", "@" + variable.Name + " =", true, false, true);
             }
             else
             {
-                StringFunctions.ReplaceWholeWord(ref line, variable.Name, "@" + variable.Name, true, false, true);
+                strings_CS.ReplaceWholeWord(ref line, variable.Name, "@" + variable.Name, true, false, true);
                 // The first replacement escapes every occurrence. The two that follow unescape the
                 // first of "@x @x", a type followed by a variable of the same name, and the name
                 // after As, where it is a type.
-                StringFunctions.ReplaceWholeWord(ref line, "@" + variable.Name + " @" + variable.Name, variable.Name + " @" + variable.Name, true, false, true);
-                StringFunctions.ReplaceWholeWord(ref line, Keywords.As + " @" + variable.Name, Keywords.As + " " + variable.Name, true, false, true);
+                strings_CS.ReplaceWholeWord(ref line, "@" + variable.Name + " @" + variable.Name, variable.Name + " @" + variable.Name, true, false, true);
+                strings_CS.ReplaceWholeWord(ref line, Constants.VbAs + " @" + variable.Name, Constants.VbAs + " " + variable.Name, true, false, true);
             }
         }
 
@@ -2087,24 +2087,24 @@ class Members
         {
             if (scope == VariableScope.Global)
             {
-                StringFunctions.ReplaceOccurrences(ref line, "." + variable.Name, "." + variable.Name + Renamed_Suffix, true, false, true);
+                strings_CS.ReplaceOccurrences(ref line, "." + variable.Name, "." + variable.Name + Renamed_Suffix, true, false, true);
                 return;
             }
             // A private variable's bare name is left when a local with the same name shadows it.
             if (scope == VariableScope.Local || !IsLocalVariable(variable.Name))
-                StringFunctions.ReplaceWholeWord(ref line, variable.Name, variable.Name + Renamed_Suffix, true, false, true);
+                strings_CS.ReplaceWholeWord(ref line, variable.Name, variable.Name + Renamed_Suffix, true, false, true);
 
             if (scope == VariableScope.Private)
-                StringFunctions.ReplaceWholeWord(ref line, Keywords.Me + "." + variable.Name, Keywords.Me + "." + variable.Name + Renamed_Suffix, true, false, true);
+                strings_CS.ReplaceWholeWord(ref line, Constants.Me + "." + variable.Name, Constants.Me + "." + variable.Name + Renamed_Suffix, true, false, true);
         }
     }
 
     private static void ConvertCharReferences(ref string line, string name, VariableScope scope)
     {
         int index = -1;
-        while ((index = StringFunctions.IndexOfCode(line, name, index + 1, false, true)) > -1)
+        while ((index = strings_CS.IndexOfCode(line, name, index + 1, false, true)) > -1)
         {
-            ConversionHelpers.ConvertCharUsage(ref line, index, name);
+            TextHelper.WrapInAscW(ref line, index, name);
         }
     }
 
@@ -2116,11 +2116,11 @@ class Members
     internal static void ConvertUnsignedAssignments(ref string line, string name, string typeName, VariableScope scope)
     {
         int index = -1;
-        while ((index = StringFunctions.IndexOfCode(line, name, index + 1, false, true)) > -1)
+        while ((index = strings_CS.IndexOfCode(line, name, index + 1, false, true)) > -1)
         {
-            if (StringFunctions.NextNonSpaceChar(line, index + name.Length) == '=')
+            if (strings_CS.NextNonSpaceChar(line, index + name.Length) == '=')
             {
-                int equalsIndex = StringFunctions.IndexOfIdentifier(line, "=", index);
+                int equalsIndex = strings_CS.IndexOfIdentifier(line, "=", index);
                 // A second = makes this a comparison, so it is skipped.
                 if (line[equalsIndex + 1] != '=')
                 {
@@ -2129,10 +2129,10 @@ class Members
                     if (line[equalsIndex + 1] != ' ')
                         line = line.Insert(equalsIndex + 1, " ");
 
-                    string value = StringFunctions.GetExpressionAfter(line, equalsIndex, false).Trim();
+                    string value = strings_CS.GetExpressionAfter(line, equalsIndex, false).Trim();
                     if (!Utilities.OptionStrictOff)
                     {
-                        if (StringFunctions.IsNumericLiteral(value) || ConversionHelpers.IsNumericExpression(value))
+                        if (strings_CS.IsNumericLiteral(value) || ConversionHelpers.IsNumericExpression(value))
                         {
                             string conversion = "";
                             switch (typeName)
@@ -2151,7 +2151,7 @@ class Members
                                     break;
                             }
                             if (conversion.Length > 0)
-                                StringFunctions.ReplaceAt(ref line, equalsIndex + 2, value.Length, conversion + "(" + value + ")");
+                                strings_CS.ReplaceAt(ref line, equalsIndex + 2, value.Length, conversion + "(" + value + ")");
                         }
                     }
                 }
@@ -2168,27 +2168,27 @@ class Members
     private static void ConvertNullableReferences(ref string line, string name, VariableScope scope)
     {
         int index = -1;
-        while ((index = StringFunctions.IndexOfIdentifier(line, name, index + 1, false, true)) > -1)
+        while ((index = strings_CS.IndexOfIdentifier(line, name, index + 1, false, true)) > -1)
         {
-            bool isQualified = StringFunctions.IsQualified(line, index);
+            bool isQualified = strings_CS.IsQualified(line, index);
             string qualifier;
             if (isQualified)
-                qualifier = StringFunctions.GetPrecedingExpression(line.Substring(0, index - 1));
+                qualifier = strings_CS.GetPrecedingExpression(line.Substring(0, index - 1));
             else
                 qualifier = "";
 
             if (scope == VariableScope.Private && isQualified)
             {
-                if (qualifier != Keywords.Me)
+                if (qualifier != Constants.Me)
                     continue;
             }
             else if ((scope == VariableScope.Global && !isQualified) || (scope == VariableScope.Local && isQualified))
                 continue;
 
-            char nextChar = StringFunctions.NextNonSpaceChar(line, index + name.Length);
+            char nextChar = strings_CS.NextNonSpaceChar(line, index + name.Length);
             if (nextChar == '|' || nextChar == '&')
             {
-                ConversionNotes.AddNote(ConversionNotes.NoteType.ToDo, "VB does not support usage of the bitwise operators on nullable types:");
+                comment_tag.AddErrorComment(comment_tag.Type.ToDo, "VB does not support usage of the bitwise operators on nullable types:");
                 return;
             }
 
@@ -2197,7 +2197,7 @@ class Members
             if (nextChar == '=')
             {
                 if (line.Substring(index).Replace(" ", "").StartsWith(name + "=="))
-                    StringFunctions.ReplaceAt(ref line, index, name.Length, name + ".GetValueOrDefault()");
+                    strings_CS.ReplaceAt(ref line, index, name.Length, name + ".GetValueOrDefault()");
             }
             else if (line.Substring(index).StartsWith(name + " Is Nothing"))
             {
@@ -2206,46 +2206,46 @@ class Members
                     // The qualifier's position is found by searching backwards from the name, so
                     // the replacement below starts at the qualifier rather than at the name.
                     int qualifierIndex = line.LastIndexOf(qualifier, index);
-                    if (qualifierIndex > 0 && StringFunctions.GetLastWord(line.Substring(0, qualifierIndex)) == "Not")
+                    if (qualifierIndex > 0 && strings_CS.GetLastWord(line.Substring(0, qualifierIndex)) == "Not")
                     {
                         int notIndex = line.LastIndexOf("Not", qualifierIndex);
-                        StringFunctions.ReplaceAt(ref line, notIndex, "Not ".Length + qualifier.Length + 1 + name.Length + " Is Nothing".Length,
+                        strings_CS.ReplaceAt(ref line, notIndex, "Not ".Length + qualifier.Length + 1 + name.Length + " Is Nothing".Length,
                             qualifier + "." + name + ".HasValue");
                     }
-                    else if (qualifierIndex > 0 && StringFunctions.PreviousNonSpaceChar(line, qualifierIndex - 1) == '!')
+                    else if (qualifierIndex > 0 && strings_CS.PreviousNonSpaceChar(line, qualifierIndex - 1) == '!')
                     {
                         int bangIndex = line.LastIndexOf("!", qualifierIndex);
                         // The span starts at the exclamation mark and includes one following space
                         // when there is one, so "!q.x Is Nothing" and "! q.x Is Nothing" both
                         // collapse to q.x.HasValue.
-                        StringFunctions.ReplaceAt(ref line, bangIndex, "!".Length + (line[bangIndex + 1] == ' ' ? 1 : 0) + qualifier.Length + 1 + name.Length + " Is Nothing".Length,
+                        strings_CS.ReplaceAt(ref line, bangIndex, "!".Length + (line[bangIndex + 1] == ' ' ? 1 : 0) + qualifier.Length + 1 + name.Length + " Is Nothing".Length,
                             qualifier + "." + name + ".HasValue");
                     }
                     else
                     {
-                        StringFunctions.ReplaceAt(ref line, qualifierIndex, qualifier.Length + 1 + name.Length + " Is Nothing".Length,
-                            Keywords.Not + " " + qualifier + "." + name + ".HasValue");
+                        strings_CS.ReplaceAt(ref line, qualifierIndex, qualifier.Length + 1 + name.Length + " Is Nothing".Length,
+                            Constants.Not + " " + qualifier + "." + name + ".HasValue");
                     }
                 }
-                else if (index > 0 && StringFunctions.GetLastWord(line.Substring(0, index)) == "Not")
+                else if (index > 0 && strings_CS.GetLastWord(line.Substring(0, index)) == "Not")
                 {
                     int notIndex = line.LastIndexOf("Not", index);
                     // The replaced span covers "Not ", the name and " Is Nothing". For a variable
                     // named x that is 4 + 1 + 11 = 16 characters, which become x.HasValue.
-                    StringFunctions.ReplaceAt(ref line, notIndex, "Not ".Length + name.Length + " Is Nothing".Length, name + ".HasValue");
+                    strings_CS.ReplaceAt(ref line, notIndex, "Not ".Length + name.Length + " Is Nothing".Length, name + ".HasValue");
                 }
-                else if (index > 0 && StringFunctions.PreviousNonSpaceChar(line, index - 1) == '!')
+                else if (index > 0 && strings_CS.PreviousNonSpaceChar(line, index - 1) == '!')
                 {
                     int bangIndex = line.LastIndexOf("!", index);
                     // Same rule as the qualified case: "!x Is Nothing" is 1 + 1 + 11 = 13
                     // characters for x, or 14 with a space after the mark, and becomes x.HasValue.
-                    StringFunctions.ReplaceAt(ref line, bangIndex, "!".Length + (line[bangIndex + 1] == ' ' ? 1 : 0) + name.Length + " Is Nothing".Length, name + ".HasValue");
+                    strings_CS.ReplaceAt(ref line, bangIndex, "!".Length + (line[bangIndex + 1] == ' ' ? 1 : 0) + name.Length + " Is Nothing".Length, name + ".HasValue");
                 }
                 else
                 {
                     // A bare "x Is Nothing" means the variable holds no value, so it becomes Not
                     // x.HasValue.
-                    StringFunctions.ReplaceAt(ref line, index, name.Length + " Is Nothing".Length, Keywords.Not + " " + name + ".HasValue");
+                    strings_CS.ReplaceAt(ref line, index, name.Length + " Is Nothing".Length, Constants.Not + " " + name + ".HasValue");
                 }
             }
             else if (line.Substring(index).StartsWith(name + " IsNot Nothing"))
@@ -2253,16 +2253,16 @@ class Members
                 if (isQualified)
                 {
                     int qualifierIndex = line.LastIndexOf(qualifier, index);
-                    StringFunctions.ReplaceAt(ref line, qualifierIndex, qualifier.Length + 1 + name.Length + " IsNot Nothing".Length, qualifier + "." + name + ".HasValue");
+                    strings_CS.ReplaceAt(ref line, qualifierIndex, qualifier.Length + 1 + name.Length + " IsNot Nothing".Length, qualifier + "." + name + ".HasValue");
                 }
                 else
-                    StringFunctions.ReplaceAt(ref line, index, name.Length + " IsNot Nothing".Length, name + ".HasValue");
+                    strings_CS.ReplaceAt(ref line, index, name.Length + " IsNot Nothing".Length, name + ".HasValue");
             }
             else if (nextChar == '!')
             {
                 // This is reached when != follows the name, so x != y becomes
                 // x.GetValueOrDefault() != y.
-                StringFunctions.ReplaceAt(ref line, index, name.Length, name + ".GetValueOrDefault()");
+                strings_CS.ReplaceAt(ref line, index, name.Length, name + ".GetValueOrDefault()");
             }
             else if (index > 0 && nextChar != '.')
             {
@@ -2270,13 +2270,13 @@ class Members
                 // For a qualified name the search for the previous character starts before the
                 // qualifier and its period, so it lands on the operator and not on the qualifier.
                 if (isQualified)
-                    previousChar = StringFunctions.PreviousNonSpaceChar(line, index - 2 - qualifier.Length);
+                    previousChar = strings_CS.PreviousNonSpaceChar(line, index - 2 - qualifier.Length);
                 else
-                    previousChar = StringFunctions.PreviousNonSpaceChar(line, index - 1);
+                    previousChar = strings_CS.PreviousNonSpaceChar(line, index - 1);
 
                 if (previousChar == '|' || previousChar == '&')
                 {
-                    ConversionNotes.AddNote(ConversionNotes.NoteType.ToDo, "VB does not support usage of the bitwise operators on nullable types:");
+                    comment_tag.AddErrorComment(comment_tag.Type.ToDo, "VB does not support usage of the bitwise operators on nullable types:");
                     return;
                 }
                 if (previousChar == '=')
@@ -2284,7 +2284,7 @@ class Members
                     // The right operand is converted only after == or !=, with spaces ignored, so
                     // y == x becomes y == x.GetValueOrDefault().
                     if (line.Substring(0, index).Replace(" ", "").EndsWith("==" + name) || line.Substring(0, index).Replace(" ", "").EndsWith("!=" + name))
-                        StringFunctions.ReplaceAt(ref line, index, name.Length, name + ".GetValueOrDefault()");
+                        strings_CS.ReplaceAt(ref line, index, name.Length, name + ".GetValueOrDefault()");
                 }
             }
         }
@@ -2302,46 +2302,46 @@ class Members
         if (line.Trim().Replace(" ", "").StartsWith(name + "+="))
         {
             int operatorIndex = line.IndexOf("+=");
-            line = StringFunctions.GetIndentation(line) + name + " = " + name + " + " + line.Substring(operatorIndex + 2).Trim();
+            line = strings_CS.GetIndentation(line) + name + " = " + name + " + " + line.Substring(operatorIndex + 2).Trim();
         }
         else if (line.Trim().Replace(" ", "").StartsWith(name + "-="))
         {
             int operatorIndex = line.IndexOf("-=");
-            line = StringFunctions.GetIndentation(line) + name + " = " + name + " - " + line.Substring(operatorIndex + 2).Trim();
+            line = strings_CS.GetIndentation(line) + name + " = " + name + " - " + line.Substring(operatorIndex + 2).Trim();
         }
 
         int index = -1;
-        while ((index = StringFunctions.IndexOfCode(line, name, index + 1, false, true)) > -1)
+        while ((index = strings_CS.IndexOfCode(line, name, index + 1, false, true)) > -1)
         {
-            char nextChar = StringFunctions.NextNonSpaceChar(line, index + name.Length);
+            char nextChar = strings_CS.NextNonSpaceChar(line, index + name.Length);
             if (nextChar == '+' || nextChar == '-')
             {
                 int operatorIndex = line.IndexOf(nextChar, index);
-                string operand = StringFunctions.GetLeadingExpression(line.Substring(operatorIndex + 1));
+                string operand = strings_CS.GetLeadingExpression(line.Substring(operatorIndex + 1));
                 // Now, UtcNow and Today as the right operand: d - DateTime.Now becomes
                 // d.Subtract(DateTime.Now). The replaced span runs from the name to the last
                 // character of the operand.
                 if (operand == "DateTime.Now" || operand == "System.DateTime.Now" || operand == "DateTime.UtcNow" || operand == "System.DateTime.UtcNow"
                     || operand == "DateTime.Today" || operand == "System.DateTime.Today")
                 {
-                    int operandIndex = StringFunctions.IndexOfIdentifier(line, operand, operatorIndex);
+                    int operandIndex = strings_CS.IndexOfIdentifier(line, operand, operatorIndex);
                     int operandEnd = operandIndex + operand.Length - 1;
                     if (nextChar == '+')
-                        StringFunctions.ReplaceAt(ref line, index, 1 + operandEnd - index, name + ".Add(" + operand + ")");
+                        strings_CS.ReplaceAt(ref line, index, 1 + operandEnd - index, name + ".Add(" + operand + ")");
                     else
-                        StringFunctions.ReplaceAt(ref line, index, 1 + operandEnd - index, name + ".Subtract(" + operand + ")");
+                        strings_CS.ReplaceAt(ref line, index, 1 + operandEnd - index, name + ".Subtract(" + operand + ")");
                     continue;
                 }
 
-                string firstWord = StringFunctions.GetFirstWord(line.Substring(operatorIndex + 1));
+                string firstWord = strings_CS.GetFirstWord(line.Substring(operatorIndex + 1));
                 if (firstWord.Length == 0)
                     continue;
 
-                if (StringFunctions.IsSame(firstWord, Keywords.New))
+                if (strings_CS.IsSame(firstWord, Constants.New))
                 {
                     bool isDateValue = false;
-                    int newIndex = StringFunctions.IndexOfCode(line, Keywords.New, index + name.Length);
-                    string created = line.Substring(newIndex + Keywords.New.Length + 1).Trim();
+                    int newIndex = strings_CS.IndexOfCode(line, Constants.New, index + name.Length);
+                    string created = line.Substring(newIndex + Constants.New.Length + 1).Trim();
                     if (created.StartsWith("DateTime(") || created.StartsWith("System.DateTime("))
                     {
                         // A new DateTime operand is handled only when the variable itself is a
@@ -2355,7 +2355,7 @@ class Members
                     if (isDateValue)
                     {
                         int openIndex = line.IndexOf("(", newIndex);
-                        int closeIndex = StringFunctions.FindMatchingClose(line, openIndex, StringFunctions.BracketType.Round);
+                        int closeIndex = strings_CS.FindMatchingClose(line, openIndex, strings_CS.inputType.Round);
                         if (closeIndex > -1)
                         {
                             // A creation followed by a period is a member access, such as new
@@ -2365,9 +2365,9 @@ class Members
 
                             string creation = line.Substring(newIndex, 1 + closeIndex - newIndex);
                             if (nextChar == '+')
-                                StringFunctions.ReplaceAt(ref line, index, 1 + closeIndex - index, name + ".Add(" + creation + ")");
+                                strings_CS.ReplaceAt(ref line, index, 1 + closeIndex - index, name + ".Add(" + creation + ")");
                             else if (nextChar == '-')
-                                StringFunctions.ReplaceAt(ref line, index, 1 + closeIndex - index, name + ".Subtract(" + creation + ")");
+                                strings_CS.ReplaceAt(ref line, index, 1 + closeIndex - index, name + ".Subtract(" + creation + ")");
                         }
                     }
                 }
@@ -2380,17 +2380,17 @@ class Members
                     {
                         if (nextChar == '-')
                         {
-                            int operandIndex = StringFunctions.IndexOfCode(line, firstWord, index);
-                            StringFunctions.ReplaceAt(ref line, index, operandIndex + firstWord.Length - index, name + ".Subtract(" + firstWord + ")");
+                            int operandIndex = strings_CS.IndexOfCode(line, firstWord, index);
+                            strings_CS.ReplaceAt(ref line, index, operandIndex + firstWord.Length - index, name + ".Subtract(" + firstWord + ")");
                         }
                     }
                     else if (operandType == "TimeSpan" || operandType == "System.TimeSpan")
                     {
-                        int operandIndex = StringFunctions.IndexOfCode(line, firstWord, index);
+                        int operandIndex = strings_CS.IndexOfCode(line, firstWord, index);
                         if (nextChar == '-')
-                            StringFunctions.ReplaceAt(ref line, index, operandIndex + firstWord.Length - index, name + ".Subtract(" + firstWord + ")");
+                            strings_CS.ReplaceAt(ref line, index, operandIndex + firstWord.Length - index, name + ".Subtract(" + firstWord + ")");
                         else if (nextChar == '+')
-                            StringFunctions.ReplaceAt(ref line, index, operandIndex + firstWord.Length - index, name + ".Add(" + firstWord + ")");
+                            strings_CS.ReplaceAt(ref line, index, operandIndex + firstWord.Length - index, name + ".Add(" + firstWord + ")");
                     }
                 }
             }
@@ -2400,41 +2400,41 @@ class Members
             // parenthesis to the end of the name.
             if (index > 0)
             {
-                char previousChar = StringFunctions.PreviousNonSpaceChar(line, index - 1);
+                char previousChar = strings_CS.PreviousNonSpaceChar(line, index - 1);
                 if (previousChar == '+' || previousChar == '-')
                 {
-                    int dateIndex = StringFunctions.LastIndexOfCode(line, "new DateTime(", index);
+                    int dateIndex = strings_CS.LastIndexOfCode(line, "new DateTime(", index);
                     if (dateIndex == -1)
-                        dateIndex = StringFunctions.LastIndexOfCode(line, "new System.DateTime(", index);
+                        dateIndex = strings_CS.LastIndexOfCode(line, "new System.DateTime(", index);
 
                     if (dateIndex > -1)
                     {
                         int openIndex = line.IndexOf("(", dateIndex);
-                        int closeIndex = StringFunctions.FindMatchingClose(line, openIndex, StringFunctions.BracketType.Round);
+                        int closeIndex = strings_CS.FindMatchingClose(line, openIndex, strings_CS.inputType.Round);
                         if (line.Substring(closeIndex + 1).Replace(" ", "").StartsWith(previousChar.ToString() + name))
                         {
                             if (previousChar == '-')
-                                StringFunctions.ReplaceAt(ref line, closeIndex + 1, index + name.Length - closeIndex - 1, ".Subtract(" + name + ")");
+                                strings_CS.ReplaceAt(ref line, closeIndex + 1, index + name.Length - closeIndex - 1, ".Subtract(" + name + ")");
                             else
-                                StringFunctions.ReplaceAt(ref line, closeIndex + 1, index + name.Length - closeIndex - 1, ".Add(" + name + ")");
+                                strings_CS.ReplaceAt(ref line, closeIndex + 1, index + name.Length - closeIndex - 1, ".Add(" + name + ")");
                             continue;
                         }
                     }
 
-                    int timeSpanIndex = StringFunctions.LastIndexOfCode(line, "new TimeSpan(", index);
+                    int timeSpanIndex = strings_CS.LastIndexOfCode(line, "new TimeSpan(", index);
                     if (timeSpanIndex == -1)
-                        timeSpanIndex = StringFunctions.LastIndexOfCode(line, "new System.TimeSpan(", index);
+                        timeSpanIndex = strings_CS.LastIndexOfCode(line, "new System.TimeSpan(", index);
 
                     if (timeSpanIndex > -1)
                     {
                         int openIndex = line.IndexOf("(", timeSpanIndex);
-                        int closeIndex = StringFunctions.FindMatchingClose(line, openIndex, StringFunctions.BracketType.Round);
+                        int closeIndex = strings_CS.FindMatchingClose(line, openIndex, strings_CS.inputType.Round);
                         if (line.Substring(closeIndex + 1).Replace(" ", "").StartsWith(previousChar.ToString() + name))
                         {
                             if (previousChar == '-')
-                                StringFunctions.ReplaceAt(ref line, closeIndex + 1, index + name.Length - closeIndex - 1, ".Subtract(" + name + ")");
+                                strings_CS.ReplaceAt(ref line, closeIndex + 1, index + name.Length - closeIndex - 1, ".Subtract(" + name + ")");
                             else
-                                StringFunctions.ReplaceAt(ref line, closeIndex + 1, index + name.Length - closeIndex - 1, ".Add(" + name + ")");
+                                strings_CS.ReplaceAt(ref line, closeIndex + 1, index + name.Length - closeIndex - 1, ".Add(" + name + ")");
                             continue;
                         }
                     }
@@ -2442,41 +2442,41 @@ class Members
                     string propertyName = "";
                     // DateTime.Now is searched before UtcNow and Today, and the first one found
                     // sets propertyName.
-                    int propertyIndex = StringFunctions.LastIndexOfCode(line, "DateTime.Now", index);
+                    int propertyIndex = strings_CS.LastIndexOfCode(line, "DateTime.Now", index);
                     if (propertyIndex == -1)
-                        propertyIndex = StringFunctions.LastIndexOfCode(line, "System.DateTime.Now", index);
+                        propertyIndex = strings_CS.LastIndexOfCode(line, "System.DateTime.Now", index);
                     if (propertyIndex > -1)
                         propertyName = "Now";
 
                     if (propertyIndex == -1)
                     {
-                        propertyIndex = StringFunctions.LastIndexOfCode(line, "DateTime.UtcNow", index);
+                        propertyIndex = strings_CS.LastIndexOfCode(line, "DateTime.UtcNow", index);
                         if (propertyIndex == -1)
-                            propertyIndex = StringFunctions.LastIndexOfCode(line, "System.DateTime.UtcNow", index);
+                            propertyIndex = strings_CS.LastIndexOfCode(line, "System.DateTime.UtcNow", index);
                         if (propertyIndex > -1)
                             propertyName = "UtcNow";
                     }
 
                     if (propertyIndex == -1)
                     {
-                        propertyIndex = StringFunctions.LastIndexOfCode(line, "DateTime.Today", index);
+                        propertyIndex = strings_CS.LastIndexOfCode(line, "DateTime.Today", index);
                         if (propertyIndex == -1)
-                            propertyIndex = StringFunctions.LastIndexOfCode(line, "System.DateTime.Today", index);
+                            propertyIndex = strings_CS.LastIndexOfCode(line, "System.DateTime.Today", index);
                         if (propertyIndex > -1)
                             propertyName = "Today";
                     }
 
                     if (propertyIndex > -1)
                     {
-                        int endIndex = StringFunctions.IndexOfIdentifier(line, propertyName, propertyIndex) + propertyName.Length - 1;
+                        int endIndex = strings_CS.IndexOfIdentifier(line, propertyName, propertyIndex) + propertyName.Length - 1;
                         // The rewrite applies only when the operator and this variable come
                         // directly after the property, with spaces ignored.
                         if (line.Substring(endIndex + 1).Replace(" ", "").StartsWith(previousChar.ToString() + name))
                         {
                             if (previousChar == '-')
-                                StringFunctions.ReplaceAt(ref line, endIndex + 1, index + name.Length - endIndex - 1, ".Subtract(" + name + ")");
+                                strings_CS.ReplaceAt(ref line, endIndex + 1, index + name.Length - endIndex - 1, ".Subtract(" + name + ")");
                             else if (previousChar == '+')
-                                StringFunctions.ReplaceAt(ref line, endIndex + 1, index + name.Length - endIndex - 1, ".Add(" + name + ")");
+                                strings_CS.ReplaceAt(ref line, endIndex + 1, index + name.Length - endIndex - 1, ".Add(" + name + ")");
                         }
                     }
                 }
@@ -2493,13 +2493,13 @@ class Members
     {
         if (isStatic)
         {
-            string qualifier = StringFunctions.GetLastSegment(line.Substring(0, periodIndex));
+            string qualifier = strings_CS.GetLastSegment(line.Substring(0, periodIndex));
             if (className != qualifier)
                 return true;
         }
         else
         {
-            string qualifier = StringFunctions.GetPrecedingExpression(line.Substring(0, periodIndex));
+            string qualifier = strings_CS.GetPrecedingExpression(line.Substring(0, periodIndex));
             if (GetFunctionConvertedType(qualifier).Length == 0 && GetVariableConvertedType(qualifier).Length == 0)
                 return true;
         }
@@ -2516,13 +2516,13 @@ class Members
         if (scope == VariableScope.Global)
         {
             // "s [" loses its space so that the searches for "s[" below find every indexer.
-            StringFunctions.ReplaceOccurrences(ref line, "." + name + " [", "." + name + "[", true, false, true);
+            strings_CS.ReplaceOccurrences(ref line, "." + name + " [", "." + name + "[", true, false, true);
         }
         else
         {
-            StringFunctions.ReplaceWholeWord(ref line, name + " [", name + "[", true, false, true);
+            strings_CS.ReplaceWholeWord(ref line, name + " [", name + "[", true, false, true);
             if (scope == VariableScope.Private)
-                StringFunctions.ReplaceWholeWord(ref line, Keywords.Me + "." + name + " [", Keywords.Me + "." + name + "[", true, false, true);
+                strings_CS.ReplaceWholeWord(ref line, Constants.Me + "." + name + " [", Constants.Me + "." + name + "[", true, false, true);
         }
 
         int index;
@@ -2533,7 +2533,7 @@ class Members
             if (scope == VariableScope.Global)
             {
                 index = -1;
-                while ((index = StringFunctions.IndexOfIdentifier(line, name + "[", index + 1, false, true)) > -1)
+                while ((index = strings_CS.IndexOfIdentifier(line, name + "[", index + 1, false, true)) > -1)
                 {
                     // For globals, only occurrences after a period count, and IsDifferentQualifier
                     // must accept the qualifier as belonging to this variable's type.
@@ -2541,13 +2541,13 @@ class Members
                     {
                         int nameEnd = index + name.Length;
                         int indexerEnd = LineAnalysis.SkipArrayIndexers(line, nameEnd, arrayDepth);
-                        if (indexerEnd > -1 && StringFunctions.NextNonSpaceChar(line, indexerEnd + 1) == '[')
+                        if (indexerEnd > -1 && strings_CS.NextNonSpaceChar(line, indexerEnd + 1) == '[')
                         {
-                            int openIndex = StringFunctions.IndexOfIdentifier(line, "[", indexerEnd + 1);
-                            int closeIndex = StringFunctions.FindMatchingClose(line, openIndex, StringFunctions.BracketType.Square);
+                            int openIndex = strings_CS.IndexOfIdentifier(line, "[", indexerEnd + 1);
+                            int closeIndex = strings_CS.FindMatchingClose(line, openIndex, strings_CS.inputType.Square);
                             // The bracket is converted only when no other bracket follows it.
-                            if (closeIndex > -1 && StringFunctions.NextNonSpaceChar(line, closeIndex + 1) != '[')
-                                StringFunctions.ReplaceAt(ref line, openIndex, 1, ".Chars[");
+                            if (closeIndex > -1 && strings_CS.NextNonSpaceChar(line, closeIndex + 1) != '[')
+                                strings_CS.ReplaceAt(ref line, openIndex, 1, ".Chars[");
                         }
                     }
                 }
@@ -2555,32 +2555,32 @@ class Members
             }
 
             index = -1;
-            while ((index = StringFunctions.IndexOfCode(line, name + "[", index + 1, false, true)) > -1)
+            while ((index = strings_CS.IndexOfCode(line, name + "[", index + 1, false, true)) > -1)
             {
                 int nameEnd = index + name.Length;
                 int indexerEnd = LineAnalysis.SkipArrayIndexers(line, nameEnd, arrayDepth);
-                if (indexerEnd > -1 && StringFunctions.NextNonSpaceChar(line, indexerEnd + 1) == '[')
+                if (indexerEnd > -1 && strings_CS.NextNonSpaceChar(line, indexerEnd + 1) == '[')
                 {
-                    int openIndex = StringFunctions.IndexOfIdentifier(line, "[", indexerEnd + 1);
-                    int closeIndex = StringFunctions.FindMatchingClose(line, openIndex, StringFunctions.BracketType.Square);
-                    if (closeIndex > -1 && StringFunctions.NextNonSpaceChar(line, closeIndex + 1) != '[')
-                        StringFunctions.ReplaceAt(ref line, openIndex, 1, ".Chars[");
+                    int openIndex = strings_CS.IndexOfIdentifier(line, "[", indexerEnd + 1);
+                    int closeIndex = strings_CS.FindMatchingClose(line, openIndex, strings_CS.inputType.Square);
+                    if (closeIndex > -1 && strings_CS.NextNonSpaceChar(line, closeIndex + 1) != '[')
+                        strings_CS.ReplaceAt(ref line, openIndex, 1, ".Chars[");
                 }
             }
 
             if (scope == VariableScope.Private)
             {
                 index = -1;
-                while ((index = StringFunctions.IndexOfCode(line, Keywords.Me + "." + name + "[", index + 1, false, true)) > -1)
+                while ((index = strings_CS.IndexOfCode(line, Constants.Me + "." + name + "[", index + 1, false, true)) > -1)
                 {
-                    int nameEnd = index + Keywords.Me.Length + 1 + name.Length;
+                    int nameEnd = index + Constants.Me.Length + 1 + name.Length;
                     int indexerEnd = LineAnalysis.SkipArrayIndexers(line, nameEnd, arrayDepth);
-                    if (indexerEnd > -1 && StringFunctions.NextNonSpaceChar(line, indexerEnd + 1) == '[')
+                    if (indexerEnd > -1 && strings_CS.NextNonSpaceChar(line, indexerEnd + 1) == '[')
                     {
-                        int openIndex = StringFunctions.IndexOfIdentifier(line, "[", indexerEnd + 1);
-                        int closeIndex = StringFunctions.FindMatchingClose(line, openIndex, StringFunctions.BracketType.Square);
-                        if (closeIndex > -1 && StringFunctions.NextNonSpaceChar(line, closeIndex + 1) != '[')
-                            StringFunctions.ReplaceAt(ref line, openIndex, 1, ".Chars[");
+                        int openIndex = strings_CS.IndexOfIdentifier(line, "[", indexerEnd + 1);
+                        int closeIndex = strings_CS.FindMatchingClose(line, openIndex, strings_CS.inputType.Square);
+                        if (closeIndex > -1 && strings_CS.NextNonSpaceChar(line, closeIndex + 1) != '[')
+                            strings_CS.ReplaceAt(ref line, openIndex, 1, ".Chars[");
                     }
                 }
             }
@@ -2588,23 +2588,23 @@ class Members
         }
 
         // "s+" is spaced to "s +" so that the space-delimited patterns below match.
-        StringFunctions.ReplaceOccurrences(ref line, name + "+", name + " +", true, false, true);
+        strings_CS.ReplaceOccurrences(ref line, name + "+", name + " +", true, false, true);
         if (scope == VariableScope.Global)
         {
             index = -1;
-            while ((index = StringFunctions.IndexOfIdentifier(line, name + "[", index + 1, false, true)) > -1)
+            while ((index = strings_CS.IndexOfIdentifier(line, name + "[", index + 1, false, true)) > -1)
             {
                 if (index != 0 && line[index - 1] == '.' && !IsDifferentQualifier(line, index - 1, isStatic, className))
                 {
                     int nameEnd = index + name.Length;
-                    int closeIndex = StringFunctions.FindMatchingClose(line, nameEnd, StringFunctions.BracketType.Square);
+                    int closeIndex = strings_CS.FindMatchingClose(line, nameEnd, strings_CS.inputType.Square);
                     if (closeIndex > -1)
                     {
-                        string qualifier = StringFunctions.GetPrecedingExpression(line.Substring(0, index - 1));
-                        int qualifierIndex = StringFunctions.LastIndexOfCode(line, qualifier, index - 1);
-                        ConversionHelpers.ConvertCharUsage(ref line, qualifierIndex, line.Substring(qualifierIndex, 1 + closeIndex - qualifierIndex));
-                        nameEnd = StringFunctions.IndexOfIdentifier(line, "[", nameEnd);
-                        StringFunctions.ReplaceAt(ref line, nameEnd, 1, ".Chars[");
+                        string qualifier = strings_CS.GetPrecedingExpression(line.Substring(0, index - 1));
+                        int qualifierIndex = strings_CS.LastIndexOfCode(line, qualifier, index - 1);
+                        TextHelper.WrapInAscW(ref line, qualifierIndex, line.Substring(qualifierIndex, 1 + closeIndex - qualifierIndex));
+                        nameEnd = strings_CS.IndexOfIdentifier(line, "[", nameEnd);
+                        strings_CS.ReplaceAt(ref line, nameEnd, 1, ".Chars[");
                     }
                 }
             }
@@ -2612,30 +2612,30 @@ class Members
         else
         {
             index = -1;
-            while ((index = StringFunctions.IndexOfCode(line, name + "[", index + 1, false, true)) > -1)
+            while ((index = strings_CS.IndexOfCode(line, name + "[", index + 1, false, true)) > -1)
             {
                 int nameEnd = index + name.Length;
-                int closeIndex = StringFunctions.FindMatchingClose(line, nameEnd, StringFunctions.BracketType.Square);
+                int closeIndex = strings_CS.FindMatchingClose(line, nameEnd, strings_CS.inputType.Square);
                 if (closeIndex > -1)
                 {
-                    ConversionHelpers.ConvertCharUsage(ref line, index, line.Substring(index, 1 + closeIndex - index));
-                    nameEnd = StringFunctions.IndexOfIdentifier(line, "[", nameEnd);
-                    StringFunctions.ReplaceAt(ref line, nameEnd, 1, ".Chars[");
+                    TextHelper.WrapInAscW(ref line, index, line.Substring(index, 1 + closeIndex - index));
+                    nameEnd = strings_CS.IndexOfIdentifier(line, "[", nameEnd);
+                    strings_CS.ReplaceAt(ref line, nameEnd, 1, ".Chars[");
                 }
             }
 
             if (scope == VariableScope.Private)
             {
                 index = -1;
-                while ((index = StringFunctions.IndexOfCode(line, Keywords.Me + "." + name + "[", index + 1, false, true)) > -1)
+                while ((index = strings_CS.IndexOfCode(line, Constants.Me + "." + name + "[", index + 1, false, true)) > -1)
                 {
-                    int nameEnd = index + Keywords.Me.Length + 1 + name.Length;
-                    int closeIndex = StringFunctions.FindMatchingClose(line, nameEnd, StringFunctions.BracketType.Square);
+                    int nameEnd = index + Constants.Me.Length + 1 + name.Length;
+                    int closeIndex = strings_CS.FindMatchingClose(line, nameEnd, strings_CS.inputType.Square);
                     if (closeIndex > -1)
                     {
-                        ConversionHelpers.ConvertCharUsage(ref line, index, line.Substring(index, 1 + closeIndex - index));
-                        nameEnd = StringFunctions.IndexOfIdentifier(line, "[", nameEnd);
-                        StringFunctions.ReplaceAt(ref line, nameEnd, 1, ".Chars[");
+                        TextHelper.WrapInAscW(ref line, index, line.Substring(index, 1 + closeIndex - index));
+                        nameEnd = strings_CS.IndexOfIdentifier(line, "[", nameEnd);
+                        strings_CS.ReplaceAt(ref line, nameEnd, 1, ".Chars[");
                     }
                 }
             }
@@ -2645,24 +2645,24 @@ class Members
         {
             // "+= " is replaced before "+=", and both before the plain + forms. The longer pattern
             // is consumed first, so += is never read as + and no stray space is left.
-            StringFunctions.ReplaceOccurrences(ref line, "." + name + " += ", "." + name + " InstantVBTempAmpersandEquals ", false, false, true);
-            StringFunctions.ReplaceOccurrences(ref line, "." + name + " +=", "." + name + " InstantVBTempAmpersandEquals ", false, false, true);
-            StringFunctions.ReplaceOccurrences(ref line, "." + name + " + ", "." + name + " InstantVBTempAmpersand ", true, false, true);
-            StringFunctions.ReplaceOccurrences(ref line, "." + name + " +", "." + name + " InstantVBTempAmpersand ", true, false, true);
+            strings_CS.ReplaceOccurrences(ref line, "." + name + " += ", "." + name + " InstantVBTempAmpersandEquals ", false, false, true);
+            strings_CS.ReplaceOccurrences(ref line, "." + name + " +=", "." + name + " InstantVBTempAmpersandEquals ", false, false, true);
+            strings_CS.ReplaceOccurrences(ref line, "." + name + " + ", "." + name + " InstantVBTempAmpersand ", true, false, true);
+            strings_CS.ReplaceOccurrences(ref line, "." + name + " +", "." + name + " InstantVBTempAmpersand ", true, false, true);
         }
         else
         {
-            StringFunctions.ReplaceWholeWord(ref line, name + " += ", name + " InstantVBTempAmpersandEquals ", false, false, true);
-            StringFunctions.ReplaceWholeWord(ref line, name + " +=", name + " InstantVBTempAmpersandEquals ", false, false, true);
-            StringFunctions.ReplaceWholeWord(ref line, name + " + ", name + " InstantVBTempAmpersand ", true, false, true);
-            StringFunctions.ReplaceWholeWord(ref line, name + " +", name + " InstantVBTempAmpersand ", true, false, true);
+            strings_CS.ReplaceWholeWord(ref line, name + " += ", name + " InstantVBTempAmpersandEquals ", false, false, true);
+            strings_CS.ReplaceWholeWord(ref line, name + " +=", name + " InstantVBTempAmpersandEquals ", false, false, true);
+            strings_CS.ReplaceWholeWord(ref line, name + " + ", name + " InstantVBTempAmpersand ", true, false, true);
+            strings_CS.ReplaceWholeWord(ref line, name + " +", name + " InstantVBTempAmpersand ", true, false, true);
             if (scope == VariableScope.Private)
             {
-                string qualifiedName = Keywords.Me + "." + name;
-                StringFunctions.ReplaceWholeWord(ref line, qualifiedName + " += ", qualifiedName + " InstantVBTempAmpersandEquals ", false, false, true);
-                StringFunctions.ReplaceWholeWord(ref line, qualifiedName + " +=", qualifiedName + " InstantVBTempAmpersandEquals ", false, false, true);
-                StringFunctions.ReplaceWholeWord(ref line, qualifiedName + " + ", qualifiedName + " InstantVBTempAmpersand ", true, false, true);
-                StringFunctions.ReplaceWholeWord(ref line, qualifiedName + " +", qualifiedName + " InstantVBTempAmpersand ", true, false, true);
+                string qualifiedName = Constants.Me + "." + name;
+                strings_CS.ReplaceWholeWord(ref line, qualifiedName + " += ", qualifiedName + " InstantVBTempAmpersandEquals ", false, false, true);
+                strings_CS.ReplaceWholeWord(ref line, qualifiedName + " +=", qualifiedName + " InstantVBTempAmpersandEquals ", false, false, true);
+                strings_CS.ReplaceWholeWord(ref line, qualifiedName + " + ", qualifiedName + " InstantVBTempAmpersand ", true, false, true);
+                strings_CS.ReplaceWholeWord(ref line, qualifiedName + " +", qualifiedName + " InstantVBTempAmpersand ", true, false, true);
             }
         }
 
@@ -2670,38 +2670,38 @@ class Members
         if (scope == VariableScope.Global)
             return;
 
-        StringFunctions.ReplaceOccurrences(ref line, "+" + name, "+ " + name, true, false, true);
+        strings_CS.ReplaceOccurrences(ref line, "+" + name, "+ " + name, true, false, true);
         index = -1;
         // The replacement removes " + " from that spot, so the next search, which starts after
         // index, does not find the same place again.
-        while ((index = StringFunctions.IndexOfCode(line, " + " + name, index + 1, false, true)) > -1)
+        while ((index = strings_CS.IndexOfCode(line, " + " + name, index + 1, false, true)) > -1)
         {
             // "+ s.Length" adds a number rather than a string, so that + is kept.
-            if (StringFunctions.IndexOfCode(line, " + " + name + ".Length", index, false, true) == -1)
-                StringFunctions.ReplaceAt(ref line, index, name.Length + 3, " InstantVBTempAmpersand " + name);
+            if (strings_CS.IndexOfCode(line, " + " + name + ".Length", index, false, true) == -1)
+                strings_CS.ReplaceAt(ref line, index, name.Length + 3, " InstantVBTempAmpersand " + name);
         }
         index = -1;
-        while ((index = StringFunctions.IndexOfCode(line, "+ " + name, index + 1, false, true)) > -1)
+        while ((index = strings_CS.IndexOfCode(line, "+ " + name, index + 1, false, true)) > -1)
         {
-            if (StringFunctions.IndexOfCode(line, "+ " + name + ".Length", index, false, true) == -1)
-                StringFunctions.ReplaceAt(ref line, index, name.Length + 2, " InstantVBTempAmpersand " + name);
+            if (strings_CS.IndexOfCode(line, "+ " + name + ".Length", index, false, true) == -1)
+                strings_CS.ReplaceAt(ref line, index, name.Length + 2, " InstantVBTempAmpersand " + name);
         }
 
         if (scope == VariableScope.Private)
         {
-            string qualifiedName = Keywords.Me + "." + name;
-            StringFunctions.ReplaceOccurrences(ref line, "+" + qualifiedName, "+ " + qualifiedName, true, false, true);
+            string qualifiedName = Constants.Me + "." + name;
+            strings_CS.ReplaceOccurrences(ref line, "+" + qualifiedName, "+ " + qualifiedName, true, false, true);
             index = -1;
-            while ((index = StringFunctions.IndexOfCode(line, " + " + qualifiedName, index + 1, false, true)) > -1)
+            while ((index = strings_CS.IndexOfCode(line, " + " + qualifiedName, index + 1, false, true)) > -1)
             {
-                if (StringFunctions.IndexOfCode(line, " + " + qualifiedName + ".Length", index, false, true) == -1)
-                    StringFunctions.ReplaceAt(ref line, index, qualifiedName.Length + 3, " InstantVBTempAmpersand " + qualifiedName);
+                if (strings_CS.IndexOfCode(line, " + " + qualifiedName + ".Length", index, false, true) == -1)
+                    strings_CS.ReplaceAt(ref line, index, qualifiedName.Length + 3, " InstantVBTempAmpersand " + qualifiedName);
             }
             index = -1;
-            while ((index = StringFunctions.IndexOfCode(line, "+ " + qualifiedName, index + 1, false, true)) > -1)
+            while ((index = strings_CS.IndexOfCode(line, "+ " + qualifiedName, index + 1, false, true)) > -1)
             {
-                if (StringFunctions.IndexOfCode(line, "+ " + qualifiedName + ".Length", index, false, true) == -1)
-                    StringFunctions.ReplaceAt(ref line, index, qualifiedName.Length + 2, " InstantVBTempAmpersand " + qualifiedName);
+                if (strings_CS.IndexOfCode(line, "+ " + qualifiedName + ".Length", index, false, true) == -1)
+                    strings_CS.ReplaceAt(ref line, index, qualifiedName.Length + 2, " InstantVBTempAmpersand " + qualifiedName);
             }
         }
     }
@@ -2713,21 +2713,21 @@ class Members
     /// </summary>
     private static void ConvertDelegateSubscriptions(ref string line, string name, VariableScope scope)
     {
-        if (StringFunctions.IndexOfIdentifier(line, "+=", 0) == -1 && StringFunctions.IndexOfIdentifier(line, "-=", 0) == -1)
+        if (strings_CS.IndexOfIdentifier(line, "+=", 0) == -1 && strings_CS.IndexOfIdentifier(line, "-=", 0) == -1)
             return;
 
         int index = -1;
-        while ((index = StringFunctions.IndexOfIdentifier(line, name, index + 1)) > -1)
+        while ((index = strings_CS.IndexOfIdentifier(line, name, index + 1)) > -1)
         {
             bool isAdd = false;
             bool isRemove = false;
-            bool isQualified = StringFunctions.IsQualified(line, index);
+            bool isQualified = strings_CS.IsQualified(line, index);
             string qualifier;
             int operatorIndex = -1;
             int start;
             if (isQualified)
             {
-                qualifier = StringFunctions.GetPrecedingExpression(line.Substring(0, index - 1));
+                qualifier = strings_CS.GetPrecedingExpression(line.Substring(0, index - 1));
                 start = index - 1 - qualifier.Length;
             }
             else
@@ -2751,7 +2751,7 @@ class Members
 
             if (isAdd || isRemove)
             {
-                if (!isQualified || scope != VariableScope.Private || qualifier == Keywords.Me)
+                if (!isQualified || scope != VariableScope.Private || qualifier == Constants.Me)
                 {
                     string eventName = line.Substring(0, operatorIndex).Trim();
                     string handler;
@@ -2761,9 +2761,9 @@ class Members
                         handler = name;
 
                     if (isAdd)
-                        line = StringFunctions.GetIndentation(line) + Keywords.AddHandler + " " + eventName + ", " + handler;
+                        line = strings_CS.GetIndentation(line) + Constants.AddHandler + " " + eventName + ", " + handler;
                     else if (isRemove)
-                        line = StringFunctions.GetIndentation(line) + Keywords.RemoveHandler + " " + eventName + ", " + handler;
+                        line = strings_CS.GetIndentation(line) + Constants.RemoveHandler + " " + eventName + ", " + handler;
                 }
             }
         }
@@ -2773,7 +2773,7 @@ class Members
     /// Converts the private events under the scope key, then the global ones. A global event of the
     /// current class is also converted as private, so its bare and Me. references are handled too.
     /// </summary>
-    internal static void ConvertEventReferences(ref string line, LineClassifier.LineType lineType, string className,
+    internal static void ConvertEventReferences(ref string line, SourceCleanup.LineType lineType, string className,
         System.Collections.Generic.List<string> fileLines, int lineIndex)
     {
         string currentNamespace = Context.currentNamespace;
@@ -2793,7 +2793,7 @@ class Members
             ConvertEventReference(ref line, lineType, m_GlobalEvents[i], VariableScope.Global, fileLines, lineIndex);
         }
         // RaiseEvent takes the bare event name, so a Me. qualifier after it is removed.
-        StringFunctions.ReplaceOccurrences(ref line, Keywords.RaiseEvent + " " + Keywords.Me + ".", Keywords.RaiseEvent + " ", false, true, false);
+        strings_CS.ReplaceOccurrences(ref line, Constants.RaiseEvent + " " + Constants.Me + ".", Constants.RaiseEvent + " ", false, true, false);
     }
 
     internal static bool HasUserDelegate(string name)
@@ -2812,7 +2812,7 @@ class Members
     /// hidden field that Visual Basic creates for an event. The method returns as soon as it has
     /// rebuilt a whole statement.
     /// </summary>
-    private static void ConvertEventReference(ref string line, LineClassifier.LineType lineType, EventInfo eventInfo, VariableScope scope,
+    private static void ConvertEventReference(ref string line, SourceCleanup.LineType lineType, EventInfo eventInfo, VariableScope scope,
         System.Collections.Generic.List<string> fileLines, int lineIndex)
     {
         string name = eventInfo.Name;
@@ -2822,11 +2822,11 @@ class Members
         if (eventInfo.IsRenamed)
         {
             bool isEventUsage;
-            if (eventInfo.IsFieldLike && lineType == LineClassifier.LineType.FileLevelDeclaration)
+            if (eventInfo.IsFieldLike && lineType == SourceCleanup.LineType.FileLevelDeclaration)
                 isEventUsage = true;
-            else if (lineType == LineClassifier.LineType.EventDeclaration)
+            else if (lineType == SourceCleanup.LineType.EventDeclaration)
                 isEventUsage = true;
-            else if (lineType == LineClassifier.LineType.Other)
+            else if (lineType == SourceCleanup.LineType.Other)
                 isEventUsage = true;
             else
                 isEventUsage = false;
@@ -2840,17 +2840,17 @@ class Members
 
         // Spacing is normalized first so that the patterns "name(" and "name +=" below match
         // however the source was spaced.
-        StringFunctions.ReplaceOccurrences(ref line, eventInfo.Name + " (", eventInfo.Name + "(", true, false, true);
-        StringFunctions.ReplaceOccurrences(ref line, eventInfo.Name + "+=", eventInfo.Name + " +=", true, false, true);
-        StringFunctions.ReplaceOccurrences(ref line, eventInfo.Name + "-=", eventInfo.Name + " -=", true, false, true);
+        strings_CS.ReplaceOccurrences(ref line, eventInfo.Name + " (", eventInfo.Name + "(", true, false, true);
+        strings_CS.ReplaceOccurrences(ref line, eventInfo.Name + "+=", eventInfo.Name + " +=", true, false, true);
+        strings_CS.ReplaceOccurrences(ref line, eventInfo.Name + "-=", eventInfo.Name + " -=", true, false, true);
 
         int index = -1;
-        while ((index = StringFunctions.IndexOfIdentifier(line, eventInfo.Name, index + 1)) > -1)
+        while ((index = strings_CS.IndexOfIdentifier(line, eventInfo.Name, index + 1)) > -1)
         {
-            bool isQualified = StringFunctions.IsQualified(line, index);
+            bool isQualified = strings_CS.IsQualified(line, index);
             string qualifier;
             if (isQualified)
-                qualifier = StringFunctions.GetPrecedingExpression(line.Substring(0, index - 1));
+                qualifier = strings_CS.GetPrecedingExpression(line.Substring(0, index - 1));
             else
             {
                 qualifier = "";
@@ -2862,10 +2862,10 @@ class Members
 
             // For private scope a qualified reference is handled only when the qualifier is Me,
             // because any other qualifier points at a different object.
-            if (!isQualified || scope != VariableScope.Private || qualifier == Keywords.Me)
+            if (!isQualified || scope != VariableScope.Private || qualifier == Constants.Me)
             {
                 if (rename)
-                    StringFunctions.ReplaceAt(ref line, index, eventInfo.Name.Length, name);
+                    strings_CS.ReplaceAt(ref line, index, eventInfo.Name.Length, name);
 
                 string reference;
                 if (isQualified)
@@ -2873,41 +2873,41 @@ class Members
                 else
                     reference = name;
 
-                if (lineType == LineClassifier.LineType.Other)
+                if (lineType == SourceCleanup.LineType.Other)
                 {
                     if (line.Trim().StartsWith(reference + "("))
                     {
                         int openIndex = line.IndexOf("(");
                         if (openIndex > -1)
                         {
-                            int closeIndex = StringFunctions.FindMatchingClose(line, openIndex, StringFunctions.BracketType.Round);
+                            int closeIndex = strings_CS.FindMatchingClose(line, openIndex, strings_CS.inputType.Round);
                             // Only a call that forms the whole statement, with its closing
                             // parenthesis last on the line, becomes RaiseEvent. A call inside a
                             // larger expression is not changed.
                             if (closeIndex == line.Length - 1)
                             {
-                                line = StringFunctions.GetIndentation(line) + Keywords.RaiseEvent + " " + line.Trim();
+                                line = strings_CS.GetIndentation(line) + Constants.RaiseEvent + " " + line.Trim();
                                 return;
                             }
                         }
                     }
-                    else if (!StringFunctions.StartsWithText(line.Trim(), Keywords.AddHandler) && !StringFunctions.StartsWithText(line.Trim(), Keywords.RemoveHandler)
-                        && !StringFunctions.StartsWithText(line.Trim(), Keywords.RaiseEvent))
+                    else if (!strings_CS.StartsWithText(line.Trim(), Constants.AddHandler) && !strings_CS.StartsWithText(line.Trim(), Constants.RemoveHandler)
+                        && !strings_CS.StartsWithText(line.Trim(), Constants.RaiseEvent))
                     {
                         if (line.TrimStart().StartsWith(reference + " +="))
                         {
-                            int operatorIndex = StringFunctions.IndexOfIdentifier(line, "+=", index);
-                            line = StringFunctions.GetIndentation(line) + Keywords.AddHandler + " " + reference + ", " + line.Substring(operatorIndex + 2).Trim();
+                            int operatorIndex = strings_CS.IndexOfIdentifier(line, "+=", index);
+                            line = strings_CS.GetIndentation(line) + Constants.AddHandler + " " + reference + ", " + line.Substring(operatorIndex + 2).Trim();
                             return;
                         }
                         if (line.TrimStart().StartsWith(reference + " -="))
                         {
-                            int operatorIndex = StringFunctions.IndexOfIdentifier(line, "-=", index);
-                            line = StringFunctions.GetIndentation(line) + Keywords.RemoveHandler + " " + reference + ", " + line.Substring(operatorIndex + 2).Trim();
+                            int operatorIndex = strings_CS.IndexOfIdentifier(line, "-=", index);
+                            line = strings_CS.GetIndentation(line) + Constants.RemoveHandler + " " + reference + ", " + line.Substring(operatorIndex + 2).Trim();
                             return;
                         }
                         // A name followed by As is a declaration, not a use, so it keeps its name.
-                        if (StringFunctions.GetNextWord(line.Substring(index + name.Length)) != "As")
+                        if (strings_CS.GetNextWord(line.Substring(index + name.Length)) != "As")
                         {
                             // Matches the C# guard "if (E != null)" followed by a raise of E.
                             // RaiseEvent already does nothing when no handlers are attached, so
@@ -2917,7 +2917,7 @@ class Members
                                 bool hasBraces = false;
                                 int openBraceIndex = -1;
                                 int closeBraceIndex = -1;
-                                int nextIndex = LineAnalysis.NextCodeLineIndex(fileLines, lineIndex + 1, false);
+                                int nextIndex = CodeBlockHelper.GetNextCodeLine(fileLines, lineIndex + 1, false);
                                 if (nextIndex > -1)
                                 {
                                     bool isComplex = false;
@@ -2927,10 +2927,10 @@ class Members
                                     if (fileLines[nextIndex].Trim().StartsWith("{"))
                                     {
                                         openBraceIndex = nextIndex;
-                                        nextIndex = LineAnalysis.NextCodeLineIndex(fileLines, nextIndex + 1, false);
+                                        nextIndex = CodeBlockHelper.GetNextCodeLine(fileLines, nextIndex + 1, false);
                                         if (nextIndex > -1)
                                         {
-                                            closeBraceIndex = LineAnalysis.NextCodeLineIndex(fileLines, nextIndex + 1, false);
+                                            closeBraceIndex = CodeBlockHelper.GetNextCodeLine(fileLines, nextIndex + 1, false);
                                             if (closeBraceIndex > -1 && fileLines[closeBraceIndex].Trim().StartsWith("}"))
                                                 hasBraces = true;
                                             else
@@ -2963,7 +2963,7 @@ class Members
                             }
                             // Any other use refers to the backing field, so for example Click
                             // becomes ClickEvent.
-                            StringFunctions.ReplaceAt(ref line, index, name.Length, name + StringFunctions.Capitalize(Keywords.Event));
+                            strings_CS.ReplaceAt(ref line, index, name.Length, name + strings_CS.Capitalize(Constants.Event));
                         }
                     }
                 }
@@ -2975,7 +2975,7 @@ class Members
     {
         for (int i = 0; i < m_LocalVariables.Count; i++)
         {
-            if (StringFunctions.IndexOfCode(line, m_LocalVariables[i].Name, 0, false, true) > -1)
+            if (strings_CS.IndexOfCode(line, m_LocalVariables[i].Name, 0, false, true) > -1)
                 return true;
         }
         return false;
@@ -2996,7 +2996,7 @@ class Members
         {
             if (unqualifiedOrMeOnly)
             {
-                if (assigned == name || assigned == Keywords.Me + "." + name)
+                if (assigned == name || assigned == Constants.Me + "." + name)
                     return true;
                 continue;
             }
@@ -3075,7 +3075,7 @@ class Members
             {
                 IsArray = true;
                 // ArrayDepth counts the "][" pairs in the array suffix.
-                ArrayDepth = StringFunctions.CountOccurrences(arraySuffix, "][", false);
+                ArrayDepth = strings_CS.CountOccurrences(arraySuffix, "][", false);
             }
             else
                 IsArray = false;
@@ -3087,16 +3087,16 @@ class Members
             // Comparisons use reference equality when the element type is not a value type and no
             // == operator is known for it in this source, the framework types or the referenced
             // types.
-            UsesReferenceEquality = !Utilities.IsValueType(elementType) && !Members.HasEqualityOperator(elementType)
-                && !Utilities.FrameworkTypes.HasEqualityOperator(elementType) && !Utilities.ReferencedTypes.HasEqualityOperator(elementType);
+            UsesReferenceEquality = !Conversion.IsValueType(elementType) && !Members.HasEqualityOperator(elementType)
+                && !Conversion.FrameworkData.HasEqualityOperator(elementType) && !Conversion.ReferenceData.HasEqualityOperator(elementType);
             // Generic types are looked up with "`" appended, matching how interface members are
             // recorded.
             if (IsGenericType)
                 IsInterface = Utilities.IsInterface(elementType + "`");
             else
                 IsInterface = Utilities.IsInterface(elementType);
-            UsesIntegerDivision = Utilities.IsIntegralType(elementType);
-            IsDelegate = Utilities.IsDelegate(StringFunctions.GetLastSegment(elementType));
+            UsesIntegerDivision = Conversion.IsIntegerType(elementType);
+            IsDelegate = Conversion.IsDelegate(strings_CS.GetLastSegment(elementType));
             IsObjectType = Utilities.IsObjectType(elementType);
         }
     }
@@ -3138,7 +3138,7 @@ class Members
                 int ofIndex = returnType.IndexOf("(Of ");
                 if (ofIndex > -1)
                 {
-                    int closeIndex = StringFunctions.FindMatchingClose(returnType, ofIndex, StringFunctions.BracketType.Round);
+                    int closeIndex = strings_CS.FindMatchingClose(returnType, ofIndex, strings_CS.inputType.Round);
                     if (closeIndex > -1)
                     {
                         int length = 1 + closeIndex - ofIndex;
@@ -3165,7 +3165,7 @@ class Members
             else
                 IsArrayReturn = false;
 
-            string convertedType = Utilities.GetVbTypeName(elementType);
+            string convertedType = Conversion.GetVBTypeName(elementType);
             Name = name;
             ClassName = className;
             IsPrivate = isPrivate;
@@ -3174,9 +3174,9 @@ class Members
             // an array suffix.
             IsInterface = Utilities.IsInterface(convertedType);
             IsObjectType = Utilities.IsObjectType(convertedType);
-            UsesReferenceEquality = !Utilities.IsValueType(convertedType) && !Members.HasEqualityOperator(convertedType)
-                && !Utilities.FrameworkTypes.HasEqualityOperator(convertedType) && !Utilities.ReferencedTypes.HasEqualityOperator(convertedType);
-            UsesIntegerDivision = Utilities.IsIntegralType(convertedType);
+            UsesReferenceEquality = !Conversion.IsValueType(convertedType) && !Members.HasEqualityOperator(convertedType)
+                && !Conversion.FrameworkData.HasEqualityOperator(convertedType) && !Conversion.ReferenceData.HasEqualityOperator(convertedType);
+            UsesIntegerDivision = Conversion.IsIntegerType(convertedType);
             IsFunction = isFunction;
             IsProperty = isProperty;
             NeedsEscaping = needsEscaping;

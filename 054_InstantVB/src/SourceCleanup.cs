@@ -246,7 +246,7 @@ internal class SourceCleanup
 	internal static string Cleanup(string source, out int lineCount, bool checkEditionLimits, bool isAspNet, bool skipEditionLimits, RemoveConstructorCallsFromConstructorHeaderMethod removeConstructorCalls, DetermineASPScriptStatusMethod determineAspScriptStatus, InsertASPContentEmissionSegmentMethod insertAspContentEmission, MiscCharacterCleanupMethod miscCharacterCleanup, ConvertPostfixAndPrefixIncrementsMethod convertIncrements)
 	{
 		string debugFilePath = "";
-		if (z_a218.z_a245)
+		if (frmConversionWizard.CreateLogFiles)
 		{
 			debugFilePath = Directory.GetCurrentDirectory() + "\\" + Application.ProductName + " CleanupPass.txt";
 		}
@@ -342,7 +342,7 @@ internal class SourceCleanup
 					line = line.Substring(0, crIndex);
 				}
 
-				if (z_a218.z_a245)
+				if (frmConversionWizard.CreateLogFiles)
 				{
 					// The trace file is opened, written and closed for each line, so no handle
 					// stays open if a later step throws. The file is deleted after the loop.
@@ -468,7 +468,7 @@ internal class SourceCleanup
 							// make an ordinary comment.
 							if (line.TrimStart().StartsWith("///") && !line.TrimStart().StartsWith("////"))
 							{
-								z_a181.z_a182(ref line);
+								IncrementConversion.z_a182(ref line);
 								// Documentation markers are written only for the TargetJava
 								// target.
 								if (Conversion.Target == Conversion.eTarget.TargetJava)
@@ -787,16 +787,16 @@ internal class SourceCleanup
 								}
 
 								// Directive lines skip the spacing fixes below. Only their
-								// trailing comment is split off before z_a181.z_a207 runs.
+								// trailing comment is split off before IncrementConversion.z_a207 runs.
 								if (line.Trim().StartsWith("#"))
 								{
 									TextHelper.SplitOffComment(ref line, out trailingComment);
-									z_a181.z_a207(ref line);
+									IncrementConversion.z_a207(ref line);
 								}
 								else
 								{
 									string savedComment;
-									z_a181.z_a209(ref line, out savedComment);
+									IncrementConversion.z_a209(ref line, out savedComment);
 
 									if (savedComment.Length > 0)
 									{
@@ -813,7 +813,7 @@ internal class SourceCleanup
 										}
 									}
 
-									z_a181.z_a215(ref line);
+									IncrementConversion.z_a215(ref line);
 									// These replacements run in order, and each result feeds the
 									// later ones. For example, "( a , b )" becomes "(a, b)".
 									strings_CS.InsertCS(ref line, "< =", "<=", true, false, true);
@@ -929,7 +929,7 @@ internal class SourceCleanup
 		// during the pass and any "ignore" entries. Blank lines dropped while a join was pending
 		// are not subtracted.
 		lineCount = lines.Count - blankLineCount;
-		if (z_a218.z_a245)
+		if (frmConversionWizard.CreateLogFiles)
 		{
 			File.Delete(debugFilePath);
 		}
@@ -2499,7 +2499,7 @@ internal class SourceCleanup
 		{
 			// For the Visual Basic target, "(Of ...)" lists are stepped over. A '(' inside curly
 			// braces is passed over too. The result is -1 when no '(' remains.
-			if (Conversion.Target == Conversion.eTarget.TargetVisualBasic && strings_CS.InStr(line, "(Of ", parenIndex) == parenIndex)
+			if (Conversion.Target == Conversion.eTarget.TargetVB && strings_CS.InStr(line, "(Of ", parenIndex) == parenIndex)
 			{
 				int closeParen = strings_CS.parenthesisClosing(line, parenIndex, strings_CS.inputType.Round);
 				parenIndex = closeParen;

@@ -1409,13 +1409,56 @@ internal class StylizeCode
 	}
 
 	/// <summary>
-	/// Puts the imports named by the options (BitOperations.AppendImports, one namespace a line or
+	/// The last step of a file's conversion: extra blank lines go, and importsInsertIndex is the
+	/// index of the last character of the opening Option/Imports lines (-1 without any), after
+	/// which the standard Imports are inserted.
+	/// </summary>
+	internal static string FinalizeCode(string code, out int importsInsertIndex, bool trimStart, bool keepSingle)
+	{
+		int lineCount;
+		string result = EliminateExtraBlankLines(code, out lineCount, true, keepSingle).TrimStart('\r', '\n');
+		importsInsertIndex = -1;
+		int position = 0;
+		foreach (string line in result.Split('\n'))
+		{
+			string trimmed = line.Trim();
+			if (trimmed.StartsWith("Imports ") || trimmed.StartsWith("Option "))
+				importsInsertIndex = position + line.TrimEnd('\r').Length - 1;
+			else if (trimmed.Length > 0 && !trimmed.StartsWith("'"))
+				break;
+			position += line.Length + 1;
+		}
+		return result;
+	}
+
+	/// <summary>
+	/// The post-conversion replacements of the options, in order: active entries only, by text
+	/// or regular expression, case and whole words as each entry says.
+	/// </summary>
+	internal static string ApplyCustomReplacements(string code)
+	{
+		foreach (frmConversionWizard.StringTranslationParams replacement in frmConversionWizard.t_colPostConversionStringReplacements)
+		{
+			if (!replacement.m_bActive || replacement.m_sTextToFind.Length == 0)
+				continue;
+			string pattern = replacement.m_bRegex ? replacement.m_sTextToFind : Regex.Escape(replacement.m_sTextToFind);
+			if (replacement.m_bMatchWholeWordsOnly && !replacement.m_bRegex)
+				pattern = @"\b" + pattern + @"\b";
+			RegexOptions options = replacement.m_bMatchCase ? RegexOptions.None : RegexOptions.IgnoreCase;
+			string text = replacement.m_bRegex ? replacement.m_sReplacementText : replacement.m_sReplacementText.Replace("$", "$$");
+			code = Regex.Replace(code, pattern, text, options);
+		}
+		return code;
+	}
+
+	/// <summary>
+	/// Puts the imports named by the options (frmConversionWizard.AppendImports, one namespace a line or
 	/// separated by commas) at the top of the text.
 	/// </summary>
 	internal static string AppendImportsTo(string text)
 	{
 		StringBuilder imports = new StringBuilder();
-		foreach (string name in BitOperations.AppendImports.Split(new char[] { ',', ';', '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries))
+		foreach (string name in frmConversionWizard.AppendImports.Split(new char[] { ',', ';', '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries))
 			if (name.Trim().Length > 0 && text.IndexOf("Imports " + name.Trim() + strings_CS.NewLine) < 0)
 				imports.Append("Imports " + name.Trim() + strings_CS.NewLine);
 		return imports.Length > 0 ? imports + strings_CS.NewLine + text : text;

@@ -107,7 +107,7 @@ internal class TextHelper
 
   internal static string RestoreTabs(string line)
   {
-    if (z_a218.z_a251 && line.IndexOf(IndentString) > -1)
+    if (frmConversionWizard.t_bIndentUsingTabs && line.IndexOf(IndentString) > -1)
     {
       // Only the leading whitespace is rewritten. Example: with IndentString set to four spaces, "
       // x" becomes "\t\tx".
@@ -201,7 +201,7 @@ internal class TextHelper
       strings_CS.InsertCS(ref line, "'\\\"'", "\"\"\"\"c", true);
       strings_CS.InsertCS(ref line, "'\"'", "\"\"\"\"c", true);
       ConvertEscapeSequences(ref line);
-      z_a181.z_a205(ref line);
+      IncrementConversion.z_a205(ref line);
     }
   }
 
@@ -260,12 +260,12 @@ internal class TextHelper
             {
               // With two or more arguments and a quoted base name, the base name is shortened.
               // Example: "\"App.Properties.Resources\"" becomes "\"App.Resources\"" when
-              // z_a218.z_a236 is set, or "\"Resources\"" otherwise.
+              // frmConversionWizard.UseRootNamespace is set, or "\"Resources\"" otherwise.
               int BaseDotIndex = Base.LastIndexOf(".");
               if (BaseDotIndex > -1)
               {
                 string NewBase;
-                if (z_a218.z_a236)
+                if (frmConversionWizard.UseRootNamespace)
                   NewBase = Base.Replace(".Properties.", ".");
                 else
                   NewBase = "\"" + Base.Substring(BaseDotIndex + 1);
@@ -697,7 +697,7 @@ internal class TextHelper
 
         if (AddedAn || ReAddedAn)
         {
-          if (z_a218.z_a247)
+          if (frmConversionWizard.t_bUseShortArrayCreation)
           {
             string FirstWord = strings_CS.z_a549(line);
             if (FirstWord == z_a555.z_a594 || FirstWord == z_a555.z_a693 || Conversion.IsUnsafeCode(line))
@@ -720,7 +720,7 @@ internal class TextHelper
                     }
                   }
                 }
-                else if (AddedAn && !z_a218.z_a240)
+                else if (AddedAn && !frmConversionWizard.t_bArraySpecifierAfterType)
                 {
                   int FirstLeftSquare = line.IndexOf("[");
                   if (FirstLeftSquare > -1 && FirstLeftSquare < Index)
@@ -1382,7 +1382,7 @@ internal class TextHelper
       case StylizeCode.BlockType.ForEachBlock:
         return z_a555.z_a659;
       case StylizeCode.BlockType.WhileBlock:
-        if (z_a218.z_a241)
+        if (frmConversionWizard.t_bUseDoWhile)
           return z_a555.z_a652;
         else
           return z_a555.z_a619;
@@ -2045,7 +2045,7 @@ internal class TextHelper
               if (!strings_CS.z_a504(Right) && !strings_CS.z_a498(Right))
               {
                 string RightWord = strings_CS.z_a548(Right);
-                if (!Conversion.IsKnownTypeName(RightWord))
+                if (!Conversion.IsKnownType(RightWord))
                 {
                   Replaced = true;
                   if (replacementOperator.Length > 0)
@@ -2096,7 +2096,7 @@ internal class TextHelper
           if (!(strings_CS.z_a504(Right1) || strings_CS.z_a498(Right1)))
           {
             string RightWord = strings_CS.z_a548(Right1);
-            if (!Conversion.IsKnownTypeName(RightWord))
+            if (!Conversion.IsKnownType(RightWord))
             {
               Replaced = true;
               if (replacementOperator.Length > 0)
@@ -2188,7 +2188,7 @@ internal class TextHelper
               if (ID.EndsWith("." + identifier))
               {
                 string WordInIndex = strings_CS.z_a548(Right);
-                if (Conversion.IsKnownTypeName(WordInIndex))
+                if (Conversion.IsKnownType(WordInIndex))
                   continue;
               }
               if (line[Index + OpLength] != ' ')
@@ -2205,7 +2205,7 @@ internal class TextHelper
               if (op == "!=")
               {
                 string Subject = strings_CS.z_a548(Left);
-                if (!Conversion.IsKnownTypeName(Subject) || strings_CS.z_a486(identifier, z_a555.z_a661))
+                if (!Conversion.IsKnownType(Subject) || strings_CS.z_a486(identifier, z_a555.z_a661))
                   if (replacementOperator != z_a555.z_a649)
                   {
                     int NotIndex = strings_CS.RevInStr(line, Left, Index);
@@ -2240,7 +2240,7 @@ internal class TextHelper
         if (!strings_CS.z_a504(Left))
         {
           string Subject = strings_CS.z_a548(Left);
-          if (!Conversion.IsKnownTypeName(Subject) || strings_CS.z_a486(identifier, z_a555.z_a661))
+          if (!Conversion.IsKnownType(Subject) || strings_CS.z_a486(identifier, z_a555.z_a661))
           {
             if (Index > 0 && line[Index - 1] != ' ')
             {
@@ -2430,13 +2430,13 @@ internal class TextHelper
     strings_CS.InsertCS(ref attributes, "<assembly:", "<Assembly:", false);
     strings_CS.InsertCS(ref attributes, "assembly: CLSCompliantAttribute", "assembly: CLSCompliant", false);
     string NewLines;
-    z_a181.z_a209(ref attributes, out NewLines);
-    z_a181.z_a216(ref attributes);
-    z_a181.z_a196(ref attributes, false);
-    z_a181.z_a214(ref attributes, !Conversion.SupportsVB2008Features, new List<string>());
+    IncrementConversion.z_a209(ref attributes, out NewLines);
+    IncrementConversion.z_a216(ref attributes);
+    IncrementConversion.z_a196(ref attributes, false);
+    IncrementConversion.z_a214(ref attributes, !Conversion.SupportsVB2008Features, new List<string>());
     bool Unknown;
     int LineIndex = 0;
-    z_a181.z_a213(ref attributes, false, new List<string>(), ref LineIndex, out Unknown, null);
+    IncrementConversion.z_a213(ref attributes, false, new List<string>(), ref LineIndex, out Unknown, null);
   }
 
   internal static void WrapInAscW(ref string line, int index, string charLiteral)
@@ -2691,7 +2691,7 @@ internal class TextHelper
               // one.
               Right += ";";
               Lines.Add(Right);
-              z_a181.z_a208(ref Right, true, Lines, 0);
+              IncrementConversion.z_a208(ref Right, true, Lines, 0);
               if (Lines.Count > 1)
               {
                 Right = "";

@@ -60,6 +60,52 @@ internal class TypeCatalog {
    internal TypeCatalog() {
    }
 
+   /// <summary>
+   /// The delegate types whose name ends in "EventHandler", with their signatures.
+   /// </summary>
+   internal Dictionary<string, string> EventHandlers {
+      get {
+         Dictionary<string, string> handlers = new Dictionary<string, string>();
+         foreach (KeyValuePair<string, string> entry in delegateSignatures) {
+            if (entry.Key.EndsWith("EventHandler")) {
+               string shortName = entry.Key.Substring(entry.Key.LastIndexOf('.') + 1);
+               handlers[entry.Key] = entry.Key;
+               handlers[shortName] = entry.Key;
+            }
+         }
+         return handlers;
+      }
+   }
+
+   internal bool IsDelegate(string typeName) {
+      foreach (string key in delegateSignatures.Keys) {
+         if (key == typeName || key.EndsWith("." + typeName)) {
+            return true;
+         }
+      }
+      return false;
+   }
+
+   internal bool HasMember(string memberName) {
+      return referenceMemberNames.ContainsKey(memberName) || valueMemberNames.ContainsKey(memberName);
+   }
+
+   /// <summary>
+   /// 1 for a member of reference type, 2 for one of value type, 0 when unknown.
+   /// </summary>
+   internal int GetMemberKind(string memberName, string typeName, bool isShared) {
+      if (referenceMemberNames.ContainsKey(memberName)) {
+         return 1;
+      }
+      return valueMemberNames.ContainsKey(memberName) ? 2 : 0;
+   }
+
+   internal int GetMethodKind(string memberName, string typeName, bool isShared, out bool found) {
+      int kind = GetMemberKind(memberName, typeName, isShared);
+      found = kind > 0;
+      return kind;
+   }
+
    internal Dictionary<string, string> DelegateSignatures {
       get {
          return delegateSignatures;
@@ -125,15 +171,15 @@ internal class TypeCatalog {
          int getterPosition = -1;
          // Every occurrence is visited. Each search starts one character after the previous hit,
          // so removing "get_" behind the hit cannot skip the next one.
-         while ((getterPosition = CodeText.IndexOfCode (line, ".get_" + getterName, getterPosition + 1)) > -1) {
+         while ((getterPosition = strings_CS.IndexOfCode (line, ".get_" + getterName, getterPosition + 1)) > -1) {
             int parameterCount = parameterizedGetters[getterName];
-            int openPosition = CodeText.IndexOfCode (line, "(", getterPosition);
+            int openPosition = strings_CS.IndexOfCode (line, "(", getterPosition);
             if (openPosition > -1) {
-               string contents = CodeText.GetBracketContents (line, openPosition, CodeText.BracketType.Round);
+               string contents = strings_CS.GetBracketContents (line, openPosition, strings_CS.inputType.Round);
                // Empty brackets never match, because only getters with at least one parameter are
                // recorded.
                if (contents.Length > 0) {
-                  if (CodeText.SplitTopLevel (contents, ',').Length == parameterCount) {
+                  if (strings_CS.SplitTopLevel (contents, ',').Length == parameterCount) {
                      // Removes the four characters "get_" that follow the dot.
                      line = line.Remove (getterPosition + 1, 4);
                   }
@@ -143,18 +189,18 @@ internal class TypeCatalog {
       }
       foreach (string setterName in parameterizedSetters.Keys) {
          // Only the first occurrence of each setter name on a line is rewritten.
-         int setterPosition = CodeText.IndexOfCode (line, ".set_" + setterName, 0);
+         int setterPosition = strings_CS.IndexOfCode (line, ".set_" + setterName, 0);
          if (setterPosition > -1) {
-            int openPosition = CodeText.IndexOfCode (line, "(", setterPosition);
+            int openPosition = strings_CS.IndexOfCode (line, "(", setterPosition);
             if (openPosition > -1) {
-               int closePosition = CodeText.FindClosingBracket (line, openPosition, CodeText.BracketType.Round);
+               int closePosition = strings_CS.FindClosingBracket (line, openPosition, strings_CS.inputType.Round);
                // The call must end the line. That makes it a whole statement, so the last argument
                // can become the right-hand side of an assignment.
                if ((closePosition == line.Length - 1)) {
                   int parameterCount = parameterizedSetters[setterName];
-                  string contents = CodeText.GetBracketContents (line, openPosition, CodeText.BracketType.Round);
+                  string contents = strings_CS.GetBracketContents (line, openPosition, strings_CS.inputType.Round);
                   if (contents.Length > 0) {
-                     string[] arguments = CodeText.SplitTopLevel (contents, ',');
+                     string[] arguments = strings_CS.SplitTopLevel (contents, ',');
                      if (arguments.Length == parameterCount) {
                         string indexText = "(";
                         for (int i = 0; i < arguments.Length - 1; i++) {
@@ -170,7 +216,7 @@ internal class TypeCatalog {
                         // The bracket text is replaced before "set_" is removed. Removing first
                         // would shift openPosition four characters left of the real bracket. The
                         // length adds 2 to cover both parentheses.
-                        CodeText.ReplaceRange (ref line, openPosition, contents.Length + 2, indexText + " = " + valueText);
+                        strings_CS.ReplaceRange (ref line, openPosition, contents.Length + 2, indexText + " = " + valueText);
                         line = line.Remove (setterPosition + 1, 4);
                      }
                   }
@@ -196,7 +242,7 @@ internal class TypeCatalog {
       if (structureNames.Contains (typeName)) {
          return true;
       }
-      if (structureNames.ContainsMatch ("." + typeName, new StringEndingWithFunction(CodeText.IsEndingWith))) {
+      if (structureNames.ContainsEndingWith ("." + typeName, new StringEndingWithFunction(strings_CS.IsEndingWith))) {
          if (TypeRegistry.IsMissingType (typeName)) {
             return true;
          }
@@ -208,7 +254,7 @@ internal class TypeCatalog {
       if (enumNames.Contains (typeName)) {
          return true;
       }
-      if (enumNames.ContainsMatch ("." + typeName, new StringEndingWithFunction(CodeText.IsEndingWith))) {
+      if (enumNames.ContainsEndingWith ("." + typeName, new StringEndingWithFunction(strings_CS.IsEndingWith))) {
          if (TypeRegistry.IsMissingType (typeName)) {
             return true;
          }
@@ -243,7 +289,7 @@ internal class TypeCatalog {
                   // Base interfaces are searched in both the framework and referenced catalogs,
                   // and the recursive call sets declaringInterface. Passing true for skipSelf
                   // stops a base that names the queried interface from being queried again.
-                  if (TypeRegistry.FrameworkTypes.InterfaceHasMember (baseInterface, memberName, parameterCount, parameterTypes, returnType, out declaringInterface, true) || TypeRegistry.ReferencedTypes.InterfaceHasMember (baseInterface, memberName, parameterCount, parameterTypes, returnType, out declaringInterface, true)) {
+                  if (Conversion.FrameworkData.InterfaceHasMember (baseInterface, memberName, parameterCount, parameterTypes, returnType, out declaringInterface, true) || Conversion.ReferenceData.InterfaceHasMember (baseInterface, memberName, parameterCount, parameterTypes, returnType, out declaringInterface, true)) {
                      return true;
                   }
                }
@@ -264,7 +310,7 @@ internal class TypeCatalog {
             }
             foreach (string baseInterface in interfaces[key].BaseInterfaces) {
                if (! skipSelf || interfaceName != baseInterface) {
-                  if (TypeRegistry.FrameworkTypes.InterfaceHasEvent (baseInterface, eventName, out declaringInterface, true) || TypeRegistry.ReferencedTypes.InterfaceHasEvent (baseInterface, eventName, out declaringInterface, true)) {
+                  if (Conversion.FrameworkData.InterfaceHasEvent (baseInterface, eventName, out declaringInterface, true) || Conversion.ReferenceData.InterfaceHasEvent (baseInterface, eventName, out declaringInterface, true)) {
                      return true;
                   }
                }
@@ -298,7 +344,7 @@ internal class TypeCatalog {
    internal void ConvertReferenceMembers(ref string line) {
       foreach (string memberName in referenceMemberNames.Keys) {
          if (! valueMemberNames.ContainsKey(memberName)) {
-            LineConverter.QualifyMember (ref line, memberName, true, true, false, false, "");
+            TextHelper.ConvertComparisonsToIs (ref line, memberName, true, true, false, false, "");
          }
       }
    }
@@ -676,9 +722,9 @@ internal class TypeCatalog {
                   // Reflection marks by-reference parameter types with a trailing '&'. The '&' is
                   // removed and the parameter becomes ByRef.
                   if (parameterTypeName.EndsWith ("&")) {
-                     parameterText = VbKeywords.ByRef + " " + parameter.Name + " " + VbKeywords.As + " " + parameterTypeName.TrimEnd (new char[] {'&'});
+                     parameterText = Constants.ByRef + " " + parameter.Name + " " + Constants.VbAs + " " + parameterTypeName.TrimEnd (new char[] {'&'});
                   } else {
-                     parameterText = VbKeywords.ByVal + " " + parameter.Name + " " + VbKeywords.As + " " + parameterTypeName;
+                     parameterText = Constants.ByVal + " " + parameter.Name + " " + Constants.VbAs + " " + parameterTypeName;
                   }
                   if (hasParameters) {
                      signature += ", " + parameterText;
@@ -765,11 +811,11 @@ internal class TypeCatalog {
                         }
                         parameterNames += parameters[j].Name;
                         if (parameters[j].ParameterType.IsByRef) {
-                           parameterList += VbKeywords.ByRef;
+                           parameterList += Constants.ByRef;
                         } else {
-                           parameterList += VbKeywords.ByVal;
+                           parameterList += Constants.ByVal;
                         }
-                        parameterList += " " + parameters[j].Name + " " + VbKeywords.As + " " + parameterTypeName;
+                        parameterList += " " + parameters[j].Name + " " + Constants.VbAs + " " + parameterTypeName;
                      }
                   }
                   string returnTypeName = methods[i].ReturnType.Name;

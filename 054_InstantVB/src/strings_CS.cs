@@ -2424,4 +2424,513 @@ internal class strings_CS
             return 0;
         return inblock;
     }
+
+    // The members below are the helpers the other parts of the converter call on this class
+    // under their own names (words, expressions, brackets, replacements, paths).
+
+    internal static readonly string NEW_LINE = NewLine;
+
+    /// <summary>
+    /// The opening white space of a line.
+    /// </summary>
+    internal static string GetIndentation(string line)
+    {
+        return line.Substring(0, line.Length - line.TrimStart().Length);
+    }
+
+    internal static string GetIndent(string line)
+    {
+        return GetIndentation(line);
+    }
+
+    internal static string getWhitespaceHead(string line)
+    {
+        return GetIndentation(line);
+    }
+
+    internal static string z_a496(string line)
+    {
+        return GetIndentation(line);
+    }
+
+    internal static string Capitalize(string word)
+    {
+        return word.Length == 0 ? word : char.ToUpper(word[0]) + word.Substring(1);
+    }
+
+    internal static string z_a511(string word)
+    {
+        return Capitalize(word);
+    }
+
+    /// <summary>
+    /// The first word (letters, digits, '_' and '@') after any opening spaces.
+    /// </summary>
+    internal static string GetFirstWord(string text)
+    {
+        text = text.TrimStart();
+        int end = 0;
+        while (end < text.Length && (char.IsLetterOrDigit(text[end]) || text[end] == '_' || text[end] == '@'))
+            end++;
+        return text.Substring(0, end);
+    }
+
+    internal static string z_a549(string text)
+    {
+        return GetFirstWord(text);
+    }
+
+    internal static string z_a548(string text)
+    {
+        return GetFirstWord(text);
+    }
+
+    internal static string GetIdentifier(string text)
+    {
+        return GetFirstWord(text);
+    }
+
+    internal static string GetNextWord(string text)
+    {
+        return GetFirstWord(text);
+    }
+
+    /// <summary>
+    /// The last word of the text, closing spaces ignored.
+    /// </summary>
+    internal static string GetLastWord(string text)
+    {
+        text = text.TrimEnd();
+        int start = text.Length;
+        while (start > 0 && (char.IsLetterOrDigit(text[start - 1]) || text[start - 1] == '_'))
+            start--;
+        return text.Substring(start);
+    }
+
+    internal static string z_a550(string text)
+    {
+        return GetLastWord(text);
+    }
+
+    internal static string z_a547(string text)
+    {
+        return GetLastWord(text);
+    }
+
+    internal static string z_a507(string text)
+    {
+        return GetLastWord(text);
+    }
+
+    /// <summary>
+    /// The last dotted part of a name, generic arguments kept: "System.Collections.IList" gives "IList".
+    /// </summary>
+    internal static string GetLastSegment(string name)
+    {
+        int depth = 0;
+        for (int i = name.Length - 1; i >= 0; i--)
+        {
+            if (name[i] == '>') depth++;
+            else if (name[i] == '<') depth--;
+            else if (name[i] == '.' && depth == 0) return name.Substring(i + 1);
+        }
+        return name;
+    }
+
+    /// <summary>
+    /// A type name without namespace, generic arguments and array brackets.
+    /// </summary>
+    internal static string GetRootName(string typeName)
+    {
+        string name = typeName.Trim();
+        int generic = name.IndexOf('<');
+        if (generic > -1) name = name.Substring(0, generic);
+        int bracket = name.IndexOf('[');
+        if (bracket > -1) name = name.Substring(0, bracket);
+        return GetLastSegment(name.TrimEnd('?'));
+    }
+
+    /// <summary>
+    /// The expression (word path, call, indexer, literal) at the start of the text.
+    /// </summary>
+    internal static string GetLeadingExpression(string text)
+    {
+        string trimmed = text.TrimStart();
+        return MonPathTest(trimmed, -1, false).Trim();
+    }
+
+    internal static string z_a551(string text)
+    {
+        return GetLeadingExpression(text);
+    }
+
+    /// <summary>
+    /// The expression that ends the text.
+    /// </summary>
+    internal static string GetPrecedingExpression(string text)
+    {
+        string trimmed = text.TrimEnd();
+        return RevPathTest(trimmed, trimmed.Length, false).Trim();
+    }
+
+    internal static string GetExpressionAfter(string line, int index, bool permitSpace)
+    {
+        return MonPathTest(line, index, permitSpace);
+    }
+
+    internal static string GetExpressionBefore(string line, int index, bool exactSeek)
+    {
+        return RevPathTest(line, index, exactSeek);
+    }
+
+    internal static string GetTextAfter(string line, int index, bool permitSpace)
+    {
+        return MonPathTest(line, index, permitSpace);
+    }
+
+    internal static string GetTextBefore(string line, int index, bool exactSeek)
+    {
+        return RevPathTest(line, index, exactSeek);
+    }
+
+    internal static int FindMatchingClose(string line, int open, inputType type)
+    {
+        return parenthesisClosing(line, open, type);
+    }
+
+    internal static int FindClosingBracket(string line, int open, inputType type)
+    {
+        return parenthesisClosing(line, open, type);
+    }
+
+    internal static int FindMatchingOpen(string line, int close, inputType type)
+    {
+        return RevparenthesisClosing(line, close, type);
+    }
+
+    internal static int FindOpeningBracket(string line, int close, inputType type)
+    {
+        return RevparenthesisClosing(line, close, type);
+    }
+
+    internal static string GetBracketContents(string line, int open, inputType type)
+    {
+        return InputArea(line, open, type);
+    }
+
+    /// <summary>
+    /// True when index lies between a pair of brackets of the kind.
+    /// </summary>
+    internal static bool IsInsideBrackets(string line, int index, inputType type)
+    {
+        return RevOpeningPosition(line, index, type) > -1;
+    }
+
+    /// <summary>
+    /// The position of term outside string literals; wholeWord needs it to stand as a token.
+    /// </summary>
+    internal static int IndexOfCode(string line, string term, int start)
+    {
+        return InStrUnquoted(line, term, start);
+    }
+
+    internal static int IndexOfCode(string line, string term, int start, bool exact, bool caseSensitive)
+    {
+        return InStrUnquoted(line, term, start, exact, caseSensitive);
+    }
+
+    internal static int LastIndexOfCode(string line, string term, int start)
+    {
+        return InStrRevLegal(line, term, start);
+    }
+
+    internal static int LastIndexOfCode(string line, string term, int start, bool exact, bool caseSensitive)
+    {
+        return InStrRevLegal(line, term, start, exact, caseSensitive);
+    }
+
+    internal static int IndexOfIdentifier(string line, string term, int start, bool exact = false, bool caseSensitive = true)
+    {
+        return InStr(line, term, start, exact, caseSensitive);
+    }
+
+    internal static int IndexOfWord(string line, string term, int start, bool exact = false, bool caseSensitive = true)
+    {
+        return InStr(line, term, start, exact, caseSensitive);
+    }
+
+    internal static int indexOf(string text, string term, int start)
+    {
+        return start >= text.Length ? -1 : text.IndexOf(term, start, StringComparison.OrdinalIgnoreCase);
+    }
+
+    internal static int indexOf(string text, string term, int start, bool ignoreCase, bool wholeWord)
+    {
+        return start >= text.Length ? -1 : InStr(text, term, start, !wholeWord, !ignoreCase);
+    }
+
+    internal static int indexOf(string text, string term)
+    {
+        return text.IndexOf(term, StringComparison.OrdinalIgnoreCase);
+    }
+
+    internal static int z_a491(string text, string term, int start)
+    {
+        return InStr(text, term, start, true, false);
+    }
+
+    internal static bool ContainsText(string text, string term, bool exact, bool caseSensitive)
+    {
+        return InStr(text, term, 0, exact, caseSensitive) > -1;
+    }
+
+    internal static bool StartsWithText(string text, string term, bool ignoreCase = false, bool wholeWord = false)
+    {
+        return StartsWith(text, term, !wholeWord, !ignoreCase);
+    }
+
+    internal static bool z_a486(string text, string term)
+    {
+        return StartsWith(text, term, true, false);
+    }
+
+    internal static bool startsWith(string text, string term, bool ignoreCase = false, bool wholeWord = false)
+    {
+        return StartsWith(text, term, !wholeWord, !ignoreCase);
+    }
+
+    internal static bool endsWith(string text, string term, bool ignoreCase = false, bool wholeWord = false)
+    {
+        return EndsWith(text, term, !wholeWord, !ignoreCase);
+    }
+
+    internal static bool equalsIgnoreCase(string a, string b)
+    {
+        return string.Equals(a, b, StringComparison.OrdinalIgnoreCase);
+    }
+
+    internal static bool IsSame(string a, string b)
+    {
+        return string.Equals(a, b, StringComparison.Ordinal);
+    }
+
+    internal static bool IsEndingWith(string text, string ending)
+    {
+        return text.EndsWith(ending, StringComparison.Ordinal);
+    }
+
+    internal static char CharAt(string text, int index)
+    {
+        return index > -1 && index < text.Length ? text[index] : '\0';
+    }
+
+    internal static char NextNonSpaceChar(string text, int index)
+    {
+        return MonmediateChar(text, index);
+    }
+
+    internal static char PreviousNonSpaceChar(string text, int index)
+    {
+        return RevLastChar(text, index);
+    }
+
+    internal static string z_a544(string text)
+    {
+        return text.TrimStart();
+    }
+
+    /// <summary>
+    /// True when the name before index is qualified ("x.Name" or "x?.Name").
+    /// </summary>
+    internal static bool IsQualified(string line, int index)
+    {
+        return index > 0 && RevLastChar(line, index - 1) == '.';
+    }
+
+    internal static int CountOccurrences(string text, string term, bool caseSensitive)
+    {
+        int count = 0;
+        int index = -1;
+        StringComparison comparison = caseSensitive ? StringComparison.Ordinal : StringComparison.OrdinalIgnoreCase;
+        while ((index = text.IndexOf(term, index + 1, comparison)) > -1)
+            count++;
+        return count;
+    }
+
+    internal static bool IsNumericLiteral(string text)
+    {
+        return System.Text.RegularExpressions.Regex.IsMatch(text.Trim(), @"^-?(\d+(\.\d*)?|\.\d+|&H[0-9A-Fa-f]+|0x[0-9A-Fa-f]+)([eE][-+]?\d+)?[A-Za-z]{0,2}$");
+    }
+
+    internal static bool z_a504(string text)
+    {
+        int value;
+        return int.TryParse(text.Trim(), out value);
+    }
+
+    internal static int z_a482(string text)
+    {
+        return int.Parse(text.Trim());
+    }
+
+    internal static double z_a484(string text)
+    {
+        return GetDbl(text);
+    }
+
+    internal static bool z_a498(string text)
+    {
+        return isQuotedCS(text.Trim());
+    }
+
+    internal static bool z_a493(string text, int index)
+    {
+        return inQuotation(text, index);
+    }
+
+    internal static bool z_a538(string text, int index)
+    {
+        return inQuotation(text, index);
+    }
+
+    internal static bool z_a503(string text, int index)
+    {
+        return !inQuotation(text, index);
+    }
+
+    /// <summary>
+    /// The string literal the text opens with, quotes included.
+    /// </summary>
+    internal static string z_a509(string text)
+    {
+        int end = QuotedStringEndCS(text, 0);
+        return end > -1 ? text.Substring(0, end + 1) : text;
+    }
+
+    /// <summary>
+    /// True when every character of the text is one of chars.
+    /// </summary>
+    internal static bool z_a514(string text, string chars)
+    {
+        foreach (char c in text)
+            if (chars.IndexOf(c) < 0)
+                return false;
+        return true;
+    }
+
+    /// <summary>
+    /// The two steps of Constants' unscrambling. How scrambled literals are decoded is part of
+    /// the hidden strings and is not rebuilt: the text is handed on as it is.
+    /// </summary>
+    internal static string z_a512(string text)
+    {
+        return text;
+    }
+
+    internal static string z_a513(string text)
+    {
+        return text;
+    }
+
+    internal static string replaceSuffix(string text, string suffix, string replacement, bool ignoreCase)
+    {
+        if (text.EndsWith(suffix, ignoreCase ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal))
+            return text.Substring(0, text.Length - suffix.Length) + replacement;
+        return text;
+    }
+
+    internal static string z_a523(string text, string suffix, string replacement, bool caseSensitive)
+    {
+        return replaceSuffix(text, suffix, replacement, !caseSensitive);
+    }
+
+    internal static void ReplaceAt(ref string text, int index, int length, string replacement)
+    {
+        InsertCS(ref text, index, length, replacement);
+    }
+
+    internal static void ReplaceRange(ref string text, int index, int length, string replacement)
+    {
+        InsertCS(ref text, index, length, replacement);
+    }
+
+    internal static void replaceTextBetweenIndices(ref string text, int index, int length, string replacement)
+    {
+        InsertCS(ref text, index, length, replacement);
+    }
+
+    internal static void ReplaceOccurrences(ref string text, string find, string replacement, bool all, bool exact, bool caseSensitive)
+    {
+        InsertUnquoted(ref text, find, replacement, all, exact, caseSensitive);
+    }
+
+    internal static void ReplaceWholeWord(ref string text, string find, string replacement, bool all, bool exact = false, bool caseSensitive = true)
+    {
+        InsertUnquoted(ref text, find, replacement, all, exact, caseSensitive);
+    }
+
+    internal static void ReplaceWord(ref string text, string find, string replacement, bool all)
+    {
+        InsertUnquoted(ref text, find, replacement, all);
+    }
+
+    internal static void replaceText(ref string text, string find, string replacement, bool all)
+    {
+        InsertCS(ref text, find, replacement, all, true, true);
+    }
+
+    internal static void replaceValue(ref string text, string find, string replacement, bool all)
+    {
+        InsertCS(ref text, find, replacement, all, true, true);
+    }
+
+    internal static void CollapseSpaces(ref string text)
+    {
+        CondenseSpace(ref text);
+    }
+
+    internal static string[] SplitTopLevel(string text, char separator)
+    {
+        return split(text, separator);
+    }
+
+    internal static string[] SplitOutsideBrackets(string text, char separator)
+    {
+        return split(text, separator);
+    }
+
+    internal static string[] splitByNewlines(string text)
+    {
+        return Split(text);
+    }
+
+    internal static string combinePaths(string first, string second)
+    {
+        return Path.Combine(first, second);
+    }
+
+    /// <summary>
+    /// The last word of the text before an index (the word before a '=' or a bracket).
+    /// </summary>
+    internal static string getTextBeforeIndex(string text)
+    {
+        return GetLastWord(text.TrimEnd(' ', '=', '"', '<'));
+    }
+
+    private static readonly string[] builtInTypes = { "bool", "byte", "sbyte", "char", "decimal", "double", "float", "int", "uint", "long", "ulong", "object", "short", "ushort", "string", "void" };
+
+    internal static bool IsBuiltInType(string typeName)
+    {
+        return Array.IndexOf(builtInTypes, typeName.Trim()) > -1;
+    }
+
+    internal static bool IsSystemType(string typeName)
+    {
+        return typeName.Trim().StartsWith("System.", StringComparison.Ordinal);
+    }
+
+    internal static bool IsFrameworkType(string typeName)
+    {
+        return Conversion.IsKnownType(typeName);
+    }
 }

@@ -27,26 +27,26 @@ internal class z_a10 : Form
 	/// <summary>
 	/// Shows modally. After it closes, shouldContinue holds the choice made in Form_Closing.
 	/// </summary>
-	internal z_a10(Form owner, string sourcePath, string projectName, List<z_a75.z_a76> references, ref bool shouldContinue)
+	internal z_a10(Form owner, string sourcePath, string projectName, List<AssemblyReferenceList.AssemblyReference> references, ref bool shouldContinue)
 	{
 		this.InitializeComponent();
 		this.Text = this.Text + " in " + projectName;
 		this.projectPath = sourcePath;
-		foreach (z_a75.z_a76 reference in references)
+		foreach (AssemblyReferenceList.AssemblyReference reference in references)
 		{
 			ListViewItem item = new ListViewItem();
-			// The display text falls back from z_a77 to z_a78; if both are empty, the item text
+			// The display text falls back from Name to ProjectName; if both are empty, the item text
 			// stays empty.
-			if (reference.z_a77.Length > 0)
+			if (reference.Name.Length > 0)
 			{
-				item.Text = reference.z_a77;
+				item.Text = reference.Name;
 			}
-			else if (reference.z_a78.Length > 0)
+			else if (reference.ProjectName.Length > 0)
 			{
-				item.Text = reference.z_a78;
+				item.Text = reference.ProjectName;
 			}
-			// BrowseForAssembly casts Tag to bool, so z_a80 must be a bool.
-			item.Tag = reference.z_a80;
+			// BrowseForAssembly casts Tag to bool, so IsCom must be a bool.
+			item.Tag = reference.IsCom;
 			this.unresolvedList.Items.Add(item);
 		}
 		// A lone item is preselected so browsing works without clicking it first.

@@ -145,7 +145,7 @@ using System.Windows.Forms;
 			new SourceCleanup.DetermineASPScriptStatusMethod(AspNetPageConverter.DetermineAspScriptStatus), 
 			new SourceCleanup.InsertASPContentEmissionSegmentMethod(AspNetPageConverter.InsertContentEmissionSegment),
 			new SourceCleanup.MiscCharacterCleanupMethod(TextHelper.ConvertStringLiterals), 
-			new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(PostfixTransformer2.Transform));
+			new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(IncrementConversion.convertPostfixAndPrefixIncrements));
 
 			Conversion.CurrentFile = @"'";
 
@@ -298,7 +298,7 @@ using System.Windows.Forms;
 				new SourceCleanup.DetermineASPScriptStatusMethod(AspNetPageConverter.DetermineAspScriptStatus), 
 				new SourceCleanup.InsertASPContentEmissionSegmentMethod(AspNetPageConverter.InsertContentEmissionSegment),
 				new SourceCleanup.MiscCharacterCleanupMethod(TextHelper.ConvertStringLiterals), 
-				new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(PostfixTransformer2.Transform));
+				new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(IncrementConversion.convertPostfixAndPrefixIncrements));
 
 				Conversion.CurrentFile = "'";
 

@@ -18,6 +18,11 @@ namespace Instant_VB_CS
 		internal static string RootNamespace = "";
 		internal static string NewRootNamespace = "";
 		internal static bool SkipRootNamespace = false;
+		/// <summary>
+		/// Set by the members scan when the files declare namespaces under different roots, so no
+		/// common root namespace can be taken off.
+		/// </summary>
+		internal static bool HasMultipleRootNamespaces = false;
 
 		private static List<string> CopiedFilesList = new List<string>();
 		private static string currentFileName = "";
@@ -61,10 +66,10 @@ namespace Instant_VB_CS
 			NewRootNamespace = "";
 			// Skipping the root namespace is the default whenever the global option is off. The
 			// cleanup code checks both flags.
-			SkipRootNamespace = !Global2003.UseRootNamespace;
+			SkipRootNamespace = !frmConversionWizard.UseRootNamespace;
 			ProjFileSchema = ProjectFileSchema.None;
-			MainForm.AssemblyReferences = null;
-			MainForm.AssemblyReferences = new AssemblyReferenceList();
+			Conversion.AssemblyReferences = null;
+			Conversion.AssemblyReferences = new AssemblyReferenceList();
 		}
 
 		
@@ -80,7 +85,7 @@ namespace Instant_VB_CS
 			Conversion.normalizeEqualsSpacing(ref content, "Link");
 			
 			int index2 = -1;
-			while ((index2 = StringUtil.indexOf(content, "RELPATH = ", index2 + 1)) >= 0)
+			while ((index2 = strings_CS.indexOf(content, "RELPATH = ", index2 + 1)) >= 0)
 			{
 				// For example, `RelPath = "Forms\Main.cs"` gives "Forms\Main.cs". The backslash
 				// then splits it into the subfolder "Forms" and the file "Main.cs".
@@ -106,8 +111,8 @@ namespace Instant_VB_CS
 					// A file with no folder in its RelPath may be a linked file. In that case, its
 					// folder comes from the next Link attribute, if that attribute comes before
 					// the next RelPath.
-					int nextRelPath = StringUtil.indexOf(content, "RELPATH = ", index2 + 1);
-					int nextLink = StringUtil.indexOf(content, "LINK = ", index2);
+					int nextRelPath = strings_CS.indexOf(content, "RELPATH = ", index2 + 1);
+					int nextLink = strings_CS.indexOf(content, "LINK = ", index2);
 					
 					bool isLink = false;
 					
@@ -135,7 +140,7 @@ namespace Instant_VB_CS
 							int linkLastBackslashIndex = linkString.LastIndexOf("\\");
 							string newRelativeFolderPath = linkString.Substring(0,linkLastBackslashIndex);
 							
-							relativeFolderPath = StringUtil.combinePaths(sourcePath, newRelativeFolderPath);
+							relativeFolderPath = strings_CS.combinePaths(sourcePath, newRelativeFolderPath);
 							
 							// mark this link as processed
 							content = content.Insert(nextLink + "LINK".Length, " FROM OLD C# PROJ");
@@ -162,12 +167,12 @@ namespace Instant_VB_CS
 				// that were already queued, such as config files, from being copied twice.
 				if (File.Exists(sourceFileName))
 				{
-					if (StringUtil.endsWith(fileName, ".CS", true, false))
+					if (strings_CS.endsWith(fileName, ".CS", true, false))
 					{
 						csharpFileList.Add(sourceFileName);
 						csharpRelativeFolderPathList.Add(relativeSubfolderPath);
 					}
-					else if (ASPConversion.getASPFileType(fileName).Length > 0)
+					else if (AspNetPageConverter.GetAspNetFileKind(fileName).Length > 0)
 					{
 						fileList.Add(sourceFileName);
 						relativeFolderPathList.Add(relativeSubfolderPath);
@@ -217,16 +222,16 @@ namespace Instant_VB_CS
 			Conversion.normalizeAttributeSpacing(ref content, "Include");
 			
 			int index2 = -1;
-			while ((index2 = StringUtil.indexOf(content, "Include=", index2 + 1)) >= 0)
+			while ((index2 = strings_CS.indexOf(content, "Include=", index2 + 1)) >= 0)
 			{
-				string prevText = StringUtil.getTextBeforeIndex(content.Substring(0, index2));
+				string prevText = strings_CS.getTextBeforeIndex(content.Substring(0, index2));
 				
 				// References, imports, the app designer folder and project references are not
 				// files to convert or copy.
-				if (StringUtil.equalsIgnoreCase(prevText, "Reference")
-				|| StringUtil.equalsIgnoreCase(prevText, "Import")
-				|| StringUtil.equalsIgnoreCase(prevText, "AppDesigner")
-				|| StringUtil.equalsIgnoreCase(prevText, "ProjectReference"))
+				if (strings_CS.equalsIgnoreCase(prevText, "Reference")
+				|| strings_CS.equalsIgnoreCase(prevText, "Import")
+				|| strings_CS.equalsIgnoreCase(prevText, "AppDesigner")
+				|| strings_CS.equalsIgnoreCase(prevText, "ProjectReference"))
 				{
 					continue;
 				}
@@ -300,17 +305,17 @@ namespace Instant_VB_CS
 					
 					if (File.Exists(sourceFileName))
 					{
-						if (StringUtil.endsWith(lastItem, ".CS", true, false))
+						if (strings_CS.endsWith(lastItem, ".CS", true, false))
 						{
 							csharpFileList.Add(sourceFileName);
 							csharpRelativeFolderPathList.Add(lastItemReplacement);
 						}
-						else if (ASPConversion.getASPFileType(lastItem).Length > 0)
+						else if (AspNetPageConverter.GetAspNetFileKind(lastItem).Length > 0)
 						{
 							fileList.Add(sourceFileName);
 							relativeFolderPathList.Add(lastItemReplacement);
 						}
-						else if (StringUtil.endsWith(lastItem, ".XAML", true, false))
+						else if (strings_CS.endsWith(lastItem, ".XAML", true, false))
 						{
 							fileList.Add(sourceFileName);
 							relativeFolderPathList.Add(lastItemReplacement);
@@ -342,7 +347,7 @@ namespace Instant_VB_CS
 			
 			// Project files from 2002 and 2003 use a VisualStudioProject root element. If that
 			// element is absent, the file is treated as an MSBuild (2005 or later) project.
-			bool isVS2005Project = StringUtil.indexOf(content, "<VisualStudioProject", 0, true, false) == -1;
+			bool isVS2005Project = strings_CS.indexOf(content, "<VisualStudioProject", 0, true, false) == -1;
 			
 			string projectUserFilePath = projectFilePath + ".user";
 			bool projectUserFileExists = File.Exists(projectUserFilePath);
@@ -364,13 +369,13 @@ namespace Instant_VB_CS
 			}
 
 			// If the form clears continueConversion, this return happens before
-			// ConversionInProgress.Add, so the finally block below has nothing to undo.
+			// BusyCursor.Add, so the finally block below has nothing to undo.
 			if (referenceList.Count > 0 && !suppressReferencePrompt)
 			{
 				bool continueConversion = true;
 				FileInfo projectFileInfo = new FileInfo(projectFilePath);
 				string projectFileName = projectFileInfo.Name;
-				new FormUnresolvedReferences(MainForm.Instance, projectFolderPath, projectFileName, referenceList, ref continueConversion);
+				new z_a10(Conversion.MainForm, projectFolderPath, projectFileName, referenceList, ref continueConversion);
 				if (!continueConversion)
 				{
 					return;
@@ -379,7 +384,7 @@ namespace Instant_VB_CS
 
 			try
 			{
-				ConversionInProgress.Add();
+				BusyCursor.Add();
 				ConversionSession.DestinationFolder = destinationFolder;
 				ConversionSession.SourceFolder = projectFolderPath;
 
@@ -400,7 +405,7 @@ namespace Instant_VB_CS
 				// elements after TargetFrameworkVersion.
 				if (isVS2005Project)
 				{
-					if (StringUtil.indexOf(content, "TargetFrameworkVersion", 0) > -1)
+					if (strings_CS.indexOf(content, "TargetFrameworkVersion", 0) > -1)
 					{
 						ProjFileSchema = ProjectFileSchema.Schema2008;
 					}
@@ -409,7 +414,7 @@ namespace Instant_VB_CS
 						ProjFileSchema = ProjectFileSchema.Schema2005;
 					}
 				}
-				else if (StringUtil.indexOf(content, "SchemaVersion = \"1.0\"", 0) > -1 || StringUtil.indexOf(content, "SchemaVersion=\"1.0\"", 0) > -1)
+				else if (strings_CS.indexOf(content, "SchemaVersion = \"1.0\"", 0) > -1 || strings_CS.indexOf(content, "SchemaVersion=\"1.0\"", 0) > -1)
 				{
 					ProjFileSchema = ProjectFileSchema.Schema2002;
 				}
@@ -472,9 +477,9 @@ namespace Instant_VB_CS
 
 				// Snapshots of the global counters, so the log records only the difference
 				// produced by this project.
-				int linesBefore = ConversionCounters.Lines;
-				int warningsBefore = ConversionCounters.Warnings;
-				int notesBefore = ConversionCounters.Notes;
+				int linesBefore = ConversionStatistics.LineCount;
+				int warningsBefore = comment_tag.ErrorCount;
+				int notesBefore = comment_tag.WarningCount;
 
 				if (csharpFileList.Count > 0)
 				{
@@ -491,7 +496,7 @@ namespace Instant_VB_CS
 				else
 				{
 					FileInfo projectFileInfo = new FileInfo(projectFilePath);
-					MessageBox.Show(MainForm.Instance, "The .cs code files could not be parsed from the project file (" + projectFileInfo.Name + "). Contact Brightline Labs Inc. (support@brightline.example)", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
+					MessageBox.Show(Conversion.MainForm, "The .cs code files could not be parsed from the project file (" + projectFileInfo.Name + "). Contact Brightline Labs Inc. (support@brightline.example)", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
 				}
 
 				if (isVS2005Project)
@@ -519,7 +524,7 @@ namespace Instant_VB_CS
 						copyOtherFiles(otherFileList, destinationFolder, otherRelativeFolderPathList, progressBar, fileNameLabel);
 					}
 
-					ConversionSession.logProjectConversion(destinationProjectFilePath, ConversionCounters.Lines - linesBefore, ConversionCounters.Warnings - warningsBefore, ConversionCounters.Notes - notesBefore);
+					ConversionSession.logProjectConversion(destinationProjectFilePath, ConversionStatistics.LineCount - linesBefore, comment_tag.ErrorCount - warningsBefore, comment_tag.WarningCount - notesBefore);
 				}
 			}
 			finally
@@ -528,13 +533,13 @@ namespace Instant_VB_CS
 				// inherit the cancel flag, root namespace, schema or reference list.
 				ConversionCanceled = false;
 				initialize();
-				ConversionInProgress.Remove();
+				BusyCursor.Remove();
 			}
 		}
 
 		private static bool isAlreadyReferenced(string assemblyName, bool isCom)
 		{
-			if (MainForm.AssemblyReferences.contains(assemblyName, isCom))
+			if (Conversion.AssemblyReferences.contains(assemblyName, isCom))
 			{
 				return true;
 			}
@@ -544,14 +549,14 @@ namespace Instant_VB_CS
 
 		/// <summary>
 		/// found is true whenever the file exists, even when nothing is added because the file is
-		/// already in MainForm.AssemblyReferences.
+		/// already in Conversion.AssemblyReferences.
 		/// </summary>
 		private static void addAssemblyToReferencesList(string filePath, string assemblyName, List<AssemblyReferenceList.AssemblyReference> referenceList, out bool found, bool isCom)
 		{
 			if (File.Exists(filePath))
 			{
 				found = true;
-				if (!MainForm.AssemblyReferences.contains(filePath, isCom))
+				if (!Conversion.AssemblyReferences.contains(filePath, isCom))
 				{
 					AssemblyReferenceList.AssemblyReference assemblyRef = new AssemblyReferenceList.AssemblyReference();
 					assemblyRef.Name = assemblyName;
@@ -611,7 +616,7 @@ namespace Instant_VB_CS
 						string pathStr = content.Substring(startIndex, endIndex - startIndex).Trim();
 						if (pathStr.Length > 0)
 						{
-							foreach (string pathItem in StringUtil.split(pathStr, ';'))
+							foreach (string pathItem in strings_CS.split(pathStr, ';'))
 							{
 								string path_item_trimmedEnd = pathItem.Trim().TrimEnd('\\');
 								if (Directory.Exists(path_item_trimmedEnd) && !binFolderPathList.Contains(path_item_trimmedEnd))
@@ -641,10 +646,10 @@ namespace Instant_VB_CS
 		/// </summary>
 		private static bool isMSReference(string assemblyName)
 		{
-			if (StringUtil.equalsIgnoreCase(assemblyName, "SYSTEM") ||
-				StringUtil.startsWith(assemblyName, "SYSTEM.", true, false) ||
-				StringUtil.startsWith(assemblyName, "MSCORLIB", true, false) ||
-				StringUtil.startsWith(assemblyName, "MICROSOFT.VISUALBASIC", true, false) || 
+			if (strings_CS.equalsIgnoreCase(assemblyName, "SYSTEM") ||
+				strings_CS.startsWith(assemblyName, "SYSTEM.", true, false) ||
+				strings_CS.startsWith(assemblyName, "MSCORLIB", true, false) ||
+				strings_CS.startsWith(assemblyName, "MICROSOFT.VISUALBASIC", true, false) || 
 				assemblyName == "WindowsBase" ||
 				assemblyName == "PresentationCore" ||
 				assemblyName == "PresentationFramework" )
@@ -681,14 +686,14 @@ namespace Instant_VB_CS
 			// Each search resumes one character after the last match, so the same element is not
 			// read twice. The loop ends when neither a Reference nor a COMReference element
 			// follows.
-			while ((index = StringUtil.indexOf(content, "<Reference Include", nextStartIndex + 1)) > -1 || (index = StringUtil.indexOf(content, "<COMReference Include", nextStartIndex + 1)) > -1)
+			while ((index = strings_CS.indexOf(content, "<Reference Include", nextStartIndex + 1)) > -1 || (index = strings_CS.indexOf(content, "<COMReference Include", nextStartIndex + 1)) > -1)
 			{
 				nextStartIndex = index;
 				
 				string assemblyName;
 				bool isCom;
 				
-				if (StringUtil.startsWith(content.Substring(index), "<Reference Include"))
+				if (strings_CS.startsWith(content.Substring(index), "<Reference Include"))
 				{
 					assemblyName = extractProjectVariableString(content.Substring(index), "<Reference Include");
 					isCom = false;
@@ -706,7 +711,7 @@ namespace Instant_VB_CS
 
 				// A reference is skipped only when it is both known and already in the session
 				// list. Anything else goes through the search below.
-				if (MainForm.isKnownAssembly(assemblyName) && isAlreadyReferenced(assemblyName, isCom))
+				if (Conversion.IsKnownAssembly(assemblyName) && isAlreadyReferenced(assemblyName, isCom))
 				{
 					continue;
 				}
@@ -808,7 +813,7 @@ namespace Instant_VB_CS
 					// The saved-resolution key uses forward slashes. For example, project folder
 					// C:\Src\App gives the key path "Resolved Assembly Files\C:/Src/App".
 					string relativeSavePath = RESOLVED_ASSEMBLY_FILES_FOLDER_NAME + "\\" + projectFolderPath.Replace("\\", "/");
-					string assemblyFile = ApplicationPersistence.getValue("Instant VB", relativeSavePath, assemblyName, "");
+					string assemblyFile = RegistryStore.GetSetting("Instant VB", relativeSavePath, assemblyName, "");
 					if (assemblyFile.Length > 0)
 					{
 						bool found;
@@ -832,19 +837,19 @@ namespace Instant_VB_CS
 			}
 			
 			index = -1;
-			while ((index = StringUtil.indexOf(content, "<ProjectReference Include", index + 1)) > -1)
+			while ((index = strings_CS.indexOf(content, "<ProjectReference Include", index + 1)) > -1)
 			{
-				int endIndex = StringUtil.indexOf(content, "</ProjectReference>", index);
+				int endIndex = strings_CS.indexOf(content, "</ProjectReference>", index);
 
 				if (endIndex != -1)
 				{
 					string projText = content.Substring(index, endIndex - index);
 
-					int indexName = StringUtil.indexOf(projText, "<Name>", 0);
+					int indexName = strings_CS.indexOf(projText, "<Name>", 0);
 
 					if (indexName != -1)
 					{
-						int endIndexName = StringUtil.indexOf(projText, "</Name>", indexName);
+						int endIndexName = strings_CS.indexOf(projText, "</Name>", indexName);
 	
 						if (endIndexName != -1)
 						{
@@ -910,7 +915,7 @@ namespace Instant_VB_CS
 								
 								string relativeSavePath = RESOLVED_ASSEMBLY_FILES_FOLDER_NAME + "\\" + projectFolderPath.Replace("\\", "/");
 		
-								string assemblyFile = ApplicationPersistence.getValue("Instant VB", relativeSavePath, assemblyName, "");
+								string assemblyFile = RegistryStore.GetSetting("Instant VB", relativeSavePath, assemblyName, "");
 								if (assemblyFile.Length > 0)
 								{
 									bool found;
@@ -941,13 +946,13 @@ namespace Instant_VB_CS
 		/// </summary>
 		private static void parseReferencePathsFromVB6ProjectFile(string projectFolderPath, string content, List<AssemblyReferenceList.AssemblyReference> referenceList)
 		{
-			int referencesTagStartIndex = StringUtil.indexOf(content, "<References>", 0);
+			int referencesTagStartIndex = strings_CS.indexOf(content, "<References>", 0);
 			if (referencesTagStartIndex == -1)
 			{
 				return; // no reference are included in this project
 			}
 			
-			int referencesTagStopIndex = StringUtil.indexOf(content, "</References>", referencesTagStartIndex);
+			int referencesTagStopIndex = strings_CS.indexOf(content, "</References>", referencesTagStartIndex);
 			if (referencesTagStopIndex == -1)
 			{
 				return; // no reference are included in this project
@@ -967,16 +972,16 @@ namespace Instant_VB_CS
 			Conversion.normalizeEqualsSpacing(ref referencesSectionString, "Name");
 			
 			int nextStartIndex = -1;
-			while ((nextStartIndex = StringUtil.indexOf(referencesSectionString, "<Reference", nextStartIndex + 1)) > -1)
+			while ((nextStartIndex = strings_CS.indexOf(referencesSectionString, "<Reference", nextStartIndex + 1)) > -1)
 			{
-				int thisEndIndex = StringUtil.indexOf(referencesSectionString, "/>", nextStartIndex);
+				int thisEndIndex = strings_CS.indexOf(referencesSectionString, "/>", nextStartIndex);
 				
 				if (thisEndIndex != -1)
 				{
 					string thisReference = referencesSectionString.Substring(nextStartIndex, thisEndIndex - nextStartIndex);
 
 					string nameIndexToken = "AssemblyName = \"";
-					int indexName = StringUtil.indexOf(thisReference, nameIndexToken, 0);
+					int indexName = strings_CS.indexOf(thisReference, nameIndexToken, 0);
 					if (indexName > -1)
 					{
 						// endIndexName is the position of the opening quote, so the value starts
@@ -987,7 +992,7 @@ namespace Instant_VB_CS
 						string assemblyName = thisReference.Substring(endIndexName + 1, closingQuoteIndex - endIndexName - 1);
 						// Continue unless this is a framework reference, or an assembly that is
 						// known and already referenced.
-						if (!isMSReference(assemblyName) && (!MainForm.isKnownAssembly(assemblyName) || !isAlreadyReferenced(assemblyName, false)))
+						if (!isMSReference(assemblyName) && (!Conversion.IsKnownAssembly(assemblyName) || !isAlreadyReferenced(assemblyName, false)))
 						{
 							// handle cases where projects have "Include" strings with comma-delimited full names
 							int commaIndex = assemblyName.IndexOf(',');
@@ -1012,10 +1017,10 @@ namespace Instant_VB_CS
 							}
 						}
 					}
-					else if (StringUtil.indexOf(thisReference, "Project", 0) > -1 && StringUtil.indexOf(thisReference, "Guid", 0) == -1)
+					else if (strings_CS.indexOf(thisReference, "Project", 0) > -1 && strings_CS.indexOf(thisReference, "Guid", 0) == -1)
 					{
 						string projectNameToken = "Name = \"";
-						int projectNameIndex = StringUtil.indexOf(thisReference, projectNameToken, 0);
+						int projectNameIndex = strings_CS.indexOf(thisReference, projectNameToken, 0);
 						if (projectNameIndex > -1)
 						{
 							int valueStartIndex = projectNameIndex + projectNameToken.Length - 1;
@@ -1034,10 +1039,10 @@ namespace Instant_VB_CS
 							referenceList.Add(assemblyRef);
 						}
 					}
-					else if (StringUtil.indexOf(thisReference, "Project", 0) == -1 && StringUtil.indexOf(thisReference, "Guid", 0) > -1)
+					else if (strings_CS.indexOf(thisReference, "Project", 0) == -1 && strings_CS.indexOf(thisReference, "Guid", 0) > -1)
 					{
 						string comNameToken = "Name = \"";
-						int comNameIndex = StringUtil.indexOf(thisReference, comNameToken, 0);
+						int comNameIndex = strings_CS.indexOf(thisReference, comNameToken, 0);
 						if (comNameIndex > -1)
 						{
 							int valueStartIndex = comNameIndex + comNameToken.Length - 1;
@@ -1108,7 +1113,7 @@ namespace Instant_VB_CS
 			}
 
 			string relativeSavePath = RESOLVED_ASSEMBLY_FILES_FOLDER_NAME + "\\" + projectFolderPath.Replace("\\", "/");
-			string assemblyFile = ApplicationPersistence.getValue("Instant VB", relativeSavePath, assemblyName, "");
+			string assemblyFile = RegistryStore.GetSetting("Instant VB", relativeSavePath, assemblyName, "");
 			if (assemblyFile.Length > 0)
 			{
 				addAssemblyToReferencesList(assemblyFile, assemblyName, referenceList, out found, isCom);
@@ -1143,17 +1148,17 @@ namespace Instant_VB_CS
 				try
 				{
 					// remove unnecessary XML lines
-					if (StringUtil.startsWith(cleanedUpLine.Trim(), "</DEFINECONSTANTS>"))
+					if (strings_CS.startsWith(cleanedUpLine.Trim(), "</DEFINECONSTANTS>"))
 						continue;
-					if (StringUtil.startsWith(cleanedUpLine.Trim(), "</RootNamespace>"))
+					if (strings_CS.startsWith(cleanedUpLine.Trim(), "</RootNamespace>"))
 						continue;
-					if (StringUtil.startsWith(cleanedUpLine.Trim(), "</StartupObject>"))
+					if (strings_CS.startsWith(cleanedUpLine.Trim(), "</StartupObject>"))
 						continue;
 					// Once a PocketPC platform line is seen, the flag stays set for the rest of
 					// the file, and every later mscorlib reference line is dropped.
-					if (StringUtil.startsWith(cleanedUpLine.Trim(), "<PlatformFamilyName>"))
+					if (strings_CS.startsWith(cleanedUpLine.Trim(), "<PlatformFamilyName>"))
 					{
-						if (StringUtil.indexOf(cleanedUpLine, "PocketPC", 0) > -1)
+						if (strings_CS.indexOf(cleanedUpLine, "PocketPC", 0) > -1)
 						{
 							isPocketPCProject = true;
 						}
@@ -1163,18 +1168,18 @@ namespace Instant_VB_CS
 						continue;
 					}
 					
-					if (StringUtil.startsWith(cleanedUpLine.Trim(), "<WarningLevel>") || StringUtil.startsWith(cleanedUpLine.Trim(), "</WarningLevel>"))
+					if (strings_CS.startsWith(cleanedUpLine.Trim(), "<WarningLevel>") || strings_CS.startsWith(cleanedUpLine.Trim(), "</WarningLevel>"))
 						continue;
 
-					if (StringUtil.startsWith(cleanedUpLine.Trim(), "<AppDesignerFolder>") || StringUtil.startsWith(cleanedUpLine.Trim(), "</AppDesignerFolder>"))
+					if (strings_CS.startsWith(cleanedUpLine.Trim(), "<AppDesignerFolder>") || strings_CS.startsWith(cleanedUpLine.Trim(), "</AppDesignerFolder>"))
 						continue;
 
 					// DefineConstants
-					if (StringUtil.indexOf(cleanedUpLine, "<DefineConstants>", 0) > -1)
+					if (strings_CS.indexOf(cleanedUpLine, "<DefineConstants>", 0) > -1)
 					{
-						int startIndex = StringUtil.indexOf(cleanedUpLine, "<DefineConstants>", 0);
+						int startIndex = strings_CS.indexOf(cleanedUpLine, "<DefineConstants>", 0);
 						int valueStartIndex = startIndex + "<DefineConstants>".Length;
-						int lastIndex = StringUtil.indexOf(cleanedUpLine, "</DEFINECONSTANTS>", 0) - 1;
+						int lastIndex = strings_CS.indexOf(cleanedUpLine, "</DEFINECONSTANTS>", 0) - 1;
 
 						// the closing tag may be on the next line
 						if (lastIndex < 0)
@@ -1183,7 +1188,7 @@ namespace Instant_VB_CS
 							// here. The leftover closing-tag line is skipped later by the checks
 							// at the top of the loop.
 							cleanedUpLine += lines[lineIndex + 1].Trim();
-							lastIndex = StringUtil.indexOf(cleanedUpLine, "</DEFINECONSTANTS>", 0) - 1;
+							lastIndex = strings_CS.indexOf(cleanedUpLine, "</DEFINECONSTANTS>", 0) - 1;
 						}
 						
 						if (lastIndex > -1)
@@ -1223,14 +1228,14 @@ namespace Instant_VB_CS
 							// line, with the same indentation. For example, "DEBUG;TRACE;FOO"
 							// gives DefineDebug true, DefineTrace true and DefineConstants
 							// "FOO=True".
-							sb.Append(StringUtil.NEW_LINE + StringUtil.getWhitespaceHead(cleanedUpLine) + defDebugText);
+							sb.Append(strings_CS.NEW_LINE + strings_CS.getWhitespaceHead(cleanedUpLine) + defDebugText);
 							
 							string defTraceText = "<DefineTrace>" + traceStr + "</DefineTrace>";
-							sb.Append(StringUtil.NEW_LINE + StringUtil.getWhitespaceHead(cleanedUpLine) + defTraceText);
+							sb.Append(strings_CS.NEW_LINE + strings_CS.getWhitespaceHead(cleanedUpLine) + defTraceText);
 							
 							if (hasOtherConstants)
 							{
-								StringUtil.replaceTextBetweenIndices(ref cleanedUpLine, valueStartIndex, valueLength, newConstants);
+								strings_CS.replaceTextBetweenIndices(ref cleanedUpLine, valueStartIndex, valueLength, newConstants);
 							}
 							else
 							{
@@ -1243,16 +1248,16 @@ namespace Instant_VB_CS
 					}
 
 					// RootNamespace
-					int rootNamespaceStartIndex = StringUtil.indexOf(cleanedUpLine, "<RootNamespace>", 0);
+					int rootNamespaceStartIndex = strings_CS.indexOf(cleanedUpLine, "<RootNamespace>", 0);
 					if (rootNamespaceStartIndex > -1)
 					{
-						int rootNamespaceStopIndex = StringUtil.indexOf(cleanedUpLine, "</RootNamespace>", rootNamespaceStartIndex);
+						int rootNamespaceStopIndex = strings_CS.indexOf(cleanedUpLine, "</RootNamespace>", rootNamespaceStartIndex);
 						
 						// the closing tag may be on the next line
 						if (rootNamespaceStopIndex < 0)
 						{
 							cleanedUpLine += lines[lineIndex + 1].Trim();
-							rootNamespaceStopIndex = StringUtil.indexOf(cleanedUpLine, "</RootNamespace>", rootNamespaceStartIndex);
+							rootNamespaceStopIndex = strings_CS.indexOf(cleanedUpLine, "</RootNamespace>", rootNamespaceStartIndex);
 						}
 						
 						if (rootNamespaceStopIndex > -1)
@@ -1265,17 +1270,17 @@ namespace Instant_VB_CS
 								// The old root namespace is replaced only when a new one is
 								// enabled, not skipped and non-empty. Otherwise the value is
 								// cleared, leaving an empty element.
-								if (Global2003.UseRootNamespace && !SkipRootNamespace && NewRootNamespace.Length > 0)
+								if (frmConversionWizard.UseRootNamespace && !SkipRootNamespace && NewRootNamespace.Length > 0)
 								{
-									StringUtil.replaceTextBetweenIndices(ref cleanedUpLine, valueStartIndex, rootNamespaceString.Length, NewRootNamespace);
+									strings_CS.replaceTextBetweenIndices(ref cleanedUpLine, valueStartIndex, rootNamespaceString.Length, NewRootNamespace);
 								}
 								else
 								{
 									// remove the existing root namespace name and leave it empty
-									StringUtil.replaceTextBetweenIndices(ref cleanedUpLine, valueStartIndex, rootNamespaceString.Length, "");
+									strings_CS.replaceTextBetweenIndices(ref cleanedUpLine, valueStartIndex, rootNamespaceString.Length, "");
 								}
 							}
-							else if (Global2003.UseRootNamespace && !SkipRootNamespace && NewRootNamespace.Length > 0) // there was no root namespace in the project file
+							else if (frmConversionWizard.UseRootNamespace && !SkipRootNamespace && NewRootNamespace.Length > 0) // there was no root namespace in the project file
 							{
 								cleanedUpLine = cleanedUpLine.Insert(valueStartIndex, NewRootNamespace);
 							}
@@ -1283,19 +1288,19 @@ namespace Instant_VB_CS
 					}
 					
 					// ProjectTypeGuids
-					if (StringUtil.startsWith(cleanedUpLine.Trim(), "<ProjectTypeGuids>", true, false))
+					if (strings_CS.startsWith(cleanedUpLine.Trim(), "<ProjectTypeGuids>", true, false))
 					{
-						Conversion.convertProjectTypeGuids(ref cleanedUpLine);
+						TextHelper.ReplaceProjectTypeGuids(ref cleanedUpLine);
 					}
 
 					// DocumentationFile
-					if (StringUtil.startsWith(cleanedUpLine.Trim().Replace(" ", ""), "<DocumentationFile>$(SolutionDir)"))
+					if (strings_CS.startsWith(cleanedUpLine.Trim().Replace(" ", ""), "<DocumentationFile>$(SolutionDir)"))
 					{
 						// For example,
 						// `<DocumentationFile>$(SolutionDir)docs\App.xml</DocumentationFile>`
 						// keeps only "App.xml". Without a backslash, the text after ")" is kept
 						// instead.
-						int stopIndex = StringUtil.indexOf(cleanedUpLine, "</DocumentationFile>", 0);
+						int stopIndex = strings_CS.indexOf(cleanedUpLine, "</DocumentationFile>", 0);
 						if (stopIndex > -1)
 						{
 							int startIndex = cleanedUpLine.IndexOf("$");
@@ -1316,22 +1321,22 @@ namespace Instant_VB_CS
 									filePart = filename.Substring(lastSlashIndex + 1).Trim();
 								}
 
-								StringUtil.replaceTextBetweenIndices(ref cleanedUpLine, startIndex, stopIndex - startIndex, filePart);
+								strings_CS.replaceTextBetweenIndices(ref cleanedUpLine, startIndex, stopIndex - startIndex, filePart);
 							}
 						}
 					}
 					
 					//StartupObject
-					int startupObjectStartIndex = StringUtil.indexOf(cleanedUpLine, "<StartupObject>", 0);
+					int startupObjectStartIndex = strings_CS.indexOf(cleanedUpLine, "<StartupObject>", 0);
 					if (startupObjectStartIndex > -1)
 					{
-						int startupObjectStopIndex = StringUtil.indexOf(cleanedUpLine, "</StartupObject>", startupObjectStartIndex);
+						int startupObjectStopIndex = strings_CS.indexOf(cleanedUpLine, "</StartupObject>", startupObjectStartIndex);
 						
 						// the closing tag may be on the next line
 						if (startupObjectStopIndex < 0)
 						{
 							cleanedUpLine += lines[lineIndex + 1].Trim();
-							startupObjectStopIndex = StringUtil.indexOf(cleanedUpLine, "</StartupObject>", startupObjectStartIndex);
+							startupObjectStopIndex = strings_CS.indexOf(cleanedUpLine, "</StartupObject>", startupObjectStartIndex);
 						}
 						
 						if (startupObjectStopIndex > -1)
@@ -1343,7 +1348,7 @@ namespace Instant_VB_CS
 							// kept unchanged.
 							if (oldStartupObjectString =="Not set")
 							{
-								StringUtil.replaceTextBetweenIndices(ref cleanedUpLine, valueStartIndex, oldStartupObjectString.Length, "Sub Main");
+								strings_CS.replaceTextBetweenIndices(ref cleanedUpLine, valueStartIndex, oldStartupObjectString.Length, "Sub Main");
 							}
 						}
 					}
@@ -1380,7 +1385,7 @@ namespace Instant_VB_CS
 							|| (convertingSolution && cleanedUpLine.Substring(csIndex).ToUpper().StartsWith(".CSPROJ")
 							|| !char.IsLetter(cleanedUpLine[csIndex + 3])))
 						{
-							StringUtil.replaceTextBetweenIndices(ref cleanedUpLine, csIndex, 3, ".vb");
+							strings_CS.replaceTextBetweenIndices(ref cleanedUpLine, csIndex, 3, ".vb");
 						}
 					}
 
@@ -1392,24 +1397,24 @@ namespace Instant_VB_CS
 					}
 					else
 					{
-						sb.Append(StringUtil.NEW_LINE + cleanedUpLine);
+						sb.Append(strings_CS.NEW_LINE + cleanedUpLine);
 					}
 
 					// For a 2008-schema project, the Option elements are added right after the
 					// line that holds both TargetFrameworkVersion tags, with the same indentation.
-					if (ProjFileSchema == ProjectFileSchema.Schema2008 && StringUtil.indexOf(cleanedUpLine, "<TargetFrameworkVersion>", 0) > -1 && StringUtil.indexOf(cleanedUpLine, "</TargetFrameworkVersion>", 0) > -1)
+					if (ProjFileSchema == ProjectFileSchema.Schema2008 && strings_CS.indexOf(cleanedUpLine, "<TargetFrameworkVersion>", 0) > -1 && strings_CS.indexOf(cleanedUpLine, "</TargetFrameworkVersion>", 0) > -1)
 					{
-						string whitespaceHead = StringUtil.getWhitespaceHead(cleanedUpLine);
+						string whitespaceHead = strings_CS.getWhitespaceHead(cleanedUpLine);
 						
-						sb.Append(StringUtil.NEW_LINE + whitespaceHead + "<OptionExplicit>On</OptionExplicit>"
-						+ StringUtil.NEW_LINE + whitespaceHead + "<OptionCompare>Binary</OptionCompare>"
-						+ StringUtil.NEW_LINE + whitespaceHead + "<OptionStrict>Off</OptionStrict>"
-						+ StringUtil.NEW_LINE + whitespaceHead + "<OptionInfer>On</OptionInfer>");
+						sb.Append(strings_CS.NEW_LINE + whitespaceHead + "<OptionExplicit>On</OptionExplicit>"
+						+ strings_CS.NEW_LINE + whitespaceHead + "<OptionCompare>Binary</OptionCompare>"
+						+ strings_CS.NEW_LINE + whitespaceHead + "<OptionStrict>Off</OptionStrict>"
+						+ strings_CS.NEW_LINE + whitespaceHead + "<OptionInfer>On</OptionInfer>");
 					}
 				}
 				catch
 				{
-					sb.Append(StringUtil.NEW_LINE + lineTrimmedEnd);
+					sb.Append(strings_CS.NEW_LINE + lineTrimmedEnd);
 				}
 			}
 			
@@ -1438,7 +1443,7 @@ namespace Instant_VB_CS
 			}
 
 			string newConstants = "";
-			string[] constants = StringUtil.split(defineConstants, ';');
+			string[] constants = strings_CS.split(defineConstants, ';');
 			for (int i = 0; i < constants.Length; i++)
 			{
 				if (constants[i].Trim().Length == 0)
@@ -1448,11 +1453,11 @@ namespace Instant_VB_CS
 
 				// DEBUG and TRACE are matched without regard to case and never appear in the
 				// returned list.
-				if (StringUtil.equalsIgnoreCase(constants[i].Trim(), "debug"))
+				if (strings_CS.equalsIgnoreCase(constants[i].Trim(), "debug"))
 				{
 					debug = true;
 				}
-				else if (StringUtil.equalsIgnoreCase(constants[i].Trim(), "trace"))
+				else if (strings_CS.equalsIgnoreCase(constants[i].Trim(), "trace"))
 				{
 					trace = true;
 				}
@@ -1499,7 +1504,7 @@ namespace Instant_VB_CS
 				{
 					// With "/>" the element closes on this line. A plain ">" closes only the
 					// opening tag, so attributes can still be inserted before it.
-					bool singleTagJustClosed = StringUtil.endsWith(lineTrimmedEnd.Trim(), "/>"); // endsWith is important in case of nested-tag lines
+					bool singleTagJustClosed = strings_CS.endsWith(lineTrimmedEnd.Trim(), "/>"); // endsWith is important in case of nested-tag lines
 					bool openMultiTagClosed;
 					if (singleTagJustClosed)
 					{
@@ -1507,7 +1512,7 @@ namespace Instant_VB_CS
 					}
 					else
 					{
-						openMultiTagClosed = StringUtil.endsWith(lineTrimmedEnd.Trim(), ">");
+						openMultiTagClosed = strings_CS.endsWith(lineTrimmedEnd.Trim(), ">");
 					}
 						
 					if (singleTagJustClosed || openMultiTagClosed)
@@ -1516,7 +1521,7 @@ namespace Instant_VB_CS
 					}
 
 					//grab configurations out of the project file
-					if (StringUtil.indexOf(lineTrimmedEnd, "<Config", 0) > -1)
+					if (strings_CS.indexOf(lineTrimmedEnd, "<Config", 0) > -1)
 					{
 						configAccess = true;
 						releaseConfig = false;
@@ -1525,7 +1530,7 @@ namespace Instant_VB_CS
 					Conversion.normalizeEqualsSpacing(ref lineTrimmedEnd, "Name");
 					// releaseConfig is set only inside a Config element whose Name starts with
 					// "Release" and not "Debug".
-					if (StringUtil.indexOf(lineTrimmedEnd, "Name = \"Debug", 0, true, false) <= -1 && StringUtil.indexOf(lineTrimmedEnd, "Name = \"Release", 0, true, false) > -1)
+					if (strings_CS.indexOf(lineTrimmedEnd, "Name = \"Debug", 0, true, false) <= -1 && strings_CS.indexOf(lineTrimmedEnd, "Name = \"Release", 0, true, false) > -1)
 					{
 						if (configAccess)
 						{
@@ -1534,9 +1539,9 @@ namespace Instant_VB_CS
 					}
 
 					Conversion.normalizeEqualsSpacing(ref lineTrimmedEnd, "DefineConstants");
-					if (StringUtil.indexOf(lineTrimmedEnd, "DefineConstants =", 0) > -1)
+					if (strings_CS.indexOf(lineTrimmedEnd, "DefineConstants =", 0) > -1)
 					{
-						int keyStart = StringUtil.indexOf(lineTrimmedEnd, "DefineConstants =", 0);
+						int keyStart = strings_CS.indexOf(lineTrimmedEnd, "DefineConstants =", 0);
 						int valueStart = keyStart + "DefineConstants =".Length;
 						
 						int delimEnd;
@@ -1558,7 +1563,7 @@ namespace Instant_VB_CS
 						bool hasOtherConstants;
 						string newConstants = parseCSharpDefConstString(lineTrimmedEnd.Substring(valueStart, valueLength).Trim(), out hasOtherConstants, out foundDebug, out foundTrace);
 						
-						StringUtil.replaceTextBetweenIndices(ref lineTrimmedEnd, valueStart, valueLength, " \"" + newConstants + "\"");
+						strings_CS.replaceTextBetweenIndices(ref lineTrimmedEnd, valueStart, valueLength, " \"" + newConstants + "\"");
 						
 						if (releaseConfig)
 						{	
@@ -1566,13 +1571,13 @@ namespace Instant_VB_CS
 						}
 					}
 
-					if (StringUtil.indexOf(lineTrimmedEnd, "AllowUnsafeBlocks", 0) > -1 && StringUtil.startsWith(lineTrimmedEnd.Trim(), "AllowUnsafeBlocks", true, false))
+					if (strings_CS.indexOf(lineTrimmedEnd, "AllowUnsafeBlocks", 0) > -1 && strings_CS.startsWith(lineTrimmedEnd.Trim(), "AllowUnsafeBlocks", true, false))
 					{
 						continue;
 					}
 					
 					Conversion.normalizeEqualsSpacing(ref lineTrimmedEnd, "WarningLevel");
-					if (StringUtil.indexOf(lineTrimmedEnd, "WarningLevel = ", 0) > -1)
+					if (strings_CS.indexOf(lineTrimmedEnd, "WarningLevel = ", 0) > -1)
 					{
 						int level = 1;
 						string newWarningLevel = "WarningLevel = \"" + level.ToString() + "\"";
@@ -1592,46 +1597,46 @@ namespace Instant_VB_CS
 					
 					// find the line we need to add the option attributes to
 					Conversion.normalizeEqualsSpacing(ref lineTrimmedEnd, "OutputType");
-					if (StringUtil.indexOf(lineTrimmedEnd, "OutputType =", 0) > -1)
+					if (strings_CS.indexOf(lineTrimmedEnd, "OutputType =", 0) > -1)
 					{
 						outputTypeOnLine = true;
 					}
 					
-					int rootNamespaceIndex = StringUtil.indexOf(lineTrimmedEnd, "RootNamespace", 0);
+					int rootNamespaceIndex = strings_CS.indexOf(lineTrimmedEnd, "RootNamespace", 0);
 					if (rootNamespaceIndex > -1)
 					{
 						string currentRootNamespace = extractProjectVariableString(lineTrimmedEnd, "RootNamespace");
 						if (currentRootNamespace.Length > 0)
 						{
-							int valueStartIndex = StringUtil.indexOf(lineTrimmedEnd, "\"", rootNamespaceIndex) + 1;
+							int valueStartIndex = strings_CS.indexOf(lineTrimmedEnd, "\"", rootNamespaceIndex) + 1;
 
-							if (Global2003.UseRootNamespace && !SkipRootNamespace && NewRootNamespace.Length > 0)
+							if (frmConversionWizard.UseRootNamespace && !SkipRootNamespace && NewRootNamespace.Length > 0)
 							{
-								StringUtil.replaceTextBetweenIndices(ref lineTrimmedEnd, valueStartIndex, currentRootNamespace.Length, NewRootNamespace);
+								strings_CS.replaceTextBetweenIndices(ref lineTrimmedEnd, valueStartIndex, currentRootNamespace.Length, NewRootNamespace);
 							}
 							else
 							{
 								// remove the existing root namespace name and leave it empty
-								StringUtil.replaceTextBetweenIndices(ref lineTrimmedEnd, valueStartIndex, currentRootNamespace.Length, "");
+								strings_CS.replaceTextBetweenIndices(ref lineTrimmedEnd, valueStartIndex, currentRootNamespace.Length, "");
 							}
 						}
-						else if (Global2003.UseRootNamespace && !SkipRootNamespace && NewRootNamespace.Length > 0) // there was no root namespace in the project file
+						else if (frmConversionWizard.UseRootNamespace && !SkipRootNamespace && NewRootNamespace.Length > 0) // there was no root namespace in the project file
 						{
-							lineTrimmedEnd = StringUtil.getWhitespaceHead(lineTrimmedEnd) + "RootNamespace = \"" + NewRootNamespace + "\"";
+							lineTrimmedEnd = strings_CS.getWhitespaceHead(lineTrimmedEnd) + "RootNamespace = \"" + NewRootNamespace + "\"";
 						}
 					}
 
 					Conversion.normalizeEqualsSpacing(ref lineTrimmedEnd, "StartupObject");
-					if (StringUtil.indexOf(lineTrimmedEnd, "StartupObject = ", 0) > -1 && StringUtil.indexOf(lineTrimmedEnd, "StartupObject = \"Not set\"", 0) > -1)
+					if (strings_CS.indexOf(lineTrimmedEnd, "StartupObject = ", 0) > -1 && strings_CS.indexOf(lineTrimmedEnd, "StartupObject = \"Not set\"", 0) > -1)
 					{
-						StringUtil.replaceValue(ref lineTrimmedEnd, "StartupObject = \"Not set\"", "StartupObject = \"Sub Main\"", false);
+						strings_CS.replaceValue(ref lineTrimmedEnd, "StartupObject = \"Not set\"", "StartupObject = \"Sub Main\"", false);
 					}
 					
 					// global text replacements
-					StringUtil.replaceValue(ref lineTrimmedEnd, "<CSHARP",  "<VisualBasic", true);
-					StringUtil.replaceValue(ref lineTrimmedEnd, "<ECSHARP",  "<EVisualBasic", true);
-					StringUtil.replaceValue(ref lineTrimmedEnd, "</CSHARP",  "</VisualBasic", true);
-					StringUtil.replaceValue(ref lineTrimmedEnd, "</ECSHARP",  "</EVisualBasic", true);
+					strings_CS.replaceValue(ref lineTrimmedEnd, "<CSHARP",  "<VisualBasic", true);
+					strings_CS.replaceValue(ref lineTrimmedEnd, "<ECSHARP",  "<EVisualBasic", true);
+					strings_CS.replaceValue(ref lineTrimmedEnd, "</CSHARP",  "</VisualBasic", true);
+					strings_CS.replaceValue(ref lineTrimmedEnd, "</ECSHARP",  "</EVisualBasic", true);
 					
 					// replace all filenames ending with CS with VB
 					int csIndex = -1;
@@ -1643,7 +1648,7 @@ namespace Instant_VB_CS
 						// replace where .CS ends the line or is followed by a non-alphabetic character
 						if (lineTrimmedEnd.Length <= csIndex + 3 || !char.IsLetter(lineTrimmedEnd[csIndex + 3]))
 						{
-							StringUtil.replaceTextBetweenIndices(ref lineTrimmedEnd, csIndex, 3, ".vb");
+							strings_CS.replaceTextBetweenIndices(ref lineTrimmedEnd, csIndex, 3, ".vb");
 						}
 					}
 					
@@ -1660,8 +1665,8 @@ namespace Instant_VB_CS
 						}
 						else
 						{
-							newLineString += StringUtil.NEW_LINE + StringUtil.getWhitespaceHead(lineTrimmedEnd) + "OptionCompare = \"Binary\"";
-							newLineString += StringUtil.NEW_LINE + StringUtil.getWhitespaceHead(lineTrimmedEnd) + "OptionExplicit = \"On\"";
+							newLineString += strings_CS.NEW_LINE + strings_CS.getWhitespaceHead(lineTrimmedEnd) + "OptionCompare = \"Binary\"";
+							newLineString += strings_CS.NEW_LINE + strings_CS.getWhitespaceHead(lineTrimmedEnd) + "OptionExplicit = \"On\"";
 						}
 					}
 					else
@@ -1679,7 +1684,7 @@ namespace Instant_VB_CS
 							}
 							else
 							{
-								newLineString += StringUtil.NEW_LINE + StringUtil.getWhitespaceHead(lineTrimmedEnd) + "DefineDebug = \"true\"";
+								newLineString += strings_CS.NEW_LINE + strings_CS.getWhitespaceHead(lineTrimmedEnd) + "DefineDebug = \"true\"";
 							}
 						}
 						else if (releaseConfigAccess)
@@ -1693,7 +1698,7 @@ namespace Instant_VB_CS
 							}
 							else
 							{
-								newLineString += StringUtil.NEW_LINE + StringUtil.getWhitespaceHead(lineTrimmedEnd) + "DefineDebug = \"false\"";
+								newLineString += strings_CS.NEW_LINE + strings_CS.getWhitespaceHead(lineTrimmedEnd) + "DefineDebug = \"false\"";
 							}
 						}
 		
@@ -1708,7 +1713,7 @@ namespace Instant_VB_CS
 							}
 							else
 							{
-								newLineString += StringUtil.NEW_LINE + StringUtil.getWhitespaceHead(lineTrimmedEnd) + "DefineTrace = \"true\"";
+								newLineString += strings_CS.NEW_LINE + strings_CS.getWhitespaceHead(lineTrimmedEnd) + "DefineTrace = \"true\"";
 							}
 						}
 					}
@@ -1719,12 +1724,12 @@ namespace Instant_VB_CS
 					}
 					else
 					{
-						sb.Append(StringUtil.NEW_LINE + newLineString);
+						sb.Append(strings_CS.NEW_LINE + newLineString);
 					}
 				}
 				catch
 				{
-					sb.Append(StringUtil.NEW_LINE + lineTrimmedEnd_copy);
+					sb.Append(strings_CS.NEW_LINE + lineTrimmedEnd_copy);
 				}
 			}
 			
@@ -1767,7 +1772,7 @@ namespace Instant_VB_CS
 		/// </summary>
 		private static string getDestinationFilePath(string fileName, string destinationFolder, string relativeFolderPath, bool createFolder)
 		{
-			string destinationFileName = StringUtil.replaceSuffix(fileName, ".cs", ".vb", true);
+			string destinationFileName = strings_CS.replaceSuffix(fileName, ".cs", ".vb", true);
 			if (destinationFileName == "App.xaml.vb")
 			{
 				destinationFileName = "Application.xaml.vb";
@@ -1813,7 +1818,7 @@ namespace Instant_VB_CS
 			int lineCount = 0;
 			foreach (string sourceFilePath in sourceFileList)
 			{
-				string[] lines = StringUtil.splitByNewlines(readFile(sourceFilePath));
+				string[] lines = strings_CS.splitByNewlines(readFile(sourceFilePath));
 				lineCount += lines.Length;
 			}
 			return lineCount;
@@ -1835,7 +1840,7 @@ namespace Instant_VB_CS
 
 			if (!convertingSolution)
 			{
-				if (MainForm.Edition == ProductEdition.Demo)
+				if (Conversion.Mode == Conversion.eMode.Demo)
 				{
 					// The demo limit must equal DEMO_PROJECT_LINE_LIMIT. Any other value ends the
 					// conversion before any file is written.
@@ -1847,15 +1852,15 @@ namespace Instant_VB_CS
 
 					if (countLines(sourceFileList) > Conversion.DemoLineLimit)
 					{
-						new FormLimitation("The Demo Edition of Instant VB doesn't allow conversion of projects with more than " + Conversion.DemoLineLimit.ToString() + " lines.");
+						new DemoNagForm("The Demo Edition of Instant VB doesn't allow conversion of projects with more than " + Conversion.DemoLineLimit.ToString() + " lines.");
 						return;
 					}
 				}
-				else if (MainForm.IsEvaluation && Conversion.EvaluationLineLimit < 10000)
+				else if (Conversion.ModeSet && Conversion.EvaluationLineLimit < 10000)
 				{
 					if (countLines(sourceFileList) > Conversion.EvaluationLineLimit)
 					{
-						new FormLimitation("The Evaluation Edition of Instant VB doesn't allow conversion of projects with more than " + Conversion.EvaluationLineLimit.ToString() + " lines.");
+						new DemoNagForm("The Evaluation Edition of Instant VB doesn't allow conversion of projects with more than " + Conversion.EvaluationLineLimit.ToString() + " lines.");
 						return;
 					}
 				}
@@ -1870,7 +1875,7 @@ namespace Instant_VB_CS
 			string destinationFilePath = "";
 
 			// first pass: C# code is converted with C#-style comment markers
-			MainForm.CommentMarker = "//";
+			Conversion.CurrentFile = "//";
 			for (int i = 0; i < sourceFileList.Count; i++)
 			{
 				showPass(progressBar, fileNameLabel, i, "First pass", sourceFileList[i]);
@@ -1881,12 +1886,12 @@ namespace Instant_VB_CS
 
 				string content = readFile(sourceFileList[i]);
 				int fileLines;
-				string convertedContent = CodeConverter.convertCode(content, out fileLines, false, false, false,
-					new CodeConverter.RemoveConstructorCallsFromConstructorHeaderMethod(Conversion.removeConstructorCallsFromConstructorHeader),
-					new CodeConverter.DetermineASPScriptStatusMethod(ASPConversion.determineASPScriptStatus),
-					new CodeConverter.InsertASPContentEmissionSegmentMethod(ASPConversion.insertASPContentEmissionSegment),
-					new CodeConverter.MiscCharacterCleanupMethod(Conversion.miscCharacterCleanup),
-					new CodeConverter.ConvertPostfixAndPrefixIncrementsMethod(IncrementConversion.convertPostfixAndPrefixIncrements));
+				string convertedContent = SourceCleanup.Cleanup(content, out fileLines, false, false, false,
+					new SourceCleanup.RemoveConstructorCallsFromConstructorHeaderMethod(TextHelper.MoveConstructorCall),
+					new SourceCleanup.DetermineASPScriptStatusMethod(AspNetPageConverter.DetermineAspScriptStatus),
+					new SourceCleanup.InsertASPContentEmissionSegmentMethod(AspNetPageConverter.InsertContentEmissionSegment),
+					new SourceCleanup.MiscCharacterCleanupMethod(TextHelper.ConvertStringLiterals),
+					new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(IncrementConversion.convertPostfixAndPrefixIncrements));
 				linesConverted = linesConverted + fileLines;
 
 				// A cancel in any pass returns before the current file is written. The caller
@@ -1898,7 +1903,7 @@ namespace Instant_VB_CS
 
 				writeFile(destinationFilePath, convertedContent);
 			}
-			MainForm.CommentMarker = "'";
+			Conversion.CurrentFile = "'";
 
 			// second pass: collect type information
 			for (int i = 0; i < sourceFileList.Count; i++)
@@ -1909,8 +1914,8 @@ namespace Instant_VB_CS
 				destinationFilePath = getDestinationFilePath(fi.Name, destinationFolder, relativeFolderPathList[i], false);
 
 				List<string> lines = new List<string>();
-				lines.AddRange(StringUtil.splitByNewlines(readFile(destinationFilePath)));
-				TypeInfoCollector.collect(lines, false, TypeInfoCollector.CollectionPass.Types, false);
+				lines.AddRange(strings_CS.splitByNewlines(readFile(destinationFilePath)));
+				Members.AcquireMemberNameStatusAndQualifyMemberReferencesPass1(lines, false, Members.AcquireMembersType.Types, false);
 
 				if (ConversionCanceled)
 				{
@@ -1927,8 +1932,8 @@ namespace Instant_VB_CS
 				destinationFilePath = getDestinationFilePath(fi.Name, destinationFolder, relativeFolderPathList[i], false);
 
 				List<string> lines = new List<string>();
-				lines.AddRange(StringUtil.splitByNewlines(readFile(destinationFilePath)));
-				TypeInfoCollector.collect(lines, false, TypeInfoCollector.CollectionPass.Members, false);
+				lines.AddRange(strings_CS.splitByNewlines(readFile(destinationFilePath)));
+				Members.AcquireMemberNameStatusAndQualifyMemberReferencesPass1(lines, false, Members.AcquireMembersType.Members, false);
 
 				if (ConversionCanceled)
 				{
@@ -1949,7 +1954,7 @@ namespace Instant_VB_CS
 				// CurrentFileName is set only while this file's statements are converted and is
 				// empty at all other times.
 				currentFileName = destinationFileInfo.Name;
-				string convertedContent = VBPostProcessor.convertStatements(content, false, false, false, false);
+				string convertedContent = StylizeCode.BeautifyAndStylizeSourceCode(content, false, false, false, false);
 				currentFileName = "";
 
 				if (ConversionCanceled)
@@ -1970,16 +1975,16 @@ namespace Instant_VB_CS
 				string content = readFile(destinationFilePath);
 
 				int importsInsertIndex;
-				content = VBPostProcessor.finalizeCode(content, out importsInsertIndex, false, false);
+				content = StylizeCode.FinalizeCode(content, out importsInsertIndex, false, false);
 
-				string imports = StringUtil.NEW_LINE;
-				if (StringUtil.indexOf(content, "Imports Microsoft.VisualBasic", 0) == -1)
+				string imports = strings_CS.NEW_LINE;
+				if (strings_CS.indexOf(content, "Imports Microsoft.VisualBasic", 0) == -1)
 				{
-					imports = imports + "Imports Microsoft.VisualBasic" + StringUtil.NEW_LINE;
+					imports = imports + "Imports Microsoft.VisualBasic" + strings_CS.NEW_LINE;
 				}
-				if (StringUtil.indexOf(content, "Imports System", 0) == -1)
+				if (strings_CS.indexOf(content, "Imports System", 0) == -1)
 				{
-					imports = imports + "Imports System" + StringUtil.NEW_LINE;
+					imports = imports + "Imports System" + strings_CS.NEW_LINE;
 				}
 				// Insert the Imports just after the index returned by finalizeCode. The block
 				// starts with a newline and may be only that newline when both Imports already
@@ -1996,7 +2001,7 @@ namespace Instant_VB_CS
 			}
 
 			// sixth pass: user-defined replacements
-			if (!convertingSolution && Global2003.CustomReplacements.Length > 0)
+			if (!convertingSolution && frmConversionWizard.t_colPostConversionStringReplacements.Count > 0)
 			{
 				for (int i = 0; i < sourceFileList.Count; i++)
 				{
@@ -2006,7 +2011,7 @@ namespace Instant_VB_CS
 					destinationFilePath = getDestinationFilePath(fi.Name, destinationFolder, relativeFolderPathList[i], false);
 					string content = readFile(destinationFilePath);
 
-					content = VBPostProcessor.applyCustomReplacements(content);
+					content = StylizeCode.ApplyCustomReplacements(content);
 
 					if (ConversionCanceled)
 					{
@@ -2077,7 +2082,7 @@ namespace Instant_VB_CS
 		internal static void convertWebConfigFile(ref string content)
 		{
 			convertConfigFile(ref content);
-			WebConfigInfo.parse(content);
+			GlobalImports.AddConfigNamespaces(content);
 		}
 
 		/// <summary>
@@ -2086,27 +2091,27 @@ namespace Instant_VB_CS
 		/// </summary>
 		internal static void convertConfigFile(ref string content)
 		{
-			StringUtil.replaceText(ref content, "defaultLanguage=\"c#\"", "defaultLanguage = \"vb\"", true);
-			StringUtil.replaceText(ref content, "defaultLanguage= \"c#\"", "defaultLanguage = \"vb\"", true);
-			StringUtil.replaceText(ref content, "defaultLanguage =\"c#\"", "defaultLanguage = \"vb\"", true);
-			StringUtil.replaceText(ref content, "defaultLanguage = \"c#\"", "defaultLanguage = \"vb\"", true);
-			StringUtil.replaceText(ref content, "defaultLanguage=c#", "defaultLanguage = vb", true);
-			StringUtil.replaceText(ref content, "defaultLanguage= c#", "defaultLanguage = vb", true);
-			StringUtil.replaceText(ref content, "defaultLanguage =c#", "defaultLanguage = vb", true);
-			StringUtil.replaceText(ref content, "defaultLanguage = c#", "defaultLanguage = vb", true);
-			StringUtil.replaceText(ref content, "Language=\"c#\"", "Language = \"vb\"", true);
-			StringUtil.replaceText(ref content, "Language= \"c#\"", "Language = \"vb\"", true);
-			StringUtil.replaceText(ref content, "Language =\"c#\"", "Language = \"vb\"", true);
-			StringUtil.replaceText(ref content, "Language = \"c#\"", "Language = \"vb\"", true);
-			StringUtil.replaceText(ref content, "Language=c#", "Language = vb", true);
-			StringUtil.replaceText(ref content, "Language= c#", "Language = vb", true);
-			StringUtil.replaceText(ref content, "Language =c#", "Language = vb", true);
-			StringUtil.replaceText(ref content, "Language = c#", "Language = vb", true);
-			StringUtil.replaceText(ref content, "CSharp.CSharpCodeProvider", "VisualBasic.VBCodeProvider", true);
-			StringUtil.replaceText(ref content, "extension=\".cs\"", "extension = \".vb\"", true);
-			StringUtil.replaceText(ref content, "extension= \".cs\"", "extension = \".vb\"", true);
-			StringUtil.replaceText(ref content, "extension =\".cs\"", "extension = \".vb\"", true);
-			StringUtil.replaceText(ref content, "extension = \".cs\"", "extension = \".vb\"", true);
+			strings_CS.replaceText(ref content, "defaultLanguage=\"c#\"", "defaultLanguage = \"vb\"", true);
+			strings_CS.replaceText(ref content, "defaultLanguage= \"c#\"", "defaultLanguage = \"vb\"", true);
+			strings_CS.replaceText(ref content, "defaultLanguage =\"c#\"", "defaultLanguage = \"vb\"", true);
+			strings_CS.replaceText(ref content, "defaultLanguage = \"c#\"", "defaultLanguage = \"vb\"", true);
+			strings_CS.replaceText(ref content, "defaultLanguage=c#", "defaultLanguage = vb", true);
+			strings_CS.replaceText(ref content, "defaultLanguage= c#", "defaultLanguage = vb", true);
+			strings_CS.replaceText(ref content, "defaultLanguage =c#", "defaultLanguage = vb", true);
+			strings_CS.replaceText(ref content, "defaultLanguage = c#", "defaultLanguage = vb", true);
+			strings_CS.replaceText(ref content, "Language=\"c#\"", "Language = \"vb\"", true);
+			strings_CS.replaceText(ref content, "Language= \"c#\"", "Language = \"vb\"", true);
+			strings_CS.replaceText(ref content, "Language =\"c#\"", "Language = \"vb\"", true);
+			strings_CS.replaceText(ref content, "Language = \"c#\"", "Language = \"vb\"", true);
+			strings_CS.replaceText(ref content, "Language=c#", "Language = vb", true);
+			strings_CS.replaceText(ref content, "Language= c#", "Language = vb", true);
+			strings_CS.replaceText(ref content, "Language =c#", "Language = vb", true);
+			strings_CS.replaceText(ref content, "Language = c#", "Language = vb", true);
+			strings_CS.replaceText(ref content, "CSharp.CSharpCodeProvider", "VisualBasic.VBCodeProvider", true);
+			strings_CS.replaceText(ref content, "extension=\".cs\"", "extension = \".vb\"", true);
+			strings_CS.replaceText(ref content, "extension= \".cs\"", "extension = \".vb\"", true);
+			strings_CS.replaceText(ref content, "extension =\".cs\"", "extension = \".vb\"", true);
+			strings_CS.replaceText(ref content, "extension = \".cs\"", "extension = \".vb\"", true);
 		}
 
 		internal static void convertWebInfoFile(ref string content, out string webUrl, ref string destinationFilePath, string sourceFolder, string destinationFolder)
@@ -2115,13 +2120,13 @@ namespace Instant_VB_CS
 			content = content.Replace(".csproj", ".vbproj");
 			content = content.Replace(".CSPROJ", ".vbproj");
 			content = content.Replace(".csdproj", ".vbdproj");
-			StringUtil.replaceValue(ref destinationFilePath, ".csproj.", ".vbproj.", false);
-			StringUtil.replaceValue(ref destinationFilePath, ".csdproj.", ".vbdproj.", false);
+			strings_CS.replaceValue(ref destinationFilePath, ".csproj.", ".vbproj.", false);
+			strings_CS.replaceValue(ref destinationFilePath, ".csdproj.", ".vbdproj.", false);
 
 			// The URL is extracted only when "URLPath = " appears after the first character. The
 			// localhost folder segment is switched to the destination folder name, and the URL is
 			// read again because that change can shift the closing quote.
-			int urlPathIndex = StringUtil.indexOf(content, "URLPath = ", 0);
+			int urlPathIndex = strings_CS.indexOf(content, "URLPath = ", 0);
 			if (urlPathIndex > 0)
 			{
 				int quoteStartIndex = content.IndexOf("\"", urlPathIndex);
@@ -2178,50 +2183,50 @@ namespace Instant_VB_CS
 				}
 				catch
 				{
-					MessageBox.Show(MainForm.Instance, "The file " + fileList[i] + " could not be accessed. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+					MessageBox.Show(Conversion.MainForm, "The file " + fileList[i] + " could not be accessed. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 					continue;
 				}
 
-				string aspFileType = ASPConversion.getASPFileType(fileName);
+				string aspFileType = AspNetPageConverter.GetAspNetFileKind(fileName);
 				if (aspFileType.Length > 0)
 				{
-					ASPConversion.convertASPDirectives(ref content);
+					AspNetPageConverter.ReplaceLanguageAttributes(ref content);
 					// ASP files whose server script fails to convert are not written, but they
 					// remain in CopiedFilesList.
-					if (Global2003.ConvertASPServerScript && ASPConversion.containsServerScript(content) && !ASPConversion.convertServerScript(ref content))
+					if (frmConversionWizard.t_bConvertASPPages && AspNetPageConverter.IsCSharpPage(content) && !AspNetPageConverter.ConvertPage(ref content))
 					{
 						continue;
 					}
 				}
-				else if (StringUtil.endsWith(fileName, "WEB.CONFIG", true, false))
+				else if (strings_CS.endsWith(fileName, "WEB.CONFIG", true, false))
 				{
 					convertWebConfigFile(ref content);
 				}
-				else if (StringUtil.endsWith(fileName, ".CONFIG", true, false))
+				else if (strings_CS.endsWith(fileName, ".CONFIG", true, false))
 				{
 					convertConfigFile(ref content);
 				}
-				else if (StringUtil.endsWith(fileName, ".WEBINFO", true, false))
+				else if (strings_CS.endsWith(fileName, ".WEBINFO", true, false))
 				{
 					convertWebInfoFile(ref content, out webUrl, ref destinationFilePath, sourceFolder, destinationFolder);
 				}
-				else if (StringUtil.endsWith(fileName, ".XAML", true, false))
+				else if (strings_CS.endsWith(fileName, ".XAML", true, false))
 				{
 					// Visual Basic prefixes the project root namespace automatically, so x:Class
 					// values that already start with it have it removed.
-					if (Global2003.UseRootNamespace && NewRootNamespace.Length > 0)
+					if (frmConversionWizard.UseRootNamespace && NewRootNamespace.Length > 0)
 					{
 						string classPrefix = ":Class=\"" + NewRootNamespace + ".";
 						content = content.Replace(classPrefix, ":Class=\"");
 					}
 
-					if (StringUtil.equalsIgnoreCase(fileName, "App.xaml"))
+					if (strings_CS.equalsIgnoreCase(fileName, "App.xaml"))
 					{
 						fileName = "Application.xaml";
 						destinationFilePath = destinationFilePath.Replace("App.xaml", fileName);
 					}
 				}
-				else if (StringUtil.endsWith(fileName, ".USER", true, false))
+				else if (strings_CS.endsWith(fileName, ".USER", true, false))
 				{
 					content = content.Replace("<CSHARP", "<VisualBasic");
 					content = content.Replace("<ECSHARP", "<EVisualBasic");
@@ -2229,14 +2234,14 @@ namespace Instant_VB_CS
 					content = content.Replace("</ECSHARP", "</EVisualBasic");
 					// Renames the .csproj.user or .csdproj.user destination to match the new
 					// Visual Basic project name.
-					StringUtil.replaceValue(ref destinationFilePath, ".csproj.", ".vbproj.", false);
-					StringUtil.replaceValue(ref destinationFilePath, ".csdproj.", ".vbdproj.", false);
+					strings_CS.replaceValue(ref destinationFilePath, ".csproj.", ".vbproj.", false);
+					strings_CS.replaceValue(ref destinationFilePath, ".csdproj.", ".vbdproj.", false);
 				}
 
 				// Absolute source paths in the text are pointed at the destination, in both
 				// backslash and forward-slash forms.
-				StringUtil.replaceValue(ref content, sourceFolder, destinationFolder, true);
-				StringUtil.replaceValue(ref content, sourceFolder.Replace("\\", "/"), destinationFolder.Replace("\\", "/"), true);
+				strings_CS.replaceValue(ref content, sourceFolder, destinationFolder, true);
+				strings_CS.replaceValue(ref content, sourceFolder.Replace("\\", "/"), destinationFolder.Replace("\\", "/"), true);
 
 				try
 				{
@@ -2249,7 +2254,7 @@ namespace Instant_VB_CS
 				}
 				catch
 				{
-					MessageBox.Show(MainForm.Instance, "The file " + fileList[i] + " could not be converted. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+					MessageBox.Show(Conversion.MainForm, "The file " + fileList[i] + " could not be converted. You'll have to copy and modify this file manually.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				}
 			}
 		}
