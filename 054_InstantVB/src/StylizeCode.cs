@@ -105,10 +105,13 @@ internal class StylizeCode
 	internal static string BeautifyAndStylizeSourceCode(string code, bool convertAll, bool statementsOnly, bool hasConditionals, bool isAspNet)
 	{
 		List<Piece> pieces = Split(code);
+		foreach (Piece piece in pieces)
+			foreach (Match declared in Regex.Matches(piece.Text, @"\binterface\s+(\w+)"))
+				declaredInterfaces.Add(declared.Groups[1].Value);
 		StringBuilder output = new StringBuilder();
 		Stack<Context> blocks = new Stack<Context>();
 		string unit = Unit;
-		Context top = new Context { Indent = "", Kind = statementsOnly ? "Sub" : "" };
+		Context top = new Context { Indent = "", Kind = statementsOnly || HasTopLevelStatements(pieces) ? "Sub" : "" };
 		blocks.Push(top);
 		for (int i = 0; i < pieces.Count; i++)
 		{
@@ -211,7 +214,9 @@ internal class StylizeCode
 			if (opensBlock)
 			{
 				bool continuing = i > 0 && pieces[i - 1].Kind == '}' && Regex.IsMatch(text, @"^(else|catch|finally)\b");
+				FindAccessors(pieces, i, out nextPropertyHasGet, out nextPropertyHasSet);
 				Context block = OpenBlockFor(text, current, continuing, stmtIndent, indentIn, output, piece.Comment);
+				nextPropertyHasGet = nextPropertyHasSet = true;
 				block.Own = stmtIndent;
 				pieces.RemoveAt(i + 1);
 				blocks.Push(block);
@@ -231,6 +236,51 @@ internal class StylizeCode
 		}
 		return output.ToString();
 	}
+
+	/// <summary>
+	/// True when the code holds statements outside any block (a snippet of method body), so its
+	/// declarations are local variables.
+	/// </summary>
+	private static bool HasTopLevelStatements(List<Piece> pieces)
+	{
+		int depth = 0;
+		foreach (Piece piece in pieces)
+		{
+			if (piece.Kind == '{') depth++;
+			else if (piece.Kind == '}') depth--;
+			else if (piece.Kind == 's' && depth == 0 && Regex.IsMatch(piece.Text, @"^(if|for|foreach|while|do|switch|return|try|throw|lock|using\s*\()\b|^[\w.\[\]]+\s*(=[^=]|\+=|-=|\+\+|--)|^[\w.]+\s*\(.*\)$"))
+				return true;
+		}
+		return false;
+	}
+
+	/// <summary>
+	/// Which accessors the property block opened after index holds.
+	/// </summary>
+	private static void FindAccessors(List<Piece> pieces, int index, out bool hasGet, out bool hasSet)
+	{
+		hasGet = false; hasSet = false;
+		int depth = 0;
+		for (int i = index + 1; i < pieces.Count; i++)
+		{
+			if (pieces[i].Kind == '{') depth++;
+			else if (pieces[i].Kind == '}') { if (--depth == 0) return; }
+			else if (pieces[i].Kind == 's' && depth == 1)
+			{
+				Match m = Regex.Match(pieces[i].Text, @"^(?:\w+\s+)*(get|set)$");
+				if (m.Success && m.Groups[1].Value == "get") hasGet = true;
+				if (m.Success && m.Groups[1].Value == "set") hasSet = true;
+			}
+		}
+	}
+
+	/// <summary>
+	/// The interfaces the converted code declares (kept for the code converted after it too, as
+	/// the files of a project are converted one by one).
+	/// </summary>
+	private static HashSet<string> declaredInterfaces = new HashSet<string>();
+
+	private static bool nextPropertyHasGet = true, nextPropertyHasSet = true;
 
 	/// <summary>
 	/// Writes one VB line with any notes gathered for it above it.
@@ -316,7 +366,7 @@ internal class StylizeCode
 				{
 					string b = baseType.Trim();
 					string simple = b.Substring(b.LastIndexOf('.') + 1);
-					bool isInterface = kind == "interface" || kind == "struct" || (inherits.Count > 0 || implements.Count > 0) || (simple.Length > 1 && simple[0] == 'I' && char.IsUpper(simple[1]));
+					bool isInterface = kind == "interface" || kind == "struct" || (inherits.Count > 0 || implements.Count > 0) || (simple.Length > 1 && simple[0] == 'I' && char.IsUpper(simple[1])) || Utilities.IsInterface(b) || Utilities.IsInterface(simple) || declaredInterfaces.Contains(simple);
 					(isInterface && kind != "interface" ? implements : inherits).Add(ConvertType(b));
 				}
 				if (inherits.Count > 0)
@@ -470,6 +520,11 @@ internal class StylizeCode
 		return block;
 	}
 
+	private static string AccessKeyword()
+	{
+		return nextPropertyHasGet && !nextPropertyHasSet ? "ReadOnly " : !nextPropertyHasGet && nextPropertyHasSet ? "WriteOnly " : "";
+	}
+
 	private static bool TryConvertCountedFor(string[] parts, out string line)
 	{
 		line = "";
@@ -480,13 +535,13 @@ internal class StylizeCode
 		Match cond = Regex.Match(parts[1].Trim(), @"^" + variable + @"\s*(<=|<|>=|>)\s*(.+)$");
 		if (!cond.Success)
 			return false;
-		string step = parts[2].Trim();
+		string step = Regex.Replace(parts[2], @"\s+", "");
 		string stepValue;
 		if (step == variable + "++" || step == "++" + variable) stepValue = "1";
 		else if (step == variable + "--" || step == "--" + variable) stepValue = "-1";
 		else
 		{
-			Match s = Regex.Match(step, @"^" + variable + @"\s*(\+|-)=\s*(\w+)$");
+			Match s = Regex.Match(step, @"^" + variable + @"(\+|-)=(\w+)$");
 			if (!s.Success)
 				return false;
 			stepValue = (s.Groups[1].Value == "-" ? "-" : "") + s.Groups[2].Value;
@@ -588,7 +643,7 @@ internal class StylizeCode
 		if ((c = Regex.Match(rest, @"^(" + typePattern + @")\s+this\s*\[(.*)\]$")).Success)
 		{
 			kind = "Property"; propertyType = ConvertType(c.Groups[1].Value);
-			header = attributes + "Default " + (inInterface ? "" : ConvertModifiers(mods, "Property")) + "Property Item(" + ConvertParameters(c.Groups[2].Value) + ") As " + propertyType;
+			header = attributes + "Default " + (inInterface ? "" : ConvertModifiers(mods, "Property")) + AccessKeyword() + "Property Item(" + ConvertParameters(c.Groups[2].Value) + ") As " + propertyType;
 			return true;
 		}
 		// Property.
@@ -602,7 +657,7 @@ internal class StylizeCode
 				implements = " Implements " + name;
 				name = name.Substring(name.LastIndexOf('.') + 1);
 			}
-			header = attributes + (inInterface ? "" : ConvertModifiers(mods, "Property")) + "Property " + EscapeName(name) + "() As " + propertyType + implements;
+			header = attributes + (inInterface ? "" : ConvertModifiers(mods, "Property")) + AccessKeyword() + "Property " + EscapeName(name) + "() As " + propertyType + implements;
 			return true;
 		}
 		return false;
@@ -659,9 +714,16 @@ internal class StylizeCode
 		if (!inMember && (Regex.IsMatch(text, @"\bevent\b|\bdelegate\b") || text.EndsWith(")")) && ConvertMemberHeader(text, current, false, out header, out kind, out propertyType))
 			return header;
 		// An auto-property: "public int X { get; set; }".
-		Match auto = Regex.Match(text, @"^(.*?)\s*\{(get;set;|get;)\}$");
-		if (auto.Success && ConvertMemberHeader(auto.Groups[1].Value, current, true, out header, out kind, out propertyType))
-			return (auto.Groups[2].Value == "get;" ? header.Replace("Property ", "ReadOnly Property ") : header).Replace("() As ", " As ");
+		Match auto = Regex.Match(text, @"^(.*?)\s*\{(get;set;|get;|set;)\}$");
+		if (auto.Success)
+		{
+			nextPropertyHasGet = auto.Groups[2].Value != "set;";
+			nextPropertyHasSet = auto.Groups[2].Value != "get;";
+			bool converted = ConvertMemberHeader(auto.Groups[1].Value, current, true, out header, out kind, out propertyType);
+			nextPropertyHasGet = nextPropertyHasSet = true;
+			if (converted)
+				return header.Replace("() As ", " As ");
+		}
 
 		// Declarations: [modifiers] type name [= value][, name [= value]].
 		m = Regex.Match(text, @"^((?:\[.*?\]\s*)*)((?:(?:public|private|protected|internal|static|readonly|const|new|volatile|fixed)\s+)*)(" + typePattern + @")\s+(\w+\s*(?:=.*|,.*)?)$");
@@ -737,11 +799,11 @@ internal class StylizeCode
 				continue;
 			}
 			string value = v.Groups[2].Value.Trim();
-			Match arrayNew = Regex.Match(value, @"^new\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[\s*([^\]]+)\s*\]$");
+			Match arrayNew = Regex.Match(value, @"^new\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[\s*([^\]]+)\s*\]((?:\s*\[[\s,]*\])*)$");
 			if (arrayNew.Success)
 			{
 				// new T[n] gives an array of upper bound n - 1.
-				names.Add(name + "(" + TextHelper.SubtractOne(ConvertExpression(arrayNew.Groups[2].Value)) + ") As " + ConvertType(arrayNew.Groups[1].Value));
+				names.Add(name + "(" + UpperBounds(arrayNew.Groups[2].Value) + ")" + arrayNew.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + " As " + ConvertType(arrayNew.Groups[1].Value));
 				continue;
 			}
 			Match objectNew = Regex.Match(value, @"^new\s+(" + typePattern + @")\s*\((.*)\)$");
@@ -835,18 +897,10 @@ internal class StylizeCode
 	private static int FindClose(string text, int open)
 	{
 		int depth = 0;
-		bool inString = false;
-		char quote = '"';
 		for (int i = open; i < text.Length; i++)
 		{
 			char c = text[i];
-			if (inString)
-			{
-				if (c == '\\') i++;
-				else if (c == quote) inString = false;
-				continue;
-			}
-			if (c == '"' || c == '\'') { inString = true; quote = c; }
+			if (c == '"' || (c == '\'' && IsCharLiteral(text, i))) { i = LiteralEnd(text, i) - 1; }
 			else if (c == '(' || c == '[' || c == '{') depth++;
 			else if (c == ')' || c == ']' || c == '}')
 			{
@@ -864,19 +918,10 @@ internal class StylizeCode
 	{
 		List<string> parts = new List<string>();
 		int depth = 0, start = 0;
-		bool inString = false;
-		char quote = '"';
 		for (int i = 0; i < text.Length; i++)
 		{
 			char c = text[i];
-			if (inString)
-			{
-				if (c == '\\' && quote != '@') i++;
-				else if (c == quote || (quote == '@' && c == '"')) inString = false;
-				continue;
-			}
-			if (c == '@' && i + 1 < text.Length && text[i + 1] == '"') { inString = true; quote = '@'; i++; }
-			else if (c == '"' || c == '\'') { inString = true; quote = c; }
+			if (c == '"' || (c == '\'' && IsCharLiteral(text, i))) { i = LiteralEnd(text, i) - 1; }
 			else if (c == '(' || c == '[' || c == '{') depth++;
 			else if (c == ')' || c == ']' || c == '}') depth--;
 			else if (c == '<' && IsGenericOpen(text, i)) depth++;
@@ -947,8 +992,10 @@ internal class StylizeCode
 			if (current.Length > 0 || !char.IsWhiteSpace(c))
 				if (c != ' ' || current.Length > 0)
 					newLines = 0;
-			if (c == '/' && i + 1 < code.Length && code[i + 1] == '/')
+			bool vbComment = c == '\'' && !IsCharLiteral(code, i);
+			if ((c == '/' && i + 1 < code.Length && code[i + 1] == '/') || vbComment)
 			{
+				// A C# comment, or one the cleanup pass has already given its VB marker.
 				int end = code.IndexOf('\n', i);
 				if (end < 0) end = code.Length;
 				string comment = code.Substring(i, end - i).TrimEnd('\r');
@@ -984,21 +1031,7 @@ internal class StylizeCode
 			if (c == '"' || c == '\'' || (c == '@' && i + 1 < code.Length && code[i + 1] == '"'))
 			{
 				int start = i;
-				bool verbatim = c == '@';
-				if (verbatim) i++;
-				char quote = code[i];
-				i++;
-				while (i < code.Length)
-				{
-					if (!verbatim && code[i] == '\\') { i += 2; continue; }
-					if (code[i] == quote)
-					{
-						if (verbatim && i + 1 < code.Length && code[i + 1] == '"') { i += 2; continue; }
-						break;
-					}
-					i++;
-				}
-				i = Math.Min(i + 1, code.Length);
+				i = LiteralEnd(code, i);
 				current.Append(code.Substring(start, i - start));
 				continue;
 			}
@@ -1016,7 +1049,7 @@ internal class StylizeCode
 			{
 				// An initializer brace ("= {", "new int[] {", "new Foo {") stays in the statement.
 				string before = current.ToString().TrimEnd();
-				if (before.EndsWith("=") || before.EndsWith("]") || Regex.IsMatch(before, @"\bnew\s+[\w.<>,\s]*(\(.*\))?$") || before.EndsWith("(") || before.EndsWith(","))
+				if (before.EndsWith("=") || (before.EndsWith("]") && !Regex.IsMatch(before, @"\bthis\s*\[")) || Regex.IsMatch(before, @"\bnew\s+[\w.<>,\s]*(\(.*\))?$") || before.EndsWith("(") || before.EndsWith(","))
 				{
 					int close = FindClose(code, i);
 					if (close > 0)
@@ -1028,10 +1061,10 @@ internal class StylizeCode
 				}
 				// "get;" "set;" auto-properties.
 				int closeBrace = FindClose(code, i);
-				if (closeBrace > 0 && Regex.IsMatch(code.Substring(i, closeBrace - i + 1), @"^\{\s*((public|private|protected|internal)\s+)?get\s*;\s*((public|private|protected|internal)\s+)?(set\s*;)?\s*\}$"))
+				if (closeBrace > 0 && Regex.IsMatch(code.Substring(i, closeBrace - i + 1), @"^\{\s*((public|private|protected|internal)\s+)?(get\s*;)?\s*((public|private|protected|internal)\s+)?(set\s*;)?\s*\}$") && Regex.IsMatch(code.Substring(i, closeBrace - i + 1), @"\b(get|set)\b"))
 				{
 					string body = code.Substring(i, closeBrace - i + 1);
-					current.Append(body.Contains("set") ? " {get;set;}" : " {get;}");
+					current.Append(body.Contains("set") ? (Regex.IsMatch(body, @"\bget\b") ? " {get;set;}" : " {set;}") : " {get;}");
 					pieces.Add(new Piece { Kind = 's', Text = current.ToString().Trim(), EndsWithSemicolon = true });
 					current.Length = 0;
 					i = closeBrace + 1;
@@ -1063,6 +1096,35 @@ internal class StylizeCode
 		return pieces;
 	}
 
+	/// <summary>
+	/// The index after the literal starting at start. String literals are in the form the cleanup
+	/// pass leaves them (VB: a doubled quote stands for a quote, no escapes; an '@' prefix is
+	/// passed over); char literals keep their C# escapes ('\'', '\\').
+	/// </summary>
+	private static int LiteralEnd(string code, int start)
+	{
+		int i = start;
+		if (code[i] == '@') i++;
+		char quote = code[i];
+		i++;
+		while (i < code.Length)
+		{
+			if (quote == '\'' && code[i] == '\\') { i += 2; continue; }
+			if (code[i] == quote)
+			{
+				if (quote == '"' && i + 1 < code.Length && code[i + 1] == '"') { i += 2; continue; }
+				break;
+			}
+			i++;
+		}
+		return Math.Min(i + 1, code.Length);
+	}
+
+	private static bool IsCharLiteral(string code, int index)
+	{
+		return Regex.IsMatch(code.Substring(index, Math.Min(4, code.Length - index)), @"^'(\\.|[^\\'\r\n])'");
+	}
+
 	private static bool StartsLine(string code, int index)
 	{
 		for (int i = index - 1; i >= 0; i--)
@@ -1075,6 +1137,8 @@ internal class StylizeCode
 
 	private static string ConvertComment(string comment)
 	{
+		if (comment.StartsWith("'"))
+			return comment;
 		if (comment.StartsWith("///"))
 			return "'''" + comment.Substring(3);
 		if (comment.StartsWith("//"))
@@ -1207,48 +1271,21 @@ internal class StylizeCode
 		for (int i = 0; i < text.Length; i++)
 		{
 			char c = text[i];
-			if (c == '"' || (c == '@' && i + 1 < text.Length && text[i + 1] == '"') || (c == '\'' && i + 2 < text.Length))
+			if (c == '"' || (c == '@' && i + 1 < text.Length && text[i + 1] == '"') || (c == '\'' && IsCharLiteral(text, i)))
 			{
-				bool verbatim = c == '@';
-				int start = i;
-				if (verbatim) i++;
-				char quote = text[i];
-				StringBuilder value = new StringBuilder();
-				List<string> parts = new List<string>();
-				i++;
-				while (i < text.Length && text[i] != quote || (verbatim && i + 1 < text.Length && text[i] == '"' && text[i + 1] == '"'))
+				int end = LiteralEnd(text, i);
+				string literal = text.Substring(i, end - i).TrimStart('@');
+				if (c == '\'' )
+					literal = ConvertCharLiteral(literal);
+				else if (end < text.Length && text[end] == 'c')
 				{
-					if (verbatim && text[i] == '"') { value.Append("\"\""); i += 2; continue; }
-					if (!verbatim && text[i] == '\\' && i + 1 < text.Length)
-					{
-						char e = text[i + 1];
-						string control = e == 'n' ? "vbLf" : e == 'r' ? "vbCr" : e == 't' ? "vbTab" : e == '0' ? "ChrW(0)" : null;
-						if (control != null)
-						{
-							if (value.Length > 0 || parts.Count == 0) parts.Add("\"" + value + "\"");
-							if (parts.Count == 1 && parts[0] == "\"\"") parts.Clear();
-							parts.Add(control);
-							value.Length = 0;
-						}
-						else if (e == '"') value.Append("\"\"");
-						else value.Append(e);
-						i += 2;
-						continue;
-					}
-					value.Append(text[i]);
-					i++;
+					// A char literal the cleanup pass has already converted ("a"c).
+					literal += "c";
+					end++;
 				}
-				string vb;
-				if (quote == '\'')
-					vb = parts.Count > 0 ? (parts[parts.Count - 1] == "vbLf" ? "ControlChars.Lf" : parts[parts.Count - 1] == "vbCr" ? "ControlChars.Cr" : parts[parts.Count - 1] == "vbTab" ? "ControlChars.Tab" : "ChrW(0)") : "\"" + value + "\"c";
-				else
-				{
-					if (value.Length > 0 || parts.Count == 0) parts.Add("\"" + value + "\"");
-					if (parts.Count > 1 && parts[parts.Count - 1] == "\"\"") parts.RemoveAt(parts.Count - 1);
-					vb = string.Join(" & ", parts.ToArray());
-				}
-				literals.Add(vb);
+				literals.Add(literal);
 				masked.Append("\u0002" + (literals.Count - 1) + "\u0003");
+				i = end - 1;
 				continue;
 			}
 			masked.Append(c);
@@ -1267,8 +1304,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\((int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)\)\s*([\w.]+(?:\([^()]*\))?|\([^()]*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value));
 		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?)\)\s*([a-z_][\w.]*(?:\([^()]*\))?)", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
 		// Object creation with initializers and arrays.
-		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[\s*\]\s*\{", m => "New " + ConvertType(m.Groups[1].Value) + "() {");
-		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]+)\]", m => "New " + ConvertType(m.Groups[1].Value) + "(" + TextHelper.SubtractOne(m.Groups[2].Value.Trim()) + ") {}");
+		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]*)\]((?:\s*\[[\s,]*\])*)(\s*\{)?", m => "New " + ConvertType(m.Groups[1].Value) + "(" + UpperBounds(m.Groups[2].Value) + ")" + m.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + (m.Groups[4].Success ? " {" : " {}"));
 		s = Regex.Replace(s, @"\bnew\s*\[\s*\]\s*\{", "{");
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*(\(([^()]*)\))?\s*\{", m => "New " + ConvertType(m.Groups[1].Value) + (m.Groups[2].Success ? "(" + m.Groups[3].Value + ")" : "") + " With {");
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")", m => "New " + ConvertType(m.Groups[1].Value));
@@ -1280,6 +1316,10 @@ internal class StylizeCode
 		s = ConvertConditional(s);
 		s = Regex.Replace(s, @"\?\?", " ?? ");
 		s = Regex.Replace(s, @"(.+?)\s*\?\?\s*(.+)", m => "If(" + m.Groups[1].Value.Trim() + ", " + m.Groups[2].Value.Trim() + ")");
+		s = Regex.Replace(s, @"\s*!=\s*null\b", " IsNot Nothing");
+		s = Regex.Replace(s, @"\s*==\s*null\b", " Is Nothing");
+		s = Regex.Replace(s, @"\bnull\s*!=\s*", "Nothing IsNot ");
+		s = Regex.Replace(s, @"\bnull\s*==\s*", "Nothing Is ");
 		s = Regex.Replace(s, @"==", " = ");
 		s = Regex.Replace(s, @"!=", " <> ");
 		s = Regex.Replace(s, @"&&", " AndAlso ");
@@ -1311,6 +1351,37 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\s{2,}", " ").Replace("( ", "(").Replace(" )", ")");
 		s = Regex.Replace(s, @"\u0002(\d+)\u0003", m => literals[int.Parse(m.Groups[1].Value)]);
 		return s.Trim();
+	}
+
+	/// <summary>
+	/// A C# char literal ('a', '\'', '\n') as a VB one ("a"c, "'"c, ControlChars.Lf).
+	/// </summary>
+	private static string ConvertCharLiteral(string literal)
+	{
+		string body = literal.Substring(1, literal.Length - 2);
+		if (body.Length == 2 && body[0] == '\\')
+		{
+			switch (body[1])
+			{
+				case 'n': return "ControlChars.Lf";
+				case 'r': return "ControlChars.Cr";
+				case 't': return "ControlChars.Tab";
+				case '0': return "ChrW(0)";
+				default: body = body[1].ToString(); break;
+			}
+		}
+		return "\"" + (body == "\"" ? "\"\"" : body) + "\"c";
+	}
+
+	/// <summary>
+	/// C# array sizes ("2, n") as VB upper bounds ("1, n - 1").
+	/// </summary>
+	private static string UpperBounds(string sizes)
+	{
+		List<string> bounds = new List<string>();
+		foreach (string size in SplitTopLevel(sizes, ','))
+			bounds.Add(size.Trim().Length == 0 ? "" : TextHelper.SubtractOne(ConvertExpression(size)));
+		return string.Join(bounds.Count > 1 && bounds.TrueForAll(b => b.Length == 0) ? "," : ", ", bounds.ToArray());
 	}
 
 	private static string ConvertTypeList(string text)
