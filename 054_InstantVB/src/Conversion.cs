@@ -32,12 +32,13 @@ class Conversion
     internal static eMode Mode;
 
     /// <summary>
-    /// The project and folder line limits of the editions. The demo limit is read from the
-    /// hidden string table (TextHelper.SecondDecodedNumber), as the snippet limit is.
+    /// The project and folder line limits of the editions. The project reader and the folder
+    /// conversion each keep their own copy of the demo limit (1,000 lines) and treat a difference
+    /// as tampering.
     /// </summary>
     internal static int DemoLineLimit
     {
-        get { return TextHelper.SecondDecodedNumber; }
+        get { return 1000; }
     }
 
     internal static int EvaluationLineLimit

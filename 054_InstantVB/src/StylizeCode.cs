@@ -104,6 +104,8 @@ internal class StylizeCode
 	/// </summary>
 	internal static string BeautifyAndStylizeSourceCode(string code, bool convertAll, bool statementsOnly, bool hasConditionals, bool isAspNet)
 	{
+		if (isAspNet)
+			return ConvertAspNetPage(code);
 		List<Piece> pieces = Split(code);
 		foreach (Piece piece in pieces)
 			foreach (Match declared in Regex.Matches(piece.Text, @"\binterface\s+(\w+)"))
@@ -1330,6 +1332,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\^", " Xor ");
 		s = Regex.Replace(s, @"%", " Mod ");
 		s = Regex.Replace(s, @"~", " Not ");
+		s = s.Replace(TextHelper.TempAmpersandEquals, "&=").Replace(TextHelper.TempAmpersand, "&");
 		// Embedded increments: a note, since VB has no increment operator.
 		if (Regex.IsMatch(s, @"\+\+|--(?=\w)|(?<=\w)--"))
 			comment_tag.AddErrorComment(comment_tag.Type.ToDo, "VB has no increment or decrement operator within an expression.");
@@ -1536,11 +1539,49 @@ internal class StylizeCode
 	}
 
 	/// <summary>
-	/// Converts the script blocks of a converted ASP.NET page's content (the "&lt;% %&gt;" parts)
-	/// that still hold C# statements.
+	/// The last clean-up of a converted VB file: the markers the members scan leaves for string
+	/// concatenation become VB's operators, lines marked to be dropped go, and runs of blank
+	/// lines shrink to one.
 	/// </summary>
-	internal static string StylizeAspNetContent(string content)
+	internal static string CleanVbCode(string content)
 	{
-		return Regex.Replace(content, @"<%(?![@=#:$-])(.*?)%>", m => "<%" + BeautifyAndStylizeSourceCode(m.Groups[1].Value, false, true, false, true).Replace(strings_CS.NewLine, " ").TrimEnd() + " %>", RegexOptions.Singleline);
+		content = content.Replace(" " + TextHelper.TempAmpersandEquals + " ", " &= ").Replace(TextHelper.TempAmpersandEquals, "&=");
+		content = content.Replace(" " + TextHelper.TempAmpersand + " ", " & ").Replace(TextHelper.TempAmpersand, "&");
+		content = Regex.Replace(content, @"^[ \t]*" + TextHelper.IgnoreLineMarker + @"[ \t]*\r?\n", "", RegexOptions.Multiline);
+		int lineCount;
+		return EliminateExtraBlankLines(content, out lineCount, true, true).TrimStart('\r', '\n');
+	}
+
+	/// <summary>
+	/// An ASP.NET page: the markup stays; the server script blocks are converted as code, the
+	/// code blocks ("&lt;% %&gt;") as statements (a statement may open in one block and close in a
+	/// later one), and the expressions of "&lt;%= %&gt;" and "&lt;%# %&gt;".
+	/// </summary>
+	private static string ConvertAspNetPage(string content)
+	{
+		content = Regex.Replace(content, @"(<script[^>]*runat\s*=\s*""?server""?[^>]*>)(.*?)(</script>)", m => m.Groups[1].Value + BeautifyAndStylizeSourceCode(m.Groups[2].Value, true, false, false, false) + strings_CS.NewLine + m.Groups[3].Value, RegexOptions.Singleline | RegexOptions.IgnoreCase);
+		content = Regex.Replace(content, @"<%([=#:])(.*?)%>", m => "<%" + m.Groups[1].Value + " " + ConvertExpression(m.Groups[2].Value) + " %>", RegexOptions.Singleline);
+		MatchCollection blocks = Regex.Matches(content, @"<%(?![@=#:$-])(.*?)%>", RegexOptions.Singleline);
+		if (blocks.Count == 0)
+			return content;
+		// The code blocks are converted together, with a placeholder statement for the markup
+		// between two of them.
+		StringBuilder code = new StringBuilder();
+		List<string> markup = new List<string>();
+		for (int i = 0; i < blocks.Count; i++)
+		{
+			if (i > 0)
+			{
+				int start = blocks[i - 1].Index + blocks[i - 1].Length;
+				markup.Add(content.Substring(start, blocks[i].Index - start));
+				code.Append(" InstantVBAspMarkup" + (markup.Count - 1) + "; ");
+			}
+			code.Append(blocks[i].Groups[1].Value);
+		}
+		string vb = BeautifyAndStylizeSourceCode(code.ToString(), false, true, false, false);
+		vb = Regex.Replace(vb, @"^[ \t]*InstantVBAspMarkup(\d+)[ \t]*(?=\r?$)", m => "%>" + markup[int.Parse(m.Groups[1].Value)] + "<%", RegexOptions.Multiline);
+		int first = blocks[0].Index;
+		Match last = blocks[blocks.Count - 1];
+		return content.Substring(0, first) + "<%" + vb.TrimEnd() + strings_CS.NewLine + "%>" + content.Substring(last.Index + last.Length);
 	}
 }

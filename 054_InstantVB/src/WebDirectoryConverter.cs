@@ -92,7 +92,7 @@ internal class WebDirectoryConverter
 				StreamReader reader = new StreamReader(inputStream, Encoding.Default);
 				string content = reader.ReadToEnd();
 				reader.Close();
-				content = StylizeCode.StylizeAspNetContent(content);
+				content = StylizeCode.CleanVbCode(content);
 
 				FileStream outputStream = new FileStream(files[index], FileMode.Create, FileAccess.Write);
 				StreamWriter writer = new StreamWriter(outputStream, Encoding.Default);
