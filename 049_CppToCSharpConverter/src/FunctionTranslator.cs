@@ -5,7 +5,7 @@ using System.Windows.Forms;
 
 // This class is responsible for translating calls to C and C++ library functions,
 // stream operations and Standard Template Library members to .NET and Java.
-internal static class FunctionTranslator
+internal static partial class FunctionTranslator
 {
 	// Formatting settings made on cout so far.
 	private static FormatState format;

@@ -7,7 +7,7 @@ using System.Windows.Forms;
 /// rewrite calls and references. The tables are static and persist between calls until
 /// ClearLocalVariables or ClearClassMembers runs.
 /// </summary>
-static class Statements
+static partial class Statements
 {
     /// <summary>
     /// Holds the inheritance kind set by the last class or struct header that

@@ -1601,10 +1601,10 @@ static class _g1497
                                     if (values.Length == 1 && value.Length > 0)
                                     {
                                         // A single non-empty value is assigned directly. It is
-                                        // passed to a construction only when Statements._g1311 rejects
+                                        // passed to a construction only when Statements.IsPointerVariable rejects
                                         // the member, CompilationUnitManager.IsFunctionPointerType rejects its type and CompilationUnitManager.TypeExists
                                         // accepts it.
-                                        if (Statements._g1311(memberName) || memberType.Length > 0 && CompilationUnitManager.IsFunctionPointerType(memberType))
+                                        if (Statements.IsPointerVariable(memberName) || memberType.Length > 0 && CompilationUnitManager.IsFunctionPointerType(memberType))
                                         {
                                             lines.Insert(braceIndex + 1 + insertedCount, bodyIndent + memberName + " = " + value + ";");
                                         }

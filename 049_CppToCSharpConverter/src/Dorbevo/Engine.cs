@@ -55,7 +55,7 @@ namespace Dorbevo
                     statementsOnly = false;
 
                 Dictionary<string, string> renamedTypes = new Dictionary<string, string>();
-                List<GlobalVariable> globalVariables = new List<GlobalVariable>();
+                List<MethodReturningAddressSpecifierWhenParameterized> globalVariables = new List<MethodReturningAddressSpecifierWhenParameterized>();
 
                 List<string> lines = new List<string>();
                 lines.AddRange(Strings.SplitLines(text));
@@ -63,13 +63,13 @@ namespace Dorbevo
                 // then base class members. They share renamedTypes and globalVariables with
                 // MainPass. Because each scan gets its own list, nothing one scan does to its list
                 // reaches the next.
-                (lines, TypeNameClassMemberLevel.Types, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
+                Statements.AcquireCodeDetailsPass(lines, TypeNameClassMemberLevel.Types, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
                 lines = new List<string>();
                 lines.AddRange(Strings.SplitLines(text));
-                (lines, TypeNameClassMemberLevel.Members, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
+                Statements.AcquireCodeDetailsPass(lines, TypeNameClassMemberLevel.Members, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
                 lines = new List<string>();
                 lines.AddRange(Strings.SplitLines(text));
-                (lines, TypeNameClassMemberLevel.BaseClassMembers, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
+                Statements.AcquireCodeDetailsPass(lines, TypeNameClassMemberLevel.BaseClassMembers, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
 
                 // The anonymous type counters restart for every file, so numbering begins again at
                 // the unsuffixed name.
@@ -98,7 +98,7 @@ namespace Dorbevo
         /// </summary>
         internal static string MainPass(string code, bool addHelperClasses, bool convertingMethodBody,
             BlockStructure methodContext, bool statementsOnly, bool hasGlobalMembers,
-            List<GlobalVariable> globalVariables, Dictionary<string, string> renamedTypes,
+            List<MethodReturningAddressSpecifierWhenParameterized> globalVariables, Dictionary<string, string> renamedTypes,
             string fileName, List<string> conflictingTypeNames, ref bool randomNumbersRequired, ref bool stringFunctionsRequired)
         {
             // Per-file state is reset only for a whole file, so a nested method body conversion
@@ -167,11 +167,11 @@ namespace Dorbevo
             if (!convertingMethodBody)
             {
                 Scope.Reset();
-                _g75.CollectDefines(lines);
+                _g75._g100(lines);
                 CodeBlocks.Initialize();
                 CodeBlocks.ClearLocalVariables();
                 CodeBlocks.ClearMethodState();
-                _g75.CollectConditionalDefines(lines);
+                _g75._g102(lines);
             }
 
             while (index < lines.Count - 1)
@@ -1002,7 +1002,7 @@ namespace Dorbevo
                                             {
                                                 if (statementType == LineCodeType.Other || statementType == LineCodeType.MethodHeader ||
                                                     statementType == LineCodeType.FileLevelDeclaration)
-                                                    Converters.ExpandMacroCalls(ref line, _g75.Macros, statementType == LineCodeType.MethodHeader,
+                                                    Converters.ExpandMacroCalls(ref line, _g75._g94, statementType == LineCodeType.MethodHeader,
                                                                                 context.ClassStack, context.CurrentNamespace, "");
 
                                                 Conversion.CountMethodCalls(ref line, methodCounts);
@@ -1539,7 +1539,7 @@ namespace Dorbevo
                         if (line.Trim().Length != 0)
                         {
                             bool isDefine;
-                            _g75.ConvertDefineDirective(ref line, out isDefine);
+                            _g75._g105(ref line, out isDefine);
                             if (!isDefine)
                             {
                                 if (line.Trim().Length > 1 && !line.TrimStart().StartsWith("//") && !line.TrimStart().StartsWith("#"))
@@ -1790,7 +1790,7 @@ namespace Dorbevo
 
                         // Placeholders are restored on every line, including blank and unformatted
                         // ones.
-                        _g75.RestorePlaceholders(ref line);
+                        _g75._g104(ref line);
                         if (result.Length == 0 || appendToPrevious)
                             result.Append(line);
                         else
@@ -1881,7 +1881,7 @@ namespace Dorbevo
         private static void ConvertMethodHeader(ref string line, BlockStructure context, ref LineCodeType statementType, bool hasGlobalMembers,
             ref StringBuilder activeText, StringBuilder globalsText, StringBuilder mainText, List<string> lines, ref int index, ref int lastIndex,
             bool isMethodDefinition, string attributes, bool isFunctionPointer, Dictionary<string, string> renamedTypes,
-            Dictionary<string, MethodSignature> methodSignatures, ref string comment, List<GlobalVariable> globalVariables,
+            Dictionary<string, MethodSignature> methodSignatures, ref string comment, List<MethodReturningAddressSpecifierWhenParameterized> globalVariables,
             out bool skipLine, out bool emitLine, List<string> localVariables, List<string> insertedLines)
         {
             skipLine = false;
@@ -2341,7 +2341,7 @@ namespace Dorbevo
                 // conditional variants above.
                 if (Options.RenameDuplicateDefines)
                 {
-                    if (outerContexts.Count > 0 && _g75.RenamedDefines.Contains(symbol))
+                    if (outerContexts.Count > 0 && _g75._g94.Contains(symbol))
                     {
                         int defineNumber;
                         if (renamedDefineCounters.ContainsKey(symbol))

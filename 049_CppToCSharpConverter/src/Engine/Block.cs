@@ -1,22 +1,34 @@
-using System;
 using System.Collections.Generic;
-using System.IO;
-using System.Text;
 
+/// <summary>
+/// One open block on a block stack (also called Statement by FunctionTranslator and _g1539 by
+/// _g1486): its kind, where it stands in its header/body, and its label.
+/// </summary>
 internal class Block
 {
-	internal Block() { }
-	internal Block(BlockType p0)
+	internal Block(BlockType kind) : this(kind, StabilizeState.HeaderState)
 	{
 	}
-	internal Block(BlockType p0, object p1)
+	internal Block(BlockType kind, StabilizeState state)
 	{
+		Kind = kind;
+		State = state;
 	}
-	internal StabilizeState State = default(StabilizeState);
-	internal BlockType Kind = default(BlockType);
+	internal Block(BlockType kind, string label) : this(kind)
+	{
+		blockLineLabel = label;
+	}
+	internal BlockType Kind;
+	internal StabilizeState State;
 	internal string blockLineLabel = "";
-	internal bool currentlyClosing = false;
+	internal bool currentlyClosing;
 	internal List<string> linesOfComments = new List<string>();
-	internal Block Clone = default(Block);
-	internal string Name = "";
+	internal string Name { get { return blockLineLabel; } }
+	internal Block Clone {
+		get {
+			Block copy = (Block)MemberwiseClone();
+			copy.linesOfComments = new List<string>(linesOfComments);
+			return copy;
+		}
+	}
 }

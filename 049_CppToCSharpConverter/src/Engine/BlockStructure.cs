@@ -1,43 +1,71 @@
-using System;
 using System.Collections.Generic;
-using System.IO;
-using System.Text;
 
+/// <summary>
+/// The conversion context of one pass of Engine.MainPass: the open blocks, the enclosing classes
+/// and the state of the type, method and event being converted.
+/// </summary>
 internal class BlockStructure
 {
-	internal BlockStructure()
-	{
-	}
-	internal bool InMethodBody = false;
-	internal object QualifiedClassName = default(object);
+	internal Stack<Block> Blocks = new Stack<Block>();
+	internal Stack<ClassInfo> ClassStack = new Stack<ClassInfo>();
+	internal Stack<string> AccessStack = new Stack<string>();
+	internal string CurrentAccess = "";
+	internal string CurrentNamespace = "";
+	internal string CurrentEnumName = "";
+	internal string CurrentEventName = "";
+	internal string CurrentMethodName = "";
+	internal bool CurrentMethodIsStatic;
+	internal string ClosedTypeName = "";
 	internal string PendingTypeParameters = "";
 	internal string PendingConstraints = "";
-	internal object CurrentNamespace = default(object);
-	internal object ClassStack = default(object);
-	internal object CurrentAccess = default(object);
-	internal string AccessStack = "";
-	internal bool InEnum = false;
-	internal object Blocks = default(object);
-	internal object CurrentClassName = default(object);
-	internal bool InInterface = false;
-	internal string ClosedTypeName = "";
-	internal object IsManagedRefType = default(object);
-	internal object IsManagedValueType = default(object);
-	internal bool DeclarationsStarted = false;
-	internal string CurrentEnumName = "";
-	internal bool IsExplicitLayout = false;
-	internal object ClassTypeParameters = default(object);
-	internal bool InEventDeclaration = false;
-	internal string CurrentEventName = "";
 	internal string GetAccessorText = "";
 	internal string SetAccessorText = "";
-	internal bool ReplaceThis = false;
-	internal bool ConvertRefParameters = false;
-	internal bool HasPendingInitializers = false;
-	internal string InitializersWritten = "";
-	internal object CurrentMethodIsStatic = default(object);
-	internal object CurrentMethodName = default(object);
-	internal bool RequiresDispose = false;
-	internal object BaseClassName = default(object);
-	internal string OriginalClassName = "";
+	internal bool InMethodBody;
+	internal bool InEnum;
+	internal bool InInterface;
+	internal bool InEventDeclaration;
+	internal bool IsManagedRefType;
+	internal bool IsManagedValueType;
+	internal bool IsExplicitLayout;
+	internal bool DeclarationsStarted;
+	internal bool ReplaceThis;
+	internal bool ConvertRefParameters;
+	internal bool HasPendingInitializers;
+	internal bool InitializersWritten;
+	internal bool RequiresDispose;
+
+	internal string CurrentClassName { get { return ClassStack.Count > 0 ? ClassStack.Peek().Name : ""; } }
+	internal string OriginalClassName { get { return CurrentClassName; } }
+	internal string ClassTypeParameters { get { return ClassStack.Count > 0 ? ClassStack.Peek().TypeParameters : ""; } }
+	internal string BaseClassName { get { return ClassStack.Count > 0 && ClassStack.Peek().BaseTypes.Count > 0 ? ClassStack.Peek().BaseTypes[0] : ""; } }
+
+	/// <summary>
+	/// The enclosing classes' names from the outermost, joined by '.'.
+	/// </summary>
+	internal string QualifiedClassName {
+		get {
+			List<string> names = new List<string>();
+			foreach (ClassInfo info in ClassStack)
+				names.Insert(0, info.Name);
+			return string.Join(".", names.ToArray());
+		}
+	}
+}
+
+/// <summary>
+/// One class or struct on BlockStructure.ClassStack.
+/// </summary>
+internal class ClassInfo
+{
+	internal ClassInfo(string name, List<string> baseTypes, string typeParameters, bool isStruct)
+	{
+		Name = name;
+		BaseTypes = baseTypes ?? new List<string>();
+		TypeParameters = typeParameters;
+		IsStruct = isStruct;
+	}
+	internal string Name;
+	internal List<string> BaseTypes;
+	internal string TypeParameters;
+	internal bool IsStruct;
 }

@@ -32,8 +32,11 @@ internal static class CodeBlocks
 		p8 = false;
 		p9 = false;
 	}
-	internal static string ConvertFunctionPointerReturnType = "";
-	internal static void RegisterMethod(List<string> p0, int p1, StringBuilder p2, bool p3, List<GlobalVariable> p4, Dictionary<string, string> p5, List<string> p6, string p7)
+	internal static void ConvertFunctionPointerReturnType(ref string line, ref string returnType, List<string> lines, int lineIndex, ref int lastLineIndex, StringBuilder output, string leadingComments)
+	{
+		Conversion.ConvertFunctionPointerReturnType(ref line, ref returnType, lines, lineIndex, ref lastLineIndex, output, leadingComments);
+	}
+	internal static void RegisterMethod(List<string> p0, int p1, StringBuilder p2, bool p3, List<MethodReturningAddressSpecifierWhenParameterized> p4, Dictionary<string, string> p5, List<string> p6, string p7)
 	{
 	}
 }

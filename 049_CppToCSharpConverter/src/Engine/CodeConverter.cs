@@ -22,7 +22,7 @@ internal static class CodeConverter
 		p1 = p0;
 		return false;
 	}
-	internal static void ConvertSingleLine(ref string p0, ref LineCodeType p1, bool p2, List<string> p3, ref int p4, object p5, ref int p6, bool p7, string p8, bool p9, string p10, string p11, object p12, int p13, ref bool p14, bool p15, Dictionary<string, string> p16, string p17, string p18, ref string p19, ref string p20, out bool p21, out bool p22, out string p23, out bool p24, out bool p25, out bool p26, out bool p27, out bool p28, out bool p29, ExtractFunctionPointerReturnTypeMethod p30, ConvertFunctionPointerReturnTypeMethod p31, out bool p32, object p33)
+	internal static void ConvertSingleLine(ref string p0, ref LineCodeType p1, bool p2, List<string> p3, ref int p4, object p5, ref int p6, bool p7, string p8, bool p9, string p10, string p11, Stack<ClassInfo> p12, int p13, ref bool p14, bool p15, Dictionary<string, string> p16, string p17, string p18, ref string p19, ref string p20, out bool p21, out bool p22, out string p23, out bool p24, out bool p25, out bool p26, out bool p27, out bool p28, out bool p29, ExtractFunctionPointerReturnTypeMethod p30, ConvertFunctionPointerReturnTypeMethod p31, out bool p32, object p33)
 	{
 		p21 = false;
 		p22 = false;
@@ -35,12 +35,15 @@ internal static class CodeConverter
 		p29 = false;
 		p32 = false;
 	}
-	internal static string ExtractFunctionPointerReturnType = "";
+	internal static bool ExtractFunctionPointerReturnType(string line, out string returnType)
+	{
+		return Conversion.ExtractFunctionPointerReturnType(line, out returnType);
+	}
 	internal static void AcquireBaseClassName(ref string p0, bool p1, List<string> p2, out BaseClassAccessSpecifier p3)
 	{
 		p3 = default(BaseClassAccessSpecifier);
 	}
 	internal static string GlobalClassName = "";
 	internal static string CopyMethodName = "";
-	internal static object ObjectCopyWarning = default(object);
+	internal static string ObjectCopyWarning = "";
 }

@@ -5,8 +5,13 @@ using System.Text;
 
 internal static class CommentTag
 {
-	internal static string GetCommentTagName(string p0)
+	// Whether a line starts with an access modifier.
+	internal static bool GetCommentTagName(string line)
 	{
-		return "";
+		string text = line.TrimStart();
+		foreach (string modifier in new string[] { "public", "private", "protected", "internal" })
+			if (text.StartsWith(modifier + " ") || text.StartsWith(modifier + ":"))
+				return true;
+		return false;
 	}
 }

@@ -47,7 +47,7 @@ internal static class Converters
 	{
 		p3 = false;
 	}
-	internal static void ExpandMacroCalls(ref string p0, object p1, bool p2, string p3, string p4, string p5)
+	internal static void ExpandMacroCalls(ref string p0, object p1, bool p2, Stack<ClassInfo> p3, string p4, string p5)
 	{
 	}
 	internal static void QualifyStaticCalls(ref string p0, string p1, bool p2, string p3)
@@ -77,7 +77,7 @@ internal static class Converters
 	internal static void ConvertMacroHeader(ref string p0, ref LineCodeType p1, List<string> p2, int p3)
 	{
 	}
-	internal static void WriteDefaultParameterOverloads(string p0, string p1, List<string> p2, StringBuilder p3, bool p4, bool p5, string p6, string p7, string p8)
+	internal static void WriteDefaultParameterOverloads(string p0, string p1, List<string> p2, StringBuilder p3, bool p4, bool p5, Stack<ClassInfo> p6, string p7, string p8)
 	{
 	}
 	internal static void AddTypeAccessModifier(ref string p0, string p1, string p2, bool p3, object p4, string p5, bool p6, bool p7)

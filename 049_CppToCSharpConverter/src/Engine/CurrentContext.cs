@@ -29,7 +29,7 @@ internal static class CurrentContext
 	}
 	internal static string CurrentBaseClassName = "";
 	internal static string QualifiedClassName = "";
-	internal static object CurrentDeclarationKind = default(object);
+	internal static string CurrentDeclarationKind = "";
 	internal static bool IsTemplateContext = false;
 	internal static void EnteringNamespace(string p0)
 	{

@@ -1,50 +1,64 @@
-using System;
 using System.Collections.Generic;
-using System.IO;
-using System.Text;
 
-internal class Keywords
+/// <summary>
+/// Keyword text that Engine looks for in the C++ source and writes into the C#.
+/// </summary>
+internal static class Keywords
 {
-	internal static string Static = "";
-	internal static string Enum = "";
-	internal static string Public = "";
-	internal static string Class = "";
-	internal static string Struct = "";
-	internal static string Extern = "";
-	internal static object Const = default(object);
-	internal static object Internal = default(object);
-	internal static string Assert = "";
-	internal static string For = "";
-	internal static string Each = "";
-	internal static string While = "";
-	internal static string Catch = "";
-	internal static object Case = default(object);
-	internal static object Switch = default(object);
-	internal static string Default = "";
-	internal static string Void = "";
-	internal static string Add = "";
-	internal static string Remove = "";
-	internal static string ParameterModifier = "";
-	internal static object Typeid = default(object);
-	internal static string Typeof = "";
-	internal static object This = default(object);
-	internal static string New = "";
-	internal static string Virtual = "";
-	internal static string Abstract = "";
-	internal static string Property = "";
-	internal static string Operator = "";
-	internal static string Explicit = "";
-	internal static string Implicit = "";
-	internal static string Sealed = "";
-	internal static string Override = "";
-	internal static string NewModifier = "";
-	internal static string Union = "";
-	internal static string Value = "";
-	internal static string Ref = "";
-	internal static string Private = "";
-	internal static string Interface = "";
-	internal static string Event = "";
-	internal static string Delegate = "";
-	internal static string Break = "";
-	internal static string DisposeTarget = "";
+	internal const string Abstract = "abstract";
+	internal const string Add = "add";
+	internal const string Assert = "assert";
+	internal const string Break = "break";
+	internal const string Case = "case";
+	internal const string Catch = "catch";
+	internal const string Class = "class";
+	internal const string Const = "const";
+	internal const string Default = "default";
+	internal const string Delegate = "delegate";
+	internal const string DisposeTarget = "this";
+	internal const string Each = "each";
+	internal const string Enum = "enum";
+	internal const string Event = "event";
+	internal const string Explicit = "explicit";
+	internal const string Extern = "extern";
+	internal const string For = "for";
+	internal const string Implicit = "implicit";
+	internal const string Interface = "interface";
+	internal const string Internal = "internal";
+	internal const string New = "new";
+	internal const string NewModifier = "new";
+	internal const string Operator = "operator";
+	internal const string Override = "override";
+	internal const string ParameterModifier = "ref";
+	internal const string Private = "private";
+	internal const string Property = "property";
+	internal const string Public = "public";
+	internal const string Ref = "ref";
+	internal const string Remove = "remove";
+	internal const string Sealed = "sealed";
+	internal const string Static = "static";
+	internal const string Struct = "struct";
+	internal const string Switch = "switch";
+	internal const string This = "this";
+	internal const string Typeid = "typeid";
+	internal const string Typeof = "typeof";
+	internal const string Union = "union";
+	internal const string Value = "value";
+	internal const string Virtual = "virtual";
+	internal const string Void = "void";
+	internal const string While = "while";
+}
+
+/// <summary>
+/// C# keywords that may stand as names in C++ code and are then escaped with '@'.
+/// </summary>
+internal static class CSharpKeywords
+{
+	internal static readonly Dictionary<string, string> Keywords = new Dictionary<string, string>();
+
+	static CSharpKeywords()
+	{
+		foreach (string keyword in "as base checked decimal event fixed foreach implicit in is lock object out override params readonly ref sbyte sealed stackalloc string typeof uint ulong unchecked ushort internal".Split(' '))
+			Keywords.Add(keyword, keyword);
+	}
 }

@@ -46,7 +46,7 @@ internal static class MemberConverter
 	internal static void ConvertPropertyDeclaration(ref string p0, List<string> p1, int p2, string p3, bool p4)
 	{
 	}
-	internal static void ConvertProperty2003(ref string p0, string p1, string p2, List<string> p3, int p4, string p5, string p6, string p7, StringBuilder p8, Dictionary<string, string> p9)
+	internal static void ConvertProperty2003(ref string p0, string p1, string p2, List<string> p3, int p4, string p5, string p6, Stack<ClassInfo> p7, StringBuilder p8, Dictionary<string, string> p9)
 	{
 	}
 	internal static void ConvertIndexer(ref string p0, string p1, List<string> p2, int p3, string p4, string p5, bool p6)

@@ -5,7 +5,7 @@ using System.Text;
 
 internal static class MemberQueries
 {
-	internal static void AssociateBaseClassWithVTable(string p0, string p1, string p2, string p3, string p4, Dictionary<string, List<_g1695>> p5, KeyedLists<_g1695> p6, Dictionary<string, List<MethodDetail>> p7, KeyedLists<MethodDetail> p8)
+	internal static void AssociateBaseClassWithVTable(string p0, string p1, string p2, string p3, Dictionary<string, List<string>> p4, Dictionary<string, List<_g1695>> p5, KeyedLists<_g1695> p6, Dictionary<string, List<MethodDetail>> p7, KeyedLists<MethodDetail> p8)
 	{
 	}
 	internal static bool TryGetVariable(string p0, out _g1695 p1, List<_g1695> p2, Dictionary<string, List<_g1695>> p3, KeyedLists<_g1695> p4)
@@ -80,7 +80,7 @@ internal static class MemberQueries
 	{
 		return false;
 	}
-	internal static bool IsDefinedConstantOrEnumValue(string p0, List<_g1695> p1, Dictionary<string, List<_g1695>> p2, KeyedLists<_g1695> p3, string p4)
+	internal static bool IsDefinedConstantOrEnumValue(string p0, List<_g1695> p1, Dictionary<string, List<_g1695>> p2, KeyedLists<_g1695> p3, Dictionary<string, string> p4)
 	{
 		return false;
 	}

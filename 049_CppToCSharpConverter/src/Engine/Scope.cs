@@ -17,7 +17,7 @@ internal static class Scope
 	internal static void EnterType(string p0, List<string> p1)
 	{
 	}
-	internal static object CurrentTypeName = default(object);
+	internal static string CurrentTypeName = "";
 	internal static void ExitNamespace()
 	{
 	}

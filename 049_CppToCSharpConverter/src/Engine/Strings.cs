@@ -1,84 +1,269 @@
 using System;
 using System.Collections.Generic;
-using System.IO;
 using System.Text;
 
+/// <summary>
+/// Text helpers of the conversion passes: words and keywords found as whole words, optionally
+/// outside string/char literals and comments; bracket matching; argument splitting; lines.
+/// </summary>
 internal static class Strings
 {
-	internal static IEnumerable<string> SplitLines(string p0)
-	{
-		return default(IEnumerable<string>);
-	}
+	internal static readonly string NewLine = "\r\n";
+	// Indent of the line being converted, set by Engine.MainPass.
 	internal static string CurrentIndent = "";
-	internal static string GetIndent(string p0)
+
+	internal static string[] SplitLines(string text)
 	{
-		return "";
+		return text.Replace("\r\n", "\n").Replace('\r', '\n').Split('\n');
 	}
-	internal static int IndexOfKeyword(string p0, string p1, int p2, bool p3, bool p4)
+
+	internal static string GetIndent(string line)
 	{
+		return line.Substring(0, line.Length - line.TrimStart().Length);
+	}
+
+	internal static bool IsIdentifierChar(char c)
+	{
+		return char.IsLetterOrDigit(c) || c == '_';
+	}
+
+	/// <summary>
+	/// The line with string and char literals blanked (quotes kept) and any // comment cut off,
+	/// so that its indexes still match the line.
+	/// </summary>
+	internal static string CodeOnly(string line)
+	{
+		StringBuilder result = new StringBuilder(line);
+		char quote = '\0';
+		for (int i = 0; i < line.Length; i++) {
+			char c = line[i];
+			if (quote != '\0') {
+				if (c == '\\' && i + 1 < line.Length) {
+					result[i] = ' ';
+					result[++i] = ' ';
+				} else if (c == quote)
+					quote = '\0';
+				else
+					result[i] = ' ';
+			} else if (c == '"' || c == '\'')
+				quote = c;
+			else if (c == '/' && i + 1 < line.Length && line[i + 1] == '/')
+				return result.ToString(0, i);
+		}
+		return result.ToString();
+	}
+
+	/// <summary>
+	/// Index of word at or after start where it stands as a whole word (no identifier character
+	/// joins it at an end that is itself an identifier character); -1 if none.
+	/// </summary>
+	internal static int IndexOfWord(string text, string word, int start, bool ignoreCase, bool outsideStrings)
+	{
+		if (word.Length == 0 || start < 0)
+			return -1;
+		string searched = outsideStrings ? CodeOnly(text) : text;
+		StringComparison comparison = ignoreCase ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal;
+		int index = start - 1;
+		while (index + 1 <= searched.Length && (index = searched.IndexOf(word, index + 1, comparison)) > -1) {
+			bool startOk = index == 0 || !IsIdentifierChar(word[0]) || !IsIdentifierChar(searched[index - 1]);
+			int end = index + word.Length;
+			bool endOk = end >= searched.Length || !IsIdentifierChar(word[word.Length - 1]) || !IsIdentifierChar(searched[end]);
+			if (startOk && endOk)
+				return index;
+		}
 		return -1;
 	}
-	internal static void ReplaceKeyword(ref string p0, string p1, string p2, bool p3, bool p4, bool p5)
+
+	internal static int IndexOfKeyword(string text, string keyword, int start, bool ignoreCase, bool outsideStrings)
 	{
+		return IndexOfWord(text, keyword, start, ignoreCase, outsideStrings);
 	}
-	internal static void ReplaceKeyword(ref string p0, string p1, string p2, bool p3)
+
+	internal static bool StartsWithKeyword(string text, string keyword, bool ignoreCase, bool wholeWord)
 	{
+		if (!text.StartsWith(keyword, ignoreCase ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal))
+			return false;
+		return !wholeWord || text.Length == keyword.Length || !IsIdentifierChar(keyword[keyword.Length - 1]) || !IsIdentifierChar(text[keyword.Length]);
 	}
-	internal static int IndexOfWord(string p0, string p1, int p2, bool p3, bool p4)
+
+	/// <summary>
+	/// Replaces the first whole-word occurrence (every one when all is set).
+	/// </summary>
+	internal static void ReplaceKeyword(ref string text, string keyword, string replacement, bool ignoreCase, bool all, bool outsideStrings)
 	{
+		int index = IndexOfWord(text, keyword, 0, ignoreCase, outsideStrings);
+		while (index > -1) {
+			text = text.Substring(0, index) + replacement + text.Substring(index + keyword.Length);
+			if (!all)
+				return;
+			index = IndexOfWord(text, keyword, index + replacement.Length, ignoreCase, outsideStrings);
+		}
+	}
+
+	internal static void ReplaceKeyword(ref string text, string keyword, string replacement, bool ignoreCase)
+	{
+		ReplaceKeyword(ref text, keyword, replacement, ignoreCase, false, true);
+	}
+
+	/// <summary>
+	/// Replaces every occurrence, as a whole word when wholeWord is set.
+	/// </summary>
+	internal static void ReplaceAll(ref string text, string oldText, string replacement, bool wholeWord, bool ignoreCase, bool outsideStrings)
+	{
+		if (oldText.Length == 0)
+			return;
+		StringComparison comparison = ignoreCase ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal;
+		int index = wholeWord ? IndexOfWord(text, oldText, 0, ignoreCase, outsideStrings) : (outsideStrings ? CodeOnly(text) : text).IndexOf(oldText, comparison);
+		while (index > -1) {
+			text = text.Substring(0, index) + replacement + text.Substring(index + oldText.Length);
+			int next = index + replacement.Length;
+			if (next > text.Length)
+				return;
+			index = wholeWord ? IndexOfWord(text, oldText, next, ignoreCase, outsideStrings) : (outsideStrings ? CodeOnly(text) : text).IndexOf(oldText, next, comparison);
+		}
+	}
+
+	internal static void ReplaceAll(ref string text, string oldText, string replacement, bool wholeWord)
+	{
+		ReplaceAll(ref text, oldText, replacement, wholeWord, false, true);
+	}
+
+	internal static void ReplaceRange(ref string text, int start, int length, string replacement)
+	{
+		text = text.Substring(0, start) + replacement + text.Substring(start + length);
+	}
+
+	internal static void Brackets(ArgumentGrouping grouping, out char open, out char close)
+	{
+		switch (grouping) {
+			case ArgumentGrouping.Square: open = '['; close = ']'; break;
+			case ArgumentGrouping.Curly: open = '{'; close = '}'; break;
+			case ArgumentGrouping.Angle: open = '<'; close = '>'; break;
+			default: open = '('; close = ')'; break;
+		}
+	}
+
+	/// <summary>
+	/// Index of the bracket closing the one at openIndex (outside literals); -1 if none.
+	/// </summary>
+	internal static int GetClosingIndex(string text, int openIndex, ArgumentGrouping grouping)
+	{
+		char open, close;
+		Brackets(grouping, out open, out close);
+		string code = CodeOnly(text);
+		int depth = 0;
+		for (int i = Math.Max(openIndex, 0); i < code.Length; i++) {
+			if (code[i] == open)
+				depth++;
+			else if (code[i] == close && --depth == 0)
+				return i;
+		}
 		return -1;
 	}
-	internal static void ReplaceRange(ref string p0, int p1, int p2, string p3)
+
+	/// <summary>
+	/// Index of the bracket opening the one at closeIndex; -1 if none.
+	/// </summary>
+	internal static int GetOpeningIndex(string text, int closeIndex, ArgumentGrouping grouping)
 	{
-	}
-	internal static bool StartsWithKeyword(string p0, string p1, bool p2, bool p3)
-	{
-		return false;
-	}
-	internal static int GetClosingIndex(string p0, int p1, ArgumentGrouping p2)
-	{
+		char open, close;
+		Brackets(grouping, out open, out close);
+		string code = CodeOnly(text);
+		int depth = 0;
+		for (int i = Math.Min(closeIndex, code.Length - 1); i >= 0; i--) {
+			if (code[i] == close)
+				depth++;
+			else if (code[i] == open && --depth == 0)
+				return i;
+		}
 		return -1;
 	}
-	internal static string GetInnerText(string p0, int p1, ArgumentGrouping p2)
+
+	/// <summary>
+	/// The text between the bracket at openIndex and its closing one ("" when unclosed).
+	/// </summary>
+	internal static string GetInnerText(string text, int openIndex, ArgumentGrouping grouping)
 	{
-		return "";
+		int closeIndex = GetClosingIndex(text, openIndex, grouping);
+		return closeIndex < 0 ? "" : text.Substring(openIndex + 1, closeIndex - openIndex - 1);
 	}
-	internal static bool EqualsIgnoringWhitespace(string p0, string p1)
+
+	/// <summary>
+	/// Splits at separator where it stands outside brackets and literals.
+	/// </summary>
+	internal static string[] SplitArguments(string text, char separator)
 	{
-		return false;
+		List<string> parts = new List<string>();
+		string code = CodeOnly(text);
+		int depth = 0, start = 0;
+		for (int i = 0; i < code.Length; i++) {
+			char c = code[i];
+			if (c == '(' || c == '[' || c == '{' || c == '<')
+				depth++;
+			else if (c == ')' || c == ']' || c == '}' || c == '>' && i > 0 && code[i - 1] != '-')
+				depth--;
+			else if (c == separator && depth <= 0) {
+				parts.Add(text.Substring(start, i - start));
+				start = i + 1;
+			}
+		}
+		parts.Add(text.Substring(start));
+		return parts.ToArray();
 	}
-	internal static void ReplaceAll(ref string p0, string p1, string p2, bool p3, bool p4, bool p5)
+
+	/// <summary>
+	/// Runs of spaces after the indent become one space (literals are kept).
+	/// </summary>
+	internal static void CollapseSpaces(ref string text)
 	{
+		string indent = GetIndent(text);
+		string code = CodeOnly(text);
+		StringBuilder result = new StringBuilder(indent);
+		for (int i = indent.Length; i < text.Length; i++) {
+			if (i < code.Length && code[i] == ' ' && text[i] == ' ' && result.Length > indent.Length && result[result.Length - 1] == ' ')
+				continue;
+			result.Append(text[i]);
+		}
+		text = result.ToString().TrimEnd();
 	}
-	internal static void ReplaceAll(ref string p0, string p1, string p2, bool p3)
+
+	internal static bool EqualsIgnoringWhitespace(string first, string second)
 	{
+		return RemoveWhitespace(first) == RemoveWhitespace(second);
 	}
-	internal static string[] SplitArguments(string p0, char p1)
+
+	private static string RemoveWhitespace(string text)
 	{
-		return new string[0];
+		StringBuilder result = new StringBuilder();
+		foreach (char c in text)
+			if (!char.IsWhiteSpace(c))
+				result.Append(c);
+		return result.ToString();
 	}
-	internal static void CollapseSpaces(ref string p0)
+
+	internal static char GetPreviousNonWhitespaceChar(string text, int index)
 	{
+		for (int i = Math.Min(index, text.Length) - 1; i >= 0; i--)
+			if (!char.IsWhiteSpace(text[i]))
+				return text[i];
+		return '\0';
 	}
-	internal static string NewLine = "";
-	internal static char GetPreviousNonWhitespaceChar(string p0, int p1)
+
+	internal static string GetFirstWord(string text)
 	{
-		return default(char);
+		string trimmed = text.TrimStart();
+		int end = 0;
+		while (end < trimmed.Length && IsIdentifierChar(trimmed[end]))
+			end++;
+		return trimmed.Substring(0, end);
 	}
-	internal static bool IsIdentifierChar(char p0)
+
+	internal static string GetLastWord(string text)
 	{
-		return false;
-	}
-	internal static string GetLastWord(string p0)
-	{
-		return "";
-	}
-	internal static int GetOpeningIndex(string p0, int p1, ArgumentGrouping p2)
-	{
-		return -1;
-	}
-	internal static string GetFirstWord(string p0)
-	{
-		return "";
+		string trimmed = text.TrimEnd();
+		int start = trimmed.Length;
+		while (start > 0 && IsIdentifierChar(trimmed[start - 1]))
+			start--;
+		return trimmed.Substring(start);
 	}
 }

@@ -1,31 +1,29 @@
-using System;
-using System.Collections.Generic;
-using System.IO;
-using System.Text;
-
+/// <summary>
+/// Keyword text that Statements and its helpers search for and write.
+/// </summary>
 internal static class SymbolSearcherStringConstants
 {
-	internal static string UsingString = "";
-	internal static string InternalString = "";
-	internal static string InterProcess = "";
-	internal static object PublicString = default(object);
-	internal static object PrivateString = default(object);
-	internal static string StaticString = "";
-	internal static object AccessorKeywordString = default(object);
-	internal static string OperatorString = "";
-	internal static string DefaultClassAccessString = "";
-	internal static string DefaultStructAccessString = "";
-	internal static string UnionString = "";
-	internal static string EnumString = "";
-	internal static string ClassString = "";
-	internal static string StructString = "";
-	internal static object InterfaceString = default(object);
-	internal static string ExternString = "";
-	internal static string ThisString = "";
-	internal static string BaseString = "";
-	internal static string NewString = "";
-	internal static object RefString = default(object);
-	internal static string IfString = "";
-	internal static string ElseIfString = "";
-	internal static string WhileString = "";
+	internal const string UsingString = "using";
+	internal const string InternalString = "internal";
+	internal const string InterProcess = "extern";
+	internal const string PublicString = "public";
+	internal const string PrivateString = "private";
+	internal const string StaticString = "static";
+	internal const string AccessorKeywordString = "get";
+	internal const string OperatorString = "operator";
+	internal const string DefaultClassAccessString = "private";
+	internal const string DefaultStructAccessString = "public";
+	internal const string UnionString = "union";
+	internal const string EnumString = "enum";
+	internal const string ClassString = "class";
+	internal const string StructString = "struct";
+	internal const string InterfaceString = "interface";
+	internal const string ExternString = "extern";
+	internal const string ThisString = "this";
+	internal const string BaseString = "base";
+	internal const string NewString = "new";
+	internal const string RefString = "ref";
+	internal const string IfString = "if";
+	internal const string ElseIfString = "else if";
+	internal const string WhileString = "while";
 }

@@ -41,7 +41,7 @@ internal static class TypeConverter
 	internal static void RecordTypeOrNamespaceDefinition(string p0, string p1, string p2, ParameterType p3, List<string> p4, string p5)
 	{
 	}
-	internal static object ClassesAndTheirStatements = default(object);
+	internal static Dictionary<string, List<string>> ClassesAndTheirStatements = new Dictionary<string, List<string>>();
 	internal static void RecordAnonymousEnumName(string p0)
 	{
 	}
@@ -55,7 +55,7 @@ internal static class TypeConverter
 	{
 		return false;
 	}
-	internal static object DefinedConstants = default(object);
+	internal static Dictionary<string, string> DefinedConstants = new Dictionary<string, string>();
 	internal static bool IsBaseClassOf(string p0, string p1)
 	{
 		return false;

@@ -9,7 +9,7 @@ internal static class _g1031
 	{
 		return "";
 	}
-	internal static object _g1047 = default(object);
+	internal static bool _g1047 = false;
 	internal static string _g1062 = "";
 	internal static bool _g1038 = false;
 	internal static bool _g1046 = false;

@@ -12,9 +12,9 @@ internal static class _g1521
 	internal static CodeType _g1529 = default(CodeType);
 	internal static string _g1532 = "";
 	internal static string _g1525 = "";
-	internal static object _g1535(string p0)
+	internal static string _g1535(string p0)
 	{
-		return default(object);
+		return "";
 	}
 	internal static string _g1534 = "";
 }

@@ -5,7 +5,7 @@ using System.Text;
 
 internal class _g1792
 {
-	internal object _g1793 = default(object);
-	internal object _g1813 = default(object);
-	internal object _g72 = default(object);
+	internal string _g1793 = "";
+	internal string _g1813 = "";
+	internal string _g72 = "";
 }

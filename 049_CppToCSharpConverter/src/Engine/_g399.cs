@@ -71,8 +71,22 @@ internal static class _g399
 		p6 = false;
 		p7 = false;
 	}
-	internal static string _g414(List<string> p0, int p1)
+	/// <summary>
+	/// Index of the line whose '}' closes the block opened at or after startIndex; -1 if none.
+	/// </summary>
+	internal static int _g414(List<string> lines, int startIndex)
 	{
-		return "";
+		int depth = 0;
+		bool opened = false;
+		for (int index = startIndex; index < lines.Count; index++) {
+			foreach (char c in Strings.CodeOnly(lines[index])) {
+				if (c == '{') {
+					depth++;
+					opened = true;
+				} else if (c == '}' && opened && --depth == 0)
+					return index;
+			}
+		}
+		return -1;
 	}
 }

@@ -30,6 +30,6 @@ internal static class _g823
 	{
 	}
 	internal static bool _g830 = false;
-	internal static object _g854 = default(object);
+	internal static string _g854 = "";
 	internal static string _g826 = "";
 }

@@ -43,9 +43,17 @@ internal static class _g908
 	internal static void _g926(ref string p0, ParameterType p1, string p2, string p3)
 	{
 	}
-	internal static bool _g958(object p0, string p1)
+	// Two parameter type signatures are the same overload.
+	internal static bool _g958(string[] p0, string[] p1)
 	{
-		return false;
+		if (p0 == null || p1 == null)
+			return p0 == p1;
+		if (p0.Length != p1.Length)
+			return false;
+		for (int i = 0; i < p0.Length; i++)
+			if (p0[i].Replace(" ", "") != p1[i].Replace(" ", ""))
+				return false;
+		return true;
 	}
 	internal static string _g981 = "";
 	internal static void _g933(ref string p0)
