@@ -44,6 +44,8 @@ namespace Dorbevo
         {
             int lineCount;
             bool hasGlobalMembers = false;
+            // Every file starts from empty structure, member, define and macro tables.
+            _g1486._g1488();
             string text = _g75._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
             if (text.Length > 0)
             {

@@ -43,7 +43,7 @@ internal static class CodeConverter
 	{
 		p3 = default(BaseClassAccessSpecifier);
 	}
-	internal static string GlobalClassName = "";
+	internal static readonly string GlobalClassName = Conversion.GlobalsClassName;
 	internal static string CopyMethodName = "";
 	internal static string ObjectCopyWarning = "";
 }

@@ -68,12 +68,12 @@ internal static class Conversion
 	internal static void ConvertLocalVariables(ref string p0, string p1, List<string> p2)
 	{
 	}
-	internal static string DefinesClassName = "";
+	internal static readonly string DefinesClassName = "DefineConstants";
 	internal static string GetDefineName(string p0, int p1)
 	{
 		return "";
 	}
-	internal static string GlobalsClassName = "";
+	internal static readonly string GlobalsClassName = "GlobalMembers";
 	internal static void StoreOrphanedMethod(List<string> p0, int p1, List<List<string>> p2)
 	{
 	}

@@ -1,216 +1,447 @@
 using System;
 using System.Collections.Generic;
-using System.IO;
 using System.Text;
 
+/// <summary>
+/// String and line helpers of the obfuscated passes (the same concept as Strings, on which they
+/// build): words outside literals, bracket matching, literal scanning, small text pieces.
+/// </summary>
 internal static class _g1152
 {
-	internal static int _g1233(string p0, object p1, bool p2)
+	// Line break of the converted text.
+	internal static readonly string _g1157 = Strings.NewLine;
+
+	// A letter or '_' (identifier start).
+	internal static bool _g1159(char c)
 	{
-		return 0;
+		return char.IsLetter(c) || c == '_';
 	}
-	internal static string _g1244(string p0)
+
+	internal static bool _g1160(char c)
 	{
-		return p0;
+		return char.IsLetter(c) || c == '_';
 	}
-	internal static char _g1235(string p0, int p1)
+
+	internal static IEnumerable<string> _g1162(string code)
 	{
-		return default(char);
+		return Strings.SplitLines(code);
 	}
-	internal static int _g1256(string p0, int p1, ArgumentGrouping p2)
+
+	// Starts with prefix (as a whole word when wholeWord).
+	internal static bool _g1164(string text, string prefix, bool ignoreCase, bool wholeWord)
 	{
-		return 0;
+		return Strings.StartsWithKeyword(text, prefix, ignoreCase, wholeWord);
 	}
-	internal static void _g1196(ref string p0, string p1, string p2, bool p3)
+
+	// Ends with suffix (as a whole word when wholeWord).
+	internal static bool _g1166(string text, string suffix, bool ignoreCase, bool wholeWord)
 	{
+		if (!text.EndsWith(suffix, ignoreCase ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal))
+			return false;
+		int before = text.Length - suffix.Length - 1;
+		return !wholeWord || before < 0 || suffix.Length == 0 || !Strings.IsIdentifierChar(suffix[0]) || !Strings.IsIdentifierChar(text[before]);
 	}
-	internal static void _g1196(ref string p0, string p1, string p2, bool p3, bool p4, bool p5)
+
+	internal static bool _g1166(string text, string suffix)
 	{
+		return _g1166(text, suffix, false, true);
 	}
-	internal static void _g1195(ref string p0, int p1, int p2, string p3)
+
+	// Leading indent.
+	internal static string _g1168(string line)
 	{
+		return Strings.GetIndent(line);
 	}
-	internal static int _g1216(string p0, int p1, ArgumentGrouping p2)
+
+	// A numeric literal (with an optional sign, fraction, exponent and suffix).
+	internal static bool _g1170(string value)
 	{
-		return 0;
+		string text = value.Trim().TrimEnd('f', 'F', 'l', 'L', 'u', 'U', 'd', 'D');
+		double number;
+		return text.Length > 0 && (double.TryParse(text, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, out number) || _g1187(text, 0));
 	}
-	internal static string _g1238(string p0)
+
+	// A string literal.
+	internal static bool _g1173(string value)
 	{
-		return p0;
+		string text = value.Trim();
+		if (text.StartsWith("L"))
+			text = text.Substring(1);
+		return text.Length >= 2 && text[0] == '"' && text[text.Length - 1] == '"';
 	}
-	internal static string _g1168(string p0)
+
+	internal static string _g1178(string value)
 	{
-		return p0;
+		return value;
 	}
-	internal static string _g1157 = "";
-	internal static bool _g1164(string p0, string p1, bool p2, bool p3)
+
+	/// <summary>
+	/// The name at nameIndex is qualified ("X::name"); qualifierEnd is the index of that "::".
+	/// </summary>
+	internal static bool _g1179(string line, int nameIndex, out int qualifierEnd)
 	{
+		qualifierEnd = -1;
+		int index = nameIndex - 1;
+		while (index >= 0 && line[index] == ' ')
+			index--;
+		if (index >= 1 && line[index] == ':' && line[index - 1] == ':') {
+			qualifierEnd = index - 1;
+			return true;
+		}
 		return false;
 	}
-	internal static int _g1217(string p0, int p1, ArgumentGrouping p2)
+
+	internal static bool _g1179(string line, int nameIndex)
 	{
-		return 0;
+		int qualifierEnd;
+		return _g1179(line, nameIndex, out qualifierEnd);
 	}
-	internal static string _g1248(string p0, int p1, object p2)
+
+	// Every character of value is one of characters.
+	internal static bool _g1181(string value, string characters)
 	{
-		return p0;
+		if (value.Length == 0)
+			return false;
+		foreach (char c in value)
+			if (characters.IndexOf(c) < 0)
+				return false;
+		return true;
 	}
-	internal static string[] _g1205(string p0, char p1)
+
+	// The text before index.
+	internal static string _g1184(string line, int index, bool fromLastWord)
 	{
-		return new string[0];
+		if (index < 0)
+			return "";
+		return line.Substring(0, Math.Min(index, line.Length));
 	}
-	internal static int _g1209(string p0, string p1, int p2, bool p3, bool p4)
+
+	/// <summary>
+	/// The token after index: its leading spaces, a (qualified, templated) name and, with
+	/// withMarkers, the pointer/reference markers and spaces after it.
+	/// </summary>
+	internal static string _g1185(string line, int index, bool withMarkers, bool operators)
 	{
-		return 0;
+		int start = index + 1, end = start;
+		while (end < line.Length && line[end] == ' ')
+			end++;
+		int tokenStart = end, depth = 0;
+		while (end < line.Length) {
+			char c = line[end];
+			if (Strings.IsIdentifierChar(c) || c == ':' || c == '.' || c == '<' && ++depth > 0 || c == '>' && depth-- > 0 || depth > 0)
+				end++;
+			else if (operators && end == tokenStart && (c == '-' || c == '!' || c == '&' || c == '*'))
+				end++;
+			else
+				break;
+		}
+		if (withMarkers)
+			while (end < line.Length && (line[end] == '*' || line[end] == '&' || line[end] == '^' || line[end] == ' '))
+				end++;
+		return start >= line.Length ? "" : line.Substring(start, end - start);
 	}
-	internal static int _g1209(string p0, string p1, int p2)
+
+	// A number at index too large for int.
+	internal static bool _g1187(string value, int index)
 	{
-		return 0;
+		string text = value.Substring(index).Trim().TrimEnd('u', 'U', 'l', 'L');
+		long number;
+		if (text.StartsWith("0x") || text.StartsWith("0X"))
+			return long.TryParse(text.Substring(2), System.Globalization.NumberStyles.HexNumber, null, out number) && number > int.MaxValue;
+		return long.TryParse(text, out number) && (number > int.MaxValue || number < int.MinValue);
 	}
-	internal static string _g1245(string p0)
+
+	internal static void _g1195(ref string line, int start, int length, string replacement)
 	{
-		return p0;
+		Strings.ReplaceRange(ref line, start, length, replacement);
 	}
-	internal static string _g1241(string p0)
+
+	// Replaces every occurrence (not as words), outside literals when outsideStrings.
+	internal static void _g1196(ref string line, string oldText, string replacement, bool outsideStrings)
 	{
-		return p0;
+		Strings.ReplaceAll(ref line, oldText, replacement, false, false, outsideStrings);
 	}
-	internal static int _g1207(string p0, string p1, int p2, bool p3, bool p4)
+
+	internal static void _g1196(ref string line, string oldText, string replacement, bool outsideStrings, bool ignoreCase, bool unused)
 	{
-		return 0;
+		Strings.ReplaceAll(ref line, oldText, replacement, false, ignoreCase, outsideStrings);
 	}
-	internal static int _g1207(string p0, char p1, int p2, bool p3)
+
+	// Replaces every whole-word occurrence.
+	internal static void _g1198(ref string line, string oldText, string replacement, bool wholeWord, bool ignoreCase, bool outsideStrings)
 	{
-		return 0;
+		Strings.ReplaceAll(ref line, oldText, replacement, wholeWord, ignoreCase, outsideStrings);
 	}
-	internal static int _g1207(string p0, string p1, int p2)
+
+	internal static void _g1198(ref string line, string oldText, string replacement, bool wholeWord)
 	{
-		return 0;
+		Strings.ReplaceAll(ref line, oldText, replacement, wholeWord, false, true);
 	}
-	internal static bool _g1179(string p0, int p1, out int p2)
+
+	internal static string[] _g1205(string text, char separator)
 	{
-		p2 = 0;
-		return false;
+		return Strings.SplitArguments(text, separator);
 	}
-	internal static bool _g1179(string p0, int p1)
+
+	// Last whole-word occurrence at or before start.
+	internal static int _g1206(string text, string word, int start, bool ignoreCase, bool outsideStrings)
 	{
-		return false;
+		return LastIndexOfWord(text, word, start, ignoreCase, outsideStrings);
 	}
-	internal static string _g1246(string p0)
+
+	internal static int _g1220(string text, string word, int start, bool ignoreCase, bool outsideStrings)
 	{
-		return p0;
+		return LastIndexOfWord(text, word, start, ignoreCase, outsideStrings);
 	}
-	internal static int _g1253(string p0, int p1)
+
+	private static int LastIndexOfWord(string text, string word, int start, bool ignoreCase, bool outsideStrings)
 	{
-		return 0;
+		int found = -1, index = -1;
+		while ((index = Strings.IndexOfWord(text, word, index + 1, ignoreCase, outsideStrings)) > -1 && index <= start)
+			found = index;
+		return found;
 	}
-	internal static string _g1185(string p0, int p1, bool p2, bool p3)
+
+	internal static int _g1207(string text, string word, int start, bool ignoreCase, bool outsideStrings)
 	{
-		return p0;
+		return Strings.IndexOfWord(text, word, start, ignoreCase, outsideStrings);
 	}
-	internal static void _g1198(ref string p0, string p1, string p2, bool p3, bool p4, bool p5)
+
+	internal static int _g1207(string text, char c, int start, bool outsideStrings)
 	{
+		if (start >= text.Length)
+			return -1;
+		return (outsideStrings ? Strings.CodeOnly(text) : text).IndexOf(c, Math.Max(start, 0));
 	}
-	internal static void _g1198(ref string p0, string p1, string p2, bool p3)
+
+	internal static int _g1207(string text, string value, int start)
 	{
+		return start > text.Length ? -1 : text.IndexOf(value, Math.Max(start, 0), StringComparison.Ordinal);
 	}
-	internal static IEnumerable<string> _g1162(string p0)
+
+	internal static int _g1209(string text, string word, int start, bool ignoreCase, bool outsideStrings)
 	{
-		return default(IEnumerable<string>);
+		return Strings.IndexOfWord(text, word, start, ignoreCase, outsideStrings);
 	}
-	internal static bool _g1225(string p0, int p1)
+
+	internal static int _g1209(string text, string word, int start)
 	{
-		return false;
+		return Strings.IndexOfWord(text, word, start, false, true);
 	}
-	internal static void _g1218(ref string p0)
+
+	internal static int _g1216(string text, int openIndex, ArgumentGrouping grouping)
 	{
+		return Strings.GetClosingIndex(text, openIndex, grouping);
 	}
-	internal static int _g1206(string p0, string p1, int p2, bool p3, bool p4)
+
+	internal static int _g1256(string text, int openIndex, ArgumentGrouping grouping)
 	{
-		return 0;
+		return Strings.GetClosingIndex(text, openIndex, grouping);
 	}
-	internal static char _g1237(string p0, int p1)
+
+	internal static int _g1217(string text, int closeIndex, ArgumentGrouping grouping)
 	{
-		return default(char);
+		return Strings.GetOpeningIndex(text, closeIndex, grouping);
 	}
-	internal static bool _g1227(string p0, int p1)
+
+	internal static int _g1257(string text, int closeIndex, ArgumentGrouping grouping)
 	{
-		return false;
+		return Strings.GetOpeningIndex(text, closeIndex, grouping);
 	}
-	internal static bool _g1226(string p0, int p1)
+
+	// Closing '>' of the template argument list opened at openIndex.
+	internal static int _g1253(string text, int openIndex)
 	{
-		return false;
+		return Strings.GetClosingIndex(text, openIndex, ArgumentGrouping.Angle);
 	}
-	internal static string _g1240(string p0)
+
+	internal static void _g1218(ref string line)
 	{
-		return p0;
+		Strings.CollapseSpaces(ref line);
 	}
-	internal static bool _g1173(string p0)
+
+	// index lies inside a string or char literal or a // comment.
+	internal static bool _g1225(string line, int index)
 	{
-		return false;
+		string code = Strings.CodeOnly(line);
+		return index >= code.Length || index < line.Length && code[index] != line[index] || index > 0 && index < code.Length && code[index] == ' ' && InLiteral(line, index);
 	}
-	internal static bool _g1170(string p0)
+
+	// index lies inside a string literal that the line leaves open.
+	internal static bool _g1226(string line, int index)
 	{
-		return false;
+		return InLiteral(line, index);
 	}
-	internal static bool _g1187(string p0, int p1)
+
+	internal static bool _g1227(string line, int index)
 	{
-		return false;
+		return InLiteral(line, index);
 	}
-	internal static bool _g1181(string p0, string p1)
+
+	private static bool InLiteral(string line, int index)
 	{
-		return false;
+		char quote = '\0';
+		for (int i = 0; i < index && i < line.Length; i++) {
+			char c = line[i];
+			if (quote != '\0') {
+				if (c == '\\')
+					i++;
+				else if (c == quote)
+					quote = '\0';
+			} else if (c == '"' || c == '\'')
+				quote = c;
+			else if (c == '/' && i + 1 < line.Length && line[i + 1] == '/')
+				return true;
+		}
+		return quote != '\0';
 	}
-	internal static bool _g1166(string p0, string p1, bool p2, bool p3)
+
+	// End index of the char literal starting at index; -1 when unclosed.
+	internal static int _g1228(string line, int index)
 	{
-		return false;
+		return LiteralEnd(line, index, '\'');
 	}
-	internal static bool _g1166(string p0, string p1)
+
+	// End index of the string literal starting at index (the line's end when unclosed).
+	internal static int _g1229(string line, int index)
 	{
-		return false;
+		int end = LiteralEnd(line, index, '"');
+		return end < 0 ? line.Length - 1 : end;
 	}
-	internal static string _g1178(string p0)
+
+	private static int LiteralEnd(string line, int index, char quote)
 	{
-		return p0;
+		for (int i = index + 1; i < line.Length; i++) {
+			if (line[i] == '\\')
+				i++;
+			else if (line[i] == quote)
+				return i;
+		}
+		return -1;
 	}
-	internal static bool _g1159(char p0)
+
+	// index lies inside an open bracket of the grouping.
+	internal static bool _g1230(string text, int index, ArgumentGrouping grouping)
 	{
-		return false;
+		char open, close;
+		Strings.Brackets(grouping, out open, out close);
+		string code = Strings.CodeOnly(text);
+		int depth = 0;
+		for (int i = 0; i < index && i < code.Length; i++) {
+			if (code[i] == open)
+				depth++;
+			else if (code[i] == close)
+				depth--;
+		}
+		return depth > 0;
 	}
-	internal static bool _g1230(string p0, int p1, ArgumentGrouping p2)
+
+	internal static int _g1233(string text, string value, bool outsideStrings)
 	{
-		return false;
+		string searched = outsideStrings ? Strings.CodeOnly(text) : text;
+		int count = 0, index = -1;
+		while (value.Length > 0 && (index = searched.IndexOf(value, index + 1, StringComparison.Ordinal)) > -1)
+			count++;
+		return count;
 	}
-	internal static int _g1229(string p0, int p1)
+
+	internal static int _g1233(string text, char value, bool outsideStrings)
 	{
-		return 0;
+		return _g1233(text, value.ToString(), outsideStrings);
 	}
-	internal static int _g1228(string p0, int p1)
+
+	// First non-space char at or after index ('\0' if none).
+	internal static char _g1235(string line, int index)
 	{
-		return 0;
+		for (int i = Math.Max(index, 0); i < line.Length; i++)
+			if (!char.IsWhiteSpace(line[i]))
+				return line[i];
+		return '\0';
 	}
-	internal static int _g1220(string p0, string p1, int p2, bool p3, bool p4)
+
+	// Last non-space char at or before index ('\0' if none).
+	internal static char _g1237(string line, int index)
 	{
-		return 0;
+		for (int i = Math.Min(index, line.Length - 1); i >= 0; i--)
+			if (!char.IsWhiteSpace(line[i]))
+				return line[i];
+		return '\0';
 	}
-	internal static bool _g1160(char p0)
+
+	// First token: a word, or a run of operator characters.
+	internal static string _g1238(string text)
 	{
-		return false;
+		string trimmed = text.TrimStart();
+		if (trimmed.Length == 0)
+			return "";
+		int end = 0;
+		bool word = Strings.IsIdentifierChar(trimmed[0]);
+		while (end < trimmed.Length && !char.IsWhiteSpace(trimmed[end]) && Strings.IsIdentifierChar(trimmed[end]) == word && (word || "=!<>+-*/%&|^".IndexOf(trimmed[end]) > -1 || end == 0))
+			end++;
+		return trimmed.Substring(0, Math.Max(end, 1));
 	}
-	internal static string _g1251(int p0, string p1)
+
+	// First word.
+	internal static string _g1240(string text)
 	{
-		return p1;
+		return Strings.GetFirstWord(text);
 	}
-	internal static int _g1257(string p0, int p1, ArgumentGrouping p2)
+
+	internal static string _g1241(string text)
 	{
-		return 0;
+		return Strings.GetFirstWord(text);
 	}
-	internal static string _g1184(string p0, int p1, bool p2)
+
+	/// <summary>
+	/// Short name of a type: template arguments and pointer/reference markers dropped, the
+	/// last part of a qualified name.
+	/// </summary>
+	internal static string _g1244(string typeName)
 	{
-		return p0;
+		string name = typeName.Trim();
+		int angle = name.IndexOf('<');
+		if (angle > -1)
+			name = name.Substring(0, angle);
+		name = name.TrimEnd('*', '&', '^', '%', ' ');
+		int scope = Math.Max(name.LastIndexOf("::") + 1, name.LastIndexOf('.'));
+		return scope > -1 ? name.Substring(scope + 1).Trim() : name;
 	}
-	internal static bool _g1250(string p0, string p1, int p2)
+
+	// Last word.
+	internal static string _g1245(string text)
 	{
-		return false;
+		return Strings.GetLastWord(text);
+	}
+
+	internal static string _g1246(string text)
+	{
+		return Strings.GetLastWord(text);
+	}
+
+	// Text between the bracket at openIndex and closeIndex.
+	internal static string _g1248(string line, int openIndex, int closeIndex)
+	{
+		if (openIndex < 0 || closeIndex <= openIndex)
+			return "";
+		return line.Substring(openIndex + 1, closeIndex - openIndex - 1);
+	}
+
+	internal static string _g1248(string line, int openIndex, ArgumentGrouping grouping)
+	{
+		return Strings.GetInnerText(line, openIndex, grouping);
+	}
+
+	// word stands as a whole word at index.
+	internal static bool _g1250(string text, string word, int index)
+	{
+		return Strings.IndexOfWord(text, word, index, false, false) == index;
+	}
+
+	internal static string _g1251(int count, string text)
+	{
+		StringBuilder result = new StringBuilder();
+		for (int i = 0; i < count; i++)
+			result.Append(text);
+		return result.ToString();
 	}
 }

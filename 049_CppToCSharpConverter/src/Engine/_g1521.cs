@@ -1,20 +1,46 @@
-using System;
-using System.Collections.Generic;
-using System.IO;
-using System.Text;
-
+/// <summary>
+/// The output language and its text (also read as LanguageDifferences): this program writes C#.
+/// </summary>
 internal static class _g1521
 {
-	internal static bool _g363(string p0)
+	internal static readonly CodeType _g1529 = CodeType.CSharpCode;
+	internal static readonly string _g1532 = "C#";
+	// Line comment start of the output language.
+	internal static readonly string _g1525 = "//";
+	internal static readonly string _g1534 = "There is no equivalent to most C++";
+
+	// A value type of the output language.
+	internal static bool _g363(string typeName)
 	{
-		return false;
+		return _g1350._g1374(typeName);
 	}
-	internal static CodeType _g1529 = default(CodeType);
-	internal static string _g1532 = "";
-	internal static string _g1525 = "";
-	internal static string _g1535(string p0)
+
+	// Default value of a type in the output language.
+	internal static string _g1535(string typeName)
 	{
-		return "";
+		equivalenttype type = _g1350._g1380(typeName);
+		switch (type) {
+			case equivalenttype.Boolean: return "false";
+			case equivalenttype.Char: return "'\\0'";
+			case equivalenttype.String: case equivalenttype.Object: case equivalenttype.Unknown: return "null";
+		}
+		return "0";
 	}
-	internal static string _g1534 = "";
+}
+
+internal static class LanguageDifferences
+{
+	internal static readonly CodeType Language = _g1521._g1529;
+	internal static readonly string OutputLanguageName = _g1521._g1532;
+}
+
+internal static class LanguageKeywords
+{
+	internal const string NewKeyword = "new";
+	internal const string NullKeyword = "null";
+}
+
+internal static class SourceLanguage
+{
+	internal const string Name = "C++";
 }

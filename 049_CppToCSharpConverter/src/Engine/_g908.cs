@@ -55,7 +55,7 @@ internal static class _g908
 				return false;
 		return true;
 	}
-	internal static string _g981 = "";
+	internal static readonly string _g981 = Conversion.GlobalsClassName;
 	internal static void _g933(ref string p0)
 	{
 	}
