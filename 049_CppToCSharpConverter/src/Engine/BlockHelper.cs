@@ -1,55 +1,141 @@
-using System;
 using System.Collections.Generic;
-using System.IO;
-using System.Text;
+using System.Text.RegularExpressions;
 
+/// <summary>
+/// Blocks of lines for Engine.MainPass: method bodies, block ends, blocks commented out or taken out.
+/// </summary>
 internal static class BlockHelper
 {
-	internal static void CheckTrailingDeclaration(ref string p0, out bool p1)
+	/// <summary>
+	/// "} name;" after a type: the closing brace carries a declaration.
+	/// </summary>
+	internal static void CheckTrailingDeclaration(ref string line, out bool isTrailingDeclaration)
 	{
-		p1 = false;
+		isTrailingDeclaration = Regex.IsMatch(line.Trim(), @"^}\s*[A-Za-z_][\w\s,\*&\[\]]*;$");
 	}
-	internal static bool IsMethodImplementation(string p0, List<string> p1, int p2)
+
+	/// <summary>
+	/// A function header whose body follows: "{" ends the line or starts the next code line.
+	/// </summary>
+	internal static bool IsMethodImplementation(string line, List<string> lines, int index)
 	{
-		return false;
+		string text = Analyzer.WithoutAccessLabel(Strings.CodeOnly(line)).Trim();
+		if (!text.Contains("(") || Regex.IsMatch(text, @"^(if|else|while|for|foreach|switch|catch|do|return|using|typedef|namespace|class|struct|enum|union)\b") || text.EndsWith(";"))
+			return false;
+		if (!Regex.IsMatch(text, @"^[\w:<>,\*&\s~\[\]\^]*[\w~\]]+\s*\(.*\)[\w\s:,\(\)\.\-\>]*(\{.*)?$"))
+			return false;
+		if (text.EndsWith("{") || text.Contains("{"))
+			return true;
+		int next = StringServices.GetNextNonEmptyLineIndex(lines, index + 1, true);
+		return next > -1 && lines[next].Trim().StartsWith("{");
 	}
-	internal static int GetEndOfBlockIndex(List<string> p0, int p1)
+
+	internal static int GetEndOfBlockIndex(List<string> lines, int braceIndex)
 	{
-		return -1;
+		return _g399._g414(lines, braceIndex);
 	}
-	internal static bool IsIfStatement(string p0)
+
+	internal static bool IsIfStatement(string line)
 	{
-		return false;
+		return Regex.IsMatch(line.Trim(), @"^if\s*\(");
 	}
-	internal static bool IsElseIfStatement(string p0)
+
+	internal static bool IsElseIfStatement(string line)
 	{
-		return false;
+		return Regex.IsMatch(line.Trim(), @"^else\s+if\s*\(");
 	}
-	internal static bool IsWhileStatement(string p0)
+
+	internal static bool IsWhileStatement(string line)
 	{
-		return false;
+		return Regex.IsMatch(line.Trim(), @"^while\s*\(");
 	}
-	internal static void CommentOutBlock(ref string p0, List<string> p1, int p2)
+
+	/// <summary>
+	/// The block that starts at index (its header and braced body) becomes comments.
+	/// </summary>
+	internal static void CommentOutBlock(ref string line, List<string> lines, int index)
 	{
+		int end = GetEndOfBlockIndex(lines, index);
+		line = StringServices.CommentOut(line);
+		for (int i = index + 1; i <= end; i++)
+			if (lines[i] != "ignore" && lines[i].Trim().Length > 0)
+				lines[i] = StringServices.CommentOut(lines[i]);
 	}
-	internal static void RemoveExternBlock(ref string p0, List<string> p1, int p2)
+
+	/// <summary>
+	/// An extern "C" block: its header and braces go, its contents stay.
+	/// </summary>
+	internal static void RemoveExternBlock(ref string line, List<string> lines, int index)
 	{
+		int open = line.Contains("{") ? index : StringServices.GetNextNonEmptyLineIndex(lines, index + 1, true);
+		int end = open > -1 ? GetEndOfBlockIndex(lines, open) : -1;
+		if (end > -1)
+			lines[end] = "ignore";
+		if (open > index)
+			lines[open] = "ignore";
+		line = "";
 	}
-	internal static void ExtractBlock(ref string p0, List<string> p1, int p2, List<string> p3)
+
+	/// <summary>
+	/// Takes the block that starts at startIndex out of lines (its slots become "ignore") into blockLines.
+	/// </summary>
+	internal static void ExtractBlock(ref string line, List<string> lines, int startIndex, List<string> blockLines)
 	{
+		int end = GetEndOfBlockIndex(lines, startIndex);
+		blockLines.Add(line);
+		for (int i = startIndex + 1; i <= end; i++) {
+			if (lines[i] != "ignore")
+				blockLines.Add(lines[i]);
+			lines[i] = "ignore";
+		}
+		line = "";
 	}
-	internal static void SplitTrailingText(ref string p0, out string p1, out bool p2, out bool p3)
+
+	/// <summary>
+	/// Text after a statement's closing ";" on the same line goes on after the line; a line of
+	/// comments only is left as it is.
+	/// </summary>
+	internal static void SplitTrailingText(ref string line, out string trailingText, out bool skipFormatting, out bool joinNextLine)
 	{
-		p1 = "";
-		p2 = false;
-		p3 = false;
+		trailingText = "";
+		joinNextLine = false;
+		string text = line.TrimStart();
+		skipFormatting = text.StartsWith("//") || text.StartsWith("/*") || text.StartsWith("*");
 	}
-	internal static void NormalizeSpacing(ref string p0)
+
+	/// <summary>
+	/// Spaces after keywords and commas as C# writes them.
+	/// </summary>
+	internal static void NormalizeSpacing(ref string line)
 	{
+		string indent = Strings.GetIndent(line);
+		string text = line.Substring(indent.Length);
+		if (text.StartsWith("//") || text.StartsWith("#"))
+			return;
+		string code = Strings.CodeOnly(text);
+		if (code.Length != text.Length || code.Contains("\"") || code.Contains("'"))
+			return;
+		text = Regex.Replace(text, @"\b(if|while|for|foreach|switch|catch|using|lock)\(", "$1 (");
+		text = Regex.Replace(text, @",(?=\S)", ", ");
+		line = indent + text;
 	}
-	internal static bool FindInFollowingLines(List<string> p0, string[] p1, int p2, bool p3, bool p4, out int p5)
+
+	/// <summary>
+	/// Index of the first line from start on that contains one of the words (as whole words when
+	/// wholeWord); stops at a closing brace when stopAtBlockEnd.
+	/// </summary>
+	internal static bool FindInFollowingLines(List<string> lines, string[] words, int start, bool wholeWord, bool stopAtBlockEnd, out int foundIndex)
 	{
-		p5 = 0;
+		for (int i = start; i < lines.Count; i++) {
+			if (stopAtBlockEnd && lines[i].Trim().StartsWith("}"))
+				break;
+			foreach (string word in words)
+				if (wholeWord ? Strings.IndexOfWord(lines[i], word, 0, false, true) > -1 : lines[i].Contains(word)) {
+					foundIndex = i;
+					return true;
+				}
+		}
+		foundIndex = -1;
 		return false;
 	}
 }

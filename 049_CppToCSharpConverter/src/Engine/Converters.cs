@@ -68,8 +68,9 @@ internal static class Converters
 	internal static void ConvertStringLiterals(ref string p0)
 	{
 	}
-	internal static void PrepareFormatting(List<string> p0)
+	internal static void PrepareFormatting(List<string> lines)
 	{
+		Formatter.Reset();
 	}
 	internal static void QualifyConflictingTypeNames(ref string p0, List<string> p1)
 	{
