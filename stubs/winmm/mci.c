@@ -1,5 +1,5 @@
 /* Stand-in for winmm.dll's MCI string interface (mciSendStringA), part of libwinmm.so. A plain
- * MPEGVideo device that plays nothing: it keeps each alias's file, state, volume, speed and clock, and
+ * MPEGVideo device that plays nothing: it keeps each alias's state, speed and clock, and
  * answers "status ... length/position" in milliseconds, the length read from the MP3 file's frame
  * headers. Commands: open "<file>" type MPEGVideo alias <a>, play <a> [from
  * <ms>], pause, resume, stop, close, status <a> length|position, setaudio <a> volume to <n>,
@@ -19,12 +19,11 @@
 
 typedef struct {
     char alias[64];
-    char file[1024];
     long length_ms;
     int playing, paused, open;
     long base_ms;        /* position when the clock was last set */
     double started;      /* seconds on the monotonic clock when playing began, or 0 */
-    int volume, speed;   /* 0..1000 */
+    int speed;           /* 0..1000 */
 } Device;
 
 static Device devices[MAX_DEVICES];
@@ -124,10 +123,8 @@ int mciSendStringA(const char *command, char *ret, int cch, int hwnd)
             if (d->open) continue;
             memset(d, 0, sizeof *d);
             snprintf(d->alias, sizeof d->alias, "%s", alias);
-            snprintf(d->file, sizeof d->file, "%s", w[1]);
             d->length_ms = mp3_length_ms(f);
             d->open = 1;
-            d->volume = 1000;
             d->speed = 1000;
             fclose(f);
             return 0;
@@ -160,8 +157,7 @@ int mciSendStringA(const char *command, char *ret, int cch, int hwnd)
         if (strcasecmp(w[2], "position") == 0) return answer(ret, cch, position(d));
         return MCIERR_UNRECOGNIZED_COMMAND;
     } else if (strcasecmp(w[0], "setaudio") == 0 && n >= 5 && strcasecmp(w[2], "volume") == 0) {
-        int v = atoi(w[4]);
-        d->volume = v < 0 ? 0 : v > 1000 ? 1000 : v;
+        /* nothing plays, so the volume changes nothing */
     } else if (strcasecmp(w[0], "set") == 0 && n >= 4 && strcasecmp(w[2], "speed") == 0) {
         hold(d);
         d->speed = atoi(w[3]);

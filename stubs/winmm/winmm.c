@@ -442,8 +442,6 @@ int32_t waveOutClose(intptr_t h)
 
 /* ---- wave input: the same device queue, filled instead of played ---- */
 
-int32_t waveInGetNumDevs(void) { return 1; }
-
 int32_t waveInOpen(intptr_t *phwi, int32_t device, WAVEFORMATEX *fmt, WaveProc cb, int32_t user, int32_t flags)
 {
     return dev_open(1, phwi, device, fmt, cb, user, flags);
@@ -453,7 +451,6 @@ int32_t waveInPrepareHeader(intptr_t h, WAVEHDR *hdr, int32_t size) { return wav
 int32_t waveInUnprepareHeader(intptr_t h, WAVEHDR *hdr, int32_t size) { return waveOutUnprepareHeader(h, hdr, size); }
 int32_t waveInAddBuffer(intptr_t h, WAVEHDR *hdr, int32_t size) { return waveOutWrite(h, hdr, size); }
 int32_t waveInStart(intptr_t h) { return waveOutRestart(h); }
-int32_t waveInStop(intptr_t h) { return waveOutPause(h); }
 /* Returns every added buffer at once, empty, and stops recording. */
 int32_t waveInReset(intptr_t h) { return waveOutReset(h); }
 int32_t waveInClose(intptr_t h) { return waveOutClose(h); }
