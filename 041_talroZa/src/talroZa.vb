@@ -913,7 +913,9 @@ Partial Public Class talroZa
         Dim RegexString As String = "\b(" & RegexKeywordList & ")\s*\b"
 
         RTF_Temp.Clear()
-        RTF_Temp.Text = Text
+        ' Mono's RTF writer ends a line at a NUL, which Mono reads in behind the designer's empty
+        ' RTF; the rest of the line would be lost.
+        RTF_Temp.Text = Text.Replace(ChrW(0), "")
         Utils_LockWindowUpdate.LockUpdate(True)
 
 
@@ -997,10 +999,17 @@ Partial Public Class talroZa
         End If
 
         'copy formated text back to RTF
+        ' Mono's RichTextBox breaks when SelectedRtf replaces the last line, so a line break
+        ' stands behind the text while the line is put back.
+        Dim Caret As Integer = RTF.SelectionStart
+        RTF.AppendText(vbLf)
+        RTF.SelectionStart = Caret
         RTF.Select(Utils_RichTextBox.LineStartPosition(RTF), Utils_RichTextBox.LineLength(RTF))
         ' The stream's closing paragraph mark is left out, as RichEdit leaves it out on insert;
         ' Mono would insert it as a line break (and throw at the end of the text).
         RTF.SelectedRtf = Regex.Replace(RTF_Temp.SelectedRtf, "\\par\s*\}[\s\x00]*$", "}")
+        RTF.Select(RTF.TextLength - 1, 1)
+        RTF.SelectedText = ""
         ' Under Mono a selection stays after the insert; the callers then move SelectionStart,
         ' which keeps SelectionLength, and the next key would overwrite that text.
         RTF.SelectionLength = 0

@@ -56,6 +56,30 @@ Public Class TalroZaTests
     End Sub
 
     <Fact>
+    Public Sub TypingOnTheLastLineKeepsTheTextAndColoursIt()
+        Dim f As New Tester.Form1()
+        f.Show()
+        Try
+            Dim box As talroZa.talroZa = Editor(f)
+            Dim rtf As RichTextBox = CType(GetMember(box, "RTF"), RichTextBox)
+            rtf.Focus()
+            rtf.Select(rtf.TextLength, 0)
+            For Each c As Char In "Dim xy" & vbCr & "If z"
+                ' Key down, character and key up, as the window gets them from the keyboard.
+                Run(rtf, "WndProc", Message.Create(rtf.Handle, &H100, New IntPtr(AscW(Char.ToUpper(c))), IntPtr.Zero))
+                Run(rtf, "WndProc", Message.Create(rtf.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero))
+                Run(rtf, "WndProc", Message.Create(rtf.Handle, &H101, New IntPtr(AscW(Char.ToUpper(c))), IntPtr.Zero))
+            Next
+            Assert.Equal("Dim xy" & vbLf & "If z", box.Text)
+            Assert.Equal(Color.Blue.ToArgb, ColourAt(box, 0).ToArgb)             ' Dim
+            Assert.Equal(Color.Black.ToArgb, ColourAt(box, 4).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, ColourAt(box, 7).ToArgb)             ' If, on the last line
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EditMenuCutPasteDeleteUndoAndSelection()
         Dim f As New Tester.Form1()
         f.Show()
