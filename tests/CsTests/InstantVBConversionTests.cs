@@ -1,0 +1,80 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Windows.Forms;
+using Xunit;
+
+namespace CsTests
+{
+    // 054 Instant VB's conversion engine, run as the program runs it: the cleanup pass, the two
+    // scans, the statement converter. The demo edition's limit on snippets and pages is held in
+    // the hidden string table, so these tests begin behind it (edition limits not checked).
+    public class InstantVBConversionTests
+    {
+        static string Clean(string code, bool isAspNet)
+        {
+            TextHelper.IndentString = "    ";
+            Conversion.CurrentFile = "//";
+            int lines;
+            string cleaned = SourceCleanup.Cleanup(code, out lines, false, isAspNet, true, TextHelper.MoveConstructorCall,
+                AspNetPageConverter.DetermineAspScriptStatus, AspNetPageConverter.InsertContentEmissionSegment,
+                TextHelper.ConvertStringLiterals, IncrementConversion.convertPostfixAndPrefixIncrements);
+            Conversion.CurrentFile = "'";
+            Members.AcquireMemberNameStatusAndQualifyMemberReferencesPass1(new List<string>(strings_CS.Split(cleaned)), isAspNet, Members.AcquireMembersType.Types, false);
+            Members.AcquireMemberNameStatusAndQualifyMemberReferencesPass1(new List<string>(strings_CS.Split(cleaned)), isAspNet, Members.AcquireMembersType.Members, false);
+            return cleaned;
+        }
+
+        [Fact]
+        public void SnippetDeclarationsAndStatementsBecomeVB()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
+                "public class Counter : IDisposable\n{\n    private int count;\n    public int Add(int a)\n    {\n" +
+                "        for (int i = 0; i < a; i++) count += i; // sum\n        if (count != 0 && a > 1) return count;\n" +
+                "        else return -1;\n    }\n    public void Dispose() { }\n}\n", false), true, false, false, false);
+            Assert.Contains("Public Class Counter\r\n    Implements IDisposable", vb);
+            Assert.Contains("    Private count As Integer", vb);
+            Assert.Contains("    Public Function Add(ByVal a As Integer) As Integer", vb);
+            Assert.Contains("        For i As Integer = 0 To a - 1 ' sum\r\n            count += i\r\n        Next", vb);
+            Assert.Contains("        If count <> 0 AndAlso a > 1 Then\r\n            Return count\r\n        Else\r\n            Return -1\r\n        End If", vb);
+            Assert.Contains("    End Function", vb);
+            Assert.EndsWith("End Class", vb);
+        }
+
+        [Fact]
+        public void AspNetPageKeepsItsMarkupAndConvertsItsScript()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
+                "<html>\n<script runat=\"server\">\nvoid Page_Load(object sender, EventArgs e)\n{\n    int count = 0;\n}\n</script>\n" +
+                "<% for (int i = 0; i < 3; i++) { %>\n<p><%= i %></p>\n<% } %>\n</html>\n", true), true, false, false, true);
+            Assert.Contains("Sub Page_Load(ByVal sender As Object, ByVal e As EventArgs)\r\n    Dim count As Integer = 0\r\nEnd Sub", vb);
+            Assert.Contains("For i As Integer = 0 To 2\r\n%>", vb);
+            Assert.Contains("<p><%= i %></p>", vb);
+            Assert.Contains("Next\r\n%>", vb);
+            Assert.StartsWith("<html>", vb.TrimStart());
+        }
+
+        [Fact]
+        public void ProjectFilesAreConvertedIntoTheTargetFolder()
+        {
+            string dir = Path.Combine(Path.GetTempPath(), "ivbc" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(Path.Combine(dir, "vb"));
+            try
+            {
+                TextHelper.IndentString = "    ";
+                string source = Path.Combine(dir, "Class1.cs");
+                File.WriteAllText(source, "namespace App\n{\n    public class Class1\n    {\n        public string Name(object o)\n        {\n            return o == null ? \"none\" : o.ToString();\n        }\n    }\n}\n");
+                int lines;
+                Instant_VB_CS.Project.convertFiles(new List<string> { source }, Path.Combine(dir, "vb"), out lines, new List<string> { "" }, false, new ProgressBar(), new Label());
+                string vb = File.ReadAllText(Path.Combine(dir, "vb", "Class1.vb"));
+                Assert.Equal(10, lines);
+                Assert.Contains("Imports Microsoft.VisualBasic", vb);
+                Assert.Contains("        Public Function Name(ByVal o As Object) As String\r\n            Return If(o Is Nothing, \"none\", o.ToString())", vb);
+            }
+            finally
+            {
+                Directory.Delete(dir, true);
+            }
+        }
+    }
+}
