@@ -108,8 +108,18 @@ internal class StylizeCode
 			return ConvertAspNetPage(code);
 		List<Piece> pieces = Split(code);
 		foreach (Piece piece in pieces)
+		{
 			foreach (Match declared in Regex.Matches(piece.Text, @"\binterface\s+(\w+)"))
 				declaredInterfaces.Add(declared.Groups[1].Value);
+			foreach (Match declared in Regex.Matches(piece.Text, @"\bdelegate\s+\S+\s+(\w+)"))
+				declaredMethods.Add("new " + declared.Groups[1].Value);
+		}
+		for (int i = 0; i + 1 < pieces.Count; i++)
+		{
+			Match method = Regex.Match(pieces[i].Text, @"^[^=(]*?\b(?:void|[\w.<>\[\]]+)\s+(\w+)\s*\([^)]*\)$");
+			if (method.Success && pieces[i + 1].Kind == '{')
+				declaredMethods.Add(method.Groups[1].Value);
+		}
 		StringBuilder output = new StringBuilder();
 		Stack<Context> blocks = new Stack<Context>();
 		string unit = Unit;
@@ -282,6 +292,12 @@ internal class StylizeCode
 	/// </summary>
 	private static HashSet<string> declaredInterfaces = new HashSet<string>();
 
+	/// <summary>
+	/// The methods the converted code declares: a name of one of them handed on as a value (an
+	/// event handler, a delegate's target) takes AddressOf.
+	/// </summary>
+	private static HashSet<string> declaredMethods = new HashSet<string>();
+
 	private static bool nextPropertyHasGet = true, nextPropertyHasSet = true;
 
 	/// <summary>
@@ -305,8 +321,10 @@ internal class StylizeCode
 			Write(output, closed.Indent, closed.Increment, "");
 		if (closed.Kind == "If" || closed.Kind == "Try")
 		{
-			// An else/catch/finally that follows keeps the statement open.
+			// An else/catch/finally that follows (after any comments) keeps the statement open.
 			int next = index + 1;
+			while (next < pieces.Count && (pieces[next].Kind == 'c' || pieces[next].Kind == 'b'))
+				next++;
 			if (next < pieces.Count && pieces[next].Kind == 's')
 			{
 				string t = pieces[next].Text.Trim();
@@ -638,7 +656,9 @@ internal class StylizeCode
 			if (!hasBody && mods.Contains("abstract") == false && !inInterface && !mods.Contains("extern") && !mods.Contains("partial"))
 				comment_tag.AddErrorComment(comment_tag.Type.Note, "A method without a body was converted to a declaration.");
 			string modifiers = inInterface ? "" : ConvertModifiers(mods, kind);
-			header = attributes + modifiers + kind + " " + EscapeName(name) + ConvertGenericParameters(c.Groups[3].Value) + "(" + ConvertParameters(c.Groups[4].Value) + ")" + (isSub ? "" : " As " + ConvertType(c.Groups[1].Value)) + implements;
+			// An extern method (DllImport) gets the empty body VB requires.
+			string externBody = mods.Contains("extern") && !hasBody ? strings_CS.NewLine + parent.Indent + "End " + kind : "";
+			header = attributes + modifiers + kind + " " + EscapeName(name) + ConvertGenericParameters(c.Groups[3].Value) + "(" + ConvertParameters(c.Groups[4].Value) + ")" + (isSub ? "" : " As " + ConvertType(c.Groups[1].Value)) + implements + externBody;
 			return true;
 		}
 		// Indexer.
@@ -738,6 +758,9 @@ internal class StylizeCode
 		if ((m = Regex.Match(text, @"^([\w.]+)\s*(\+|-)=\s*(\(.*\)|\w+)\s*=>\s*(.*)$")).Success)
 			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", " + ConvertExpression(m.Groups[3].Value + " => " + m.Groups[4].Value);
 
+		if ((m = Regex.Match(text, @"^([\w.\[\]()]+)\s*(\+|-)=\s*(?:this\.)?(\w+)$")).Success && declaredMethods.Contains(m.Groups[3].Value))
+			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", AddressOf " + m.Groups[3].Value;
+
 		// Increments and assignments.
 		if ((m = Regex.Match(text, @"^(\+\+|--)(.+)$")).Success || (m = Regex.Match(text, @"^(.+?)(\+\+|--)$")).Success)
 		{
@@ -811,7 +834,7 @@ internal class StylizeCode
 			Match objectNew = Regex.Match(value, @"^new\s+(" + typePattern + @")\s*\((.*)\)$");
 			if (objectNew.Success && (type == "var" || ConvertType(objectNew.Groups[1].Value) == vbType) && !isConst && inMember)
 			{
-				names.Add(name + " As New " + ConvertType(objectNew.Groups[1].Value) + "(" + ConvertExpression(objectNew.Groups[2].Value) + ")");
+				names.Add(name + " As " + ConvertExpression(value));
 				continue;
 			}
 			names.Add(name + (type == "var" ? "" : " As " + vbType) + " = " + ConvertExpression(value));
@@ -1309,6 +1332,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]*)\]((?:\s*\[[\s,]*\])*)(\s*\{)?", m => "New " + ConvertType(m.Groups[1].Value) + "(" + UpperBounds(m.Groups[2].Value) + ")" + m.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + (m.Groups[4].Success ? " {" : " {}"));
 		s = Regex.Replace(s, @"\bnew\s*\[\s*\]\s*\{", "{");
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*(\(([^()]*)\))?\s*\{", m => "New " + ConvertType(m.Groups[1].Value) + (m.Groups[2].Success ? "(" + m.Groups[3].Value + ")" : "") + " With {");
+		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*\(\s*(?:this\.)?(\w+)\s*\)", m => declaredMethods.Contains(m.Groups[2].Value) || declaredMethods.Contains("new " + m.Groups[1].Value) || Regex.IsMatch(m.Groups[1].Value, @"(EventHandler|Callback|ThreadStart)$") ? "New " + ConvertType(m.Groups[1].Value) + "(AddressOf " + m.Groups[2].Value + ")" : m.Value);
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")", m => "New " + ConvertType(m.Groups[1].Value));
 		// Generic arguments in calls and type names.
 		s = Regex.Replace(s, @"(\w)<([\w\s,.]+(?:<[\w\s,.]+>)?)>(?=\s*[\(.\)]|\s*$|\s*\{)", m => m.Groups[1].Value + "(Of " + ConvertTypeList(m.Groups[2].Value) + ")");
