@@ -55,6 +55,29 @@ namespace CsTests
         }
 
         [Fact]
+        public void FolderTreeIsCopiedWithItsCodeFilesConverted()
+        {
+            string dir = Path.Combine(Path.GetTempPath(), "ivbf" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(Path.Combine(dir, "src", "sub"));
+            try
+            {
+                TextHelper.IndentString = "    ";
+                File.WriteAllText(Path.Combine(dir, "src", "sub", "Shape.cs"), "public struct Shape\n{\n    public double Area(double w, double h) { return w * h; }\n}\n");
+                File.WriteAllText(Path.Combine(dir, "src", "notes.txt"), "kept");
+                string source = Path.Combine(dir, "src"), target = Path.Combine(dir, "vb");
+                int aspLines = 0, codeLines = 0;
+                WebDirectoryConverter.CountLines(source, target, source, target, ref aspLines, ref codeLines);
+                WebDirectoryConverter.ConvertDirectory(source, target, source, target, new ProgressBar(), new Label());
+                Assert.Equal("kept", File.ReadAllText(Path.Combine(target, "notes.txt")));
+                Assert.Contains("Public Structure Shape\r\n    Public Function Area(ByVal w As Double, ByVal h As Double) As Double\r\n        Return w * h", File.ReadAllText(Path.Combine(target, "sub", "Shape.vb")));
+            }
+            finally
+            {
+                Directory.Delete(dir, true);
+            }
+        }
+
+        [Fact]
         public void ProjectFilesAreConvertedIntoTheTargetFolder()
         {
             string dir = Path.Combine(Path.GetTempPath(), "ivbc" + Guid.NewGuid().ToString("N"));
