@@ -95,6 +95,7 @@ internal class StylizeCode
 		internal string LoopKind = ""; // For, Do, While (for Exit/Continue)
 		internal string Increment = ""; // statement written before Loop for a converted C# for
 		internal string PropertyType = "";
+		internal List<string> Implements = new List<string>();
 	}
 
 	/// <summary>
@@ -114,8 +115,25 @@ internal class StylizeCode
 			foreach (Match declared in Regex.Matches(piece.Text, @"\bdelegate\s+\S+\s+(\w+)"))
 				declaredMethods.Add("new " + declared.Groups[1].Value);
 		}
+		string currentInterface = null;
+		int depth = 0, interfaceDepth = 0;
 		for (int i = 0; i + 1 < pieces.Count; i++)
 		{
+			if (pieces[i].Kind == '{') depth++;
+			else if (pieces[i].Kind == '}' && --depth < interfaceDepth) currentInterface = null;
+			Match declaredInterface = Regex.Match(pieces[i].Text, @"\binterface\s+(\w+)");
+			if (declaredInterface.Success && pieces[i + 1].Kind == '{')
+			{
+				currentInterface = declaredInterface.Groups[1].Value;
+				interfaceDepth = depth + 1;
+				interfaceMembers[currentInterface] = " ";
+			}
+			else if (currentInterface != null && depth == interfaceDepth && pieces[i].Kind == 's')
+			{
+				Match member = Regex.Match(pieces[i].Text, @"(\w+)\s*(\(.*\)|\{.*\})?$");
+				if (member.Success)
+					interfaceMembers[currentInterface] += member.Groups[1].Value + " ";
+			}
 			Match method = Regex.Match(pieces[i].Text, @"^[^=(]*?\b(?:void|[\w.<>\[\]]+)\s+(\w+)\s*\([^)]*\)$");
 			if (method.Success && pieces[i + 1].Kind == '{')
 				declaredMethods.Add(method.Groups[1].Value);
@@ -369,6 +387,7 @@ internal class StylizeCode
 		{
 			string attributes = ConvertAttributes(m.Groups[1].Value);
 			string kind = m.Groups[3].Value;
+			List<string> implements = new List<string>();
 			List<string> mods = new List<string>(m.Groups[2].Value.Split(new char[] { ' ' }, StringSplitOptions.RemoveEmptyEntries));
 			bool isStatic = mods.Remove("static");
 			string vbKind = kind == "class" ? (isStatic ? "Module" : "Class") : kind == "struct" ? "Structure" : kind == "interface" ? "Interface" : "Enum";
@@ -381,7 +400,7 @@ internal class StylizeCode
 			if (kind != "enum" && m.Groups[6].Success && m.Groups[6].Value.Trim().Length > 0)
 			{
 				List<string> inherits = new List<string>();
-				List<string> implements = new List<string>();
+				implements = new List<string>();
 				foreach (string baseType in SplitTopLevel(m.Groups[6].Value, ','))
 				{
 					string b = baseType.Trim();
@@ -396,6 +415,7 @@ internal class StylizeCode
 				output.Append(strings_CS.NewLine);
 			}
 			block.Kind = vbKind; block.Name = m.Groups[4].Value; block.End = "End " + vbKind;
+			block.Implements = implements;
 			return block;
 		}
 		if ((m = Regex.Match(text, @"^(else\s+)?if\s*\((.*)\)$")).Success)
@@ -540,6 +560,31 @@ internal class StylizeCode
 		return block;
 	}
 
+	/// <summary>
+	/// Members of the interfaces a class implements (those the code declares, and a few of the
+	/// framework's), so a public member of the same name gets its "Implements" clause.
+	/// </summary>
+	private static Dictionary<string, string> interfaceMembers = new Dictionary<string, string>
+	{
+		{"IDisposable", " Dispose "}, {"IComparable", " CompareTo "}, {"ICloneable", " Clone "},
+		{"IEnumerable", " GetEnumerator "}, {"INotifyPropertyChanged", " PropertyChanged "}
+	};
+
+	private static string ImplementsClause(Context parent, string name, List<string> mods)
+	{
+		if (!mods.Contains("public"))
+			return "";
+		foreach (string implemented in parent.Implements)
+		{
+			string simple = Regex.Replace(implemented, @"\(Of .*\)$", "");
+			simple = simple.Substring(simple.LastIndexOf('.') + 1);
+			string names;
+			if (interfaceMembers.TryGetValue(simple, out names) && names.Contains(" " + name + " "))
+				return " Implements " + implemented + "." + name;
+		}
+		return "";
+	}
+
 	private static string AccessKeyword()
 	{
 		return nextPropertyHasGet && !nextPropertyHasSet ? "ReadOnly " : !nextPropertyHasGet && nextPropertyHasSet ? "WriteOnly " : "";
@@ -595,7 +640,7 @@ internal class StylizeCode
 		if ((c = Regex.Match(rest, @"^event\s+(" + typePattern + @")\s+(\w+)$")).Success)
 		{
 			kind = "Event"; propertyType = ConvertType(c.Groups[1].Value);
-			header = attributes + ConvertModifiers(mods, "Sub") + (hasBody ? "Custom Event " : "Event ") + c.Groups[2].Value + " As " + propertyType;
+			header = attributes + ConvertModifiers(mods, "Sub") + (hasBody ? "Custom Event " : "Event ") + c.Groups[2].Value + " As " + propertyType + ImplementsClause(parent, c.Groups[2].Value, mods);
 			return true;
 		}
 		// Delegate.
@@ -653,6 +698,8 @@ internal class StylizeCode
 				name = name.Substring(name.LastIndexOf('.') + 1);
 				mods.Add("private");
 			}
+			else
+				implements = ImplementsClause(parent, name, mods);
 			if (!hasBody && mods.Contains("abstract") == false && !inInterface && !mods.Contains("extern") && !mods.Contains("partial"))
 				comment_tag.AddErrorComment(comment_tag.Type.Note, "A method without a body was converted to a declaration.");
 			string modifiers = inInterface ? "" : ConvertModifiers(mods, kind);
@@ -679,6 +726,8 @@ internal class StylizeCode
 				implements = " Implements " + name;
 				name = name.Substring(name.LastIndexOf('.') + 1);
 			}
+			else
+				implements = ImplementsClause(parent, name, mods);
 			header = attributes + (inInterface ? "" : ConvertModifiers(mods, "Property")) + AccessKeyword() + "Property " + EscapeName(name) + "() As " + propertyType + implements;
 			return true;
 		}
