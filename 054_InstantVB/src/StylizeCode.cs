@@ -799,7 +799,7 @@ internal class StylizeCode
 		// Declarations: [modifiers] type name [= value][, name [= value]].
 		m = Regex.Match(text, @"^((?:\[.*?\]\s*)*)((?:(?:public|private|protected|internal|static|readonly|const|new|volatile|fixed)\s+)*)(" + typePattern + @")\s+(\w+\s*(?:=.*|,.*)?)$");
 		if (m.Success && !IsExpressionStart(m.Groups[3].Value) && (m.Groups[2].Value.Length > 0 || inType || !Regex.IsMatch(m.Groups[4].Value, @"^\w+\s*=\s*=")))
-			return ConvertDeclaration(ConvertAttributes(m.Groups[1].Value), m.Groups[2].Value, m.Groups[3].Value, m.Groups[4].Value, inMember);
+			return ConvertDeclaration(ConvertAttributes(m.Groups[1].Value), current.Kind == "Module" ? Regex.Replace(m.Groups[2].Value, @"\bstatic\s+", "") : m.Groups[2].Value, m.Groups[3].Value, m.Groups[4].Value, inMember);
 
 		// Event wiring.
 		if ((m = Regex.Match(text, @"^([\w.\[\]()]+)\s*(\+|-)=\s*new\s+[\w.]+\s*\(\s*([\w.]+)\s*\)$")).Success)
@@ -1123,7 +1123,7 @@ internal class StylizeCode
 			{
 				// An initializer brace ("= {", "new int[] {", "new Foo {") stays in the statement.
 				string before = current.ToString().TrimEnd();
-				if (before.EndsWith("=") || (before.EndsWith("]") && !Regex.IsMatch(before, @"\bthis\s*\[")) || Regex.IsMatch(before, @"\bnew\s+[\w.<>,\s]*(\(.*\))?$") || before.EndsWith("(") || before.EndsWith(","))
+				if (before.EndsWith("=") || (before.EndsWith("]") && !Regex.IsMatch(before, @"\bthis\s*\[")) || (Regex.IsMatch(before, @"\bnew\s+[\w.<>,\s]*(\(.*\))?$") && !Regex.IsMatch(before, @"^(using|if|while|for|foreach|lock|switch|catch|fixed)\s*\(")) || before.EndsWith("(") || before.EndsWith(","))
 				{
 					int close = FindClose(code, i);
 					if (close > 0)
@@ -1406,6 +1406,8 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"%", " Mod ");
 		s = Regex.Replace(s, @"~", " Not ");
 		s = s.Replace(TextHelper.TempAmpersandEquals, "&=").Replace(TextHelper.TempAmpersand, "&");
+		if (Regex.IsMatch(s, @"\(\s*[\w.]+\s*=[^=]"))
+			comment_tag.AddErrorComment(comment_tag.Type.ToDo, "VB has no assignment within an expression.");
 		// Embedded increments: a note, since VB has no increment operator.
 		if (Regex.IsMatch(s, @"\+\+|--(?=\w)|(?<=\w)--"))
 			comment_tag.AddErrorComment(comment_tag.Type.ToDo, "VB has no increment or decrement operator within an expression.");
@@ -1422,6 +1424,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\b(\d+(?:\.\d+)?)[fF]\b", "$1F");
 		s = Regex.Replace(s, @"\b(\d+(?:\.\d+)?)[mM]\b", "$1D");
 		s = Regex.Replace(s, @"\b(\d+)[uU][lL]\b", "$1UL");
+		s = Regex.Replace(s, @"\b(\d+)[uU]\b", "$1UI");
 		s = Regex.Replace(s, @"\b(\d+)[lL]\b", "$1L");
 		s = Regex.Replace(s, @"\b0x([0-9a-fA-F]+)", "&H$1");
 		s = Regex.Replace(s, @"\s{2,}", " ").Replace("( ", "(").Replace(" )", ")");
