@@ -160,8 +160,9 @@ Friend Class frmMain
     Private Sub lstvwVirtualDirs_AfterLabelEdit(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.LabelEditEventArgs) Handles lstvwVirtualDirs.AfterLabelEdit
         Dim cancel As Boolean, Label As String
         cancel = eventArgs.CancelEdit
-        'Label is Nothing when the edit ends unchanged or cancelled: the name stays as it was
-        Label = If(eventArgs.Label, lstvwVirtualDirs.FocusedItem.Text)
+        Label = eventArgs.Label
+        'Label is Nothing when the edit ends unchanged or cancelled: no setting changes
+        If Label Is Nothing Then Exit Sub
         DeleteSetting(My.Application.Info.AssemblyName, "VirtualDirs", lstvwVirtualDirs.FocusedItem.Text)
         SaveSetting(My.Application.Info.AssemblyName, "VirtualDirs", Label, lstvwVirtualDirs.FocusedItem.SubItems(1).Text)
     End Sub
@@ -176,6 +177,8 @@ Friend Class frmMain
     End Sub
 
     Private Sub lstvwVirtualDirs_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lstvwVirtualDirs.Click
+        'Mono starts a rename on a click on the selected row, and one refused there can end the program: Root starts none
+        lstvwVirtualDirs.LabelEdit = lstvwVirtualDirs.FocusedItem.Text <> "Root"
         If lstvwVirtualDirs.FocusedItem.Index > 0 Then
             cmdEditVirtualDir.Enabled = True
             If lstvwVirtualDirs.FocusedItem.Text <> "Root" Then

@@ -126,6 +126,28 @@ Public Class MyWSTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ARefusedRenameOfRootChangesNoSettingAndAClickOnRootStartsNone()
+        SaveSetting("MyWS", "VirtualDirs", "a", Path.GetTempPath())
+        Dim f As Form = NewForm("frmMain")
+        Try
+            f.Show()
+            Dim dirs As ListView = CType(GetMember(f, "lstvwVirtualDirs"), ListView)
+            dirs.FocusedItem = dirs.Items(0)
+            dirs.Items(0).BeginEdit()                     ' refused; Mono raises AfterLabelEdit all the same
+            Assert.Equal("Root", dirs.Items(0).Text)
+            Assert.Equal("", GetSetting("MyWS", "VirtualDirs", "Root"))
+            Click(f, "lstvwVirtualDirs_Click")            ' a click on the selected Root starts no rename on Mono
+            Assert.False(dirs.LabelEdit)
+            dirs.FocusedItem = dirs.Items(1)
+            Click(f, "lstvwVirtualDirs_Click")
+            Assert.True(dirs.LabelEdit)
+        Finally
+            f.Dispose()
+            DeleteSetting("MyWS")
+        End Try
+    End Sub
+
     Private Shared Sub SetProperty(ByVal o As Object, ByVal name As String, ByVal value As Object)
         o.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(o, value)
     End Sub
