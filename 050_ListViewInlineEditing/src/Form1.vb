@@ -42,6 +42,13 @@ Public Class Form1
         xmlDoc.Save(My.Application.Info.DirectoryPath & "\data.xml")
     End Sub
 
+    Private Sub ListView1_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles ListView1.AfterLabelEdit
+        'A bowler renamed in the list is renamed in the XML data store too, where later changes look it up by name
+        If e.Label Is Nothing Then Exit Sub
+        CType(xmlDoc.SelectSingleNode("TestCricketBowlers/Bowler[@name=""" & ListView1.Items(e.Item).Text & """]"), Xml.XmlElement).SetAttribute("name", e.Label)
+        xmlDoc.Save(My.Application.Info.DirectoryPath & "\data.xml")
+    End Sub
+
     Private Sub CalculateAverage()
         '
         'Recalculate the bowling average for the entire team
@@ -114,6 +121,8 @@ Public Class Form1
             ' TextBox on the form.
             .SetBounds(makePosX + ListView1.Left, r.Top + ListView1.Top, makeW, CurrentSB.Bounds.Height)
             .Text = CurrentSB.Text
+            'Mono opens the list's rename box on a click on the selected row: the list takes the focus back to end it first
+            ListView1.Focus()
             .Show()
             .Focus()
         End With

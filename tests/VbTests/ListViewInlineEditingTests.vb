@@ -53,4 +53,36 @@ Public Class ListViewInlineEditingTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ACellOfTheSelectedRowSavesWhatIsTypedAlsoAfterTheBowlerIsRenamed()
+        Dim data As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data.xml")
+        Dim saved As String = File.ReadAllText(data)
+        Dim f As New ListViewInlineEditing.Form1()
+        f.Show()
+        Try
+            Dim lv As ListView = CType(GetMember(f, "ListView1"), ListView)
+            Dim box As TextBox = CType(GetMember(f, "TextBox1"), TextBox)
+            lv.Items(0).Selected = True
+            lv.Items(0).BeginEdit()                                               ' Mono: a click on the selected row
+            Dim rename As TextBox = CType(GetMember(lv, "item_control"), Control).Controls.OfType(Of TextBox)().Single()
+            rename.Text = "Arthur Quick"
+            lv.Focus()                                                            ' the rename ends
+            Assert.Equal("Arthur Quick", lv.Items(0).Text)
+
+            lv.Items(0).BeginEdit()                                               ' the first click of a double-click
+            Dim cell As Rectangle = lv.Items(0).SubItems(2).Bounds
+            Run(f, "ListView1_MouseDoubleClick", lv, New MouseEventArgs(MouseButtons.Left, 2, cell.X + 5, cell.Y + 3, 0))
+            Assert.True(box.Visible)
+            box.Text = "1500"
+            Key(f, ChrW(13))
+            Assert.Equal("1,500", lv.Items(0).SubItems(2).Text)
+            Dim doc As New Xml.XmlDocument()
+            doc.Load(data)
+            Assert.Equal("1,500", doc.SelectSingleNode("TestCricketBowlers/Bowler[@name='Arthur Quick']/Runs").InnerText)
+        Finally
+            f.Close()
+            File.WriteAllText(data, saved)
+        End Try
+    End Sub
+
 End Class
