@@ -208,8 +208,8 @@ Public Class Form1
 
     Friend Sub File_Kill(ByVal filename As String)
         If My.Computer.FileSystem.FileExists(filename) Then
-            ' DeletePermanently skips the Recycle Bin.
-            My.Computer.FileSystem.DeleteFile(filename, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+            ' DeletePermanently skips the Recycle Bin. The cancel option is given, as Mono's overload without it throws for a file.
+            My.Computer.FileSystem.DeleteFile(filename, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
         End If
     End Sub
 

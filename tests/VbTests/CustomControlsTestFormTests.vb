@@ -67,7 +67,7 @@ Public Class CustomControlsTestFormTests
     End Sub
 
     <Fact>
-    Public Sub SaveImageWritesPngOrJpgUnderTheChosenNameAndOpensIt()
+    Public Sub SaveImageWritesPngOrJpgUnderTheChosenNameAlsoOverAnOldFileAndOpensIt()
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "h3_052_" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(dir)
         Dim opener As String = IO.Path.Combine(dir, "xdg-open")
@@ -79,7 +79,8 @@ Public Class CustomControlsTestFormTests
             Using form As CustomControlsTestForm.Form1 = Shown()
                 Dim img As Bitmap = CType(GetType(CustomControlsTestForm.Form1).GetMethod("GetImage", Flags).Invoke(form, {form}), Bitmap)
                 Assert.Equal(form.Size, img.Size)
-                form.SaveImage(img, IO.Path.Combine(dir, "shot.bmp"), "png", 100)
+                IO.File.WriteAllText(IO.Path.Combine(dir, "shot.png"), "an older file")
+                Assert.Empty(AnswerMessages(Sub() form.SaveImage(img, IO.Path.Combine(dir, "shot.bmp"), "png", 100)))
                 form.SaveImage(img, IO.Path.Combine(dir, "shot"), "JPG", 100)
                 Dim png As Byte() = IO.File.ReadAllBytes(IO.Path.Combine(dir, "shot.png"))
                 Assert.Equal(&H89, CInt(png(0)))
