@@ -20,7 +20,7 @@ internal static class _g1486 {
         FunctionTranslator.ResetCoutFormatting();
         _g1407._g1474();
     }
-    internal static void _g1492(System.Collections.Generic.List<string> lines, int methodLineIndex, System.Text.StringBuilder movedDeclarations, bool keepStaticModifier, System.Collections.Generic.List<_g900> conversionItems, System.Collections.Generic.Dictionary<string, string> typeMappings, System.Collections.Generic.List<string> staticLocalNames, string methodName) {
+    internal static void _g1492(System.Collections.Generic.List<string> lines, int methodLineIndex, System.Text.StringBuilder movedDeclarations, bool keepStaticModifier, System.Collections.Generic.List<MethodReturningAddressSpecifierWhenParameterized> conversionItems, System.Collections.Generic.Dictionary<string, string> typeMappings, System.Collections.Generic.List<string> staticLocalNames, string methodName) {
         int depth = 0;
         // Counts only lines that are exactly "{" after trimming; the loop ends at the closing
         // brace that brings the depth back to zero.

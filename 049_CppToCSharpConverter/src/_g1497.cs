@@ -1531,7 +1531,7 @@ static class _g1497
 
                                 bool firstFlag = false, secondFlag = false;
 
-                                string converted = _g1554._g1555(call + ";", true, true, context, true, false, new List<_g900>(), new Dictionary<string, string>(), "", null, ref firstFlag, ref secondFlag);
+                                string converted = _g1554._g1555(call + ";", true, true, context, true, false, new List<MethodReturningAddressSpecifierWhenParameterized>(), new Dictionary<string, string>(), "", null, ref firstFlag, ref secondFlag);
                                 line = line.TrimEnd(new char[0]) + " : " + converted.Trim().TrimEnd(';');
                             }
                             else if (baseIndex == index)
@@ -1553,7 +1553,7 @@ static class _g1497
 
                                 bool firstFlag = false, secondFlag = false;
 
-                                string converted = _g1554._g1555(call + ";", true, true, context, true, false, new List<_g900>(), new Dictionary<string, string>(), "", null, ref firstFlag, ref secondFlag);
+                                string converted = _g1554._g1555(call + ";", true, true, context, true, false, new List<MethodReturningAddressSpecifierWhenParameterized>(), new Dictionary<string, string>(), "", null, ref firstFlag, ref secondFlag);
                                 line = line.TrimEnd(new char[0]) + " : " + converted.Trim().TrimEnd(';');
                             }
                             else if (!isBaseInitializer[index])

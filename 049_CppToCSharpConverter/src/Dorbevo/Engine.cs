@@ -170,9 +170,9 @@ namespace Dorbevo
             {
                 Scope.Reset();
                 _g75._g100(lines);
-                CodeBlocks.Initialize();
-                CodeBlocks.ClearLocalVariables();
-                CodeBlocks.ClearMethodState();
+                _g1486._g336();
+                _g1486._g1491();
+                _g1486._g1489();
                 _g75._g102(lines);
             }
 
@@ -262,7 +262,7 @@ namespace Dorbevo
                                 if (!compactLine.StartsWith("template<>"))
                                 {
                                     templateParameters = Analyzer.GetTemplateParameterNames(line);
-                                    CodeBlocks.ParseTemplateHeader(line, out context.PendingTypeParameters, out context.PendingConstraints);
+                                    _g1486._g1494(line, out context.PendingTypeParameters, out context.PendingConstraints);
                                     Analyzer.RegisterTemplateParameters(line, context.PendingTypeParameters);
                                     if (heldLines.Count > 0)
                                         Conversion.FlushHeldLines(heldLines, activeText, activeText == globalsText, ref flushedCount, mainText, globalsText, false);
@@ -289,7 +289,7 @@ namespace Dorbevo
                                 if (line.TrimStart().StartsWith("["))
                                 {
                                     Messages.CurrentLine = line;
-                                    CodeBlocks.ExtractAttributes(ref line, out attributes);
+                                    _g1486._g1495(ref line, out attributes);
                                     if (line.Trim() == ";")
                                     {
                                         line = attributes;
@@ -485,7 +485,7 @@ namespace Dorbevo
                                                     case LineCodeType.UnionHeader:
                                                         activeText = mainText;
                                                         context.DeclarationsStarted = true;
-                                                        CodeBlocks.ClearLocalVariables();
+                                                        _g1486._g1491();
                                                         ConvertTypeHeader(ref line, context, statementType, lines, index, renamedTypes, conflictingTypeNames, usings,
                                                                           typeRegistry, ref hasAttributes, ref attributes, ref interopUsingAdded, templateParameters);
                                                         break;
@@ -1192,10 +1192,10 @@ namespace Dorbevo
                     if (closeStatementBlock && context.Blocks.Count > 0)
                     {
                         bool blockClosed, classClosed, interfaceClosed, methodClosed, enumClosed, namespaceClosed;
-                        CodeBlocks.CloseBlock(context.Blocks, lines, index, false, out blockClosed, out classClosed, out interfaceClosed,
+                        _g1486._g1493(context.Blocks, lines, index, false, out blockClosed, out classClosed, out interfaceClosed,
                                               out methodClosed, out enumClosed, out namespaceClosed);
                         if (classClosed)
-                            CodeBlocks.ClearLocalVariables();
+                            _g1486._g1491();
                     }
                 }
                 catch (Exception ex)
@@ -1328,7 +1328,7 @@ namespace Dorbevo
             context.RequiresDispose = false;
             Conversion.StoreOrphanedMethod(lines, index, orphanedMethods);
             localVariables.Clear();
-            CodeBlocks.ClearMethodState();
+            _g1486._g1489();
         }
 
         /// <summary>
@@ -1911,7 +1911,7 @@ namespace Dorbevo
                 out context.CurrentMethodName, out returnsReference, out isPrototype, out isDestructor, out isConstructor,
                 out implementationMissing, out suppressModifiers,
                 new ExtractFunctionPointerReturnTypeMethod(Conversion.ExtractFunctionPointerReturnType),
-                new ConvertFunctionPointerReturnTypeMethod(CodeBlocks.ConvertFunctionPointerReturnType),
+                new ConvertFunctionPointerReturnTypeMethod(_g1486._g1496),
                 out context.RequiresDispose, insertedLines);
 
             // If the signature conversion produced lines to insert, the caller inserts them and
@@ -2068,7 +2068,7 @@ namespace Dorbevo
 
             // Methods in the globals class count as static unless they are orphaned.
             if (!isFunctionPointer && !isPrototype && !suppressModifiers)
-                CodeBlocks.RegisterMethod(lines, index, activeText, isStatic || (activeText == globalsText && !isOrphaned),
+                _g1486._g1492(lines, index, activeText, isStatic || (activeText == globalsText && !isOrphaned),
                                           globalVariables, renamedTypes, localVariables, context.CurrentMethodName);
 
             bool isOperatorMethod = false;
@@ -2819,7 +2819,7 @@ namespace Dorbevo
                     }
 
                     bool blockClosed, classClosed, interfaceClosed, methodClosed, enumClosed, namespaceClosed;
-                    CodeBlocks.CloseBlock(context.Blocks, lines, index, true, out blockClosed, out classClosed, out interfaceClosed,
+                    _g1486._g1493(context.Blocks, lines, index, true, out blockClosed, out classClosed, out interfaceClosed,
                                           out methodClosed, out enumClosed, out namespaceClosed);
                     if (enumClosed)
                     {
@@ -2884,7 +2884,7 @@ namespace Dorbevo
                         }
                         else if (classClosed)
                         {
-                            CodeBlocks.ClearLocalVariables();
+                            _g1486._g1491();
                             context.IsManagedRefType = false;
                             context.IsManagedValueType = false;
                             context.IsExplicitLayout = false;

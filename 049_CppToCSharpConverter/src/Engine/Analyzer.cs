@@ -67,10 +67,19 @@ internal static class Analyzer
 		return names;
 	}
 
+	private static List<string> lastTemplateParameters = new List<string>();
+
 	internal static void RegisterTemplateParameters(string line, string typeParameters)
 	{
-		foreach (string name in GetTemplateParameterNames(line))
+		lastTemplateParameters = GetTemplateParameterNames(line);
+		foreach (string name in lastTemplateParameters)
 			templateParameters[name] = typeParameters;
+	}
+
+	// Position of a name among the parameters of the latest template header; -1 if not there.
+	internal static int TemplateParameterIndex(string name)
+	{
+		return lastTemplateParameters.IndexOf(name.Trim());
 	}
 
 	internal static void ReplaceTemplateParameters(ref string line, List<string> parameters)

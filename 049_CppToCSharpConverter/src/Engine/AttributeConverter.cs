@@ -11,7 +11,7 @@ internal static class AttributeConverter
 	}
 	internal static void RetrieveAndConvertFunctionPointerReturnType(ref string line, ref string returnType, List<string> lines, int lineIndex, ref int lastLineIndex, StringBuilder output, string leadingComments)
 	{
-		Conversion.ConvertFunctionPointerReturnType(ref line, ref returnType, lines, lineIndex, ref lastLineIndex, output, leadingComments);
+		_g1486._g1496(ref line, ref returnType, lines, lineIndex, ref lastLineIndex, output, leadingComments);
 	}
 }
 

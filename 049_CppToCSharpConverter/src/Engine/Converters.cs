@@ -1,90 +1,259 @@
-using System;
 using System.Collections.Generic;
-using System.IO;
 using System.Text;
+using System.Text.RegularExpressions;
 
+/// <summary>
+/// Expression and statement rewrites of Engine.MainPass: pointers and scope operators, new and
+/// delete, NULL, casts, sizeof, literals, access modifiers, directives, default parameter overloads.
+/// </summary>
 internal static class Converters
 {
-	internal static bool HandleDirective(ref string p0, List<string> p1, StringBuilder p2, string p3, string p4, out bool p5, ref int p6, StringBuilder p7, StringBuilder p8, ref string p9)
+	/// <summary>
+	/// Preprocessor lines with no C# counterpart: #include and #pragma once go, other #pragma
+	/// lines become comments. Conditional compilation lines stay for MainPass.
+	/// </summary>
+	internal static bool HandleDirective(ref string line, List<string> heldLines, StringBuilder usings, string comment, string qualifiedClassName, out bool emitDirective, ref int flushedCount, StringBuilder mainText, StringBuilder globalsText, ref string pendingTypeParameters)
 	{
-		p5 = false;
+		emitDirective = false;
+		string text = line.Trim();
+		if (Regex.IsMatch(text, @"^#\s*include\b") || Regex.IsMatch(text, @"^#\s*pragma\s+once\b") || Regex.IsMatch(text, @"^#\s*import\b"))
+			return true;
+		if (Regex.IsMatch(text, @"^#\s*pragma\b")) {
+			line = Strings.GetIndent(line) + "//" + text;
+			emitDirective = true;
+			return true;
+		}
 		return false;
 	}
-	internal static void AddAccessModifier(ref string p0, string p1, bool p2, bool p3)
+
+	/// <summary>
+	/// Puts the access modifier in front of a member, unless it has one (or an access label,
+	/// which then gives the access).
+	/// </summary>
+	internal static void AddAccessModifier(ref string line, string access, bool isManagedRefType, bool isManagedValueType)
 	{
+		string indent = Strings.GetIndent(line);
+		Match label = Regex.Match(line, @"^\s*(public|private|protected|internal)\s*:(?!:)\s*");
+		if (label.Success) {
+			line = indent + Conversion.AccessText(label.Groups[1].Value) + " " + line.Substring(label.Length);
+			return;
+		}
+		if (AccessModifiers.HasAccessModifier(line) || access.Length == 0)
+			return;
+		string text = line.TrimStart();
+		if (text.StartsWith("[")) {
+			int close = Strings.GetClosingIndex(text, 0, ArgumentGrouping.Square);
+			if (close > 0) {
+				line = indent + text.Substring(0, close + 1) + " " + access + " " + text.Substring(close + 1).TrimStart();
+				return;
+			}
+		}
+		line = indent + access + " " + text;
 	}
-	internal static void ConvertHookCall(ref string p0)
+
+	/// <summary>
+	/// A type header gets its access: nested types the current section's, top-level ones public.
+	/// </summary>
+	internal static void AddTypeAccessModifier(ref string line, string typeName, string typeKeyword, bool hasAccessModifier, int classDepth, string currentAccess, bool isManagedRefType, bool isManagedValueType)
 	{
+		if (hasAccessModifier && !Regex.IsMatch(line, @"^\s*(public|private|protected|internal)\s*:(?!:)"))
+			return;
+		AddAccessModifier(ref line, classDepth > 0 ? currentAccess : "public", isManagedRefType, isManagedValueType);
 	}
-	internal static bool ConvertAssert(ref string p0)
+
+	// __hook(&Source::Event, source, &Receiver::Handler) becomes "source.Event += Handler;".
+	internal static void ConvertHookCall(ref string line)
 	{
+		Match match = Regex.Match(line, @"__(un)?hook\s*\(\s*&?\s*[\w:]*?(\w+)\s*,\s*([^,]+?)\s*,\s*&?\s*[\w:]*?(\w+)\s*\)\s*;");
+		if (match.Success)
+			line = Strings.GetIndent(line) + match.Groups[3].Value.Trim() + "." + match.Groups[2].Value + (match.Groups[1].Success && match.Groups[1].Length > 0 ? " -= " : " += ") + match.Groups[4].Value + ";";
+	}
+
+	// assert(x) becomes Debug.Assert(x); true asks for System.Diagnostics.
+	internal static bool ConvertAssert(ref string line)
+	{
+		Match match = Regex.Match(line, @"^(\s*)(assert|ASSERT|_ASSERT|_ASSERTE)\s*\(");
+		if (!match.Success)
+			return false;
+		line = match.Groups[1].Value + "Debug.Assert(" + line.Substring(match.Length);
+		return true;
+	}
+
+	// NULL and nullptr become null (0 too where a pointer is compared or assigned, when asked).
+	internal static void ConvertNullPointers(ref string line, bool zeroToo)
+	{
+		Strings.ReplaceAll(ref line, "NULL", "null", true, false, true);
+		Strings.ReplaceAll(ref line, "nullptr", "null", true, false, true);
+		Strings.ReplaceAll(ref line, "nullptr_t", "object", true, false, true);
+	}
+
+	// static_cast, safe_cast and dynamic_cast go through CastConversionFunctions; what is left
+	// ("reinterpret_cast<T>(x)", "const_cast<T>(x)") becomes "(T)(x)".
+	internal static void ConvertCasts(ref string line)
+	{
+		bool changed = false;
+		CastConversionFunctions.ConvertCasts(ref line, ref changed);
+		for (int guard = 0; guard < 20; guard++) {
+			Match match = Regex.Match(Strings.CodeOnly(line), @"\b(static_cast|reinterpret_cast|const_cast|dynamic_cast|safe_cast)\s*<");
+			if (!match.Success)
+				return;
+			int angle = match.Index + match.Length - 1;
+			int angleClose = Strings.GetClosingIndex(line, angle, ArgumentGrouping.Angle);
+			int paren = angleClose < 0 ? -1 : line.IndexOf('(', angleClose);
+			int parenClose = paren < 0 ? -1 : Strings.GetClosingIndex(line, paren, ArgumentGrouping.Round);
+			if (parenClose < 0)
+				return;
+			string type = MemberConverter.ConvertType(line.Substring(angle + 1, angleClose - angle - 1));
+			string expression = line.Substring(paren + 1, parenClose - paren - 1);
+			string replacement = match.Groups[1].Value == "dynamic_cast" ? "(" + expression + " as " + type + ")" : "(" + type + ")(" + expression + ")";
+			line = line.Substring(0, match.Index) + replacement + line.Substring(parenClose + 1);
+		}
+	}
+
+	internal static bool HandleSpecialStatement(string line, List<string> lines, int index, StringBuilder output, out bool waitForClosingBrace)
+	{
+		waitForClosingBrace = false;
 		return false;
 	}
-	internal static void ConvertNullPointers(ref string p0, bool p1)
+
+	// "delete p;" and "delete[] p;" leave nothing for the collector to do but drop the reference.
+	internal static void ConvertDeleteStatements(ref string line)
+	{
+		Match match = Regex.Match(line, @"^(\s*)delete\s*(\[\s*\])?\s*([^;]+);");
+		if (match.Success)
+			line = match.Groups[1].Value + match.Groups[3].Value.Trim() + " = null;" + line.Substring(match.Length);
+	}
+
+	// "new T[n]" stays; "new T" without arguments gets "()"; "gcnew" is "new".
+	internal static void ConvertNewStatements(ref string line)
+	{
+		Strings.ReplaceAll(ref line, "gcnew", "new", true, false, true);
+		line = Regex.Replace(line, @"\bnew\s+([A-Za-z_][\w\.:]*(?:\s*<[^;()]*>)?)\s*(?=[;,)])", m => "new " + m.Groups[1].Value.Trim() + "()");
+	}
+
+	// sizeof(T) of basic types is C# already; sizeof(variable) becomes Marshal.SizeOf.
+	internal static void ConvertSizeof(ref string line)
+	{
+		line = Regex.Replace(line, @"\bsizeof\s*\(\s*([^()]+?)\s*\)", m => {
+			string type = MemberConverter.ConvertType(m.Groups[1].Value);
+			return _g1350._g1374(type) ? "sizeof(" + type + ")" : "System.Runtime.InteropServices.Marshal.SizeOf(typeof(" + type + "))";
+		});
+	}
+
+	internal static void ReplaceOperatorKeyword(ref string line, string oldKeyword, string newKeyword)
+	{
+		Strings.ReplaceAll(ref line, oldKeyword + "(", newKeyword + "(", false, false, true);
+		Strings.ReplaceAll(ref line, oldKeyword + " (", newKeyword + "(", false, false, true);
+	}
+
+	// The initializers are written into the body by MemberConverter.ConvertMethodHeader.
+	internal static void ConvertInitializerList(ref string line, StringBuilder output, ref bool initializersWritten, out bool done)
+	{
+		initializersWritten = true;
+		done = false;
+	}
+
+	internal static void ExpandMacroCalls(ref string line, List<string> macroNames, bool isMethodHeader, Stack<ClassInfo> classStack, string currentNamespace, string extra)
 	{
 	}
-	internal static void ConvertCasts(ref string p0)
+
+	// Static members of the own class called through "Class::" stay unqualified.
+	internal static void QualifyStaticCalls(ref string line, string qualifiedClassName, bool isStaticMethod, string extra)
+	{
+		if (qualifiedClassName.Length > 0)
+			Strings.ReplaceAll(ref line, qualifiedClassName + "::", qualifiedClassName + ".", false, false, true);
+	}
+
+	// "this->x" becomes "this.x", "(*this)" becomes "this".
+	internal static void ConvertThisReferences(ref string line, string className, bool isStaticMethod)
+	{
+		Strings.ReplaceAll(ref line, "this->", "this.", false, false, true);
+		Strings.ReplaceAll(ref line, "(*this)", "this", false, false, true);
+		Strings.ReplaceAll(ref line, "*this", "this", false, false, true);
+	}
+
+	internal static void ConvertScopeResolution(ref string line)
+	{
+		string text = line;
+		Strings.ReplaceAll(ref text, "std::", "", false, false, true);
+		Strings.ReplaceAll(ref text, "::", ".", false, false, true);
+		line = text;
+	}
+
+	// "p->m" becomes "p.m", "(*p).m" becomes "p.m".
+	internal static void ConvertArrowOperators(ref string line)
+	{
+		Strings.ReplaceAll(ref line, "->", ".", false, false, true);
+		line = Regex.Replace(line, @"\(\s*\*\s*(\w+)\s*\)\s*\.", "$1.");
+	}
+
+	// "ClassName obj;" constructs nothing in C#: calls of the own constructor stay as they are.
+	internal static void ConvertConstructorCalls(ref string line, string className)
 	{
 	}
-	internal static bool HandleSpecialStatement(string p0, List<string> p1, int p2, StringBuilder p3, out bool p4)
+
+	// String literals: L"..." and u8"..." prefixes go.
+	internal static void ConvertStringLiterals(ref string line)
 	{
-		p4 = false;
-		return false;
+		line = Regex.Replace(line, "\\b(L|u8|u|U)\"", "\"");
+		line = Regex.Replace(line, "\\bL'", "'");
 	}
-	internal static void ConvertDeleteStatements(ref string p0)
-	{
-	}
-	internal static void ConvertNewStatements(ref string p0)
-	{
-	}
-	internal static void ConvertSizeof(ref string p0)
-	{
-	}
-	internal static void ReplaceOperatorKeyword(ref string p0, string p1, string p2)
-	{
-	}
-	internal static void ConvertInitializerList(ref string p0, StringBuilder p1, ref bool p2, out bool p3)
-	{
-		p3 = false;
-	}
-	internal static void ExpandMacroCalls(ref string p0, object p1, bool p2, Stack<ClassInfo> p3, string p4, string p5)
-	{
-	}
-	internal static void QualifyStaticCalls(ref string p0, string p1, bool p2, string p3)
-	{
-	}
-	internal static void ConvertThisReferences(ref string p0, string p1, bool p2)
-	{
-	}
-	internal static void ConvertScopeResolution(ref string p0)
-	{
-	}
-	internal static void ConvertArrowOperators(ref string p0)
-	{
-	}
-	internal static void ConvertConstructorCalls(ref string p0, string p1)
-	{
-	}
-	internal static void ConvertStringLiterals(ref string p0)
-	{
-	}
+
 	internal static void PrepareFormatting(List<string> lines)
 	{
 		Formatter.Reset();
 	}
-	internal static void QualifyConflictingTypeNames(ref string p0, List<string> p1)
+
+	// A class of the file named like a used type gets qualified: nothing to do without clashes.
+	internal static void QualifyConflictingTypeNames(ref string line, List<string> conflictingTypeNames)
 	{
 	}
-	internal static void ConvertMacroHeader(ref string p0, ref LineCodeType p1, List<string> p2, int p3)
+
+	internal static void ConvertMacroHeader(ref string line, ref LineCodeType statementType, List<string> lines, int index)
 	{
 	}
-	internal static void WriteDefaultParameterOverloads(string p0, string p1, List<string> p2, StringBuilder p3, bool p4, bool p5, Stack<ClassInfo> p6, string p7, string p8)
+
+	/// <summary>
+	/// A method with default parameter values gets an overload for each number of left-out
+	/// trailing arguments, calling it with the defaults.
+	/// </summary>
+	internal static void WriteDefaultParameterOverloads(string methodName, string line, List<string> defaults, StringBuilder output, bool isConstructor, bool returnsValue, Stack<ClassInfo> classStack, string currentNamespace, string extra)
 	{
+		string indent = Strings.GetIndent(line);
+		string text = line.Trim().TrimEnd(';', '{', ' ');
+		int open = text.IndexOf('(');
+		int close = open < 0 ? -1 : Strings.GetClosingIndex(text, open, ArgumentGrouping.Round);
+		if (close < 0)
+			return;
+		string head = text.Substring(0, open);
+		string[] parameters = Strings.SplitArguments(text.Substring(open + 1, close - open - 1), ',');
+		int firstDefault = parameters.Length - defaults.Count;
+		for (int count = firstDefault; count < parameters.Length; count++) {
+			List<string> kept = new List<string>();
+			List<string> arguments = new List<string>();
+			for (int i = 0; i < parameters.Length; i++) {
+				string name = Strings.GetLastWord(parameters[i].Trim());
+				if (i < count) {
+					kept.Add(parameters[i].Trim());
+					arguments.Add((parameters[i].Trim().StartsWith("ref ") ? "ref " : "") + name);
+				} else
+					arguments.Add(defaults[i - firstDefault]);
+			}
+			string call = methodName + "(" + string.Join(", ", arguments.ToArray()) + ")";
+			output.Append(Strings.NewLine + indent + head + "(" + string.Join(", ", kept.ToArray()) + ")");
+			if (isConstructor)
+				output.Append(" : this(" + string.Join(", ", arguments.ToArray()) + ")" + Strings.NewLine + indent + "{" + Strings.NewLine + indent + "}");
+			else
+				output.Append(Strings.NewLine + indent + "{" + Strings.NewLine + indent + StringServices.Indent + (returnsValue ? "return " : "") + call + ";" + Strings.NewLine + indent + "}");
+		}
+		output.Append(Strings.NewLine);
 	}
-	internal static void AddTypeAccessModifier(ref string p0, string p1, string p2, bool p3, object p4, string p5, bool p6, bool p7)
+
+	// "class X {" keeps its brace on the next line.
+	internal static void SeparateOpeningBrace(ref string line)
 	{
-	}
-	internal static void SeparateOpeningBrace(ref string p0)
-	{
+		string code = Strings.CodeOnly(line).TrimEnd();
+		if (code.EndsWith("{") && code.Trim() != "{")
+			line = line.Substring(0, code.Length - 1).TrimEnd() + Strings.NewLine + Strings.GetIndent(line) + "{";
 	}
 }

@@ -1,12 +1,13 @@
-using System;
-using System.Collections.Generic;
-using System.IO;
-using System.Text;
-
+/// <summary>
+/// A global variable (Engine's GlobalVariable): its name and the class that holds it in C#.
+/// </summary>
 internal class MethodReturningAddressSpecifierWhenParameterized
 {
-	internal MethodReturningAddressSpecifierWhenParameterized() { }
-	internal MethodReturningAddressSpecifierWhenParameterized(string p0, string p1)
+	internal MethodReturningAddressSpecifierWhenParameterized(string name, string className)
 	{
+		Name = name;
+		ClassName = className;
 	}
+	internal string Name;
+	internal string ClassName;
 }

@@ -12,9 +12,23 @@ internal static class Strings
 	// Indent of the line being converted, set by Engine.MainPass.
 	internal static string CurrentIndent = "";
 
+	/// <summary>
+	/// The lines of a text. An access label that heads a line ("public: int x;") stands on a
+	/// line of its own.
+	/// </summary>
 	internal static string[] SplitLines(string text)
 	{
-		return text.Replace("\r\n", "\n").Replace('\r', '\n').Split('\n');
+		string[] lines = text.Replace("\r\n", "\n").Replace('\r', '\n').Split('\n');
+		List<string> result = new List<string>(lines.Length);
+		foreach (string line in lines) {
+			System.Text.RegularExpressions.Match label = System.Text.RegularExpressions.Regex.Match(line, @"^(\s*)(public|private|protected|internal)\s*:(?!:)\s*(?=\S)");
+			if (label.Success && !line.TrimStart().StartsWith("//")) {
+				result.Add(label.Groups[1].Value + label.Groups[2].Value + ":");
+				result.Add(label.Groups[1].Value + line.Substring(label.Length));
+			} else
+				result.Add(line);
+		}
+		return result.ToArray();
 	}
 
 	internal static string GetIndent(string line)

@@ -7,7 +7,7 @@ internal static class SymbolSearcher
 {
 	internal static int CountOf(string p0, char p1, bool p2)
 	{
-		return 0;
+		return _g1152._g1233(p0, p1, p2);
 	}
 	internal static int IndexOfKeyword(string p0, string p1, int p2, bool p3, bool p4)
 	{

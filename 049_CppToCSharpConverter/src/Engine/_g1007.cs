@@ -19,7 +19,8 @@ internal static class _g1007
 	}
 	internal static int _g1019(string p0)
 	{
-		return 0;
+		int rank;
+		return int.TryParse(p0.Trim(), out rank) ? rank : 1;
 	}
 	internal static bool _g1013(string p0)
 	{
@@ -27,6 +28,7 @@ internal static class _g1007
 	}
 	internal static int _g1016(string p0)
 	{
-		return 0;
+		int rank;
+		return int.TryParse(p0.Trim(), out rank) ? rank : 1;
 	}
 }

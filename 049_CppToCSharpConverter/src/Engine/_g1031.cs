@@ -15,6 +15,7 @@ internal static class _g1031
 	internal static bool _g1046 = false;
 	internal static int _g1045(string p0)
 	{
-		return 0;
+		// Index of the type among the current template parameters; -1 for other types.
+		return _g1046 ? Analyzer.TemplateParameterIndex(p0) : -1;
 	}
 }

@@ -17,7 +17,7 @@ internal static class _g1407
 	}
 	internal static int _g1471(string p0, int p1, ArgumentGrouping p2, int p3)
 	{
-		return 0;
+		return Strings.GetClosingIndex(p0, p1, p2);
 	}
 	internal static void _g1439(ref string p0, string p1)
 	{
@@ -40,14 +40,15 @@ internal static class _g1407
 	}
 	internal static int _g1454(List<string> p0, int p1, bool p2)
 	{
-		return 0;
+		// Index of the next non-empty line.
+		return StringServices.GetNextNonEmptyLineIndex(p0, p1, true);
 	}
 	internal static void _g1475(ref string p0)
 	{
 	}
 	internal static int _g1452(List<string> p0, int p1)
 	{
-		return 0;
+		return StringServices.GetNextNonEmptyLineIndex(p0, p1, true);
 	}
 	internal static void _g1466(ref string p0)
 	{

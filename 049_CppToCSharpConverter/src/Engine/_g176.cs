@@ -73,7 +73,7 @@ internal static class _g176
 	}
 	internal static int _g206(string p0)
 	{
-		return 0;
+		return Strings.IndexOfWord(p0, "throw", 0, false, true);
 	}
 	internal static string[] _g218(string p0)
 	{

@@ -31,7 +31,16 @@ internal static class _g399
 	}
 	internal static int _g453(List<string> p0, int p1)
 	{
-		return 0;
+		// End of the conditional block (#if/#ifdef/#ifndef) that starts at p1: its #endif.
+		int depth = 0;
+		for (int i = p1; i < p0.Count; i++) {
+			string text = p0[i].Trim().Replace(" ", "");
+			if (text.StartsWith("#if"))
+				depth++;
+			else if (text.StartsWith("#endif") && --depth == 0)
+				return i;
+		}
+		return -1;
 	}
 	internal static void _g441(List<string> p0, int p1, StabilizeLineMethod p2)
 	{
