@@ -34,6 +34,7 @@ internal class frmGroupName : Form
 		Controls.AddRange(new Control[] { lblName, txtGroupName, cmdOK, cmdCancel });
 		AcceptButton = cmdOK;
 		CancelButton = cmdCancel;
+		ActiveControl = txtGroupName;
 		Text = currentName.Length == 0 ? "New Conversion Group" : "Rename Conversion Group";
 		ClientSize = new Size(320, 72);
 		FormBorderStyle = FormBorderStyle.FixedDialog;

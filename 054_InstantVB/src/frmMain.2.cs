@@ -875,7 +875,7 @@ internal partial class frmMain : System.Windows.Forms.Form
             return;
         }
 
-        if (strings_CS.InStr(targetFolderPath, sourceFolderPath + "\\", 0, true, false) == 0)
+        if (strings_CS.InStr(targetFolderPath, sourceFolderPath + Path.DirectorySeparatorChar, 0, true, false) == 0)
         {
             MessageBox.Show(this, "The target folder cannot be within the source folder.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
             return;

@@ -400,6 +400,11 @@ partial class frmMain : Form {
 			}
 		}
 		
+		// The match is selected here: Mono's RichTextBox.Find only returns its position.
+		if (position > -1) {
+			z_b432.Select(position, term.Length);
+		}
+		
 		// Find Next is enabled only while a non-empty term is stored.
 		mnuMainMenuFindAgain.Enabled=(z_b429.Length > 0);
 	}

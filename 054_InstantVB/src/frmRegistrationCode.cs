@@ -29,6 +29,7 @@ internal class frmRegistrationCode : Form
 		Controls.AddRange(new Control[] { lblCode, txtCode, cmdOK, cmdCancel });
 		AcceptButton = cmdOK;
 		CancelButton = cmdCancel;
+		ActiveControl = txtCode;
 		Text = "Enter Registration Code";
 		ClientSize = new Size(370, 72);
 		FormBorderStyle = FormBorderStyle.FixedDialog;

@@ -1,0 +1,230 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Xunit;
+
+namespace CsTests
+{
+    // 054 Instant VB. Its Main stops at the licence check (no licence can be had here), so the
+    // tests begin behind it: the main window is created directly, as Main would create it.
+    public class InstantVBTests : IDisposable
+    {
+        readonly frmMain form;
+        readonly string dir;
+
+        public InstantVBTests()
+        {
+            dir = Path.Combine(Path.GetTempPath(), "ivb" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(dir);
+            form = new frmMain();
+            form.Show();
+            Application.DoEvents();
+        }
+
+        public void Dispose()
+        {
+            form.Dispose();
+            try { Directory.Delete(dir, true); } catch { }
+        }
+
+        T Get<T>(string name)
+        {
+            return (T)typeof(frmMain).GetField(name, BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Static).GetValue(form);
+        }
+
+        void Call(string name, params object[] args)
+        {
+            MethodInfo m = typeof(frmMain).GetMethods(BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Static)
+                .First(x => x.Name == name && x.GetParameters().Length == (args.Length == 0 ? 2 : args.Length));
+            m.Invoke(form, args.Length == 0 ? new object[] { form, EventArgs.Empty } : args);
+        }
+
+        // Runs a job and closes each dialog it opens (nags, messages), returning their texts.
+        static List<string> Closing(Action job)
+        {
+            var seen = new List<string>();
+            var timer = new Timer { Interval = 100 };
+            timer.Tick += (s, e) =>
+            {
+                foreach (Form f in Application.OpenForms.Cast<Form>().ToList())
+                {
+                    if (f.Modal)
+                    {
+                        // Mono's message box draws its text itself; it is kept in a field.
+                        FieldInfo text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
+                        seen.Add(f.Text + ": " + (text != null ? text.GetValue(f) : string.Join(" ", All(f).Select(c => c.Text))));
+                        f.Close();
+                    }
+                }
+            };
+            timer.Start();
+            try { job(); } finally { timer.Stop(); timer.Dispose(); }
+            return seen;
+        }
+
+        static IEnumerable<Control> All(Control c)
+        {
+            foreach (Control x in c.Controls) { yield return x; foreach (Control y in All(x)) yield return y; }
+        }
+
+        string WriteProject(string folder)
+        {
+            Directory.CreateDirectory(folder);
+            File.WriteAllText(Path.Combine(folder, "Class1.cs"), "namespace App\r\n{\r\n    public class Class1\r\n    {\r\n        public int Twice(int x)\r\n        {\r\n            return x * 2;\r\n        }\r\n    }\r\n}\r\n");
+            string project = Path.Combine(folder, "App.csproj");
+            File.WriteAllText(project, "<Project DefaultTargets=\"Build\" xmlns=\"http://schemas.microsoft.com/developer/msbuild/2003\">\r\n  <PropertyGroup>\r\n    <OutputType>Library</OutputType>\r\n    <RootNamespace>App</RootNamespace>\r\n    <AssemblyName>App</AssemblyName>\r\n  </PropertyGroup>\r\n  <ItemGroup>\r\n    <Compile Include=\"Class1.cs\" />\r\n  </ItemGroup>\r\n  <Import Project=\"$(MSBuildBinPath)\\Microsoft.CSharp.targets\" />\r\n</Project>\r\n");
+            return project;
+        }
+
+        [Fact]
+        public void StartStopsAtTheLicenceCheck()
+        {
+            bool found = true;
+            new Preloader(ref found);
+            Assert.False(found);
+            Assert.False(GUIUtilities.EmbeddedToClipboardMain());
+        }
+
+        // The demo edition's snippet limit is held in the hidden string table, which this build
+        // doesn't have: the converter answers with its notice and no output.
+        [Fact]
+        public void SnippetReachesTheConverterAfterTheDemoNotice()
+        {
+            Get<RichTextBox>("txtCSharpSource").Text = "int x = 5;\n";
+            Get<RichTextBox>("txtVBTarget").Text = "old";
+            var dialogs = Closing(() => Call("mnuConvertSnippet_Click"));
+            Assert.Equal(2, dialogs.Count);
+            Assert.Contains("Demo Edition", dialogs[0]);
+            Assert.Equal("", Get<RichTextBox>("txtVBTarget").Text);
+        }
+
+        [Fact]
+        public void SampleIsInsertedAndConverted()
+        {
+            Closing(() => Call("mnuSampleEnums_Click"));
+            Assert.Contains("enum", Get<RichTextBox>("txtCSharpSource").Text);
+            Assert.Contains("Enum", Get<RichTextBox>("txtVBTarget").Text);
+        }
+
+        [Fact]
+        public void FindAndFindAgainMoveThroughTheMatches()
+        {
+            var box = Get<RichTextBox>("txtVBTarget");
+            box.Text = "one two one two one";
+            Call("txtVBTarget_Enter");
+            Call("z_a2", "two", false, false);
+            Assert.Equal(4, box.SelectionStart);
+            Call("mnuMainMenuFindAgain_Click");
+            Assert.Equal(12, box.SelectionStart);
+        }
+
+        [Fact]
+        public void ProjectIsConvertedIntoTheTargetFolder()
+        {
+            string project = WriteProject(Path.Combine(dir, "src"));
+            string target = Path.Combine(dir, "vb");
+            Get<TextBox>("txtCSharpProjectFile").Text = project;
+            Get<TextBox>("txtVBProjectDirectory").Text = target;
+            var dialogs = Closing(() => Call("cmdConvertProject_Click"));
+            Assert.True(File.Exists(Path.Combine(target, "App.vbproj")), string.Join("|", dialogs));
+            Assert.Contains("Public Class Class1", File.ReadAllText(Path.Combine(target, "Class1.vb")));
+            Assert.Contains(dialogs, d => d.Contains("conversion to VB is complete"));
+            Assert.True(Get<LinkLabel>("linkConvertedProject").Enabled);
+        }
+
+        [Fact]
+        public void SolutionProjectsPointAtTheirVBProjects()
+        {
+            WriteProject(Path.Combine(dir, "src", "App"));
+            string solution = Path.Combine(dir, "src", "All.sln");
+            File.WriteAllText(solution, "Microsoft Visual Studio Solution File, Format Version 9.00\r\nProject(\"{FAE04EC0-301F-11D3-BF4B-00C04F79EFBC}\") = \"App\", \"App\\App.csproj\", \"{11111111-2222-3333-4444-555555555555}\"\r\nEndProject\r\n");
+            string target = Path.Combine(dir, "vb");
+            Get<TextBox>("txtCSharpProjectFile").Text = solution;
+            Get<TextBox>("txtVBProjectDirectory").Text = target;
+            Closing(() => Call("cmdConvertProject_Click"));
+            Assert.Contains("App\\App.vbproj", File.ReadAllText(Path.Combine(target, "All.sln")));
+            Assert.True(File.Exists(Path.Combine(target, "App", "App.vbproj")));
+        }
+
+        [Fact]
+        public void FolderIsConvertedAndATargetInsideTheSourceIsRefused()
+        {
+            string source = Path.Combine(dir, "site");
+            WriteProject(source);
+            Get<TextBox>("txtSourceFolder").Text = source;
+            Get<TextBox>("txtTargetFolder").Text = Path.Combine(source, "out");
+            var refused = Closing(() => Call("cmdConvertFolder_Click"));
+            Assert.Contains(refused, d => d.Contains("cannot be within the source folder"));
+
+            string target = Path.Combine(dir, "site - VB");
+            Get<TextBox>("txtTargetFolder").Text = target;
+            Closing(() => Call("cmdConvertFolder_Click"));
+            Assert.True(File.Exists(Path.Combine(target, "Class1.vb")));
+        }
+
+        [Fact]
+        public void AspNetScriptReachesTheConverterAfterTheDemoNotice()
+        {
+            Get<RichTextBox>("txtASPSource").Text = "<%@ Page Language=\"C#\" %>\r\n<script runat=\"server\">\r\nvoid Page_Load(object sender, EventArgs e)\r\n{\r\n    int count = 0;\r\n}\r\n</script>\r\n";
+            var dialogs = Closing(() => Call("mnuASPSourceConvert_Click"));
+            Assert.Equal(2, dialogs.Count);
+            Assert.Contains("Demo Edition", dialogs[0]);
+            Assert.DoesNotContain("not currently coded in C#", dialogs[1]);
+            Assert.Equal("", Get<RichTextBox>("txtASPTarget").Text);
+        }
+
+        [Fact]
+        public void GroupIsOfferedInTheMenuAndConverted()
+        {
+            string group = "Group " + Guid.NewGuid().ToString("N");
+            string project = WriteProject(Path.Combine(dir, "src"));
+            string target = Path.Combine(dir, "vb");
+            ProjectGroups.AddGroup(group);
+            ProjectGroups.AddProjectToGroup(group, project, target);
+            typeof(frmMain).GetMethod("RefreshProjectGroupsMenu", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, null);
+            var menu = Get<ToolStripMenuItem>("mnuConvertGroup");
+            ToolStripItem item = menu.DropDownItems.Cast<ToolStripItem>().First(i => i.Text == group);
+            var dialogs = Closing(() => item.PerformClick());
+            ProjectGroups.DeleteGroup(group);
+            Assert.True(File.Exists(Path.Combine(target, "App.vbproj")));
+            Assert.Contains(dialogs, d => d.Contains("The conversion of the project group " + group + " is complete"));
+        }
+
+        [Fact]
+        public void OptionsAreSavedAndReadBack()
+        {
+            int before = frmConversionWizard.t_iTabIndent;
+            var options = new frmOptions();
+            ((NumericUpDown)options.Controls.Find("numTabSize", true)[0]).Value = before == 3 ? 5 : 3;
+            typeof(frmOptions).GetMethod("cmdOK_Click", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(options, new object[] { options, EventArgs.Empty });
+            int saved = frmConversionWizard.t_iTabIndent;
+            frmConversionWizard.t_iTabIndent = before;
+            frmConversionWizard.Initialize();
+            Assert.Equal(saved, frmConversionWizard.t_iTabIndent);
+            Assert.NotEqual(before, saved);
+            frmConversionWizard.t_iTabIndent = before;
+            frmConversionWizard.WriteRegistrySettings();
+        }
+
+        [Fact]
+        public void CommandLineWithAFolderPairConvertsTheFolder()
+        {
+            string source = Path.Combine(dir, "cmd");
+            WriteProject(source);
+            string target = Path.Combine(dir, "cmd out");
+            typeof(frmMain).GetField("g_sArguments", BindingFlags.NonPublic | BindingFlags.Static).SetValue(null, new[] { source, target });
+            try
+            {
+                Closing(() => Call("frmMain_Load"));
+            }
+            finally
+            {
+                typeof(frmMain).GetField("g_sArguments", BindingFlags.NonPublic | BindingFlags.Static).SetValue(null, new string[0]);
+            }
+            Assert.True(File.Exists(Path.Combine(target, "Class1.vb")));
+        }
+    }
+}
