@@ -107,6 +107,9 @@ internal class StylizeCode
 	{
 		if (isAspNet)
 			return ConvertAspNetPage(code);
+		// The integer names of one conversion do not carry over to the next.
+		if (!statementsOnly)
+			integerNames.Clear();
 		List<Piece> pieces = Split(code);
 		foreach (Piece piece in pieces)
 		{
@@ -278,7 +281,7 @@ internal class StylizeCode
 		{
 			if (piece.Kind == '{') depth++;
 			else if (piece.Kind == '}') depth--;
-			else if (piece.Kind == 's' && depth == 0 && Regex.IsMatch(piece.Text, @"^(if|for|foreach|while|do|switch|return|try|throw|lock|using\s*\()\b|^[\w.\[\]]+\s*(=[^=]|\+=|-=|\+\+|--)|^[\w.]+\s*\(.*\)$"))
+			else if (piece.Kind == 's' && depth == 0 && Regex.IsMatch(piece.Text, @"^(if|for|foreach|while|do|switch|return|try|throw|lock|using\s*\()\b|^[\w.\[\]]+\s*([-+*/%&|^]?=[^=]|\+\+|--)|^[\w.]+\s*\(.*\)$"))
 				return true;
 		}
 		return false;
@@ -585,6 +588,17 @@ internal class StylizeCode
 		return "";
 	}
 
+	/// <summary>
+	/// The variables, fields and parameters of integral type seen so far.
+	/// </summary>
+	private static HashSet<string> integerNames = new HashSet<string>();
+
+	private static bool IsIntegerOperand(string operand)
+	{
+		operand = operand.Trim();
+		return Regex.IsMatch(operand, @"^\d+[lLuU]*$") || integerNames.Contains(operand) || (operand.StartsWith("this.") && integerNames.Contains(operand.Substring(5)));
+	}
+
 	private static string AccessKeyword()
 	{
 		return nextPropertyHasGet && !nextPropertyHasSet ? "ReadOnly " : !nextPropertyHasGet && nextPropertyHasSet ? "WriteOnly " : "";
@@ -619,6 +633,8 @@ internal class StylizeCode
 		if (op == "<") limit = TextHelper.SubtractOne(limit);
 		else if (op == ">") limit = TextHelper.AddOne(limit);
 		string type = init.Groups[1].Value;
+		if (Regex.IsMatch(type, @"^(int|long|short|byte|uint|ulong|ushort|sbyte)$"))
+			integerNames.Add(variable);
 		line = "For " + variable + (type.Length > 0 && type != "var" ? " As " + ConvertType(type) : "") + " = " + ConvertExpression(init.Groups[3].Value) + " To " + limit + (stepValue == "1" ? "" : " Step " + stepValue);
 		return true;
 	}
@@ -831,6 +847,7 @@ internal class StylizeCode
 					case "|": return target + " = " + target + " Or " + value;
 					case "^": return target + " = " + target + " Xor " + value;
 					case "??": return target + " = If(" + target + ", " + value + ")";
+					case "/": return target + (IsIntegerOperand(m.Groups[1].Value) && IsIntegerOperand(m.Groups[3].Value) ? " \\= " : " /= ") + value;
 					default: return target + " " + m.Groups[2].Value + "= " + value;
 				}
 			}
@@ -867,6 +884,8 @@ internal class StylizeCode
 				return modifiers + ConvertExpression(rest);
 			string name = EscapeName(v.Groups[1].Value);
 			string vbType = ConvertType(type);
+			if (Regex.IsMatch(type, @"^(int|long|short|byte|uint|ulong|ushort|sbyte)$"))
+				integerNames.Add(name);
 			if (!v.Groups[2].Success)
 			{
 				names.Add(name + (type == "var" ? "" : " As " + vbType));
@@ -1296,6 +1315,8 @@ internal class StylizeCode
 			string passing = m.Groups[3].Value.Trim();
 			string prefix = passing == "ref" ? "ByRef " : passing == "out" ? "<System.Runtime.InteropServices.Out()> ByRef " : passing == "params" ? "ByVal ParamArray " : "ByVal ";
 			string optional = m.Groups[6].Success && m.Groups[6].Value.Length > 0 ? "Optional " : "";
+			if (Regex.IsMatch(m.Groups[4].Value, @"^(int|long|short|byte|uint|ulong|ushort|sbyte)$"))
+				integerNames.Add(m.Groups[5].Value);
 			result.Add(ConvertAttributes(m.Groups[1].Value) + optional + prefix + EscapeName(m.Groups[5].Value) + " As " + ConvertType(m.Groups[4].Value) + (optional.Length > 0 ? " = " + ConvertExpression(m.Groups[6].Value) : ""));
 		}
 		return string.Join(", ", result.ToArray());
@@ -1380,7 +1401,7 @@ internal class StylizeCode
 		// Object creation with initializers and arrays.
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]*)\]((?:\s*\[[\s,]*\])*)(\s*\{)?", m => "New " + ConvertType(m.Groups[1].Value) + "(" + UpperBounds(m.Groups[2].Value) + ")" + m.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + (m.Groups[4].Success ? " {" : " {}"));
 		s = Regex.Replace(s, @"\bnew\s*\[\s*\]\s*\{", "{");
-		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*(\(([^()]*)\))?\s*\{", m => "New " + ConvertType(m.Groups[1].Value) + (m.Groups[2].Success ? "(" + m.Groups[3].Value + ")" : "") + " With {");
+		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*(\(([^()]*)\))?\s*\{([^{}]*)\}", m => "New " + ConvertType(m.Groups[1].Value) + (m.Groups[2].Success ? "(" + m.Groups[3].Value + ")" : "") + (Regex.IsMatch(m.Groups[4].Value, @"^\s*\w+\s*=[^=]") ? " With {" + Regex.Replace(m.Groups[4].Value, @"(^|,)\s*(\w+)\s*=(?!=)", "$1 .$2 =") : " From {" + m.Groups[4].Value) + "}");
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*\(\s*(?:this\.)?(\w+)\s*\)", m => declaredMethods.Contains(m.Groups[2].Value) || declaredMethods.Contains("new " + m.Groups[1].Value) || Regex.IsMatch(m.Groups[1].Value, @"(EventHandler|Callback|ThreadStart)$") ? "New " + ConvertType(m.Groups[1].Value) + "(AddressOf " + m.Groups[2].Value + ")" : m.Value);
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")", m => "New " + ConvertType(m.Groups[1].Value));
 		// Generic arguments in calls and type names.
@@ -1404,6 +1425,8 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"(?<![|])\|(?![|=])", " Or ");
 		s = Regex.Replace(s, @"\^", " Xor ");
 		s = Regex.Replace(s, @"%", " Mod ");
+		// Division of two integers stays an integer division.
+		s = Regex.Replace(s, @"(?<![\w.)])([\w.]+)\s*/(?![/=*])\s*([\w.]+)(?![\w.(])", m => IsIntegerOperand(m.Groups[1].Value) && IsIntegerOperand(m.Groups[2].Value) ? m.Groups[1].Value + " \\ " + m.Groups[2].Value : m.Value);
 		s = Regex.Replace(s, @"~", " Not ");
 		s = s.Replace(TextHelper.TempAmpersandEquals, "&=").Replace(TextHelper.TempAmpersand, "&");
 		if (Regex.IsMatch(s, @"\(\s*[\w.]+\s*=[^=]"))
