@@ -395,7 +395,7 @@ internal class StylizeCode
 			bool isStatic = mods.Remove("static");
 			string vbKind = kind == "class" ? (isStatic ? "Module" : "Class") : kind == "struct" ? "Structure" : kind == "interface" ? "Interface" : "Enum";
 			string modifiers = ConvertModifiers(mods, vbKind);
-			string name = m.Groups[4].Value + ConvertGenericParameters(m.Groups[5].Value);
+			string name = m.Groups[4].Value + ConvertGenericParameters(m.Groups[5].Value, m.Groups[7].Value);
 			string header = attributes + modifiers + vbKind + " " + name;
 			if (kind == "enum" && m.Groups[6].Success && m.Groups[6].Value.Length > 0)
 				header += " As " + ConvertType(m.Groups[6].Value.Trim());
@@ -701,7 +701,7 @@ internal class StylizeCode
 			return true;
 		}
 		// Method.
-		if ((c = Regex.Match(rest, @"^(" + typePattern + @")\s+([\w.]+)\s*(<[^>]*>)?\s*\((.*)\)(\s+where\s+.*)?$")).Success)
+		if ((c = Regex.Match(rest, @"^(" + typePattern + @")\s+([\w.]+)\s*(<[^>]*>)?\s*\(([^()]*(?:\([^()]*\)[^()]*)*)\)(\s+where\s+.*)?$")).Success)
 		{
 			bool isSub = c.Groups[1].Value == "void";
 			kind = isSub ? "Sub" : "Function";
@@ -721,7 +721,7 @@ internal class StylizeCode
 			string modifiers = inInterface ? "" : ConvertModifiers(mods, kind);
 			// An extern method (DllImport) gets the empty body VB requires.
 			string externBody = mods.Contains("extern") && !hasBody ? strings_CS.NewLine + parent.Indent + "End " + kind : "";
-			header = attributes + modifiers + kind + " " + EscapeName(name) + ConvertGenericParameters(c.Groups[3].Value) + "(" + ConvertParameters(c.Groups[4].Value) + ")" + (isSub ? "" : " As " + ConvertType(c.Groups[1].Value)) + implements + externBody;
+			header = attributes + modifiers + kind + " " + EscapeName(name) + ConvertGenericParameters(c.Groups[3].Value, c.Groups[5].Value) + "(" + ConvertParameters(c.Groups[4].Value) + ")" + (isSub ? "" : " As " + ConvertType(c.Groups[1].Value)) + implements + externBody;
 			return true;
 		}
 		// Indexer.
@@ -1273,12 +1273,23 @@ internal class StylizeCode
 		return result.ToString();
 	}
 
-	private static string ConvertGenericParameters(string text)
+	private static string ConvertGenericParameters(string text, string constraints = "")
 	{
 		text = text.Trim();
 		if (text.Length < 2)
 			return "";
-		return "(Of " + text.Substring(1, text.Length - 2).Trim() + ")";
+		List<string> parameters = new List<string>();
+		foreach (string parameter in text.Substring(1, text.Length - 2).Split(','))
+		{
+			// "where T : A, new()" gives "T As {A, New}".
+			Match where = Regex.Match(constraints, @"\bwhere\s+" + parameter.Trim() + @"\s*:\s*(.*?)(?=\s+where\s|$)");
+			List<string> types = new List<string>();
+			if (where.Success)
+				foreach (string type in SplitTopLevel(where.Groups[1].Value, ','))
+					types.Add(type.Trim() == "new()" ? "New" : type.Trim() == "class" ? "Class" : type.Trim() == "struct" ? "Structure" : ConvertType(type));
+			parameters.Add(parameter.Trim() + (types.Count == 1 ? " As " + types[0] : types.Count > 1 ? " As {" + string.Join(", ", types.ToArray()) + "}" : ""));
+		}
+		return "(Of " + string.Join(", ", parameters.ToArray()) + ")";
 	}
 
 	private static string ConvertOperatorName(string op)
