@@ -1,93 +1,206 @@
 using System;
 using System.Collections.Generic;
-using System.IO;
-using System.Text;
+using System.Text.RegularExpressions;
 
+/// <summary>
+/// Text helpers of FunctionTranslator (the same concept as Strings, on which they build).
+/// </summary>
 internal static class ConverterUtility
 {
-	internal static int IndexOfOutsideStrings(string p0, string p1, int p2, bool p3, bool p4)
+	internal static string CurrentIndent { get { return Strings.CurrentIndent; } }
+
+	internal static string ContentInsideBrackets(string line, int openIndex, ArgumentGrouping grouping)
 	{
-		return -1;
+		return Strings.GetInnerText(line, openIndex, grouping);
 	}
-	internal static int IndexOfOutsideStrings(string p0, char p1, int p2, bool p3)
+
+	internal static string ContentInsideBrackets(string line, int openIndex, int closeIndex)
 	{
-		return -1;
+		return _g1152._g1248(line, openIndex, closeIndex);
 	}
-	internal static bool MainStatementIsFunctionCall(string p0, string p1, bool p2, bool p3)
+
+	// text ends with identifier (as a whole word when wholeWord).
+	internal static bool EndsWithIdentifier(string text, string identifier, bool ignoreCase, bool wholeWord)
 	{
-		return false;
+		return _g1152._g1166(text.TrimEnd(), identifier, ignoreCase, wholeWord);
 	}
-	internal static char PreviousCharInLine(string p0, int p1)
+
+	// "obj.Method(args)" gives "obj.Method".
+	internal static string GetCallNameFromCallString(string call)
 	{
-		return default(char);
+		int paren = call.IndexOf('(');
+		return (paren > -1 ? call.Substring(0, paren) : call).Trim();
 	}
-	internal static char NextCharInLine(string p0, int p1)
+
+	internal static string GetFirstWord(string text)
 	{
-		return default(char);
+		return Strings.GetFirstWord(text);
 	}
-	internal static string ContentInsideBrackets(string p0, int p1, object p2)
+
+	internal static string GetLastWord(string text)
 	{
-		return p0;
+		return Strings.GetLastWord(text);
 	}
-	internal static string[] SplitCommaDelimited(string p0, char p1)
+
+	internal static string GetLeadingWhitespace(string line)
 	{
-		return new string[0];
+		return Strings.GetIndent(line);
 	}
-	internal static string GetLeadingWhitespace(string p0)
+
+	// The next name (qualified) after index, skipping spaces.
+	internal static string GetNextMainToken(string line, int index, bool qualified, bool withMarkers)
 	{
-		return "";
+		return _g1152._g1185(line, index - 1, withMarkers, false).Trim();
 	}
-	internal static int IndexOfClosingBracket(string p0, int p1, ArgumentGrouping p2)
+
+	internal static int IndexOfClosingAngleBracket(string line, int openIndex)
 	{
-		return -1;
+		return Strings.GetClosingIndex(line, openIndex, ArgumentGrouping.Angle);
 	}
-	internal static void ReplaceAt(ref string p0, int p1, int p2, string p3)
+
+	internal static int IndexOfClosingBracket(string line, int openIndex, ArgumentGrouping grouping)
 	{
+		return Strings.GetClosingIndex(line, openIndex, grouping);
 	}
-	internal static string CurrentIndent = "";
-	internal static void ReplaceText(ref string p0, string p1, string p2, bool p3)
+
+	internal static int IndexOfOutsideStrings(string line, string word, int start, bool ignoreCase, bool wholeWord)
 	{
+		return wholeWord ? Strings.IndexOfWord(line, word, start, ignoreCase, true) : IndexOfTextOutsideStrings(line, word, start, ignoreCase, false);
 	}
-	internal static void ReplaceText(ref string p0, string p1, string p2, bool p3, bool p4, bool p5)
+
+	internal static int IndexOfOutsideStrings(string line, char c, int start, bool ignoreCase)
 	{
+		return _g1152._g1207(line, c, start, true);
 	}
-	internal static void ReplaceIdentifier(ref string p0, string p1, string p2, bool p3, bool p4, bool p5)
+
+	internal static int IndexOfTextOutsideStrings(string line, string text, int start, bool ignoreCase, bool wholeWord)
 	{
+		if (wholeWord)
+			return Strings.IndexOfWord(line, text, start, ignoreCase, true);
+		if (start < 0 || start > line.Length)
+			return -1;
+		return Strings.CodeOnly(line).IndexOf(text, start, ignoreCase ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal);
 	}
-	internal static int IndexOfTextOutsideStrings(string p0, string p1, int p2, bool p3, bool p4)
+
+	internal static bool IsCharInsideBrackets(string line, int index, ArgumentGrouping grouping)
 	{
-		return -1;
+		return _g1152._g1230(line, index, grouping);
 	}
-	internal static string GetFirstWord(string p0)
+
+	internal static bool IsNumeric(string text)
 	{
-		return "";
+		return _g1152._g1170(text);
 	}
-	internal static bool IsCharInsideBrackets(string p0, int p1, ArgumentGrouping p2)
+
+	/// <summary>
+	/// The statement is a call of functionName (possibly assigned: "x = f(...)"), not a part of
+	/// a larger expression.
+	/// </summary>
+	internal static bool MainStatementIsFunctionCall(string statement, string functionName, bool ignoreCase, bool wholeWord)
 	{
-		return false;
+		string text = statement.Trim();
+		return Strings.StartsWithKeyword(text, functionName, ignoreCase, wholeWord) && text.Substring(functionName.Length).TrimStart().StartsWith("(");
 	}
-	internal static string GetCallNameFromCallString(string p0)
+
+	internal static char NextCharInLine(string line, int index)
 	{
-		return "";
+		return _g1152._g1235(line, index);
 	}
-	internal static bool IsNumeric(string p0)
+
+	internal static char PreviousCharInLine(string line, int index)
 	{
-		return false;
+		return _g1152._g1237(line, index);
 	}
-	internal static string GetLastWord(string p0)
+
+	internal static void ReplaceAt(ref string line, int start, int length, string replacement)
 	{
-		return "";
+		Strings.ReplaceRange(ref line, start, length, replacement);
 	}
-	internal static bool EndsWithIdentifier(string p0, string p1, bool p2, bool p3)
+
+	internal static void ReplaceIdentifier(ref string line, string oldText, string newText, bool wholeWord, bool ignoreCase, bool outsideStrings)
 	{
-		return false;
+		Strings.ReplaceAll(ref line, oldText, newText, wholeWord, ignoreCase, outsideStrings);
 	}
-	internal static int IndexOfClosingAngleBracket(string p0, int p1)
+
+	internal static void ReplaceText(ref string line, string oldText, string newText, bool wholeWord)
 	{
-		return -1;
+		Strings.ReplaceAll(ref line, oldText, newText, wholeWord, false, true);
 	}
-	internal static string GetNextMainToken(string p0, int p1, bool p2, bool p3)
+
+	internal static void ReplaceText(ref string line, string oldText, string newText, bool wholeWord, bool ignoreCase, bool outsideStrings)
 	{
-		return "";
+		Strings.ReplaceAll(ref line, oldText, newText, wholeWord, ignoreCase, outsideStrings);
+	}
+
+	internal static string[] SplitCommaDelimited(string text, char separator)
+	{
+		return Strings.SplitArguments(text, separator);
+	}
+}
+
+internal static class UtilityClass
+{
+	internal static string Indent { get { return StringServices.Indent; } }
+
+	internal static bool IsIdentifier(string text)
+	{
+		return Regex.IsMatch(text, @"^[A-Za-z_]\w*$");
+	}
+}
+
+internal static class NumberUtility
+{
+	internal static bool IsInteger(string text)
+	{
+		long number;
+		return long.TryParse(text.Trim(), out number);
+	}
+}
+
+internal static class TypeUtility
+{
+	// The output language's name of a basic type.
+	internal static string FilterTypeName(equivalenttype type)
+	{
+		return _g1350._g1383(type);
+	}
+}
+
+internal static class StatementBlocks
+{
+	/// <summary>
+	/// lines[index] is the one statement of an if/else/loop header without braces; indent is
+	/// that header's indent.
+	/// </summary>
+	internal static bool IsSingleStatementBody(List<string> lines, int index, out string indent)
+	{
+		indent = "";
+		int previous = StringServices.GetPreviousNonEmptyLineIndex(lines, index - 1);
+		if (previous < 0)
+			return false;
+		string header = Strings.CodeOnly(lines[previous]).Trim();
+		indent = Strings.GetIndent(lines[previous]);
+		return Regex.IsMatch(header, @"^(if|else\s+if|while|for|foreach)\s*\(.*\)$|^else$");
+	}
+}
+
+internal static class ExpressionSimplifier
+{
+	// "x.Count == 0 == false" and the like become plain comparisons; start and end keep their text.
+	internal static void SimplifyBoolOperations(ref string line, ref int start, ref int end)
+	{
+		string before = line;
+		line = Regex.Replace(line, @"!\s*\(\s*(\w+(?:\.\w+)*)\.Count == 0\s*\)", "$1.Count > 0");
+		line = line.Replace("Count == 0 == false", "Count > 0").Replace("Count == 0 == true", "Count == 0");
+		end += line.Length - before.Length;
+	}
+}
+
+internal static class UserFunctions
+{
+	// The converted code declares its own function of this name, so the library call stays.
+	internal static bool IsUserDefined(string name, int argumentCount)
+	{
+		return Statements.IsMethodName(name);
 	}
 }
