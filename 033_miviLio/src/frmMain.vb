@@ -274,7 +274,8 @@ Friend Class frmMain
         Dim Path As String
 
         Path = "http://www.cube-demo.example/3d/"
-        Process.Start(Path)
+        'Mono hands only programs to the shell: on Unix the address goes to xdg-open
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", Path) Else Process.Start(Path)
 
     End Sub
 

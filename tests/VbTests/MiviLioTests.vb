@@ -25,4 +25,25 @@ Public Class MiviLioTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub WebSiteHandsTheAddressToXdgOpen()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "h43_033_" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        IO.File.WriteAllText(IO.Path.Combine(dir, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & dir & "/opened.txt""" & vbLf)
+        Process.Start("chmod", "+x """ & dir & "/xdg-open""").WaitForExit()
+        Dim path As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", dir & ":" & path)
+        Dim f As Object = Activator.CreateInstance(Reflection.Assembly.Load("miviLio").GetType("miviLio.frmMain"), True)
+        Try
+            Click(f, "mnuWebSite_Click")
+            Dim opened As String = IO.Path.Combine(dir, "opened.txt")
+            PumpUntil(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllText(opened).EndsWith(vbLf))
+            Assert.Equal("http://www.cube-demo.example/3d/", IO.File.ReadAllText(opened).TrimEnd())
+        Finally
+            CType(f, Form).Dispose()
+            Environment.SetEnvironmentVariable("PATH", path)
+            IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
 End Class
