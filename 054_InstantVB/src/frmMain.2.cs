@@ -1011,7 +1011,6 @@ internal partial class frmMain : System.Windows.Forms.Form
 
             BusyCursor.Remove();
 
-            ConversionStatistics.LineCount = depth;
             z_a266.AddRecentlyConvertedFolderToList(targetFolderPath, ConversionStatistics.FileCount, ConversionStatistics.LineCount, ConversionStatistics.WarningCount);
 
             // An unattended run started from the command line exits as soon as the recent-folder

@@ -195,10 +195,11 @@ partial class frmMain : Form {
 				// aside by this point.
 				FileStream f=new FileStream(fileName, FileMode.Create, FileAccess.Write);
 				StreamWriter w=new StreamWriter(f, Encoding.Default);
-				// The RichTextBox keeps line breaks as bare '\n', so each one becomes
+				// The RichTextBox keeps line breaks as bare '\n' (Mono's keeps "\r\n", hence the "\r"
+				// dropped first), so each one becomes
 				// strings_CS.NewLine before writing. Encoding.Default is the system ANSI code page, not
 				// UTF-8.
-				w.Write(txtVBTarget.Text.Trim().Replace('\n'.ToString(), strings_CS.NewLine));
+				w.Write(txtVBTarget.Text.Trim().Replace("\r", "").Replace('\n'.ToString(), strings_CS.NewLine));
 				w.Close();
 				
 				FileInfo fileInfo=new FileInfo(fileName);
@@ -538,14 +539,14 @@ partial class frmMain : Form {
 
 		// SelectAll only highlights the text. The clipboard receives the full text with converted
 		// line breaks, not the selection.
-		Clipboard.SetDataObject(txtVBTarget.Text.Replace('\n'.ToString(), strings_CS.NewLine));
+		Clipboard.SetDataObject(txtVBTarget.Text.Replace("\r", "").Replace('\n'.ToString(), strings_CS.NewLine));
 	}
 
 	///<summary>
 	///Copies selected text to clipboard.
 	///</summary>
 	private void mnuTargetCopyPlain_Click(object sender, EventArgs e) {
-		Clipboard.SetDataObject(txtVBTarget.SelectedText.Replace('\n'.ToString(), strings_CS.NewLine));
+		Clipboard.SetDataObject(txtVBTarget.SelectedText.Replace("\r", "").Replace('\n'.ToString(), strings_CS.NewLine));
 	}
 
 	///<summary>

@@ -116,9 +116,13 @@ internal class z_a266
 		AddToHistory(ProjectHistory, sProjectFile, new string[] { iNotes.ToString(), iWarnings.ToString(), iToDo.ToString() });
 	}
 
-	internal static void AddRecentlyConvertedFolderToList(string sFolder, int iFirst, int iSecond, int iThird)
+	/// <summary>
+	/// The row shows the folder's notes, warnings and to-do tasks, as the history's columns say;
+	/// the file and line counts are not shown. (comment_tag.WarningCount counts the notes.)
+	/// </summary>
+	internal static void AddRecentlyConvertedFolderToList(string sFolder, int iFiles, int iLines, int iWarnings)
 	{
-		AddToHistory(FolderHistory, sFolder, new string[] { iFirst.ToString(), iSecond.ToString(), iThird.ToString() });
+		AddToHistory(FolderHistory, sFolder, new string[] { comment_tag.WarningCount.ToString(), iWarnings.ToString(), comment_tag.ToDoCount.ToString() });
 	}
 
 	internal static void LoadRecentlyConvertedListFromRegistry(ListView list)
