@@ -1445,19 +1445,19 @@ namespace Dorbevo
             bool isVariableDeclaration, Dictionary<string, List<int>> methodCounts, bool firstRound)
         {
             bool isDeclaration = isVariableDeclaration || statementType == LineCodeType.FileLevelDeclaration;
-            MemberResolver.QualifyMembers(ref line, context.CurrentClassName, false, isDeclaration, methodCounts, firstRound);
+            Statements.ReplaceClassLevelMethodCalls(ref line, context.CurrentClassName, false, isDeclaration, methodCounts, firstRound);
             if (context.CurrentClassName.Length > 0)
             {
                 List<string> baseClasses = ClassRegistry.GetBaseClasses(context.CurrentClassName);
                 if (baseClasses != null)
                 {
                     foreach (string baseClass in baseClasses)
-                        MemberResolver.QualifyMembers(ref line, baseClass, true, isDeclaration, methodCounts, firstRound);
+                        Statements.ReplaceClassLevelMethodCalls(ref line, baseClass, true, isDeclaration, methodCounts, firstRound);
                 }
             }
-            MemberResolver.QualifyStaticMembers(ref line, context.CurrentClassName, isDeclaration, methodCounts, firstRound);
-            MemberResolver.QualifyNestedTypes(ref line, context.CurrentClassName, isDeclaration, methodCounts, firstRound);
-            MemberResolver.QualifyBaseMembers(ref line, context.CurrentClassName, context.BaseClassName, isDeclaration, methodCounts, firstRound);
+            Statements.ReplaceEnclosingClassMethodCalls(ref line, context.CurrentClassName, isDeclaration, methodCounts, firstRound);
+            Statements.ReplaceEnclosingClassGlobalMethodCalls(ref line, context.CurrentClassName, isDeclaration, methodCounts, firstRound);
+            Statements.ReplaceConstructorAndMemberMethodCalls(ref line, context.CurrentClassName, context.BaseClassName, isDeclaration, methodCounts, firstRound);
         }
 
         /// <summary>
@@ -1468,7 +1468,7 @@ namespace Dorbevo
             bool isVariableDeclaration, ref bool stringFunctionsRequired, out bool ignoreLine, bool firstRound)
         {
             bool isDeclaration = isVariableDeclaration || statementType == LineCodeType.FileLevelDeclaration;
-            MemberResolver.ConvertMethodCalls(ref line, context.CurrentClassName, false, Messages.CurrentLine, ref stringFunctionsRequired,
+            Statements.ReplaceClassLevelVariables(ref line, context.CurrentClassName, false, Messages.CurrentLine, ref stringFunctionsRequired,
                                               statementType, isVariableDeclaration, isDeclaration, firstRound);
             if (context.CurrentClassName.Length > 0)
             {
@@ -1476,17 +1476,17 @@ namespace Dorbevo
                 if (baseClasses != null)
                 {
                     foreach (string baseClass in baseClasses)
-                        MemberResolver.ConvertMethodCalls(ref line, baseClass, true, Messages.CurrentLine, ref stringFunctionsRequired,
+                        Statements.ReplaceClassLevelVariables(ref line, baseClass, true, Messages.CurrentLine, ref stringFunctionsRequired,
                                                           statementType, isVariableDeclaration, isDeclaration, firstRound);
                 }
             }
-            MemberResolver.ConvertStaticCalls(ref line, context.CurrentClassName, Messages.CurrentLine, ref stringFunctionsRequired,
+            Statements.ReplaceEnclosingClassVariables(ref line, context.CurrentClassName, Messages.CurrentLine, ref stringFunctionsRequired,
                                               statementType, isVariableDeclaration, isDeclaration, firstRound);
-            MemberResolver.ConvertPropertyCalls(ref line, context.CurrentClassName, Messages.CurrentLine, ref stringFunctionsRequired,
+            Statements.ReplaceEnclosingClassGlobalVariables(ref line, context.CurrentClassName, Messages.CurrentLine, ref stringFunctionsRequired,
                                                 statementType, isVariableDeclaration, isDeclaration, firstRound);
-            MemberResolver.ConvertOperatorCalls(ref line, context.CurrentClassName, Messages.CurrentLine, ref stringFunctionsRequired,
+            Statements.ReplaceLocalVariables(ref line, context.CurrentClassName, Messages.CurrentLine, ref stringFunctionsRequired,
                                                 statementType, isVariableDeclaration, isDeclaration, firstRound);
-            MemberResolver.ConvertIndexerCalls(ref line, context.CurrentClassName, Messages.CurrentLine, ref stringFunctionsRequired,
+            Statements.ReplaceMemberAccessVariables(ref line, context.CurrentClassName, Messages.CurrentLine, ref stringFunctionsRequired,
                                                statementType, isVariableDeclaration, isDeclaration, firstRound);
             if (line == "ignore")
             {
@@ -2899,12 +2899,12 @@ namespace Dorbevo
                     {
                         if (!convertingMethodBody)
                             Messages.WriteMessages(activeText);
-                        MemberResolver.SetIndentLevel(context.Blocks.Count + 1);
+                        Statements.RemoveLocalVariables(context.Blocks.Count + 1);
                         skipLine = true;
                         return;
                     }
                 }
-                MemberResolver.SetIndentLevel(context.Blocks.Count + 1);
+                Statements.RemoveLocalVariables(context.Blocks.Count + 1);
                 return;
             }
 

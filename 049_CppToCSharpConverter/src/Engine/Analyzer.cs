@@ -206,6 +206,17 @@ internal static class Analyzer
 		return GetDeclaredName(line);
 	}
 
+	// The type whose header is at index declares a pure virtual method ("= 0;") at its own level.
+	private static bool HasPureMethod(List<string> lines, int index)
+	{
+		int open = lines[index].Contains("{") ? index : StringServices.GetNextNonEmptyLineIndex(lines, index + 1, true);
+		int end = open < 0 ? -1 : BlockHelper.GetEndOfBlockIndex(lines, open);
+		for (int i = open + 1; i < end; i++)
+			if (Regex.IsMatch(Strings.CodeOnly(lines[i]), @"\)\s*(const\s*)?=\s*0\s*;"))
+				return true;
+		return false;
+	}
+
 	internal static bool IsInterfaceName(string name)
 	{
 		return Regex.IsMatch(name.Trim(), @"^I[A-Z]\w*$");
@@ -317,6 +328,13 @@ internal static class Analyzer
 			text = Regex.Replace(text, @"\b" + typeName + @"\b", renamedTypes[typeName]);
 			typeName = renamedTypes[typeName];
 		}
+		// A class with a pure virtual method is abstract in C#; the word goes after the name,
+		// where C++/CLI writes it, and MainPass moves it in front.
+		if (!isAbstract && typeName.Length > 0 && HasPureMethod(lines, index)) {
+			isAbstract = true;
+			text = Regex.Replace(text, @"\b(" + typeKeyword + @"\s+" + typeName + @")\b", "$1 abstract");
+		}
+		ClassRegistry.RecordType(typeName);
 		line = indent + text;
 	}
 }

@@ -12,6 +12,9 @@ internal static class BlockHelper
 	internal static void CheckTrailingDeclaration(ref string line, out bool isTrailingDeclaration)
 	{
 		isTrailingDeclaration = Regex.IsMatch(line.Trim(), @"^}\s*[A-Za-z_][\w\s,\*&\[\]]*;$");
+		// Outside method bodies "};" ends a type; C# closes it with "}".
+		if (line.Trim() == "};")
+			line = Strings.GetIndent(line) + "}";
 	}
 
 	/// <summary>

@@ -19,6 +19,7 @@ internal static class Conversion
 	internal static void ResetForFile(string fileName)
 	{
 		orphanClasses.Clear();
+		ClassRegistry.Reset();
 	}
 
 	/// <summary>
@@ -312,6 +313,8 @@ internal static class Conversion
 		}
 		if (paren > -1)
 			text = head + text.Substring(paren);
+		string kind = Regex.IsMatch(code, @"\)\s*(const\s*)?=\s*0\s*;") ? "pure" : Regex.IsMatch(code, @"\b(sealed|final)\b") ? "sealed" : Regex.IsMatch(code, @"^\s*virtual\b|\boverride\b") ? "virtual" : "";
+		ClassRegistry.RecordMethod(ownerClass, methodName, kind);
 		// Trailing const, override/final markers and inline/explicit words have no C# place.
 		text = Regex.Replace(text, @"\)\s*const\b", ")");
 		text = Regex.Replace(text, @"\)\s*(noexcept|throw\s*\([^)]*\))", ")");
@@ -417,6 +420,7 @@ internal static class Conversion
 			}
 		}
 		line = line.Substring(0, colon).TrimEnd() + " : " + string.Join(", ", converted.ToArray()) + (brace > -1 ? " " + line.Substring(brace) : "");
+		ClassRegistry.RecordBases(baseTypes);
 	}
 }
 

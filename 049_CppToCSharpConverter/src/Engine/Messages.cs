@@ -99,7 +99,7 @@ internal static class Messages
 
 	internal static void WriteException(StringBuilder output, bool convertingMethodBody, Exception exception)
 	{
-		AddWarning(MessageTypes.ToDo, "This line could not be converted (" + exception.GetType().Name + ": " + exception.Message + "):");
+		AddWarning(MessageTypes.ToDo, "This line could not be converted (" + exception.GetType().Name + "):");
 		IncludeOriginalLine();
 		WriteMessages(output);
 	}
