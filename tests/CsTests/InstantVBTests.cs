@@ -142,6 +142,12 @@ namespace CsTests
             Assert.Contains("Public Class Class1", File.ReadAllText(Path.Combine(target, "Class1.vb")));
             Assert.Contains(dialogs, d => d.Contains("conversion to VB is complete"));
             Assert.True(Get<LinkLabel>("linkConvertedProject").Enabled);
+
+            // The links of the converted project: compare each file with its original, and its notes.
+            var compare = Closing(() => Call("linkCompare_LinkClicked", form, null));
+            Assert.StartsWith("Compare Converted Code to Original Code", compare.Single());
+            var notes = Closing(() => Call("linkNotesWarningsAndTasks_LinkClicked", form, null));
+            Assert.Contains("There are no remaining notes, warnings, or todo tasks", notes.Single());
         }
 
         [Fact]
