@@ -283,6 +283,7 @@ internal static class ConverterPublicMethods
 			box.Text = text.Replace("\r\n", "\n").Replace("\n", "\r\n");
 			box.Name = "txtText";
 			form.Controls.Add(box);
+			form.Shown += delegate { box.Select(0, 0); };
 			form.KeyPreview = true;
 			form.KeyDown += delegate(object sender, KeyEventArgs e) { if (e.KeyCode == Keys.Escape) form.Close(); };
 			form.ShowDialog(mainForm);
