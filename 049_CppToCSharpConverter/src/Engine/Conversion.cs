@@ -334,8 +334,9 @@ internal static class Conversion
 				if (owner.Length > 0 ? Regex.IsMatch(other, @"\b" + Regex.Escape(owner) + @"\s*(<[^>]*>)?\s*::\s*" + Regex.Escape(methodName) + @"\s*\(") : Regex.IsMatch(other, @"\b" + Regex.Escape(methodName) + @"\s*\([^;]*$"))
 					found = true;
 			}
-			skipHeader = found;
-			implementationMissing = !found && owner.Length > 0;
+			// A file-level prototype (as in a header file) has no C# counterpart either way.
+			skipHeader = found || owner.Length == 0;
+			implementationMissing = !skipHeader;
 		}
 		line = indent + text;
 	}

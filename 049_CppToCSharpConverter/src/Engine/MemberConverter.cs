@@ -254,8 +254,10 @@ internal static class MemberConverter
 	internal static void ConvertFieldDeclaration(ref string line, List<string> lines, int index, ref int lastIndex, string className, string closedTypeName, out string variableComment, string currentAccess, bool isStatic, string classTypeParameters, out string globalName)
 	{
 		variableComment = "";
-		globalName = "";
-		ConvertDeclaration(ref line, out globalName);
+		string name;
+		ConvertDeclaration(ref line, out name);
+		// Only a field outside any class is a global variable.
+		globalName = className.Length == 0 ? name : "";
 	}
 
 	/// <summary>

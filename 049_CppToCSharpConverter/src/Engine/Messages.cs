@@ -125,7 +125,7 @@ internal static class _g823
 	internal static bool _g830;
 	// The latest text of the line being converted.
 	internal static string _g843 { get { return Messages.CurrentLine; } set { Messages.CurrentLine = value; } }
-	internal static readonly string _g853 = "The demo edition's limit is reached";
+	internal static readonly string _g853 = "Conversions that depend on it are left out";
 	internal static readonly string _g854 = "The demo edition's line limit has been altered, so nothing is converted";
 	internal static readonly string _g855 = "The converter's keyword table does not match this edition";
 	// The last notice or refusal given.

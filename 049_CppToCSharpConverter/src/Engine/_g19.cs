@@ -17,7 +17,7 @@ static class _g19 {
 	internal static bool _g39(int codeLineCount) {
 		if (_g21 != AccessLevel.Demo || codeLineCount <= _g31)
 			return true;
-		_g823._g856(string.Format(_g823._g853 + ": {0} code lines, the demo edition converts up to {1}.", codeLineCount, _g31));
+		_g823._g856(string.Format("The demo edition converts up to {1} code lines; this code has {0}.", codeLineCount, _g31));
 		return false;
 	}
 }
