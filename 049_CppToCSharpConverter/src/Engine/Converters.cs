@@ -199,9 +199,27 @@ internal static class Converters
 		line = Regex.Replace(line, "\\bL'", "'");
 	}
 
+	/// <summary>
+	/// Before formatting: the .NET collections that converted types name get their using.
+	/// </summary>
 	internal static void PrepareFormatting(List<string> lines)
 	{
 		Formatter.Reset();
+		Regex collections = new Regex(@"\b(List|Dictionary|SortedDictionary|HashSet|SortedSet|LinkedList|Stack|Queue|KeyValuePair)<");
+		bool used = false;
+		// It goes after the leading #define lines (C# wants them first) and usings.
+		int lastUsing = -1;
+		for (int i = 0; i < lines.Count; i++) {
+			string text = lines[i].Trim();
+			if (text == "using System.Collections.Generic;")
+				return;
+			if ((Regex.IsMatch(text, @"^using\s+[\w\.]+;$") || Regex.IsMatch(text, @"^#\s*(define|undef)\b") || text.Length == 0) && lastUsing == i - 1)
+				lastUsing = i;
+			else if (!used && !text.StartsWith("//") && collections.IsMatch(Strings.CodeOnly(text)))
+				used = true;
+		}
+		if (used)
+			lines.Insert(lastUsing + 1, "using System.Collections.Generic;");
 	}
 
 	// A class of the file named like a used type gets qualified: nothing to do without clashes.

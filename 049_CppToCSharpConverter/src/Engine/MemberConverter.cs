@@ -140,6 +140,12 @@ internal static class MemberConverter
 		if (operatorName.Success)
 			name = operatorName.Value;
 		string returnType = rest.Substring(0, rest.Length - name.Length).Trim();
+		// The program's entry point: C# calls it Main, with the arguments as a string array.
+		if (name == "main" && className.Length == 0) {
+			name = "Main";
+			if (parameters.Trim().Length > 0 && parameters.Trim() != "void")
+				parameters = "string[] args";
+		}
 		if (returnType.Length > 0)
 			returnType = ConvertType(returnType) + " ";
 		if (name.StartsWith("~"))

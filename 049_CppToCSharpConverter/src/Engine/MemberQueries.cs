@@ -1,91 +1,204 @@
-using System;
 using System.Collections.Generic;
-using System.IO;
-using System.Text;
+using System.Text.RegularExpressions;
 
+/// <summary>
+/// The queries behind Statements' public members, over the tables Statements hands in: locals,
+/// class variables by class, variables by name, methods by class and by name.
+/// </summary>
 internal static class MemberQueries
 {
-	internal static void AssociateBaseClassWithVTable(string p0, string p1, string p2, string p3, Dictionary<string, List<string>> p4, Dictionary<string, List<_g1695>> p5, KeyedLists<_g1695> p6, Dictionary<string, List<MethodDetail>> p7, KeyedLists<MethodDetail> p8)
+	// The variable an expression names: its first identifier ("p->x" names p).
+	private static string LeadingName(string expression)
 	{
+		return Strings.GetFirstWord(expression.Trim().TrimStart('*', '&', '(', ' '));
 	}
-	internal static bool TryGetVariable(string p0, out _g1695 p1, List<_g1695> p2, Dictionary<string, List<_g1695>> p3, KeyedLists<_g1695> p4)
+
+	/// <summary>
+	/// A derived class sees its base class's members: they are listed under it too.
+	/// </summary>
+	internal static void AssociateBaseClassWithVTable(string className, string baseClassName, string baseClassNameOnly, string templateClauses, Dictionary<string, List<string>> classesAndStatements, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
 	{
-		p1 = default(_g1695);
+		if (!classesAndStatements.ContainsKey(className))
+			classesAndStatements.Add(className, new List<string>());
+		if (!classesAndStatements[className].Contains(baseClassNameOnly))
+			classesAndStatements[className].Add(baseClassNameOnly);
+	}
+
+	/// <summary>
+	/// The innermost variable of that name: a local first, then by name.
+	/// </summary>
+	internal static bool TryGetVariable(string expression, out _g1695 variable, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
+	{
+		string name = LeadingName(expression);
+		variable = null;
+		if (locals != null)
+			for (int i = locals.Count - 1; i >= 0; i--)
+				if (locals[i].Name == name) {
+					variable = locals[i];
+					return true;
+				}
+		List<_g1695> named = variablesByName != null ? variablesByName.Get(name) : null;
+		if (named != null && named.Count > 0) {
+			variable = named[named.Count - 1];
+			return true;
+		}
+		if (classVariables != null)
+			foreach (List<_g1695> variables in classVariables.Values)
+				foreach (_g1695 candidate in variables)
+					if (candidate.Name == name) {
+						variable = candidate;
+						return true;
+					}
 		return false;
 	}
-	internal static bool IsVariable(string p0, List<_g1695> p1, Dictionary<string, List<_g1695>> p2, KeyedLists<_g1695> p3)
+
+	internal static bool IsVariable(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
 	{
+		_g1695 variable;
+		return TryGetVariable(expression, out variable, locals, classVariables, variablesByName);
+	}
+
+	internal static string GetVariableTypeName(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
+	{
+		_g1695 variable;
+		return TryGetVariable(expression, out variable, locals, classVariables, variablesByName) ? variable.TypeInfo.TypeName : "";
+	}
+
+	internal static bool TryGetMethodDetails(string expression, out string typeName, out string className, out string namespaceName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
+	{
+		typeName = className = namespaceName = "";
+		MethodDetail method = FindMethod(LeadingName(expression), classMethods, methodsByName);
+		if (method == null)
+			return false;
+		typeName = method.ReturnTypeInfo != null ? method.ReturnTypeInfo.TypeName : "";
+		className = method.ClassName;
+		namespaceName = method.NamespaceName;
+		return true;
+	}
+
+	private static MethodDetail FindMethod(string name, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
+	{
+		List<MethodDetail> named = methodsByName != null ? methodsByName.Get(name) : null;
+		if (named != null && named.Count > 0)
+			return named[0];
+		if (classMethods != null)
+			foreach (List<MethodDetail> methods in classMethods.Values)
+				foreach (MethodDetail method in methods)
+					if (method.Name == name)
+						return method;
+		return null;
+	}
+
+	internal static bool TryGetVariableDetails(string expression, out string typeName, out string className, out string namespaceName, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
+	{
+		typeName = className = namespaceName = "";
+		_g1695 variable;
+		if (!TryGetVariable(expression, out variable, locals, classVariables, variablesByName))
+			return false;
+		typeName = variable.TypeInfo.TypeName;
+		className = variable.QualifiedClassName;
+		namespaceName = variable.NamespaceName;
+		return true;
+	}
+
+	/// <summary>
+	/// The type of an expression: of its variable, or the return type of its method; a member
+	/// access chain ("a.b") takes the last part's.
+	/// </summary>
+	internal static string GetExpressionType(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName, int startIndex)
+	{
+		return GetExpressionType(startIndex > 0 && startIndex < expression.Length ? expression.Substring(startIndex) : expression, locals, classVariables, variablesByName, classMethods, methodsByName);
+	}
+
+	internal static string GetExpressionType(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
+	{
+		string text = expression.Trim();
+		string type = _g1350._g1292(text);
+		if (type != text)
+			return type;
+		_g1695 variable;
+		if (TryGetVariable(text, out variable, locals, classVariables, variablesByName))
+			return variable.TypeInfo.TypeName;
+		MethodDetail method = FindMethod(LeadingName(text), classMethods, methodsByName);
+		return method != null && method.ReturnTypeInfo != null ? method.ReturnTypeInfo.TypeName : "";
+	}
+
+	internal static bool IsPointerVariable(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
+	{
+		_g1695 variable;
+		return TryGetVariable(expression, out variable, locals, classVariables, variablesByName) && variable.TypeInfo.RequiresPointerConversion;
+	}
+
+	internal static bool IsArrayVariable(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
+	{
+		_g1695 variable;
+		return TryGetVariable(expression, out variable, locals, classVariables, variablesByName) && variable.TypeInfo._g1643;
+	}
+
+	internal static bool IsMethodOfClass(string name, string className, Dictionary<string, List<MethodDetail>> classMethods)
+	{
+		return IsMethodOfClass(name, -1, className, classMethods);
+	}
+
+	// A method of the class (with that many parameters, unless argumentCount is negative).
+	internal static bool IsMethodOfClass(string name, int argumentCount, string className, Dictionary<string, List<MethodDetail>> classMethods)
+	{
+		List<MethodDetail> methods;
+		if (!classMethods.TryGetValue(className, out methods))
+			return false;
+		foreach (MethodDetail method in methods)
+			if (method.Name == name && (argumentCount < 0 || method.Parameters == null || method.Parameters.Length == argumentCount))
+				return true;
 		return false;
 	}
-	internal static string GetVariableTypeName(string p0, List<_g1695> p1, Dictionary<string, List<_g1695>> p2, KeyedLists<_g1695> p3)
+
+	internal static bool IsFieldOfClass(string name, string className, Dictionary<string, List<_g1695>> classVariables)
 	{
-		return "";
+		List<_g1695> variables;
+		return classVariables.TryGetValue(className, out variables) && variables.Exists(v => v.Name == name);
 	}
-	internal static bool TryGetMethodDetails(string p0, out string p1, out string p2, out string p3, Dictionary<string, List<MethodDetail>> p4, KeyedLists<MethodDetail> p5)
+
+	internal static bool IsStaticFieldOfClass(string name, string className, Dictionary<string, List<_g1695>> classVariables)
 	{
-		p1 = p0;
-		p2 = p0;
-		p3 = p0;
+		List<_g1695> variables;
+		return classVariables.TryGetValue(className, out variables) && variables.Exists(v => v.Name == name && v.IsStatic);
+	}
+
+	internal static bool IsClassVariable(string name, out bool isGlobal, Dictionary<string, List<_g1695>> classVariables)
+	{
+		isGlobal = false;
+		foreach (List<_g1695> variables in classVariables.Values)
+			foreach (_g1695 variable in variables)
+				if (variable.Name == name) {
+					isGlobal = variable.IsGlobal;
+					return true;
+				}
 		return false;
 	}
-	internal static bool TryGetVariableDetails(string p0, out string p1, out string p2, out string p3, List<_g1695> p4, Dictionary<string, List<_g1695>> p5, KeyedLists<_g1695> p6)
+
+	internal static string GetMethodReturnType(string expression, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
 	{
-		p1 = p0;
-		p2 = p0;
-		p3 = p0;
-		return false;
+		string typeName, className, namespaceName;
+		return TryGetMethodDetails(expression, out typeName, out className, out namespaceName, classMethods, methodsByName) ? typeName : "";
 	}
-	internal static string GetExpressionType(string p0, List<_g1695> p1, Dictionary<string, List<_g1695>> p2, KeyedLists<_g1695> p3, Dictionary<string, List<MethodDetail>> p4, KeyedLists<MethodDetail> p5, int p6)
+
+	internal static bool IsLocalVariable(string name, List<_g1695> locals)
 	{
-		return "";
+		return locals.Exists(v => v.Name == name);
 	}
-	internal static string GetExpressionType(string p0, List<_g1695> p1, Dictionary<string, List<_g1695>> p2, KeyedLists<_g1695> p3, Dictionary<string, List<MethodDetail>> p4, KeyedLists<MethodDetail> p5)
+
+	// A #define constant or a const variable.
+	internal static bool IsDefinedConstantOrEnumValue(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, string> definedConstants)
 	{
-		return "";
+		string name = LeadingName(expression);
+		if (definedConstants.ContainsKey(name) || _g75._g91.ContainsKey(name))
+			return true;
+		_g1695 variable;
+		return TryGetVariable(name, out variable, locals, classVariables, variablesByName) && variable.IsConst;
 	}
-	internal static bool IsPointerVariable(string p0, List<_g1695> p1, Dictionary<string, List<_g1695>> p2, KeyedLists<_g1695> p3)
+
+	internal static bool IsKnownIdentifier(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
 	{
-		return false;
-	}
-	internal static bool IsArrayVariable(string p0, List<_g1695> p1, Dictionary<string, List<_g1695>> p2, KeyedLists<_g1695> p3)
-	{
-		return false;
-	}
-	internal static bool IsMethodOfClass(string p0, string p1, Dictionary<string, List<MethodDetail>> p2)
-	{
-		return false;
-	}
-	internal static bool IsMethodOfClass(string p0, int p1, string p2, Dictionary<string, List<MethodDetail>> p3)
-	{
-		return false;
-	}
-	internal static bool IsFieldOfClass(string p0, string p1, Dictionary<string, List<_g1695>> p2)
-	{
-		return false;
-	}
-	internal static bool IsStaticFieldOfClass(string p0, string p1, Dictionary<string, List<_g1695>> p2)
-	{
-		return false;
-	}
-	internal static bool IsClassVariable(string p0, out bool p1, Dictionary<string, List<_g1695>> p2)
-	{
-		p1 = false;
-		return false;
-	}
-	internal static string GetMethodReturnType(string p0, Dictionary<string, List<MethodDetail>> p1, KeyedLists<MethodDetail> p2)
-	{
-		return "";
-	}
-	internal static bool IsLocalVariable(string p0, List<_g1695> p1)
-	{
-		return false;
-	}
-	internal static bool IsDefinedConstantOrEnumValue(string p0, List<_g1695> p1, Dictionary<string, List<_g1695>> p2, KeyedLists<_g1695> p3, Dictionary<string, string> p4)
-	{
-		return false;
-	}
-	internal static bool IsKnownIdentifier(string p0, List<_g1695> p1, Dictionary<string, List<_g1695>> p2, KeyedLists<_g1695> p3, Dictionary<string, List<MethodDetail>> p4, KeyedLists<MethodDetail> p5)
-	{
-		return false;
+		return IsVariable(expression, locals, classVariables, variablesByName) || FindMethod(LeadingName(expression), classMethods, methodsByName) != null;
 	}
 }

@@ -1,74 +1,97 @@
-using System;
-using System.Collections.Generic;
-using System.IO;
-using System.Text;
+using System.Text.RegularExpressions;
 
+/// <summary>
+/// Text helpers of Statements (the same concept as Strings, to which they hand on).
+/// </summary>
 internal static class SymbolSearcher
 {
-	internal static int CountOf(string p0, char p1, bool p2)
+	internal static int CountOf(string text, char c, bool outsideStrings)
 	{
-		return _g1152._g1233(p0, p1, p2);
+		return _g1152._g1233(text, c, outsideStrings);
 	}
-	internal static int IndexOfKeyword(string p0, string p1, int p2, bool p3, bool p4)
+
+	internal static int IndexOfKeyword(string text, string word, int start, bool ignoreCase, bool outsideStrings)
 	{
-		return -1;
+		return Strings.IndexOfWord(text, word, start, ignoreCase, outsideStrings);
 	}
-	internal static void ReplaceWord(ref string p0, string p1, string p2, bool p3, bool p4, bool p5)
+
+	internal static void ReplaceWord(ref string text, string word, string replacement, bool ignoreCase, bool all, bool outsideStrings)
 	{
+		Strings.ReplaceKeyword(ref text, word, replacement, ignoreCase, all, outsideStrings);
 	}
-	internal static int IndexOf(string p0, string p1, int p2)
+
+	internal static int IndexOf(string text, string value, int start)
 	{
-		return -1;
+		return _g1152._g1207(text, value, start);
 	}
-	internal static int IndexOf(string p0, string p1, int p2, bool p3, bool p4)
+
+	internal static int IndexOf(string text, string word, int start, bool ignoreCase, bool outsideStrings)
 	{
-		return -1;
+		return Strings.IndexOfWord(text, word, start, ignoreCase, outsideStrings);
 	}
-	internal static int IndexOf(string p0, char p1, int p2, bool p3)
+
+	internal static int IndexOf(string text, char c, int start, bool outsideStrings)
 	{
-		return -1;
+		return _g1152._g1207(text, c, start, outsideStrings);
 	}
-	internal static string CleanStatement(string p0)
+
+	// The statement without literals' contents, comments and runs of spaces.
+	internal static string CleanStatement(string text)
 	{
-		return p0;
+		return Regex.Replace(Strings.CodeOnly(text), @"\s+", " ").Trim();
 	}
-	internal static int IndexOfBalancingParentheses(string p0, int p1, ArgumentGrouping p2)
+
+	// Index of the bracket opening the one closed at closeIndex.
+	internal static int IndexOfBalancingParentheses(string text, int closeIndex, ArgumentGrouping grouping)
 	{
-		return -1;
+		return Strings.GetOpeningIndex(text, closeIndex, grouping);
 	}
-	internal static string GetNameOnly(string p0)
+
+	// "ns::Name<T>" gives "Name".
+	internal static string GetNameOnly(string name)
 	{
-		return "";
+		return _g1152._g1244(name);
 	}
-	internal static string GetLeadingTypeName(string p0)
+
+	// The type name that starts the text, with its qualifiers and template arguments.
+	internal static string GetLeadingTypeName(string text)
 	{
-		return "";
+		Match match = Regex.Match(text.TrimStart(), @"^[A-Za-z_][\w:\.]*(\s*<[^()]*?>)?");
+		return match.Value;
 	}
-	internal static string GetLeadingIdentifier(string p0)
+
+	internal static string GetLeadingIdentifier(string text)
 	{
-		return "";
+		return Strings.GetFirstWord(text);
 	}
-	internal static int IndexOfMatchingParenthesis(string p0, int p1, ArgumentGrouping p2)
+
+	internal static int IndexOfMatchingParenthesis(string text, int openIndex, ArgumentGrouping grouping)
 	{
-		return -1;
+		return Strings.GetClosingIndex(text, openIndex, grouping);
 	}
-	internal static string GetParenthesesContents(string p0, int p1, ArgumentGrouping p2)
+
+	internal static string GetParenthesesContents(string text, int openIndex, ArgumentGrouping grouping)
 	{
-		return "";
+		return Strings.GetInnerText(text, openIndex, grouping);
 	}
-	internal static string[] SplitArguments(string p0, char p1)
+
+	internal static string[] SplitArguments(string text, char separator)
 	{
-		return new string[0];
+		return Strings.SplitArguments(text, separator);
 	}
-	internal static bool StartsWithWord(string p0, string p1, bool p2, bool p3)
+
+	internal static bool StartsWithWord(string text, string word, bool ignoreCase, bool wholeWord)
 	{
-		return false;
+		return Strings.StartsWithKeyword(text.TrimStart(), word, ignoreCase, wholeWord);
 	}
-	internal static void ReplaceRange(ref string p0, int p1, int p2, string p3)
+
+	internal static void ReplaceRange(ref string text, int start, int length, string replacement)
 	{
+		Strings.ReplaceRange(ref text, start, length, replacement);
 	}
-	internal static string GetLeadingWhitespace(string p0)
+
+	internal static string GetLeadingWhitespace(string text)
 	{
-		return "";
+		return Strings.GetIndent(text);
 	}
 }
