@@ -271,9 +271,9 @@ class frmVBAddProjectToGroup : System.Windows.Forms.Form
         {
             openDialog.InitialDirectory = frmConversionWizard.t_sDefaultCSharpProjectDirectory;
         }
-        else if (z_a266.RecentlyOpenedVBFolder.Length > 0)
+        else if (RecentFolders.CSharpProjectFolder.Length > 0)
         {
-            openDialog.InitialDirectory = z_a266.RecentlyOpenedVBFolder;
+            openDialog.InitialDirectory = RecentFolders.CSharpProjectFolder;
         }
         else
         {
@@ -293,7 +293,7 @@ class frmVBAddProjectToGroup : System.Windows.Forms.Form
             txtCSharpProjectFile.Text = openDialog.FileName;
             FileInfo selectedFile = new FileInfo(openDialog.FileName);
             // Remembers the chosen folder as the recent C# project folder.
-            z_a266.RecentlyOpenedVBFolder = selectedFile.DirectoryName;
+            RecentFolders.CSharpProjectFolder = selectedFile.DirectoryName;
         }
     }
 

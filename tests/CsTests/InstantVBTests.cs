@@ -209,6 +209,16 @@ namespace CsTests
         }
 
         [Fact]
+        public void AboutAndUpdatesOpenAsTheDemoEdition()
+        {
+            var about = Closing(() => Call("mnuAbout_Click"));
+            Assert.StartsWith("About Instant VB: ", about.Single());
+            Assert.Contains("This is the Demo Edition of Instant VB", about.Single());
+            var updates = Closing(() => Call("mnuUpdates_Click"));
+            Assert.Contains("Download the latest demo build", updates.Single());
+        }
+
+        [Fact]
         public void OptionsAreSavedAndReadBack()
         {
             int before = frmConversionWizard.t_iTabIndent;

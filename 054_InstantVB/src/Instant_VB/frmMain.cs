@@ -233,9 +233,9 @@ using System.Windows.Forms;
 			{
 				ofd.InitialDirectory = frmConversionWizard.t_sDefaultCSharpProjectDirectory;
 			}
-			else if (z_a266.RecentlyOpenedVBFolder.Length > 0)
+			else if (RecentFolders.CSharpProjectFolder.Length > 0)
 			{
-				ofd.InitialDirectory = z_a266.RecentlyOpenedVBFolder;
+				ofd.InitialDirectory = RecentFolders.CSharpProjectFolder;
 			}
 			else
 			{
@@ -347,7 +347,7 @@ using System.Windows.Forms;
 			this.tbSave.Enabled = bTemp2;
 			this.mnuMainMenuSave.Enabled = bTemp2;
 			this.mnuTargetSave.Enabled = bTemp2;
-			this.mnuMainMenuFind.Enabled = bTemp2;
+			this.mnuTargetFind.Enabled = bTemp2;
 			this.tbSelectAll.Enabled = bTemp2;
 			this.tbClear.Enabled = bTemp2;
 			this.mnuTargetClear.Enabled = bTemp2;
@@ -365,7 +365,7 @@ using System.Windows.Forms;
 			bool bShowButtons = this.txtASPTarget.Text.Trim().Length > 0;
 
 			this.mnuASPTargetCopy.Enabled = bShowButtons;
-			this.mnuMainMenuFind.Enabled = bShowButtons;
+			this.mnuASPTargetFind.Enabled = bShowButtons;
 			this.tbSelectAll.Enabled = bShowButtons;
 			this.mnuASPTargetSelectAll.Enabled = bShowButtons;
 			this.mnuSelectVB.Enabled = bShowButtons;
@@ -709,7 +709,7 @@ using System.Windows.Forms;
 				}
 
 				RecentFolders.VBProjectFolder = sNewTargetDirectory;
-				z_a266.RecentlyOpenedVBFolder = sCSSolutionDirectory;
+				RecentFolders.CSharpProjectFolder = sCSSolutionDirectory;
 
 				this.prgConvertProgress.Visible = false;
 				this.lblStatus.Visible = false;
@@ -940,7 +940,7 @@ using System.Windows.Forms;
 			this.mnuMainMenuInsertFile.Enabled = bEnable;
 			// These two stay disabled here even when enabling, and EnableButtons or EnableButtons2
 			// below may turn them on again.
-			this.mnuMainMenuFind.Enabled = false;
+			this.mnuTargetFind.Enabled = false;
 			this.mnuSelectVB.Enabled = false;
 			this.mnuUndo.Enabled = bEnable;
 			if (bEnable)
