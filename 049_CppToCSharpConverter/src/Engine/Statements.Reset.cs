@@ -7,5 +7,6 @@ static partial class Statements
     {
         ClearClassMembers();
         ClearLocalVariables();
+        TypeConverter.Reset();
     }
 }
