@@ -91,10 +91,10 @@ namespace CsTests
         [Fact]
         public void StartStopsAtTheLicenceCheck()
         {
-            bool found = true;
-            new Preloader(ref found);
-            Assert.False(found);
-            Assert.False(GUIUtilities.EmbeddedToClipboardMain());
+            var dialogs = Closing(() => typeof(frmMain).GetMethod("Main", BindingFlags.NonPublic | BindingFlags.Static)
+                .Invoke(null, new object[] { new string[0] }));
+            Assert.Contains("Instant VB could not be started", dialogs.Single());
+            Assert.Equal(1, Application.OpenForms.Count);
         }
 
         // The demo edition's snippet limit is held in the hidden string table, which this build
