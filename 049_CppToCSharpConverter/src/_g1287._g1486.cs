@@ -63,7 +63,7 @@ internal static class _g1486 {
                     declaration += line.Trim();
                     bool firstFlag = false;
                     bool secondFlag = false;
-                    declaration = _g1554._g1555(declaration, true, true, null, true, false, conversionItems, typeMappings, "", null, ref firstFlag, ref secondFlag);
+                    declaration = Dorbevo.Engine.MainPass(declaration, true, true, null, true, false, conversionItems, typeMappings, "", null, ref firstFlag, ref secondFlag);
                     if (keepStaticModifier)
                         declaration = indent + _g1560._g1617 + " " + declaration.TrimStart();
                     // Prefixing the method name keeps statics with the same name in different

@@ -1046,7 +1046,7 @@ static class _g1497
     internal static void _g1502(ref string line, List<string> lines, ref int lineIndex, ref int insertIndex, StringBuilder extraCode, string
         methodName, bool isIndexer, out bool hasParamArray, List<string> defaultValues, string className, List<string> baseClassNames, bool isPrototype, bool omitThisQualifier, string genericParameters, string
         genericConstraints, out bool returnsArray, out bool isExplicitImplementation, bool isOperator, Dictionary<string, _g905>
-        functionPointers, string accessModifier, bool isPreScan, LineCodeType declarationKind, _g1792 context)
+        functionPointers, string accessModifier, bool isPreScan, LineCodeType declarationKind, BlockStructure context)
     {
         hasParamArray = false;
         returnsArray = false;
@@ -1531,7 +1531,7 @@ static class _g1497
 
                                 bool firstFlag = false, secondFlag = false;
 
-                                string converted = _g1554._g1555(call + ";", true, true, context, true, false, new List<MethodReturningAddressSpecifierWhenParameterized>(), new Dictionary<string, string>(), "", null, ref firstFlag, ref secondFlag);
+                                string converted = Dorbevo.Engine.MainPass(call + ";", true, true, context, true, false, new List<MethodReturningAddressSpecifierWhenParameterized>(), new Dictionary<string, string>(), "", null, ref firstFlag, ref secondFlag);
                                 line = line.TrimEnd(new char[0]) + " : " + converted.Trim().TrimEnd(';');
                             }
                             else if (baseIndex == index)
@@ -1553,7 +1553,7 @@ static class _g1497
 
                                 bool firstFlag = false, secondFlag = false;
 
-                                string converted = _g1554._g1555(call + ";", true, true, context, true, false, new List<MethodReturningAddressSpecifierWhenParameterized>(), new Dictionary<string, string>(), "", null, ref firstFlag, ref secondFlag);
+                                string converted = Dorbevo.Engine.MainPass(call + ";", true, true, context, true, false, new List<MethodReturningAddressSpecifierWhenParameterized>(), new Dictionary<string, string>(), "", null, ref firstFlag, ref secondFlag);
                                 line = line.TrimEnd(new char[0]) + " : " + converted.Trim().TrimEnd(';');
                             }
                             else if (!isBaseInitializer[index])
@@ -4273,7 +4273,7 @@ static class _g1497
     /// converted values and '@' escapes. handled is set only when the line held more than "{" or
     /// "};".
     /// </summary>
-    internal static void _g1518(string line, _g1792 context, StringBuilder output, bool appendHeader, string header, ref string pendingComment, out bool handled)
+    internal static void _g1518(string line, BlockStructure context, StringBuilder output, bool appendHeader, string header, ref string pendingComment, out bool handled)
     {
         handled = false;
 

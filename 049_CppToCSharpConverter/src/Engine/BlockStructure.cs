@@ -35,6 +35,11 @@ internal class BlockStructure
 	internal bool RequiresDispose;
 
 	internal string CurrentClassName { get { return ClassStack.Count > 0 ? ClassStack.Peek().Name : ""; } }
+	// The names _g1497 reads the context under: namespace, class and method (by their use in a
+	// call's lookup).
+	internal string _g1793 { get { return CurrentNamespace; } }
+	internal string _g1813 { get { return CurrentClassName; } }
+	internal string _g72 { get { return CurrentMethodName; } }
 	internal string OriginalClassName { get { return CurrentClassName; } }
 	internal string ClassTypeParameters { get { return ClassStack.Count > 0 ? ClassStack.Peek().TypeParameters : ""; } }
 	internal string BaseClassName { get { return ClassStack.Count > 0 && ClassStack.Peek().BaseTypes.Count > 0 ? ClassStack.Peek().BaseTypes[0] : ""; } }
