@@ -32,7 +32,7 @@ internal static class _g1407
 	}
 	internal static void _g1447(ref string p0, out string p1)
 	{
-		p1 = "";
+		StringServices.ExtractComment(ref p0, out p1);
 	}
 	internal static string _g1438(string p0)
 	{

@@ -7,7 +7,11 @@ internal static class _g176
 {
 	internal static string _g237(string p0)
 	{
-		return p0;
+		// The type of a variable declaration line.
+		string text = Analyzer.WithoutAccessLabel(p0).TrimEnd(';');
+		string name = Analyzer.GetDeclaredName(text);
+		int index = name.Length > 0 ? Strings.IndexOfWord(text, name, 0, false, true) : -1;
+		return index > 0 ? text.Substring(0, index).Trim() : "";
 	}
 	internal static string _g186(string p0, int p1)
 	{
@@ -15,6 +19,17 @@ internal static class _g176
 	}
 	internal static void _g216(string p0, bool p1, ref string[] p2, ref string[] p3)
 	{
+		// The parameter types of a method line.
+		int open = p0.IndexOf('(');
+		string inner = open < 0 ? "" : Strings.GetInnerText(p0, open, ArgumentGrouping.Round).Trim();
+		System.Collections.Generic.List<string> types = new System.Collections.Generic.List<string>();
+		if (inner.Length > 0 && inner != "void")
+			foreach (string parameter in Strings.SplitArguments(inner, ',')) {
+				string text = parameter.Split('=')[0].Trim();
+				string name = Strings.GetLastWord(text);
+				types.Add(name.Length > 0 && name.Length < text.Length ? text.Substring(0, text.Length - name.Length).Trim() : text);
+			}
+		p2 = types.ToArray();
 	}
 	internal static bool _g197(string p0, out bool p1)
 	{
@@ -28,27 +43,35 @@ internal static class _g176
 	}
 	internal static bool _g183(string p0)
 	{
-		return false;
+		// A template header.
+		return Strings.StartsWithKeyword(p0.Trim(), "template", false, true);
 	}
 	internal static bool _g180(string p0)
 	{
-		return false;
+		// A function header: a return type and name before a parameter list, no statement keyword.
+		string text = Analyzer.WithoutAccessLabel(Strings.CodeOnly(p0)).Trim();
+		return !System.Text.RegularExpressions.Regex.IsMatch(text, @"^(if|else|while|for|switch|return|do|catch|new|delete|throw)\b") && System.Text.RegularExpressions.Regex.IsMatch(text, @"^[\w:<>,\*&\s~]*[\w\*&>]\s+[\*&]*[\w:~]+\s*\([^;]*\)[\w\s]*(\{.*)?$");
 	}
 	internal static bool _g236(string p0)
 	{
-		return false;
+		// A file-level variable declaration.
+		bool isDataMemberPointer;
+		return Analyzer.IsVariableDeclaration(Analyzer.WithoutAccessLabel(p0), out isDataMemberPointer);
 	}
 	internal static string _g199(string p0)
 	{
-		return p0;
+		// The namespace a line opens.
+		return Analyzer.GetNamespaceName(p0);
 	}
 	internal static bool _g209(string p0)
 	{
-		return false;
+		// A class header.
+		return System.Text.RegularExpressions.Regex.IsMatch(Analyzer.WithoutAccessLabel(p0), @"^((public|private|ref|value|__gc|abstract|sealed)\s+)*class\s+\w+[^;()]*$");
 	}
 	internal static bool _g210(string p0)
 	{
-		return false;
+		// A struct header.
+		return System.Text.RegularExpressions.Regex.IsMatch(Analyzer.WithoutAccessLabel(p0), @"^((public|private|ref|value|__gc|__value)\s+)*struct(\s+\w+)?[^;()]*$");
 	}
 	internal static bool _g214(string p0, string p1, bool p2)
 	{

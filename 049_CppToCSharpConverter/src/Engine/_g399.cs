@@ -55,7 +55,8 @@ internal static class _g399
 	}
 	internal static bool _g411(string p0, List<string> p1, int p2)
 	{
-		return false;
+		// A method implementation header (BlockHelper's test).
+		return BlockHelper.IsMethodImplementation(p0, p1, p2);
 	}
 	internal static void _g460(ref string p0, List<string> p1, ref int p2)
 	{
@@ -69,8 +70,7 @@ internal static class _g399
 	}
 	internal static bool _g417(List<string> p0, string p1, int p2, bool p3, bool p4, out int p5, string p6, bool p7)
 	{
-		p5 = 0;
-		return false;
+		return BlockHelpers.PropertyIsCodeContainingGetAndSetStatements(p0, p1, p2, p3, p4, out p5, p6, p7);
 	}
 	internal static void _g432(string p0, bool p1, bool p2, out string p3, out string p4, out string p5, out bool p6, out bool p7)
 	{
