@@ -23,12 +23,12 @@ internal static class Conversion
 	}
 
 	/// <summary>
-	/// A blank line (its comment already taken off) is emitted as it is.
+	/// A blank line or a line of comment only is emitted as it is.
 	/// </summary>
 	internal static void CheckConditionalCompilation(string line, BlockStructure context, int index, List<string> heldLines, out bool skipLine, out bool handled)
 	{
 		skipLine = false;
-		handled = line.Trim().Length == 0;
+		handled = line.Trim().Length == 0 || line.TrimStart().StartsWith("//");
 	}
 
 	/// <summary>

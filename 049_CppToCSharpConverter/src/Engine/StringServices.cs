@@ -36,7 +36,7 @@ internal static class StringServices
 	{
 		comment = "";
 		string code = Strings.CodeOnly(line);
-		if (code.Length < line.Length && line.Substring(code.Length).StartsWith("//")) {
+		if (code.Length < line.Length && line.Substring(code.Length).StartsWith("//") && code.Trim().Length > 0) {
 			comment = line.Substring(code.Length + 2);
 			line = code.TrimEnd();
 		}
