@@ -20,14 +20,16 @@ internal static class Conversion
 	{
 		orphanClasses.Clear();
 		ClassRegistry.Reset();
+		MemberConverter.ResetTypedefs();
 	}
 
 	/// <summary>
-	/// A blank line or a line of comment only is emitted as it is.
+	/// A blank line or a line of comment only is emitted as it is; a type alias (typedef) is
+	/// noted for the declarations that use it and left out.
 	/// </summary>
 	internal static void CheckConditionalCompilation(string line, BlockStructure context, int index, List<string> heldLines, out bool skipLine, out bool handled)
 	{
-		skipLine = false;
+		skipLine = MemberConverter.RegisterTypedef(line);
 		handled = line.Trim().Length == 0 || line.TrimStart().StartsWith("//");
 	}
 

@@ -276,11 +276,37 @@ internal static class MemberConverter
 		ConvertDeclaration(ref line, out name);
 	}
 
+	// Aliases that typedef lines of the file declared, with the C# type they stand for.
+	private static readonly Dictionary<string, string> typedefs = new Dictionary<string, string>();
+
+	/// <summary>
+	/// "typedef T Alias;": C# has no typedef, so later declarations write T for Alias. False for
+	/// other lines (and function pointer typedefs, which become delegates).
+	/// </summary>
+	internal static bool RegisterTypedef(string line)
+	{
+		Match typedef = Regex.Match(Analyzer.WithoutAccessLabel(line), @"^typedef\s+(.+?)\s*\b(\w+)\s*;$");
+		if (!typedef.Success || typedef.Groups[1].Value.Contains("("))
+			return false;
+		string target = ConvertType(typedef.Groups[1].Value);
+		typedefs[typedef.Groups[2].Value] = target;
+		Types[typedef.Groups[2].Value] = target;
+		return true;
+	}
+
+	internal static void ResetTypedefs()
+	{
+		foreach (string alias in typedefs.Keys)
+			Types.Remove(alias);
+		typedefs.Clear();
+	}
+
 	private static void ConvertDeclaration(ref string line, out string name)
 	{
 		name = "";
 		string indent = Strings.GetIndent(line);
 		string text = Analyzer.WithoutAccessLabel(line);
+
 		bool hasSemicolon = text.EndsWith(";");
 		string body = hasSemicolon ? text.Substring(0, text.Length - 1) : text;
 		Match match = Regex.Match(body, @"^((?:static\s+|const\s+|mutable\s+|volatile\s+|extern\s+|constexpr\s+)*)([A-Za-z_][\w:]*(?:\s*<.*?>)?(?:\s+(?:int|long|short|char|double))*[\s\*&\^]+)([\*&\^]*[A-Za-z_]\w*.*)$");
