@@ -3411,7 +3411,7 @@ static class _g1497
         }
     }
 
-    internal static void _g1508(ref string line, string propertyName, string ownerTypeName, List<string> lines, int lineIndex, string namespaceName, string className, Stack<_g1547>
+    internal static void _g1508(ref string line, string propertyName, string ownerTypeName, List<string> lines, int lineIndex, string namespaceName, string className, Stack<ClassInfo>
         scopes, StringBuilder extraCode, Dictionary<string, string> replacements)
     {
         int closingIndex = -1;

@@ -116,7 +116,7 @@ namespace Dorbevo
 
             Dictionary<string, List<int>> methodCounts = new Dictionary<string, List<int>>();
             Dictionary<string, string> typeRegistry = new Dictionary<string, string>();
-            Dictionary<string, MethodSignature> methodSignatures = new Dictionary<string, MethodSignature>();
+            Dictionary<string, _g905> methodSignatures = new Dictionary<string, _g905>();
             List<List<string>> orphanedMethods = new List<List<string>>();
             List<string> localVariables = new List<string>();
             List<string> templateParameters = null;
@@ -351,7 +351,7 @@ namespace Dorbevo
                                         if (context.InEnum)
                                         {
                                             bool enumLineHandled;
-                                            MemberConverter.ConvertEnumMember(line, context, activeText, hasAttributes, attributes, ref comment, out enumLineHandled);
+                                            _g1497._g1518(line, context, activeText, hasAttributes, attributes, ref comment, out enumLineHandled);
                                             if (enumLineHandled)
                                                 continue;
                                         }
@@ -412,7 +412,7 @@ namespace Dorbevo
                                                             bool isStaticDelegate = Strings.IndexOfKeyword(line, Keywords.Static, 0, false, true) > -1;
                                                             string delegateName = Analyzer.GetDeclaredName(line);
                                                             bool delegateInitializers, delegateRefParameters, delegateModifiersHandled;
-                                                            MemberConverter.ConvertMethodHeader(ref line, lines, ref index, ref lastIndex, activeText, delegateName, false,
+                                                            _g1497._g1502(ref line, lines, ref index, ref lastIndex, activeText, delegateName, false,
                                                                 out delegateInitializers, delegateOverloads, "", null, true, isStaticDelegate,
                                                                 context.PendingTypeParameters, context.PendingConstraints, out delegateRefParameters,
                                                                 out delegateModifiersHandled, false, null, context.CurrentAccess, false, statementType, context);
@@ -433,7 +433,7 @@ namespace Dorbevo
                                                         activeText = mainText;
                                                         context.DeclarationsStarted = true;
                                                         Conversion.ConvertMemberAccess(ref line, false, true);
-                                                        MemberConverter.ConvertShorthandProperty(line, context.CurrentAccess, activeText, context.InInterface);
+                                                        _g1497._g1500(line, context.CurrentAccess, activeText, context.InInterface);
                                                         continue;
                                                     case LineCodeType.ExternHeader:
                                                         activeText = mainText;
@@ -574,7 +574,7 @@ namespace Dorbevo
                                                         {
                                                             bool isStatic = Strings.IndexOfWord(line, Keywords.Static, 0, false, true) > -1;
                                                             string globalName;
-                                                            MemberConverter.ConvertFieldDeclaration(ref line, lines, index, ref lastIndex, context.CurrentClassName,
+                                                            _g1497._g1498(ref line, lines, index, ref lastIndex, context.CurrentClassName,
                                                                 context.ClosedTypeName, out variableComment, context.CurrentAccess, false, context.ClassTypeParameters, out globalName);
                                                             if (activeText == globalsText || globalName.Length > 0)
                                                                 Conversion.RegisterGlobalVariables(ref line, globalVariables);
@@ -692,7 +692,7 @@ namespace Dorbevo
                                                     }
                                                     else
                                                     {
-                                                        MemberConverter.ConvertVariableDeclaration(ref line, lines, ref lastIndex, true, context.Blocks.Count, out variableComment);
+                                                        _g1497._g1499(ref line, lines, ref lastIndex, true, context.Blocks.Count, out variableComment);
                                                         isVariableDeclaration = true;
                                                     }
                                                 }
@@ -719,7 +719,7 @@ namespace Dorbevo
                                                 else if (line.TrimStart().StartsWith(Keywords.For + " (") || line.TrimStart().StartsWith(Keywords.For + "("))
                                                 {
                                                     context.InMethodBody = true;
-                                                    MemberConverter.ConvertForStatement(ref line, context.Blocks.Count, lines, ref lastIndex, out variableComment);
+                                                    _g1497._g1516(ref line, context.Blocks.Count, lines, ref lastIndex, out variableComment);
                                                     context.Blocks.Push(new Block(BlockType.ForBlock));
                                                 }
                                                 else if (line.TrimStart().StartsWith(Keywords.For + " " + Keywords.Each + " (") ||
@@ -742,7 +742,7 @@ namespace Dorbevo
                                                             // in'. A variable with no space in it is left
                                                             // unchanged.
                                                             string declaration = loopVariable + " = foo();";
-                                                            MemberConverter.ConvertVariableDeclaration(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
+                                                            _g1497._g1499(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
                                                             int equalsIndex = declaration.LastIndexOf('=');
                                                             declaration = declaration.Substring(0, equalsIndex).TrimEnd();
                                                             Strings.ReplaceRange(ref line, openParen + 1, inIndex - openParen - 1, declaration);
@@ -792,7 +792,7 @@ namespace Dorbevo
                                                             if (exceptionDeclaration.IndexOf(' ') > -1)
                                                             {
                                                                 string declaration = exceptionDeclaration + ";";
-                                                                MemberConverter.ConvertVariableDeclaration(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
+                                                                _g1497._g1499(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
                                                                 Strings.ReplaceRange(ref line, openParen + 1, closeParen - openParen - 1, declaration.TrimEnd(';'));
                                                             }
                                                             else
@@ -1040,9 +1040,9 @@ namespace Dorbevo
                                                                 if (parameters.Length > 0)
                                                                 {
                                                                     string[] parameterList = Strings.SplitArguments(parameters, ',');
-                                                                    Parameter[] convertedParameters = new Parameter[parameterList.Length];
+                                                                    _g1712[] convertedParameters = new _g1712[parameterList.Length];
                                                                     bool parametersChanged = false;
-                                                                    MemberConverter.ConvertParameters(ref line, openParen, Strings.GetInnerText(line, openParen, ArgumentGrouping.Round),
+                                                                    _g1497._g1503(ref line, openParen, Strings.GetInnerText(line, openParen, ArgumentGrouping.Round),
                                                                         parameterList, convertedParameters, "", mainText, lines, index, ref lastIndex, new List<string>(), "",
                                                                         new List<string>(), "", false, false, LineCodeType.Other, false, ref parametersChanged, null);
                                                                 }
@@ -1883,7 +1883,7 @@ namespace Dorbevo
         private static void ConvertMethodHeader(ref string line, BlockStructure context, ref LineCodeType statementType, bool hasGlobalMembers,
             ref StringBuilder activeText, StringBuilder globalsText, StringBuilder mainText, List<string> lines, ref int index, ref int lastIndex,
             bool isMethodDefinition, string attributes, bool isFunctionPointer, Dictionary<string, string> renamedTypes,
-            Dictionary<string, MethodSignature> methodSignatures, ref string comment, List<MethodReturningAddressSpecifierWhenParameterized> globalVariables,
+            Dictionary<string, _g905> methodSignatures, ref string comment, List<MethodReturningAddressSpecifierWhenParameterized> globalVariables,
             out bool skipLine, out bool emitLine, List<string> localVariables, List<string> insertedLines)
         {
             skipLine = false;
@@ -1959,7 +1959,7 @@ namespace Dorbevo
             context.CurrentMethodIsStatic = isStatic;
 
             bool modifiersHandled;
-            MemberConverter.ConvertMethodHeader(ref line, lines, ref index, ref lastIndex, activeText, context.CurrentMethodName, returnsReference,
+            _g1497._g1502(ref line, lines, ref index, ref lastIndex, activeText, context.CurrentMethodName, returnsReference,
                 out context.HasPendingInitializers, defaultParameterOverloads, className, context.QualifiedClassName, isPrototype, isStatic,
                 context.PendingTypeParameters, context.PendingConstraints, out context.ConvertRefParameters, out modifiersHandled,
                 isConstructor, methodSignatures, context.CurrentAccess, false, statementType, context);
@@ -2023,7 +2023,7 @@ namespace Dorbevo
             bool isIndexer = statementType == LineCodeType.ConvertibleIndexer2005;
             if (isPrototype && !context.InInterface && Analyzer.IsPropertyAccessor(line))
             {
-                MemberConverter.ConvertPropertyDeclaration(ref line, lines, index, context.CurrentMethodName, false);
+                _g1497._g1509(ref line, lines, index, context.CurrentMethodName, false);
                 Converters.AddAccessModifier(ref line, context.CurrentAccess, context.IsManagedRefType, context.IsManagedValueType);
                 return;
             }
@@ -2031,27 +2031,27 @@ namespace Dorbevo
             if (statementType == LineCodeType.Property2003)
             {
                 if (context.InInterface)
-                    MemberConverter.ConvertPropertyDeclaration(ref line, lines, index, context.CurrentMethodName, true);
+                    _g1497._g1509(ref line, lines, index, context.CurrentMethodName, true);
                 else
                 {
                     // Property2003 names drop their first four characters, e.g. 'get_Size' gives
                     // 'Size'. The name must be at least four characters long.
                     string propertyName = context.CurrentMethodName.Substring(4);
                     if (!isPrototype)
-                        MemberConverter.ConvertProperty2003(ref line, context.CurrentMethodName, propertyName, lines, index,
+                        _g1497._g1508(ref line, context.CurrentMethodName, propertyName, lines, index,
                             context.CurrentNamespace, className, context.ClassStack, activeText, renamedTypes);
                     Strings.ReplaceKeyword(ref line, " " + context.CurrentMethodName, " " + propertyName, false);
                     Strings.ReplaceKeyword(ref line, "__" + Keywords.Property + " ", "", false);
                 }
             }
             else if (statementType == LineCodeType.NonConvertibleIndexer2005)
-                MemberConverter.ConvertIndexer(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText, context.SetAccessorText, isPrototype);
+                _g1497._g1507(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText, context.SetAccessorText, isPrototype);
             else if (statementType == LineCodeType.Property2005 || isIndexer)
             {
                 if (isPrototype)
-                    MemberConverter.ConvertPropertyPrototype(ref line, context.CurrentMethodName, lines, index, context.InInterface, isIndexer);
+                    _g1497._g1505(ref line, context.CurrentMethodName, lines, index, context.InInterface, isIndexer);
                 else
-                    MemberConverter.ConvertProperty(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText,
+                    _g1497._g1506(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText,
                                                     context.SetAccessorText, isIndexer, out modifiersHandled);
                 // 'default[' names the indexer and becomes 'this['.
                 if (isIndexer)
@@ -2063,7 +2063,7 @@ namespace Dorbevo
                 // Whether the operator returns a reference is read from the source line. For
                 // example, 'Foo& operator=(' contains '&operator' once spaces are removed.
                 bool returnsReferenceOperator = Messages.CurrentLine.Trim().Replace(" ", "").Contains("&operator");
-                MemberConverter.ConvertOperator(ref line, lines, index, isPrototype, returnsReferenceOperator);
+                _g1497._g1504(ref line, lines, index, isPrototype, returnsReferenceOperator);
             }
 
             // Methods in the globals class count as static unless they are orphaned.
@@ -2733,7 +2733,7 @@ namespace Dorbevo
         {
             skipLine = false;
             bool endsStatement, isGet, isSet, isTry, isCatch, isFinally, isElse, isDo, isOpeningBrace, isClosingBrace;
-            MemberConverter.AnalyzeBraceLine(line, out isBraceLine, out endsStatement, out isTry, out isCatch, out isFinally,
+            _g1497._g1515(line, out isBraceLine, out endsStatement, out isTry, out isCatch, out isFinally,
                                              out isGet, out isSet, out isElse, out isDo, out isOpeningBrace, out isClosingBrace);
             if (!isBraceLine)
                 return;

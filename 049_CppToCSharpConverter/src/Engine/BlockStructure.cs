@@ -41,18 +41,19 @@ internal class BlockStructure
 	internal string _g1813 { get { return CurrentClassName; } }
 	internal string _g72 { get { return CurrentMethodName; } }
 	internal string OriginalClassName { get { return CurrentClassName; } }
-	internal string ClassTypeParameters { get { return ClassStack.Count > 0 ? ClassStack.Peek().TypeParameters : ""; } }
+	// The class being converted is generic.
+	internal bool ClassTypeParameters { get { return ClassStack.Count > 0 && ClassStack.Peek().TypeParameters.Length > 0; } }
 	internal string BaseClassName { get { return ClassStack.Count > 0 && ClassStack.Peek().BaseTypes.Count > 0 ? ClassStack.Peek().BaseTypes[0] : ""; } }
 
 	/// <summary>
-	/// The enclosing classes' names from the outermost, joined by '.'.
+	/// The enclosing classes' names, from the outermost.
 	/// </summary>
-	internal string QualifiedClassName {
+	internal List<string> QualifiedClassName {
 		get {
 			List<string> names = new List<string>();
 			foreach (ClassInfo info in ClassStack)
 				names.Insert(0, info.Name);
-			return string.Join(".", names.ToArray());
+			return names;
 		}
 	}
 }

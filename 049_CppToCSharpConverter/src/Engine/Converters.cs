@@ -12,7 +12,7 @@ internal static class Converters
 	/// Preprocessor lines with no C# counterpart: #include and #pragma once go, other #pragma
 	/// lines become comments. Conditional compilation lines stay for MainPass.
 	/// </summary>
-	internal static bool HandleDirective(ref string line, List<string> heldLines, StringBuilder usings, string comment, string qualifiedClassName, out bool emitDirective, ref int flushedCount, StringBuilder mainText, StringBuilder globalsText, ref string pendingTypeParameters)
+	internal static bool HandleDirective(ref string line, List<string> heldLines, StringBuilder usings, string comment, List<string> enclosingClasses, out bool emitDirective, ref int flushedCount, StringBuilder mainText, StringBuilder globalsText, ref string pendingTypeParameters)
 	{
 		emitDirective = false;
 		string text = line.Trim();
@@ -158,8 +158,9 @@ internal static class Converters
 	}
 
 	// Static members of the own class called through "Class::" stay unqualified.
-	internal static void QualifyStaticCalls(ref string line, string qualifiedClassName, bool isStaticMethod, string extra)
+	internal static void QualifyStaticCalls(ref string line, List<string> enclosingClasses, bool isStaticMethod, string extra)
 	{
+		string qualifiedClassName = string.Join(".", enclosingClasses.ToArray());
 		if (qualifiedClassName.Length > 0)
 			Strings.ReplaceAll(ref line, qualifiedClassName + "::", qualifiedClassName + ".", false, false, true);
 	}

@@ -38,8 +38,20 @@ internal static class _g176
 	}
 	internal static string _g179(string p0, string p1, out string p2)
 	{
-		p2 = p0;
-		return p0;
+		// The name declared after typeName (past template arguments and pointer marks); p2 is the
+		// text after the name.
+		string text = p0.TrimStart();
+		int index = text.StartsWith(p1) ? p1.Length : 0;
+		if (index < text.Length && text.Substring(index).TrimStart().StartsWith("<")) {
+			int open = text.IndexOf('<', index);
+			int close = Strings.GetClosingIndex(text, open, ArgumentGrouping.Angle);
+			index = close > -1 ? close + 1 : index;
+		}
+		while (index < text.Length && " *&^%".IndexOf(text[index]) > -1)
+			index++;
+		string name = Strings.GetFirstWord(text.Substring(index));
+		p2 = text.Substring(System.Math.Min(text.Length, index + name.Length));
+		return name;
 	}
 	internal static bool _g183(string p0)
 	{
@@ -87,8 +99,11 @@ internal static class _g176
 	}
 	internal static string _g207(string p0, out bool p1)
 	{
-		p1 = false;
-		return p0;
+		// The type that starts a declaration line (written as it stands).
+		string line = p0;
+		string modifiers;
+		p1 = true;
+		return _g908.DeclarationType(ref line, out modifiers);
 	}
 	internal static string _g208(string p0)
 	{

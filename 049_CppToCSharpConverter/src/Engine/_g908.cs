@@ -5,6 +5,31 @@ using System.Text;
 
 internal static class _g908
 {
+	private static readonly System.Text.RegularExpressions.Regex LeadingType = new System.Text.RegularExpressions.Regex(@"^((?:unsigned|signed|long|short)\s+)*[A-Za-z_]\w*(\s*::\s*[A-Za-z_]\w*)*");
+
+	/// <summary>
+	/// The type that starts a declaration line, with the modifier words before it taken off
+	/// (handed back in modifiers) and the type written as C# writes it; "" when none.
+	/// </summary>
+	internal static string DeclarationType(ref string line, out string modifiers)
+	{
+		string indent = Strings.GetIndent(line);
+		string text = Analyzer.WithoutAccessLabel(line);
+		System.Text.RegularExpressions.Match words = System.Text.RegularExpressions.Regex.Match(text, @"^((static|const|constexpr|mutable|volatile|register|inline|extern)\s+)+");
+		modifiers = words.Value;
+		text = text.Substring(words.Length);
+		System.Text.RegularExpressions.Match type = LeadingType.Match(text);
+		if (!type.Success) {
+			line = indent + text;
+			return "";
+		}
+		string csType = MemberConverter.ConvertType(type.Value);
+		if (csType.EndsWith("[]") || csType.Contains("<"))
+			csType = type.Value.Replace("::", ".");
+		line = indent + csType + text.Substring(type.Length);
+		return csType;
+	}
+
 	internal static string _g993(string p0, string p1, out bool p2, out bool p3, out bool p4, out bool p5)
 	{
 		p2 = false;
@@ -70,14 +95,18 @@ internal static class _g908
 	}
 	internal static void _g991(ref string p0, string p1, string p2, List<string> p3, int p4, out string p5, out string p6, out string p7, out bool p8, out bool p9, out bool p10, out bool p11, out bool p12)
 	{
-		p5 = p1;
-		p6 = p1;
-		p7 = p1;
-		p8 = false;
-		p9 = false;
+		// A field declaration: static, const, mutable and volatile are taken off (and reported),
+		// the type as C# writes it; p5 is the first declared name, p6 the type.
+		string modifiers;
+		p6 = DeclarationType(ref p0, out modifiers);
+		p8 = modifiers.Contains("static");
+		p9 = modifiers.Contains("const");
+		p12 = modifiers.Contains("volatile");
 		p10 = false;
-		p11 = false;
-		p12 = false;
+		string remainder;
+		p5 = p6.Length > 0 ? _g176._g179(p0, p6, out remainder) : "";
+		p7 = "";
+		p11 = p6.Length == 0 || p5.Length == 0;
 	}
 	internal static void _g944(ref string p0, string p1, string p2, bool p3, bool p4, bool p5, bool p6)
 	{
@@ -106,8 +135,12 @@ internal static class _g908
 	}
 	internal static void _g990(ref string p0, out bool p1, out bool p2)
 	{
-		p1 = false;
-		p2 = false;
+		// A local declaration: const and volatile are taken off (and reported), the type as C#
+		// writes it.
+		string modifiers;
+		DeclarationType(ref p0, out modifiers);
+		p1 = modifiers.Contains("const");
+		p2 = modifiers.Contains("volatile");
 	}
 	internal static void _g956(ref string p0, int p1, out bool p2)
 	{
@@ -150,10 +183,10 @@ internal static class _g908
 		p1 = "";
 		return false;
 	}
-	internal static void _g959(List<string> p0, string p1, string p2, int p3, string p4, string p5, string p6, Stack<_g1547> p7, StringBuilder p8, Dictionary<string, string> p9)
+	internal static void _g959(List<string> p0, string p1, string p2, int p3, string p4, string p5, string p6, Stack<ClassInfo> p7, StringBuilder p8, Dictionary<string, string> p9)
 	{
 	}
-	internal static void _g960(List<string> p0, string p1, string p2, int p3, string p4, string p5, string p6, Stack<_g1547> p7, StringBuilder p8, Dictionary<string, string> p9)
+	internal static void _g960(List<string> p0, string p1, string p2, int p3, string p4, string p5, string p6, Stack<ClassInfo> p7, StringBuilder p8, Dictionary<string, string> p9)
 	{
 	}
 	internal static void _g937(ref string p0)
