@@ -315,6 +315,13 @@ internal static class Conversion
 		}
 		if (paren > -1)
 			text = head + text.Substring(paren);
+		// The program's entry point: C# calls it Main, with the arguments as a string array.
+		if (methodName == "main" && classDepth == 0 && qualifier.Length == 0 && paren > -1) {
+			methodName = "Main";
+			int close = Strings.GetClosingIndex(text, text.IndexOf('('), ArgumentGrouping.Round);
+			string parameters = close < 0 ? "" : text.Substring(text.IndexOf('(') + 1, close - text.IndexOf('(') - 1).Trim();
+			text = Regex.Replace(text.Substring(0, text.IndexOf('(')), @"\bmain\s*$", "Main") + "(" + (parameters.Length > 0 && parameters != "void" ? "string[] args" : "") + (close < 0 ? ")" : text.Substring(close));
+		}
 		string kind = Regex.IsMatch(code, @"\)\s*(const\s*)?=\s*0\s*;") ? "pure" : Regex.IsMatch(code, @"\b(sealed|final)\b") ? "sealed" : Regex.IsMatch(code, @"^\s*virtual\b|\boverride\b") ? "virtual" : "";
 		ClassRegistry.RecordMethod(ownerClass, methodName, kind);
 		// Trailing const, override/final markers and inline/explicit words have no C# place.
