@@ -144,7 +144,7 @@ internal static class Analyzer
 			return LineCodeType.Property2003;
 		if (text.StartsWith("[DllImport") || Regex.IsMatch(text, @"^extern\s+[^;]*\(.*\)\s*;$") && text.Contains("__declspec(dllimport)"))
 			return LineCodeType.APIDeclaration;
-		if (IsOperatorDeclaration(text))
+		if (Regex.IsMatch(text, @"\boperator\s*([^\w\s]{1,3}|\(\)|\[\]|new|delete|\w+)\s*\(") && !text.StartsWith("return"))
 			return LineCodeType.OperatorHeader;
 		if (text.Contains("(") && Regex.IsMatch(text, @"^[\w:<>,\*&\s~\[\]]*[\w~]+\s*\("))
 		{
@@ -298,10 +298,10 @@ internal static class Analyzer
 		return Regex.IsMatch(WithoutAccessLabel(line), @"\b(get|set)_\w+\s*\(");
 	}
 
+	// The subscript operator, which C# writes as an indexer.
 	internal static bool IsOperatorDeclaration(string line)
 	{
-		string text = WithoutAccessLabel(line);
-		return Regex.IsMatch(text, @"\boperator\s*([^\w\s]{1,3}|\(\)|\[\]|new|delete|\w+)\s*\(") && !text.StartsWith("return");
+		return Regex.IsMatch(WithoutAccessLabel(line), @"\boperator\s*\[\s*\]\s*\(");
 	}
 
 	/// <summary>

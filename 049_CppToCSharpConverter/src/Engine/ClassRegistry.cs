@@ -42,6 +42,8 @@ internal static class ClassRegistry
 		methods[className][methodName] = kind;
 	}
 
+	internal static IEnumerable<string> TypeNames { get { return bases.Keys; } }
+
 	internal static List<string> GetBaseClasses(string className)
 	{
 		List<string> result;

@@ -266,14 +266,14 @@ internal static class Conversion
 	/// Class:: qualifier taken off (the class is noted for FinalPass); const and inline
 	/// dropped; prototypes whose implementation comes later are skipped.
 	/// </summary>
-	internal static void ConvertMethodSignature(ref string line, ref LineCodeType statementType, bool fullConversion, List<string> lines, ref int index, StringBuilder output, ref int lastIndex, bool isMethodDefinition, string className, bool inInterface, string closedTypeName, string attributes, Stack<ClassInfo> classStack, int classDepth, ref bool inMethodBody, bool isFunctionPointer, Dictionary<string, string> renamedTypes, string currentAccess, string currentNamespace, ref string getAccessorText, ref string setAccessorText, out bool skipHeader, out bool isForwardDeclaration, out string methodName, out bool returnsReference, out bool isPrototype, out bool isDestructor, out bool isConstructor, out bool implementationMissing, out bool suppressModifiers, ExtractFunctionPointerReturnTypeMethod extractReturnType, ConvertFunctionPointerReturnTypeMethod convertReturnType, out bool requiresDispose, List<string> insertedLines)
+	internal static void ConvertMethodSignature(ref string line, ref LineCodeType statementType, bool fullConversion, List<string> lines, ref int index, StringBuilder output, ref int lastIndex, bool isMethodDefinition, string className, bool inInterface, string closedTypeName, string attributes, Stack<ClassInfo> classStack, int classDepth, ref bool inMethodBody, bool isFunctionPointer, Dictionary<string, string> renamedTypes, string currentAccess, string currentNamespace, ref string getAccessorText, ref string setAccessorText, out bool skipHeader, out bool isForwardDeclaration, out string methodName, out bool isIndexer, out bool isPrototype, out bool isDestructor, out bool isConstructor, out bool implementationMissing, out bool suppressModifiers, ExtractFunctionPointerReturnTypeMethod extractReturnType, ConvertFunctionPointerReturnTypeMethod convertReturnType, out bool requiresDispose, List<string> insertedLines)
 	{
 		skipHeader = false;
 		isForwardDeclaration = false;
 		implementationMissing = false;
 		suppressModifiers = false;
 		requiresDispose = false;
-		returnsReference = false;
+		isIndexer = false;
 		string indent = Strings.GetIndent(line);
 		string text = Analyzer.WithoutAccessLabel(line);
 		string code = Strings.CodeOnly(text);
@@ -307,7 +307,8 @@ internal static class Conversion
 		string ownerClass = qualifier.Length > 0 ? qualifier : className;
 		isDestructor = methodName.StartsWith("~");
 		isConstructor = !isDestructor && methodName.Length > 0 && methodName == Regex.Replace(ownerClass, @"<.*$", "");
-		returnsReference = Regex.IsMatch(head, @"&\s*\w+\s*$");
+		// An indexer: operator[] or a C++/CLI "default[...]" property.
+		isIndexer = Regex.IsMatch(methodName, @"^operator\s*\[\s*\]$") || Regex.IsMatch(code, @"\bdefault\s*\[");
 		if (qualifier.Length > 0 && classDepth == 0) {
 			if (!orphanClasses.ContainsKey(methodName))
 				orphanClasses.Add(methodName, new Queue<string>());

@@ -188,9 +188,19 @@ internal static class Converters
 		line = Regex.Replace(line, @"\(\s*\*\s*(\w+)\s*\)\s*\.", "$1.");
 	}
 
-	// "ClassName obj;" constructs nothing in C#: calls of the own constructor stay as they are.
+	// A temporary of a class of the file, "V(1, 2)", is created with new in C#.
 	internal static void ConvertConstructorCalls(ref string line, string className)
 	{
+		foreach (string type in ClassRegistry.TypeNames) {
+			int index = -1;
+			while ((index = Strings.IndexOfWord(line, type, index + 1, false, true)) > -1) {
+				string before = line.Substring(0, index).TrimEnd();
+				if (!line.Substring(index + type.Length).TrimStart().StartsWith("(") || before.Length == 0 || before.EndsWith("new") || before.EndsWith(".") || before.EndsWith("~") || before.EndsWith(":") || Strings.IsIdentifierChar(before[before.Length - 1]) && !before.EndsWith("return"))
+					continue;
+				line = line.Insert(index, "new ");
+				index += 4;
+			}
+		}
 	}
 
 	// String literals: L"..." and u8"..." prefixes go.
