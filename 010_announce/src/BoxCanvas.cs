@@ -36,7 +36,7 @@ namespace announce
 		/// Holds BoxMover objects, which add themselves when created and remove themselves when
 		/// their thread ends.
 		/// </summary>
-		public ArrayList listeners = new ArrayList();
+		public ArrayList listeners = ArrayList.Synchronized(new ArrayList());
 
 		public BoxCanvas()
 		{
@@ -133,7 +133,8 @@ namespace announce
 		private void pic_MouseDown(object sender, System.Windows.Forms.MouseEventArgs e)
 		{
 			((EventDemo)Tag).clicks++;
-			foreach( BoxMover m in listeners ) // iterate over the listener list
+			// A copy, as a hit mover's thread removes itself from the list while it is iterated.
+			foreach( BoxMover m in listeners.ToArray() ) // iterate over the listener list
 				m.isHit(e.X,e.Y);
 		}
 	}

@@ -121,6 +121,10 @@ namespace announce
 		/// </summary>
 		private void go(int speed)
 		{
+			// The movers of an earlier Go end (and blacken their boxes) before movers[] takes the
+			// new ones, so End and Dispose reach every running mover.
+			stop();
+			foreach (Thread t in movers) if (t != null) t.Join();
 			disp.reset();
 			clicks = 0;
 			for(int i=0; i < MAX; i++) {

@@ -289,11 +289,12 @@ Public Class GuageFrm
 
     Private Sub cmdRemoveNeedle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemoveNeedle.Click
         ' Repeats the needle calls of cmdDrawNeedle_Click in the background colour, so it only
-        ' covers needles drawn with the same percent and width.
-        MyGuageBM.DrawNeedle(25, 3, 0, MyGuageBM.GuageBackGroundColor)
+        ' covers needles drawn with the same percent and width. The stored length is 20 by now, so
+        ' the first call sets again the default of 60 that the first three needles were drawn with.
+        MyGuageBM.DrawNeedle(25, 3, 60, MyGuageBM.GuageBackGroundColor)
         MyGuageBM.DrawNeedle(10, 3, 0, MyGuageBM.GuageBackGroundColor)
         MyGuageBM.DrawNeedle(50, 3, 0, MyGuageBM.GuageBackGroundColor)
-        MyGuageBM.DrawNeedle(66, 3, 0, MyGuageBM.GuageBackGroundColor)
+        MyGuageBM.DrawNeedle(66, 3, 20, MyGuageBM.GuageBackGroundColor)
         PictureBox1.Refresh()
     End Sub
 

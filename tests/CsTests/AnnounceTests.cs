@@ -44,5 +44,52 @@ namespace CsTests
             }
             finally { form.Close(); }
         }
+
+        [Fact]
+        public void AClickGoesOnWhileTheHitMoverLeavesTheList()
+        {
+            var form = new EventDemo();
+            form.Show();
+            try
+            {
+                Call(form, "goSlow_Click", form, EventArgs.Empty);
+                var canvas = (BoxCanvas)Get(form, "disp");
+                var states = (int[])Get(canvas, "boxState");
+                var deadline = DateTime.Now.AddSeconds(5);
+                while (Array.IndexOf(states, 0) < 8 && DateTime.Now < deadline) Thread.Sleep(50);
+                var hit = (BoxMover)canvas.listeners[0];
+                var next = (BoxMover)canvas.listeners[1];
+                var held = new ManualResetEvent(false);
+                // Holding the next mover keeps the click on it until the hit mover has left the list.
+                var holder = new Thread(() => { lock (next) { held.Set(); hit.me.Join(3000); } });
+                holder.Start();
+                held.WaitOne();
+                int x, y;
+                lock (hit) { x = (int)Get(hit, "x"); y = (int)Get(hit, "y"); }
+                Call(canvas, "pic_MouseDown", canvas, new MouseEventArgs(MouseButtons.Left, 1, x + 7, y + 7, 0));
+                holder.Join();
+                Assert.False(hit.me.IsAlive);
+                Assert.False(canvas.listeners.Contains(hit));
+            }
+            finally { Call(form, "end_Click", form, EventArgs.Empty); form.Close(); }
+        }
+
+        [Fact]
+        public void EndAfterTwoGoesStopsEveryMover()
+        {
+            var form = new EventDemo();
+            form.Show();
+            try
+            {
+                Call(form, "goSlow_Click", form, EventArgs.Empty);
+                var first = (Thread[])((Thread[])Get(form, "movers")).Clone();
+                Call(form, "goFast_Click", form, EventArgs.Empty);
+                Call(form, "end_Click", form, EventArgs.Empty);
+                foreach (Thread t in first) Assert.True(t.Join(3000));
+                foreach (Thread t in (Thread[])Get(form, "movers")) Assert.True(t.Join(3000));
+                Assert.All(new ArraySegment<int>((int[])Get(Get(form, "disp"), "boxState"), 0, 8), s => Assert.Equal(2, s));
+            }
+            finally { form.Close(); }
+        }
     }
 }

@@ -18,4 +18,24 @@ Public Class GuageTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub RemoveNeedleLeavesNoneOfTheDrawnNeedles()
+        Dim f As New Guage.GuageFrm()
+        f.Show()
+        Try
+            CType(GetMember(f, "cmdDrawGuageFromClass"), Button).PerformClick()
+            CType(GetMember(f, "cmdDrawNeedle"), Button).PerformClick()
+            CType(GetMember(f, "cmdRemoveNeedle"), Button).PerformClick()
+            Dim shown As Bitmap = CType(CType(GetMember(f, "PictureBox1"), PictureBox).Image, Bitmap)
+            For x As Integer = 0 To shown.Width - 1
+                For y As Integer = 0 To shown.Height - 1
+                    ' The needles were red, blue and green; the gauge itself has none of them.
+                    Assert.DoesNotContain(shown.GetPixel(x, y).ToArgb(), {Color.Red.ToArgb(), Color.Blue.ToArgb(), Color.Green.ToArgb()})
+                Next
+            Next
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
