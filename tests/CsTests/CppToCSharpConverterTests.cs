@@ -56,6 +56,9 @@ namespace CsTests
                 form.Dispose();
             }
             try { Directory.Delete(dir, true); } catch { }
+            // The settings read later in this process are the defaults, not this test's.
+            DorbevoSettings.Reset();
+            EnvironmentPublic.IsCmdLineLaunch = false;
         }
 
         static CppMainForm Start(string[] args)
