@@ -1,0 +1,54 @@
+extern alias CppToCSharp;
+
+using System.Linq;
+using Xunit;
+using Engine = CppToCSharp::Dorbevo.Engine;
+using Notices = CppToCSharp::_g823;
+
+namespace CsTests
+{
+    // 049's conversion engine, run as ConverterPublicMethods and FolderConvert run it. The hidden
+    // keyword table stays encoded, so the passes that need its keywords go wrong where they meet
+    // one; these tests check what still converts, and the demo edition's line limit.
+    public class CppToCSharpEngineTests
+    {
+        [Fact]
+        public void ClassWithMembersAndMainBecomeCSharp()
+        {
+            string cs = Engine.ConvertCode("#include <iostream>\nclass Point\n{\npublic:\n    Point(int x) : x_(x) {}\n" +
+                "    int GetX() const { return x_; }\nprivate:\n    int x_;\n};\n\nint main()\n{\n    Point* p = new Point(1);\n" +
+                "    std::cout << p->GetX() << std::endl;\n    delete p;\n    return 0;\n}\n");
+            Assert.Contains("public class Point\r\n{\r\n    public Point(int x)\r\n    {\r\n        this.x_ = x;\r\n    }", cs);
+            Assert.Contains("    public int GetX()\r\n    {\r\n        return x_;\r\n    }\r\n    private int x_;\r\n}", cs);
+            Assert.Contains("public static class GlobalMembers", cs);
+            Assert.Contains("        Point p = new Point(1);\r\n        Console.Write(p.GetX());\r\n        Console.Write(\"\\n\");\r\n        p = null;", cs);
+        }
+
+        [Fact]
+        public void PureVirtualMakesTheClassAbstractAndTheDerivedMethodAnOverride()
+        {
+            string cs = Engine.ConvertCode("class Shape\n{\npublic:\n    virtual double Area() const = 0;\n};\n" +
+                "class Square : public Shape\n{\npublic:\n    double Area() const { return 1.0; }\n};\n");
+            Assert.Contains("public abstract class Shape", cs);
+            Assert.Contains("    public abstract double Area();", cs);
+            Assert.Contains("public class Square : Shape", cs);
+            Assert.Contains("    public override double Area()", cs);
+        }
+
+        [Fact]
+        public void DefaultParameterBecomesAnOverload()
+        {
+            string cs = Engine.ConvertCode("void Report(int count, bool verbose = false)\n{\n}\n");
+            Assert.Contains("    public static void Report(int count)\r\n    {\r\n        Report(count, false);\r\n    }", cs);
+            Assert.Contains("    public static void Report(int count, bool verbose)", cs);
+        }
+
+        [Fact]
+        public void DemoEditionRefusesMoreThan200CodeLines()
+        {
+            string code = string.Join("\n", Enumerable.Range(0, 201).Select(i => "int f" + i + "() { return " + i + "; }"));
+            Assert.Equal("", Engine.ConvertCode(code));
+            Assert.Contains("up to 200 code lines", Notices.Notice);
+        }
+    }
+}
