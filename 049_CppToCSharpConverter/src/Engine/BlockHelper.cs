@@ -119,7 +119,7 @@ internal static class BlockHelper
 		if (code.Length != text.Length || code.Contains("\"") || code.Contains("'"))
 			return;
 		text = Regex.Replace(text, @"\b(if|while|for|foreach|switch|catch|using|lock)\(", "$1 (");
-		text = Regex.Replace(text, @",(?=\S)", ", ");
+		text = Regex.Replace(text, @",(?=[^\s,\]])", ", ");
 		line = indent + text;
 	}
 
