@@ -31,6 +31,9 @@ internal static class Analyzer
 				continue;
 			if (Regex.IsMatch(text, @"^(template|namespace|class|struct|union|enum|typedef|using|extern|interface|public|private)\b") || Regex.IsMatch(text, @"^[\w:<>,\*&\s~]+\([^;]*\)\s*(const)?\s*(\{.*)?$"))
 				return false;
+			// A prototype: a type and a name before a parameter list.
+			if (Regex.IsMatch(text, @"^[\w:<>\*&]+[\s\*&]+[\w:~]+\s*\([^;=]*\)\s*(const\s*)?;$") && !Regex.IsMatch(text, @"^(return|delete|throw|new|else|goto)\b"))
+				return false;
 		}
 		return true;
 	}

@@ -122,9 +122,10 @@ internal static class ConverterUtility
 		Strings.ReplaceAll(ref line, oldText, newText, wholeWord, ignoreCase, outsideStrings);
 	}
 
+	// The text may be a literal (a format string), so literals are searched too.
 	internal static void ReplaceText(ref string line, string oldText, string newText, bool wholeWord)
 	{
-		Strings.ReplaceAll(ref line, oldText, newText, wholeWord, false, true);
+		Strings.ReplaceAll(ref line, oldText, newText, wholeWord, false, false);
 	}
 
 	internal static void ReplaceText(ref string line, string oldText, string newText, bool wholeWord, bool ignoreCase, bool outsideStrings)
