@@ -14,6 +14,11 @@ namespace CsTests
 
         static object Get(object o, string name) { return o.GetType().GetField(name, Any).GetValue(o); }
         static void Call(object o, string name, params object[] args) { o.GetType().GetMethod(name, Any).Invoke(o, args); }
+        static bool Covers(object box, object m)
+        {
+            int x = (int)Get(m, "x") + 7, y = (int)Get(m, "y") + 7, bx = (int)Get(box, "x"), by = (int)Get(box, "y");
+            return x > bx && x < bx + BoxCanvas.BOXSIZE && y > by && y < by + BoxCanvas.BOXSIZE;
+        }
 
         [Fact]
         public void GoClickHitsABoxAndEndStopsThemAll()
@@ -29,10 +34,20 @@ namespace CsTests
                 while (Array.IndexOf(states, 0) < 8 && DateTime.Now < deadline) Thread.Sleep(50);
                 Assert.All(new ArraySegment<int>(states, 0, 8), s => Assert.Equal(1, s));
 
-                var mover = (BoxMover)canvas.listeners[canvas.listeners.Count - 1];
-                int id = (int)Get(mover, "id");
-                lock (mover)
+                // Holding every mover keeps each box where it is once its thread blocks; the click goes to
+                // the middle of a box no other box covers, so it hits that one mover alone.
+                var all = canvas.listeners.ToArray();
+                foreach (object m in all) Monitor.Enter(m);
+                BoxMover mover;
+                try
+                {
+                    deadline = DateTime.Now.AddSeconds(5);
+                    while (Array.Exists(all, m => (((BoxMover)m).me.ThreadState & ThreadState.WaitSleepJoin) == 0) && DateTime.Now < deadline) Thread.Sleep(10);
+                    mover = (BoxMover)Array.Find(all, m => Array.FindAll(all, o => Covers(o, m)).Length == 1);
                     Call(canvas, "pic_MouseDown", canvas, new MouseEventArgs(MouseButtons.Left, 1, (int)Get(mover, "x") + 7, (int)Get(mover, "y") + 7, 0));
+                }
+                finally { foreach (object m in all) Monitor.Exit(m); }
+                int id = (int)Get(mover, "id");
                 Assert.Equal("1", form.gameClicks.Text);
                 Assert.True(mover.me.Join(3000));
                 Assert.Equal(2, states[id]);
