@@ -50,7 +50,8 @@ internal static class Keywords
 }
 
 /// <summary>
-/// C# keywords that may stand as names in C++ code and are then escaped with '@'.
+/// C# keywords that may stand as names in C++ code and are then escaped with '@' (the type
+/// keywords are left out: converted code writes them as types).
 /// </summary>
 internal static class CSharpKeywords
 {
@@ -58,7 +59,7 @@ internal static class CSharpKeywords
 
 	static CSharpKeywords()
 	{
-		foreach (string keyword in "as base checked decimal event fixed foreach implicit in is lock object out override params readonly ref sbyte sealed stackalloc string typeof uint ulong unchecked ushort internal".Split(' '))
+		foreach (string keyword in "as base checked event fixed foreach implicit in is lock out override params readonly ref sealed stackalloc typeof unchecked internal".Split(' '))
 			Keywords.Add(keyword, keyword);
 	}
 }

@@ -7,6 +7,7 @@ internal static class _g736
 {
 	internal static bool _g748(string p0)
 	{
-		return false;
+		// A C# keyword that C++ code may use as a name, so it needs the '@' escape.
+		return CSharpKeywords.Keywords.ContainsKey(p0.Trim());
 	}
 }
