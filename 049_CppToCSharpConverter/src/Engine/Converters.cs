@@ -216,7 +216,7 @@ internal static class Converters
 	internal static void PrepareFormatting(List<string> lines)
 	{
 		Formatter.Reset();
-		Regex collections = new Regex(@"\b(List|Dictionary|SortedDictionary|HashSet|SortedSet|LinkedList|Stack|Queue|KeyValuePair)<");
+		Regex collections = new Regex(@"\b(List|Dictionary|SortedDictionary|HashSet|SortedSet|LinkedList|Stack|Queue|KeyValuePair)\s*<");
 		bool used = false;
 		// It goes after the leading #define lines (C# wants them first) and usings.
 		int lastUsing = -1;

@@ -125,9 +125,11 @@ internal static class MemberConverter
 	}
 
 
+	// The last pass: temporary names go, the converter's own collection names become .NET's.
 	internal static void RemoveTemporaryMarkers(ref string line)
 	{
 		line = line.Replace("DorbevoTempFlag_", "");
+		FunctionTranslator.TranslateIteratorTypes(ref line);
 	}
 
 

@@ -11,6 +11,10 @@ internal static class _g908
 	/// The type that starts a declaration line, with the modifier words before it taken off
 	/// (handed back in modifiers) and the type written as C# writes it; "" when none.
 	/// </summary>
+	private static readonly Dictionary<string, string> ClassicNames = new Dictionary<string, string> {
+		{ "vector", "ClassicVector" }, { "list", "ClassicLinkedList" }, { "queue", "ClassicQueue" },
+		{ "stack", "ClassicStack" }, { "map", "ClassicMap" }, { "set", "ClassicSet" } };
+
 	internal static string DeclarationType(ref string line, out string modifiers)
 	{
 		string indent = Strings.GetIndent(line);
@@ -26,6 +30,11 @@ internal static class _g908
 		string csType = MemberConverter.ConvertType(type.Value);
 		if (csType.EndsWith("[]") || csType.Contains("<"))
 			csType = type.Value.Replace("::", ".");
+		// A standard container takes the converter's own collection name, which the passes know
+		// (FunctionTranslator turns its members and, at the end, its name into .NET's).
+		string container;
+		if (ClassicNames.TryGetValue(csType.Replace("std.", ""), out container) && text.Substring(type.Length).TrimStart().StartsWith("<"))
+			csType = container;
 		line = indent + csType + text.Substring(type.Length);
 		return csType;
 	}
