@@ -1391,7 +1391,7 @@ namespace Dorbevo
 
                 string classIndent = namespaceIndent.Length > 0 ? namespaceIndent + StringServices.Indent : "";
                 insertIndex++;
-                lines.Insert(insertIndex, classIndent + Keywords.Public + " " + Keywords.Class + " " + className);
+                lines.Insert(insertIndex, classIndent + Keywords.Public + " partial " + Keywords.Class + " " + className);
                 insertIndex++;
                 lines.Insert(insertIndex, classIndent + "{");
                 foreach (List<string> method in orphanedMethods[qualifiedName])

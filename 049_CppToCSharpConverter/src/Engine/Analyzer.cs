@@ -337,6 +337,11 @@ internal static class Analyzer
 			isAbstract = true;
 			text = Regex.Replace(text, @"\b(" + typeKeyword + @"\s+" + typeName + @")\b", "$1 abstract");
 		}
+		// A class whose methods are defined outside it ("Type::Method(...)") gets them in a
+		// second part that FinalPass writes, so both parts are partial.
+		Regex outsideDefinition = new Regex(@"\b" + Regex.Escape(typeName) + @"\s*(<[^>]*>)?\s*::\s*~?\w+\s*\([^;]*$");
+		if (typeName.Length > 0 && lines.Exists(l => outsideDefinition.IsMatch(Strings.CodeOnly(l))))
+			text = Regex.Replace(text, @"\b" + typeKeyword + @"\s+" + Regex.Escape(typeName) + @"\b", "partial $0");
 		ClassRegistry.RecordType(typeName);
 		line = indent + text;
 	}
