@@ -44,6 +44,22 @@ namespace CsTests
         }
 
         [Fact]
+        public void StandardContainerBecomesAListWithItsMembers()
+        {
+            string cs = Engine.ConvertCode("#include <vector>\nvoid f()\n{\n    std::vector<int> v;\n    v.push_back(1);\n    int n = v.size();\n}\n");
+            Assert.StartsWith("using System.Collections.Generic;", cs);
+            Assert.Contains("        List <int> v;\r\n        v.Add(1);\r\n        int n = v.Count;", cs);
+        }
+
+        [Fact]
+        public void MethodDefinedOutsideItsClassGoesIntoAPartialPart()
+        {
+            string cs = Engine.ConvertCode("class A\n{\npublic:\n    int F(int x);\nprivate:\n    int y;\n};\n\nint A::F(int x)\n{\n    return x + y;\n}\n");
+            Assert.Contains("public partial class A\r\n{\r\n    private int y;\r\n}", cs);
+            Assert.Contains("public partial class A\r\n{\r\n    public int F(int x)\r\n    {\r\n        return x + y;\r\n    }\r\n}", cs);
+        }
+
+        [Fact]
         public void DemoEditionRefusesMoreThan200CodeLines()
         {
             string code = string.Join("\n", Enumerable.Range(0, 201).Select(i => "int f" + i + "() { return " + i + "; }"));
