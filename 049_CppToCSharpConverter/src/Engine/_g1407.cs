@@ -22,10 +22,12 @@ internal static class _g1407
 	internal static void _g1439(ref string p0, string p1)
 	{
 	}
-	internal static string _g1435 = "";
+	// One indent level.
+	internal static string _g1435 { get { return StringServices.Indent; } }
 	internal static bool _g1446(string p0)
 	{
-		return false;
+		// A (qualified) name.
+		return System.Text.RegularExpressions.Regex.IsMatch(p0.Trim(), @"^[A-Za-z_]\w*(\s*::\s*[A-Za-z_]\w*)*$");
 	}
 	internal static void _g1474()
 	{

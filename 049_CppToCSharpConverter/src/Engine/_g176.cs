@@ -87,7 +87,9 @@ internal static class _g176
 	}
 	internal static bool _g214(string p0, string p1, bool p2)
 	{
-		return false;
+		// An operator declaration (with includeConversions, conversion operators too).
+		string code = Strings.CodeOnly(p0);
+		return System.Text.RegularExpressions.Regex.IsMatch(code, @"\boperator\s*[^\w\s(]") || p2 && System.Text.RegularExpressions.Regex.IsMatch(code, @"\boperator\s+\w");
 	}
 	internal static bool _g222(string p0, List<string> p1, int p2, string p3, string p4, bool p5)
 	{

@@ -16,7 +16,8 @@ internal static class _g399
 	}
 	internal static bool _g413(string p0)
 	{
-		return false;
+		// A closing brace line.
+		return p0 == "}" || p0 == "};";
 	}
 	internal static void _g408(ref string p0, out string p1)
 	{

@@ -219,6 +219,7 @@ internal static class _g908
 	}
 	internal static string _g920(string p0, int p1)
 	{
-		return p0;
+		// The numbered name of a define's variant.
+		return Conversion.GetDefineName(p0, p1);
 	}
 }
