@@ -17,6 +17,8 @@ internal static class _g106
 	}
 	internal static void _g116(ref string p0, string p1, ref int p2, ref int p3)
 	{
+		// An integer used as a truth value.
+		_g142(ref p0, p1, "0", "", false, ref p2, ref p3);
 	}
 	internal static void _g156(ref string p0, ref int p1, ref int p2)
 	{
@@ -26,6 +28,24 @@ internal static class _g106
 	}
 	internal static void _g142(ref string p0, string p1, string p2, string p3, bool p4, ref int p5, ref int p6)
 	{
+		// A variable used as a truth value (C++ tests it against zero or null) gets the explicit
+		// comparison C# needs: "if (p)" gives "if (p != null)", "!n" gives "n == 0". With p4 (the
+		// type has its own operator !) the line stays.
+		if (p4 || p5 < 0 || p6 > p0.Length)
+			return;
+		string before = p0.Substring(0, p5).TrimEnd();
+		string after = p0.Substring(p6).TrimStart();
+		bool negated = before.EndsWith("!") && !before.EndsWith("!=");
+		string head = negated ? before.Substring(0, before.Length - 1).TrimEnd() : before;
+		bool opens = head.EndsWith("&&") || head.EndsWith("||") || head.EndsWith("?") || System.Text.RegularExpressions.Regex.IsMatch(head, @"\b(if|while)\s*\($") || head.EndsWith("(") && negated;
+		bool closes = after.StartsWith(")") || after.StartsWith("&&") || after.StartsWith("||") || after.StartsWith("?");
+		if (!opens || !closes)
+			return;
+		string comparison = p1 + (negated ? " == " : " != ") + p2;
+		int start = negated ? before.Length - 1 : p5;
+		p0 = p0.Substring(0, start) + comparison + p0.Substring(p6);
+		p5 = start;
+		p6 = start + comparison.Length;
 	}
 	internal static void _g141(ref string p0, string p1, ref int p2, ref int p3)
 	{
