@@ -60,6 +60,13 @@ namespace CsTests
         }
 
         [Fact]
+        public void VariableUsedAsATruthValueGetsAComparison()
+        {
+            string cs = Engine.ConvertCode("void f(int n)\n{\n    int count = n;\n    if (!count && n)\n        n--;\n}\n");
+            Assert.Contains("if (count == 0 && n != 0)", cs);
+        }
+
+        [Fact]
         public void DemoEditionRefusesMoreThan200CodeLines()
         {
             string code = string.Join("\n", Enumerable.Range(0, 201).Select(i => "int f" + i + "() { return " + i + "; }"));
