@@ -942,7 +942,7 @@ namespace Dorbevo
                                                     if (context.ConvertRefParameters)
                                                         Strings.ReplaceAll(ref line, Keywords.ParameterModifier + " &", Keywords.ParameterModifier + " ", false);
                                                     Converters.ConvertNullPointers(ref line, false);
-                                                    Converters.ConvertCasts(ref line);
+                                                    _g1497._g1512(ref line);
                                                     if (Analyzer.HasIncrementInExpression(line) || Analyzer.HasDecrementInExpression(line))
                                                         Conversion.ConvertIncrements(ref line);
 

@@ -87,29 +87,6 @@ internal static class Converters
 		Strings.ReplaceAll(ref line, "nullptr_t", "object", true, false, true);
 	}
 
-	// static_cast, safe_cast and dynamic_cast go through CastConversionFunctions; what is left
-	// ("reinterpret_cast<T>(x)", "const_cast<T>(x)") becomes "(T)(x)".
-	internal static void ConvertCasts(ref string line)
-	{
-		bool changed = false;
-		CastConversionFunctions.ConvertCasts(ref line, ref changed);
-		for (int guard = 0; guard < 20; guard++) {
-			Match match = Regex.Match(Strings.CodeOnly(line), @"\b(static_cast|reinterpret_cast|const_cast|dynamic_cast|safe_cast)\s*<");
-			if (!match.Success)
-				return;
-			int angle = match.Index + match.Length - 1;
-			int angleClose = Strings.GetClosingIndex(line, angle, ArgumentGrouping.Angle);
-			int paren = angleClose < 0 ? -1 : line.IndexOf('(', angleClose);
-			int parenClose = paren < 0 ? -1 : Strings.GetClosingIndex(line, paren, ArgumentGrouping.Round);
-			if (parenClose < 0)
-				return;
-			string type = MemberConverter.ConvertType(line.Substring(angle + 1, angleClose - angle - 1));
-			string expression = line.Substring(paren + 1, parenClose - paren - 1);
-			string replacement = match.Groups[1].Value == "dynamic_cast" ? "(" + expression + " as " + type + ")" : "(" + type + ")(" + expression + ")";
-			line = line.Substring(0, match.Index) + replacement + line.Substring(parenClose + 1);
-		}
-	}
-
 	internal static bool HandleSpecialStatement(string line, List<string> lines, int index, StringBuilder output, out bool waitForClosingBrace)
 	{
 		waitForClosingBrace = false;

@@ -79,7 +79,9 @@ internal static class _g106
 	}
 	internal static bool _g127(string p0)
 	{
-		return false;
+		// A macro that only marks a string literal (as wide or portable text).
+		string name = p0.Trim();
+		return name == "_T" || name == "TEXT" || name == "_TEXT" || name == "__TEXT" || name == "__T";
 	}
 	internal static void _g153(ref string p0, int p1, string p2, string p3, string p4)
 	{
@@ -92,9 +94,29 @@ internal static class _g106
 	}
 	internal static void _g110(ref string p0, string p1)
 	{
+		// Each "cast<T>(x)" of the named kind becomes "(T)(x)" ("dynamic_cast" gives "(x as T)").
+		for (int guard = 0; guard < 50; guard++) {
+			int index = Strings.IndexOfWord(p0, p1, 0, false, true);
+			int angle = index < 0 ? -1 : p0.IndexOf('<', index);
+			if (angle < 0 || p0.Substring(index + p1.Length, angle - index - p1.Length).Trim().Length > 0)
+				return;
+			int angleClose = Strings.GetClosingIndex(p0, angle, ArgumentGrouping.Angle);
+			int paren = angleClose < 0 ? -1 : p0.IndexOf('(', angleClose);
+			int parenClose = paren < 0 ? -1 : Strings.GetClosingIndex(p0, paren, ArgumentGrouping.Round);
+			if (parenClose < 0)
+				return;
+			string type = MemberConverter.ConvertType(p0.Substring(angle + 1, angleClose - angle - 1));
+			string expression = p0.Substring(paren + 1, parenClose - paren - 1);
+			string replacement = p1 == "dynamic_cast" ? "(" + expression + " as " + type + ")" : "(" + type + ")(" + expression + ")";
+			p0 = p0.Substring(0, index) + replacement + p0.Substring(parenClose + 1);
+		}
 	}
 	internal static void _g109(ref string p0)
 	{
+		// The casts left: dynamic_cast, and those C# has no word for.
+		_g110(ref p0, "dynamic_cast");
+		_g110(ref p0, "reinterpret_cast");
+		_g110(ref p0, "const_cast");
 	}
 	internal static void _g145(ref string p0, Dictionary<string, List<_g71>> p1, bool p2, string p3, string p4, string p5)
 	{
