@@ -141,6 +141,6 @@ internal static class MemberConverter
 	// "event T^ E;" becomes "public event T E;".
 	internal static void ConvertEvent(ref string line)
 	{
-		line = Regex.Replace(line, @"\bevent\s+([\w:\.<>]+)\s*\^", m => "event " + m.Groups[1].Value.Replace("::", "."));
+		line = Regex.Replace(line, @"\bevent\s+([\w:\.<>]+)\s*\^\s*", m => "event " + m.Groups[1].Value.Replace("::", ".") + " ");
 	}
 }

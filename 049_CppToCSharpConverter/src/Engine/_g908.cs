@@ -126,7 +126,11 @@ internal static class _g908
 	}
 	internal static bool _g946(ref string p0, bool p1, bool p2)
 	{
-		return false;
+		// C++/CLI handle marks ("String^ s", "List<int>^") go; true when there was one.
+		string before = p0;
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"(?<=[\w>])\s*\^\s*(?=[A-Za-z_])", " ");
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"(?<=[\w>])\s*\^(?=\s*([&%,)\]>]|$))", "");
+		return p0 != before;
 	}
 	internal static string _g953(string p0)
 	{
