@@ -46,7 +46,7 @@ internal static class Analyzer
 	internal static bool IsTemplateHeader(string line)
 	{
 		string text = line.Trim();
-		return Strings.StartsWithKeyword(text, "template", false, true) && text.EndsWith(">");
+		return (Strings.StartsWithKeyword(text, "template", false, true) || Strings.StartsWithKeyword(text, "generic", false, true)) && (text.EndsWith(">") || text.Contains(" where "));
 	}
 
 	/// <summary>

@@ -25,6 +25,15 @@ internal static class Strings
 			if (label.Success && !line.TrimStart().StartsWith("//")) {
 				result.Add(label.Groups[1].Value + label.Groups[2].Value + ":");
 				result.Add(label.Groups[1].Value + line.Substring(label.Length));
+				continue;
+			}
+			// A template (or generic) header on the line of its type stands on a line of its own.
+			System.Text.RegularExpressions.Match header = System.Text.RegularExpressions.Regex.Match(line, @"^(\s*)(template|generic)\s*<");
+			int close = header.Success ? GetClosingIndex(line, header.Length - 1, ArgumentGrouping.Angle) : -1;
+			System.Text.RegularExpressions.Match type = close < 0 ? System.Text.RegularExpressions.Match.Empty : System.Text.RegularExpressions.Regex.Match(line.Substring(close + 1), @"\s((public|private|ref|value|interface)\s+)*(class|struct|union)\s+\w+[^;]*$");
+			if (type.Success && type.Index + type.Length == line.Length - close - 1) {
+				result.Add(line.Substring(0, close + 1 + type.Index).TrimEnd());
+				result.Add(header.Groups[1].Value + line.Substring(close + 1 + type.Index).Trim());
 			} else
 				result.Add(line);
 		}
