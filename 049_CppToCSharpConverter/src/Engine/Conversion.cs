@@ -25,11 +25,12 @@ internal static class Conversion
 
 	/// <summary>
 	/// A blank line or a line of comment only is emitted as it is; a type alias (typedef) is
-	/// noted for the declarations that use it and left out.
+	/// noted for the declarations that use it and left out, and so is a forward declaration
+	/// ("class X;"), which C# does not need.
 	/// </summary>
 	internal static void CheckConditionalCompilation(string line, BlockStructure context, int index, List<string> heldLines, out bool skipLine, out bool handled)
 	{
-		skipLine = MemberConverter.RegisterTypedef(line);
+		skipLine = MemberConverter.RegisterTypedef(line) || Regex.IsMatch(line.Trim(), @"^((ref|value|public|private)\s+)*(class|struct|union|interface\s+class)\s+\w+\s*;$");
 		handled = line.Trim().Length == 0 || line.TrimStart().StartsWith("//");
 	}
 
