@@ -833,7 +833,7 @@ internal class StylizeCode
 			string op = m.Groups[1].Value == "++" || m.Groups[2].Value == "++" ? "+" : "-";
 			return ConvertExpression(target) + " " + op + "= 1";
 		}
-		if ((m = Regex.Match(text, @"^(.+?)\s*(\+|-|\*|/|%|&|\||\^|<<|>>|\?\?)?=(?!=)\s*(.*)$")).Success && !m.Groups[1].Value.Contains("(") || (m.Success && Regex.IsMatch(m.Groups[1].Value, @"^[\w.]+(\[.*\]|\(.*\))?$")))
+		if ((m = Regex.Match(text, @"^(.+?)\s*(\+|-|\*|/|%|&|\||\^|<<|>>|\?\?)?=(?![=>])\s*(.*)$")).Success && !m.Groups[1].Value.Contains("(") || (m.Success && Regex.IsMatch(m.Groups[1].Value, @"^[\w.]+(\[.*\]|\(.*\))?$")))
 		{
 			if (m.Success && m.Groups[1].Value.Trim().Length > 0 && !m.Groups[1].Value.EndsWith("!") && !m.Groups[1].Value.EndsWith("<") && !m.Groups[1].Value.EndsWith(">") && !m.Groups[1].Value.EndsWith("="))
 			{
@@ -1128,6 +1128,14 @@ internal class StylizeCode
 				current.Append(code.Substring(start, i - start));
 				continue;
 			}
+			int lambdaClose;
+			if (c == '{' && current.ToString().TrimEnd().EndsWith("=>") && (lambdaClose = FindClose(code, i)) > 0)
+			{
+				// A lambda's statement body stays in its statement, its line breaks marked.
+				current.Append(code.Substring(i, lambdaClose - i + 1).Replace("\r", "").Replace('\n', '\u0001'));
+				i = lambdaClose + 1;
+				continue;
+			}
 			if (c == '(' || c == '[') depth++;
 			else if (c == ')' || c == ']') depth--;
 			if (depth == 0 && c == ';')
@@ -1398,7 +1406,21 @@ internal class StylizeCode
 		}
 		string s = masked.ToString();
 
-		// Lambdas.
+		// Lambdas; a statement body becomes VB lines of its own, ended by End Sub (End Function
+		// when it returns a value).
+		List<string> bodies = new List<string>();
+		Match lambda;
+		while ((lambda = Regex.Match(s, @"=>\s*\{")).Success && FindClose(s, lambda.Index + lambda.Length - 1) > 0)
+		{
+			int open = lambda.Index + lambda.Length - 1, close = FindClose(s, open);
+			string body = Regex.Replace(s.Substring(open + 1, close - open - 1), @"\u0002(\d+)\u0003", m => literals[int.Parse(m.Groups[1].Value)]).Replace('\u0001', '\n');
+			string lines = "";
+			foreach (string line in BeautifyAndStylizeSourceCode(body, false, true, false, false).Replace("\r", "").Split('\n'))
+				if (line.Trim().Length > 0)
+					lines += "\n" + Unit + line;
+			bodies.Add(lines + "\nEnd " + (Regex.IsMatch(body, @"\breturn\s*[^\s;]") ? "Function" : "Sub"));
+			s = s.Substring(0, open) + "\u0004" + (bodies.Count - 1) + "\u0005" + s.Substring(close + 1);
+		}
 		s = Regex.Replace(s, @"\(([\w\s,]*)\)\s*=>\s*", m => "Function(" + m.Groups[1].Value + ") ");
 		s = Regex.Replace(s, @"\b(\w+)\s*=>\s*", m => "Function(" + m.Groups[1].Value + ") ");
 		// typeof, default, sizeof, is, as.
@@ -1463,6 +1485,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\b0x([0-9a-fA-F]+)", "&H$1");
 		s = Regex.Replace(s, @"\s{2,}", " ").Replace("( ", "(").Replace(" )", ")");
 		s = Regex.Replace(s, @"\u0002(\d+)\u0003", m => literals[int.Parse(m.Groups[1].Value)]);
+		s = Regex.Replace(s, @"Function(\([^()]*\)) ?\u0004(\d+)\u0005", m => bodies[int.Parse(m.Groups[2].Value)].Substring(bodies[int.Parse(m.Groups[2].Value)].LastIndexOf(' ') + 1) + m.Groups[1].Value + bodies[int.Parse(m.Groups[2].Value)]);
 		return s.Trim();
 	}
 
