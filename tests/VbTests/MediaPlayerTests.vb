@@ -11,7 +11,10 @@ Public Class MediaPlayerTests
 
     <Fact>
     Public Sub OpenPlaysTheFileInFullScreenAndThePlayerMenuDrivesIt()
-        Dim media As String = Path.Combine(Path.GetTempPath(), "media_" & Guid.NewGuid().ToString("N") & ".mp3")
+        ' A folder of its own: Mono's file dialog, closed while it makes thumbnails of pictures in the
+        ' folder it shows (as in a used temp folder), waits for them forever.
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "media_" & Guid.NewGuid().ToString("N"))).FullName
+        Dim media As String = Path.Combine(folder, "media.mp3")
         File.WriteAllBytes(media, New Byte(999) {})
         Using form As Form = NewForm028()
             form.Show()
@@ -40,6 +43,7 @@ Public Class MediaPlayerTests
             opd.FileName = media & ".missing"
             Assert.Contains("Some error occur so can't play media", AnswerMessages(Sub() Click(form, "open_Click")))
         End Using
+        Directory.Delete(folder, True)
     End Sub
 
 End Class
