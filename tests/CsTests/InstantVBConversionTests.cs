@@ -51,6 +51,14 @@ namespace CsTests
         }
 
         [Fact]
+        public void IncrementsWithinStatementsBecomeStatementsOfTheirOwn()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
+                "int Next()\n{\n    items[count++] = 5;\n    return ++id;\n}\n", false), true, false, false, false);
+            Assert.Contains("    items(count) = 5\r\n    count += 1\r\n    id += 1\r\n    Return id", vb);
+        }
+
+        [Fact]
         public void AspNetPageKeepsItsMarkupAndConvertsItsScript()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
