@@ -373,6 +373,23 @@ internal class StylizeCode
 	}
 
 	/// <summary>
+	/// An assignment within a condition ("(line = r.ReadLine()) != null") is written as a
+	/// statement before the block, and for a loop again before its end (TextHelper's rewrite).
+	/// </summary>
+	private static string MoveAssignments(string condition, StringBuilder output, string indent, bool isLoop, Context block)
+	{
+		StringBuilder moved = new StringBuilder();
+		OpenBlock open = new OpenBlock { Kind = isLoop ? BlockType.WhileBlock : BlockType.IfBlock };
+		condition = " " + condition;
+		TextHelper.MoveEmbeddedAssignments(ref condition, moved, open);
+		foreach (string line in moved.ToString().Split(new string[] { strings_CS.NewLine, "\n" }, StringSplitOptions.RemoveEmptyEntries))
+			if (line.Trim().Length > 0)
+				Write(output, indent, line.Trim(), "");
+		block.Increment = Regex.Replace(open.AddedLines.Trim(), @"\s*(\r?\n)\s*", strings_CS.NewLine + block.Indent);
+		return condition.Trim();
+	}
+
+	/// <summary>
 	/// Writes the VB header of a block and returns its context.
 	/// </summary>
 	private static Context OpenBlockFor(string text, Context parent, bool continuing, string stmtIndent, string indentIn, StringBuilder output, string comment)
@@ -424,7 +441,8 @@ internal class StylizeCode
 		if ((m = Regex.Match(text, @"^(else\s+)?if\s*\((.*)\)$")).Success)
 		{
 			bool isElseIf = m.Groups[1].Success && continuing;
-			Write(output, ownIndent, (isElseIf ? "ElseIf " : "If ") + ConvertExpression(m.Groups[2].Value) + " Then", comment);
+			string condition = isElseIf ? m.Groups[2].Value : MoveAssignments(m.Groups[2].Value, output, ownIndent, false, block);
+			Write(output, ownIndent, (isElseIf ? "ElseIf " : "If ") + ConvertExpression(condition) + " Then", comment);
 			block.Kind = "If"; block.End = "End If";
 			return block;
 		}
@@ -459,7 +477,8 @@ internal class StylizeCode
 		}
 		if ((m = Regex.Match(text, @"^while\s*\((.*)\)$")).Success)
 		{
-			Write(output, ownIndent, "Do While " + ConvertExpression(m.Groups[1].Value), comment);
+			string condition = MoveAssignments(m.Groups[1].Value, output, ownIndent, true, block);
+			Write(output, ownIndent, "Do While " + ConvertExpression(condition), comment);
 			block.Kind = "Loop"; block.LoopKind = "Do"; block.End = "Loop";
 			return block;
 		}

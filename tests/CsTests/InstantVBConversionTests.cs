@@ -59,6 +59,14 @@ namespace CsTests
         }
 
         [Fact]
+        public void AssignmentWithinALoopConditionIsMovedBeforeTheLoopAndItsEnd()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
+                "void Read()\n{\n    while ((line = reader.ReadLine()) != null)\n    {\n        Use(line);\n    }\n}\n", false), true, false, false, false);
+            Assert.Contains("    line = reader.ReadLine()\r\n    Do While line IsNot Nothing\r\n        Use(line)\r\n        line = reader.ReadLine()\r\n    Loop", vb);
+        }
+
+        [Fact]
         public void AspNetPageKeepsItsMarkupAndConvertsItsScript()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
