@@ -852,8 +852,8 @@ internal class StylizeCode
 		// Event wiring.
 		if ((m = Regex.Match(text, @"^([\w.\[\]()]+)\s*(\+|-)=\s*new\s+[\w.]+\s*\(\s*([\w.]+)\s*\)$")).Success)
 			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", AddressOf " + ConvertExpression(m.Groups[3].Value);
-		if ((m = Regex.Match(text, @"^([\w.]+)\s*(\+|-)=\s*(\(.*\)|\w+)\s*=>\s*(.*)$")).Success)
-			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", " + ConvertExpression(m.Groups[3].Value + " => " + m.Groups[4].Value);
+		if ((m = Regex.Match(text, @"^([\w.]+)\s*(\+|-)=\s*((?:\(.*\)|\w+)\s*=>.*|delegate\b.*)$")).Success)
+			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", " + ConvertExpression(m.Groups[3].Value);
 
 		if ((m = Regex.Match(text, @"^([\w.\[\]()]+)\s*(\+|-)=\s*(?:this\.)?(\w+)$")).Success && declaredMethods.Contains(m.Groups[3].Value))
 			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", AddressOf " + m.Groups[3].Value;
@@ -1161,11 +1161,17 @@ internal class StylizeCode
 				continue;
 			}
 			int lambdaClose;
-			if (c == '{' && current.ToString().TrimEnd().EndsWith("=>") && (lambdaClose = FindClose(code, i)) > 0)
+			if (c == '{' && Regex.IsMatch(current.ToString(), @"(=>|\bdelegate\s*(\([^()]*\))?)\s*$") && (lambdaClose = FindClose(code, i)) > 0)
 			{
-				// A lambda's statement body stays in its statement, its line breaks marked.
+				// A lambda's or anonymous method's body stays in its statement, its line breaks
+				// marked; the cleanup pass may have dropped the ';' that ends the statement.
 				current.Append(code.Substring(i, lambdaClose - i + 1).Replace("\r", "").Replace('\n', '\u0001'));
 				i = lambdaClose + 1;
+				if (depth == 0 && !Regex.IsMatch(code.Substring(i), @"^\s*[;,.)]"))
+				{
+					pieces.Add(new Piece { Kind = 's', Text = current.ToString().Trim(), EndsWithSemicolon = true });
+					current.Length = 0;
+				}
 				continue;
 			}
 			if (c == '(' || c == '[') depth++;
@@ -1442,7 +1448,7 @@ internal class StylizeCode
 		// when it returns a value).
 		List<string> bodies = new List<string>();
 		Match lambda;
-		while ((lambda = Regex.Match(s, @"=>\s*\{")).Success && FindClose(s, lambda.Index + lambda.Length - 1) > 0)
+		while ((lambda = Regex.Match(s, @"(=>|\bdelegate\s*(\([^()]*\))?)\s*\{")).Success && FindClose(s, lambda.Index + lambda.Length - 1) > 0)
 		{
 			int open = lambda.Index + lambda.Length - 1, close = FindClose(s, open);
 			string body = Regex.Replace(s.Substring(open + 1, close - open - 1), @"\u0002(\d+)\u0003", m => literals[int.Parse(m.Groups[1].Value)]).Replace('\u0001', '\n');
@@ -1453,6 +1459,7 @@ internal class StylizeCode
 			bodies.Add(lines + "\nEnd " + (Regex.IsMatch(body, @"\breturn\s*[^\s;]") ? "Function" : "Sub"));
 			s = s.Substring(0, open) + "\u0004" + (bodies.Count - 1) + "\u0005" + s.Substring(close + 1);
 		}
+		s = Regex.Replace(s, @"\bdelegate\s*(?:\(([^()]*)\))?\s*(?=\u0004)", m => "Function(" + ConvertParameters(m.Groups[1].Value) + ") ");
 		s = Regex.Replace(s, @"\(([\w\s,]*)\)\s*=>\s*", m => "Function(" + m.Groups[1].Value + ") ");
 		s = Regex.Replace(s, @"\b(\w+)\s*=>\s*", m => "Function(" + m.Groups[1].Value + ") ");
 		// typeof, default, sizeof, is, as.

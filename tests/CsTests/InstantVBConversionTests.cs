@@ -45,9 +45,10 @@ namespace CsTests
         public void LambdaStatementBodiesBecomeMultiLineLambdas()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
-                "void M()\n{\n    list.Sort((a, b) =>\n    {\n        return a.CompareTo(b);\n    });\n    button.Click += (s, e) => { Show(s); };\n}\n", false), true, false, false, false);
+                "void M()\n{\n    list.Sort((a, b) =>\n    {\n        return a.CompareTo(b);\n    });\n    button.Click += (s, e) => { Show(s); };\n    p = delegate(int v) { return v > 2; };\n}\n", false), true, false, false, false);
             Assert.Contains("    list.Sort(Function(a, b)\r\n        Return a.CompareTo(b)\r\n    End Function)", vb);
             Assert.Contains("    AddHandler button.Click, Sub(s, e)\r\n        Show(s)\r\n    End Sub", vb);
+            Assert.Contains("    p = Function(ByVal v As Integer)\r\n        Return v > 2\r\n    End Function", vb);
         }
 
         [Fact]
