@@ -665,7 +665,9 @@ internal class StylizeCode
 	{
 		header = ""; kind = ""; propertyType = "";
 		Match m = Regex.Match(text, @"^((?:\[.*?\]\s*)*)((?:(?:public|private|protected|internal|static|virtual|override|abstract|sealed|new|extern|unsafe|partial|async|implicit|explicit|readonly)\s+)*)(.*)$");
-		string attributes = ConvertAttributes(m.Groups[1].Value);
+		// Return-value attributes ("[return: X]") go before the return type ("As <X> T").
+		string returnAttributes = "";
+		string attributes = ConvertAttributes(Regex.Replace(m.Groups[1].Value, @"\[\s*return\s*:\s*(.*?)\](?=\s*\[|\s*$)", r => { returnAttributes += "<" + ConvertExpression(r.Groups[1].Value) + "> "; return ""; }));
 		List<string> mods = new List<string>(m.Groups[2].Value.Split(new char[] { ' ' }, StringSplitOptions.RemoveEmptyEntries));
 		string rest = m.Groups[3].Value.Trim();
 		bool inInterface = parent.Kind == "Interface";
@@ -740,7 +742,7 @@ internal class StylizeCode
 			string modifiers = inInterface ? "" : ConvertModifiers(mods, kind);
 			// An extern method (DllImport) gets the empty body VB requires.
 			string externBody = mods.Contains("extern") && !hasBody ? strings_CS.NewLine + parent.Indent + "End " + kind : "";
-			header = attributes + modifiers + kind + " " + EscapeName(name) + ConvertGenericParameters(c.Groups[3].Value, c.Groups[5].Value) + "(" + ConvertParameters(c.Groups[4].Value) + ")" + (isSub ? "" : " As " + ConvertType(c.Groups[1].Value)) + implements + externBody;
+			header = attributes + modifiers + kind + " " + EscapeName(name) + ConvertGenericParameters(c.Groups[3].Value, c.Groups[5].Value) + "(" + ConvertParameters(c.Groups[4].Value) + ")" + (isSub ? "" : " As " + returnAttributes + ConvertType(c.Groups[1].Value)) + implements + externBody;
 			return true;
 		}
 		// Indexer.

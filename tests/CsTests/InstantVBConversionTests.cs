@@ -68,6 +68,14 @@ namespace CsTests
         }
 
         [Fact]
+        public void ReturnValueAttributesStandBeforeTheReturnType()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
+                "class N\n{\n    [return: MarshalAs(UnmanagedType.LPStr)]\n    public string Name() { return \"a\"; }\n}\n", false), true, false, false, false);
+            Assert.Contains("    Public Function Name() As <MarshalAs(UnmanagedType.LPStr)> String", vb);
+        }
+
+        [Fact]
         public void AspNetPageKeepsItsMarkupAndConvertsItsScript()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
