@@ -332,7 +332,7 @@ internal class StylizeCode
 		foreach (string note in notes.ToString().Split(new string[] { strings_CS.NewLine }, StringSplitOptions.RemoveEmptyEntries))
 			output.Append(strings_CS.NewLine + indent + note.Trim());
 		string vbComment = comment.Length > 0 ? " " + ConvertComment(comment) : "";
-		output.Append(strings_CS.NewLine + indent + line.TrimEnd() + vbComment);
+		output.Append(strings_CS.NewLine + TextHelper.RestoreTabs(indent + line.TrimEnd() + vbComment));
 	}
 
 	private static void CloseBlock(StringBuilder output, Context closed, Stack<Context> blocks, List<Piece> pieces, ref int index)
@@ -493,7 +493,7 @@ internal class StylizeCode
 			string type = m.Groups[1].Value;
 			string variable = m.Groups[2].Value + (type.Length == 0 || type == "var" ? "" : " As " + ConvertType(type));
 			Write(output, ownIndent, "For Each " + variable + " In " + ConvertExpression(m.Groups[3].Value), comment);
-			block.Kind = "Loop"; block.LoopKind = "For"; block.End = "Next";
+			block.Kind = "Loop"; block.LoopKind = "For"; block.End = "Next" + (frmConversionWizard.t_bIncludeNextTags ? " " + m.Groups[2].Value : "");
 			return block;
 		}
 		if ((m = Regex.Match(text, @"^for\s*\((.*)\)$")).Success)
@@ -503,7 +503,7 @@ internal class StylizeCode
 			if (parts.Length == 3 && TryConvertCountedFor(parts, out string forLine))
 			{
 				Write(output, ownIndent, forLine, comment);
-				block.LoopKind = "For"; block.End = "Next";
+				block.LoopKind = "For"; block.End = "Next" + (frmConversionWizard.t_bIncludeNextTags ? " " + forLine.Split(' ')[1] : "");
 				return block;
 			}
 			// Any other for loop: its start statements, a While loop, the step before its end.
@@ -934,7 +934,7 @@ internal class StylizeCode
 				continue;
 			}
 			Match objectNew = Regex.Match(value, @"^new\s+(" + typePattern + @")\s*\((.*)\)$");
-			if (objectNew.Success && (type == "var" || ConvertType(objectNew.Groups[1].Value) == vbType) && !isConst && inMember)
+			if (objectNew.Success && (type == "var" || ConvertType(objectNew.Groups[1].Value) == vbType) && !isConst && inMember && frmConversionWizard.t_bUseAsNewWhereApplicable)
 			{
 				names.Add(name + " As " + ConvertExpression(value));
 				continue;
@@ -1629,7 +1629,7 @@ internal class StylizeCode
 					prefix = assign.Groups[1].Value + " ";
 					condition = assign.Groups[2].Value;
 				}
-				return prefix + "If(" + condition + ", " + ConvertConditional(s.Substring(question + 1, i - question - 1).Trim()) + ", " + ConvertConditional(s.Substring(i + 1).Trim()) + ")";
+				return prefix + (frmConversionWizard.t_bConvertConditionalToIIf && !Conversion.SupportsVB2008Features ? "IIf(" : "If(") + condition + ", " + ConvertConditional(s.Substring(question + 1, i - question - 1).Trim()) + ", " + ConvertConditional(s.Substring(i + 1).Trim()) + ")";
 			}
 		}
 		return s;

@@ -76,6 +76,24 @@ namespace CsTests
         }
 
         [Fact]
+        public void OptionsForIIfNextTagsAndAsNewAreFollowed()
+        {
+            frmConversionWizard.t_bConvertConditionalToIIf = frmConversionWizard.t_bIncludeNextTags = true;
+            frmConversionWizard.t_bUseAsNewWhereApplicable = false;
+            try
+            {
+                string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
+                    "void M()\n{\n    foreach (int x in a) { s = x > 0 ? 1 : 2; }\n    Foo f = new Foo();\n}\n", false), true, false, false, false);
+                Assert.Contains("        s = IIf(x > 0, 1, 2)\r\n    Next x\r\n    Dim f As Foo = New Foo()", vb);
+            }
+            finally
+            {
+                frmConversionWizard.t_bConvertConditionalToIIf = frmConversionWizard.t_bIncludeNextTags = false;
+                frmConversionWizard.t_bUseAsNewWhereApplicable = true;
+            }
+        }
+
+        [Fact]
         public void AspNetPageKeepsItsMarkupAndConvertsItsScript()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
