@@ -5,9 +5,16 @@ Public Class GuageTests
         Dim f As New Guage.GuageFrm()
         f.Show()
         Try
-            ScreenPixel(f, 0, 0)
-            CType(GetMember(f, "cmdDrawPie"), Button).PerformClick()
-            Assert.Equal(Color.Purple.ToArgb(), ScreenPixel(f, 170, 70).ToArgb())
+            ' The pie is drawn once on the screen: a window of the other test project opening over the form
+            ' takes it away, so the click is made again (with the form raised) until the pie is seen.
+            Dim pie As Color
+            For attempt As Integer = 1 To 5
+                ScreenPixel(f, 0, 0)
+                CType(GetMember(f, "cmdDrawPie"), Button).PerformClick()
+                pie = ScreenPixel(f, 170, 70)
+                If pie.ToArgb() = Color.Purple.ToArgb() Then Exit For
+            Next
+            Assert.Equal(Color.Purple.ToArgb(), pie.ToArgb())
 
             CType(GetMember(f, "cmdDrawGuageFromClass"), Button).PerformClick()
             Dim shown As Bitmap = CType(CType(GetMember(f, "PictureBox1"), PictureBox).Image, Bitmap)

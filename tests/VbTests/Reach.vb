@@ -39,18 +39,46 @@ Friend Module Reach
         Run(target, handler, target, EventArgs.Empty)
     End Sub
 
-    ''' <summary>Reads one pixel of what a control shows on the screen, after pending paints ran.</summary>
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Function XRaiseWindow(ByVal dpy As IntPtr, ByVal w As IntPtr) As Integer
+    End Function
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Function XTranslateCoordinates(ByVal dpy As IntPtr, ByVal src As IntPtr, ByVal dest As IntPtr, ByVal x As Integer, ByVal y As Integer, ByRef destX As Integer, ByRef destY As Integer, ByRef child As IntPtr) As Boolean
+    End Function
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Function XCloseDisplay(ByVal dpy As IntPtr) As Integer
+    End Function
+
+    ''' <summary>
+    ''' Reads one pixel of what a control shows on the screen, after pending paints ran. The other test
+    ''' project's windows open on the same screen: the control's window is raised, and read again until
+    ''' it is the top one at that point when read.
+    ''' </summary>
     Function ScreenPixel(ByVal ctrl As Control, ByVal x As Integer, ByVal y As Integer) As Color
-        For i As Integer = 1 To 20
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Next
-        Using shot As New Bitmap(1, 1)
-            Using g As Graphics = Graphics.FromImage(shot)
-                g.CopyFromScreen(ctrl.PointToScreen(New Point(x, y)), Point.Empty, New Size(1, 1))
-            End Using
-            Return shot.GetPixel(0, 0)
-        End Using
+        Dim at As Point = ctrl.PointToScreen(New Point(x, y))
+        Dim dpy As IntPtr = AudioInTestTests.XOpenDisplay(IntPtr.Zero)
+        Dim top As IntPtr = ctrl.FindForm().Handle, root, parent, children, child As IntPtr, n, dx, dy As Integer
+        Do
+            AudioInTestTests.XQueryTree(dpy, top, root, parent, children, n)
+            If parent = root Then Exit Do
+            top = parent
+        Loop
+        Try
+            For attempt As Integer = 1 To 10
+                XRaiseWindow(dpy, top)
+                AudioInTestTests.XFlush(dpy)
+                For i As Integer = 1 To 20
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(10)
+                Next
+                Using shot As New Bitmap(1, 1)
+                    Using g As Graphics = Graphics.FromImage(shot)
+                        g.CopyFromScreen(at, Point.Empty, New Size(1, 1))
+                    End Using
+                    XTranslateCoordinates(dpy, root, root, at.X, at.Y, dx, dy, child)
+                    If child = top OrElse attempt = 10 Then Return shot.GetPixel(0, 0)
+                End Using
+            Next
+        Finally
+            XCloseDisplay(dpy)
+        End Try
     End Function
 
     ''' <summary>Reads one pixel of what a control paints, drawn into a bitmap of its own.</summary>
