@@ -478,8 +478,8 @@ internal class StylizeCode
 		if ((m = Regex.Match(text, @"^while\s*\((.*)\)$")).Success)
 		{
 			string condition = MoveAssignments(m.Groups[1].Value, output, ownIndent, true, block);
-			Write(output, ownIndent, "Do While " + ConvertExpression(condition), comment);
-			block.Kind = "Loop"; block.LoopKind = "Do"; block.End = "Loop";
+			Write(output, ownIndent, (frmConversionWizard.t_bUseDoWhile ? "Do While " : "While ") + ConvertExpression(condition), comment);
+			block.Kind = "Loop"; block.LoopKind = frmConversionWizard.t_bUseDoWhile ? "Do" : "While"; block.End = frmConversionWizard.t_bUseDoWhile ? "Loop" : "End While";
 			return block;
 		}
 		if (text == "do")
@@ -512,13 +512,13 @@ internal class StylizeCode
 				foreach (string init in SplitTopLevel(parts[0], ','))
 					if (init.Trim().Length > 0)
 						Write(output, ownIndent, ConvertStatement(init.Trim(), new Context { Kind = "Sub" }, null), "");
-				Write(output, ownIndent, "Do While " + (parts[1].Trim().Length > 0 ? ConvertExpression(parts[1]) : "True"), comment);
+				Write(output, ownIndent, (frmConversionWizard.t_bUseDoWhile ? "Do While " : "While ") + (parts[1].Trim().Length > 0 ? ConvertExpression(parts[1]) : "True"), comment);
 				List<string> steps = new List<string>();
 				foreach (string step in SplitTopLevel(parts[2], ','))
 					if (step.Trim().Length > 0)
 						steps.Add(ConvertStatement(step.Trim(), new Context { Kind = "Sub" }, null));
 				block.Increment = string.Join(strings_CS.NewLine + indentIn, steps.ToArray());
-				block.LoopKind = "Do"; block.End = "Loop";
+				block.LoopKind = frmConversionWizard.t_bUseDoWhile ? "Do" : "While"; block.End = frmConversionWizard.t_bUseDoWhile ? "Loop" : "End While";
 				return block;
 			}
 		}

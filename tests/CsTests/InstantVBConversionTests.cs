@@ -64,7 +64,7 @@ namespace CsTests
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
                 "void Read()\n{\n    while ((line = reader.ReadLine()) != null)\n    {\n        Use(line);\n    }\n}\n", false), true, false, false, false);
-            Assert.Contains("    line = reader.ReadLine()\r\n    Do While line IsNot Nothing\r\n        Use(line)\r\n        line = reader.ReadLine()\r\n    Loop", vb);
+            Assert.Contains("    line = reader.ReadLine()\r\n    While line IsNot Nothing\r\n        Use(line)\r\n        line = reader.ReadLine()\r\n    End While", vb);
         }
 
         [Fact]
