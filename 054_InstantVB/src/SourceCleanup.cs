@@ -1136,12 +1136,12 @@ internal class SourceCleanup
 				int closeParen = strings_CS.parenthesisClosing(line, openParen, strings_CS.inputType.Round);
 				if (closeParen > -1)
 				{
-					bodyIndex = strings_CS.InStr(line, "{", closeParen);
+					bodyIndex = strings_CS.IndexOfCode(line, "{", closeParen);
 				}
 			}
 			else if (nextChar == '{')
 			{
-				bodyIndex = strings_CS.InStr(line, "{", delegateIndex);
+				bodyIndex = strings_CS.IndexOfCode(line, "{", delegateIndex);
 			}
 
 			if (bodyIndex > -1)
@@ -1153,7 +1153,7 @@ internal class SourceCleanup
 		}
 
 		// Split code that follows a bracketed block ending in "};".
-		int openBrace = strings_CS.InStr(line, "{", 0);
+		int openBrace = strings_CS.IndexOfCode(line, "{", 0);
 		// For "]{...};", any code after the ';' moves to the next entry.
 		if (openBrace > 0 && strings_CS.RevLastChar(line, openBrace - 1) == ']')
 		{
@@ -1180,7 +1180,7 @@ internal class SourceCleanup
 			int closeParen = strings_CS.parenthesisClosing(line, openBrace, strings_CS.inputType.Round);
 			if (closeParen > -1)
 			{
-				openBrace = strings_CS.InStr(line, "{", closeParen);
+				openBrace = strings_CS.IndexOfCode(line, "{", closeParen);
 			}
 			else
 			{
@@ -1188,13 +1188,13 @@ internal class SourceCleanup
 			}
 		}
 
-		int closingBrace = strings_CS.InStr(line, "}", 0);
+		int closingBrace = strings_CS.IndexOfCode(line, "}", 0);
 		while (closingBrace > -1 && strings_CS.isInput(line, closingBrace, strings_CS.inputType.Round))
 		{
 			int closeParen = strings_CS.parenthesisClosing(line, closingBrace, strings_CS.inputType.Round);
 			if (closeParen > -1)
 			{
-				closingBrace = strings_CS.InStr(line, "{", closeParen);
+				closingBrace = strings_CS.IndexOfCode(line, "{", closeParen);
 			}
 			else
 			{

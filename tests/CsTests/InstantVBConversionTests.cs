@@ -94,6 +94,13 @@ namespace CsTests
         }
 
         [Fact]
+        public void BracesWithinStringLiteralsStayInTheirStatement()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean("void M()\n{\n    string s = \"a { b }\";\n}\n", false), true, false, false, false);
+            Assert.Contains("    Dim s As String = \"a { b }\"\r\nEnd Sub", vb);
+        }
+
+        [Fact]
         public void AspNetPageKeepsItsMarkupAndConvertsItsScript()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
