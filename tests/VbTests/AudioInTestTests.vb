@@ -47,15 +47,43 @@ Public Class AudioInTestTests
         Return IntPtr.Zero
     End Function
 
+    <DllImport("libX11.so.6")> Private Shared Function XRaiseWindow(ByVal dpy As IntPtr, ByVal w As IntPtr) As Integer
+    End Function
+    <DllImport("libX11.so.6")> Private Shared Function XGetGeometry(ByVal dpy As IntPtr, ByVal d As IntPtr, ByRef root As IntPtr, ByRef x As Integer, ByRef y As Integer, ByRef width As Integer, ByRef height As Integer, ByRef border As Integer, ByRef depth As Integer) As Integer
+    End Function
+    <DllImport("libX11.so.6")> Private Shared Function XTranslateCoordinates(ByVal dpy As IntPtr, ByVal src As IntPtr, ByVal dest As IntPtr, ByVal x As Integer, ByVal y As Integer, ByRef destX As Integer, ByRef destY As Integer, ByRef child As IntPtr) As Boolean
+    End Function
+
     ''' <summary>
-    ''' The top-left of the screen, where the program's window opens.
+    ''' The top-left of the screen, where the program's window opens. Given the window, it is raised
+    ''' and taken again until no other window (the C# test project's, on the same screen) lies over it.
     ''' </summary>
-    Private Shared Function Shot() As Bitmap
-        Dim b As New Bitmap(640, 480)
-        Using g As Graphics = Graphics.FromImage(b)
-            g.CopyFromScreen(0, 0, 0, 0, b.Size)
-        End Using
-        Return b
+    Private Shared Function Shot(Optional ByVal dpy As IntPtr = Nothing, Optional ByVal w As IntPtr = Nothing) As Bitmap
+        For attempt As Integer = 1 To 10
+            If w <> IntPtr.Zero Then
+                XRaiseWindow(dpy, w)
+                XFlush(dpy)
+                Threading.Thread.Sleep(300)
+            End If
+            Dim b As New Bitmap(640, 480)
+            Using g As Graphics = Graphics.FromImage(b)
+                g.CopyFromScreen(0, 0, 0, 0, b.Size)
+            End Using
+            If w = IntPtr.Zero OrElse attempt = 10 OrElse Not Covered(dpy, w) Then Return b
+            b.Dispose()
+        Next
+    End Function
+
+    Private Shared Function Covered(ByVal dpy As IntPtr, ByVal w As IntPtr) As Boolean
+        Dim root, child As IntPtr, x, y, width, height, border, depth, dx, dy As Integer
+        XGetGeometry(dpy, w, root, x, y, width, height, border, depth)
+        For px As Integer = x To Math.Min(x + width, 640) - 1 Step 10
+            For py As Integer = y To Math.Min(y + height, 480) - 1 Step 10
+                XTranslateCoordinates(dpy, root, root, px, py, dx, dy, child)
+                If child <> w Then Return True
+            Next
+        Next
+        Return False
     End Function
 
     Private Shared Function Count(ByVal b As Bitmap, ByVal c As Color) As Integer
@@ -81,7 +109,7 @@ Public Class AudioInTestTests
                     w = FindWindow(dpy, "AudioInDLL - Tester")
                     If w <> IntPtr.Zero AndAlso Count(Shot(), Color.Yellow) > 0 Then Exit For
                 Next
-                Dim b As Bitmap = Shot()
+                Dim b As Bitmap = Shot(dpy, w)
                 Assert.True(Count(b, Color.White) > 50)
                 Assert.True(Count(b, Color.FromArgb(255, 155, 0)) > 100)
                 ' The spectrum's peak stands 2 pixels a bin from its start (where its line rises from the
@@ -98,7 +126,7 @@ Public Class AudioInTestTests
                 XResizeWindow(dpy, w, 500, 400)
                 XFlush(dpy)
                 Threading.Thread.Sleep(500)
-                Assert.True(Count(Shot(), Color.Yellow) > 300)
+                Assert.True(Count(Shot(dpy, w), Color.Yellow) > 300)
                 Dim closeMessage As New XClientMessageEvent With {.type = 33, .window = w, .format = 32,
                     .messageType = XInternAtom(dpy, "WM_PROTOCOLS", False), .data0 = XInternAtom(dpy, "WM_DELETE_WINDOW", False)}
                 XSendEvent(dpy, w, False, IntPtr.Zero, closeMessage)
