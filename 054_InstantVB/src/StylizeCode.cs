@@ -509,7 +509,8 @@ internal class StylizeCode
 			// Any other for loop: its start statements, a While loop, the step before its end.
 			if (parts.Length == 3)
 			{
-				foreach (string init in SplitTopLevel(parts[0], ','))
+				// "int i = 0, j = 10" declares every name; "i = 0, j = 10" is a list of statements.
+				foreach (string init in Regex.IsMatch(parts[0].Trim(), @"^" + typePattern + @"\s+\w+\s*=") ? new List<string> { parts[0] } : SplitTopLevel(parts[0], ','))
 					if (init.Trim().Length > 0)
 						Write(output, ownIndent, ConvertStatement(init.Trim(), new Context { Kind = "Sub" }, null), "");
 				Write(output, ownIndent, (frmConversionWizard.t_bUseDoWhile ? "Do While " : "While ") + (parts[1].Trim().Length > 0 ? ConvertExpression(parts[1]) : "True"), comment);
@@ -627,7 +628,7 @@ internal class StylizeCode
 	{
 		line = "";
 		Match init = Regex.Match(parts[0].Trim(), @"^(?:(" + typePattern + @")\s+)?(\w+)\s*=\s*(.+)$");
-		if (!init.Success)
+		if (!init.Success || SplitTopLevel(parts[0], ',').Count > 1)
 			return false;
 		string variable = init.Groups[2].Value;
 		Match cond = Regex.Match(parts[1].Trim(), @"^" + variable + @"\s*(<=|<|>=|>)\s*(.+)$");

@@ -101,6 +101,13 @@ namespace CsTests
         }
 
         [Fact]
+        public void ForLoopWithSeveralVariablesBecomesAWhileLoop()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean("for (int i = 0, j = 9; i < j; i++, j--) { }\nfor (i = 0, j = 1; i < j; i++) { }\n", false), true, false, false, false);
+            Assert.Contains("Dim i As Integer = 0, j As Integer = 9\r\nWhile i < j\r\n    i += 1\r\n    j -= 1\r\nEnd While\r\ni = 0\r\nj = 1\r\nWhile i < j", vb);
+        }
+
+        [Fact]
         public void AspNetPageKeepsItsMarkupAndConvertsItsScript()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
