@@ -23,7 +23,7 @@ namespace CsTests
         static void Halt()
         {
             SpaceInvaders.theTicker.me.Abort();
-            SpaceInvaders.theTicker.me.Join();
+            Assert.True(SpaceInvaders.theTicker.me.Join(5000));
             Set(SpaceInvaders.aliens, "delay", 100000);   // no random aliens unless a test asks
         }
 

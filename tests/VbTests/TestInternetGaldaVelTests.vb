@@ -64,7 +64,7 @@ Public Class TestInternetGaldaVelTests
             watch.Start()
             tick()
             done = True
-            watch.Join()
+            Assert.True(watch.Join(5000))
             Assert.True(sawZero)
             Assert.Equal(1000.0F, ReadSlot(9))
             Assert.StartsWith("Router disabled ", log.Text)
