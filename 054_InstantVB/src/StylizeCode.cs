@@ -109,12 +109,17 @@ internal class StylizeCode
 			return ConvertAspNetPage(code);
 		// The integer names of one conversion do not carry over to the next.
 		if (!statementsOnly)
+		{
 			integerNames.Clear();
+			declaredEvents.Clear();
+		}
 		List<Piece> pieces = Split(code);
 		foreach (Piece piece in pieces)
 		{
 			foreach (Match declared in Regex.Matches(piece.Text, @"\binterface\s+(\w+)"))
 				declaredInterfaces.Add(declared.Groups[1].Value);
+			foreach (Match declared in Regex.Matches(piece.Text, @"\bevent\s+\S+\s+(\w+)"))
+				declaredEvents.Add(declared.Groups[1].Value);
 			foreach (Match declared in Regex.Matches(piece.Text, @"\bdelegate\s+\S+\s+(\w+)"))
 				declaredMethods.Add("new " + declared.Groups[1].Value);
 		}
@@ -318,6 +323,12 @@ internal class StylizeCode
 	/// event handler, a delegate's target) takes AddressOf.
 	/// </summary>
 	private static HashSet<string> declaredMethods = new HashSet<string>();
+
+	/// <summary>
+	/// The events the code declares: a call of one raises it (RaiseEvent), and its test against
+	/// null reads VB's hidden field (NameEvent).
+	/// </summary>
+	private static HashSet<string> declaredEvents = new HashSet<string>();
 
 	private static bool nextPropertyHasGet = true, nextPropertyHasSet = true;
 
@@ -887,6 +898,8 @@ internal class StylizeCode
 				}
 			}
 		}
+		if ((m = Regex.Match(text, @"^(?:this\.)?(\w+)\s*\((.*)\)$")).Success && declaredEvents.Contains(m.Groups[1].Value))
+			return "RaiseEvent " + m.Groups[1].Value + "(" + ConvertExpression(m.Groups[2].Value) + ")";
 		string expression = ConvertExpression(text);
 		if (Regex.IsMatch(text, @"^new\s"))
 			return "Call " + expression;
@@ -1486,7 +1499,11 @@ internal class StylizeCode
 		// Operators.
 		s = ConvertConditional(s);
 		s = Regex.Replace(s, @"\?\?", " ?? ");
-		s = Regex.Replace(s, @"(.+?)\s*\?\?\s*(.+)", m => "If(" + m.Groups[1].Value.Trim() + ", " + m.Groups[2].Value.Trim() + ")");
+		// a ?? b to If(a, b), again for those within the operands.
+		while (s != (s = Regex.Replace(s, @"((?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)\s*\?\?\s*((?:[^,()]|\((?:[^()]|\([^()]*\))*\))+)", m => "If(" + m.Groups[1].Value.Trim() + ", " + m.Groups[2].Value.Trim() + ")")))
+		{
+		}
+		s = Regex.Replace(s, @"(?<![\w.])(?:this\.)?(\w+)(?=\s*[!=]=\s*null\b)", m => declaredEvents.Contains(m.Groups[1].Value) ? m.Groups[1].Value + "Event" : m.Value);
 		s = Regex.Replace(s, @"\s*!=\s*null\b", " IsNot Nothing");
 		s = Regex.Replace(s, @"\s*==\s*null\b", " Is Nothing");
 		s = Regex.Replace(s, @"\bnull\s*!=\s*", "Nothing IsNot ");

@@ -108,6 +108,21 @@ namespace CsTests
         }
 
         [Fact]
+        public void CallingADeclaredEventRaisesIt()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
+                "class S\n{\n    public event EventHandler Changed;\n    void OnChanged()\n    {\n        if (Changed != null) Changed(this, EventArgs.Empty);\n    }\n}\n", false), true, false, false, false);
+            Assert.Contains("        If ChangedEvent IsNot Nothing Then\r\n            RaiseEvent Changed(Me, EventArgs.Empty)", vb);
+        }
+
+        [Fact]
+        public void NullCoalescingTakesItsOwnOperandsOnly()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean("w.Write(\"{0}\", o ?? (d ?? \"none\"));\n", false), true, false, false, false);
+            Assert.Contains("w.Write(\"{0}\", If(o, (If(d, \"none\"))))", vb);
+        }
+
+        [Fact]
         public void AspNetPageKeepsItsMarkupAndConvertsItsScript()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
