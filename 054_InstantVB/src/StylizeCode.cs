@@ -1496,6 +1496,8 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"(\w)<([\w\s,.]+(?:<[\w\s,.]+>)?)>(?=\s*[\(.\)]|\s*$|\s*\{)", m => m.Groups[1].Value + "(Of " + ConvertTypeList(m.Groups[2].Value) + ")");
 		// Indexers: name[...] to name(...).
 		s = Regex.Replace(s, @"(?<=[\w)\]\u0003])\s*\[([^\[\]]*)\]", m => "(" + m.Groups[1].Value + ")");
+		// A '+' beside a string literal joins strings: VB's '&'.
+		s = Regex.Replace(s, @"(?<=\u0002(\d+)\u0003)\s*\+(?![+=])\s*|\s*(?<!\+)\+(?!=)\s*(?=\u0002(\d+)\u0003)", m => literals[int.Parse(m.Groups[1].Success ? m.Groups[1].Value : m.Groups[2].Value)].EndsWith("c") ? m.Value : " " + TextHelper.TempAmpersand + " ");
 		// Operators.
 		s = ConvertConditional(s);
 		s = Regex.Replace(s, @"\?\?", " ?? ");

@@ -123,6 +123,13 @@ namespace CsTests
         }
 
         [Fact]
+        public void PlusBesideAStringLiteralJoinsStrings()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean("x = \"1 + \" + n + \"!\";\nk = a + b;\n", false), true, false, false, false);
+            Assert.Contains("x = \"1 + \" & n & \"!\"\r\nk = a + b", vb);
+        }
+
+        [Fact]
         public void AspNetPageKeepsItsMarkupAndConvertsItsScript()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
