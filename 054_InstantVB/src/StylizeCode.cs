@@ -753,7 +753,10 @@ internal class StylizeCode
 				comment_tag.AddErrorComment(comment_tag.Type.Note, "A method without a body was converted to a declaration.");
 			string modifiers = inInterface ? "" : ConvertModifiers(mods, kind);
 			// An extern method (DllImport) gets the empty body VB requires.
-			string externBody = mods.Contains("extern") && !hasBody ? strings_CS.NewLine + parent.Indent + "End " + kind : "";
+			string externBody = mods.Contains("extern") && !hasBody ? strings_CS.NewLine + "End " + kind : "";
+			// An extension method ("this T x" first) carries VB's Extension attribute.
+			if (Regex.IsMatch(c.Groups[4].Value, @"^\s*this\s"))
+				attributes = "<System.Runtime.CompilerServices.Extension()> " + attributes;
 			header = attributes + modifiers + kind + " " + EscapeName(name) + ConvertGenericParameters(c.Groups[3].Value, c.Groups[5].Value) + "(" + ConvertParameters(c.Groups[4].Value) + ")" + (isSub ? "" : " As " + returnAttributes + ConvertType(c.Groups[1].Value)) + implements + externBody;
 			return true;
 		}
@@ -901,6 +904,10 @@ internal class StylizeCode
 		if ((m = Regex.Match(text, @"^(?:this\.)?(\w+)\s*\((.*)\)$")).Success && declaredEvents.Contains(m.Groups[1].Value))
 			return "RaiseEvent " + m.Groups[1].Value + "(" + ConvertExpression(m.Groups[2].Value) + ")";
 		string expression = ConvertExpression(text);
+		// A statement can't start with '(' in VB: "((Circle)obj).Draw()" loses its outer brackets.
+		int closing = expression.StartsWith("(") ? FindClose(expression, 0) : -1;
+		if (closing > 0 && SplitTopLevel(expression.Substring(1, closing - 1), ' ').Count == 1)
+			expression = expression.Substring(1, closing - 1) + expression.Substring(closing + 1);
 		if (Regex.IsMatch(text, @"^new\s"))
 			return "Call " + expression;
 		return expression;
@@ -1481,8 +1488,8 @@ internal class StylizeCode
 		// typeof, default, sizeof, is, as.
 		s = Regex.Replace(s, @"\btypeof\s*\(([^()]*)\)", m => "GetType(" + ConvertType(m.Groups[1].Value) + ")");
 		s = Regex.Replace(s, @"\bdefault\s*\(([^()]*)\)", m => "CType(Nothing, " + ConvertType(m.Groups[1].Value) + ")");
-		s = Regex.Replace(s, @"([\w.()\[\]]+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\|))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
-		s = Regex.Replace(s, @"([\w.()\[\]]+)\s+as\s+(" + typePattern + @")", m => "TryCast(" + m.Groups[1].Value + ", " + ConvertType(m.Groups[2].Value) + ")");
+		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\|))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
+		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+as\s+(" + typePattern + @")", m => "TryCast(" + m.Groups[1].Value + ", " + ConvertType(m.Groups[2].Value) + ")");
 		// Casts to keyword types and simple casts "(Type)name".
 		s = Regex.Replace(s, @"\((int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)\)\s*([\w.]+(?:\([^()]*\))?|\([^()]*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value));
 		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?)\)\s*([a-z_][\w.]*(?:\([^()]*\))?)", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
