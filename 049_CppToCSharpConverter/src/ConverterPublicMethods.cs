@@ -91,6 +91,7 @@ internal static class ConverterPublicMethods
 		report.AppendLine();
 		Encoding encoding = Encoding.Default;
 		int converted = 0, failed = 0;
+		string refusal = "";
 		try
 		{
 			Directory.CreateDirectory(target);
@@ -108,6 +109,8 @@ internal static class ConverterPublicMethods
 				{
 					failed++;
 					report.AppendLine(pairs[i].Key + ": not converted (" + ex.Message + ")");
+					if (ex is System.ComponentModel.WarningException)
+						refusal = ex.Message;
 				}
 			}
 		}
@@ -129,6 +132,8 @@ internal static class ConverterPublicMethods
 		mainForm.FindTransferredItemsOrCreateNew(FolderConvert.HistoryName, source, target, encoding.WebName, encodings);
 		mainForm.RefreshFolderHistoryList();
 
+		if (refusal.Length > 0)
+			MessageBox.Show(refusal, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
 		if (openReport)
 			ShowText("Conversion Report", LastReport);
 	}
@@ -187,8 +192,11 @@ internal static class ConverterPublicMethods
 			return;
 		}
 		Cursor.Current = Cursors.WaitCursor;
+		_g823.Notice = "";
 		string result = Dorbevo.Engine.ConvertCode(code);
 		Cursor.Current = Cursors.Default;
+		if (result.Length == 0 && _g823.Notice.Length > 0)
+			MessageBox.Show(_g823.Notice, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
 		mainForm.SnippetConvert(result);
 	}
 

@@ -78,7 +78,11 @@ internal static class FolderConvert
 			code = reader.ReadToEnd();
 			encoding = reader.CurrentEncoding;
 		}
+		_g823.Notice = "";
 		string converted = Dorbevo.Engine.ConvertCode(code);
+		// A refusal (the demo limit) leaves nothing: the file is not written and the notice is the error.
+		if (converted.Length == 0 && _g823.Notice.Length > 0)
+			throw new System.ComponentModel.WarningException(_g823.Notice);
 		Directory.CreateDirectory(Path.GetDirectoryName(targetFile));
 		File.WriteAllText(targetFile, converted, encoding);
 		return encoding;
