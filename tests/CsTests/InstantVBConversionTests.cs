@@ -133,8 +133,8 @@ namespace CsTests
         public void CastsStartingAStatementAndExtensionMethodsAreVB()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
-                "static class E\n{\n    public static void Run(this Shape s)\n    {\n        ((Circle)s).Draw();\n        (s as Foo).Go();\n    }\n}\n", false), true, false, false, false);
-            Assert.Contains("    <System.Runtime.CompilerServices.Extension()> Public Sub Run(ByVal s As Shape)\r\n        CType(s, Circle).Draw()\r\n        TryCast(s, Foo).Go()", vb);
+                "static class E\n{\n    public static void Run(this Shape s)\n    {\n        ((Circle)s).Draw();\n        (s as Foo).Go();\n        ((IDisposable)(s)).Dispose();\n    }\n}\n", false), true, false, false, false);
+            Assert.Contains("    <System.Runtime.CompilerServices.Extension()> Public Sub Run(ByVal s As Shape)\r\n        CType(s, Circle).Draw()\r\n        TryCast(s, Foo).Go()\r\n        CType((s), IDisposable).Dispose()", vb);
         }
 
         [Fact]
