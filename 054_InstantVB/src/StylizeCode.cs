@@ -887,6 +887,9 @@ internal class StylizeCode
 			if (m.Success && m.Groups[1].Value.Trim().Length > 0 && !m.Groups[1].Value.EndsWith("!") && !m.Groups[1].Value.EndsWith("<") && !m.Groups[1].Value.EndsWith(">") && !m.Groups[1].Value.EndsWith("="))
 			{
 				string target = ConvertExpression(m.Groups[1].Value);
+				// "X = x" (a field set from a parameter differing in case only) is the field in VB.
+				if (Regex.IsMatch(target, @"^\w+$") && target != m.Groups[3].Value.Trim() && string.Equals(target, m.Groups[3].Value.Trim(), StringComparison.OrdinalIgnoreCase))
+					target = "Me." + target;
 				string value = ConvertExpression(m.Groups[3].Value);
 				switch (m.Groups[2].Value)
 				{

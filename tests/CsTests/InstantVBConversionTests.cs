@@ -138,6 +138,13 @@ namespace CsTests
         }
 
         [Fact]
+        public void FieldSetFromAParameterDifferingInCaseOnlyIsQualified()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean("struct P\n{\n    public int X;\n    public P(int x) { X = x; }\n}\n", false), true, false, false, false);
+            Assert.Contains("    Public Sub New(ByVal x As Integer)\r\n        Me.X = x\r\n", vb);
+        }
+
+        [Fact]
         public void AspNetPageKeepsItsMarkupAndConvertsItsScript()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
