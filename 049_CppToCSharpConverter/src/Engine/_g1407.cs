@@ -7,9 +7,25 @@ internal static class _g1407
 {
 	internal static void _g1469(string p0, out string p1, out string p2, out string p3)
 	{
-		p1 = p0;
-		p2 = p0;
-		p3 = p0;
+		// A type split into its name, its template arguments ("<int>", brackets kept, as
+		// FunctionTranslator appends them) and its array brackets ("[]", "[,]").
+		string text = p0.Trim();
+		p3 = "";
+		int bracket = text.IndexOf('[');
+		if (bracket > -1 && (text.IndexOf('<') < 0 || bracket > text.LastIndexOf('>'))) {
+			p3 = text.Substring(bracket).Replace(" ", "");
+			text = text.Substring(0, bracket).TrimEnd();
+		}
+		p2 = "";
+		int open = text.IndexOf('<');
+		if (open > -1) {
+			int close = Strings.GetClosingIndex(text, open, ArgumentGrouping.Angle);
+			if (close > open) {
+				p2 = text.Substring(open, close - open + 1);
+				text = text.Substring(0, open) + text.Substring(close + 1);
+			}
+		}
+		p1 = text.Trim();
 	}
 	internal static string _g1467(string p0)
 	{
@@ -38,7 +54,8 @@ internal static class _g1407
 	}
 	internal static string _g1438(string p0)
 	{
-		return p0;
+		// The line commented out (a declaration with no C# form).
+		return StringServices.CommentOut(p0);
 	}
 	internal static int _g1454(List<string> p0, int p1, bool p2)
 	{
@@ -73,6 +90,10 @@ internal static class _g1407
 	}
 	internal static void _g1444(ref string p0, int p1)
 	{
+		// Where a pointer or reference mark was taken out at p1, the words it stood between
+		// ("int*Get()") keep a space.
+		if (p1 > 0 && p1 < p0.Length && Strings.IsIdentifierChar(p0[p1 - 1]) && Strings.IsIdentifierChar(p0[p1]))
+			p0 = p0.Insert(p1, " ");
 	}
 	internal static string _g1442(string p0, string p1)
 	{

@@ -15,7 +15,31 @@ internal static class _g176
 	}
 	internal static string _g186(string p0, int p1)
 	{
-		return p0;
+		// The type written just before the name at p1 ("List<int>", "unsigned int", "N::T*").
+		if (p1 < 0 || p1 > p0.Length)
+			return "";
+		int end = p1;
+		while (end > 0 && p0[end - 1] == ' ')
+			end--;
+		int start = end;
+		while (start > 0 && "*&^% ".IndexOf(p0[start - 1]) > -1)
+			start--;
+		while (start > 0) {
+			char c = p0[start - 1];
+			if (c == '>') {
+				int open = Strings.GetOpeningIndex(p0, start - 1, ArgumentGrouping.Angle);
+				if (open < 0)
+					break;
+				start = open;
+			} else if (Strings.IsIdentifierChar(c) || c == ':' || c == '.') {
+				start--;
+			} else {
+				break;
+			}
+		}
+		string type = p0.Substring(start, end - start).Trim();
+		System.Text.RegularExpressions.Match before = System.Text.RegularExpressions.Regex.Match(p0.Substring(0, start), @"((unsigned|signed|long|short)\s+)+$");
+		return before.Value + type;
 	}
 	internal static void _g216(string p0, bool p1, ref string[] p2, ref string[] p3)
 	{
