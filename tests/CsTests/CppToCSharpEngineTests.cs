@@ -67,6 +67,24 @@ namespace CsTests
         }
 
         [Fact]
+        public void TypeAndMemberReplacementFromTheOptionsTakesTheMembersPlace()
+        {
+            const string setting = "Type And Member Replacements";
+            string saved = CppToCSharp::DorbevoSettings.GetOptionValue(setting, "");
+            CppToCSharp::DorbevoSettings.SetOptionValue(setting, "Widget::Size\tCount");
+            try
+            {
+                string cs = Engine.ConvertCode("class Widget\n{\npublic:\n    int Size() { return 1; }\n};\nvoid f()\n{\n    Widget w;\n    int n = w.Size();\n}\n");
+                Assert.Contains("        int n = w.Count();", cs);
+                Assert.Contains("    public int Size()", cs);
+            }
+            finally
+            {
+                CppToCSharp::DorbevoSettings.SetOptionValue(setting, saved);
+            }
+        }
+
+        [Fact]
         public void DemoEditionRefusesMoreThan200CodeLines()
         {
             string code = string.Join("\n", Enumerable.Range(0, 201).Select(i => "int f" + i + "() { return " + i + "; }"));
