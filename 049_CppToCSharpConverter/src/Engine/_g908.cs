@@ -134,7 +134,12 @@ internal static class _g908
 	}
 	internal static string _g953(string p0)
 	{
-		return p0;
+		// A double pointer is taken as an array of pointers: "**argv" becomes "*argv[]", which the
+		// callers' array handling then turns into C# ("string[] argv").
+		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0, @"^(\s*)\*\s*\*\s*([A-Za-z_]\w*)");
+		if (!match.Success)
+			return p0;
+		return match.Groups[1].Value + "*" + match.Groups[2].Value + "[]" + p0.Substring(match.Length);
 	}
 	internal static string _g925 = "";
 	internal static void _g954(ref string p0, out string p1, out string p2)
