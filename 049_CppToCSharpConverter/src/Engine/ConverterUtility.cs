@@ -89,7 +89,7 @@ internal static class ConverterUtility
 
 	internal static bool IsNumeric(string text)
 	{
-		return _g1152._g1170(text);
+		return _g1152.IsNumericLiteral(text);
 	}
 
 	/// <summary>

@@ -53,8 +53,14 @@ internal static class _g1152
 		return Strings.GetIndent(line);
 	}
 
-	// A numeric literal (with an optional sign, fraction, exponent and suffix).
+	// A character literal ('a', '\n', L'x'): a #define of one becomes a char constant.
 	internal static bool _g1170(string value)
+	{
+		return System.Text.RegularExpressions.Regex.IsMatch(value.Trim(), @"^[LuU]?'(\\.[^']*|[^'\\])'$");
+	}
+
+	// A numeric literal (with an optional sign, fraction, exponent and suffix).
+	internal static bool IsNumericLiteral(string value)
 	{
 		string text = value.Trim().TrimEnd('f', 'F', 'l', 'L', 'u', 'U', 'd', 'D');
 		double number;
