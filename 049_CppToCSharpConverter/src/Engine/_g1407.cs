@@ -29,7 +29,12 @@ internal static class _g1407
 	}
 	internal static string _g1467(string p0)
 	{
-		return p0;
+		// The element type in template arguments: the last of "<K, V>", "" when there are none.
+		string text = p0.Trim();
+		if (text.StartsWith("<") && text.EndsWith(">"))
+			text = text.Substring(1, text.Length - 2);
+		string[] arguments = Strings.SplitArguments(text, ',');
+		return arguments.Length == 0 ? "" : arguments[arguments.Length - 1].Trim();
 	}
 	internal static int _g1471(string p0, int p1, ArgumentGrouping p2, int p3)
 	{

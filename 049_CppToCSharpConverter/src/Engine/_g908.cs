@@ -47,9 +47,11 @@ internal static class _g908
 		p5 = false;
 		return p0;
 	}
+	// A collection whose indexer gives its last template argument: a vector's element, a map's value.
 	internal static bool _g972(string p0)
 	{
-		return false;
+		string name = p0.Substring(Math.Max(p0.LastIndexOf('.'), p0.LastIndexOf(':')) + 1).Trim();
+		return Array.IndexOf(new string[] { "ClassicVector", "ClassicMap", "List", "Dictionary", "SortedDictionary", "vector", "map", "deque", "array" }, name) > -1;
 	}
 	internal static void _g997(ref string p0, string p1, string p2, string p3, bool p4, ref int p5, ref int p6)
 	{
@@ -195,7 +197,8 @@ internal static class _g908
 	}
 	internal static string _g952(int p0)
 	{
-		return "";
+		// The array suffix for p0 pointer marks on a return type: jagged, "[][]" for two.
+		return new StringBuilder().Insert(0, "[]", Math.Max(p0, 0)).ToString();
 	}
 	internal static bool _g971(string p0)
 	{
