@@ -13,6 +13,8 @@ internal static class _g399
 	}
 	internal static void _g447(ref string p0)
 	{
+		// A type name as the indexer table keys it: no const, no pointer, handle or reference mark.
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0.Trim(), @"^const\s+", "").TrimEnd('*', '&', '^', '%', ' ');
 	}
 	internal static bool _g413(string p0)
 	{
@@ -67,7 +69,14 @@ internal static class _g399
 	}
 	internal static void _g448(ref string p0, out string p1)
 	{
+		// The generic arguments after the line's type ("<int>") are taken out of the line into p1.
 		p1 = "";
+		int open = p0.IndexOf('<');
+		int close = open < 0 ? -1 : Strings.GetClosingIndex(p0, open, ArgumentGrouping.Angle);
+		if (close < 0)
+			return;
+		p1 = p0.Substring(open, close - open + 1);
+		p0 = p0.Remove(open, close - open + 1);
 	}
 	internal static bool _g417(List<string> p0, string p1, int p2, bool p3, bool p4, out int p5, string p6, bool p7)
 	{
