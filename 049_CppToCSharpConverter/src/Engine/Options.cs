@@ -17,7 +17,8 @@ internal static class Options
 internal static class UserSettings
 {
 	internal static bool SuppressNotesAndWarnings { get { return GeneralOptions.SuppressNotesAndWarnings; } }
-	internal static bool OmitOverloadNotes { get { return GeneralOptions.SuppressNotesAndWarnings; } }
+	// Optional parameters take the place of the overloads (and their note).
+	internal static bool OmitOverloadNotes { get { return DorbevoCompilerSetting.UseOptionalParameters; } }
 }
 
 internal static class ProjectSettings

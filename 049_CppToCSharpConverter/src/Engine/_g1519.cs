@@ -5,5 +5,6 @@ using System.Text;
 
 internal static class _g1519
 {
-	internal static bool _g1520 = false;
+	// Default parameter values stay on the parameters (options: optional parameters).
+	internal static bool _g1520 { get { return DorbevoCompilerSetting.UseOptionalParameters; } }
 }
