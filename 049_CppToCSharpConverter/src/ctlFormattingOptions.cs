@@ -47,7 +47,7 @@ internal class ctlIndentation : UserControl
 		numSize.Minimum = 1;
 		numSize.Maximum = 16;
 		group.Controls.Add(numSize);
-		bool tabs = Convert.ToBoolean(DorbevoSettings.GetOptionValue("Indent With Tabs", "true"));
+		bool tabs = Convert.ToBoolean(DorbevoSettings.GetOptionValue("Indent With Tabs", "false"));
 		optTabs.Checked = tabs;
 		optSpaces.Checked = !tabs;
 		int size;
@@ -78,9 +78,15 @@ internal class ctlSpacingOptions : UserControl
 		{
 			boxes[i] = new CheckBox();
 			boxes[i].Text = Texts[i];
-			boxes[i].Checked = Convert.ToBoolean(DorbevoSettings.GetOptionValue(Options[i], Defaults[i].ToString().ToLower()));
+			boxes[i].Checked = IsSet(Options[i]);
 		}
 		OptionsLayout.Stack(group, boxes);
+	}
+
+	// The stored value of one spacing option, or its default: the conversion reads it here.
+	internal static bool IsSet(string option)
+	{
+		return Convert.ToBoolean(DorbevoSettings.GetOptionValue(option, Defaults[Array.IndexOf(Options, option)].ToString().ToLower()));
 	}
 
 	internal void SaveSettings()

@@ -107,20 +107,36 @@ internal static class BlockHelper
 	}
 
 	/// <summary>
-	/// Spaces after keywords and commas as C# writes them.
+	/// Spaces after keywords, around binary operators, after commas and 'for' semicolons and
+	/// before call parentheses, as the spacing options ask.
 	/// </summary>
 	internal static void NormalizeSpacing(ref string line)
 	{
 		string indent = Strings.GetIndent(line);
 		string text = line.Substring(indent.Length);
-		if (text.StartsWith("//") || text.StartsWith("#"))
+		if (text.StartsWith("//") || text.StartsWith("#") || Strings.CodeOnly(text).Length != text.Length)
 			return;
-		string code = Strings.CodeOnly(text);
-		if (code.Length != text.Length || code.Contains("\"") || code.Contains("'"))
-			return;
-		text = Regex.Replace(text, @"\b(if|while|for|foreach|switch|catch|using|lock)\(", "$1 (");
-		text = Regex.Replace(text, @",(?=[^\s,\]])", ", ");
-		line = indent + text;
+		// String and character literals (and encoded keywords) stand aside as words while the code
+		// around them is spaced.
+		List<string> literals = new List<string>();
+		text = Regex.Replace(text, @"""(?:\\.|[^""\\])*""|'(?:\\.|[^'\\])*'|(?<![\w+/])[A-Za-z0-9+/]{22,}={1,2}", literal => { literals.Add(literal.Value); return "DorbevoLiteral" + (literals.Count - 1) + "_"; });
+		const string keywords = @"\b(?:if|while|for|foreach|switch|catch|using|lock|return|case|throw|else|in|is|as|new|await|yield|typeof|sizeof|default|fixed|when|int|void|char|bool|double|float|long|short|string|object)";
+		bool on = ctlSpacingOptions.IsSet("Space Before Call Parentheses");
+		text = Regex.Replace(text, @"(?<!\w)(?!" + keywords + @"\b)([A-Za-z_]\w*)" + (on ? @"\(" : @"\s+\("), on ? "$1 (" : "$1(");
+		on = ctlSpacingOptions.IsSet("Space After Keywords");
+		text = Regex.Replace(text, @"\b(if|while|for|foreach|switch|catch|using|lock)" + (on ? @"\(" : @"\s+\("), on ? "$1 (" : "$1(");
+		// A binary operator between two operands (not in generic brackets, not a sign after a
+		// keyword or in an exponent, not a pointer or reference mark as in "T* p").
+		const string generic = @"[\w\s,.\[\]<>?]*";
+		text = Regex.Replace(text, @"(?<=[\w\)\]])(?<!" + keywords + @"|\b\d[\d.]*[eE])\s*(<<=|>>=|==|!=|<=|>=|&&|\|\||[-+*/%&|^]=|<<|(?<!<" + generic + @")>>|<(?!" + generic + @">)|(?<!<" + generic + @")>|(?<![=!<>])=(?![=>])|(?<![-+])[-+](?![-+=])|[/%|^](?![=|])|(?<=\s)[*&](?=\s)|(?<![\s&])[*&](?![\s=&]))\s*(?=[\w\(])",
+			ctlSpacingOptions.IsSet("Spaces Around Operators") ? " $1 " : "$1");
+		text = ctlSpacingOptions.IsSet("Space After Commas") ? Regex.Replace(text, @",(?=[^\s,\]])", ", ") : Regex.Replace(text, @",\s+", ",");
+		Match header = Regex.Match(text, @"^for\s*\(");
+		int close = header.Success ? Strings.GetClosingIndex(text, header.Length - 1, ArgumentGrouping.Round) : -1;
+		on = ctlSpacingOptions.IsSet("Space After Semicolons In For");
+		if (close > 0)
+			text = text.Substring(0, header.Length) + Regex.Replace(text.Substring(header.Length, close - header.Length), on ? @";(?=[^\s;])" : @";\s+", on ? "; " : ";") + text.Substring(close);
+		line = indent + Regex.Replace(text, @"DorbevoLiteral(\d+)_", index => literals[int.Parse(index.Groups[1].Value)]);
 	}
 
 	/// <summary>

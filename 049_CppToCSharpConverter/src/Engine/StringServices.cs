@@ -116,6 +116,23 @@ internal static class Formatter
 		line = line.TrimEnd();
 	}
 
+	/// <summary>
+	/// With the brace style "SameLine" (options), a line that is only an opening brace goes to
+	/// the end of the code line written before it, unless that line ends a statement or block,
+	/// or holds a comment or directive.
+	/// </summary>
+	internal static bool JoinsOpeningBrace(string line, StringBuilder result)
+	{
+		if (line.Trim() != "{" || DorbevoSettings.GetOptionValue("Brace Style", "NewLine") != "SameLine")
+			return false;
+		int start = result.Length;
+		while (start > 0 && result[start - 1] != '\n')
+			start--;
+		string previous = result.ToString(start, result.Length - start).Trim();
+		string code = Strings.CodeOnly(previous).Trim();
+		return code.Length > 0 && code.Length == previous.Length && !Regex.IsMatch(code, @"^(#|/\*|\*)|[;{}]$");
+	}
+
 	internal static void AppendFollowing(ref string line, List<string> lines, StringBuilder result, int index)
 	{
 	}
