@@ -586,6 +586,7 @@ internal static partial class FunctionTranslator
 	// functions to .NET.
 	internal static void TranslateDotNetIO(ref string line, StringBuilder output, List<string> lines, int lineIndex, Stack<Block> statements, bool allowAnyTarget, ref bool convertedSomething, ref bool isSingleLineBody, ref int outputLineIndex, ref bool usesStringHelpers, ref bool usesRandomHelper, out bool handled) {
 		handled = false;
+		UserFunctions.ReplaceFunctions(ref line);
 		ConverterUtility.ReplaceIdentifier(ref line, "wcout", "cout", true, false, true);
 		ConverterUtility.ReplaceIdentifier(ref line, "std::wcout", "cout", true, false, true);
 		ConverterUtility.ReplaceIdentifier(ref line, "wcin", "cin", true, false, true);

@@ -189,6 +189,47 @@ internal class ctlCustomStringReplacements : UserControl
 		grid.EndEdit();
 	}
 
+	/// <summary>
+	/// The active replacements saved for the timing ("Before" or "After" the conversion; a row
+	/// with none is done before), applied to the code in the order of the rows.
+	/// </summary>
+	internal static string Apply(string code, string timing)
+	{
+		foreach (string[] cells in ReplacementGrid.ReadRows(Setting))
+		{
+			if (cells.Length < 9 || cells[(int)ColumnName.ActiveColumn] != "true" || cells[(int)ColumnName.FindTextColumn].Length == 0 || (cells[(int)ColumnName.TimingColumn] == "After") != (timing == "After"))
+				continue;
+			bool regex = cells[(int)ColumnName.RegexColumn] == "true";
+			string pattern = regex ? cells[(int)ColumnName.FindTextColumn] : Regex.Escape(cells[(int)ColumnName.FindTextColumn]);
+			if (cells[(int)ColumnName.MatchWholeWordColumn] == "true")
+				pattern = @"(?<!\w)(?:" + pattern + @")(?!\w)";
+			RegexOptions options = cells[(int)ColumnName.MatchCaseColumn] == "true" ? RegexOptions.Multiline : RegexOptions.Multiline | RegexOptions.IgnoreCase;
+			// Each character of the code: 0 code, 1 comment, 2 string or character literal.
+			byte[] kinds = new byte[code.Length + 1];
+			for (int i = 0; i < code.Length; i++)
+			{
+				int end;
+				if (code[i] == '/' && i + 1 < code.Length && code[i + 1] == '/')
+					end = code.IndexOf('\n', i) - 1;
+				else if (code[i] == '/' && i + 1 < code.Length && code[i + 1] == '*')
+					end = code.IndexOf("*/", i + 2) < 0 ? -1 : code.IndexOf("*/", i + 2) + 1;
+				else if (code[i] == '"' || code[i] == '\'')
+					for (end = i + 1; end < code.Length && code[end] != code[i] && code[end] != '\n'; end++)
+						end += code[end] == '\\' ? 1 : 0;
+				else
+					continue;
+				end = end < 0 ? code.Length - 1 : Math.Min(end, code.Length - 1);
+				for (byte kind = (byte)(code[i] == '/' ? 1 : 2); i <= end; i++)
+					kinds[i] = kind;
+				i--;
+			}
+			string replacement = cells[(int)ColumnName.ReplacementTextColumn];
+			code = Regex.Replace(code, pattern, match => kinds[match.Index] == 1 && cells[(int)ColumnName.MatchInCommentsColumn] != "true" ||
+				kinds[match.Index] == 2 && cells[(int)ColumnName.MatchInStringLiteralsColumn] != "true" ? match.Value : regex ? match.Result(replacement) : replacement, options);
+		}
+		return code;
+	}
+
 	private static bool IsChecked(DataGridViewRow row, ColumnName column)
 	{
 		object value = row.Cells[(int)column].Value;

@@ -46,6 +46,7 @@ namespace Dorbevo
             bool hasGlobalMembers = false;
             // Every file starts from empty structure, member, define and macro tables.
             _g1486._g1488();
+            code = ctlCustomStringReplacements.Apply(code, "Before");
             string text = _g75._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
             if (text.Length > 0)
             {
@@ -88,7 +89,7 @@ namespace Dorbevo
                 text = FinalPass(text, conflictingTypeNames);
                 string formatted = FormattingPass(text, conflictingTypeNames);
                 // Leading blank lines and all trailing whitespace are removed from the final text.
-                return formatted.TrimStart('\n', '\r').TrimEnd();
+                return ctlCustomStringReplacements.Apply(formatted.TrimStart('\n', '\r').TrimEnd(), "After");
             }
             return "";
         }
@@ -1779,6 +1780,7 @@ namespace Dorbevo
                                 {
                                     StringServices.ExtractComment(ref line, out comment);
                                     Converters.QualifyConflictingTypeNames(ref line, conflictingTypeNames);
+                                    _g796.ReplaceTypes(ref line);
                                 }
                             }
                             if (!skipFormatting)
@@ -1787,6 +1789,11 @@ namespace Dorbevo
                                 BlockHelper.NormalizeSpacing(ref line);
                                 line = StringServices.NormalizeIndent(line);
                                 Formatter.FinishLine(ref line);
+                                if (Formatter.JoinsOpeningBrace(line, result))
+                                {
+                                    line = " {";
+                                    appendToPrevious = true;
+                                }
                             }
                         }
 
@@ -2285,8 +2292,8 @@ namespace Dorbevo
                 }
             }
 
-            // Default parameters are replaced by overloads written above the method, with a note
-            // unless OmitOverloadNotes is set.
+            // Default parameters are replaced by overloads written above the method, with a note,
+            // unless OmitOverloadNotes (optional parameters) is set.
             if (defaultParameterOverloads.Count > 0 && !UserSettings.OmitOverloadNotes)
             {
                 Messages.AddWarning(MessageTypes.Note, "Overloaded method(s) are created above to convert the following method having default parameters:");

@@ -204,4 +204,13 @@ internal static class UserFunctions
 	{
 		return Statements.IsMethodName(name);
 	}
+
+	// The options' Global Function Replacements: each call of a row's C++ function takes the
+	// row's C# name in place of the conversion of the function.
+	internal static void ReplaceFunctions(ref string line)
+	{
+		foreach (string[] row in ReplacementGrid.ReadRows("Function Replacements"))
+			if (row.Length > 1 && row[0].Trim().Length > 0)
+				FunctionReplacer.ReplaceFunctionCall(ref line, row[0].Trim(), row[1].Trim(), -1);
+	}
 }

@@ -34,6 +34,17 @@ internal static class _g796
 	}
 
 	/// <summary>
+	/// The whole-type rows of the same option ("Type" with no member): each use of the type's
+	/// name in the code line takes the replacement.
+	/// </summary>
+	internal static void ReplaceTypes(ref string line)
+	{
+		foreach (string[] row in ReplacementGrid.ReadRows("Type And Member Replacements"))
+			if (row.Length > 1 && Regex.IsMatch(row[0].Trim(), @"^\w+$"))
+				Strings.ReplaceKeyword(ref line, row[0].Trim(), row[1].Trim(), false, true, true);
+	}
+
+	/// <summary>
 	/// Where the expression p2 ending at p4 is followed by a member access (".", "->") to a member
 	/// p1 replaces, that member takes the replacement; p4 moves to its end. True when replaced.
 	/// </summary>
