@@ -1085,6 +1085,10 @@ static partial class Statements
         // Empty argument lists skip rewriting. Rebuilt arguments are always joined with ", ".
         if (argumentsString.Length > 0) {
             string[] arguments = SymbolSearcher.SplitArguments(argumentsString, ',');
+            // More arguments than the method has parameters: a call of another overload.
+            if (method.Parameters == null || arguments.Length > method.Parameters.Length) {
+                return;
+            }
             string convertedArguments = "";
             for (int argumentIndex = 0; argumentIndex < arguments.Length; argumentIndex++) {
                 if (argumentIndex > 0) {

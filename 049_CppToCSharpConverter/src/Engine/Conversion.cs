@@ -126,8 +126,10 @@ internal static class Conversion
 			while ((index = Strings.IndexOfWord(line, variable.Name, index + 1, false, true)) > -1) {
 				char before = Strings.GetPreviousNonWhitespaceChar(line, index);
 				if (before != '.') {
-					line = line.Substring(0, index) + variable.ClassName + "." + line.Substring(index);
-					index += variable.ClassName.Length + 1;
+					// The globals class stands at file level (the scans record a global with its
+					// namespace, MainPass with that class).
+					line = line.Substring(0, index) + GlobalsClassName + "." + line.Substring(index);
+					index += GlobalsClassName.Length + 1;
 				}
 			}
 		}

@@ -409,7 +409,7 @@ internal static class _g1152
 		if (angle > -1)
 			name = name.Substring(0, angle);
 		name = name.TrimEnd('*', '&', '^', '%', ' ');
-		int scope = Math.Max(name.LastIndexOf("::") + 1, name.LastIndexOf('.'));
+		int scope = Math.Max(name.LastIndexOf("::") > -1 ? name.LastIndexOf("::") + 1 : -1, name.LastIndexOf('.'));
 		return scope > -1 ? name.Substring(scope + 1).Trim() : name;
 	}
 
