@@ -2267,9 +2267,10 @@ namespace Dorbevo
                         line = Strings.GetIndent(line) + Keywords.Static + " " + line.TrimStart();
                 }
 
-                // Main gets no access modifier added. Orphaned methods are public. In the globals
-                // class, static methods (file-local in C++) become internal and the others public.
-                if (!modifiersHandled && !suppressModifiers && context.CurrentMethodName != "Main")
+                // Main and destructors (C# finalizers take none) get no access modifier added.
+                // Orphaned methods are public. In the globals class, static methods (file-local in
+                // C++) become internal and the others public.
+                if (!modifiersHandled && !suppressModifiers && context.CurrentMethodName != "Main" && !isDestructor)
                 {
                     if (isOrphaned)
                         Converters.AddAccessModifier(ref line, Keywords.Public, context.IsManagedRefType, context.IsManagedValueType);
