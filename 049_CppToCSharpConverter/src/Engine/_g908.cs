@@ -207,15 +207,20 @@ internal static class _g908
 	{
 		return false;
 	}
+	// A property body's line that is only an access label ("protected:"); p1 is its access for
+	// the accessors that follow.
 	internal static bool _g929(string p0, out string p1)
 	{
-		p1 = p0;
-		return false;
+		return Conversion.IsAccessSpecifier(p0, out p1);
 	}
+	// An accessor line led by an access label ("public: int get()"): the label goes, p1 is its access.
 	internal static bool _g951(ref string p0, out string p1)
 	{
-		p1 = "";
-		return false;
+		System.Text.RegularExpressions.Match label = System.Text.RegularExpressions.Regex.Match(p0, @"^(\s*)(public|private|protected|internal)\s*:(?!:)\s*(?=\S)");
+		p1 = label.Success ? Conversion.AccessText(label.Groups[2].Value) : "";
+		if (label.Success)
+			p0 = label.Groups[1].Value + p0.Substring(label.Length);
+		return label.Success;
 	}
 	internal static void _g959(List<string> p0, string p1, string p2, int p3, string p4, string p5, string p6, Stack<ClassInfo> p7, StringBuilder p8, Dictionary<string, string> p9)
 	{
