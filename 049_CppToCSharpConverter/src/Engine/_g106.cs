@@ -56,8 +56,10 @@ internal static class _g106
 	internal static void _g117(ref string p0, string p1, int p2)
 	{
 	}
+	// The access modifier goes in front of a member, as MainPass puts it.
 	internal static void _g108(ref string p0, string p1, bool p2, bool p3)
 	{
+		Converters.AddAccessModifier(ref p0, p1, p2, p3);
 	}
 	internal static void _g137(ref string p0)
 	{
@@ -89,8 +91,10 @@ internal static class _g106
 	internal static void _g148(ref string p0)
 	{
 	}
+	// C# parameters take no const: the table's word goes from the parameter.
 	internal static void _g154(ref string p0)
 	{
+		_g1152._g1198(ref p0, _g1560._g1571 + " ", "", true, false, true);
 	}
 	internal static void _g110(ref string p0, string p1)
 	{
