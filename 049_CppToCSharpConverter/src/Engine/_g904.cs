@@ -5,5 +5,5 @@ using System.Text;
 
 internal static class _g904
 {
-	internal static equivalenttype _g1375 = default(equivalenttype);
+	internal static equivalenttype _g1375 = equivalenttype.Unknown;
 }

@@ -124,7 +124,18 @@ internal static class _g908
 	}
 	internal static bool _g974(string p0, string p1, bool p2, bool p3, bool p4, bool p5, bool p6, string p7)
 	{
-		return false;
+		// A declaration of a class or container object with no initializer: C++ constructs it
+		// where C# leaves it unassigned, so the type needs " = new T()". Arrays, references,
+		// pointers, handles and types whose default is a value (p7) need none.
+		if (p2 || p3 || p4 || p5 || p6 || p7 != "null")
+			return false;
+		if (_g1152._g1207(p0, '=', 0, true) > -1 || _g1152._g1207(p0, '(', 0, true) > -1 || _g1152._g1207(p0, '{', 0, true) > -1)
+			return false;
+		// A container, a recorded ref type, or a class of the file met before the declaration.
+		ParameterType kind = CompilationUnitManager.GetTypeKind(p1);
+		if (kind == ParameterType.None)
+			return ClassRegistry.GetBaseClasses(p1) != null;
+		return (kind == ParameterType.ClassicType || kind == ParameterType.Ref2003Type || kind == ParameterType.RefCLIType) && !p1.EndsWith("Iterator");
 	}
 	internal static bool _g946(ref string p0, bool p1, bool p2)
 	{
