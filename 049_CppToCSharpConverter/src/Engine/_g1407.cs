@@ -79,7 +79,12 @@ internal static class _g1407
 	}
 	internal static bool _g1417(string p0, int p1)
 	{
-		return false;
+		// The '0' at p1 starts an octal literal ("0755"): no word or number before it, octal
+		// digits after it, and no fraction or exponent.
+		if (p1 < 0 || p1 >= p0.Length || p0[p1] != '0' || p1 > 0 && (Strings.IsIdentifierChar(p0[p1 - 1]) || p0[p1 - 1] == '.'))
+			return false;
+		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0.Substring(p1), @"^0[0-7]+([uUlL]*)(?![\w.])");
+		return match.Success;
 	}
 	internal static string _g1484(string p0)
 	{
@@ -90,7 +95,13 @@ internal static class _g1407
 	}
 	internal static bool _g1445(List<string> p0, string p1, int p2, int p3, bool p4, bool p5, out int p6)
 	{
-		p6 = 0;
+		// The first of the p3 lines from p2 that starts with p1 (p4: leading blanks left out; p5:
+		// case ignored); p6 is its index.
+		StringComparison comparison = p5 ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal;
+		for (p6 = p2; p6 < p0.Count && p6 < p2 + p3; p6++)
+			if ((p4 ? p0[p6].TrimStart() : p0[p6]).StartsWith(p1, comparison))
+				return true;
+		p6 = -1;
 		return false;
 	}
 	internal static void _g1444(ref string p0, int p1)
