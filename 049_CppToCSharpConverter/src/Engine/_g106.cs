@@ -61,6 +61,12 @@ internal static class _g106
 	}
 	internal static void _g137(ref string p0)
 	{
+		// An attribute's text as C# writes it: "T::typeid" is typeof(T), "::" is '.', gcnew is
+		// new, and the return value target is "return:".
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"([A-Za-z_][\w:]*(<[^<>]*>)?)\s*::\s*typeid\b", "typeof($1)");
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\s*::\s*", ".");
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\bgcnew\b", "new");
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"^returnvalue\s*:", "return:");
 	}
 	internal static void _g107(List<string> p0)
 	{

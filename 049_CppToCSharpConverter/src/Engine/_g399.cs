@@ -23,7 +23,15 @@ internal static class _g399
 	}
 	internal static void _g408(ref string p0, out string p1)
 	{
+		// The leading [attribute] is split off the line: p1 is its text without the brackets,
+		// the line keeps its indent and what follows the attribute.
 		p1 = "";
+		string text = p0.TrimStart();
+		int close = text.StartsWith("[") ? Strings.GetClosingIndex(text, 0, ArgumentGrouping.Square) : -1;
+		if (close < 0)
+			return;
+		p1 = text.Substring(1, close - 1).Trim();
+		p0 = p0.Substring(0, p0.Length - text.Length) + text.Substring(close + 1).TrimStart();
 	}
 	internal static void _g403(List<string> p0)
 	{
