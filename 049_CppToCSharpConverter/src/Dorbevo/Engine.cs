@@ -576,6 +576,7 @@ namespace Dorbevo
                                                             string globalName;
                                                             _g1497._g1498(ref line, lines, index, ref lastIndex, context.CurrentClassName,
                                                                 context.ClosedTypeName, out variableComment, context.CurrentAccess, false, context.ClassTypeParameters, out globalName);
+                                                            TypeConverter.QualifyEnumValues(ref line);
                                                             if (activeText == globalsText || globalName.Length > 0)
                                                                 Conversion.RegisterGlobalVariables(ref line, globalVariables);
                                                             // The globals class is declared static, and C#
@@ -935,6 +936,7 @@ namespace Dorbevo
                                                     if (activeText == globalsText)
                                                         Conversion.RegisterGlobalVariables(ref line, globalVariables);
                                                     Conversion.QualifyGlobalVariables(ref line, globalVariables, variableComment, context.CurrentClassName);
+                                                    TypeConverter.QualifyEnumValues(ref line);
                                                     Conversion.ConvertMemberPointerCalls(ref line);
                                                     // Once reference parameters have been converted, the
                                                     // '&' after the parameter modifier is dropped in the

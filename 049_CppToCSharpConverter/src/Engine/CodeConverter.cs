@@ -16,6 +16,19 @@ internal static class CodeConverter
 	}
 	internal static void BlankOutUnnecessaryPortionsOfEnumValues(ref string p0, string p1, bool p2)
 	{
+		// An enum body line keeps only its value names: attributes, initializers, commas and
+		// comments are blanked out. Each value is recorded with the name C# reads it by: the
+		// values of an unscoped enum (p2), which C++ uses bare, are qualified with the enum (p1).
+		string text = System.Text.RegularExpressions.Regex.Replace(Strings.CodeOnly(p0), @"\[[^\]]*\]", " ");
+		List<string> names = new List<string>();
+		foreach (string member in Strings.SplitArguments(text, ',')) {
+			string name = member.Split('=')[0].Trim();
+			if (System.Text.RegularExpressions.Regex.IsMatch(name, @"^[A-Za-z_]\w*$")) {
+				names.Add(name);
+				TypeConverter.DefinedConstants[name] = p2 ? p1 + "." + name : name;
+			}
+		}
+		p0 = Strings.GetIndent(p0) + string.Join(" ", names.ToArray());
 	}
 	internal static bool IsAccessSpecifierLine(string p0, out string p1)
 	{

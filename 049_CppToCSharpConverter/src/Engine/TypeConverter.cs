@@ -146,4 +146,22 @@ internal static class TypeConverter
 	{
 		return typeNames.Contains(name) && !nonStructuralNames.Contains(name);
 	}
+
+	// Bare uses of the values of unscoped enums, as CodeConverter recorded them, are qualified
+	// with their enum: "Color col = Green;" gives "Color col = Color.Green;".
+	internal static void QualifyEnumValues(ref string line)
+	{
+		foreach (KeyValuePair<string, string> value in DefinedConstants) {
+			if (!value.Value.EndsWith("." + value.Key))
+				continue;
+			int index = -1;
+			while ((index = Strings.IndexOfWord(line, value.Key, index + 1, false, true)) > -1) {
+				string before = line.Substring(0, index).TrimEnd();
+				if (before.EndsWith(".") || before.EndsWith("::") || before.EndsWith("->"))
+					continue;
+				line = line.Insert(index, value.Value.Substring(0, value.Value.Length - value.Key.Length));
+				index += value.Value.Length - value.Key.Length;
+			}
+		}
+	}
 }
