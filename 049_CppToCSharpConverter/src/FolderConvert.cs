@@ -79,7 +79,9 @@ internal static class FolderConvert
 			encoding = reader.CurrentEncoding;
 		}
 		_g823.Notice = "";
-		string converted = Dorbevo.Engine.ConvertCode(code);
+		bool hasErrors;
+		// The file's own folder, then the include folders of the options, hold its #include files.
+		string converted = Dorbevo.Engine.ConvertCode(code, true, false, sourceFile, DorbevoSettings.GetOptionValue("Header Include Folders", ""), out hasErrors);
 		// A refusal (the demo limit) leaves nothing: the file is not written and the notice is the error.
 		if (converted.Length == 0 && _g823.Notice.Length > 0)
 			throw new System.ComponentModel.WarningException(_g823.Notice);

@@ -27,12 +27,13 @@ namespace Dorbevo
         private static readonly string[] NumericTypeKeywords = new string[] { "byte", "sbyte", "uint", "ulong", "ushort" };
 
         /// <summary>
-        /// Full conversion of a source file: not a header, with no file names.
+        /// Full conversion of a source file: not a header, with no file names; #include files are
+        /// looked for in the include folders of the options.
         /// </summary>
         internal static string ConvertCode(string code)
         {
             bool hasErrors;
-            return ConvertCode(code, true, false, "", "", out hasErrors);
+            return ConvertCode(code, true, false, "", DorbevoSettings.GetOptionValue("Header Include Folders", ""), out hasErrors);
         }
 
         /// <summary>
@@ -72,6 +73,8 @@ namespace Dorbevo
                 lines = new List<string>();
                 lines.AddRange(Strings.SplitLines(text));
                 Statements.AcquireCodeDetailsPass(lines, TypeNameClassMemberLevel.BaseClassMembers, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
+                // The lines of included headers were there for the scans; they are not converted.
+                text = _g724.RemoveIncludedLines(text);
 
                 // The anonymous type counters restart for every file, so numbering begins again at
                 // the unsuffixed name.
