@@ -173,7 +173,7 @@ internal static class ConversionOptions
 {
 	internal static bool ExpandMacrosInline
 	{
-		get { return Convert.ToBoolean(DorbevoSettings.GetOptionValue("Expand Macros Inline", "false")); }
+		get { return Convert.ToBoolean(DorbevoSettings.GetOptionValue("Expand Macros Inline", "true")); }
 		set { DorbevoSettings.SetOptionValue("Expand Macros Inline", value.ToString().ToLower()); }
 	}
 

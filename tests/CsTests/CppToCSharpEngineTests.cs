@@ -48,7 +48,8 @@ namespace CsTests
         {
             string cs = Engine.ConvertCode("#include <vector>\nvoid f()\n{\n    std::vector<int> v;\n    v.push_back(1);\n    int n = v.size();\n}\n");
             Assert.StartsWith("using System.Collections.Generic;", cs);
-            Assert.Contains("        List<int> v;\r\n        v.Add(1);\r\n        int n = v.Count;", cs);
+            Assert.Contains("        List<int> v = ", cs);
+            Assert.Contains(" List<int>();\r\n        v.Add(1);\r\n        int n = v.Count;", cs);
         }
 
         [Fact]

@@ -132,6 +132,10 @@ internal static class Converters
 
 	internal static void ExpandMacroCalls(ref string line, List<string> macroNames, bool isMethodHeader, Stack<ClassInfo> classStack, string currentNamespace, string extra)
 	{
+		// Nothing is left to expand here: pass one records each #define function macro and
+		// expands its calls inline (MacroConverter.ReplaceMacros, when the Misc option lets it),
+		// and splits the calls of a macro defined under several conditions (macroNames) into
+		// #if branches. macroNames holds those names only, no macro bodies.
 	}
 
 	// Static members of the own class called through "Class::" stay unqualified.

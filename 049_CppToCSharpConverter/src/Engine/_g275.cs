@@ -6,5 +6,6 @@ using System.Text;
 internal static class _g275
 {
 	internal static bool _g278 = false;
-	internal static bool _g279 = false;
+	// #define function macros are recorded and their calls expanded inline (Misc option).
+	internal static bool _g279 { get { return ConversionOptions.ExpandMacrosInline; } }
 }
