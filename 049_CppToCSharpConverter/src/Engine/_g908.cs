@@ -131,10 +131,11 @@ internal static class _g908
 			return false;
 		if (_g1152._g1207(p0, '=', 0, true) > -1 || _g1152._g1207(p0, '(', 0, true) > -1 || _g1152._g1207(p0, '{', 0, true) > -1)
 			return false;
-		// A container, a recorded ref type, or a class of the file met before the declaration.
+		// A container, a recorded ref type, or a class of the file met before the declaration
+		// and named in the C++ line (an alias, such as a typedef of a pointer, is left alone).
 		ParameterType kind = CompilationUnitManager.GetTypeKind(p1);
 		if (kind == ParameterType.None)
-			return ClassRegistry.GetBaseClasses(p1) != null;
+			return ClassRegistry.GetBaseClasses(p1) != null && Strings.IndexOfWord(Messages.CurrentLine, p1, 0, false, true) > -1;
 		return (kind == ParameterType.ClassicType || kind == ParameterType.Ref2003Type || kind == ParameterType.RefCLIType) && !p1.EndsWith("Iterator");
 	}
 	internal static bool _g946(ref string p0, bool p1, bool p2)
