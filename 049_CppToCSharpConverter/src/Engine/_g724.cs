@@ -23,8 +23,8 @@ internal static class _g724
 	/// lines in below the line. Pass one then records what they define and declare, and the scans
 	/// read their types, but the lines are not converted: they stand between process-only
 	/// markers, or, inside such a section already (p5), end with a header marker. The header is
-	/// pushed on p6 until its end marker. A header not found leaves the line as it is; p7
-	/// (aborted) is never set here.
+	/// pushed on p6 until its end marker. A header not found, one already brought in and the file
+	/// itself leave the line as it is; p7 (aborted) is never set here.
 	/// </summary>
 	internal static void _g731(ref string p0, List<string> p1, int p2, string p3, string p4, bool p5, Stack<FileInfo> p6, out bool p7, bool p8)
 	{
@@ -43,7 +43,7 @@ internal static class _g724
 			FileInfo header = new FileInfo(Path.Combine(folder.Trim(), name));
 			if (!header.Exists)
 				continue;
-			if (includedHeaders.Contains(header.FullName))
+			if (includedHeaders.Contains(header.FullName) || p3.Length > 0 && header.FullName == Path.GetFullPath(p3))
 				return;
 			includedHeaders.Add(header.FullName);
 			List<string> lines = new List<string>(Strings.SplitLines(File.ReadAllText(header.FullName)));
