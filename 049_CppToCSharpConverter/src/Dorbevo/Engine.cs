@@ -27,12 +27,13 @@ namespace Dorbevo
         private static readonly string[] NumericTypeKeywords = new string[] { "byte", "sbyte", "uint", "ulong", "ushort" };
 
         /// <summary>
-        /// Full conversion of a source file: not a header, with no file names.
+        /// Full conversion of a source file: not a header, with no file names; #include files are
+        /// looked for in the include folders of the options.
         /// </summary>
         internal static string ConvertCode(string code)
         {
             bool hasErrors;
-            return ConvertCode(code, true, false, "", "", out hasErrors);
+            return ConvertCode(code, true, false, "", DorbevoSettings.GetOptionValue("Header Include Folders", ""), out hasErrors);
         }
 
         /// <summary>
@@ -73,6 +74,8 @@ namespace Dorbevo
                 lines = new List<string>();
                 lines.AddRange(Strings.SplitLines(text));
                 Statements.AcquireCodeDetailsPass(lines, TypeNameClassMemberLevel.BaseClassMembers, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
+                // The lines of included headers were there for the scans; they are not converted.
+                text = _g724.RemoveIncludedLines(text);
 
                 // The anonymous type counters restart for every file, so numbering begins again at
                 // the unsuffixed name.
@@ -577,6 +580,7 @@ namespace Dorbevo
                                                             string globalName;
                                                             _g1497._g1498(ref line, lines, index, ref lastIndex, context.CurrentClassName,
                                                                 context.ClosedTypeName, out variableComment, context.CurrentAccess, false, context.ClassTypeParameters, out globalName);
+                                                            TypeConverter.QualifyEnumValues(ref line);
                                                             if (activeText == globalsText || globalName.Length > 0)
                                                                 Conversion.RegisterGlobalVariables(ref line, globalVariables);
                                                             // The globals class is declared static, and C#
@@ -936,6 +940,7 @@ namespace Dorbevo
                                                     if (activeText == globalsText)
                                                         Conversion.RegisterGlobalVariables(ref line, globalVariables);
                                                     Conversion.QualifyGlobalVariables(ref line, globalVariables, variableComment, context.CurrentClassName);
+                                                    TypeConverter.QualifyEnumValues(ref line);
                                                     Conversion.ConvertMemberPointerCalls(ref line);
                                                     // Once reference parameters have been converted, the
                                                     // '&' after the parameter modifier is dropped in the
