@@ -5,7 +5,32 @@ using System.Text;
 
 internal static class Pointers
 {
+	private static readonly string[] UnaryKeywords = { "return", "throw", "case", "else", "do" };
+
+	/// <summary>
+	/// The dereference marks left in a line go, since the variables are no longer pointers in C#:
+	/// "*px = 10;" gives "px = 10;", "s += *q;" gives "s += q;". A '*' counts as a dereference
+	/// where an operand starts (at the line start, after an operator, an opening bracket, a comma
+	/// or return) and a name or '(' follows it directly; multiplications, pointer types, casts
+	/// and comments stay.
+	/// </summary>
 	internal static void RemovePointerSyntax(ref string p0)
 	{
+		if (p0.IndexOf('*') < 0)
+			return;
+		string code = Strings.CodeOnly(p0);
+		StringBuilder result = new StringBuilder(p0.Length);
+		for (int i = 0; i < p0.Length; i++) {
+			if (i < code.Length && code[i] == '*' && i + 1 < code.Length && (char.IsLetter(code[i + 1]) || code[i + 1] == '_' || code[i + 1] == '(' || code[i + 1] == '*')) {
+				string before = result.ToString().TrimEnd();
+				char previous = before.Length == 0 ? '\0' : before[before.Length - 1];
+				bool operand = previous == '\0' || "=(,[{;!&|?:+-*/%<~^".IndexOf(previous) > -1 || previous == '>' && before.EndsWith(" >") ||
+					Array.IndexOf(UnaryKeywords, Strings.GetLastWord(before)) > -1;
+				if (operand && (i == 0 || p0[i - 1] != '/'))
+					continue;
+			}
+			result.Append(p0[i]);
+		}
+		p0 = result.ToString();
 	}
 }

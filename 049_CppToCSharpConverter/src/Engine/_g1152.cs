@@ -240,9 +240,14 @@ internal static class _g1152
 		return Strings.GetClosingIndex(text, openIndex, grouping);
 	}
 
+	// The closing bracket of the group at openIndex and of the groups that follow it directly:
+	// "[2][3]" is taken whole.
 	internal static int _g1256(string text, int openIndex, ArgumentGrouping grouping)
 	{
-		return Strings.GetClosingIndex(text, openIndex, grouping);
+		int closeIndex = Strings.GetClosingIndex(text, openIndex, grouping);
+		while (closeIndex > -1 && closeIndex + 1 < text.Length && text[closeIndex + 1] == text[openIndex] && Strings.GetClosingIndex(text, closeIndex + 1, grouping) > -1)
+			closeIndex = Strings.GetClosingIndex(text, closeIndex + 1, grouping);
+		return closeIndex;
 	}
 
 	internal static int _g1217(string text, int closeIndex, ArgumentGrouping grouping)

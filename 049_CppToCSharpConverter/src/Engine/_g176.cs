@@ -7,11 +7,9 @@ internal static class _g176
 {
 	internal static string _g237(string p0)
 	{
-		// The type of a variable declaration line.
-		string text = Analyzer.WithoutAccessLabel(p0).TrimEnd(';');
-		string name = Analyzer.GetDeclaredName(text);
-		int index = name.Length > 0 ? Strings.IndexOfWord(text, name, 0, false, true) : -1;
-		return index > 0 ? text.Substring(0, index).Trim() : "";
+		// The name a declaration line declares: a function pointer's or member function's name
+		// ("int fn(int, int)" gives "fn"), as its callers take it.
+		return Analyzer.GetDeclaredName(Analyzer.WithoutAccessLabel(p0).TrimEnd(';'));
 	}
 	internal static string _g186(string p0, int p1)
 	{
@@ -115,12 +113,49 @@ internal static class _g176
 		string code = Strings.CodeOnly(p0);
 		return System.Text.RegularExpressions.Regex.IsMatch(code, @"\boperator\s*[^\w\s(]") || p2 && System.Text.RegularExpressions.Regex.IsMatch(code, @"\boperator\s+\w");
 	}
+	// The code of the lines from p1 to the end of the block that holds it, or of the body the
+	// line at p1 opens (string literals blanked, comments cut).
+	private static IEnumerable<string> _scopeCode(List<string> p0, int p1)
+	{
+		int depth = 0;
+		bool opened = false;
+		for (int i = System.Math.Max(p1, 0); i < p0.Count; i++) {
+			string code = Strings.CodeOnly(p0[i]);
+			yield return code;
+			foreach (char c in code)
+				if (c == '{') {
+					depth++;
+					opened = true;
+				} else if (c == '}' && --depth < 0)
+					yield break;
+			if (opened && depth == 0)
+				yield break;
+		}
+	}
 	internal static bool _g222(string p0, List<string> p1, int p2, string p3, string p4, bool p5)
 	{
+		// The pointer p0 is used as an array where it is declared or after: indexed ("p[i]"), or
+		// given a new array ("p = new int[n]").
+		string name = System.Text.RegularExpressions.Regex.Escape(p0);
+		System.Text.RegularExpressions.Regex array = new System.Text.RegularExpressions.Regex(@"(?<![\w.>])" + name + @"\s*\[|(?<![\w.>])" + name + @"\s*=\s*new\s+[\w:<>\s]+\[");
+		if (p0.Length == 0 || array.IsMatch(Strings.CodeOnly(p4)))
+			return p0.Length > 0;
+		foreach (string code in _scopeCode(p1, p2))
+			if (array.IsMatch(code))
+				return true;
 		return false;
 	}
 	internal static bool _g224(string p0, List<string> p1, int p2)
 	{
+		// Pointer arithmetic on p0 where it is declared or after: "p++", "--p", "p += n",
+		// "*(p + i)".
+		if (p0.Length == 0)
+			return false;
+		string name = System.Text.RegularExpressions.Regex.Escape(p0);
+		System.Text.RegularExpressions.Regex arithmetic = new System.Text.RegularExpressions.Regex(@"(?<![\w.>])" + name + @"\s*(\+\+|--|[-+]=)|(\+\+|--)\s*" + name + @"\b|\*\s*\(\s*" + name + @"\s*[-+]");
+		foreach (string code in _scopeCode(p1, p2))
+			if (arithmetic.IsMatch(code))
+				return true;
 		return false;
 	}
 	internal static string _g207(string p0, out bool p1)
@@ -145,11 +180,19 @@ internal static class _g176
 	}
 	internal static bool _g221(List<string> p0, int p1)
 	{
+		// The method whose header is at p1 returns an array: "return new T[n];", or a returned
+		// name that its body uses as an array.
+		foreach (string code in _scopeCode(p0, p1)) {
+			System.Text.RegularExpressions.Match returned = System.Text.RegularExpressions.Regex.Match(code, @"\breturn\s+(new\s+[\w:<>\s]+\[|(\w+)\s*;)");
+			if (returned.Success && (returned.Groups[2].Length == 0 || _g222(returned.Groups[2].Value, p0, p1, "", "", false)))
+				return true;
+		}
 		return false;
 	}
 	internal static bool _g182(string p0)
 	{
-		return false;
+		// A function pointer parameter with a name: "int (*fn)(int, int)".
+		return System.Text.RegularExpressions.Regex.IsMatch(Strings.CodeOnly(p0), @"^[^()]*\(\s*\*\s*[A-Za-z_]\w*\s*\)\s*\(.*\)\s*$");
 	}
 	internal static string _g187(string p0)
 	{

@@ -71,7 +71,16 @@ internal static class _g908
 	}
 	internal static bool _g940(ref string p0, string p1)
 	{
-		return false;
+		// A pointer parameter loses its pointer marks before its name: "int* a", "int *a" and
+		// "int * a" become "int a"; true when there was one.
+		if (p1.Length == 0 || !p0.EndsWith(p1))
+			return false;
+		string type = p0.Substring(0, p0.Length - p1.Length);
+		string bare = type.TrimEnd(' ', '*');
+		if (bare.Length == 0 || type.IndexOf('*', bare.Length) < 0)
+			return false;
+		p0 = bare + " " + p1;
+		return true;
 	}
 	internal static void _g942(ref string p0, string p1, ref int p2, ref int p3)
 	{
@@ -97,6 +106,13 @@ internal static class _g908
 	}
 	internal static void _g955(ref string p0, List<string> p1, ref int p2, bool p3, bool p4, bool p5, string p6)
 	{
+		// A function pointer declaration is written as the method header its delegate takes:
+		// "int (*fn)(int, int)" (or "typedef int (*fn)(int, int);") gives "int fn(int, int)".
+		System.Text.RegularExpressions.Match pointer = System.Text.RegularExpressions.Regex.Match(p0, @"\(\s*\*\s*([A-Za-z_]\w*)\s*\)\s*(?=\()");
+		if (!pointer.Success)
+			return;
+		string head = System.Text.RegularExpressions.Regex.Replace(p0.Substring(0, pointer.Index), @"^(\s*)typedef\s+", "$1").TrimEnd();
+		p0 = head + " " + pointer.Groups[1].Value + p0.Substring(pointer.Index + pointer.Length).TrimEnd().TrimEnd(';');
 	}
 	internal static void _g980(string p0)
 	{
@@ -121,6 +137,16 @@ internal static class _g908
 	}
 	internal static void _g944(ref string p0, string p1, string p2, bool p3, bool p4, bool p5, bool p6)
 	{
+		// A pointer (p4) or reference (p3) declaration of p1: the marks between the type and the
+		// name go, since C# declares the variable itself ("FILE *file;" gives "FILE file;").
+		int index = Strings.IndexOfWord(p0, p1, 0, false, true);
+		if (index < 0 || !p3 && !p4)
+			return;
+		int start = index;
+		while (start > 0 && " *&".IndexOf(p0[start - 1]) > -1)
+			start--;
+		if (start > 0 && p0.IndexOfAny(new char[] { '*', '&' }, start, index - start) > -1)
+			p0 = p0.Substring(0, start) + " " + p0.Substring(index);
 	}
 	internal static bool _g974(string p0, string p1, bool p2, bool p3, bool p4, bool p5, bool p6, string p7)
 	{
@@ -205,7 +231,9 @@ internal static class _g908
 	}
 	internal static bool _g971(string p0)
 	{
-		return false;
+		// A function pointer parameter with no name ("int (*)(int)", "void (A::*)()"): no
+		// delegate can be named for it, so it is left as written.
+		return System.Text.RegularExpressions.Regex.IsMatch(Strings.CodeOnly(p0), @"\(\s*([A-Za-z_][\w:]*::)?\s*[*^]\s*\)\s*\(");
 	}
 	internal static bool _g929(string p0, out string p1)
 	{
