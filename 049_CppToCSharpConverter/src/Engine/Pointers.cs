@@ -22,15 +22,21 @@ internal static class Pointers
 		StringBuilder result = new StringBuilder(p0.Length);
 		for (int i = 0; i < p0.Length; i++) {
 			if (i < code.Length && code[i] == '*' && i + 1 < code.Length && (char.IsLetter(code[i + 1]) || code[i + 1] == '_' || code[i + 1] == '(' || code[i + 1] == '*')) {
-				string before = result.ToString().TrimEnd();
-				char previous = before.Length == 0 ? '\0' : before[before.Length - 1];
-				bool operand = previous == '\0' || "=(,[{;!&|?:+-*/%<~^".IndexOf(previous) > -1 || previous == '>' && before.EndsWith(" >") ||
-					Array.IndexOf(UnaryKeywords, Strings.GetLastWord(before)) > -1;
-				if (operand && (i == 0 || p0[i - 1] != '/'))
+				if (IsOperandStart(result.ToString()) && (i == 0 || p0[i - 1] != '/'))
 					continue;
 			}
 			result.Append(p0[i]);
 		}
 		p0 = result.ToString();
+	}
+
+	// An operand starts after this text (the text is empty or ends in an operator, an opening
+	// bracket, a comma or return), so a '*' or '&' there is a dereference or an address-of.
+	internal static bool IsOperandStart(string text)
+	{
+		string before = text.TrimEnd();
+		char previous = before.Length == 0 ? '\0' : before[before.Length - 1];
+		return previous == '\0' || "=(,[{;!&|?:+-*/%<~^".IndexOf(previous) > -1 || previous == '>' && before.EndsWith(" >") ||
+			Array.IndexOf(UnaryKeywords, Strings.GetLastWord(before)) > -1;
 	}
 }

@@ -55,8 +55,8 @@ internal static class _g176
 	}
 	internal static bool _g197(string p0, out bool p1)
 	{
-		p1 = false;
-		return false;
+		// A variable declaration (p1: of a data member pointer, "int A::* p;").
+		return Analyzer.IsVariableDeclaration(Analyzer.WithoutAccessLabel(p0), out p1);
 	}
 	internal static string _g179(string p0, string p1, out string p2)
 	{

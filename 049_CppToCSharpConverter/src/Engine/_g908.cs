@@ -64,10 +64,35 @@ internal static class _g908
 	}
 	internal static void _g928(ref string p0, string p1, ref int p2, ref int p3)
 	{
+		// An array name used as a pointer to its elements: "*(a + i)" gives "a[i]", "*a" gives
+		// "a[0]"; p2 and p3 then span the element.
+		string code = Strings.CodeOnly(p0);
+		System.Text.RegularExpressions.Match offset = System.Text.RegularExpressions.Regex.Match(code.Substring(0, p2), @"\*\s*\(\s*$");
+		if (offset.Success && Pointers.IsOperandStart(p0.Substring(0, offset.Index))) {
+			int close = Strings.GetClosingIndex(p0, code.IndexOf('(', offset.Index), ArgumentGrouping.Round);
+			System.Text.RegularExpressions.Match index = System.Text.RegularExpressions.Regex.Match(p0.Substring(p3, System.Math.Max(close - p3, 0)), @"^\s*\+\s*(.+?)\s*$");
+			if (close > p3 && index.Success) {
+				string element = p1 + "[" + index.Groups[1].Value + "]";
+				p0 = p0.Substring(0, offset.Index) + element + p0.Substring(close + 1);
+				p2 = offset.Index;
+				p3 = p2 + element.Length;
+			}
+		} else if (p2 > 0 && p0[p2 - 1] == '*' && Pointers.IsOperandStart(p0.Substring(0, p2 - 1)) && _g1152._g1235(p0, p3) != '[') {
+			p0 = p0.Substring(0, p2 - 1) + p1 + "[0]" + p0.Substring(p3);
+			p2--;
+			p3 = p2 + p1.Length + 3;
+		}
 	}
 	internal static bool _g940(ref string p0, string p1, ref int p2, ref int p3)
 	{
-		return false;
+		// The dereference mark before a pointer's use goes ("*px = 10" gives "px = 10"), since
+		// the variable is no pointer in C#; true when there was one.
+		if (p2 < 1 || p0[p2 - 1] != '*' || !Pointers.IsOperandStart(p0.Substring(0, p2 - 1)))
+			return false;
+		p0 = p0.Remove(p2 - 1, 1);
+		p2--;
+		p3--;
+		return true;
 	}
 	internal static bool _g940(ref string p0, string p1)
 	{
@@ -84,6 +109,14 @@ internal static class _g908
 	}
 	internal static void _g942(ref string p0, string p1, ref int p2, ref int p3)
 	{
+		// The address-of mark before an object, string or array goes, since C# passes those by
+		// reference: "&obj" gives "obj", "&a[0]" gives "a".
+		if (p2 < 1 || p0[p2 - 1] != '&' || p2 > 1 && p0[p2 - 2] == '&' || !Pointers.IsOperandStart(p0.Substring(0, p2 - 1)))
+			return;
+		System.Text.RegularExpressions.Match first = System.Text.RegularExpressions.Regex.Match(p0.Substring(p3), @"^\s*\[\s*0\s*\]");
+		p0 = p0.Substring(0, p2 - 1) + p1 + p0.Substring(p3 + first.Length);
+		p2--;
+		p3 = p2 + p1.Length;
 	}
 	internal static void _g926(ref string p0, ParameterType p1, string p2, string p3)
 	{
@@ -103,6 +136,10 @@ internal static class _g908
 	internal static readonly string _g981 = Conversion.GlobalsClassName;
 	internal static void _g933(ref string p0)
 	{
+		// A static word written after other declaration words comes first ("const static int n"
+		// gives "static const int n"), where the static local test looks for it.
+		string word = System.Text.RegularExpressions.Regex.Escape(_g1560._g1617);
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"^(\s*)((?:(?:const|volatile|unsigned|signed|register)\s+)+)" + word + @"\s+", m => m.Groups[1].Value + _g1560._g1617 + " " + m.Groups[2].Value);
 	}
 	internal static void _g955(ref string p0, List<string> p1, ref int p2, bool p3, bool p4, bool p5, string p6)
 	{
