@@ -176,7 +176,14 @@ internal static class _g176
 	}
 	internal static string[] _g218(string p0)
 	{
-		return new string[0];
+		// The parameter names of a method line ("void F(int a, T& b = x)" gives a, b).
+		int open = p0.IndexOf('(');
+		string inner = open < 0 ? "" : Strings.GetInnerText(p0, open, ArgumentGrouping.Round).Trim();
+		List<string> names = new List<string>();
+		if (inner.Length > 0 && inner != "void")
+			foreach (string parameter in Strings.SplitArguments(inner, ','))
+				names.Add(Strings.GetLastWord(parameter.Split('=')[0].TrimEnd(' ', ']', '[')));
+		return names.ToArray();
 	}
 	internal static bool _g221(List<string> p0, int p1)
 	{
@@ -196,18 +203,31 @@ internal static class _g176
 	}
 	internal static string _g187(string p0)
 	{
-		return p0;
+		// The explicit implementation an accessor line names after its parameter list
+		// ("= IShape::Area::get"), "" when none.
+		int open = p0.IndexOf('(');
+		int close = open < 0 ? -1 : Strings.GetClosingIndex(p0, open, ArgumentGrouping.Round);
+		int assign = close < 0 ? -1 : Strings.CodeOnly(p0).IndexOf('=', close);
+		return assign < 0 ? "" : p0.Substring(assign).Split('{')[0].TrimEnd(';', ' ');
 	}
 	internal static string[] _g230(string p0, bool p1)
 	{
-		return new string[0];
+		// The parameter types of a method line.
+		string[] types = new string[0], unused = null;
+		_g216(p0, p1, ref types, ref unused);
+		return types;
 	}
 	internal static string _g193(string p0)
 	{
-		return p0;
+		// A get_ accessor's type: its return type.
+		int open = p0.IndexOf('(');
+		string name = open < 0 ? "" : Strings.GetLastWord(p0.Substring(0, open));
+		return name.Length == 0 ? "" : _g186(p0, p0.LastIndexOf(name, open));
 	}
 	internal static string _g194(string p0)
 	{
-		return p0;
+		// A set_ accessor's type: the type of its value parameter.
+		string[] types = _g230(p0, false);
+		return types.Length > 0 ? types[types.Length - 1] : "";
 	}
 }
