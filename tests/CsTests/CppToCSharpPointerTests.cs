@@ -12,10 +12,10 @@ namespace CsTests
         [Fact]
         public void PointerDeclarationsLoseTheirMarks()
         {
-            string cs = Engine.ConvertCode("class Logger\n{\npublic:\n    void Write(char* text, int* counts)\n    {\n        counts[0]++;\n    }\n" +
-                "private:\n    FILE *file;\n    Logger *next;\n};\n\nint* makeArray(int n)\n{\n    int* p = new int[n];\n    p[0] = n;\n    return p;\n}\n");
+            string cs = Engine.ConvertCode("class Logger\n{\npublic:\n    void Write(char* text, int* counts)\n    {\n        counts[0] = levels[1];\n    }\n" +
+                "private:\n    FILE *file;\n    Logger *next;\n    int *levels;\n};\n\nint* makeArray(int n)\n{\n    int* p = new int[n];\n    p[0] = n;\n    return p;\n}\n");
             Assert.Contains(" string text, int[] counts)", cs);
-            Assert.Contains("    private FILE file;\r\n    private Logger next;", cs);
+            Assert.Contains("    private FILE file;\r\n    private Logger next;\r\n    private int[] levels;", cs);
             Assert.Contains("    public static int[] makeArray(int n)", cs);
         }
 

@@ -140,7 +140,14 @@ internal static class _g176
 		System.Text.RegularExpressions.Regex array = new System.Text.RegularExpressions.Regex(@"(?<![\w.>])" + name + @"\s*\[|(?<![\w.>])" + name + @"\s*=\s*new\s+[\w:<>\s]+\[");
 		if (p0.Length == 0 || array.IsMatch(Strings.CodeOnly(p4)))
 			return p0.Length > 0;
-		foreach (string code in _scopeCode(p1, p2))
+		// A field (p5) is looked for in the whole body of its class, a global in the whole file.
+		int start = p2, depth = 0;
+		while (p5 && start > 0 && depth >= 0) {
+			start--;
+			foreach (char c in Strings.CodeOnly(p1[start]))
+				depth += c == '}' ? 1 : c == '{' ? -1 : 0;
+		}
+		foreach (string code in p5 && depth >= 0 ? p1.ConvertAll(Strings.CodeOnly) : _scopeCode(p1, start))
 			if (array.IsMatch(code))
 				return true;
 		return false;
