@@ -67,6 +67,8 @@ internal static class _g908
 		// An array name used as a pointer to its elements: "*(a + i)" gives "a[i]", "*a" gives
 		// "a[0]"; p2 and p3 then span the element.
 		string code = Strings.CodeOnly(p0);
+		if (p2 > code.Length)
+			return;
 		System.Text.RegularExpressions.Match offset = System.Text.RegularExpressions.Regex.Match(code.Substring(0, p2), @"\*\s*\(\s*$");
 		if (offset.Success && Pointers.IsOperandStart(p0.Substring(0, offset.Index))) {
 			int close = Strings.GetClosingIndex(p0, code.IndexOf('(', offset.Index), ArgumentGrouping.Round);
