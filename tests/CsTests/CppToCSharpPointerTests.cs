@@ -46,9 +46,10 @@ namespace CsTests
         public void ArrayElementsAreReachedAsCSharpIndexes()
         {
             string cs = Engine.ConvertCode("void arrays()\n{\n    double grid[3][4];\n    grid[1][2] = 0.5;\n    int values[4];\n" +
-                "    *(values + 1) = 2;\n    *values = 3;\n}\n");
+                "    *(values + 1) = 2;\n    *values = 3;\n}\nvoid fill(int* a)\n{\n    a[0] = 1;\n    *(a + 1) = 2;\n}\n");
             Assert.Contains("        grid[1, 2] = 0.5;", cs);
             Assert.Contains("        values[1] = 2;\r\n        values[0] = 3;", cs);
+            Assert.Contains("    public static void fill(int[] a)\r\n    {\r\n        a[0] = 1;\r\n        a[1] = 2;", cs);
         }
     }
 }

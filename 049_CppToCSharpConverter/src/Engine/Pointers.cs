@@ -9,10 +9,10 @@ internal static class Pointers
 
 	/// <summary>
 	/// The dereference marks left in a line go, since the variables are no longer pointers in C#:
-	/// "*px = 10;" gives "px = 10;", "s += *q;" gives "s += q;". A '*' counts as a dereference
-	/// where an operand starts (at the line start, after an operator, an opening bracket, a comma
-	/// or return) and a name or '(' follows it directly; multiplications, pointer types, casts
-	/// and comments stay.
+	/// "*px = 10;" gives "px = 10;", "s += *q;" gives "s += q;", "*(p + i)" gives "p[i]". A '*'
+	/// counts as a dereference where an operand starts (at the line start, after an operator, an
+	/// opening bracket, a comma or return) and a name or '(' follows it directly; multiplications,
+	/// pointer types, casts and comments stay.
 	/// </summary>
 	internal static void RemovePointerSyntax(ref string p0)
 	{
@@ -22,8 +22,15 @@ internal static class Pointers
 		StringBuilder result = new StringBuilder(p0.Length);
 		for (int i = 0; i < p0.Length; i++) {
 			if (i < code.Length && code[i] == '*' && i + 1 < code.Length && (char.IsLetter(code[i + 1]) || code[i + 1] == '_' || code[i + 1] == '(' || code[i + 1] == '*')) {
-				if (IsOperandStart(result.ToString()) && (i == 0 || p0[i - 1] != '/'))
+				if (IsOperandStart(result.ToString()) && (i == 0 || p0[i - 1] != '/')) {
+					int close = code[i + 1] == '(' ? Strings.GetClosingIndex(p0, i + 1, ArgumentGrouping.Round) : -1;
+					System.Text.RegularExpressions.Match offset = System.Text.RegularExpressions.Regex.Match(close < 0 ? "" : p0.Substring(i + 2, close - i - 2), @"^\s*([A-Za-z_][\w.]*)\s*\+\s*(.+?)\s*$");
+					if (offset.Success) {
+						result.Append(offset.Groups[1].Value + "[" + offset.Groups[2].Value + "]");
+						i = close;
+					}
 					continue;
+				}
 			}
 			result.Append(p0[i]);
 		}
