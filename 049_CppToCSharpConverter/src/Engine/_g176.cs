@@ -134,10 +134,10 @@ internal static class _g176
 	}
 	internal static bool _g222(string p0, List<string> p1, int p2, string p3, string p4, bool p5)
 	{
-		// The pointer p0 is used as an array where it is declared or after: indexed ("p[i]"), or
-		// given a new array ("p = new int[n]").
+		// The pointer p0 is used as an array where it is declared or after: indexed ("p[i]"),
+		// given a new array ("p = new int[n]") or deleted as one ("delete[] p").
 		string name = System.Text.RegularExpressions.Regex.Escape(p0);
-		System.Text.RegularExpressions.Regex array = new System.Text.RegularExpressions.Regex(@"(?<![\w.>])" + name + @"\s*\[|(?<![\w.>])" + name + @"\s*=\s*new\s+[\w:<>\s]+\[");
+		System.Text.RegularExpressions.Regex array = new System.Text.RegularExpressions.Regex(@"(?<![\w.>])" + name + @"\s*\[|(?<![\w.>])" + name + @"\s*=\s*new\s+[\w:<>\s]+\[|\bdelete\s*\[\s*\]\s*" + name + @"\b");
 		if (p0.Length == 0 || array.IsMatch(Strings.CodeOnly(p4)))
 			return p0.Length > 0;
 		// A field (p5) is looked for in the whole body of its class, a global in the whole file.
