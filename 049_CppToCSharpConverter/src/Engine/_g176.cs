@@ -7,11 +7,9 @@ internal static class _g176
 {
 	internal static string _g237(string p0)
 	{
-		// The type of a variable declaration line.
-		string text = Analyzer.WithoutAccessLabel(p0).TrimEnd(';');
-		string name = Analyzer.GetDeclaredName(text);
-		int index = name.Length > 0 ? Strings.IndexOfWord(text, name, 0, false, true) : -1;
-		return index > 0 ? text.Substring(0, index).Trim() : "";
+		// The name a declaration line declares: a function pointer's or member function's name
+		// ("int fn(int, int)" gives "fn"), as its callers take it.
+		return Analyzer.GetDeclaredName(Analyzer.WithoutAccessLabel(p0).TrimEnd(';'));
 	}
 	internal static string _g186(string p0, int p1)
 	{
@@ -57,8 +55,8 @@ internal static class _g176
 	}
 	internal static bool _g197(string p0, out bool p1)
 	{
-		p1 = false;
-		return false;
+		// A variable declaration (p1: of a data member pointer, "int A::* p;").
+		return Analyzer.IsVariableDeclaration(Analyzer.WithoutAccessLabel(p0), out p1);
 	}
 	internal static string _g179(string p0, string p1, out string p2)
 	{
@@ -115,12 +113,56 @@ internal static class _g176
 		string code = Strings.CodeOnly(p0);
 		return System.Text.RegularExpressions.Regex.IsMatch(code, @"\boperator\s*[^\w\s(]") || p2 && System.Text.RegularExpressions.Regex.IsMatch(code, @"\boperator\s+\w");
 	}
+	// The code of the lines from p1 to the end of the block that holds it, or of the body the
+	// line at p1 opens (string literals blanked, comments cut).
+	private static IEnumerable<string> _scopeCode(List<string> p0, int p1)
+	{
+		int depth = 0;
+		bool opened = false;
+		for (int i = System.Math.Max(p1, 0); i < p0.Count; i++) {
+			string code = Strings.CodeOnly(p0[i]);
+			yield return code;
+			foreach (char c in code)
+				if (c == '{') {
+					depth++;
+					opened = true;
+				} else if (c == '}' && --depth < 0)
+					yield break;
+			if (opened && depth == 0)
+				yield break;
+		}
+	}
 	internal static bool _g222(string p0, List<string> p1, int p2, string p3, string p4, bool p5)
 	{
+		// The pointer p0 is used as an array where it is declared or after: indexed ("p[i]"),
+		// given a new array ("p = new int[n]") or deleted as one ("delete[] p").
+		string name = System.Text.RegularExpressions.Regex.Escape(p0);
+		System.Text.RegularExpressions.Regex array = new System.Text.RegularExpressions.Regex(@"(?<![\w.>])" + name + @"\s*\[|(?<![\w.>])" + name + @"\s*=\s*new\s+[\w:<>\s]+\[|\bdelete\s*\[\s*\]\s*" + name + @"\b");
+		if (p0.Length == 0 || array.IsMatch(Strings.CodeOnly(p4)))
+			return p0.Length > 0;
+		// A field (p5) is looked for in the whole body of its class, a global in the whole file.
+		int start = p2, depth = 0;
+		while (p5 && start > 0 && depth >= 0) {
+			start--;
+			foreach (char c in Strings.CodeOnly(p1[start]))
+				depth += c == '}' ? 1 : c == '{' ? -1 : 0;
+		}
+		foreach (string code in p5 && depth >= 0 ? p1.ConvertAll(Strings.CodeOnly) : _scopeCode(p1, start))
+			if (array.IsMatch(code))
+				return true;
 		return false;
 	}
 	internal static bool _g224(string p0, List<string> p1, int p2)
 	{
+		// Pointer arithmetic on p0 where it is declared or after: "p++", "--p", "p += n",
+		// "*(p + i)".
+		if (p0.Length == 0)
+			return false;
+		string name = System.Text.RegularExpressions.Regex.Escape(p0);
+		System.Text.RegularExpressions.Regex arithmetic = new System.Text.RegularExpressions.Regex(@"(?<![\w.>])" + name + @"\s*(\+\+|--|[-+]=)|(\+\+|--)\s*" + name + @"\b|\*\s*\(\s*" + name + @"\s*[-+]");
+		foreach (string code in _scopeCode(p1, p2))
+			if (arithmetic.IsMatch(code))
+				return true;
 		return false;
 	}
 	internal static string _g207(string p0, out bool p1)
@@ -141,30 +183,58 @@ internal static class _g176
 	}
 	internal static string[] _g218(string p0)
 	{
-		return new string[0];
+		// The parameter names of a method line ("void F(int a, T& b = x)" gives a, b).
+		int open = p0.IndexOf('(');
+		string inner = open < 0 ? "" : Strings.GetInnerText(p0, open, ArgumentGrouping.Round).Trim();
+		List<string> names = new List<string>();
+		if (inner.Length > 0 && inner != "void")
+			foreach (string parameter in Strings.SplitArguments(inner, ','))
+				names.Add(Strings.GetLastWord(parameter.Split('=')[0].TrimEnd(' ', ']', '[')));
+		return names.ToArray();
 	}
 	internal static bool _g221(List<string> p0, int p1)
 	{
+		// The method whose header is at p1 returns an array: "return new T[n];", or a returned
+		// name that its body uses as an array.
+		foreach (string code in _scopeCode(p0, p1)) {
+			System.Text.RegularExpressions.Match returned = System.Text.RegularExpressions.Regex.Match(code, @"\breturn\s+(new\s+[\w:<>\s]+\[|(\w+)\s*;)");
+			if (returned.Success && (returned.Groups[2].Length == 0 || _g222(returned.Groups[2].Value, p0, p1, "", "", false)))
+				return true;
+		}
 		return false;
 	}
 	internal static bool _g182(string p0)
 	{
-		return false;
+		// A function pointer parameter with a name: "int (*fn)(int, int)".
+		return System.Text.RegularExpressions.Regex.IsMatch(Strings.CodeOnly(p0), @"^[^()]*\(\s*\*\s*[A-Za-z_]\w*\s*\)\s*\(.*\)\s*$");
 	}
 	internal static string _g187(string p0)
 	{
-		return p0;
+		// The explicit implementation an accessor line names after its parameter list
+		// ("= IShape::Area::get"), "" when none.
+		int open = p0.IndexOf('(');
+		int close = open < 0 ? -1 : Strings.GetClosingIndex(p0, open, ArgumentGrouping.Round);
+		int assign = close < 0 ? -1 : Strings.CodeOnly(p0).IndexOf('=', close);
+		return assign < 0 ? "" : p0.Substring(assign).Split('{')[0].TrimEnd(';', ' ');
 	}
 	internal static string[] _g230(string p0, bool p1)
 	{
-		return new string[0];
+		// The parameter types of a method line.
+		string[] types = new string[0], unused = null;
+		_g216(p0, p1, ref types, ref unused);
+		return types;
 	}
 	internal static string _g193(string p0)
 	{
-		return p0;
+		// A get_ accessor's type: its return type.
+		int open = p0.IndexOf('(');
+		string name = open < 0 ? "" : Strings.GetLastWord(p0.Substring(0, open));
+		return name.Length == 0 ? "" : _g186(p0, p0.LastIndexOf(name, open));
 	}
 	internal static string _g194(string p0)
 	{
-		return p0;
+		// A set_ accessor's type: the type of its value parameter.
+		string[] types = _g230(p0, false);
+		return types.Length > 0 ? types[types.Length - 1] : "";
 	}
 }
