@@ -33,7 +33,8 @@ namespace CsTests
                     "            return x + y;\n        }\n        return 0;\n    }\n};\nvoid f(int a)\n{\n    Counter c;\n    int n = c.Add(1, a);\n" +
                     "    for (int i = 0; i < n; i++)\n    {\n        myfunc(\"hi\", i);\n    }\n}\n");
                 Assert.Contains("public class Tally {\r\n\tpublic int Add (int x,int y=2) {\r\n\t\tif(x>0) {\r\n\t\t\treturn x+y;\r\n\t\t}", cs);
-                Assert.Contains("\t\tTally c;\r\n\t\tint n=c.Add (1,a);\r\n\t\tfor(int i=0;i<n;i++) {\r\n\t\t\tOtherFunc (\"bye\",i);\r\n\t\t}", cs);
+                Assert.Contains("\t\tTally c=", cs);
+                Assert.Contains(" Tally ();\r\n\t\tint n=c.Add (1,a);\r\n\t\tfor(int i=0;i<n;i++) {\r\n\t\t\tOtherFunc (\"bye\",i);\r\n\t\t}", cs);
             }
             finally
             {
