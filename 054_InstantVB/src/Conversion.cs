@@ -74,7 +74,7 @@ class Conversion
     /// </summary>
     internal static void normalizeEqualsSpacing(ref string content, string key)
     {
-        content = System.Text.RegularExpressions.Regex.Replace(content, @"\b" + key + @"[ \t]*=[ \t]*", key + " = ", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+        content = System.Text.RegularExpressions.Regex.Replace(content, @"(?<!\w)" + key + @"[ \t]*=[ \t]*", key + " = ", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
     }
 
     /// <summary>

@@ -151,6 +151,19 @@ namespace CsTests
         }
 
         [Fact]
+        public void ProjectWithReferencesKeepsThem()
+        {
+            string project = WriteProject(Path.Combine(dir, "src"));
+            File.WriteAllText(project, File.ReadAllText(project).Replace("<ItemGroup>", "<ItemGroup>\r\n    <Reference Include=\"System\" />\r\n    <Reference Include=\"System.Xml\" />"));
+            string target = Path.Combine(dir, "vb");
+            Get<TextBox>("txtCSharpProjectFile").Text = project;
+            Get<TextBox>("txtVBProjectDirectory").Text = target;
+            Closing(() => Call("cmdConvertProject_Click"));
+            Assert.Contains("<Reference Include=\"System.Xml\" />", File.ReadAllText(Path.Combine(target, "App.vbproj")));
+            Assert.True(File.Exists(Path.Combine(target, "Class1.vb")));
+        }
+
+        [Fact]
         public void SolutionProjectsPointAtTheirVBProjects()
         {
             WriteProject(Path.Combine(dir, "src", "App"));
