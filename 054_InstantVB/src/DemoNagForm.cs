@@ -96,6 +96,6 @@ internal class DemoNagForm : Form
 	private void WebsiteLink_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e)
 	{
 		this.websiteLink.LinkVisited = true;
-		System.Diagnostics.Process.Start("www.converter-vendor.example");
+		if (Environment.OSVersion.Platform == PlatformID.Unix) System.Diagnostics.Process.Start("xdg-open", "www.converter-vendor.example"); else System.Diagnostics.Process.Start("www.converter-vendor.example");
 	}
 }

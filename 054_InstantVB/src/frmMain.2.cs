@@ -465,7 +465,7 @@ internal partial class frmMain : System.Windows.Forms.Form
         {
             if (File.Exists(sDocPath))
             {
-                Process.Start(sDocPath);
+                if (Environment.OSVersion.Platform == PlatformID.Unix) Process.Start("xdg-open", "\"" + sDocPath.Replace('\\', '/') + "\""); else Process.Start(sDocPath);
             }
             else
             {
@@ -493,7 +493,7 @@ internal partial class frmMain : System.Windows.Forms.Form
             string sFilePath = lsvProjects.SelectedItems[0].Text;
             if (File.Exists(sFilePath))
             {
-                Process.Start(sFilePath);
+                if (Environment.OSVersion.Platform == PlatformID.Unix) Process.Start("xdg-open", "\"" + sFilePath.Replace('\\', '/') + "\""); else Process.Start(sFilePath);
             }
             else
             {

@@ -219,7 +219,7 @@ partial class frmMain : Form {
 			
 			if (Directory.Exists(folder)) {
 				Process process=new Process();
-				process.StartInfo=new ProcessStartInfo(folder);
+				process.StartInfo=Environment.OSVersion.Platform == PlatformID.Unix ? new ProcessStartInfo("xdg-open", "\"" + folder.Replace('\\', '/') + "\"") : new ProcessStartInfo(folder);
 				process.Start();
 			} else {
 				MessageBox.Show(this, "The path " + folder + " could not be found.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
@@ -245,7 +245,7 @@ partial class frmMain : Form {
 	private void z_b412(string folder) {
 		if (Directory.Exists(folder)) {
 			Process process=new Process();
-			process.StartInfo=new ProcessStartInfo(folder);
+			process.StartInfo=Environment.OSVersion.Platform == PlatformID.Unix ? new ProcessStartInfo("xdg-open", "\"" + folder.Replace('\\', '/') + "\"") : new ProcessStartInfo(folder);
 			process.Start();
 		} else {
 			MessageBox.Show(this, "The path " + folder + " could not be found.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);

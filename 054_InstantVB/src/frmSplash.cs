@@ -219,7 +219,7 @@ class frmSplash : Form
     private void linkHomePage_LinkClicked(object eventSender, LinkLabelLinkClickedEventArgs eventArgs) 
 	{
 		linkHomePage.LinkVisited = true;		
-		Process.Start("www.contoso.example");
+		if (Environment.OSVersion.Platform == PlatformID.Unix) Process.Start("xdg-open", "www.contoso.example"); else Process.Start("www.contoso.example");
 	}
 
 	private void linkEUA_LinkClicked(object eventSender, LinkLabelLinkClickedEventArgs eventArgs) 

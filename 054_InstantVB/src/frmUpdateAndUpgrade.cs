@@ -169,7 +169,7 @@ class frmUpdateAndUpgrade : System.Windows.Forms.Form
     {
         linkUpdateOrUpgrade.LinkVisited = true;
         // Process.Start opens the link text with the system's default handler for it.
-        System.Diagnostics.Process.Start(linkUpdateOrUpgrade.Text);
+        if (Environment.OSVersion.Platform == PlatformID.Unix) System.Diagnostics.Process.Start("xdg-open", "\"" + linkUpdateOrUpgrade.Text + "\""); else System.Diagnostics.Process.Start(linkUpdateOrUpgrade.Text);
     }
 
     private void cmdRegCode_Click(object sender, System.EventArgs e)

@@ -163,6 +163,34 @@ namespace CsTests
             Assert.True(File.Exists(Path.Combine(target, "Class1.vb")));
         }
 
+        // Mono hands only programs to the shell: folders and files go to xdg-open (a stand-in here).
+        [Fact]
+        public void ViewFolderAndLaunchProjectHandTheirPathsToXdgOpen()
+        {
+            string bin = Path.Combine(dir, "bin"), opened = Path.Combine(dir, "opened.txt");
+            Directory.CreateDirectory(bin);
+            File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh\necho \"$1\" >> \"" + opened + "\"\n");
+            System.Diagnostics.Process.Start("chmod", "+x \"" + bin + "/xdg-open\"").WaitForExit();
+            string path = Environment.GetEnvironmentVariable("PATH");
+            Environment.SetEnvironmentVariable("PATH", bin + ":" + path);
+            try
+            {
+                string target = Path.Combine(dir, "vb out");
+                Get<TextBox>("txtCSharpProjectFile").Text = WriteProject(Path.Combine(dir, "src"));
+                Get<TextBox>("txtVBProjectDirectory").Text = target;
+                Closing(() => Call("cmdConvertProject_Click"));
+                var dialogs = Closing(() => Call("linkConvertedProject_LinkClicked", form, null));
+                dialogs.AddRange(Closing(() => Call("linkViewConvertedProjectFolder_LinkClicked", form, null)));
+                Assert.Empty(dialogs);
+                for (int i = 0; i < 50 && (!File.Exists(opened) || File.ReadAllLines(opened).Length < 2); i++) System.Threading.Thread.Sleep(100);
+                Assert.Equal(new[] { Path.Combine(target, "App.vbproj"), target }, File.ReadAllLines(opened));
+            }
+            finally
+            {
+                Environment.SetEnvironmentVariable("PATH", path);
+            }
+        }
+
         [Fact]
         public void SolutionProjectsPointAtTheirVBProjects()
         {
