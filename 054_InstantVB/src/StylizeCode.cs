@@ -111,6 +111,7 @@ internal class StylizeCode
 		if (!statementsOnly)
 		{
 			integerNames.Clear();
+			stringNames.Clear();
 			declaredEvents.Clear();
 		}
 		List<Piece> pieces = Split(code);
@@ -122,6 +123,8 @@ internal class StylizeCode
 				declaredEvents.Add(declared.Groups[1].Value);
 			foreach (Match declared in Regex.Matches(piece.Text, @"\bdelegate\s+\S+\s+(\w+)"))
 				declaredMethods.Add("new " + declared.Groups[1].Value);
+			foreach (Match declared in Regex.Matches(Regex.Replace(piece.Text, @"""[^""]*""", ""), @"\bstring\s+(\w+)"))
+				stringNames.Add(declared.Groups[1].Value);
 		}
 		string currentInterface = null;
 		int depth = 0, interfaceDepth = 0;
@@ -410,7 +413,7 @@ internal class StylizeCode
 		string ownIndent = stmtIndent;
 		if ((m = Regex.Match(text, @"^namespace\s+([\w.]+)$")).Success)
 		{
-			Write(output, ownIndent, "Namespace " + m.Groups[1].Value, comment);
+			Write(output, ownIndent, "Namespace " + Regex.Replace(m.Groups[1].Value, @"\w+", n => EscapeName(n.Value)), comment);
 			block.Kind = "Namespace"; block.End = "End Namespace";
 			return block;
 		}
@@ -423,7 +426,7 @@ internal class StylizeCode
 			bool isStatic = mods.Remove("static");
 			string vbKind = kind == "class" ? (isStatic ? "Module" : "Class") : kind == "struct" ? "Structure" : kind == "interface" ? "Interface" : "Enum";
 			string modifiers = ConvertModifiers(mods, vbKind);
-			string name = m.Groups[4].Value + ConvertGenericParameters(m.Groups[5].Value, m.Groups[7].Value);
+			string name = EscapeName(m.Groups[4].Value) + ConvertGenericParameters(m.Groups[5].Value, m.Groups[7].Value);
 			string header = attributes + modifiers + vbKind + " " + name;
 			if (kind == "enum" && m.Groups[6].Success && m.Groups[6].Value.Length > 0)
 				header += " As " + ConvertType(m.Groups[6].Value.Trim());
@@ -624,6 +627,11 @@ internal class StylizeCode
 	/// </summary>
 	private static HashSet<string> integerNames = new HashSet<string>();
 
+	/// <summary>
+	/// The variables, fields, parameters, properties and methods of type string declared in the code.
+	/// </summary>
+	private static HashSet<string> stringNames = new HashSet<string>();
+
 	private static bool IsIntegerOperand(string operand)
 	{
 		operand = operand.Trim();
@@ -798,6 +806,8 @@ internal class StylizeCode
 			return null;
 		if (text.StartsWith("#"))
 			return ConvertDirective(text);
+		if (text.StartsWith("[assembly:"))
+			return ConvertAttributes(text).Trim();
 		if ((m = Regex.Match(text, @"^using\s+(?:(\w+)\s*=\s*)?([\w.]+)$")).Success)
 			return "Imports " + (m.Groups[1].Success && m.Groups[1].Value.Length > 0 ? m.Groups[1].Value + " = " : "") + m.Groups[2].Value;
 		if (text == "break")
@@ -850,15 +860,20 @@ internal class StylizeCode
 		if (!inMember && (Regex.IsMatch(text, @"\bevent\b|\bdelegate\b") || text.EndsWith(")")) && ConvertMemberHeader(text, current, false, out header, out kind, out propertyType))
 			return header;
 		// An auto-property: "public int X { get; set; }".
-		Match auto = Regex.Match(text, @"^(.*?)\s*\{(get;set;|get;|set;)\}$");
+		Match auto = Regex.Match(text, @"^(.*?)\s*\{(((?:\w+ )*)get;)?(((?:\w+ )*)set;)?(?<=;)\}$");
 		if (auto.Success)
 		{
-			nextPropertyHasGet = auto.Groups[2].Value != "set;";
-			nextPropertyHasSet = auto.Groups[2].Value != "get;";
+			nextPropertyHasGet = auto.Groups[2].Length > 0;
+			nextPropertyHasSet = auto.Groups[4].Length > 0;
 			bool converted = ConvertMemberHeader(auto.Groups[1].Value, current, true, out header, out kind, out propertyType);
 			nextPropertyHasGet = nextPropertyHasSet = true;
-			if (converted)
+			if (converted && auto.Groups[3].Length + auto.Groups[5].Length == 0)
 				return header.Replace("() As ", " As ");
+			// An accessor with an access of its own ("private set"): a property over a field of its own.
+			string field = "_" + Regex.Match(auto.Groups[1].Value, @"\w+$").Value;
+			if (converted)
+				return (header.Contains("Shared ") ? "Private Shared " : "Private ") + field + " As " + propertyType + "\n" + header + "\n" + Unit + ConvertModifiers(new List<string>(auto.Groups[3].Value.Split(' ')), "Sub") + "Get\n" + Unit + Unit + "Return " + field + "\n" + Unit + "End Get\n" +
+					Unit + ConvertModifiers(new List<string>(auto.Groups[5].Value.Split(' ')), "Sub") + "Set(ByVal value As " + propertyType + ")\n" + Unit + Unit + field + " = value\n" + Unit + "End Set\nEnd Property";
 		}
 
 		// Declarations: [modifiers] type name [= value][, name [= value]].
@@ -870,7 +885,7 @@ internal class StylizeCode
 		if ((m = Regex.Match(text, @"^([\w.\[\]()]+)\s*(\+|-)=\s*new\s+[\w.]+\s*\(\s*([\w.]+)\s*\)$")).Success)
 			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", AddressOf " + ConvertExpression(m.Groups[3].Value);
 		if ((m = Regex.Match(text, @"^([\w.]+)\s*(\+|-)=\s*((?:\(.*\)|\w+)\s*=>.*|delegate\b.*)$")).Success)
-			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", " + ConvertExpression(m.Groups[3].Value);
+			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", " + Regex.Replace(ConvertExpression(m.Groups[3].Value), @"^Function(?=\([^()]*\) [^\n]*$)", "Sub");
 
 		if ((m = Regex.Match(text, @"^([\w.\[\]()]+)\s*(\+|-)=\s*(?:this\.)?(\w+)$")).Success && declaredMethods.Contains(m.Groups[3].Value))
 			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", AddressOf " + m.Groups[3].Value;
@@ -1202,6 +1217,13 @@ internal class StylizeCode
 			}
 			if (c == '(' || c == '[') depth++;
 			else if (c == ')' || c == ']') depth--;
+			if (depth == 0 && c == ']' && current.ToString().TrimStart().StartsWith("[assembly:"))
+			{
+				current.Append(c);
+				flush();
+				i++;
+				continue;
+			}
 			if (depth == 0 && c == ';')
 			{
 				string text = current.ToString().Trim();
@@ -1226,10 +1248,10 @@ internal class StylizeCode
 				}
 				// "get;" "set;" auto-properties.
 				int closeBrace = FindClose(code, i);
-				if (closeBrace > 0 && Regex.IsMatch(code.Substring(i, closeBrace - i + 1), @"^\{\s*((public|private|protected|internal)\s+)?(get\s*;)?\s*((public|private|protected|internal)\s+)?(set\s*;)?\s*\}$") && Regex.IsMatch(code.Substring(i, closeBrace - i + 1), @"\b(get|set)\b"))
+				if (closeBrace > 0 && Regex.IsMatch(code.Substring(i, closeBrace - i + 1), @"^\{\s*((public|private|protected|internal)\s+)*(get\s*;)?\s*((public|private|protected|internal)\s+)*(set\s*;)?\s*\}$") && Regex.IsMatch(code.Substring(i, closeBrace - i + 1), @"\b(get|set)\b"))
 				{
 					string body = code.Substring(i, closeBrace - i + 1);
-					current.Append(body.Contains("set") ? (Regex.IsMatch(body, @"\bget\b") ? " {get;set;}" : " {set;}") : " {get;}");
+					current.Append(" " + Regex.Replace(Regex.Replace(body, @"\s+", " "), @" ?([{};]) ?", "$1"));
 					pieces.Add(new Piece { Kind = 's', Text = current.ToString().Trim(), EndsWithSemicolon = true });
 					current.Length = 0;
 					i = closeBrace + 1;
@@ -1508,6 +1530,11 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"(?<=[\w)\]\u0003])\s*\[([^\[\]]*)\]", m => "(" + m.Groups[1].Value + ")");
 		// A '+' beside a string literal joins strings: VB's '&'.
 		s = Regex.Replace(s, @"(?<=\u0002(\d+)\u0003)\s*\+(?![+=])\s*|\s*(?<!\+)\+(?!=)\s*(?=\u0002(\d+)\u0003)", m => literals[int.Parse(m.Groups[1].Success ? m.Groups[1].Value : m.Groups[2].Value)].EndsWith("c") ? m.Value : " " + TextHelper.TempAmpersand + " ");
+		// So does a '+' beside a string variable, member or call (ToString()), and each '+' after a joined string.
+		s = Regex.Replace(s, @"(?<=(?:(?<![\w.])(?:\w+\.)*(\w+)(?:\(\))?)?)\s*(?<!\+)\+(?![+=])\s*(?=(?:(?:\w+\.)*(\w+)(?:\(\))?(?![\w.(\[]))?)", m => Array.Exists(new string[] { m.Groups[1].Value, m.Groups[2].Value }, n => stringNames.Contains(n) || n == "ToString") ? " " + TextHelper.TempAmpersand + " " : m.Value);
+		while (s != (s = Regex.Replace(s, @"(" + TextHelper.TempAmpersand + @"\s*(?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)\s*\+(?![+=])\s*", "$1 " + TextHelper.TempAmpersand + " ")))
+		{
+		}
 		// Operators.
 		s = ConvertConditional(s);
 		s = Regex.Replace(s, @"\?\?", " ?? ");
@@ -1533,7 +1560,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"(?<![\w.)])([\w.]+)\s*/(?![/=*])\s*([\w.]+)(?![\w.(])", m => IsIntegerOperand(m.Groups[1].Value) && IsIntegerOperand(m.Groups[2].Value) ? m.Groups[1].Value + " \\ " + m.Groups[2].Value : m.Value);
 		s = Regex.Replace(s, @"~", " Not ");
 		s = s.Replace(TextHelper.TempAmpersandEquals, "&=").Replace(TextHelper.TempAmpersand, "&");
-		if (Regex.IsMatch(s, @"\(\s*[\w.]+\s*=[^=]"))
+		if (Regex.IsMatch(masked.ToString(), @"\(\s*[\w.]+\s*=[^=>]"))
 			comment_tag.AddErrorComment(comment_tag.Type.ToDo, "VB has no assignment within an expression.");
 		// Embedded increments: a note, since VB has no increment operator.
 		if (Regex.IsMatch(s, @"\+\+|--(?=\w)|(?<=\w)--"))
@@ -1545,6 +1572,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\btrue\b", "True");
 		s = Regex.Replace(s, @"\bfalse\b", "False");
 		s = Regex.Replace(s, @"\bawait\b", "Await");
+		s = Regex.Replace(s, @"(?<=\bfrom\s+\w+\s+in\s.*)\b" + Constants.OrderBy + @"\b", Constants.VbOrderBy);
 		s = Regex.Replace(s, @"\b(int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)\.(?=\w)", m => ConvertType(m.Groups[1].Value) + ".");
 		s = Regex.Replace(s, @"\bout\s+|\bref\s+", "");
 		// Numeric suffixes.

@@ -130,6 +130,21 @@ namespace CsTests
         }
 
         [Fact]
+        public void OrdinaryDeclarationsAndExpressionsAreValidVB()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
+                "using System.Reflection;\n[assembly: AssemblyTitle(\"App\")]\n[assembly: AssemblyVersion(\"1.0\")]\nnamespace Lib\n{\n    class Module\n    {\n" +
+                "        public event EventHandler Changed;\n        public string Name { get; private set; }\n        string Show(int count, int i)\n        {\n" +
+                "            Changed += (s, e) => Console.WriteLine(count);\n            if (!(i == 3)) return Name + count + i;\n" +
+                "            var q = from n in list orderby n select n;\n            return null;\n        }\n    }\n}\n", false), true, false, false, false);
+            Assert.Contains("Imports System.Reflection\r\n<Assembly: AssemblyTitle(\"App\")>\r\n<Assembly: AssemblyVersion(\"1.0\")>\r\nNamespace [Lib]\r\n    Class [Module]", vb);
+            Assert.Contains("        Public Property Name() As String\r\n            Get\r\n                Return _Name\r\n            End Get\r\n            Private Set(ByVal value As String)", vb);
+            Assert.Contains("            AddHandler Changed, Sub(s, e) Console.WriteLine(count)\r\n            If Not (i = 3) Then\r\n                Return Name & count & i", vb);
+            Assert.Contains("Dim q = from n in list Order By n select n", vb);
+            Assert.DoesNotContain("assignment within an expression", vb);
+        }
+
+        [Fact]
         public void CastsStartingAStatementAndExtensionMethodsAreVB()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
