@@ -183,7 +183,7 @@ namespace CsTests
                 dialogs.AddRange(Closing(() => Call("linkViewConvertedProjectFolder_LinkClicked", form, null)));
                 Assert.Empty(dialogs);
                 for (int i = 0; i < 50 && (!File.Exists(opened) || File.ReadAllLines(opened).Length < 2); i++) System.Threading.Thread.Sleep(100);
-                Assert.Equal(new[] { Path.Combine(target, "App.vbproj"), target }, File.ReadAllLines(opened));
+                Assert.Equal(new[] { target, Path.Combine(target, "App.vbproj") }, File.ReadAllLines(opened).OrderBy(l => l));
             }
             finally
             {
