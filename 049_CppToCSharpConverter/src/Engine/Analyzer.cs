@@ -29,7 +29,7 @@ internal static class Analyzer
 			string text = line.Trim();
 			if (text.Length == 0 || text.StartsWith("#") || text.StartsWith("//"))
 				continue;
-			if (Regex.IsMatch(text, @"^(template|namespace|class|struct|union|enum|typedef|using|extern|interface|public|private)\b") || Regex.IsMatch(text, @"^[\w:<>,\*&\s~]+\([^;]*\)\s*(const)?\s*(\{.*)?$"))
+			if (Regex.IsMatch(text, @"^(template|namespace|class|struct|union|enum|typedef|using|extern|interface|public|private)\b") || Regex.IsMatch(text, @"^[\w:<>,\*&\s~]+\([^;]*\)\s*(const)?\s*(\{.*)?$") && !Regex.IsMatch(text, @"^(if|else|while|for|switch|catch|return)\b"))
 				return false;
 			// A prototype: a type and a name before a parameter list.
 			if (Regex.IsMatch(text, @"^[\w:<>\*&]+[\s\*&]+[\w:~]+\s*\([^;=]*\)\s*(const\s*)?;$") && !Regex.IsMatch(text, @"^(return|delete|throw|new|else|goto)\b"))
