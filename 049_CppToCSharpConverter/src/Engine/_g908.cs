@@ -146,8 +146,8 @@ internal static class _g908
 	internal static string _g925 = "";
 	internal static void _g954(ref string p0, out string p1, out string p2)
 	{
-		// The array brackets after a parameter's name go: p1 is their sizes ("2,3"), p2 the C#
-		// brackets ("[,]").
+		// The array brackets after a parameter's name go: p1 is their sizes in C# brackets ("[2,3]",
+		// "" when no size is given), p2 the C# brackets ("[,]").
 		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0, @"(\s*\[[^\]]*\])+\s*$");
 		p1 = "";
 		p2 = "";
@@ -155,6 +155,7 @@ internal static class _g908
 			return;
 		string[] sizes = System.Text.RegularExpressions.Regex.Replace(match.Value.Trim(), @"^\[|\]$", "").Split(new string[] { "][" }, StringSplitOptions.None);
 		p1 = string.Join(",", sizes).Replace(" ", "");
+		p1 = p1.Trim(',').Length > 0 ? "[" + p1 + "]" : "";
 		p2 = "[" + new string(',', sizes.Length - 1) + "]";
 		p0 = p0.Substring(0, match.Index);
 	}
