@@ -2481,6 +2481,9 @@ internal static class _g75
 							}
 
 							line = line.Replace(_g77, "");
+							// The Managed C++ 2003 type words marked in the first pass (so they were
+							// not taken for C++/CLI there) become "ref class", "value struct", ...
+							line = line.Replace("temp2003", "");
 						}
 					}
 				}
