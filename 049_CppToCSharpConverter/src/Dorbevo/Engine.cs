@@ -1960,7 +1960,7 @@ namespace Dorbevo
 
             bool modifiersHandled;
             _g1497._g1502(ref line, lines, ref index, ref lastIndex, activeText, context.CurrentMethodName, returnsReference,
-                out context.HasPendingInitializers, defaultParameterOverloads, className, context.QualifiedClassName, isPrototype, isStatic,
+                out context.HasPendingInitializers, defaultParameterOverloads, className, ClassRegistry.GetBaseClasses(className), isPrototype, isStatic,
                 context.PendingTypeParameters, context.PendingConstraints, out context.ConvertRefParameters, out modifiersHandled,
                 isConstructor, methodSignatures, context.CurrentAccess, false, statementType, context);
 
