@@ -1187,6 +1187,11 @@ namespace Dorbevo
                         activeText.Append(" //" + comment);
                         comment = "";
                     }
+                    // A header that carries its one statement ("if (x) y;") pushed its block on
+                    // this line, after the check above, and closes with it as well.
+                    if (!convertingMethodBody && context.Blocks.Count > 0 && context.Blocks.Peek().State == StabilizeState.HeaderState && line.TrimEnd().EndsWith(";") && !line.Contains("{") &&
+                        context.Blocks.Peek().Kind != BlockType.DoWhileBlock && context.Blocks.Peek().Kind != BlockType.LambdaBlock)
+                        closeStatementBlock = true;
                     // The statement block closes only after the line that ends it has been
                     // emitted.
                     if (closeStatementBlock && context.Blocks.Count > 0)
