@@ -91,5 +91,27 @@ namespace CsTests
             Assert.Equal("", Engine.ConvertCode(code));
             Assert.Contains("up to 200 code lines", Notices.Notice);
         }
+
+        [Fact]
+        public void OrdinaryCppConvertsWhereTheJoiningSlipped()
+        {
+            // A snippet of statements with a while line stays statements.
+            string cs = Engine.ConvertCode("int x = 0;\nfor (int i = 0; i < 10; i++)\n{\n    x += i;\n}\nwhile (x > 0)\n{\n    x--;\n}\n");
+            Assert.Contains("int x = 0;\r\nfor (int i = 0; i < 10; i++)\r\n{\r\n    x += i;\r\n}\r\nwhile (x > 0)", cs);
+            // Array sizes keep their brackets.
+            cs = Engine.ConvertCode("void f()\n{\n    int a[5];\n    char buffer[32];\n}\n");
+            Assert.Contains(" int[5];", cs);
+            Assert.Contains("string buffer = new string(new char[32]);", cs);
+            // A base initializer chains to the base constructor ('base' comes from the keyword table).
+            cs = Engine.ConvertCode("class Base\n{\npublic:\n    Base(int v) {}\n};\nclass Derived : public Base\n{\npublic:\n    Derived() : Base(7) {}\n};\n");
+            Assert.Matches(@"public Derived\(\) : \S+\(7\)\r\n    \{\r\n    \}", cs);
+            // Managed C++ 2003 types.
+            cs = Engine.ConvertCode("public __gc class Circle\n{\n    double radius;\n};\npublic __value struct Money\n{\n    int cents;\n};\n");
+            Assert.Contains("public class Circle\r\n{\r\n    private double radius;\r\n}", cs);
+            Assert.Contains("public struct Money\r\n{\r\n    public int cents;\r\n}", cs);
+            // A function ending in a braceless if leaves the next one public static.
+            cs = Engine.ConvertCode("void fill(int a)\n{\n    if (a > 0)\n        a = 1;\n}\n\nint total(int n)\n{\n    return n;\n}\n");
+            Assert.Contains("    public static int total(int n)", cs);
+        }
     }
 }
