@@ -100,7 +100,11 @@ internal static class FolderConvert
 		}
 		try
 		{
-			Process.Start(fileStatus);
+			// Mono hands only programs to the shell: on Unix the folder goes to xdg-open.
+			if (Environment.OSVersion.Platform == PlatformID.Unix)
+				Process.Start("xdg-open", "\"" + fileStatus + "\"");
+			else
+				Process.Start(fileStatus);
 		}
 		catch (System.ComponentModel.Win32Exception ex)
 		{

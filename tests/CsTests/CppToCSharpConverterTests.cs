@@ -338,5 +338,41 @@ namespace CsTests
             Assert.True(PrimaryBrandingFacade.IsPortableBrandingCurrent());
             File.Delete(PrimaryBrandingFacade.BrandingFile);
         }
+
+        [Fact]
+        public void ViewTargetFolderHandsTheFolderToXdgOpen()
+        {
+            string bin = Path.Combine(dir, "bin"), opened = Path.Combine(dir, "opened.txt");
+            Directory.CreateDirectory(bin);
+            File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh\necho \"$1\" > \"" + opened + ".tmp\"; mv \"" + opened + ".tmp\" \"" + opened + "\"\n");
+            System.Diagnostics.Process.Start("chmod", "+x \"" + Path.Combine(bin, "xdg-open") + "\"").WaitForExit();
+            string path = Environment.GetEnvironmentVariable("PATH");
+            Environment.SetEnvironmentVariable("PATH", bin + ":" + path);
+            // An error box would be read and closed; none may show.
+            string message = null;
+            Timer timer = new Timer { Interval = 100 };
+            timer.Tick += delegate
+            {
+                Form box = Application.OpenForms.OfType<Form>().FirstOrDefault(f => !(f is CppMainForm) && f.Visible);
+                if (box != null) { message = MessageText(box); box.Close(); }
+            };
+            try
+            {
+                ConvertFolder();
+                timer.Start();
+                LinkLabel link = Get<LinkLabel>("_gctlMainLinkViewConvertedFolder");
+                link.GetType().GetMethod("OnLinkClicked", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(link, new object[] { new LinkLabelLinkClickedEventArgs(null) });
+                for (int i = 0; i < 100 && !File.Exists(opened); i++) { System.Threading.Thread.Sleep(50); Application.DoEvents(); }
+                Application.DoEvents();
+
+                Assert.Equal(target, File.ReadAllText(opened).TrimEnd());
+                Assert.Null(message);
+            }
+            finally
+            {
+                timer.Dispose();
+                Environment.SetEnvironmentVariable("PATH", path);
+            }
+        }
     }
 }
