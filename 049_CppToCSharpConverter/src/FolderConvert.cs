@@ -102,7 +102,11 @@ internal static class FolderConvert
 		}
 		try
 		{
-			Process.Start(fileStatus);
+			// Mono hands only programs to the shell: on Unix the folder goes to xdg-open.
+			if (Environment.OSVersion.Platform == PlatformID.Unix)
+				Process.Start("xdg-open", "\"" + fileStatus + "\"");
+			else
+				Process.Start(fileStatus);
 		}
 		catch (System.ComponentModel.Win32Exception ex)
 		{

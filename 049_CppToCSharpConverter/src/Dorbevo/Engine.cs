@@ -1193,6 +1193,11 @@ namespace Dorbevo
                         activeText.Append(" //" + comment);
                         comment = "";
                     }
+                    // A header that carries its one statement ("if (x) y;") pushed its block on
+                    // this line, after the check above, and closes with it as well.
+                    if (!convertingMethodBody && context.Blocks.Count > 0 && context.Blocks.Peek().State == StabilizeState.HeaderState && line.TrimEnd().EndsWith(";") && !line.Contains("{") &&
+                        context.Blocks.Peek().Kind != BlockType.DoWhileBlock && context.Blocks.Peek().Kind != BlockType.LambdaBlock)
+                        closeStatementBlock = true;
                     // The statement block closes only after the line that ends it has been
                     // emitted.
                     if (closeStatementBlock && context.Blocks.Count > 0)
@@ -1972,7 +1977,7 @@ namespace Dorbevo
 
             bool modifiersHandled;
             _g1497._g1502(ref line, lines, ref index, ref lastIndex, activeText, context.CurrentMethodName, returnsReference,
-                out context.HasPendingInitializers, defaultParameterOverloads, className, context.QualifiedClassName, isPrototype, isStatic,
+                out context.HasPendingInitializers, defaultParameterOverloads, className, ClassRegistry.GetBaseClasses(className), isPrototype, isStatic,
                 context.PendingTypeParameters, context.PendingConstraints, out context.ConvertRefParameters, out modifiersHandled,
                 isConstructor, methodSignatures, context.CurrentAccess, false, statementType, context);
 
