@@ -103,9 +103,12 @@ namespace CsTests
             cs = Engine.ConvertCode("void f()\n{\n    int a[5];\n    char buffer[32];\n}\n");
             Assert.Contains(" int[5];", cs);
             Assert.Contains("string buffer = new string(new char[32]);", cs);
-            // A base initializer chains to the base constructor ('base' comes from the keyword table).
-            cs = Engine.ConvertCode("class Base\n{\npublic:\n    Base(int v) {}\n};\nclass Derived : public Base\n{\npublic:\n    Derived() : Base(7) {}\n};\n");
-            Assert.Matches(@"public Derived\(\) : \S+\(7\)\r\n    \{\r\n    \}", cs);
+            // A base initializer chains to the base constructor, in its class or outside it ('base'
+            // comes from the keyword table).
+            cs = Engine.ConvertCode("class Base\n{\npublic:\n    Base(char* v) {}\n};\nclass Derived : public Base\n{\npublic:\n    Derived() : Base(\"in\") {}\n" +
+                "    Derived(int a);\n};\nDerived::Derived(int a) : Base(\"out\")\n{\n}\n");
+            Assert.Matches(@"public Derived\(\) : \S+\(""in""\)\r\n    \{\r\n    \}", cs);
+            Assert.Matches(@"public Derived\(int a\) : \S+\(""out""\)\r\n    \{\r\n    \}", cs);
             // Managed C++ 2003 types.
             cs = Engine.ConvertCode("public __gc class Circle\n{\n    double radius;\n};\npublic __value struct Money\n{\n    int cents;\n};\n");
             Assert.Contains("public class Circle\r\n{\r\n    private double radius;\r\n}", cs);

@@ -45,8 +45,10 @@ namespace Dorbevo
         {
             int lineCount;
             bool hasGlobalMembers = false;
-            // Every file starts from empty structure, member, define and macro tables.
+            // Every file starts from empty structure, member, define, macro and class tables (the
+            // scans record the classes of included headers too).
             _g1486._g1488();
+            ClassRegistry.Reset();
             code = ctlCustomStringReplacements.Apply(code, "Before");
             string text = _g75._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
             if (text.Length > 0)
@@ -1920,6 +1922,8 @@ namespace Dorbevo
                 activeText = mainText;
 
             string className = context.CurrentClassName;
+            // An implementation outside its class (Circle::Circle) has its class in the qualifier.
+            string ownerClassName = isOrphaned ? Conversion.QualifiedName.Match(Strings.CodeOnly(line)).Groups[1].Value : className;
             bool skipHeader, isForwardDeclaration, returnsReference, isPrototype, isDestructor, isConstructor, implementationMissing, suppressModifiers;
             Conversion.ConvertMethodSignature(ref line, ref statementType, true, lines, ref index, activeText, ref lastIndex, isMethodDefinition,
                 className, context.InInterface, context.ClosedTypeName, attributes, context.ClassStack, context.ClassStack.Count,
@@ -1977,7 +1981,7 @@ namespace Dorbevo
 
             bool modifiersHandled;
             _g1497._g1502(ref line, lines, ref index, ref lastIndex, activeText, context.CurrentMethodName, returnsReference,
-                out context.HasPendingInitializers, defaultParameterOverloads, className, ClassRegistry.GetBaseClasses(className), isPrototype, isStatic,
+                out context.HasPendingInitializers, defaultParameterOverloads, className, ClassRegistry.GetBaseClasses(ownerClassName), isPrototype, isStatic,
                 context.PendingTypeParameters, context.PendingConstraints, out context.ConvertRefParameters, out modifiersHandled,
                 isConstructor, methodSignatures, context.CurrentAccess, false, statementType, context);
 

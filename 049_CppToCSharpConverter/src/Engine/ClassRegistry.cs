@@ -14,6 +14,13 @@ internal static class ClassRegistry
 	internal static void Reset()
 	{
 		bases.Clear();
+		ResetMethods();
+	}
+
+	// MainPass records the methods again; the bases the scans recorded (those of included
+	// headers too) stay.
+	internal static void ResetMethods()
+	{
 		methods.Clear();
 		lastType = "";
 	}

@@ -14,12 +14,12 @@ internal static class Conversion
 	internal static readonly string GlobalsClassName = "GlobalMembers";
 	// Classes of the implementations found outside their class, by method name, in file order.
 	private static readonly Dictionary<string, Queue<string>> orphanClasses = new Dictionary<string, Queue<string>>();
-	private static readonly Regex QualifiedName = new Regex(@"([A-Za-z_][\w]*(?:\s*<[^<>()]*>)?)\s*::\s*(~?[A-Za-z_]\w*|operator\s*[^\s(]+)\s*\(");
+	internal static readonly Regex QualifiedName = new Regex(@"([A-Za-z_][\w]*(?:\s*<[^<>()]*>)?)\s*::\s*(~?[A-Za-z_]\w*|operator\s*[^\s(]+)\s*\(");
 
 	internal static void ResetForFile(string fileName)
 	{
 		orphanClasses.Clear();
-		ClassRegistry.Reset();
+		ClassRegistry.ResetMethods();
 		MemberConverter.ResetTypedefs();
 	}
 

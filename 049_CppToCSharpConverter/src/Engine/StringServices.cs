@@ -38,7 +38,7 @@ internal static class StringServices
 		string code = Strings.CodeOnly(line);
 		if (code.Length < line.Length && line.Substring(code.Length).StartsWith("//") && code.Trim().Length > 0) {
 			comment = line.Substring(code.Length + 2);
-			line = code.TrimEnd();
+			line = line.Substring(0, code.Length).TrimEnd();
 		}
 	}
 
