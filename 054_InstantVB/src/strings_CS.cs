@@ -2709,9 +2709,12 @@ internal class strings_CS
         return string.Equals(a, b, StringComparison.OrdinalIgnoreCase);
     }
 
+    /// <summary>
+    /// The same name in VB, where case does not count ("sum" in "Sum", a member "New").
+    /// </summary>
     internal static bool IsSame(string a, string b)
     {
-        return string.Equals(a, b, StringComparison.Ordinal);
+        return string.Equals(a, b, StringComparison.OrdinalIgnoreCase);
     }
 
     internal static bool IsEndingWith(string text, string ending)
