@@ -96,6 +96,8 @@ internal class StylizeCode
 		internal string Increment = ""; // statement written before Loop for a converted C# for
 		internal string PropertyType = "";
 		internal List<string> Implements = new List<string>();
+		internal string BaseName = ""; // the class a Class inherits
+		internal bool Shared;          // a Shared member (or one of a Module), and the blocks within it
 	}
 
 	/// <summary>
@@ -112,14 +114,18 @@ internal class StylizeCode
 		{
 			integerNames.Clear();
 			declaredEvents.Clear();
+			Members.ClearLocalVariables();
 		}
 		List<Piece> pieces = Split(code);
 		foreach (Piece piece in pieces)
 		{
 			foreach (Match declared in Regex.Matches(piece.Text, @"\binterface\s+(\w+)"))
 				declaredInterfaces.Add(declared.Groups[1].Value);
-			foreach (Match declared in Regex.Matches(piece.Text, @"\bevent\s+\S+\s+(\w+)"))
-				declaredEvents.Add(declared.Groups[1].Value);
+			// The members scan can't tell an event declaration (its keyword is in the hidden
+			// string table), so the events found here are given to it for its passes.
+			foreach (Match declared in Regex.Matches(piece.Kind == 's' ? piece.Text : "", @"\bevent\s+\S+\s+(\w+)"))
+				if (declaredEvents.Add(declared.Groups[1].Value))
+					Members.AddEvent(declared.Groups[1].Value, true, "", false);
 			foreach (Match declared in Regex.Matches(piece.Text, @"\bdelegate\s+\S+\s+(\w+)"))
 				declaredMethods.Add("new " + declared.Groups[1].Value);
 		}
@@ -151,6 +157,13 @@ internal class StylizeCode
 		string unit = Unit;
 		Context top = new Context { Indent = "", Kind = statementsOnly || HasTopLevelStatements(pieces) ? "Sub" : "" };
 		blocks.Push(top);
+		// The lines written take the members scan's passes in these blocks; statements converted
+		// within a line (a lambda's body) in the blocks of that line, which are given back after.
+		Stack<Context> outerBlocks = passBlocks;
+		string outerOriginal = passOriginal;
+		SourceCleanup.LineType outerLineType = passLineType;
+		if (!statementsOnly || passBlocks == null)
+			passBlocks = blocks;
 		for (int i = 0; i < pieces.Count; i++)
 		{
 			Piece piece = pieces[i];
@@ -172,6 +185,9 @@ internal class StylizeCode
 				{
 					Context closed = blocks.Pop();
 					CloseBlock(output, closed, blocks, pieces, ref i);
+					// A member's parameters and locals end with it.
+					if (Regex.IsMatch(closed.Kind, "^(Sub|Function|Property|Event)$") && !IsInMember(blocks) && !Regex.IsMatch(blocks.Peek().Kind, "^(Property|Event)$"))
+						Members.ClearLocalVariables();
 				}
 				continue;
 			}
@@ -186,6 +202,8 @@ internal class StylizeCode
 			bool opensBlock = i + 1 < pieces.Count && pieces[i + 1].Kind == '{';
 			comment_tag.ResetComments();
 			comment_tag.OriginalLine = text;
+			passOriginal = text;
+			passLineType = IsInMember(blocks) ? SourceCleanup.LineType.Other : SourceCleanup.GetLineType(text, opensBlock, ClassNameOf(blocks));
 
 			if (current.Kind == "Enum")
 			{
@@ -272,6 +290,9 @@ internal class StylizeCode
 			int none = pieces.Count;
 			CloseBlock(output, closed, blocks, pieces, ref none);
 		}
+		passBlocks = outerBlocks;
+		passOriginal = outerOriginal;
+		passLineType = outerLineType;
 		return output.ToString();
 	}
 
@@ -337,6 +358,10 @@ internal class StylizeCode
 	/// </summary>
 	private static void Write(StringBuilder output, string indent, string line, string comment)
 	{
+		// As in the members scan, a line a pass can't take (one written for C# operators that
+		// meets them in a string) keeps what it had.
+		if (passBlocks != null && line.Trim().Length > 0 && !line.TrimStart().StartsWith("'"))
+			try { line = ApplyMemberPasses(line); } catch { }
 		StringBuilder notes = new StringBuilder();
 		comment_tag.GetAllCommentsSoFar(notes);
 		comment_tag.ResetComments();
@@ -344,6 +369,87 @@ internal class StylizeCode
 			output.Append(strings_CS.NewLine + indent + note.Trim());
 		string vbComment = comment.Length > 0 ? " " + ConvertComment(comment) : "";
 		output.Append(strings_CS.NewLine + TextHelper.RestoreTabs(indent + line.TrimEnd() + vbComment));
+	}
+
+	/// <summary>
+	/// The blocks open where the written lines stand, the C# line they come from and its kind
+	/// (Other within a member, else as the members scan classifies it): what the members scan's
+	/// passes need to know of a line.
+	/// </summary>
+	private static Stack<Context> passBlocks;
+	private static string passOriginal = "";
+	private static SourceCleanup.LineType passLineType;
+
+	/// <summary>
+	/// The members scan's passes over one VB line: the renames, escapes and qualifications it
+	/// recorded for the locals and parameters, the fields, methods and events, in the class (and
+	/// base class) and member the line is in. A name counts only where the C# line has it too.
+	/// </summary>
+	private static string ApplyMemberPasses(string line)
+	{
+		Context type = TypeOf(passBlocks);
+		bool inShared = false;
+		foreach (Context c in passBlocks)
+			inShared |= c.Shared;
+		string className = type == null ? "" : type.Name, baseName = type == null ? "" : type.BaseName;
+		// String literals are kept out of the passes' way (the event pass looks in them too).
+		List<string> literals = new List<string>();
+		line = Regex.Replace(line, @"""[^""]*""", m => { literals.Add(m.Value); return "\u0002" + (literals.Count - 1) + "\u0003"; });
+		if (passLineType == SourceCleanup.LineType.Other || passLineType == SourceCleanup.LineType.MethodHeader)
+			Members.ConvertLocalVariableReferences(ref line, passOriginal);
+		if (passLineType == SourceCleanup.LineType.Other || passLineType == SourceCleanup.LineType.FileLevelDeclaration)
+		{
+			Members.QualifyPrivateVariables(ref line, passOriginal, className, inShared);
+			Members.QualifyGlobalVariables(ref line, className, baseName, passOriginal, inShared);
+			// A C# method named without "(" is a method group (AddressOf), never a call.
+			Members.ConvertFunctionReferences(ref line, passOriginal, false, className, inShared);
+			Members.ConvertPrivateFunctionReferences(ref line, className, inShared);
+			Members.ConvertGlobalFunctionReferences(ref line, className, baseName, passOriginal, inShared);
+		}
+		// The lines are VB already, so the pass never meets the C# null test ("If E != Nothing
+		// Then") it looks ahead from, and gets no lines to look ahead in.
+		Members.ConvertEventReferences(ref line, passLineType, className, new List<string>(), 0);
+		// The passes escape a name as C# does (@name) and mark string joins; VB writes [name] and &.
+		line = Regex.Replace(line, @"\[@(\w+)\]|@(\w+)", m => "[" + m.Groups[1].Value + m.Groups[2].Value + "]");
+		line = line.Replace(" " + TextHelper.TempAmpersandEquals + " ", " &= ").Replace(" " + TextHelper.TempAmpersand + " ", " & ");
+		return Regex.Replace(line, @"\u0002(\d+)\u0003", m => literals[int.Parse(m.Groups[1].Value)]);
+	}
+
+	/// <summary>
+	/// Records a local or parameter of the member being converted with the members scan, which
+	/// renames one named like its Function or Property (or, but for case, like another local)
+	/// and escapes one named like a VB keyword, with its note.
+	/// </summary>
+	private static void AddLocal(string name, string vbType, bool isParameter, string memberName, bool isFunction)
+	{
+		bool renamed;
+		Members.AddVariable(name, Members.VariableScope.Local, ClassNameOf(passBlocks), vbType, isParameter, 0, false, false, vbType.Contains("(Of "), true, out renamed, memberName, isFunction);
+	}
+
+	/// <summary>
+	/// A local of the innermost member (in a property's Get or Set, of the property).
+	/// </summary>
+	private static void AddLocal(string name, string vbType)
+	{
+		foreach (Context c in passBlocks)
+			if (c.Kind == "Sub" || c.Kind == "Function")
+			{
+				AddLocal(name, vbType, false, c.Name, c.Kind == "Function");
+				return;
+			}
+	}
+
+	private static Context TypeOf(Stack<Context> blocks)
+	{
+		foreach (Context c in blocks)
+			if (c.Kind == "Class" || c.Kind == "Structure" || c.Kind == "Module")
+				return c;
+		return null;
+	}
+
+	private static string ClassNameOf(Stack<Context> blocks)
+	{
+		return TypeOf(blocks) == null ? "" : TypeOf(blocks).Name;
 	}
 
 	private static void CloseBlock(StringBuilder output, Context closed, Stack<Context> blocks, List<Piece> pieces, ref int index)
@@ -439,6 +545,7 @@ internal class StylizeCode
 					bool isInterface = kind == "interface" || kind == "struct" || (inherits.Count > 0 || implements.Count > 0) || (simple.Length > 1 && simple[0] == 'I' && char.IsUpper(simple[1])) || Utilities.IsInterface(b) || Utilities.IsInterface(simple) || declaredInterfaces.Contains(simple);
 					(isInterface && kind != "interface" ? implements : inherits).Add(ConvertType(b));
 				}
+				block.BaseName = inherits.Count > 0 ? inherits[0] : "";
 				if (inherits.Count > 0)
 					Write(output, indentIn, "Inherits " + string.Join(", ", inherits.ToArray()), "");
 				if (implements.Count > 0)
@@ -502,6 +609,7 @@ internal class StylizeCode
 		if ((m = Regex.Match(text, @"^foreach\s*\(\s*(?:(" + typePattern + @")\s+)?(\w+)\s+in\s+(.*)\)$")).Success)
 		{
 			string type = m.Groups[1].Value;
+			AddLocal(m.Groups[2].Value, ConvertType(type));
 			string variable = m.Groups[2].Value + (type.Length == 0 || type == "var" ? "" : " As " + ConvertType(type));
 			Write(output, ownIndent, "For Each " + variable + " In " + ConvertExpression(m.Groups[3].Value), comment);
 			block.Kind = "Loop"; block.LoopKind = "For"; block.End = "Next" + (frmConversionWizard.t_bIncludeNextTags ? " " + m.Groups[2].Value : "");
@@ -545,7 +653,10 @@ internal class StylizeCode
 			string resource = m.Groups[1].Value.Trim();
 			Match d = Regex.Match(resource, @"^(" + typePattern + @")\s+(\w+)\s*=\s*(.*)$");
 			if (d.Success)
+			{
+				AddLocal(d.Groups[2].Value, ConvertType(d.Groups[1].Value));
 				resource = d.Groups[2].Value + (d.Groups[1].Value == "var" ? "" : " As " + ConvertType(d.Groups[1].Value)) + " = " + ConvertExpression(d.Groups[3].Value);
+			}
 			else
 				resource = ConvertExpression(resource);
 			Write(output, ownIndent, "Using " + resource, comment);
@@ -575,6 +686,7 @@ internal class StylizeCode
 				Write(output, ownIndent, mods + vb, comment);
 				string end = accessor == "get" ? "Get" : accessor == "set" ? "Set" : accessor == "add" ? "AddHandler" : "RemoveHandler";
 				block.Kind = accessor == "get" ? "Function" : "Sub"; block.End = "End " + end;
+				block.Name = parent.Name; block.Shared = parent.Shared;
 				return block;
 			}
 		}
@@ -582,6 +694,8 @@ internal class StylizeCode
 		string memberHeader;
 		if (ConvertMemberHeader(text, parent, true, out memberHeader, out block.Kind, out block.PropertyType))
 		{
+			block.Name = Regex.Match(memberHeader, @"\b(?:Sub|Function|Property|Operator|Event)\s+\[?(\w+)").Groups[1].Value;
+			block.Shared = parent.Kind == "Module" || Regex.IsMatch(memberHeader, @"^[^(]*\bShared\s");
 			Write(output, ownIndent, memberHeader, comment);
 			block.End = "End " + (block.Kind == "Event" ? "Event" : block.Kind == "Operator" ? "Operator" : block.Kind);
 			if (block.Kind == "Operator") block.Kind = "Function";
@@ -642,6 +756,8 @@ internal class StylizeCode
 		if (!init.Success || SplitTopLevel(parts[0], ',').Count > 1)
 			return false;
 		string variable = init.Groups[2].Value;
+		if (init.Groups[1].Value.Length > 0)
+			AddLocal(variable, ConvertType(init.Groups[1].Value));
 		Match cond = Regex.Match(parts[1].Trim(), @"^" + variable + @"\s*(<=|<|>=|>)\s*(.+)$");
 		if (!cond.Success)
 			return false;
@@ -705,7 +821,7 @@ internal class StylizeCode
 		{
 			kind = "Sub";
 			bool isStatic = mods.Contains("static");
-			header = attributes + ConvertModifiers(mods, "Sub") + "Sub New(" + ConvertParameters(c.Groups[1].Value) + ")";
+			header = attributes + ConvertModifiers(mods, "Sub") + "Sub New(" + ConvertParameters(c.Groups[1].Value, hasBody ? "New" : null, false) + ")";
 			if (c.Groups[2].Success)
 				header += strings_CS.NewLine + parent.Indent + Unit + (c.Groups[2].Value == "base" ? "MyBase" : "Me") + ".New(" + ConvertExpression(c.Groups[3].Value) + ")";
 			return true;
@@ -730,7 +846,7 @@ internal class StylizeCode
 			}
 			else
 				op = ConvertOperatorName(op);
-			header = attributes + ConvertModifiers(mods, "Operator") + "Operator " + op + "(" + ConvertParameters(c.Groups[3].Value) + ") As " + ConvertType(returnType);
+			header = attributes + ConvertModifiers(mods, "Operator") + "Operator " + op + "(" + ConvertParameters(c.Groups[3].Value, hasBody ? op : null, false) + ") As " + ConvertType(returnType);
 			return true;
 		}
 		// Method.
@@ -757,14 +873,14 @@ internal class StylizeCode
 			// An extension method ("this T x" first) carries VB's Extension attribute.
 			if (Regex.IsMatch(c.Groups[4].Value, @"^\s*this\s"))
 				attributes = "<System.Runtime.CompilerServices.Extension()> " + attributes;
-			header = attributes + modifiers + kind + " " + EscapeName(name) + ConvertGenericParameters(c.Groups[3].Value, c.Groups[5].Value) + "(" + ConvertParameters(c.Groups[4].Value) + ")" + (isSub ? "" : " As " + returnAttributes + ConvertType(c.Groups[1].Value)) + implements + externBody;
+			header = attributes + modifiers + kind + " " + EscapeName(name) + ConvertGenericParameters(c.Groups[3].Value, c.Groups[5].Value) + "(" + ConvertParameters(c.Groups[4].Value, hasBody ? name : null, !isSub) + ")" + (isSub ? "" : " As " + returnAttributes + ConvertType(c.Groups[1].Value)) + implements + externBody;
 			return true;
 		}
 		// Indexer.
 		if ((c = Regex.Match(rest, @"^(" + typePattern + @")\s+this\s*\[(.*)\]$")).Success)
 		{
 			kind = "Property"; propertyType = ConvertType(c.Groups[1].Value);
-			header = attributes + "Default " + (inInterface ? "" : ConvertModifiers(mods, "Property")) + AccessKeyword() + "Property Item(" + ConvertParameters(c.Groups[2].Value) + ") As " + propertyType;
+			header = attributes + "Default " + (inInterface ? "" : ConvertModifiers(mods, "Property")) + AccessKeyword() + "Property Item(" + ConvertParameters(c.Groups[2].Value, hasBody ? "Item" : null, true) + ") As " + propertyType;
 			return true;
 		}
 		// Property.
@@ -942,6 +1058,8 @@ internal class StylizeCode
 				return modifiers + ConvertExpression(rest);
 			string name = EscapeName(v.Groups[1].Value);
 			string vbType = ConvertType(type);
+			if (inMember)
+				AddLocal(v.Groups[1].Value, vbType);
 			if (Regex.IsMatch(type, @"^(int|long|short|byte|uint|ulong|ushort|sbyte)$"))
 				integerNames.Add(name);
 			if (!v.Groups[2].Success)
@@ -1381,7 +1499,10 @@ internal class StylizeCode
 		}
 	}
 
-	private static string ConvertParameters(string text)
+	/// <summary>
+	/// A parameter list; those of a member with a body (memberName) are its locals.
+	/// </summary>
+	private static string ConvertParameters(string text, string memberName = null, bool isFunction = false)
 	{
 		if (text.Trim().Length == 0)
 			return "";
@@ -1400,6 +1521,8 @@ internal class StylizeCode
 			string optional = m.Groups[6].Success && m.Groups[6].Value.Length > 0 ? "Optional " : "";
 			if (Regex.IsMatch(m.Groups[4].Value, @"^(int|long|short|byte|uint|ulong|ushort|sbyte)$"))
 				integerNames.Add(m.Groups[5].Value);
+			if (memberName != null)
+				AddLocal(m.Groups[5].Value, ConvertType(m.Groups[4].Value), true, memberName, isFunction);
 			result.Add(ConvertAttributes(m.Groups[1].Value) + optional + prefix + EscapeName(m.Groups[5].Value) + " As " + ConvertType(m.Groups[4].Value) + (optional.Length > 0 ? " = " + ConvertExpression(m.Groups[6].Value) : ""));
 		}
 		return string.Join(", ", result.ToArray());

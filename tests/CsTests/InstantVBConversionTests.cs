@@ -11,7 +11,7 @@ namespace CsTests
     // the hidden string table, so these tests begin behind it (edition limits not checked).
     public class InstantVBConversionTests
     {
-        static string Clean(string code, bool isAspNet)
+        internal static string Clean(string code, bool isAspNet)
         {
             TextHelper.IndentString = "    ";
             Conversion.CurrentFile = "//";
@@ -195,7 +195,7 @@ namespace CsTests
                 string vb = File.ReadAllText(Path.Combine(dir, "vb", "Class1.vb"));
                 Assert.Equal(10, lines);
                 Assert.Contains("Imports Microsoft.VisualBasic", vb);
-                Assert.Contains("        Public Function Name(ByVal o As Object) As String\r\n            Return If(o Is Nothing, \"none\", o.ToString())", vb);
+                Assert.Contains("        Public Function Name(ByVal o As Object) As String\r\n            Return If(o Is Nothing, \"none\", CType(o, Object).ToString())", vb);
             }
             finally
             {
