@@ -361,7 +361,7 @@ static class _g1497
             // construction and a warning is logged.
             if (_g275._g278 && _g1407._g1446(initialValue) && _g1152._g1244(_g1350._g1292(initialValue)) == typeName)
             {
-                declaration = declaration.Substring(0, equalsIndex).TrimEnd(new char[0]) + " = new " + typeName + "(" + initialValue + ")";
+                declaration = declaration.Substring(0, equalsIndex).TrimEnd(new char[0]) + " = new " + typeName + genericArguments + "(" + initialValue + ")";
 
                 _g823._g838(MessageTypes.Warning, _g908._g925);
                 _g823._g844();

@@ -114,7 +114,7 @@ internal static class MemberQueries
 	{
 		string text = expression.Trim();
 		string type = _g1350._g1292(text);
-		if (type != text)
+		if (type.Length > 0)
 			return type;
 		_g1695 variable;
 		if (TryGetVariable(text, out variable, locals, classVariables, variablesByName))

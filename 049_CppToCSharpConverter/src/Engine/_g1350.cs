@@ -106,7 +106,8 @@ internal static class _g1350
 	}
 
 	/// <summary>
-	/// The C# type of a literal expression; other expressions are returned as they are.
+	/// The C# type of a literal expression, or of a variable the scan recorded; "" when unknown
+	/// (its callers tell a string source or a copy of an object by it).
 	/// </summary>
 	internal static string _g1292(string expression)
 	{
@@ -119,6 +120,6 @@ internal static class _g1350
 			return "bool";
 		if (text.Length > 0 && (char.IsDigit(text[0]) || text[0] == '-' && text.Length > 1 && char.IsDigit(text[1])))
 			return text.Contains(".") || text.ToLower().Contains("e") && !text.ToLower().StartsWith("0x") ? (text.EndsWith("f") || text.EndsWith("F") ? "float" : "double") : "int";
-		return text;
+		return System.Text.RegularExpressions.Regex.IsMatch(text, @"^[A-Za-z_]\w*$") ? Statements.GetVariableTypeName(text) : "";
 	}
 }

@@ -5,7 +5,8 @@ using System.Text;
 
 internal static class _g275
 {
-	internal static bool _g278 = false;
+	// The Misc option "Detect copy assignment or construction".
+	internal static bool _g278 { get { return ConversionOptions.DetectCopyAssignment; } }
 	// #define function macros are recorded and their calls expanded inline (Misc option).
 	internal static bool _g279 { get { return ConversionOptions.ExpandMacrosInline; } }
 }

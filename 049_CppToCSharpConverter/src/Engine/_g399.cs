@@ -74,6 +74,40 @@ internal static class _g399
 	}
 	internal static void _g459(bool p0, List<string> p1, int p2, ref bool p3)
 	{
+		// An omitted region (its directive p2 names an option's token) goes with its lines, up to
+		// the next branch of the same #if. After an omitted #elif (p0) the chain goes on as it
+		// stands; after an omitted #if a following #elif takes its place, and an #else and the
+		// #endif go, so what they held stays as plain code. With no end found nothing is omitted.
+		if (!p3)
+			return;
+		int depth = 0, end = -1;
+		for (int i = p2 + 1; i < p1.Count && end < 0; i++) {
+			string text = p1[i].Trim().Replace(" ", "");
+			if (text.StartsWith("#if"))
+				depth++;
+			else if (depth > 0 && text.StartsWith("#endif"))
+				depth--;
+			else if (depth == 0 && (text.StartsWith("#el") || text.StartsWith("#endif")))
+				end = i;
+		}
+		if (end < 0) {
+			p3 = false;
+			return;
+		}
+		for (int i = p2 + 1; i < end; i++)
+			p1[i] = "ignore";
+		if (p0)
+			return;
+		if (p1[end].Trim().Replace(" ", "").StartsWith("#elif"))
+			p1[end] = System.Text.RegularExpressions.Regex.Replace(p1[end], @"#\s*elif", "#if");
+		else if (p1[end].Trim().Replace(" ", "").StartsWith("#endif"))
+			p1[end] = "ignore";
+		else {
+			int endif = _g453(p1, p2);
+			p1[end] = "ignore";
+			if (endif > -1)
+				p1[endif] = "ignore";
+		}
 	}
 	internal static void _g448(ref string p0, out string p1)
 	{

@@ -6,5 +6,6 @@ using System.Text;
 internal static class _g60
 {
 	internal static bool _g66 = false;
-	internal static string _g61 = "";
+	// The Misc option "Omit code regions for these preprocessor tokens" (';'-separated).
+	internal static string _g61 { get { return GeneralOptions.OmitFromConversionTokens; } }
 }

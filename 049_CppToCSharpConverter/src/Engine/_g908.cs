@@ -122,6 +122,15 @@ internal static class _g908
 	}
 	internal static void _g926(ref string p0, ParameterType p1, string p2, string p3)
 	{
+		// Copy assignment (Misc option): an object of a C++ class (p1) assigned from another
+		// variable of its type p2 is copied, as C++ assigns it, with the copy construction the
+		// declarations get: "a = b;" gives "a = new T(b);" under the copy warning.
+		System.Text.RegularExpressions.Match assignment = System.Text.RegularExpressions.Regex.Match(p0, @"^(\s*[A-Za-z_][\w.]*\s*=)\s*([A-Za-z_]\w*)\s*;");
+		if (p1 != ParameterType.ClassicType || !assignment.Success || _g1152._g1244(_g1350._g1292(assignment.Groups[2].Value)) != _g1152._g1244(p2))
+			return;
+		p0 = assignment.Groups[1].Value + " new " + p2 + p3 + "(" + assignment.Groups[2].Value + ");" + p0.Substring(assignment.Length);
+		_g823._g838(MessageTypes.Warning, _g925);
+		_g823._g844();
 	}
 	// Two parameter type signatures are the same overload.
 	internal static bool _g958(string[] p0, string[] p1)
@@ -220,7 +229,8 @@ internal static class _g908
 			return p0;
 		return match.Groups[1].Value + "*" + match.Groups[2].Value + "[]" + p0.Substring(match.Length);
 	}
-	internal static string _g925 = "";
+	// The warning over an object copied where C++ copies it (copy construction or assignment).
+	internal static string _g925 = "C# assigns and passes objects by reference, so a copy is made here with the class's copy constructor:";
 	internal static void _g954(ref string p0, out string p1, out string p2)
 	{
 		// The array brackets after a parameter's name go: p1 is their sizes in C# brackets ("[2,3]",
