@@ -266,6 +266,17 @@ internal static class _g908
 	}
 	internal static void _g922(ref string p0)
 	{
+		// C++/CLI and C++11 write override, sealed (final) and new after the parameter list; C#,
+		// and the modifier handling that follows, have them in front of the header: "virtual void
+		// F() override {" gives "override virtual void F() {", "final" gives "sealed".
+		int open = Strings.CodeOnly(p0).IndexOf('(');
+		int close = open < 0 ? -1 : Strings.GetClosingIndex(p0, open, ArgumentGrouping.Round);
+		System.Text.RegularExpressions.Match words = System.Text.RegularExpressions.Regex.Match(close < 0 ? "" : p0.Substring(close + 1), @"^(\s+(override|sealed|final|new)\b)+\s*(?=[{;:=]|$)");
+		if (close < 0 || !words.Success)
+			return;
+		string modifiers = System.Text.RegularExpressions.Regex.Replace(words.Value.Trim(), @"\bfinal\b", "sealed");
+		string text = p0.Substring(0, close + 1) + " " + p0.Substring(close + 1 + words.Length);
+		p0 = Strings.GetIndent(text) + modifiers + " " + text.TrimStart().TrimEnd();
 	}
 	internal static void _g921(ref string p0)
 	{
