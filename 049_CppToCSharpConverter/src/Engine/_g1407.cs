@@ -88,7 +88,9 @@ internal static class _g1407
 	}
 	internal static string _g1484(string p0)
 	{
-		return p0;
+		// A directive with blanks after its '#' ("#  define X 1", "# endif") as the passes
+		// read it: "#define X 1".
+		return System.Text.RegularExpressions.Regex.Replace(p0, @"^(\s*)#[ \t]+(?=[A-Za-z])", "$1#");
 	}
 	internal static void _g1418(ref string p0, int p1)
 	{
