@@ -60,6 +60,13 @@ internal static class _g106
 	}
 	internal static void _g117(ref string p0, string p1, int p2)
 	{
+		// A bool variable p1 (ending at p2) assigned or compared with an integer, as C++ allows:
+		// 0 gives false, any other number true ("done = 1;", "if (done == 0)").
+		if (p2 < 0 || p2 > p0.Length)
+			return;
+		System.Text.RegularExpressions.Match value = System.Text.RegularExpressions.Regex.Match(p0.Substring(p2), @"^(\s*[!=]?=\s*)(\d+)(?=\s*([;),&|?:}]|$))");
+		if (value.Success)
+			p0 = p0.Substring(0, p2) + value.Groups[1].Value + (value.Groups[2].Value.Trim('0').Length == 0 ? "false" : "true") + p0.Substring(p2 + value.Length);
 	}
 	// The access modifier goes in front of a member, as MainPass puts it.
 	internal static void _g108(ref string p0, string p1, bool p2, bool p3)
