@@ -7,7 +7,8 @@ internal static class _g1521
 	internal static readonly string _g1532 = "C#";
 	// Line comment start of the output language.
 	internal static readonly string _g1525 = "//";
-	internal static readonly string _g1534 = "There is no equivalent to most C++";
+	// The input language, named in notes.
+	internal static readonly string _g1534 = "C++";
 
 	// A value type of the output language.
 	internal static bool _g363(string typeName)
