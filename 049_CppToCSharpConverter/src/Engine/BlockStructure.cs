@@ -1,4 +1,5 @@
 using System.Collections.Generic;
+using System.Linq;
 
 /// <summary>
 /// The conversion context of one pass of Engine.MainPass: the open blocks, the enclosing classes
@@ -33,6 +34,16 @@ internal class BlockStructure
 	internal bool HasPendingInitializers;
 	internal bool InitializersWritten;
 	internal bool RequiresDispose;
+
+	// A copy with stacks of its own, for a branch of a conditional block to start from.
+	internal BlockStructure Copy()
+	{
+		BlockStructure copy = (BlockStructure)MemberwiseClone();
+		copy.Blocks = new Stack<Block>(Blocks.Reverse().Select(block => block.Clone));
+		copy.ClassStack = new Stack<ClassInfo>(ClassStack.Reverse());
+		copy.AccessStack = new Stack<string>(AccessStack.Reverse());
+		return copy;
+	}
 
 	internal string CurrentClassName { get { return ClassStack.Count > 0 ? ClassStack.Peek().Name : ""; } }
 	// The names _g1497 reads the context under: namespace, class and method (by their use in a

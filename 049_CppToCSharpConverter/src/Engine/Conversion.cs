@@ -400,8 +400,20 @@ internal static class Conversion
 		return unary ? parameterCount == 0 : parameterCount == 1 || (symbol == "-" || symbol == "+") && parameterCount == 0;
 	}
 
+	/// <summary>
+	/// Each branch of a conditional block starts from the context the block opened with (so
+	/// "#if A / void f(int x) { / #else / void f() { / #endif" opens one method): #if keeps a
+	/// copy, #else and #elif go back to it, #endif lets it go.
+	/// </summary>
 	internal static void ConvertPreprocessorDirective(string line, List<string> lines, int index, Stack<BlockStructure> outerContexts, ref BlockStructure context)
 	{
+		string directive = line.Trim().Replace(" ", "");
+		if (directive.StartsWith("#if"))
+			outerContexts.Push(context.Copy());
+		else if (outerContexts.Count > 0 && (directive.StartsWith("#else") || directive.StartsWith("#elif")))
+			context = outerContexts.Peek().Copy();
+		else if (outerContexts.Count > 0 && directive.StartsWith("#endif"))
+			outerContexts.Pop();
 	}
 
 	/// <summary>
