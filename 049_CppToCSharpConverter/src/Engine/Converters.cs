@@ -214,9 +214,14 @@ internal static class Converters
 			lines.Insert(lastUsing + 1, "using System.Collections.Generic;");
 	}
 
-	// A class of the file named like a used type gets qualified: nothing to do without clashes.
+	// The list holds the classes declared in more than one place (a part FinalPass writes for
+	// methods defined outside the class, a class met again under its name): C# takes such a
+	// class only as partial, so each header of one gets the word.
 	internal static void QualifyConflictingTypeNames(ref string line, List<string> conflictingTypeNames)
 	{
+		Match header = Regex.Match(line, @"^(\s*(?:(?:public|protected|private|internal|static|abstract|sealed|new)\s+)*)(class|struct|interface)\s+(\w+)\b");
+		if (header.Success && conflictingTypeNames.Contains(header.Groups[3].Value))
+			line = header.Groups[1].Value + "partial " + line.Substring(header.Groups[2].Index);
 	}
 
 	internal static void ConvertMacroHeader(ref string line, ref LineCodeType statementType, List<string> lines, int index)
