@@ -108,6 +108,8 @@ internal static class _g106
 	}
 	internal static void _g148(ref string p0)
 	{
+		// A char pointer given the null pointer 0 becomes a string, which takes null.
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"=\s*0\s*$", "= null");
 	}
 	// C# parameters take no const: the table's word goes from the parameter.
 	internal static void _g154(ref string p0)
