@@ -334,9 +334,9 @@ internal static class _g908
 	}
 	internal static void _g992(string p0, out string p1, out string p2, out string p3)
 	{
-		p1 = p0;
-		p2 = p0;
-		p3 = p0;
+		// The type of the expression p0 (a literal's, a variable's), split into its name, its
+		// generic arguments and its array brackets; all "" when it is not known.
+		_g1407._g1469(_g1350._g1292(p0), out p1, out p2, out p3);
 	}
 	internal static string _g920(string p0, int p1)
 	{
