@@ -283,9 +283,10 @@ internal static class _g908
 	}
 	internal static void _g930(ref string p0)
 	{
-		// Calling conventions and the register storage word, which C# has no place for, go from a
-		// method header or a parameter.
-		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(__cdecl|__stdcall|__fastcall|__thiscall|__clrcall|__vectorcall|WINAPI|CALLBACK|APIENTRY|register)\s+", "");
+		// Calling conventions (STDMETHODCALLTYPE too, which the STDMETHOD macros leave in a header)
+		// and the register storage word, which C# has no place for, go from a method header or a
+		// parameter.
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(__cdecl|__stdcall|__fastcall|__thiscall|__clrcall|__vectorcall|WINAPI|CALLBACK|APIENTRY|STDMETHODCALLTYPE|register)\s+", "");
 	}
 	internal static void _g995(ref string p0, bool p1, bool p2)
 	{
