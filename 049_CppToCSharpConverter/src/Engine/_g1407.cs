@@ -115,6 +115,9 @@ internal static class _g1407
 	}
 	internal static string _g1442(string p0, string p1)
 	{
-		return p0;
+		// The indentation the line p1 has beyond p0 (an accessor's beyond its property's), which
+		// the accessor's body lines lose.
+		string indent = Strings.GetIndent(p1);
+		return indent.StartsWith(p0) ? indent.Substring(p0.Length) : "";
 	}
 }
