@@ -11,14 +11,16 @@ namespace CsTests
     public class CppToCSharpStubTests
     {
         [Fact]
-        public void MethodModifiersAfterTheParameterListAndCallingConventionMacrosGo()
+        public void MethodModifiersAndReturnTypesAfterTheParameterListAndCallingConventionMacros()
         {
             string cs = Engine.ConvertCode("class B\n{\npublic:\n    virtual void F() { }\n    virtual void G() { }\n};\nclass D : public B\n{\npublic:\n" +
-                "    void F() const override { }\n    virtual void G() final { }\n    virtual void H() new { }\n    STDMETHOD(Run)(int x) { return 0; }\n};\n");
+                "    void F() const override { }\n    virtual void G() final { }\n    virtual void H() new { }\n    STDMETHOD(Run)(int x) { return 0; }\n" +
+                "    auto Half(double d) const -> double { return d / 2; }\n};\n");
             Assert.Contains("    public override void F()\r\n", cs);
             Assert.Contains("    public sealed override void G()\r\n", cs);
             Assert.Contains("    public new virtual void H()\r\n", cs);
             Assert.Contains("    public virtual HRESULT Run(int x)\r\n", cs);
+            Assert.Contains("    public double Half(double d)\r\n", cs);
         }
 
         [Fact]

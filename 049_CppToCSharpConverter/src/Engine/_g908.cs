@@ -280,6 +280,16 @@ internal static class _g908
 	}
 	internal static void _g921(ref string p0)
 	{
+		// A C++11 trailing return type goes in the place of auto before the name, where C# and
+		// the return type reading below have it: "auto Sum(int a) -> int {" gives "int Sum(int a) {".
+		int open = Strings.CodeOnly(p0).IndexOf('(');
+		int close = open < 0 ? -1 : Strings.GetClosingIndex(p0, open, ArgumentGrouping.Round);
+		System.Text.RegularExpressions.Match trailing = System.Text.RegularExpressions.Regex.Match(close < 0 ? "" : p0.Substring(close + 1), @"^\s*->\s*([^(){};=]+?)\s*(?=[{;=]|$)");
+		System.Text.RegularExpressions.Match auto = System.Text.RegularExpressions.Regex.Match(open < 0 ? "" : p0.Substring(0, open), @"\bauto(?=\s+[~\w:]+\s*$)");
+		if (!trailing.Success || !auto.Success)
+			return;
+		p0 = p0.Substring(0, auto.Index) + trailing.Groups[1].Value + p0.Substring(auto.Index + auto.Length, close + 1 - auto.Index - auto.Length) + " " + p0.Substring(close + 1 + trailing.Length).TrimStart();
+		p0 = p0.TrimEnd();
 	}
 	internal static void _g930(ref string p0)
 	{
