@@ -15,12 +15,13 @@ namespace CsTests
         {
             string cs = Engine.ConvertCode("class B\n{\npublic:\n    virtual void F() { }\n    virtual void G() { }\n};\nclass D : public B\n{\npublic:\n" +
                 "    void F() const override { }\n    virtual void G() final { }\n    virtual void H() new { }\n    STDMETHOD(Run)(int x) { return 0; }\n" +
-                "    auto Half(double d) const -> double { return d / 2; }\n};\n");
+                "    auto Half(double d) const -> double { return d / 2; }\n    STDMETHODIMP Stop() { return 0; }\n};\n");
             Assert.Contains("    public override void F()\r\n", cs);
             Assert.Contains("    public sealed override void G()\r\n", cs);
             Assert.Contains("    public new virtual void H()\r\n", cs);
             Assert.Contains("    public virtual HRESULT Run(int x)\r\n", cs);
             Assert.Contains("    public double Half(double d)\r\n", cs);
+            Assert.Contains("    public HRESULT Stop()\r\n", cs);
         }
 
         [Fact]

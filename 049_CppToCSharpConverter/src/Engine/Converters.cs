@@ -224,8 +224,11 @@ internal static class Converters
 			line = header.Groups[1].Value + "partial " + line.Substring(header.Groups[2].Index);
 	}
 
+	// A method header led by STDMETHODIMP, the one macro of the STDMETHOD family the first
+	// pass leaves (it writes the others out), takes the type the macro stands for.
 	internal static void ConvertMacroHeader(ref string line, ref LineCodeType statementType, List<string> lines, int index)
 	{
+		line = Regex.Replace(line, @"^(\s*)STDMETHODIMP\b(?!_)", "$1HRESULT");
 	}
 
 	/// <summary>
