@@ -214,13 +214,21 @@ internal static class Converters
 			lines.Insert(lastUsing + 1, "using System.Collections.Generic;");
 	}
 
-	// A class of the file named like a used type gets qualified: nothing to do without clashes.
+	// The list holds the classes declared in more than one place (a part FinalPass writes for
+	// methods defined outside the class, a class met again under its name): C# takes such a
+	// class only as partial, so each header of one gets the word.
 	internal static void QualifyConflictingTypeNames(ref string line, List<string> conflictingTypeNames)
 	{
+		Match header = Regex.Match(line, @"^(\s*(?:(?:public|protected|private|internal|static|abstract|sealed|new)\s+)*)(class|struct|interface)\s+(\w+)\b");
+		if (header.Success && conflictingTypeNames.Contains(header.Groups[3].Value))
+			line = header.Groups[1].Value + "partial " + line.Substring(header.Groups[2].Index);
 	}
 
+	// A method header led by STDMETHODIMP, the one macro of the STDMETHOD family the first
+	// pass leaves (it writes the others out), takes the type the macro stands for.
 	internal static void ConvertMacroHeader(ref string line, ref LineCodeType statementType, List<string> lines, int index)
 	{
+		line = Regex.Replace(line, @"^(\s*)STDMETHODIMP\b(?!_)", "$1HRESULT");
 	}
 
 	/// <summary>

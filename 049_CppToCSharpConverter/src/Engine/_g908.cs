@@ -122,6 +122,15 @@ internal static class _g908
 	}
 	internal static void _g926(ref string p0, ParameterType p1, string p2, string p3)
 	{
+		// Copy assignment (Misc option): an object of a C++ class (p1) assigned from another
+		// variable of its type p2 is copied, as C++ assigns it, with the copy construction the
+		// declarations get: "a = b;" gives "a = new T(b);" under the copy warning.
+		System.Text.RegularExpressions.Match assignment = System.Text.RegularExpressions.Regex.Match(p0, @"^(\s*[A-Za-z_][\w.]*\s*=)\s*([A-Za-z_]\w*)\s*;");
+		if (p1 != ParameterType.ClassicType || !assignment.Success || _g1152._g1244(_g1350._g1292(assignment.Groups[2].Value)) != _g1152._g1244(p2))
+			return;
+		p0 = assignment.Groups[1].Value + " new " + p2 + p3 + "(" + assignment.Groups[2].Value + ");" + p0.Substring(assignment.Length);
+		_g823._g838(MessageTypes.Warning, _g925);
+		_g823._g844();
 	}
 	// Two parameter type signatures are the same overload.
 	internal static bool _g958(string[] p0, string[] p1)
@@ -220,7 +229,8 @@ internal static class _g908
 			return p0;
 		return match.Groups[1].Value + "*" + match.Groups[2].Value + "[]" + p0.Substring(match.Length);
 	}
-	internal static string _g925 = "";
+	// The warning over an object copied where C++ copies it (copy construction or assignment).
+	internal static string _g925 = "C# assigns and passes objects by reference, so a copy is made here with the class's copy constructor:";
 	internal static void _g954(ref string p0, out string p1, out string p2)
 	{
 		// The array brackets after a parameter's name go: p1 is their sizes in C# brackets ("[2,3]",
@@ -256,15 +266,37 @@ internal static class _g908
 	}
 	internal static void _g922(ref string p0)
 	{
+		// C++/CLI and C++11 write override, sealed (final) and new after the parameter list; C#,
+		// and the modifier handling that follows, have them in front of the header: "virtual void
+		// F() override {" gives "override virtual void F() {", "final" gives "sealed".
+		int open = Strings.CodeOnly(p0).IndexOf('(');
+		int close = open < 0 ? -1 : Strings.GetClosingIndex(p0, open, ArgumentGrouping.Round);
+		System.Text.RegularExpressions.Match words = System.Text.RegularExpressions.Regex.Match(close < 0 ? "" : p0.Substring(close + 1), @"^(\s+(override|sealed|final|new)\b)+\s*(?=[{;:=]|$)");
+		if (close < 0 || !words.Success)
+			return;
+		string modifiers = System.Text.RegularExpressions.Regex.Replace(words.Value.Trim(), @"\bfinal\b", "sealed");
+		string text = p0.Substring(0, close + 1) + " " + p0.Substring(close + 1 + words.Length);
+		p0 = Strings.GetIndent(text) + modifiers + " " + text.TrimStart().TrimEnd();
 	}
 	internal static void _g921(ref string p0)
 	{
+		// A C++11 trailing return type goes in the place of auto before the name, where C# and
+		// the return type reading below have it: "auto Sum(int a) -> int {" gives "int Sum(int a) {".
+		int open = Strings.CodeOnly(p0).IndexOf('(');
+		int close = open < 0 ? -1 : Strings.GetClosingIndex(p0, open, ArgumentGrouping.Round);
+		System.Text.RegularExpressions.Match trailing = System.Text.RegularExpressions.Regex.Match(close < 0 ? "" : p0.Substring(close + 1), @"^\s*->\s*([^(){};=]+?)\s*(?=[{;=]|$)");
+		System.Text.RegularExpressions.Match auto = System.Text.RegularExpressions.Regex.Match(open < 0 ? "" : p0.Substring(0, open), @"\bauto(?=\s+[~\w:]+\s*$)");
+		if (!trailing.Success || !auto.Success)
+			return;
+		p0 = p0.Substring(0, auto.Index) + trailing.Groups[1].Value + p0.Substring(auto.Index + auto.Length, close + 1 - auto.Index - auto.Length) + " " + p0.Substring(close + 1 + trailing.Length).TrimStart();
+		p0 = p0.TrimEnd();
 	}
 	internal static void _g930(ref string p0)
 	{
-		// Calling conventions and the register storage word, which C# has no place for, go from a
-		// method header or a parameter.
-		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(__cdecl|__stdcall|__fastcall|__thiscall|__clrcall|__vectorcall|WINAPI|CALLBACK|APIENTRY|register)\s+", "");
+		// Calling conventions (STDMETHODCALLTYPE too, which the STDMETHOD macros leave in a header)
+		// and the register storage word, which C# has no place for, go from a method header or a
+		// parameter.
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(__cdecl|__stdcall|__fastcall|__thiscall|__clrcall|__vectorcall|WINAPI|CALLBACK|APIENTRY|STDMETHODCALLTYPE|register)\s+", "");
 	}
 	internal static void _g995(ref string p0, bool p1, bool p2)
 	{
@@ -313,9 +345,9 @@ internal static class _g908
 	}
 	internal static void _g992(string p0, out string p1, out string p2, out string p3)
 	{
-		p1 = p0;
-		p2 = p0;
-		p3 = p0;
+		// The type of the expression p0 (a literal's, a variable's), split into its name, its
+		// generic arguments and its array brackets; all "" when it is not known.
+		_g1407._g1469(_g1350._g1292(p0), out p1, out p2, out p3);
 	}
 	internal static string _g920(string p0, int p1)
 	{
