@@ -100,8 +100,9 @@ namespace CsTests
             string cs = Engine.ConvertCode("int x = 0;\nfor (int i = 0; i < 10; i++)\n{\n    x += i;\n}\nwhile (x > 0)\n{\n    x--;\n}\n");
             Assert.Contains("int x = 0;\r\nfor (int i = 0; i < 10; i++)\r\n{\r\n    x += i;\r\n}\r\nwhile (x > 0)", cs);
             // Array sizes keep their brackets.
-            cs = Engine.ConvertCode("void f()\n{\n    int a[5];\n    char buffer[32];\n}\n");
+            cs = Engine.ConvertCode("void f(int n)\n{\n    int a[5];\n    char buffer[32];\n    int* p = new int[n];\n    int x = p[1];\n}\n");
             Assert.Contains(" int[5];", cs);
+            Assert.Contains("        int[] p = new int[n];\r\n        int x = p[1];", cs);
             Assert.Contains("string buffer = new string(new char[32]);", cs);
             // A base initializer chains to the base constructor, in its class or outside it ('base'
             // comes from the keyword table).

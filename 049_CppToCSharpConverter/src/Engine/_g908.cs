@@ -233,9 +233,9 @@ internal static class _g908
 	internal static string _g925 = "C# assigns and passes objects by reference, so a copy is made here with the class's copy constructor:";
 	internal static void _g954(ref string p0, out string p1, out string p2)
 	{
-		// The array brackets after a parameter's name go: p1 is their sizes in C# brackets ("[2,3]",
-		// "" when no size is given), p2 the C# brackets ("[,]").
-		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0, @"(\s*\[[^\]]*\])+\s*$");
+		// The array brackets after a declarator's name go ("a[2][3]", "buf [] = data"): p1 is their
+		// sizes in C# brackets ("[2,3]", "" when no size is given), p2 the C# brackets ("[,]").
+		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0, @"(?<=^\s*[A-Za-z_]\w*)(\s*\[[^\]]*\])+\s*");
 		p1 = "";
 		p2 = "";
 		if (!match.Success)
@@ -244,7 +244,7 @@ internal static class _g908
 		p1 = string.Join(",", sizes).Replace(" ", "");
 		p1 = p1.Trim(',').Length > 0 ? "[" + p1 + "]" : "";
 		p2 = "[" + new string(',', sizes.Length - 1) + "]";
-		p0 = p0.Substring(0, match.Index);
+		p0 = p0.Remove(match.Index, match.Length).TrimEnd();
 	}
 	// The C character type, whose arrays and pointers are strings in C#.
 	internal static readonly string _g919 = "char";
