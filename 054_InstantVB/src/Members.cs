@@ -388,7 +388,7 @@ class Members
     /// Records a method or property header and resolves name clashes that differ only in case with
     /// other members of the same class, since Visual Basic names are not case-sensitive.
     /// </summary>
-    private static void AddFunction(string header, string name, string namespaceName, string className, bool isPrivate,
+    internal static void AddFunction(string header, string name, string namespaceName, string className, bool isPrivate,
         bool isProperty, bool isStatic, int parameterCount, string parameterTypes)
     {
         // Headers ending in "]" are not recorded.

@@ -279,6 +279,8 @@ internal class StylizeCode
 				block.Own = stmtIndent;
 				pieces.RemoveAt(i + 1);
 				blocks.Push(block);
+				if (Regex.IsMatch(block.Kind, "^(Class|Structure|Module)$"))
+					AddProperties(pieces, i + 1, block);
 				continue;
 			}
 			string converted = ConvertStatement(text, current, blocks);
@@ -440,6 +442,22 @@ internal class StylizeCode
 				AddLocal(name, vbType, false, c.Name, c.Kind == "Function");
 				return;
 			}
+	}
+
+	/// <summary>
+	/// Gives the members scan the properties of a type before its lines are written (the scan
+	/// can't tell a type's members: their keywords are in the hidden string table), so that its
+	/// rule renames a field named like one but for case where the field is declared.
+	/// </summary>
+	private static void AddProperties(List<Piece> pieces, int start, Context type)
+	{
+		Match p;
+		for (int i = start, depth = 0; i < pieces.Count && depth >= 0; i++)
+		{
+			if (depth == 0 && pieces[i].Kind == 's' && (p = Regex.Match(pieces[i].Text.Trim(), @"^(?:\[.*?\]\s*)*((?:(?:public|private|protected|internal|static|virtual|override|abstract|sealed|new|extern|unsafe)\s+)*)(?!class\b|struct\b|interface\b|enum\b)" + typePattern + @"\s+(\w+)\s*(\{.*\})?$")).Success && (p.Groups[3].Success || i + 1 < pieces.Count && pieces[i + 1].Kind == '{'))
+				Members.AddFunction(pieces[i].Text.Trim(), p.Groups[2].Value, "", type.Name, !Regex.IsMatch(p.Groups[1].Value, @"^(public|internal|protected)\b"), true, p.Groups[1].Value.Contains("static") || type.Kind == "Module", 0, "");
+			depth += pieces[i].Kind == '{' ? 1 : pieces[i].Kind == '}' ? -1 : 0;
+		}
 	}
 
 	private static Context TypeOf(Stack<Context> blocks)
@@ -1073,8 +1091,11 @@ internal class StylizeCode
 				return modifiers + ConvertExpression(rest);
 			string name = EscapeName(v.Groups[1].Value);
 			string vbType = ConvertType(type);
+			bool renamed;
 			if (inMember)
 				AddLocal(v.Groups[1].Value, vbType);
+			else if (TypeOf(passBlocks) != null) // a field, with the members scan (which renames it where a property of its type is named like it but for case)
+				Members.AddVariable(v.Groups[1].Value, Regex.IsMatch(modifierText, @"\b(public|protected|internal)\b") || TypeOf(passBlocks).Kind == "Structure" ? Members.VariableScope.Global : Members.VariableScope.Private, ClassNameOf(passBlocks), vbType, false, 0, isConst, mods.Contains("static"), vbType.Contains("(Of "), true, out renamed, "", false);
 			if (Regex.IsMatch(type, @"^(int|long|short|byte|uint|ulong|ushort|sbyte)$"))
 				integerNames.Add(name);
 			if (!v.Groups[2].Success)
