@@ -17,7 +17,7 @@ namespace CsTests
     {
         // Runs convert with the options set to the values given, in a settings store of its own
         // (a fresh folder), then goes back to the store as it was.
-        static string WithOptions(Func<string> convert, params string[] nameValues)
+        internal static string WithOptions(Func<string> convert, params string[] nameValues)
         {
             string savedFolder = DorbevoSettings.SettingsFolder;
             DorbevoSettings.SettingsFolder = Path.Combine(Path.GetTempPath(), "cpp2csopt" + Guid.NewGuid().ToString("N"));

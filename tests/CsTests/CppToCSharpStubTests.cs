@@ -1,9 +1,7 @@
 extern alias CppToCSharp;
 
-using System.Collections.Generic;
 using Xunit;
 using Engine = CppToCSharp::Dorbevo.Engine;
-using Settings = CppToCSharp::DorbevoSettings;
 
 namespace CsTests
 {
@@ -52,26 +50,11 @@ namespace CsTests
         [Fact]
         public void MiscOptionsOmitRegionsAndCopyObjects()
         {
-            string[,] options = { { "Omit From Conversion Tokens", "", "OLD;LEGACY" }, { "Detect Copy Assignment", "false", "true" } };
-            Dictionary<string, string> saved = new Dictionary<string, string>();
-            for (int i = 0; i < options.GetLength(0); i++)
-            {
-                saved[options[i, 0]] = Settings.GetOptionValue(options[i, 0], options[i, 1]);
-                Settings.SetOptionValue(options[i, 0], options[i, 2]);
-            }
-            try
-            {
-                string cs = Engine.ConvertCode("#include <vector>\nvoid f()\n{\n    std::vector<int> a;\n    std::vector<int> b = a;\n    std::vector<int> c;\n" +
-                    "    c = a;\n#ifdef LEGACY\n    c.push_back(1);\n#else\n    c.push_back(2);\n#endif\n}\n");
-                string warning = "    //WARNING: C# assigns and passes objects by reference, so a copy is made here with the class's copy constructor:\r\n";
-                Assert.Contains(warning + "    //std::vector<int> b = a;\r\n        List<int> b = new List<int>(a);\r\n", cs);
-                Assert.Contains(warning + "    //c = a;\r\n        c = new List<int>(a);\r\n        c.Add(2);\r\n    }", cs);
-            }
-            finally
-            {
-                foreach (KeyValuePair<string, string> option in saved)
-                    Settings.SetOptionValue(option.Key, option.Value);
-            }
+            string cs = CppToCSharpDeclarationTests.WithOptions(() => Engine.ConvertCode("#include <vector>\nvoid f()\n{\n    std::vector<int> a;\n    std::vector<int> b = a;\n    std::vector<int> c;\n" +
+                "    c = a;\n#ifdef LEGACY\n    c.push_back(1);\n#else\n    c.push_back(2);\n#endif\n}\n"), "Omit From Conversion Tokens", "OLD;LEGACY", "Detect Copy Assignment", "true");
+            string warning = "    //WARNING: C# assigns and passes objects by reference, so a copy is made here with the class's copy constructor:\r\n";
+            Assert.Contains(warning + "    //std::vector<int> b = a;\r\n        List<int> b = new List<int>(a);\r\n", cs);
+            Assert.Contains(warning + "    //c = a;\r\n        c = new List<int>(a);\r\n        c.Add(2);\r\n    }", cs);
         }
     }
 }
