@@ -1503,8 +1503,8 @@ static partial class Statements
         }
 
         // A variable named after a C# keyword gets an '@' prefix while its name still sits at
-        // referenceIndex.
-        if (variable.IsKeywordName && referenceIndex < statement.Length && statement.Substring(referenceIndex).StartsWith(variable.Name)) {
+        // referenceIndex, unless an earlier pass gave it one.
+        if (variable.IsKeywordName && referenceIndex < statement.Length && statement.Substring(referenceIndex).StartsWith(variable.Name) && (referenceIndex == 0 || statement[referenceIndex - 1] != '@')) {
             statement = statement.Insert(referenceIndex, "@");
         }
     }

@@ -2576,7 +2576,7 @@ static class _g1497
             // Escape names that are C# keywords:
             if (_g736._g748(argumentName))
             {
-                _g1152._g1198(ref parameters[index], argumentName, "@" + argumentName, false, false, true);
+                _g1152._g1198(ref parameters[index], argumentName, "@" + argumentName, true, false, true);
                 changed = true;
             }
 

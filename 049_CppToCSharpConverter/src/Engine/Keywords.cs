@@ -59,7 +59,7 @@ internal static class CSharpKeywords
 
 	static CSharpKeywords()
 	{
-		foreach (string keyword in "as base checked event fixed foreach implicit in is lock out override params readonly ref sealed stackalloc typeof unchecked internal".Split(' '))
+		foreach (string keyword in "as base checked event fixed foreach implicit in is lock object out override params readonly ref sealed stackalloc typeof unchecked internal".Split(' '))
 			Keywords.Add(keyword, keyword);
 	}
 }
