@@ -235,7 +235,7 @@ internal static class _g908
 	{
 		// The array brackets after a declarator's name go ("a[2][3]", "buf [] = data"): p1 is their
 		// sizes in C# brackets ("[2,3]", "" when no size is given), p2 the C# brackets ("[,]").
-		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0, @"(?<=^\s*[A-Za-z_]\w*)(\s*\[[^\]]*\])+\s*");
+		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0, @"(?<=^\s*[A-Za-z_]\w*)(\s*\[[^\]]*\])+");
 		p1 = "";
 		p2 = "";
 		if (!match.Success)
