@@ -4060,7 +4060,8 @@ static class _g1497
                     declaration = declaration.TrimEnd(new char[] { ';' });
                 }
 
-                line = _g1152._g1168(line) + "foreach (" + declaration + " in " + collection + ")";
+                // A braceless body that follows the header on its line stays after it.
+                line = _g1152._g1168(line) + "foreach (" + declaration + " in " + collection + ")" + line.Substring(_g1152._g1216(line, parenIndex, ArgumentGrouping.Round) + 1);
 
                 return;
             }

@@ -3188,11 +3188,11 @@ internal static class _g75
 			int closerIndex = _g1152._g1207(line, '}', 0, false);
 			int openerIndex = _g1152._g1207(line, '{', 0, false);
 			bool isListInitializer;
-			if (closerIndex > -1 && (openerIndex == -1 || openerIndex > closerIndex || IsBlockOpener(line.Substring(0, openerIndex).TrimEnd(), out isListInitializer)))
+			if (closerIndex > -1 && (openerIndex == -1 || openerIndex > closerIndex || line.LastIndexOf('(', openerIndex) < line.LastIndexOf(')', openerIndex) && IsBlockOpener(line.Substring(0, openerIndex).TrimEnd(), out isListInitializer)))
 			{
 				// closerIndex - 1 makes the '}' the first character of the remainder, so it lands
-				// on a line of its own. A '}' that closes an initializer list is left to the scan
-				// below, as outside a method body.
+				// on a line of its own. A '}' that closes an initializer list, or a list in
+				// parentheses, is left to the scan below, as outside a method body.
 				firstBrace = closerIndex - 1;
 				return;
 			}
