@@ -773,10 +773,11 @@ namespace Dorbevo
                                                 }
                                                 else if (line.Trim().Replace(" ", "").StartsWith("}" + Keywords.While))
                                                 {
-                                                    // '} while (...)' on one line also closes an open
-                                                    // do-while.
+                                                    // '} while (...)' on one line closes the block its
+                                                    // '}' ends, as a '}' line does: an open do-while,
+                                                    // or the block of a 'do' not taken as one.
                                                     context.InMethodBody = true;
-                                                    if (context.Blocks.Count > 0 && context.Blocks.Peek().Kind == BlockType.DoWhileBlock)
+                                                    if (context.Blocks.Count > 0)
                                                         closeStatementBlock = true;
                                                 }
                                                 else if (Strings.StartsWithKeyword(line.Trim(), Keywords.Catch, false, true))
