@@ -825,7 +825,7 @@ static class _g1497
         }
 
         // Escape type names that are C# keywords:
-        if (_g736._g748(typeName) && !_g1350._g1374(typeName) && typeName != "var")
+        if (_g736._g748(typeName) && !_g1350._g1382(typeName) && typeName != "var")
         {
             _g1152._g1198(ref line, typeName, "@" + typeName, false, false, true);
         }
@@ -1863,7 +1863,7 @@ static class _g1497
             // An empty returnType also makes hasReturnType false in the registration below.
             returnType = "";
         }
-        else if (!isPreScan && !methodName.StartsWith(_g1560._g1604) && _g736._g748(returnType) && !_g1350._g1374(returnType))
+        else if (!isPreScan && !methodName.StartsWith(_g1560._g1604) && _g736._g748(returnType) && !_g1350._g1382(returnType))
         {
             // "static" can reach here as a return type and is never escaped.
             if (returnType != "static")
@@ -2581,7 +2581,7 @@ static class _g1497
             }
 
             // typeName can read "params" after the params rewrites, so that word is not escaped.
-            if (_g736._g748(typeName) && !_g1350._g1374(typeName) && typeName != "params")
+            if (_g736._g748(typeName) && !_g1350._g1382(typeName) && typeName != "params")
             {
                 _g1152._g1198(ref parameters[index], typeName, "@" + typeName, false, false, true);
                 changed = true;
