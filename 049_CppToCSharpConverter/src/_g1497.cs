@@ -889,6 +889,11 @@ static class _g1497
                 // Only when addInitializer is set; range-based for loops pass false.
                 line = line.TrimEnd(new char[] { ';', ' ' }) + " = " + _g1560._g1601 + " " + typeName + genericArguments + "();";
             }
+            else if (addInitializer && typeName == "string" && _g1152._g1207(line, '=', 0, true) == -1 && _g1152._g1207(line, '(', 0, true) == -1)
+            {
+                // A C++ string is constructed empty, where C# leaves the variable unassigned.
+                line = line.TrimEnd(new char[] { ';', ' ' }) + " = \"\";";
+            }
 
             string initializerText = "";
 
@@ -4109,6 +4114,9 @@ static class _g1497
                 }
             }
         }
+
+        // The loop's start declares its variable with the type as C# writes it.
+        _g908._g930(ref line);
 
         bool hasDeclaration = false;
 

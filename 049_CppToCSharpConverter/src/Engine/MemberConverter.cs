@@ -17,7 +17,7 @@ internal static class MemberConverter
 			"std::string", "string", "string", "string", "std::wstring", "string", "wstring", "string", "String^", "string", "System::String^", "string",
 			"char*", "string", "const char*", "string", "wchar_t*", "string", "const wchar_t*", "string", "LPSTR", "string", "LPCSTR", "string", "LPCTSTR", "string", "LPWSTR", "string",
 			"unsigned int", "uint", "unsigned", "uint", "unsigned long", "uint", "unsigned long long", "ulong", "unsigned short", "ushort", "unsigned char", "byte",
-			"signed char", "sbyte", "long long", "long", "__int64", "long", "long int", "int", "long", "int", "short int", "short", "signed int", "int", "signed", "int",
+			"signed char", "sbyte", "long long", "long", "__int64", "long", "long int", "int", "short int", "short", "signed int", "int", "signed", "int",
 			"long double", "double", "wchar_t", "char", "size_t", "uint", "DWORD", "uint", "WORD", "ushort", "BYTE", "byte", "BOOL", "bool", "UINT", "uint",
 			"void*", "object", "Object^", "object", "System::Object^", "object", "int64_t", "long", "int32_t", "int", "int16_t", "short", "int8_t", "sbyte",
 			"uint64_t", "ulong", "uint32_t", "uint", "uint16_t", "ushort", "uint8_t", "byte", "auto", "var" };
