@@ -295,10 +295,11 @@ internal static class _g908
 	{
 		// Calling conventions (STDMETHODCALLTYPE too, which the STDMETHOD macros leave in a header)
 		// and the register storage word, which C# has no place for, go from a method header, a
-		// parameter or a for loop's start; the basic types in it are written as C# writes them
+		// parameter or a for loop's start; the basic types in its code are written as C# writes them
 		// ("size_t n" gives "uint n", "long long" gives "long").
 		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(__cdecl|__stdcall|__fastcall|__thiscall|__clrcall|__vectorcall|WINAPI|CALLBACK|APIENTRY|STDMETHODCALLTYPE|register)\s+", "");
-		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(((unsigned|signed|long|short)\s+)*(unsigned|signed|long|short|int|char|double)\b|[A-Za-z_]\w*)", m => _g1350._g1374(MemberConverter.ConvertType(m.Value)) ? MemberConverter.ConvertType(m.Value) : m.Value);
+		string code = Strings.CodeOnly(p0);
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(((unsigned|signed|long|short)\s+)*(unsigned|signed|long|short|int|char|double)\b|[A-Za-z_]\w*)", m => code.Substring(m.Index, m.Length) == m.Value && _g1350._g1374(MemberConverter.ConvertType(m.Value)) ? MemberConverter.ConvertType(m.Value) : m.Value);
 	}
 	internal static void _g995(ref string p0, bool p1, bool p2)
 	{
