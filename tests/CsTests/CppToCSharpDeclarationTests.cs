@@ -44,7 +44,7 @@ namespace CsTests
             Assert.Contains("        List<int> values = ", cs);
             Assert.Contains(" List<int>();\r\n        Dictionary<string, int> ages = ", cs);
             Assert.Contains(" Dictionary<string, int>();\r\n        Point pt = ", cs);
-            Assert.Contains(" Point();\r\n        int k;\r\n        string s;\r\n", cs);
+            Assert.Contains(" Point();\r\n        int k;\r\n        string s = \"\";\r\n", cs);
             Assert.Contains("    public Point origin = ", cs);
             Assert.Contains("    public Point last;\r\n", cs);
         }
