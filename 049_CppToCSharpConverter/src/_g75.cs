@@ -3191,8 +3191,10 @@ internal static class _g75
 			if (closerIndex > -1 && (openerIndex == -1 || openerIndex > closerIndex || line.LastIndexOf('(', openerIndex) < line.LastIndexOf(')', openerIndex) && IsBlockOpener(line.Substring(0, openerIndex).TrimEnd(), out isListInitializer)))
 			{
 				// closerIndex - 1 makes the '}' the first character of the remainder, so it lands
-				// on a line of its own. A '}' that closes an initializer list, or a list in
-				// parentheses, is left to the scan below, as outside a method body.
+				// on a line of its own. So does one after a first '{' that opens a block behind a
+				// ')' ("if (x) { y; }"); after any other first '{' (an initializer list, a list in
+				// parentheses, "else {", "do {") the line is left to the scan below, as outside a
+				// method body.
 				firstBrace = closerIndex - 1;
 				return;
 			}
