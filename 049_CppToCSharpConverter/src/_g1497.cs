@@ -825,7 +825,7 @@ static class _g1497
         }
 
         // Escape type names that are C# keywords:
-        if (_g736._g748(typeName) && !_g1350._g1374(typeName) && typeName != "var")
+        if (_g736._g748(typeName) && !_g1350._g1382(typeName) && typeName != "var")
         {
             _g1152._g1198(ref line, typeName, "@" + typeName, false, false, true);
         }
@@ -888,6 +888,11 @@ static class _g1497
             {
                 // Only when addInitializer is set; range-based for loops pass false.
                 line = line.TrimEnd(new char[] { ';', ' ' }) + " = " + _g1560._g1601 + " " + typeName + genericArguments + "();";
+            }
+            else if (addInitializer && typeName == "string" && _g1152._g1207(line, '=', 0, true) == -1 && _g1152._g1207(line, '(', 0, true) == -1)
+            {
+                // A C++ string is constructed empty, where C# leaves the variable unassigned.
+                line = line.TrimEnd(new char[] { ';', ' ' }) + " = \"\";";
             }
 
             string initializerText = "";
@@ -1863,7 +1868,7 @@ static class _g1497
             // An empty returnType also makes hasReturnType false in the registration below.
             returnType = "";
         }
-        else if (!isPreScan && !methodName.StartsWith(_g1560._g1604) && _g736._g748(returnType) && !_g1350._g1374(returnType))
+        else if (!isPreScan && !methodName.StartsWith(_g1560._g1604) && _g736._g748(returnType) && !_g1350._g1382(returnType))
         {
             // "static" can reach here as a return type and is never escaped.
             if (returnType != "static")
@@ -2576,12 +2581,12 @@ static class _g1497
             // Escape names that are C# keywords:
             if (_g736._g748(argumentName))
             {
-                _g1152._g1198(ref parameters[index], argumentName, "@" + argumentName, false, false, true);
+                _g1152._g1198(ref parameters[index], argumentName, "@" + argumentName, true, false, true);
                 changed = true;
             }
 
             // typeName can read "params" after the params rewrites, so that word is not escaped.
-            if (_g736._g748(typeName) && !_g1350._g1374(typeName) && typeName != "params")
+            if (_g736._g748(typeName) && !_g1350._g1382(typeName) && typeName != "params")
             {
                 _g1152._g1198(ref parameters[index], typeName, "@" + typeName, false, false, true);
                 changed = true;
@@ -4060,7 +4065,8 @@ static class _g1497
                     declaration = declaration.TrimEnd(new char[] { ';' });
                 }
 
-                line = _g1152._g1168(line) + "foreach (" + declaration + " in " + collection + ")";
+                // A braceless body that follows the header on its line stays after it.
+                line = _g1152._g1168(line) + "foreach (" + declaration + " in " + collection + ")" + line.Substring(_g1152._g1216(line, parenIndex, ArgumentGrouping.Round) + 1);
 
                 return;
             }
@@ -4108,6 +4114,9 @@ static class _g1497
                 }
             }
         }
+
+        // The loop's start declares its variable with the type as C# writes it.
+        _g908._g930(ref line);
 
         bool hasDeclaration = false;
 

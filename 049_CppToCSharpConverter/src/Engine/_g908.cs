@@ -5,7 +5,7 @@ using System.Text;
 
 internal static class _g908
 {
-	private static readonly System.Text.RegularExpressions.Regex LeadingType = new System.Text.RegularExpressions.Regex(@"^((?:unsigned|signed|long|short)\s+)*[A-Za-z_]\w*(\s*::\s*[A-Za-z_]\w*)*");
+	private static readonly System.Text.RegularExpressions.Regex LeadingType = new System.Text.RegularExpressions.Regex(@"^(((?:unsigned|signed|long|short)\s+)*(unsigned|signed|long|short|int|char|double)\b|[A-Za-z_]\w*(\s*::\s*[A-Za-z_]\w*)*)");
 
 	/// <summary>
 	/// The type that starts a declaration line, with the modifier words before it taken off
@@ -235,7 +235,7 @@ internal static class _g908
 	{
 		// The array brackets after a declarator's name go ("a[2][3]", "buf [] = data"): p1 is their
 		// sizes in C# brackets ("[2,3]", "" when no size is given), p2 the C# brackets ("[,]").
-		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0, @"(?<=^\s*[A-Za-z_]\w*)(\s*\[[^\]]*\])+\s*");
+		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0, @"(?<=^\s*[A-Za-z_]\w*)(\s*\[[^\]]*\])+");
 		p1 = "";
 		p2 = "";
 		if (!match.Success)
@@ -294,9 +294,12 @@ internal static class _g908
 	internal static void _g930(ref string p0)
 	{
 		// Calling conventions (STDMETHODCALLTYPE too, which the STDMETHOD macros leave in a header)
-		// and the register storage word, which C# has no place for, go from a method header or a
-		// parameter.
+		// and the register storage word, which C# has no place for, go from a method header, a
+		// parameter or a for loop's start; the basic types in its code are written as C# writes them
+		// ("size_t n" gives "uint n", "long long" gives "long").
 		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(__cdecl|__stdcall|__fastcall|__thiscall|__clrcall|__vectorcall|WINAPI|CALLBACK|APIENTRY|STDMETHODCALLTYPE|register)\s+", "");
+		string code = Strings.CodeOnly(p0);
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(((unsigned|signed|long|short)\s+)*(unsigned|signed|long|short|int|char|double)\b|[A-Za-z_]\w*)", m => code.Substring(m.Index, m.Length) == m.Value && _g1350._g1374(MemberConverter.ConvertType(m.Value)) ? MemberConverter.ConvertType(m.Value) : m.Value);
 	}
 	internal static void _g995(ref string p0, bool p1, bool p2)
 	{
