@@ -1373,9 +1373,9 @@ internal class StylizeCode
 			}
 			if (depth == 0 && c == '{')
 			{
-				// An initializer brace ("= {", "new int[] {", "new Foo {") stays in the statement.
+				// An initializer brace ("= {", "new int[] {", "new Foo {", "new {") stays in the statement.
 				string before = current.ToString().TrimEnd();
-				if (before.EndsWith("=") || (before.EndsWith("]") && !Regex.IsMatch(before, @"\bthis\s*\[")) || (Regex.IsMatch(before, @"\bnew\s+[\w.<>,\s]*(\(.*\))?$") && !Regex.IsMatch(before, @"^(using|if|while|for|foreach|lock|switch|catch|fixed)\s*\(")) || before.EndsWith("(") || before.EndsWith(","))
+				if (before.EndsWith("=") || (before.EndsWith("]") && !Regex.IsMatch(before, @"\bthis\s*\[")) || (Regex.IsMatch(before, @"\bnew(\s+[\w.<>,\s]*(\(.*\))?)?$") && !Regex.IsMatch(before, @"^(using|if|while|for|foreach|lock|switch|catch|fixed)\s*\(")) || before.EndsWith("(") || before.EndsWith(","))
 				{
 					int close = FindClose(code, i);
 					if (close > 0)
@@ -1577,7 +1577,7 @@ internal class StylizeCode
 	}
 
 	/// <summary>
-	/// Converts a C# type name: keywords, generic arguments, arrays, nullable types.
+	/// Converts a C# type name: keywords, generic arguments, arrays, nullable types; a name that is a VB keyword is escaped.
 	/// </summary>
 	internal static string ConvertType(string type)
 	{
@@ -1598,7 +1598,7 @@ internal class StylizeCode
 			return type.Substring(0, lt) + "(Of " + string.Join(", ", args.ToArray()) + ")";
 		}
 		string vb;
-		return typeNames.TryGetValue(type, out vb) ? vb : type;
+		return typeNames.TryGetValue(type, out vb) ? vb : Conversion.VBTypeKeywords.ContainsKey(type) ? type : EscapeName(type);
 	}
 
 	/// <summary>
@@ -1660,18 +1660,19 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\|))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+as\s+(" + typePattern + @")", m => "TryCast(" + m.Groups[1].Value + ", " + ConvertType(m.Groups[2].Value) + ")");
 		// Casts to keyword types and simple casts "(Type)name".
-		s = Regex.Replace(s, @"\((int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)\)\s*([\w.]+(?:\([^()]*\))?|\([^()]*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value));
-		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?)\)\s*([a-z_][\w.]*(?:\([^()]*\))?|\([^()]*\))", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
+		s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*([\w.]+(?:\([^()]*\))?|\([^()]*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value));
+		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?(?:\[[,\s]*\])*)\)\s*([a-z_][\w.]*(?:\([^()]*\))?|\([^()]*\))", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
 		// Object creation with initializers and arrays.
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]*)\]((?:\s*\[[\s,]*\])*)(\s*\{)?", m => "New " + ConvertType(m.Groups[1].Value) + "(" + UpperBounds(m.Groups[2].Value) + ")" + m.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + (m.Groups[4].Success ? " {" : " {}"));
 		s = Regex.Replace(s, @"\bnew\s*\[\s*\]\s*\{", "{");
+		s = Regex.Replace(s, @"\bnew\s*\{([^{}]*)\}", m => "New With {" + Regex.Replace(m.Groups[1].Value, @"(^|,)\s*(\w+)\s*=(?!=)", "$1 .$2 =").Trim() + "}");
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*(\(([^()]*)\))?\s*\{([^{}]*)\}", m => "New " + ConvertType(m.Groups[1].Value) + (m.Groups[2].Success ? "(" + m.Groups[3].Value + ")" : "") + (Regex.IsMatch(m.Groups[4].Value, @"^\s*\w+\s*=[^=]") ? " With {" + Regex.Replace(m.Groups[4].Value, @"(^|,)\s*(\w+)\s*=(?!=)", "$1 .$2 =") : " From {" + m.Groups[4].Value) + "}");
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*\(\s*(?:this\.)?(\w+)\s*\)", m => declaredMethods.Contains(m.Groups[2].Value) || declaredMethods.Contains("new " + m.Groups[1].Value) || Regex.IsMatch(m.Groups[1].Value, @"(EventHandler|Callback|ThreadStart)$") ? "New " + ConvertType(m.Groups[1].Value) + "(AddressOf " + m.Groups[2].Value + ")" : m.Value);
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")", m => "New " + ConvertType(m.Groups[1].Value));
 		// Generic arguments in calls and type names.
 		s = Regex.Replace(s, @"(\w)<([\w\s,.]+(?:<[\w\s,.]+>)?)>(?=\s*[\(.\)]|\s*$|\s*\{)", m => m.Groups[1].Value + "(Of " + ConvertTypeList(m.Groups[2].Value) + ")");
-		// Indexers: name[...] to name(...).
-		s = Regex.Replace(s, @"(?<=[\w)\]\u0003])\s*\[([^\[\]]*)\]", m => "(" + m.Groups[1].Value + ")");
+		// Indexers: name[...] to name(...); not a type name escaped after New, Of or Is.
+		s = Regex.Replace(s, @"(?<=[\w)\]\u0003])(?<!\b(?:New|Of|Is)\s*)\s*\[([^\[\]]*)\]", m => "(" + m.Groups[1].Value + ")");
 		// A '+' beside a string literal joins strings: VB's '&'.
 		s = Regex.Replace(s, @"(?<=\u0002(\d+)\u0003)\s*\+(?![+=])\s*|\s*(?<!\+)\+(?!=)\s*(?=\u0002(\d+)\u0003)", m => literals[int.Parse(m.Groups[1].Success ? m.Groups[1].Value : m.Groups[2].Value)].EndsWith("c") ? m.Value : " " + TextHelper.TempAmpersand + " ");
 		// So does a '+' beside a string variable, member or call (ToString()), and each '+' after a joined string.
@@ -1773,6 +1774,9 @@ internal class StylizeCode
 
 	private static string ConvertCast(string type, string operand)
 	{
+		// C# drops the fraction where VB's CInt, CLng, ... round: an operand that may hold one is cut with Fix first.
+		if (Regex.IsMatch(type, @"^(u?int|u?long|u?short|s?byte)$") && !IsIntegerOperand(operand) && Regex.IsMatch(Members.GetVariableConvertedType(operand), @"^(Double|Single|Decimal)?$"))
+			operand = "Fix(" + operand + ")";
 		switch (type)
 		{
 			case "int": return "CInt(" + operand + ")";
