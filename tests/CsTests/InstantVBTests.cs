@@ -163,6 +163,35 @@ namespace CsTests
             Assert.True(File.Exists(Path.Combine(target, "Class1.vb")));
         }
 
+        [Fact]
+        public void SolutionProjectReferencesPointAtTheVBProjects()
+        {
+            File.Move(WriteProject(Path.Combine(dir, "src", "Core")), Path.Combine(dir, "src", "Core", "Core.csproj"));
+            string app = WriteProject(Path.Combine(dir, "src", "App"));
+            File.WriteAllText(app, File.ReadAllText(app).Replace("<ItemGroup>", "<ItemGroup>\r\n    <ProjectReference Include=\"..\\Core\\Core.csproj\">\r\n      <Name>Core</Name>\r\n    </ProjectReference>"));
+            string solution = Path.Combine(dir, "src", "All.sln");
+            File.WriteAllText(solution, "Microsoft Visual Studio Solution File, Format Version 9.00\r\nProject(\"{FAE04EC0-301F-11D3-BF4B-00C04F79EFBC}\") = \"Core\", \"Core\\Core.csproj\", \"{11111111-2222-3333-4444-555555555555}\"\r\nEndProject\r\n" +
+                "Project(\"{FAE04EC0-301F-11D3-BF4B-00C04F79EFBC}\") = \"App\", \"App\\App.csproj\", \"{11111111-2222-3333-4444-666666666666}\"\r\nEndProject\r\n");
+            string target = Path.Combine(dir, "vb");
+            Get<TextBox>("txtCSharpProjectFile").Text = solution;
+            Get<TextBox>("txtVBProjectDirectory").Text = target;
+            // App's reference names no assembly that can be found: its dialog is closed, and the
+            // question it then asks, whether to convert without it, is answered Yes.
+            var closed = new HashSet<Form>();
+            var timer = new Timer { Interval = 100 };
+            timer.Tick += (s, e) =>
+            {
+                foreach (Form f in Application.OpenForms.Cast<Form>().Where(x => x.Modal && closed.Add(x)).ToList())
+                {
+                    Button yes = All(f).OfType<Button>().FirstOrDefault(b => b.Text.Replace("&", "") == "Yes");
+                    if (yes != null) yes.PerformClick(); else f.BeginInvoke((Action)f.Close);
+                }
+            };
+            timer.Start();
+            try { Call("cmdConvertProject_Click"); } finally { timer.Dispose(); }
+            Assert.Contains("<ProjectReference Include=\"..\\Core\\Core.vbproj\">", File.ReadAllText(Path.Combine(target, "App", "App.vbproj")));
+        }
+
         // Mono hands only programs to the shell: folders and files go to xdg-open (a stand-in here).
         [Fact]
         public void ViewFolderAndLaunchProjectHandTheirPathsToXdgOpen()

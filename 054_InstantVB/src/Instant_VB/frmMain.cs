@@ -664,6 +664,7 @@ using System.Windows.Forms;
 
 
 				int l_lConvertedLines = 0;
+				Instant_VB_CS.Project.ConvertingSolutionProjects = true;
 				for (int i = 0; i < l_lProjectNames.Count; i ++)
 				{
 					// Project paths are relative to the C# solution's folder. The VB project goes
@@ -749,6 +750,7 @@ using System.Windows.Forms;
 			}
 			finally
 			{
+				Instant_VB_CS.Project.ConvertingSolutionProjects = false;
 				if (!bDoNotAskAboutOverwrite)
 				{
 					z_b452(true);

@@ -28,6 +28,8 @@ namespace Instant_VB_CS
 		private static string currentFileName = "";
 		private static bool ConversionCanceled = false;
 		internal static ProjectFileSchema ProjFileSchema = ProjectFileSchema.None;
+		// Set while a solution's projects are converted: their references to each other name the VB projects.
+		internal static bool ConvertingSolutionProjects = false;
 
 		/// <summary>
 		/// The VisualStudioProject format is 2002 when SchemaVersion is "1.0" and 2003 otherwise.
@@ -501,7 +503,7 @@ namespace Instant_VB_CS
 
 				if (isVS2005Project)
 				{
-					cleanUpCSharpProject(ref content, convertingSolution);
+					cleanUpCSharpProject(ref content, convertingSolution || ConvertingSolutionProjects);
 				}
 				else
 				{
