@@ -1657,7 +1657,7 @@ internal class StylizeCode
 		// typeof, default, sizeof, is, as.
 		s = Regex.Replace(s, @"\btypeof\s*\(([^()]*)\)", m => "GetType(" + ConvertType(m.Groups[1].Value) + ")");
 		s = Regex.Replace(s, @"\bdefault\s*\(([^()]*)\)", m => "CType(Nothing, " + ConvertType(m.Groups[1].Value) + ")");
-		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\|))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
+		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\||[?:]))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+as\s+(" + typePattern + @")", m => "TryCast(" + m.Groups[1].Value + ", " + ConvertType(m.Groups[2].Value) + ")");
 		// Casts to keyword types and simple casts "(Type)name".
 		s = Regex.Replace(s, @"\((int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)\)\s*([\w.]+(?:\([^()]*\))?|\([^()]*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value));
@@ -1810,7 +1810,7 @@ internal class StylizeCode
 		if (question < 0)
 		{
 			// Conditionals inside brackets.
-			return Regex.Replace(s, @"\(([^()]*\?[^()]*:[^()]*)\)", m => "(" + ConvertConditional(m.Groups[1].Value) + ")");
+			return Regex.Replace(s, @"\(((?:[^()]|\((?:[^()]|\([^()]*\))*\))*\?(?:[^()]|\((?:[^()]|\([^()]*\))*\))*:(?:[^()]|\((?:[^()]|\([^()]*\))*\))*)\)", m => "(" + ConvertConditional(m.Groups[1].Value) + ")");
 		}
 		depth = 0;
 		int nested = 0;
@@ -1825,13 +1825,15 @@ internal class StylizeCode
 				if (nested > 0) { nested--; continue; }
 				string condition = s.Substring(0, question).Trim();
 				string prefix = "";
-				Match assign = Regex.Match(condition, @"^(.*?(?:[^=!<>]=(?!=)|\breturn\s|,|\())\s*(.*)$");
+				Match assign = Regex.Match(condition, @"^((?:[^()]|\((?:[^()]|\([^()]*\))*\))*(?:[^=!<>]=(?!=)|\breturn\s|,|\b(?:Function|Sub)\([^()]*\)))\s*(.*)$");
 				if (assign.Success)
 				{
 					prefix = assign.Groups[1].Value + " ";
 					condition = assign.Groups[2].Value;
 				}
-				return prefix + (frmConversionWizard.t_bConvertConditionalToIIf && !Conversion.SupportsVB2008Features ? "IIf(" : "If(") + condition + ", " + ConvertConditional(s.Substring(question + 1, i - question - 1).Trim()) + ", " + ConvertConditional(s.Substring(i + 1).Trim()) + ")";
+				// The last operand ends at a comma (the next argument of a call).
+				string last = SplitTopLevel(s.Substring(i + 1), ',')[0];
+				return prefix + (frmConversionWizard.t_bConvertConditionalToIIf && !Conversion.SupportsVB2008Features ? "IIf(" : "If(") + condition + ", " + ConvertConditional(s.Substring(question + 1, i - question - 1).Trim()) + ", " + ConvertConditional(last.Trim()) + ")" + ConvertConditional(s.Substring(i + 1 + last.Length));
 			}
 		}
 		return s;
