@@ -1111,7 +1111,7 @@ internal class StylizeCode
 				names.Add(name + "(" + UpperBounds(arrayNew.Groups[2].Value) + ")" + arrayNew.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + " As " + ConvertType(arrayNew.Groups[1].Value));
 				continue;
 			}
-			Match objectNew = Regex.Match(value, @"^new\s+(" + typePattern + @")\s*\((.*)\)$");
+			Match objectNew = Regex.Match(value, @"^new\s+(" + typePattern + @")\s*\(((?:[^()]|\((?:[^()]|\([^()]*\))*\))*)\)$");
 			if (objectNew.Success && (type == "var" || ConvertType(objectNew.Groups[1].Value) == vbType) && !isConst && inMember && frmConversionWizard.t_bUseAsNewWhereApplicable)
 			{
 				names.Add(name + " As " + ConvertExpression(value));
@@ -1375,7 +1375,7 @@ internal class StylizeCode
 			{
 				// An initializer brace ("= {", "new int[] {", "new Foo {") stays in the statement.
 				string before = current.ToString().TrimEnd();
-				if (before.EndsWith("=") || (before.EndsWith("]") && !Regex.IsMatch(before, @"\bthis\s*\[")) || (Regex.IsMatch(before, @"\bnew\s+[\w.<>,\s]*(\(.*\))?$") && !Regex.IsMatch(before, @"^(using|if|while|for|foreach|lock|switch|catch|fixed)\s*\(")) || before.EndsWith("(") || before.EndsWith(","))
+				if (before.EndsWith("=") || (before.EndsWith("]") && !Regex.IsMatch(before, @"\bthis\s*\[")) || (Regex.IsMatch(before, @"\bnew\s+(?:[\w.]+(?:\s*<[\w.<>,\s]*>)?)?\s*(\(.*\))?$") && !Regex.IsMatch(before, @"^(using|if|while|for|foreach|lock|switch|catch|fixed)\s*\(")) || before.EndsWith("(") || before.EndsWith(","))
 				{
 					int close = FindClose(code, i);
 					if (close > 0)
@@ -1671,7 +1671,9 @@ internal class StylizeCode
 		// Generic arguments in calls and type names.
 		s = Regex.Replace(s, @"(\w)<([\w\s,.]+(?:<[\w\s,.]+>)?)>(?=\s*[\(.\)]|\s*$|\s*\{)", m => m.Groups[1].Value + "(Of " + ConvertTypeList(m.Groups[2].Value) + ")");
 		// Indexers: name[...] to name(...).
-		s = Regex.Replace(s, @"(?<=[\w)\]\u0003])\s*\[([^\[\]]*)\]", m => "(" + m.Groups[1].Value + ")");
+		while (s != (s = Regex.Replace(s, @"(?<=[\w)\]\u0003])\s*\[([^\[\]]*)\]", m => "(" + m.Groups[1].Value + ")")))
+		{
+		}
 		// A '+' beside a string literal joins strings: VB's '&'.
 		s = Regex.Replace(s, @"(?<=\u0002(\d+)\u0003)\s*\+(?![+=])\s*|\s*(?<!\+)\+(?!=)\s*(?=\u0002(\d+)\u0003)", m => literals[int.Parse(m.Groups[1].Success ? m.Groups[1].Value : m.Groups[2].Value)].EndsWith("c") ? m.Value : " " + TextHelper.TempAmpersand + " ");
 		// So does a '+' beside a string variable, member or call (ToString()), and each '+' after a joined string.
