@@ -151,9 +151,9 @@ internal class StylizeCode
 				if (member.Success)
 					interfaceMembers[currentInterface] += member.Groups[1].Value + " ";
 			}
-			Match method = Regex.Match(pieces[i].Text, @"^[^=(]*?\b(?:void|[\w.<>\[\]]+)\s+(\w+)\s*\([^)]*\)$");
+			Match method = Regex.Match(pieces[i].Text, @"^[^=(]*?\b(void|[\w.<>\[\]]+)\s+(\w+)\s*\([^)]*\)$");
 			if (method.Success && pieces[i + 1].Kind == '{')
-				declaredMethods.Add(method.Groups[1].Value);
+				declaredMethods.UnionWith(new string[] { method.Groups[2].Value, method.Groups[1].Value + " " + method.Groups[2].Value });
 		}
 		StringBuilder output = new StringBuilder();
 		Stack<Context> blocks = new Stack<Context>();
@@ -346,7 +346,8 @@ internal class StylizeCode
 
 	/// <summary>
 	/// The methods the converted code declares: a name of one of them handed on as a value (an
-	/// event handler, a delegate's target) takes AddressOf.
+	/// event handler, a delegate's target) takes AddressOf. Each stands with its return type too
+	/// ("void Show"), so a call of a Sub is known.
 	/// </summary>
 	private static HashSet<string> declaredMethods = new HashSet<string>();
 
@@ -1652,8 +1653,9 @@ internal class StylizeCode
 			s = s.Substring(0, open) + "\u0004" + (bodies.Count - 1) + "\u0005" + s.Substring(close + 1);
 		}
 		s = Regex.Replace(s, @"\bdelegate\s*(?:\(([^()]*)\))?\s*(?=\u0004)", m => "Function(" + ConvertParameters(m.Groups[1].Value) + ") ");
-		s = Regex.Replace(s, @"\(([\w\s,]*)\)\s*=>\s*", m => "Function(" + m.Groups[1].Value + ") ");
-		s = Regex.Replace(s, @"\b(\w+)\s*=>\s*", m => "Function(" + m.Groups[1].Value + ") ");
+		while (s != (s = Regex.Replace(s, @"(?:\(([\w\s,]*)\)|\b(\w+))\s*=>\s*((?:[^(),]|\((?:[^()]|\([^()]*\))*\))*)", m => ConvertExpressionLambda(m.Groups[1].Value + m.Groups[2].Value, m.Groups[3].Value))))
+		{
+		}
 		// typeof, default, sizeof, is, as.
 		s = Regex.Replace(s, @"\btypeof\s*\(([^()]*)\)", m => "GetType(" + ConvertType(m.Groups[1].Value) + ")");
 		s = Regex.Replace(s, @"\bdefault\s*\(([^()]*)\)", m => "CType(Nothing, " + ConvertType(m.Groups[1].Value) + ")");
@@ -1732,6 +1734,21 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\u0002(\d+)\u0003", m => literals[int.Parse(m.Groups[1].Value)]);
 		s = Regex.Replace(s, @"Function(\([^()]*\)) ?\u0004(\d+)\u0005", m => bodies[int.Parse(m.Groups[2].Value)].Substring(bodies[int.Parse(m.Groups[2].Value)].LastIndexOf(' ') + 1) + m.Groups[1].Value + bodies[int.Parse(m.Groups[2].Value)]);
 		return s.Trim();
+	}
+
+	/// <summary>
+	/// An expression lambda: one that gives no value (an assignment, an increment, a call of a
+	/// Sub of the code or of a System type) is a Sub, its increment a statement.
+	/// </summary>
+	private static string ConvertExpressionLambda(string parameters, string body)
+	{
+		Match call = Regex.Match(body.Trim(), @"^(?:([\w.]+)\.)?(\w+)\s*\((?:[^()]|\((?:[^()]|\([^()]*\))*\))*\)$");
+		Type type = call.Success && call.Groups[1].Length > 0 ? Type.GetType("System." + call.Groups[1].Value) ?? Type.GetType(call.Groups[1].Value) : null;
+		System.Reflection.MemberInfo[] methods = type == null ? new System.Reflection.MemberInfo[0] : type.GetMember(call.Groups[2].Value);
+		bool isSub = Regex.IsMatch(body, @"^\s*(\+\+|--)?[\w.]+(\[[^\[\]]*\])?\s*(\+\+|--|([-+*/%&|^]|<<|>>|\?\?)?=(?![=>]))") || call.Success && declaredMethods.Contains("void " + call.Groups[2].Value) ||
+			methods.Length > 0 && Array.TrueForAll(methods, method => method is System.Reflection.MethodInfo && ((System.Reflection.MethodInfo)method).ReturnType == typeof(void));
+		body = Regex.Replace(body, @"^(\s*)(?:(\+\+|--)([\w.]+(?:\[[^\[\]]*\])?)|([\w.]+(?:\[[^\[\]]*\])?)(\+\+|--))(\s*)$", m => m.Groups[1].Value + m.Groups[3].Value + m.Groups[4].Value + (m.Groups[2].Value + m.Groups[5].Value == "++" ? " += 1" : " -= 1") + m.Groups[6].Value);
+		return (isSub ? "Sub(" : "Function(") + parameters + ") " + body;
 	}
 
 	/// <summary>
