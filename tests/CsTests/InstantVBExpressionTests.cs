@@ -1,0 +1,25 @@
+using Xunit;
+
+namespace CsTests
+{
+    // Common C# expressions that the statement converter of 054 Instant VB turns into VB, run
+    // through the engine's chain as the program runs it (InstantVBConversionTests.Clean).
+    public class InstantVBExpressionTests
+    {
+        [Fact]
+        public void CommonExpressionsBecomeValidVB()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(InstantVBConversionTests.Clean(
+                "class Derived : Base\n{\n    public new void Show() { }\n    string M(int a, int b, object o, Dictionary<int, string> d, int[] keys, int i)\n    {\n" +
+                "        int max = (a > b) ? a : b;\n        string t = d.ContainsKey(2) ? d[2] : \"none\";\n        Console.WriteLine(a > 0 ? keys[0] : b, o is string ? \"text\" : \"other\");\n" +
+                "        lines.ForEach(line => Console.WriteLine(line));\n        Action done = () => Console.WriteLine(\"done\");\n        Ticked += (s, e) => ticks++;\n" +
+                "        Func<int, int> twice = x => x * 2;\n        StringBuilder sb = new StringBuilder().Append(\"a\");\n        return d[keys[i]];\n    }\n}\n", false), true, false, false, false);
+            Assert.Contains("    Public Shadows Sub Show()\r\n    End Sub", vb);
+            Assert.Contains("        Dim max As Integer = If((a > b), a, b)\r\n        Dim t As String = If(d.ContainsKey(2), d(2), \"none\")\r\n" +
+                "        Console.WriteLine(If(a > 0, keys(0), b), If(TypeOf o Is String, \"text\", \"other\"))\r\n", vb);
+            Assert.Contains("        lines.ForEach(Sub(line) Console.WriteLine(line))\r\n        Dim done As Action = Sub() Console.WriteLine(\"done\")\r\n" +
+                "        AddHandler Ticked, Sub(s, e) ticks += 1\r\n        Dim twice As Func(Of Integer, Integer) = Function(x) x * 2\r\n", vb);
+            Assert.Contains("        Dim sb As StringBuilder = New StringBuilder().Append(\"a\")\r\n        Return d(keys(i))", vb);
+        }
+    }
+}
