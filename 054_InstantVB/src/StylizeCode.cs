@@ -151,9 +151,9 @@ internal class StylizeCode
 				if (member.Success)
 					interfaceMembers[currentInterface] += member.Groups[1].Value + " ";
 			}
-			Match method = Regex.Match(pieces[i].Text, @"^[^=(]*?\b(?:void|[\w.<>\[\]]+)\s+(\w+)\s*\([^)]*\)$");
+			Match method = Regex.Match(pieces[i].Text, @"^[^=(]*?\b(void|[\w.<>\[\]]+)\s+(\w+)\s*\([^)]*\)$");
 			if (method.Success && pieces[i + 1].Kind == '{')
-				declaredMethods.Add(method.Groups[1].Value);
+				declaredMethods.UnionWith(new string[] { method.Groups[2].Value, method.Groups[1].Value + " " + method.Groups[2].Value });
 		}
 		StringBuilder output = new StringBuilder();
 		Stack<Context> blocks = new Stack<Context>();
@@ -346,7 +346,8 @@ internal class StylizeCode
 
 	/// <summary>
 	/// The methods the converted code declares: a name of one of them handed on as a value (an
-	/// event handler, a delegate's target) takes AddressOf.
+	/// event handler, a delegate's target) takes AddressOf. Each stands with its return type too
+	/// ("void Show"), so a call of a Sub is known.
 	/// </summary>
 	private static HashSet<string> declaredMethods = new HashSet<string>();
 
@@ -1111,7 +1112,7 @@ internal class StylizeCode
 				names.Add(name + "(" + UpperBounds(arrayNew.Groups[2].Value) + ")" + arrayNew.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + " As " + ConvertType(arrayNew.Groups[1].Value));
 				continue;
 			}
-			Match objectNew = Regex.Match(value, @"^new\s+(" + typePattern + @")\s*\((.*)\)$");
+			Match objectNew = Regex.Match(value, @"^new\s+(" + typePattern + @")\s*\(((?:[^()]|\((?:[^()]|\([^()]*\))*\))*)\)$");
 			if (objectNew.Success && (type == "var" || ConvertType(objectNew.Groups[1].Value) == vbType) && !isConst && inMember && frmConversionWizard.t_bUseAsNewWhereApplicable)
 			{
 				names.Add(name + " As " + ConvertExpression(value));
@@ -1375,7 +1376,7 @@ internal class StylizeCode
 			{
 				// An initializer brace ("= {", "new int[] {", "new Foo {", "new {") stays in the statement.
 				string before = current.ToString().TrimEnd();
-				if (before.EndsWith("=") || (before.EndsWith("]") && !Regex.IsMatch(before, @"\bthis\s*\[")) || (Regex.IsMatch(before, @"\bnew(\s+[\w.<>,\s]*(\(.*\))?)?$") && !Regex.IsMatch(before, @"^(using|if|while|for|foreach|lock|switch|catch|fixed)\s*\(")) || before.EndsWith("(") || before.EndsWith(","))
+				if (before.EndsWith("=") || (before.EndsWith("]") && !Regex.IsMatch(before, @"\bthis\s*\[")) || (Regex.IsMatch(before, @"\bnew(?:\s+(?:[\w.]+(?:\s*<[\w.<>,\s]*>)?)?\s*(\(.*\))?)?$") && !Regex.IsMatch(before, @"^(using|if|while|for|foreach|lock|switch|catch|fixed)\s*\(")) || before.EndsWith("(") || before.EndsWith(","))
 				{
 					int close = FindClose(code, i);
 					if (close > 0)
@@ -1652,12 +1653,13 @@ internal class StylizeCode
 			s = s.Substring(0, open) + "\u0004" + (bodies.Count - 1) + "\u0005" + s.Substring(close + 1);
 		}
 		s = Regex.Replace(s, @"\bdelegate\s*(?:\(([^()]*)\))?\s*(?=\u0004)", m => "Function(" + ConvertParameters(m.Groups[1].Value) + ") ");
-		s = Regex.Replace(s, @"\(([\w\s,]*)\)\s*=>\s*", m => "Function(" + m.Groups[1].Value + ") ");
-		s = Regex.Replace(s, @"\b(\w+)\s*=>\s*", m => "Function(" + m.Groups[1].Value + ") ");
+		while (s != (s = Regex.Replace(s, @"(?:\(([\w\s,]*)\)|\b(\w+))\s*=>\s*((?:[^(),]|\((?:[^()]|\([^()]*\))*\))*)", m => ConvertExpressionLambda(m.Groups[1].Value + m.Groups[2].Value, m.Groups[3].Value))))
+		{
+		}
 		// typeof, default, sizeof, is, as.
 		s = Regex.Replace(s, @"\btypeof\s*\(([^()]*)\)", m => "GetType(" + ConvertType(m.Groups[1].Value) + ")");
 		s = Regex.Replace(s, @"\bdefault\s*\(([^()]*)\)", m => "CType(Nothing, " + ConvertType(m.Groups[1].Value) + ")");
-		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\|))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
+		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\||[?:]))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+as\s+(" + typePattern + @")", m => "TryCast(" + m.Groups[1].Value + ", " + ConvertType(m.Groups[2].Value) + ")");
 		// Casts to keyword types and simple casts "(Type)name".
 		s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*([\w.]+(?:\([^()]*\))?|\([^()]*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value));
@@ -1671,8 +1673,10 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")", m => "New " + ConvertType(m.Groups[1].Value));
 		// Generic arguments in calls and type names.
 		s = Regex.Replace(s, @"(\w)<([\w\s,.]+(?:<[\w\s,.]+>)?)>(?=\s*[\(.\)]|\s*$|\s*\{)", m => m.Groups[1].Value + "(Of " + ConvertTypeList(m.Groups[2].Value) + ")");
-		// Indexers: name[...] to name(...); not a type name escaped after New, Of or Is.
-		s = Regex.Replace(s, @"(?<=[\w)\]\u0003])(?<!\b(?:New|Of|Is)\s*)\s*\[([^\[\]]*)\]", m => "(" + m.Groups[1].Value + ")");
+		// Indexers: name[...] to name(...), nested ones too; not a type name escaped after New, Of or Is.
+		while (s != (s = Regex.Replace(s, @"(?<=[\w)\]\u0003])(?<!\b(?:New|Of|Is)\s*)\s*\[([^\[\]]*)\]", m => "(" + m.Groups[1].Value + ")")))
+		{
+		}
 		// A '+' beside a string literal joins strings: VB's '&'.
 		s = Regex.Replace(s, @"(?<=\u0002(\d+)\u0003)\s*\+(?![+=])\s*|\s*(?<!\+)\+(?!=)\s*(?=\u0002(\d+)\u0003)", m => literals[int.Parse(m.Groups[1].Success ? m.Groups[1].Value : m.Groups[2].Value)].EndsWith("c") ? m.Value : " " + TextHelper.TempAmpersand + " ");
 		// So does a '+' beside a string variable, member or call (ToString()), and each '+' after a joined string.
@@ -1731,6 +1735,21 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\u0002(\d+)\u0003", m => literals[int.Parse(m.Groups[1].Value)]);
 		s = Regex.Replace(s, @"Function(\([^()]*\)) ?\u0004(\d+)\u0005", m => bodies[int.Parse(m.Groups[2].Value)].Substring(bodies[int.Parse(m.Groups[2].Value)].LastIndexOf(' ') + 1) + m.Groups[1].Value + bodies[int.Parse(m.Groups[2].Value)]);
 		return s.Trim();
+	}
+
+	/// <summary>
+	/// An expression lambda: one that gives no value (an assignment, an increment, a call of a
+	/// Sub of the code or of a System type) is a Sub, its increment a statement.
+	/// </summary>
+	private static string ConvertExpressionLambda(string parameters, string body)
+	{
+		Match call = Regex.Match(body.Trim(), @"^(?:([\w.]+)\.)?(\w+)\s*\((?:[^()]|\((?:[^()]|\([^()]*\))*\))*\)$");
+		Type type = call.Success && call.Groups[1].Length > 0 ? Type.GetType("System." + call.Groups[1].Value) ?? Type.GetType(call.Groups[1].Value) : null;
+		System.Reflection.MemberInfo[] methods = type == null ? new System.Reflection.MemberInfo[0] : type.GetMember(call.Groups[2].Value);
+		bool isSub = Regex.IsMatch(body, @"^\s*(\+\+|--)?[\w.]+(\[[^\[\]]*\])?\s*(\+\+|--|([-+*/%&|^]|<<|>>|\?\?)?=(?![=>]))") || call.Success && declaredMethods.Contains("void " + call.Groups[2].Value) ||
+			methods.Length > 0 && Array.TrueForAll(methods, method => method is System.Reflection.MethodInfo && ((System.Reflection.MethodInfo)method).ReturnType == typeof(void));
+		body = Regex.Replace(body, @"^(\s*)(?:(\+\+|--)([\w.]+(?:\[[^\[\]]*\])?)|([\w.]+(?:\[[^\[\]]*\])?)(\+\+|--))(\s*)$", m => m.Groups[1].Value + m.Groups[3].Value + m.Groups[4].Value + (m.Groups[2].Value + m.Groups[5].Value == "++" ? " += 1" : " -= 1") + m.Groups[6].Value);
+		return (isSub ? "Sub(" : "Function(") + parameters + ") " + body;
 	}
 
 	/// <summary>
@@ -1814,7 +1833,7 @@ internal class StylizeCode
 		if (question < 0)
 		{
 			// Conditionals inside brackets.
-			return Regex.Replace(s, @"\(([^()]*\?[^()]*:[^()]*)\)", m => "(" + ConvertConditional(m.Groups[1].Value) + ")");
+			return Regex.Replace(s, @"\(((?:[^()]|\((?:[^()]|\([^()]*\))*\))*\?(?:[^()]|\((?:[^()]|\([^()]*\))*\))*:(?:[^()]|\((?:[^()]|\([^()]*\))*\))*)\)", m => "(" + ConvertConditional(m.Groups[1].Value) + ")");
 		}
 		depth = 0;
 		int nested = 0;
@@ -1829,13 +1848,15 @@ internal class StylizeCode
 				if (nested > 0) { nested--; continue; }
 				string condition = s.Substring(0, question).Trim();
 				string prefix = "";
-				Match assign = Regex.Match(condition, @"^(.*?(?:[^=!<>]=(?!=)|\breturn\s|,|\())\s*(.*)$");
+				Match assign = Regex.Match(condition, @"^((?:[^()]|\((?:[^()]|\([^()]*\))*\))*(?:[^=!<>]=(?!=)|\breturn\s|,|\b(?:Function|Sub)\([^()]*\)))\s*(.*)$");
 				if (assign.Success)
 				{
 					prefix = assign.Groups[1].Value + " ";
 					condition = assign.Groups[2].Value;
 				}
-				return prefix + (frmConversionWizard.t_bConvertConditionalToIIf && !Conversion.SupportsVB2008Features ? "IIf(" : "If(") + condition + ", " + ConvertConditional(s.Substring(question + 1, i - question - 1).Trim()) + ", " + ConvertConditional(s.Substring(i + 1).Trim()) + ")";
+				// The last operand ends at a comma (the next argument of a call).
+				string last = SplitTopLevel(s.Substring(i + 1), ',')[0];
+				return prefix + (frmConversionWizard.t_bConvertConditionalToIIf && !Conversion.SupportsVB2008Features ? "IIf(" : "If(") + condition + ", " + ConvertConditional(s.Substring(question + 1, i - question - 1).Trim()) + ", " + ConvertConditional(last.Trim()) + ")" + ConvertConditional(s.Substring(i + 1 + last.Length));
 			}
 		}
 		return s;
