@@ -20,7 +20,7 @@ namespace CsTests
                 "    std::cout << p->GetX() << std::endl;\n    delete p;\n    return 0;\n}\n");
             Assert.Contains("public class Point\r\n{\r\n    public Point(int x)\r\n    {\r\n        this.x_ = x;\r\n    }", cs);
             Assert.Contains("    public int GetX()\r\n    {\r\n        return x_;\r\n    }\r\n    private int x_;\r\n}", cs);
-            Assert.Contains("public static class GlobalMembers", cs);
+            Assert.Contains("public static partial class GlobalMembers", cs);
             Assert.Contains("        Point p = new Point(1);\r\n        Console.Write(p.GetX());\r\n        Console.Write(\"\\n\");\r\n        p = null;", cs);
         }
 

@@ -32,7 +32,7 @@ namespace CsTests
             Assert.Contains("//TODO: There is no equivalent to most C++ 'pragma' directives in C#:", cs);
             Assert.Contains("        public void Set(int x)\r\n", cs);
             Assert.Contains("v = x * DefineConstants.LIMIT;\r\n        }\r\n        public int v;\r\n    }", cs);
-            Assert.Contains("public static class GlobalMembers\r\n{\r\n    public static int Twice(int n)", cs);
+            Assert.Contains("public static partial class GlobalMembers\r\n{\r\n    public static int Twice(int n)", cs);
             cs = Engine.ConvertCode("#ifdef WIDE\nclass Cell\n{\npublic:\n    long v;\n};\n#else\nclass Cell\n{\npublic:\n    int v;\n};\n#endif\n");
             Assert.Contains("#if WIDE\r\npublic partial class Cell\r\n{\r\n    public long v;\r\n}\r\n#else\r\npublic partial class Cell\r\n", cs);
         }

@@ -1317,7 +1317,7 @@ namespace Dorbevo
         {
             if (globalsText.Length == 0)
             {
-                globalsText.Append("public static class " + Conversion.GlobalsClassName);
+                globalsText.Append("public static partial class " + Conversion.GlobalsClassName);
                 globalsText.Append(Strings.NewLine + "{");
             }
         }
