@@ -1339,6 +1339,7 @@ namespace Dorbevo
             context.GetAccessorText = "";
             context.SetAccessorText = "";
             context.RequiresDispose = false;
+            context.OrphanClassName = "";
             Conversion.StoreOrphanedMethod(lines, index, orphanedMethods);
             localVariables.Clear();
             _g1486._g1489();
@@ -1458,10 +1459,10 @@ namespace Dorbevo
             bool isVariableDeclaration, Dictionary<string, List<int>> methodCounts, bool firstRound)
         {
             bool isDeclaration = isVariableDeclaration || statementType == LineCodeType.FileLevelDeclaration;
-            Statements.ReplaceClassLevelMethodCalls(ref line, context.CurrentClassName, false, isDeclaration, methodCounts, firstRound);
-            if (context.CurrentClassName.Length > 0)
+            Statements.ReplaceClassLevelMethodCalls(ref line, context.OrphanClassName.Length > 0 ? context.OrphanClassKey : context.CurrentClassName, context.OrphanClassName.Length > 0, isDeclaration, methodCounts, firstRound);
+            if (context.MethodClassName.Length > 0)
             {
-                List<string> baseClasses = ClassRegistry.GetBaseClasses(context.CurrentClassName);
+                List<string> baseClasses = ClassRegistry.GetBaseClasses(context.MethodClassName);
                 if (baseClasses != null)
                 {
                     foreach (string baseClass in baseClasses)
@@ -1481,11 +1482,11 @@ namespace Dorbevo
             bool isVariableDeclaration, ref bool stringFunctionsRequired, out bool ignoreLine, bool firstRound)
         {
             bool isDeclaration = isVariableDeclaration || statementType == LineCodeType.FileLevelDeclaration;
-            Statements.ReplaceClassLevelVariables(ref line, context.CurrentClassName, false, Messages.CurrentLine, ref stringFunctionsRequired,
+            Statements.ReplaceClassLevelVariables(ref line, context.OrphanClassName.Length > 0 ? context.OrphanClassKey : context.CurrentClassName, context.OrphanClassName.Length > 0, Messages.CurrentLine, ref stringFunctionsRequired,
                                               statementType, isVariableDeclaration, isDeclaration, firstRound);
-            if (context.CurrentClassName.Length > 0)
+            if (context.MethodClassName.Length > 0)
             {
-                List<string> baseClasses = ClassRegistry.GetBaseClasses(context.CurrentClassName);
+                List<string> baseClasses = ClassRegistry.GetBaseClasses(context.MethodClassName);
                 if (baseClasses != null)
                 {
                     foreach (string baseClass in baseClasses)
@@ -1924,6 +1925,7 @@ namespace Dorbevo
             string className = context.CurrentClassName;
             // An implementation outside its class (Circle::Circle) has its class in the qualifier.
             string ownerClassName = isOrphaned ? Conversion.QualifiedName.Match(Strings.CodeOnly(line)).Groups[1].Value : className;
+            context.OrphanClassName = isOrphaned ? ownerClassName : "";
             bool skipHeader, isForwardDeclaration, returnsReference, isPrototype, isDestructor, isConstructor, implementationMissing, suppressModifiers;
             Conversion.ConvertMethodSignature(ref line, ref statementType, true, lines, ref index, activeText, ref lastIndex, isMethodDefinition,
                 className, context.InInterface, context.ClosedTypeName, attributes, context.ClassStack, context.ClassStack.Count,

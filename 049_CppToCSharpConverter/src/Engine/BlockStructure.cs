@@ -46,6 +46,11 @@ internal class BlockStructure
 	}
 
 	internal string CurrentClassName { get { return ClassStack.Count > 0 ? ClassStack.Peek().Name : ""; } }
+	// The class of a method defined outside it (Box in Box::Get), while its body is converted.
+	internal string OrphanClassName = "";
+	internal string MethodClassName { get { return OrphanClassName.Length > 0 ? OrphanClassName : CurrentClassName; } }
+	// The name Statements files that class's members under, with its namespace.
+	internal string OrphanClassKey { get { return Scope.NamespaceDepth > 0 ? Scope.CurrentNamespace + "." + OrphanClassName : OrphanClassName; } }
 	// The names _g1497 reads the context under: namespace, class and method (by their use in a
 	// call's lookup).
 	internal string _g1793 { get { return CurrentNamespace; } }
