@@ -1094,7 +1094,7 @@ namespace Dorbevo
                                                         ConvertMemberReferences(ref line, context, statementType, isVariableDeclaration, methodCounts, true);
                                                 }
 
-                                                Converters.ConvertScopeResolution(ref line);
+                                                Converters.ConvertScopeResolution(ref line, ClassRegistry.GetBaseClasses(context.MethodClassName));
                                                 Converters.ConvertArrowOperators(ref line);
                                                 Converters.ConvertConstructorCalls(ref line, context.CurrentClassName);
 
@@ -1695,7 +1695,7 @@ namespace Dorbevo
                                     NumericLiterals.ReplaceSuffix(ref line, "ULL", "UL");
                                     NumericLiterals.ReplaceSuffix(ref line, "L", "");
                                     NumericLiterals.ReplaceSuffix(ref line, "LL", "L");
-                                    Converters.ConvertScopeResolution(ref line);
+                                    Converters.ConvertScopeResolution(ref line, null);
                                     // The DorbevoTempGlobal. prefix becomes the C# global:: alias
                                     // qualifier.
                                     Strings.ReplaceAll(ref line, "DorbevoTempGlobal.", "global::", true, false, true);
@@ -2260,7 +2260,7 @@ namespace Dorbevo
             // when the base one is virtual; otherwise it hides the base method and gets the new
             // modifier.
             if (!isPrototype && !isFunctionPointer && statementType == LineCodeType.MethodHeader && !isOverride && !isDestructor &&
-                ClassRegistry.FindBaseMethod(context.CurrentMethodName, context.CurrentClassName, out baseIsVirtual, out baseIsSealed) && !baseIsSealed)
+                ClassRegistry.FindBaseMethod(context.CurrentMethodName, ownerClassName, out baseIsVirtual, out baseIsSealed) && !baseIsSealed)
             {
                 if (isVirtual)
                 {
@@ -2538,6 +2538,8 @@ namespace Dorbevo
                 line = line.Insert(typeWordIndex, Keywords.Sealed + " ");
             }
             Strings.ReplaceKeyword(ref line, Keywords.Abstract + " " + Keywords.Sealed, Keywords.Static, false, false, true);
+            // partial goes last, just before the type word.
+            line = System.Text.RegularExpressions.Regex.Replace(line, @"\bpartial ((?:(?:abstract|sealed|static) )+)", "$1partial ");
 
             // Class members default to private and struct members to public, as in C++.
             if (statementType == LineCodeType.ClassHeader)

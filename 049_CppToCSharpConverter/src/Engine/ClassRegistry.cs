@@ -46,7 +46,16 @@ internal static class ClassRegistry
 			return;
 		if (!methods.ContainsKey(className))
 			methods.Add(className, new Dictionary<string, string>());
-		methods[className][methodName] = kind;
+		// A definition outside the class does not repeat what its declaration says.
+		if (kind.Length > 0 || !methods[className].ContainsKey(methodName))
+			methods[className][methodName] = kind;
+	}
+
+	internal static string GetMethodKind(string className, string methodName)
+	{
+		Dictionary<string, string> members;
+		string kind;
+		return methods.TryGetValue(className, out members) && members.TryGetValue(methodName, out kind) ? kind : "";
 	}
 
 	internal static IEnumerable<string> TypeNames { get { return bases.Keys; } }

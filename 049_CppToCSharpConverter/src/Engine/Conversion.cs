@@ -19,7 +19,6 @@ internal static class Conversion
 	internal static void ResetForFile(string fileName)
 	{
 		orphanClasses.Clear();
-		ClassRegistry.ResetMethods();
 		MemberConverter.ResetTypedefs();
 	}
 
@@ -328,6 +327,9 @@ internal static class Conversion
 		}
 		string kind = Regex.IsMatch(code, @"\)\s*(const\s*)?=\s*0\s*;") ? "pure" : Regex.IsMatch(code, @"\b(sealed|final)\b") ? "sealed" : Regex.IsMatch(code, @"^\s*virtual\b|\boverride\b") ? "virtual" : "";
 		ClassRegistry.RecordMethod(ownerClass, methodName, kind);
+		// A method defined outside its class is virtual where its class declares it so.
+		if (qualifier.Length > 0 && kind.Length == 0 && ClassRegistry.GetMethodKind(ownerClass, methodName) == "virtual")
+			text = "virtual " + text.TrimStart();
 		// Trailing const, override/final markers and inline/explicit words have no C# place.
 		text = Regex.Replace(text, @"\)\s*const\b", ")");
 		text = Regex.Replace(text, @"\)\s*(noexcept|throw\s*\([^)]*\))", ")");

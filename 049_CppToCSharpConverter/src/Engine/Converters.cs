@@ -154,9 +154,12 @@ internal static class Converters
 		Strings.ReplaceAll(ref line, "*this", "this", false, false, true);
 	}
 
-	internal static void ConvertScopeResolution(ref string line)
+	// "Base::Method(" in a method of a derived class calls the base's method.
+	internal static void ConvertScopeResolution(ref string line, List<string> baseClasses)
 	{
 		string text = line;
+		foreach (string baseClass in baseClasses ?? new List<string>())
+			text = Regex.Replace(text, @"(?<![\w.:>])" + Regex.Escape(baseClass) + @"\s*::\s*(?=\w+\s*\()", SymbolSearcherStringConstants.BaseString + ".");
 		Strings.ReplaceAll(ref text, "std::", "", false, false, true);
 		Strings.ReplaceAll(ref text, "::", ".", false, false, true);
 		line = text;
