@@ -49,6 +49,7 @@ namespace Dorbevo
             // scans record the classes of included headers too).
             _g1486._g1488();
             ClassRegistry.Reset();
+            _g724.ReadIncludingFiles(fileName);
             code = ctlCustomStringReplacements.Apply(code, "Before");
             string text = _g75._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
             if (text.Length > 0)

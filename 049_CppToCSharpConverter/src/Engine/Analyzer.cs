@@ -338,9 +338,11 @@ internal static class Analyzer
 			text = Regex.Replace(text, @"\b(" + typeKeyword + @"\s+" + typeName + @")\b", "$1 abstract");
 		}
 		// A class whose methods are defined outside it ("Type::Method(...)") gets them in a
-		// second part that FinalPass writes, so both parts are partial.
+		// second part that FinalPass writes (or the file that includes this header does), so both
+		// parts are partial.
 		Regex outsideDefinition = new Regex(@"\b" + Regex.Escape(typeName) + @"\s*(<[^>]*>)?\s*::\s*~?\w+\s*\([^;]*$");
-		if (typeName.Length > 0 && lines.Exists(l => outsideDefinition.IsMatch(Strings.CodeOnly(l))))
+		Predicate<string> definesMethod = l => outsideDefinition.IsMatch(Strings.CodeOnly(l));
+		if (typeName.Length > 0 && (lines.Exists(definesMethod) || _g724.IncludingLines.Exists(definesMethod)))
 			text = Regex.Replace(text, @"\b" + typeKeyword + @"\s+" + Regex.Escape(typeName) + @"\b", "partial $0");
 		ClassRegistry.RecordType(typeName);
 		line = indent + text;

@@ -337,15 +337,15 @@ internal static class Conversion
 		if (isDestructor)
 			text = Regex.Replace(text, @"^\s*(virtual\s+)?", "");
 		if (isPrototype && !inInterface && statementType != LineCodeType.AbstractMethodHeader && statementType != LineCodeType.DelegateDeclaration && !Regex.IsMatch(code, @"\)\s*(=\s*0|abstract)\s*;")) {
-			// A prototype whose body is written elsewhere in the file is left out; the body
-			// comes into its class. Without a body it is flagged.
+			// A prototype whose body is written elsewhere in the file, or in a file beside it that
+			// includes it, is left out; the body comes into its class. Without a body it is flagged.
 			isForwardDeclaration = true;
 			string owner = className.Length > 0 ? className : "";
 			bool found = false;
-			for (int i = 0; i < lines.Count && !found; i++) {
+			for (int i = 0; i < lines.Count + _g724.IncludingLines.Count && !found; i++) {
 				if (i == index)
 					continue;
-				string other = Strings.CodeOnly(lines[i]);
+				string other = Strings.CodeOnly(i < lines.Count ? lines[i] : _g724.IncludingLines[i - lines.Count]);
 				if (owner.Length > 0 ? Regex.IsMatch(other, @"\b" + Regex.Escape(owner) + @"\s*(<[^>]*>)?\s*::\s*" + Regex.Escape(methodName) + @"\s*\(") : Regex.IsMatch(other, @"\b" + Regex.Escape(methodName) + @"\s*\([^;]*$"))
 					found = true;
 			}

@@ -59,6 +59,25 @@ internal static class _g724
 		}
 	}
 
+	// The lines of the files beside the file being converted that #include it: there a header's
+	// methods and static members are defined.
+	internal static readonly List<string> IncludingLines = new List<string>();
+
+	internal static void ReadIncludingFiles(string filePath)
+	{
+		IncludingLines.Clear();
+		if (filePath.Length == 0)
+			return;
+		string fullPath = Path.GetFullPath(filePath);
+		System.Text.RegularExpressions.Regex include = new System.Text.RegularExpressions.Regex(@"^\s*#\s*include\s*""([^""]*[\\/])?" + System.Text.RegularExpressions.Regex.Escape(Path.GetFileName(fullPath)) + @"\s*""", System.Text.RegularExpressions.RegexOptions.Multiline);
+		List<string> extensions = FolderConvert.ParseExtensions(ConversionOptions.FileExtensions);
+		foreach (string file in Directory.GetFiles(Path.GetDirectoryName(fullPath))) {
+			string text = file != fullPath && extensions.Contains(Path.GetExtension(file).ToLower()) ? File.ReadAllText(file) : "";
+			if (include.IsMatch(text))
+				IncludingLines.AddRange(Strings.SplitLines(text));
+		}
+	}
+
 	/// <summary>
 	/// The lines that included headers brought in go once the scans have read them, and so do
 	/// the constants those headers define: the header's own conversion writes them.
