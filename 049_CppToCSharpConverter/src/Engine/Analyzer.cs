@@ -235,7 +235,7 @@ internal static class Analyzer
 		isDataMemberPointer = Regex.IsMatch(text, @"\w+\s*::\s*\*\s*\w+");
 		if (!text.EndsWith(";") || Regex.IsMatch(text, @"^(return|delete|throw|goto|break|continue|case|default|using|typedef|else|do)\b"))
 			return false;
-		return Regex.IsMatch(text, @"^(const\s+|static\s+|unsigned\s+|signed\s+|long\s+|volatile\s+|auto\s+|register\s+)*[A-Za-z_][\w:]*(\s*<[^;]*>)?[\s\*&\^]+[\*&\^]*[A-Za-z_]\w*\s*(\[[^\]]*\])*\s*(=|;|,|\(|\{)");
+		return Regex.IsMatch(text, @"^(const\s+|static\s+|virtual\s+|unsigned\s+|signed\s+|long\s+|volatile\s+|auto\s+|register\s+)*[A-Za-z_][\w:]*(\s*<[^;]*>)?[\s\*&\^]+[\*&\^]*[A-Za-z_]\w*\s*(\[[^\]]*\])*\s*(=|;|,|\(|\{)");
 	}
 
 	/// <summary>

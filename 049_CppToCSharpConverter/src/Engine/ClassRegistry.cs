@@ -11,16 +11,10 @@ internal static class ClassRegistry
 	private static readonly Dictionary<string, Dictionary<string, string>> methods = new Dictionary<string, Dictionary<string, string>>();
 	private static string lastType = "";
 
+	// Every file starts afresh; what the scans record (of included headers too) stays for MainPass.
 	internal static void Reset()
 	{
 		bases.Clear();
-		ResetMethods();
-	}
-
-	// MainPass records the methods again; the bases the scans recorded (those of included
-	// headers too) stay.
-	internal static void ResetMethods()
-	{
 		methods.Clear();
 		lastType = "";
 	}
