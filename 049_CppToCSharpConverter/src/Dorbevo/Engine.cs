@@ -55,6 +55,7 @@ namespace Dorbevo
             if (text.Length > 0)
             {
                 text = _g75._g99(text, fullConversion);
+                text = Conversion.SetStaticInitializers(text);
                 bool statementsOnly;
                 if (fullConversion)
                     statementsOnly = Analyzer.IsStatementsOnly(text);

@@ -22,14 +22,36 @@ internal static class Conversion
 		MemberConverter.ResetTypedefs();
 	}
 
+	// The definition of a static member outside its class: "int Counter::count = 0;".
+	private static readonly Regex StaticDefinition = new Regex(@"^[ \t]*(?!(return|delete|throw|case|goto)\b)[\w:<>,\*& \t]*[\w>\*&][ \t]+[\*&]*(\w+)\s*::\s*(\w+)\s*(=\s*([^;]+))?;\s*$", RegexOptions.Multiline);
+
+	/// <summary>
+	/// A static member declared without a value ("static int count;") takes the value its
+	/// definition gives it, in this file or in a file beside it that includes this one.
+	/// </summary>
+	internal static string SetStaticInitializers(string text)
+	{
+		Dictionary<string, string> values = new Dictionary<string, string>();
+		foreach (Match definition in StaticDefinition.Matches(string.Join("\n", _g724.IncludingLines.ToArray()) + "\n" + text))
+			values[definition.Groups[2].Value + "::" + definition.Groups[3].Value] = definition.Groups[5].Value.Trim();
+		string className = "", value;
+		return Regex.Replace(text, @"^([ \t]*(class|struct)\s+(\w+)[^;\n]*|[ \t]*static\s+[^;=(){}\n]*\b(\w+))(\s*;)?", m => {
+			if (m.Groups[3].Success)
+				className = m.Groups[3].Value;
+			return m.Groups[5].Success && m.Groups[4].Success && values.TryGetValue(className + "::" + m.Groups[4].Value, out value) && value.Length > 0 ? m.Groups[1].Value + " = " + value + ";" : m.Value;
+		}, RegexOptions.Multiline);
+	}
+
 	/// <summary>
 	/// A blank line or a line of comment only is emitted as it is; a type alias (typedef) is
 	/// noted for the declarations that use it and left out, and so is a forward declaration
-	/// ("class X;"), which C# does not need.
+	/// ("class X;"), which C# does not need, and the definition of a static member, whose value
+	/// SetStaticInitializers gave its declaration.
 	/// </summary>
 	internal static void CheckConditionalCompilation(string line, BlockStructure context, int index, List<string> heldLines, out bool skipLine, out bool handled)
 	{
-		skipLine = MemberConverter.RegisterTypedef(line) || Regex.IsMatch(line.Trim(), @"^((ref|value|public|private)\s+)*(class|struct|union|interface\s+class)\s+\w+\s*;$");
+		skipLine = MemberConverter.RegisterTypedef(line) || Regex.IsMatch(line.Trim(), @"^((ref|value|public|private)\s+)*(class|struct|union|interface\s+class)\s+\w+\s*;$")
+			|| context.ClassStack.Count == 0 && !context.InMethodBody && StaticDefinition.IsMatch(line);
 		handled = line.Trim().Length == 0 || line.TrimStart().StartsWith("//");
 	}
 
