@@ -285,6 +285,12 @@ namespace Dorbevo
                                 Conversion.ConvertUsing(ref line, lines, index, context.CurrentNamespace, context.ClassStack, out usingHandled);
                                 if (usingHandled)
                                     continue;
+                                // A using directive goes with the others at the top of the file.
+                                if (!line.Contains("::"))
+                                {
+                                    AddUsing(usings, line.Trim());
+                                    continue;
+                                }
                             }
                             else
                             {
