@@ -492,6 +492,10 @@ namespace Dorbevo
                                                                 continue;
                                                             if (emitMethod)
                                                                 emitNow = true;
+                                                            // A function of a namespace goes to the globals class,
+                                                            // where the names of its namespace stay in reach.
+                                                            if (activeText == globalsText && Scope.NamespaceDepth > 0)
+                                                                AddUsing(usings, "using " + Scope.CurrentNamespace + ";");
                                                         }
                                                         break;
                                                     case LineCodeType.ClassHeader:

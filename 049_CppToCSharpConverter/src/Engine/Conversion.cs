@@ -140,13 +140,18 @@ internal static class Conversion
 	/// </summary>
 	internal static void QualifyGlobalVariables(ref string line, List<MethodReturningAddressSpecifierWhenParameterized> globalVariables, string variableComment, string className)
 	{
-		if (className.Length == 0)
-			return;
 		foreach (MethodReturningAddressSpecifierWhenParameterized variable in globalVariables) {
 			int index = -1;
 			while ((index = Strings.IndexOfWord(line, variable.Name, index + 1, false, true)) > -1) {
+				// A function of a namespace (the scans record it with its namespace) stands in the
+				// globals class too, so "geo::Twice" loses "geo::".
+				Match qualifier = Regex.Match(line.Substring(0, index), @"\b" + Regex.Escape(variable.ClassName.Replace(".", "::")) + @"\s*::\s*$");
+				if (variable.ClassName.Length > 0 && qualifier.Success) {
+					line = line.Remove(qualifier.Index, qualifier.Length);
+					index = qualifier.Index;
+				}
 				char before = Strings.GetPreviousNonWhitespaceChar(line, index);
-				if (before != '.') {
+				if (className.Length > 0 && before != '.') {
 					// The globals class stands at file level (the scans record a global with its
 					// namespace, MainPass with that class).
 					line = line.Substring(0, index) + GlobalsClassName + "." + line.Substring(index);
