@@ -951,7 +951,7 @@ namespace Dorbevo
                                                     if (context.ReplaceThis)
                                                         Strings.ReplaceAll(ref line, "this", ImpliedObject, true, false, true);
                                                     Conversion.ApplyNameChanges(ref line, nameChanges, methodSignatures, trailingLines);
-                                                    if (activeText == globalsText)
+                                                    if (activeText == globalsText && !context.InMethodBody)
                                                         Conversion.RegisterGlobalVariables(ref line, globalVariables);
                                                     Conversion.QualifyGlobalVariables(ref line, globalVariables, variableComment, context.CurrentClassName);
                                                     TypeConverter.QualifyEnumValues(ref line);
