@@ -68,6 +68,7 @@ internal static class ClassRegistry
 	{
 		baseIsVirtual = false;
 		baseIsSealed = false;
+		bool found = false;
 		List<string> visited = new List<string>();
 		Queue<string> pending = new Queue<string>(GetBaseClasses(className) ?? new List<string>());
 		while (pending.Count > 0) {
@@ -78,14 +79,17 @@ internal static class ClassRegistry
 			Dictionary<string, string> members;
 			string kind;
 			if (methods.TryGetValue(baseClass, out members) && members.TryGetValue(methodName, out kind)) {
+				found = true;
 				baseIsVirtual = kind == "virtual" || kind == "pure";
 				baseIsSealed = kind == "sealed";
-				return true;
+				// A plain method there may override a virtual one further up, and stays virtual.
+				if (kind.Length > 0)
+					return true;
 			}
 			foreach (string next in GetBaseClasses(baseClass) ?? new List<string>())
 				pending.Enqueue(next);
 		}
-		return false;
+		return found;
 	}
 
 	// Every method recorded for the class is pure.
