@@ -159,7 +159,7 @@ internal static class Converters
 	{
 		string text = line;
 		foreach (string baseClass in baseClasses ?? new List<string>())
-			text = Regex.Replace(text, @"(?<![\w.:>])" + Regex.Escape(baseClass) + @"\s*::\s*(?=\w+\s*\()", SymbolSearcherStringConstants.BaseString + ".");
+			text = Regex.Replace(text, @"(?<![\w.:>])(?<!\bnew\s+)" + Regex.Escape(baseClass) + @"\s*::\s*(?=\w+\s*\()", SymbolSearcherStringConstants.BaseString + ".");
 		Strings.ReplaceAll(ref text, "std::", "", false, false, true);
 		Strings.ReplaceAll(ref text, "::", ".", false, false, true);
 		line = text;
