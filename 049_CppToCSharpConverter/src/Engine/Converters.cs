@@ -154,12 +154,13 @@ internal static class Converters
 		Strings.ReplaceAll(ref line, "*this", "this", false, false, true);
 	}
 
-	// "Base::Method(" in a method of a derived class calls the base's method.
+	// "Base::Method(" in a method of a derived class calls the base's method (base marked as
+	// the converter's own word until FinalPass, so a local named base does not take it).
 	internal static void ConvertScopeResolution(ref string line, List<string> baseClasses)
 	{
 		string text = line;
 		foreach (string baseClass in baseClasses ?? new List<string>())
-			text = Regex.Replace(text, @"(?<![\w.:>])(?<!\bnew\s+)" + Regex.Escape(baseClass) + @"\s*::\s*(?=\w+\s*\()", SymbolSearcherStringConstants.BaseString + ".");
+			text = Regex.Replace(text, @"(?<![\w.:>])(?<!\bnew\s+)" + Regex.Escape(baseClass) + @"\s*::\s*(?=\w+\s*\()", "DorbevoTempFlag_" + SymbolSearcherStringConstants.BaseString + ".");
 		Strings.ReplaceAll(ref text, "std::", "", false, false, true);
 		Strings.ReplaceAll(ref text, "::", ".", false, false, true);
 		line = text;
