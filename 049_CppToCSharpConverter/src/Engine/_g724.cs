@@ -69,7 +69,7 @@ internal static class _g724
 		if (filePath.Length == 0)
 			return;
 		string fullPath = Path.GetFullPath(filePath);
-		System.Text.RegularExpressions.Regex include = new System.Text.RegularExpressions.Regex(@"^\s*#\s*include\s*""([^""]*[\\/])?" + System.Text.RegularExpressions.Regex.Escape(Path.GetFileName(fullPath)) + @"\s*""", System.Text.RegularExpressions.RegexOptions.Multiline);
+		System.Text.RegularExpressions.Regex include = new System.Text.RegularExpressions.Regex(@"^\s*#\s*include\s*""([^""]*[\\/])?" + System.Text.RegularExpressions.Regex.Escape(Path.GetFileName(fullPath)) + @"\s*""", System.Text.RegularExpressions.RegexOptions.Multiline | System.Text.RegularExpressions.RegexOptions.IgnoreCase);
 		List<string> extensions = FolderConvert.ParseExtensions(ConversionOptions.FileExtensions);
 		foreach (string file in Directory.GetFiles(Path.GetDirectoryName(fullPath))) {
 			string text = file != fullPath && extensions.Contains(Path.GetExtension(file).ToLower()) ? File.ReadAllText(file) : "";
