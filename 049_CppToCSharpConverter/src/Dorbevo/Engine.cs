@@ -49,11 +49,13 @@ namespace Dorbevo
             // scans record the classes of included headers too).
             _g1486._g1488();
             ClassRegistry.Reset();
+            _g724.ReadIncludingFiles(fileName);
             code = ctlCustomStringReplacements.Apply(code, "Before");
             string text = _g75._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
             if (text.Length > 0)
             {
                 text = _g75._g99(text, fullConversion);
+                text = Conversion.SetStaticInitializers(text);
                 bool statementsOnly;
                 if (fullConversion)
                     statementsOnly = Analyzer.IsStatementsOnly(text);
@@ -283,6 +285,12 @@ namespace Dorbevo
                                 Conversion.ConvertUsing(ref line, lines, index, context.CurrentNamespace, context.ClassStack, out usingHandled);
                                 if (usingHandled)
                                     continue;
+                                // A using directive goes with the others at the top of the file.
+                                if (!line.Contains("::"))
+                                {
+                                    AddUsing(usings, line.Trim());
+                                    continue;
+                                }
                             }
                             else
                             {
@@ -484,6 +492,10 @@ namespace Dorbevo
                                                                 continue;
                                                             if (emitMethod)
                                                                 emitNow = true;
+                                                            // A function of a namespace goes to the globals class,
+                                                            // where the names of its namespace stay in reach.
+                                                            if (activeText == globalsText && Scope.NamespaceDepth > 0)
+                                                                AddUsing(usings, "using " + Scope.CurrentNamespace + ";");
                                                         }
                                                         break;
                                                     case LineCodeType.ClassHeader:
@@ -940,7 +952,7 @@ namespace Dorbevo
                                                     if (context.ReplaceThis)
                                                         Strings.ReplaceAll(ref line, "this", ImpliedObject, true, false, true);
                                                     Conversion.ApplyNameChanges(ref line, nameChanges, methodSignatures, trailingLines);
-                                                    if (activeText == globalsText)
+                                                    if (activeText == globalsText && !context.InMethodBody)
                                                         Conversion.RegisterGlobalVariables(ref line, globalVariables);
                                                     Conversion.QualifyGlobalVariables(ref line, globalVariables, variableComment, context.CurrentClassName);
                                                     TypeConverter.QualifyEnumValues(ref line);
@@ -1095,7 +1107,7 @@ namespace Dorbevo
                                                         ConvertMemberReferences(ref line, context, statementType, isVariableDeclaration, methodCounts, true);
                                                 }
 
-                                                Converters.ConvertScopeResolution(ref line);
+                                                Converters.ConvertScopeResolution(ref line, ClassRegistry.GetBaseClasses(context.MethodClassName));
                                                 Converters.ConvertArrowOperators(ref line);
                                                 Converters.ConvertConstructorCalls(ref line, context.CurrentClassName);
 
@@ -1318,7 +1330,7 @@ namespace Dorbevo
         {
             if (globalsText.Length == 0)
             {
-                globalsText.Append("public static class " + Conversion.GlobalsClassName);
+                globalsText.Append("public static partial class " + Conversion.GlobalsClassName);
                 globalsText.Append(Strings.NewLine + "{");
             }
         }
@@ -1340,6 +1352,7 @@ namespace Dorbevo
             context.GetAccessorText = "";
             context.SetAccessorText = "";
             context.RequiresDispose = false;
+            context.OrphanClassName = "";
             Conversion.StoreOrphanedMethod(lines, index, orphanedMethods);
             localVariables.Clear();
             _g1486._g1489();
@@ -1459,10 +1472,10 @@ namespace Dorbevo
             bool isVariableDeclaration, Dictionary<string, List<int>> methodCounts, bool firstRound)
         {
             bool isDeclaration = isVariableDeclaration || statementType == LineCodeType.FileLevelDeclaration;
-            Statements.ReplaceClassLevelMethodCalls(ref line, context.CurrentClassName, false, isDeclaration, methodCounts, firstRound);
-            if (context.CurrentClassName.Length > 0)
+            Statements.ReplaceClassLevelMethodCalls(ref line, context.OrphanClassName.Length > 0 ? context.OrphanClassKey : context.CurrentClassName, context.OrphanClassName.Length > 0, isDeclaration, methodCounts, firstRound);
+            if (context.MethodClassName.Length > 0)
             {
-                List<string> baseClasses = ClassRegistry.GetBaseClasses(context.CurrentClassName);
+                List<string> baseClasses = ClassRegistry.GetBaseClasses(context.MethodClassName);
                 if (baseClasses != null)
                 {
                     foreach (string baseClass in baseClasses)
@@ -1482,11 +1495,11 @@ namespace Dorbevo
             bool isVariableDeclaration, ref bool stringFunctionsRequired, out bool ignoreLine, bool firstRound)
         {
             bool isDeclaration = isVariableDeclaration || statementType == LineCodeType.FileLevelDeclaration;
-            Statements.ReplaceClassLevelVariables(ref line, context.CurrentClassName, false, Messages.CurrentLine, ref stringFunctionsRequired,
+            Statements.ReplaceClassLevelVariables(ref line, context.OrphanClassName.Length > 0 ? context.OrphanClassKey : context.CurrentClassName, context.OrphanClassName.Length > 0, Messages.CurrentLine, ref stringFunctionsRequired,
                                               statementType, isVariableDeclaration, isDeclaration, firstRound);
-            if (context.CurrentClassName.Length > 0)
+            if (context.MethodClassName.Length > 0)
             {
-                List<string> baseClasses = ClassRegistry.GetBaseClasses(context.CurrentClassName);
+                List<string> baseClasses = ClassRegistry.GetBaseClasses(context.MethodClassName);
                 if (baseClasses != null)
                 {
                     foreach (string baseClass in baseClasses)
@@ -1695,7 +1708,7 @@ namespace Dorbevo
                                     NumericLiterals.ReplaceSuffix(ref line, "ULL", "UL");
                                     NumericLiterals.ReplaceSuffix(ref line, "L", "");
                                     NumericLiterals.ReplaceSuffix(ref line, "LL", "L");
-                                    Converters.ConvertScopeResolution(ref line);
+                                    Converters.ConvertScopeResolution(ref line, null);
                                     // The DorbevoTempGlobal. prefix becomes the C# global:: alias
                                     // qualifier.
                                     Strings.ReplaceAll(ref line, "DorbevoTempGlobal.", "global::", true, false, true);
@@ -1925,6 +1938,7 @@ namespace Dorbevo
             string className = context.CurrentClassName;
             // An implementation outside its class (Circle::Circle) has its class in the qualifier.
             string ownerClassName = isOrphaned ? Conversion.QualifiedName.Match(Strings.CodeOnly(line)).Groups[1].Value : className;
+            context.OrphanClassName = isOrphaned ? ownerClassName : "";
             bool skipHeader, isForwardDeclaration, returnsReference, isPrototype, isDestructor, isConstructor, implementationMissing, suppressModifiers;
             Conversion.ConvertMethodSignature(ref line, ref statementType, true, lines, ref index, activeText, ref lastIndex, isMethodDefinition,
                 className, context.InInterface, context.ClosedTypeName, attributes, context.ClassStack, context.ClassStack.Count,
@@ -2259,7 +2273,7 @@ namespace Dorbevo
             // when the base one is virtual; otherwise it hides the base method and gets the new
             // modifier.
             if (!isPrototype && !isFunctionPointer && statementType == LineCodeType.MethodHeader && !isOverride && !isDestructor &&
-                ClassRegistry.FindBaseMethod(context.CurrentMethodName, context.CurrentClassName, out baseIsVirtual, out baseIsSealed) && !baseIsSealed)
+                ClassRegistry.FindBaseMethod(context.CurrentMethodName, ownerClassName, out baseIsVirtual, out baseIsSealed) && !baseIsSealed)
             {
                 if (isVirtual)
                 {
@@ -2537,6 +2551,8 @@ namespace Dorbevo
                 line = line.Insert(typeWordIndex, Keywords.Sealed + " ");
             }
             Strings.ReplaceKeyword(ref line, Keywords.Abstract + " " + Keywords.Sealed, Keywords.Static, false, false, true);
+            // partial goes last, just before the type word.
+            line = System.Text.RegularExpressions.Regex.Replace(line, @"\bpartial ((?:(?:abstract|sealed|static) )+)", "$1partial ");
 
             // Class members default to private and struct members to public, as in C++.
             if (statementType == LineCodeType.ClassHeader)

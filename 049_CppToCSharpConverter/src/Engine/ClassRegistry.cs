@@ -11,16 +11,10 @@ internal static class ClassRegistry
 	private static readonly Dictionary<string, Dictionary<string, string>> methods = new Dictionary<string, Dictionary<string, string>>();
 	private static string lastType = "";
 
+	// Every file starts afresh; what the scans record (of included headers too) stays for MainPass.
 	internal static void Reset()
 	{
 		bases.Clear();
-		ResetMethods();
-	}
-
-	// MainPass records the methods again; the bases the scans recorded (those of included
-	// headers too) stay.
-	internal static void ResetMethods()
-	{
 		methods.Clear();
 		lastType = "";
 	}
@@ -46,7 +40,16 @@ internal static class ClassRegistry
 			return;
 		if (!methods.ContainsKey(className))
 			methods.Add(className, new Dictionary<string, string>());
-		methods[className][methodName] = kind;
+		// A definition outside the class does not repeat what its declaration says.
+		if (kind.Length > 0 || !methods[className].ContainsKey(methodName))
+			methods[className][methodName] = kind;
+	}
+
+	internal static string GetMethodKind(string className, string methodName)
+	{
+		Dictionary<string, string> members;
+		string kind;
+		return methods.TryGetValue(className, out members) && members.TryGetValue(methodName, out kind) ? kind : "";
 	}
 
 	internal static IEnumerable<string> TypeNames { get { return bases.Keys; } }
@@ -65,6 +68,7 @@ internal static class ClassRegistry
 	{
 		baseIsVirtual = false;
 		baseIsSealed = false;
+		bool found = false;
 		List<string> visited = new List<string>();
 		Queue<string> pending = new Queue<string>(GetBaseClasses(className) ?? new List<string>());
 		while (pending.Count > 0) {
@@ -75,14 +79,17 @@ internal static class ClassRegistry
 			Dictionary<string, string> members;
 			string kind;
 			if (methods.TryGetValue(baseClass, out members) && members.TryGetValue(methodName, out kind)) {
+				found = true;
 				baseIsVirtual = kind == "virtual" || kind == "pure";
 				baseIsSealed = kind == "sealed";
-				return true;
+				// A plain method there may override a virtual one further up, and stays virtual.
+				if (kind.Length > 0)
+					return true;
 			}
 			foreach (string next in GetBaseClasses(baseClass) ?? new List<string>())
 				pending.Enqueue(next);
 		}
-		return false;
+		return found;
 	}
 
 	// Every method recorded for the class is pure.

@@ -19,18 +19,39 @@ internal static class Conversion
 	internal static void ResetForFile(string fileName)
 	{
 		orphanClasses.Clear();
-		ClassRegistry.ResetMethods();
 		MemberConverter.ResetTypedefs();
+	}
+
+	// The definition of a static member outside its class: "int Counter::count = 0;".
+	private static readonly Regex StaticDefinition = new Regex(@"^[ \t]*(?!(return|delete|throw|case|goto)\b)[\w:<>,\*& \t]*[\w>\*&][ \t]+[\*&]*(\w+)\s*::\s*(\w+)\s*(=\s*([^;]+))?;\s*$", RegexOptions.Multiline);
+
+	/// <summary>
+	/// A static member declared without a value ("static int count;") takes the value its
+	/// definition gives it, in this file or in a file beside it that includes this one.
+	/// </summary>
+	internal static string SetStaticInitializers(string text)
+	{
+		Dictionary<string, string> values = new Dictionary<string, string>();
+		foreach (Match definition in StaticDefinition.Matches(string.Join("\n", _g724.IncludingLines.ToArray()) + "\n" + text))
+			values[definition.Groups[2].Value + "::" + definition.Groups[3].Value] = definition.Groups[5].Value.Trim();
+		string className = "", value;
+		return Regex.Replace(text, @"^([ \t]*(class|struct)\s+(\w+)[^;\n]*|[ \t]*static\s+[^;=(){}\n]*\b(\w+))(\s*;)?", m => {
+			if (m.Groups[3].Success)
+				className = m.Groups[3].Value;
+			return m.Groups[5].Success && m.Groups[4].Success && values.TryGetValue(className + "::" + m.Groups[4].Value, out value) && value.Length > 0 ? m.Groups[1].Value + " = " + value + ";" : m.Value;
+		}, RegexOptions.Multiline);
 	}
 
 	/// <summary>
 	/// A blank line or a line of comment only is emitted as it is; a type alias (typedef) is
 	/// noted for the declarations that use it and left out, and so is a forward declaration
-	/// ("class X;"), which C# does not need.
+	/// ("class X;"), which C# does not need, and the definition of a static member, whose value
+	/// SetStaticInitializers gave its declaration.
 	/// </summary>
 	internal static void CheckConditionalCompilation(string line, BlockStructure context, int index, List<string> heldLines, out bool skipLine, out bool handled)
 	{
-		skipLine = MemberConverter.RegisterTypedef(line) || Regex.IsMatch(line.Trim(), @"^((ref|value|public|private)\s+)*(class|struct|union|interface\s+class)\s+\w+\s*;$");
+		skipLine = MemberConverter.RegisterTypedef(line) || Regex.IsMatch(line.Trim(), @"^((ref|value|public|private)\s+)*(class|struct|union|interface\s+class)\s+\w+\s*;$")
+			|| context.ClassStack.Count == 0 && !context.InMethodBody && StaticDefinition.IsMatch(line);
 		handled = line.Trim().Length == 0 || line.TrimStart().StartsWith("//");
 	}
 
@@ -119,13 +140,18 @@ internal static class Conversion
 	/// </summary>
 	internal static void QualifyGlobalVariables(ref string line, List<MethodReturningAddressSpecifierWhenParameterized> globalVariables, string variableComment, string className)
 	{
-		if (className.Length == 0)
-			return;
 		foreach (MethodReturningAddressSpecifierWhenParameterized variable in globalVariables) {
 			int index = -1;
 			while ((index = Strings.IndexOfWord(line, variable.Name, index + 1, false, true)) > -1) {
+				// A function of a namespace (the scans record it with its namespace) stands in the
+				// globals class too, so "geo::Twice" loses "geo::".
+				Match qualifier = Regex.Match(line.Substring(0, index), @"\b" + Regex.Escape(variable.ClassName.Replace(".", "::")) + @"\s*::\s*$");
+				if (variable.ClassName.Length > 0 && qualifier.Success) {
+					line = line.Remove(qualifier.Index, qualifier.Length);
+					index = qualifier.Index;
+				}
 				char before = Strings.GetPreviousNonWhitespaceChar(line, index);
-				if (before != '.') {
+				if (className.Length > 0 && before != '.') {
 					// The globals class stands at file level (the scans record a global with its
 					// namespace, MainPass with that class).
 					line = line.Substring(0, index) + GlobalsClassName + "." + line.Substring(index);
@@ -328,6 +354,9 @@ internal static class Conversion
 		}
 		string kind = Regex.IsMatch(code, @"\)\s*(const\s*)?=\s*0\s*;") ? "pure" : Regex.IsMatch(code, @"\b(sealed|final)\b") ? "sealed" : Regex.IsMatch(code, @"^\s*virtual\b|\boverride\b") ? "virtual" : "";
 		ClassRegistry.RecordMethod(ownerClass, methodName, kind);
+		// A method defined outside its class is virtual where its class declares it so.
+		if (qualifier.Length > 0 && kind.Length == 0 && ClassRegistry.GetMethodKind(ownerClass, methodName) == "virtual")
+			text = "virtual " + text.TrimStart();
 		// Trailing const, override/final markers and inline/explicit words have no C# place.
 		text = Regex.Replace(text, @"\)\s*const\b", ")");
 		text = Regex.Replace(text, @"\)\s*(noexcept|throw\s*\([^)]*\))", ")");
@@ -335,15 +364,15 @@ internal static class Conversion
 		if (isDestructor)
 			text = Regex.Replace(text, @"^\s*(virtual\s+)?", "");
 		if (isPrototype && !inInterface && statementType != LineCodeType.AbstractMethodHeader && statementType != LineCodeType.DelegateDeclaration && !Regex.IsMatch(code, @"\)\s*(=\s*0|abstract)\s*;")) {
-			// A prototype whose body is written elsewhere in the file is left out; the body
-			// comes into its class. Without a body it is flagged.
+			// A prototype whose body is written elsewhere in the file, or in a file beside it that
+			// includes it, is left out; the body comes into its class. Without a body it is flagged.
 			isForwardDeclaration = true;
 			string owner = className.Length > 0 ? className : "";
 			bool found = false;
-			for (int i = 0; i < lines.Count && !found; i++) {
+			for (int i = 0; i < lines.Count + _g724.IncludingLines.Count && !found; i++) {
 				if (i == index)
 					continue;
-				string other = Strings.CodeOnly(lines[i]);
+				string other = Strings.CodeOnly(i < lines.Count ? lines[i] : _g724.IncludingLines[i - lines.Count]);
 				if (owner.Length > 0 ? Regex.IsMatch(other, @"\b" + Regex.Escape(owner) + @"\s*(<[^>]*>)?\s*::\s*" + Regex.Escape(methodName) + @"\s*\(") : Regex.IsMatch(other, @"\b" + Regex.Escape(methodName) + @"\s*\([^;]*$"))
 					found = true;
 			}
