@@ -17,7 +17,8 @@ internal class ConversionHelpers
 	/// </summary>
 	internal static void ConvertIntegerDivision(ref string line, string name, bool checkLeftSide, bool requireQualifier, bool hasArguments, bool hasIndexer)
 	{
-		string prefix = requireQualifier ? @"(?<=\.)" : @"(?<![\w.])";
+		// A name cast before it ("(double)n / 3") is no integer.
+		string prefix = requireQualifier ? @"(?<=\.)" : @"(?<![\w.)])";
 		string operand = Regex.Escape(name) + (hasArguments || hasIndexer ? @"\s*(\([^()]*\)|\[[^\[\]]*\])?" : "");
 		line = Regex.Replace(line, prefix + "(" + operand + @")\s*/(?![/=*])\s*", m => m.Groups[1].Value + " \\ ");
 		if (checkLeftSide)

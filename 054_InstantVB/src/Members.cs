@@ -807,6 +807,20 @@ class Members
     }
 
     /// <summary>
+    /// Records a class, structure or enum the statement converter finds, whose header the scan
+    /// can't tell (its keyword is in the hidden string table).
+    /// </summary>
+    internal static void AddType(string name, string keyword)
+    {
+        if (keyword == Constants.Enum)
+            m_EnumNames.Add(name);
+        else if (keyword == Constants.Struct)
+            m_StructureTypeNames.Add(name);
+        else
+            AddClass(name, name, false, "");
+    }
+
+    /// <summary>
     /// Ignored when the class key was not recorded by the Types pass.
     /// </summary>
     private static void AddClassMethod(string className, string methodName, bool isVirtual, bool isOverride)
@@ -855,6 +869,8 @@ class Members
             tempLogFile = System.IO.Directory.GetCurrentDirectory() + "\\Instant VB AcquireMembersPass.txt";
 
         Context.SetStatus(Context.StatusType.UserListContext);
+        if (type == AcquireMembersType.Types)
+            StylizeCode.AddTypes(fileLines);
         // The stacks are recreated for each scan, so nesting from a previous file does not carry
         // over.
         m_Namespaces = new System.Collections.Generic.Stack<string>();
@@ -1585,7 +1601,7 @@ class Members
     /// </summary>
     private static void QualifyCaseCollision(ref string line, string name, bool isStatic, bool inSharedMember, string className)
     {
-        if (LocalVariableDiffersOnlyInCase(name) && !IsClassName(name))
+        if (LocalVariableDiffersOnlyInCase(name) && !TypeParser.IsTypeName(name))
         {
             int index = -1;
             while ((index = strings_CS.IndexOfCode(line, name, index + 1, false, true)) > -1)
@@ -1615,7 +1631,7 @@ class Members
             // the name is a declaration or a type rather than a member reference.
             strings_CS.ReplaceWholeWord(ref line, Constants.For + " " + qualifier + "." + name, Constants.For + " " + name, true);
             strings_CS.ReplaceWholeWord(ref line, Constants.Using + " " + qualifier + "." + name, Constants.Using + " " + name, true);
-            strings_CS.ReplaceWholeWord(ref line, Constants.AsOperator + " " + qualifier + "." + name, Constants.VbAs + " " + name, true);
+            strings_CS.ReplaceWholeWord(ref line, Constants.AsOperator + " " + qualifier + "." + name, Constants.AsOperator + " " + name, true);
             strings_CS.ReplaceWholeWord(ref line, Constants.New + " " + qualifier + "." + name, Constants.NewOperator + " " + name, true);
         }
     }
@@ -2676,14 +2692,14 @@ class Members
         // index, does not find the same place again.
         while ((index = strings_CS.IndexOfCode(line, " + " + name, index + 1, false, true)) > -1)
         {
-            // "+ s.Length" adds a number rather than a string, so that + is kept.
-            if (strings_CS.IndexOfCode(line, " + " + name + ".Length", index, false, true) == -1)
+            // "+ s.Length" and "+ s.IndexOf(t)" add a number rather than a string, so that + is kept.
+            if (!IsNumberMemberAt(line, index + 3 + name.Length))
                 strings_CS.ReplaceAt(ref line, index, name.Length + 3, " InstantVBTempAmpersand " + name);
         }
         index = -1;
         while ((index = strings_CS.IndexOfCode(line, "+ " + name, index + 1, false, true)) > -1)
         {
-            if (strings_CS.IndexOfCode(line, "+ " + name + ".Length", index, false, true) == -1)
+            if (!IsNumberMemberAt(line, index + 2 + name.Length))
                 strings_CS.ReplaceAt(ref line, index, name.Length + 2, " InstantVBTempAmpersand " + name);
         }
 
@@ -2694,16 +2710,24 @@ class Members
             index = -1;
             while ((index = strings_CS.IndexOfCode(line, " + " + qualifiedName, index + 1, false, true)) > -1)
             {
-                if (strings_CS.IndexOfCode(line, " + " + qualifiedName + ".Length", index, false, true) == -1)
+                if (!IsNumberMemberAt(line, index + 3 + qualifiedName.Length))
                     strings_CS.ReplaceAt(ref line, index, qualifiedName.Length + 3, " InstantVBTempAmpersand " + qualifiedName);
             }
             index = -1;
             while ((index = strings_CS.IndexOfCode(line, "+ " + qualifiedName, index + 1, false, true)) > -1)
             {
-                if (strings_CS.IndexOfCode(line, "+ " + qualifiedName + ".Length", index, false, true) == -1)
+                if (!IsNumberMemberAt(line, index + 2 + qualifiedName.Length))
                     strings_CS.ReplaceAt(ref line, index, qualifiedName.Length + 2, " InstantVBTempAmpersand " + qualifiedName);
             }
         }
+    }
+
+    /// <summary>
+    /// True where a member of a string that gives a number (Length, IndexOf) follows at index.
+    /// </summary>
+    private static bool IsNumberMemberAt(string line, int index)
+    {
+        return System.Text.RegularExpressions.Regex.IsMatch(line.Substring(index), @"^\s*\.\s*(Length|Count|IndexOf|IndexOfAny|LastIndexOf|LastIndexOfAny|CompareTo|GetHashCode)\b");
     }
 
     /// <summary>

@@ -445,6 +445,18 @@ internal class StylizeCode
 	}
 
 	/// <summary>
+	/// Gives the members scan the classes, structures and enums a file declares, as it scans the
+	/// files for their types (it can't tell a type's header: its keyword is in the hidden string
+	/// table), so that no type name is taken for a member.
+	/// </summary>
+	internal static void AddTypes(List<string> lines)
+	{
+		foreach (string line in lines)
+			foreach (Match declared in Regex.Matches(Regex.Replace(line, @"""[^""]*""|'.*", ""), @"\b(class|struct|enum)\s+(\w+)"))
+				Members.AddType(declared.Groups[2].Value, declared.Groups[1].Value);
+	}
+
+	/// <summary>
 	/// Gives the members scan the properties of a type before its lines are written (the scan
 	/// can't tell a type's members: their keywords are in the hidden string table), so that its
 	/// rule renames a field named like one but for case where the field is declared.
