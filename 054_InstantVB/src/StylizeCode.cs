@@ -191,6 +191,8 @@ internal class StylizeCode
 					// A member's parameters and locals end with it.
 					if (Regex.IsMatch(closed.Kind, "^(Sub|Function|Property|Event)$") && !IsInMember(blocks) && !Regex.IsMatch(blocks.Peek().Kind, "^(Property|Event)$"))
 						Members.ClearLocalVariables();
+					else if (closed.End == "End Set")
+						Members.RemoveLocalVariables(1);
 				}
 				continue;
 			}
@@ -207,6 +209,7 @@ internal class StylizeCode
 			comment_tag.OriginalLine = text;
 			passOriginal = text;
 			passLineType = IsInMember(blocks) ? SourceCleanup.LineType.Other : SourceCleanup.GetLineType(text, opensBlock, ClassNameOf(blocks));
+			text = ApplyMemberPasses(text, false);
 
 			if (current.Kind == "Enum")
 			{
@@ -363,10 +366,7 @@ internal class StylizeCode
 	/// </summary>
 	private static void Write(StringBuilder output, string indent, string line, string comment)
 	{
-		// As in the members scan, a line a pass can't take (one written for C# operators that
-		// meets them in a string) keeps what it had.
-		if (passBlocks != null && line.Trim().Length > 0 && !line.TrimStart().StartsWith("'"))
-			try { line = ApplyMemberPasses(line); } catch { }
+		line = ApplyMemberPasses(line, true);
 		StringBuilder notes = new StringBuilder();
 		comment_tag.GetAllCommentsSoFar(notes);
 		comment_tag.ResetComments();
@@ -386,37 +386,63 @@ internal class StylizeCode
 	private static SourceCleanup.LineType passLineType;
 
 	/// <summary>
-	/// The members scan's passes over one VB line: the renames, escapes and qualifications it
-	/// recorded for the locals and parameters, the fields, methods and events, in the class (and
-	/// base class) and member the line is in. A name counts only where the C# line has it too.
+	/// The members scan's passes over one line, each on the line whose words and tokens it is
+	/// written for. On the C# line, before it is converted (with the current instance read as Me,
+	/// as the passes name it): the renames, escapes and qualifications recorded for the locals and
+	/// parameters, the fields and methods, in the class (and base class) and member the line is in,
+	/// and what their types make of C#'s operators (string joins, chars, comparisons). On the VB
+	/// line after: the events (RaiseEvent, AddHandler, As), an enum joined to a string (by its
+	/// name, as C# joins it), and VB's forms of the escapes and joins the passes mark. A name
+	/// counts only where the C# line has it too; a line a pass can't take keeps what it had.
 	/// </summary>
-	private static string ApplyMemberPasses(string line)
+	private static string ApplyMemberPasses(string line, bool vbLine)
 	{
+		if (passBlocks == null || line.Trim().Length == 0 || line.TrimStart().StartsWith("'"))
+			return line;
+		string given = line;
 		Context type = TypeOf(passBlocks);
 		bool inShared = false;
 		foreach (Context c in passBlocks)
 			inShared |= c.Shared;
 		string className = type == null ? "" : type.Name, baseName = type == null ? "" : type.BaseName;
-		// String literals are kept out of the passes' way (the event pass looks in them too).
+		// String and char literals are kept out of the passes' way (the event pass looks in them too).
 		List<string> literals = new List<string>();
-		line = Regex.Replace(line, @"""[^""]*""", m => { literals.Add(m.Value); return "\u0002" + (literals.Count - 1) + "\u0003"; });
-		if (passLineType == SourceCleanup.LineType.Other || passLineType == SourceCleanup.LineType.MethodHeader)
-			Members.ConvertLocalVariableReferences(ref line, passOriginal);
-		if (passLineType == SourceCleanup.LineType.Other || passLineType == SourceCleanup.LineType.FileLevelDeclaration)
+		line = Regex.Replace(line, @"""[^""]*""(?:c\b)?", m => { literals.Add(m.Value); return "\u0002" + (literals.Count - 1) + "\u0003"; });
+		try
 		{
-			Members.QualifyPrivateVariables(ref line, passOriginal, className, inShared);
-			Members.QualifyGlobalVariables(ref line, className, baseName, passOriginal, inShared);
-			// A C# method named without "(" is a method group (AddressOf), never a call.
-			Members.ConvertFunctionReferences(ref line, passOriginal, false, className, inShared);
-			Members.ConvertPrivateFunctionReferences(ref line, className, inShared);
-			Members.ConvertGlobalFunctionReferences(ref line, className, baseName, passOriginal, inShared);
+			if (vbLine)
+			{
+				// The pass never meets the C# null test ("If E != Nothing Then") it looks ahead
+				// from, and gets no lines to look ahead in.
+				Members.ConvertEventReferences(ref line, passLineType, className, new List<string>(), 0);
+				line = Regex.Replace(line, @"(?<=&=?\s*)[\w.]*\w(?![\w.(])|(?<![\w.])[\w.]*\w(?=\s*&(?!=))", m => Members.IsEnumType(Members.GetVariableConvertedType(m.Value)) || Members.IsEnumType(Regex.Replace(m.Value, @"\.?\w+$", "")) ? m.Value + ".ToString()" : m.Value);
+				// The passes escape a name as C# does (@name) and mark string joins; VB writes [name] and &.
+				line = Regex.Replace(line, @"\[@(\w+)\]|@(\w+)", m => "[" + m.Groups[1].Value + m.Groups[2].Value + "]");
+				line = line.Replace(" " + TextHelper.TempAmpersandEquals + " ", " &= ").Replace(" " + TextHelper.TempAmpersand + " ", " & ");
+			}
+			else
+			{
+				// The comparisons pass writes VB's Is from the hidden string table, which this build
+				// lacks, so C#'s == and != are kept from it (the statement converter writes them).
+				line = Regex.Replace(line, @"\bthis\.", Constants.Me + ".").Replace("==", "\u0004").Replace("!=", "\u0005");
+				if (passLineType == SourceCleanup.LineType.Other || passLineType == SourceCleanup.LineType.MethodHeader)
+					Members.ConvertLocalVariableReferences(ref line, passOriginal);
+				if (passLineType == SourceCleanup.LineType.Other || passLineType == SourceCleanup.LineType.FileLevelDeclaration)
+				{
+					Members.QualifyPrivateVariables(ref line, passOriginal, className, inShared);
+					Members.QualifyGlobalVariables(ref line, className, baseName, passOriginal, inShared);
+					// A C# method named without "(" is a method group (AddressOf), never a call.
+					Members.ConvertFunctionReferences(ref line, passOriginal, false, className, inShared);
+					Members.ConvertPrivateFunctionReferences(ref line, className, inShared);
+					Members.ConvertGlobalFunctionReferences(ref line, className, baseName, passOriginal, inShared);
+				}
+				line = Regex.Replace(line, @"\b" + Constants.Me + @"\.", "this.").Replace("\u0004", "==").Replace("\u0005", "!=");
+			}
 		}
-		// The lines are VB already, so the pass never meets the C# null test ("If E != Nothing
-		// Then") it looks ahead from, and gets no lines to look ahead in.
-		Members.ConvertEventReferences(ref line, passLineType, className, new List<string>(), 0);
-		// The passes escape a name as C# does (@name) and mark string joins; VB writes [name] and &.
-		line = Regex.Replace(line, @"\[@(\w+)\]|@(\w+)", m => "[" + m.Groups[1].Value + m.Groups[2].Value + "]");
-		line = line.Replace(" " + TextHelper.TempAmpersandEquals + " ", " &= ").Replace(" " + TextHelper.TempAmpersand + " ", " & ");
+		catch
+		{
+			return given;
+		}
 		return Regex.Replace(line, @"\u0002(\d+)\u0003", m => literals[int.Parse(m.Groups[1].Value)]);
 	}
 
@@ -643,9 +669,10 @@ internal class StylizeCode
 		{
 			string type = m.Groups[1].Value;
 			AddLocal(m.Groups[2].Value, ConvertType(type));
-			string variable = m.Groups[2].Value + (type.Length == 0 || type == "var" ? "" : " As " + ConvertType(type));
+			string name = ApplyMemberPasses(m.Groups[2].Value, false);
+			string variable = name + (type.Length == 0 || type == "var" ? "" : " As " + ConvertType(type));
 			Write(output, ownIndent, "For Each " + variable + " In " + ConvertExpression(m.Groups[3].Value), comment);
-			block.Kind = "Loop"; block.LoopKind = "For"; block.End = "Next" + (frmConversionWizard.t_bIncludeNextTags ? " " + m.Groups[2].Value : "");
+			block.Kind = "Loop"; block.LoopKind = "For"; block.End = "Next" + (frmConversionWizard.t_bIncludeNextTags ? " " + name : "");
 			return block;
 		}
 		if ((m = Regex.Match(text, @"^for\s*\((.*)\)$")).Success)
@@ -688,7 +715,7 @@ internal class StylizeCode
 			if (d.Success)
 			{
 				AddLocal(d.Groups[2].Value, ConvertType(d.Groups[1].Value));
-				resource = d.Groups[2].Value + (d.Groups[1].Value == "var" ? "" : " As " + ConvertType(d.Groups[1].Value)) + " = " + ConvertExpression(d.Groups[3].Value);
+				resource = ApplyMemberPasses(d.Groups[2].Value, false) + (d.Groups[1].Value == "var" ? "" : " As " + ConvertType(d.Groups[1].Value)) + " = " + ConvertExpression(d.Groups[3].Value);
 			}
 			else
 				resource = ConvertExpression(resource);
@@ -720,6 +747,10 @@ internal class StylizeCode
 				string end = accessor == "get" ? "Get" : accessor == "set" ? "Set" : accessor == "add" ? "AddHandler" : "RemoveHandler";
 				block.Kind = accessor == "get" ? "Function" : "Sub"; block.End = "End " + end;
 				block.Name = parent.Name; block.Shared = parent.Shared;
+				// A setter's value is a local of its own, which ends with it (a field named like it is the field).
+				bool renamed;
+				if (accessor == "set")
+					Members.AddVariable("value", Members.VariableScope.Local, ClassNameOf(passBlocks), parent.PropertyType, true, 1, false, false, false, false, out renamed, "", false);
 				return block;
 			}
 		}
@@ -820,7 +851,7 @@ internal class StylizeCode
 		string type = init.Groups[1].Value;
 		if (Regex.IsMatch(type, @"^(int|long|short|byte|uint|ulong|ushort|sbyte)$"))
 			integerNames.Add(variable);
-		line = "For " + variable + (type.Length > 0 && type != "var" ? " As " + ConvertType(type) : "") + " = " + ConvertExpression(init.Groups[3].Value) + " To " + limit + (stepValue == "1" ? "" : " Step " + stepValue);
+		line = "For " + ApplyMemberPasses(variable, false) + (type.Length > 0 && type != "var" ? " As " + ConvertType(type) : "") + " = " + ConvertExpression(init.Groups[3].Value) + " To " + limit + (stepValue == "1" ? "" : " Step " + stepValue);
 		return true;
 	}
 
@@ -1110,6 +1141,7 @@ internal class StylizeCode
 				Members.AddVariable(v.Groups[1].Value, Regex.IsMatch(modifierText, @"\b(public|protected|internal)\b") || TypeOf(passBlocks).Kind == "Structure" ? Members.VariableScope.Global : Members.VariableScope.Private, ClassNameOf(passBlocks), vbType, false, 0, isConst, mods.Contains("static"), vbType.Contains("(Of "), true, out renamed, "", false);
 			if (Regex.IsMatch(type, @"^(int|long|short|byte|uint|ulong|ushort|sbyte)$"))
 				integerNames.Add(name);
+			name = ApplyMemberPasses(name, false);
 			if (!v.Groups[2].Success)
 			{
 				names.Add(name + (type == "var" ? "" : " As " + vbType));
@@ -1578,7 +1610,7 @@ internal class StylizeCode
 				integerNames.Add(m.Groups[5].Value);
 			if (memberName != null)
 				AddLocal(m.Groups[5].Value, ConvertType(m.Groups[4].Value), true, memberName, isFunction);
-			result.Add(ConvertAttributes(m.Groups[1].Value) + optional + prefix + EscapeName(m.Groups[5].Value) + " As " + ConvertType(m.Groups[4].Value) + (optional.Length > 0 ? " = " + ConvertExpression(m.Groups[6].Value) : ""));
+			result.Add(ConvertAttributes(m.Groups[1].Value) + optional + prefix + (memberName != null ? ApplyMemberPasses(EscapeName(m.Groups[5].Value), false) : EscapeName(m.Groups[5].Value)) + " As " + ConvertType(m.Groups[4].Value) + (optional.Length > 0 ? " = " + ConvertExpression(m.Groups[6].Value) : ""));
 		}
 		return string.Join(", ", result.ToArray());
 	}
