@@ -1656,6 +1656,9 @@ internal class StylizeCode
 		while (s != (s = Regex.Replace(s, @"(?:\(([\w\s,]*)\)|\b(\w+))\s*=>\s*((?:[^(),]|\((?:[^()]|\([^()]*\))*\))*)", m => ConvertExpressionLambda(m.Groups[1].Value + m.Groups[2].Value, m.Groups[3].Value))))
 		{
 		}
+		// LINQ's Count, First, Last, Min or Max given a lambda: in VB a collection's own property of
+		// that name (a List's Count, a LinkedList's First) hides it, so it is called on AsEnumerable().
+		s = Regex.Replace(s, @"(?<=[\w)\]\u0003])\.(Count|First|Last|Min|Max)(?=\s*\(\s*(?:Function|Sub)\()", ".AsEnumerable()$0");
 		// typeof, default, sizeof, is, as.
 		s = Regex.Replace(s, @"\btypeof\s*\(([^()]*)\)", m => "GetType(" + ConvertType(m.Groups[1].Value) + ")");
 		s = Regex.Replace(s, @"\bdefault\s*\(([^()]*)\)", m => "CType(Nothing, " + ConvertType(m.Groups[1].Value) + ")");

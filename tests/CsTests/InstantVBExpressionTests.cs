@@ -4,7 +4,8 @@ namespace CsTests
 {
     // Common C# expressions that the statement converter of 054 Instant VB turns into VB, run
     // through the engine's chain as the program runs it (InstantVBConversionTests.Clean): conditionals,
-    // lambdas, indexers, new objects, the new modifier, casts, anonymous types, keyword-named types.
+    // lambdas, LINQ calls a property hides, indexers, new objects, the new modifier, casts, anonymous
+    // types, keyword-named types.
     public class InstantVBExpressionTests
     {
         [Fact]
@@ -14,7 +15,7 @@ namespace CsTests
                 "class Derived : Base\n{\n    public new void Show() { }\n    string M(int a, int b, object o, Dictionary<int, string> d, int[] keys, int i)\n    {\n" +
                 "        int max = (a > b) ? a : b;\n        string t = d.ContainsKey(2) ? d[2] : \"none\";\n        Console.WriteLine(a > 0 ? keys[0] : b, o is string ? \"text\" : \"other\");\n" +
                 "        lines.ForEach(line => Console.WriteLine(line));\n        Action done = () => Console.WriteLine(\"done\");\n        Ticked += (s, e) => ticks++;\n" +
-                "        Func<int, int> twice = x => x * 2;\n        StringBuilder sb = new StringBuilder().Append(\"a\");\n        return d[keys[i]];\n    }\n}\n" +
+                "        Func<int, int> twice = x => x * 2;\n        int count = d.Values.Count(v => v.Length > 1) + d.Count();\n        StringBuilder sb = new StringBuilder().Append(\"a\");\n        return d[keys[i]];\n    }\n}\n" +
                 "class Module { }\nclass Rack\n{\n    object Make(int[] a, double d, int i)\n    {\n        int[] b = (int[])a.Clone();\n" +
                 "        int n = (int)d + (int)i;\n        Module[] all = new Module[2];\n        return new { Count = n, Name = \"n\" };\n    }\n}\n", false), true, false, false, false);
             Assert.Contains("    Public Shadows Sub Show()\r\n    End Sub", vb);
@@ -22,6 +23,7 @@ namespace CsTests
                 "        Console.WriteLine(If(a > 0, keys(0), b), If(TypeOf o Is String, \"text\", \"other\"))\r\n", vb);
             Assert.Contains("        lines.ForEach(Sub(line) Console.WriteLine(line))\r\n        Dim done As Action = Sub() Console.WriteLine(\"done\")\r\n" +
                 "        AddHandler Ticked, Sub(s, e) ticks += 1\r\n        Dim twice As Func(Of Integer, Integer) = Function(x) x * 2\r\n", vb);
+            Assert.Contains("        Dim count As Integer = d.Values.AsEnumerable().Count(Function(v) v.Length > 1) + d.Count()\r\n", vb);
             Assert.Contains("        Dim sb As StringBuilder = New StringBuilder().Append(\"a\")\r\n        Return d(keys(i))", vb);
             Assert.Contains("    Dim b As Integer() = CType(a.Clone(), Integer())", vb);
             Assert.Contains("    Dim n As Integer = CInt(Fix(d)) + CInt(i)", vb);
