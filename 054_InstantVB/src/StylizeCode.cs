@@ -987,7 +987,7 @@ internal class StylizeCode
 		if (text.StartsWith("[assembly:"))
 			return ConvertAttributes(text).Trim();
 		if ((m = Regex.Match(text, @"^using\s+(?:(\w+)\s*=\s*)?([\w.]+)$")).Success)
-			return "Imports " + (m.Groups[1].Success && m.Groups[1].Value.Length > 0 ? m.Groups[1].Value + " = " : "") + m.Groups[2].Value;
+			return "Imports " + (m.Groups[1].Success && m.Groups[1].Value.Length > 0 ? m.Groups[1].Value + " = " : "") + Regex.Replace(m.Groups[2].Value, @"\w+", n => EscapeName(n.Value));
 		if (text == "break")
 		{
 			if (current.Kind == "Select" || (blocks != null && InnermostBreakable(blocks) == "Select"))

@@ -12,7 +12,7 @@ namespace CsTests
         public void CommonExpressionsBecomeValidVB()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(InstantVBConversionTests.Clean(
-                "class Derived : Base\n{\n    public new void Show() { }\n    string M(int a, int b, object o, Dictionary<int, string> d, int[] keys, int i)\n    {\n" +
+                "using Lib.Shapes;\nclass Derived : Base\n{\n    public new void Show() { }\n    string M(int a, int b, object o, Dictionary<int, string> d, int[] keys, int i)\n    {\n" +
                 "        int max = (a > b) ? a : b;\n        string t = d.ContainsKey(2) ? d[2] : \"none\";\n        Console.WriteLine(a > 0 ? keys[0] : b, o is string ? \"text\" : \"other\");\n" +
                 "        lines.ForEach(line => Console.WriteLine(line));\n        Action done = () => Console.WriteLine(\"done\");\n        Ticked += (s, e) => ticks++;\n" +
                 "        Func<int, int> twice = x => x * 2;\n        int count = d.Values.Count(v => v.Length > 1) + d.Count();\n        StringBuilder sb = new StringBuilder().Append(\"a\");\n        return d[keys[i]];\n    }\n}\n" +
@@ -28,6 +28,7 @@ namespace CsTests
             Assert.Contains("    Dim b As Integer() = CType(a.Clone(), Integer())", vb);
             Assert.Contains("    Dim n As Integer = CInt(Fix(d)) + CInt(i)", vb);
             Assert.Contains("    Dim all(1) As [Module]", vb);
+            Assert.Contains("Imports [Lib].Shapes\r\n", vb);
             Assert.Contains("    Return New With {.Count = n, .Name = \"n\"}", vb);
         }
     }
