@@ -1886,7 +1886,8 @@ class Members
             return "";
 
         // Private functions are searched for bare names or Me., and globals only for qualified
-        // names. The first entry with the name wins, and overloads are not told apart.
+        // names. The first entry with the name wins, and overloads are not told apart. A type's
+        // header, which the scan can't tell from a member's, is neither function nor property.
         if (!isQualified || qualifier == Constants.Me)
         {
             string currentNamespace = Context.currentNamespace;
@@ -1895,7 +1896,7 @@ class Members
                 System.Collections.Generic.List<FunctionInfo> functions = m_PrivateFunctions[currentNamespace];
                 for (int i = 0; (i < functions.Count); i++)
                 {
-                    if (functions[i].Name == name)
+                    if (functions[i].Name == name && (functions[i].IsFunction || functions[i].IsProperty))
                         return functions[i].ReturnType;
                 }
             }
@@ -1905,7 +1906,7 @@ class Members
         {
             for (int i = 0; (i < m_GlobalFunctions.Count); i++)
             {
-                if (m_GlobalFunctions[i].Name == name)
+                if (m_GlobalFunctions[i].Name == name && (m_GlobalFunctions[i].IsFunction || m_GlobalFunctions[i].IsProperty))
                     return m_GlobalFunctions[i].ReturnType;
             }
         }

@@ -416,7 +416,14 @@ internal class StylizeCode
 				// The pass never meets the C# null test ("If E != Nothing Then") it looks ahead
 				// from, and gets no lines to look ahead in.
 				Members.ConvertEventReferences(ref line, passLineType, className, new List<string>(), 0);
-				line = Regex.Replace(line, @"(?<=&=?\s*)[\w.]*\w(?![\w.(])|(?<![\w.])[\w.]*\w(?=\s*&(?!=))", m => Members.IsEnumType(Members.GetVariableConvertedType(m.Value)) || Members.IsEnumType(Regex.Replace(m.Value, @"\.?\w+$", "")) ? m.Value + ".ToString()" : m.Value);
+				// An enum joined to a string: a variable (named as C# names it) or a property of the enum's type, or one of its values.
+				line = Regex.Replace(line, @"(?<=&=?\s*)[\w.]*\w(?![\w.(])|(?<![\w.])[\w.]*\w(?=\s*&(?!=))", m =>
+				{
+					string joined = Members.GetVariableConvertedType(Regex.Replace(m.Value, Members.Renamed_Suffix + "$", ""));
+					if (joined.Length == 0)
+						joined = Members.GetFunctionConvertedType(Regex.Replace(m.Value, @"^(?=\w+$)", Constants.Me + "."));
+					return Members.IsEnumType(joined) || Members.IsEnumType(Regex.Replace(m.Value, @"\.?\w+$", "")) ? m.Value + ".ToString()" : m.Value;
+				});
 				// The passes escape a name as C# does (@name) and mark string joins; VB writes [name] and &.
 				line = Regex.Replace(line, @"\[@(\w+)\]|@(\w+)", m => "[" + m.Groups[1].Value + m.Groups[2].Value + "]");
 				line = line.Replace(" " + TextHelper.TempAmpersandEquals + " ", " &= ").Replace(" " + TextHelper.TempAmpersand + " ", " & ");

@@ -17,7 +17,9 @@ namespace CsTests
                 "        lines.ForEach(line => Console.WriteLine(line));\n        Action done = () => Console.WriteLine(\"done\");\n        Ticked += (s, e) => ticks++;\n" +
                 "        Func<int, int> twice = x => x * 2;\n        int count = d.Values.Count(v => v.Length > 1) + d.Count();\n        StringBuilder sb = new StringBuilder().Append(\"a\");\n        return d[keys[i]];\n    }\n}\n" +
                 "class Module { }\nclass Rack\n{\n    object Make(int[] a, double d, int i)\n    {\n        int[] b = (int[])a.Clone();\n" +
-                "        int n = (int)d + (int)i;\n        Module[] all = new Module[2];\n        return new { Count = n, Name = \"n\" };\n    }\n}\n", false), true, false, false, false);
+                "        int n = (int)d + (int)i;\n        Module[] all = new Module[2];\n        return new { Count = n, Name = \"n\" };\n    }\n}\n" +
+                "enum Level { Low, High }\nclass Job\n{\n    private Level state;\n    public Level State { get { return state; } }\n    public Level Level { get; set; }\n" +
+                "    public override string ToString() { return \"job \" + state + \" \" + Level; }\n}\n", false), true, false, false, false);
             Assert.Contains("    Public Shadows Sub Show()\r\n    End Sub", vb);
             Assert.Contains("        Dim max As Integer = If((a > b), a, b)\r\n        Dim t As String = If(d.ContainsKey(2), d(2), \"none\")\r\n" +
                 "        Console.WriteLine(If(a > 0, keys(0), b), If(TypeOf o Is String, \"text\", \"other\"))\r\n", vb);
@@ -29,6 +31,8 @@ namespace CsTests
             Assert.Contains("    Dim n As Integer = CInt(Fix(d)) + CInt(i)", vb);
             Assert.Contains("    Dim all(1) As [Module]", vb);
             Assert.Contains("    Return New With {.Count = n, .Name = \"n\"}", vb);
+            // An enum joined by its name: a field renamed for its property, a property named like its enum.
+            Assert.Contains("        Return \"job \" & state_Renamed.ToString() & \" \" & Level.ToString()", vb);
         }
     }
 }
