@@ -16,8 +16,8 @@ namespace CsTests
                 "        int max = (a > b) ? a : b;\n        string t = d.ContainsKey(2) ? d[2] : \"none\";\n        Console.WriteLine(a > 0 ? keys[0] : b, o is string ? \"text\" : \"other\");\n" +
                 "        lines.ForEach(line => Console.WriteLine(line));\n        Action done = () => Console.WriteLine(\"done\");\n        Ticked += (s, e) => ticks++;\n" +
                 "        Func<int, int> twice = x => x * 2;\n        int count = d.Values.Count(v => v.Length > 1) + d.Count();\n        StringBuilder sb = new StringBuilder().Append(\"a\");\n        return d[keys[i]];\n    }\n}\n" +
-                "class Module { }\nclass Rack\n{\n    object Make(int[] a, double d, int i)\n    {\n        int[] b = (int[])a.Clone();\n" +
-                "        int n = (int)d + (int)i;\n        Module[] all = new Module[2];\n        return new { Count = n, Name = \"n\" };\n    }\n}\n" +
+                "class Module { }\nclass Rack\n{\n    object Make(int[] a, double d, int i, char c, List<object> items)\n    {\n        int[] b = (int[])a.Clone();\n" +
+                "        int n = (int)d + (int)i;\n        char up = (char)((int)c + 1);\n        string s = ((string)items[1]).Trim();\n        int m = (short)-d;\n        Module[] all = new Module[2];\n        return new { Count = n, Name = \"n\" };\n    }\n}\n" +
                 "enum Level { Low, High }\nclass Job\n{\n    private Level state;\n    public Level State { get { return state; } }\n    public Level Level { get; set; }\n" +
                 "    public override string ToString() { return \"job \" + state + \" \" + Level; }\n}\n", false), true, false, false, false);
             Assert.Contains("    Public Shadows Sub Show()\r\n    End Sub", vb);
@@ -29,6 +29,8 @@ namespace CsTests
             Assert.Contains("        Dim sb As StringBuilder = New StringBuilder().Append(\"a\")\r\n        Return d(keys(i))", vb);
             Assert.Contains("    Dim b As Integer() = CType(a.Clone(), Integer())", vb);
             Assert.Contains("    Dim n As Integer = CInt(Fix(d)) + CInt(i)", vb);
+            // A cast within a cast's operand, of a char's code, of an element, of a negated operand.
+            Assert.Contains("    Dim up As Char = ChrW((AscW(c) + 1))\r\n        Dim s As String = (CStr(items(1))).Trim()\r\n        Dim m As Integer = CShort(Fix(-d))", vb);
             Assert.Contains("    Dim all(1) As [Module]", vb);
             Assert.Contains("    Return New With {.Count = n, .Name = \"n\"}", vb);
             // An enum joined by its name: a field renamed for its property, a property named like its enum.
