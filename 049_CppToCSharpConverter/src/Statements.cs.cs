@@ -390,10 +390,11 @@ static partial class Statements
                                         currentClassHeader, namespaceName, ref outputArgsString, ref outputExtraCodeBefore, out bool isReturningFunctionPointer, out bool isCreatingObject, out string returnType,
                                         out bool isVoidFuncPtr, out bool isReturningFunctionPointerArray, out bool isConvertedPercentSign, out bool isArrayDeclaration, out bool isTemplateDeclaration, out bool isOperatorDeclaration,
                                         new ExtractFunctionPointerReturnTypeMethod(CodeConverter.ExtractFunctionPointerReturnType), new ConvertFunctionPointerReturnTypeMethod(AttributeConverter.RetrieveAndConvertFunctionPointerReturnType), out bool isMultipleDeclaration, null);
-                                    if (isReturningFunctionPointer)
+                                    if (isReturningFunctionPointer && statementType != LineCodeType.MethodHeaderDeclaration)
                                     {
                                         // Headers that return function pointers skip both the
-                                        // declaration step and the second switch.
+                                        // declaration step and the second switch; a prototype,
+                                        // which the conversion leaves out, is still recorded.
                                         continue;
                                     }
 
@@ -550,6 +551,11 @@ static partial class Statements
                         else if (statementsPass == TypeNameClassMemberLevel.Members)
                         {
                             string declaredMethodName = StatementDetection.RetrieveFunctionPointerName(lineCSharp);
+                            // A prototype outside any type declares a global function, as an
+                            // included header's does for the file that defines or calls it.
+                            if (isOptimizedMethodCollectionParsing && structTypeSkipMembersStack.Count == 0 && !isInterface && declaredMethodName.Length > 0 && declaredMethodName != SymbolSearcherStringConstants.OperatorString) {
+                                methodsReturningAddressSpecifier.Add(new MethodReturningAddressSpecifierWhenParameterized(declaredMethodName, namespaceName));
+                            }
                             TypeConverter.RecordMethodHeaderFullParametersList(declaredMethodName, lineCSharp);
                         }
                         break;
