@@ -509,9 +509,10 @@ static partial class Statements
                                     BlockHelpers.TranslateFillSpecialMethods(ref lineCSharp, out string tempStr);
 
                                     bool blockDefinitionIsClassNameScopeResolved = false;
-                                    int paramStartIndex = lineCSharp.IndexOf('(');
-                                    if (paramStartIndex > -1
-                                        && SymbolSearcher.CleanStatement(lineCSharp.Substring(0, paramStartIndex)).Contains("::"))
+                                    // Read from the header as written, as MainPass reads it: the
+                                    // conversion above drops the class qualifier.
+                                    Conversion.CheckOrphanedImplementation(statementType, generatedCSharpFileData[statementStartIndex], structTypeSkipMembersStack.Count, out bool isOrphaned);
+                                    if (isOrphaned)
                                     {
                                         // A "::" before the parameter list marks an out-of-class
                                         // definition. Such definitions are not added here; only
