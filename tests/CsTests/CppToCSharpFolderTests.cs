@@ -33,7 +33,7 @@ namespace CsTests
                 { "util.h", "#define SQUARE(x) ((x) * (x))\nint Triple(int n);\nclass Counter\n{\npublic:\n    int Total() const;\n};\n" },
                 { "util.cpp", "#include \"util.h\"\nint Triple(int n)\n{\n    return n * 3;\n}\nint Counter::Total() const\n{\n    return 1;\n}\n" },
                 { "main.cpp", "#include \"util.h\"\nclass Calc\n{\npublic:\n    int Run(int x) { return Triple(x) + SQUARE(x) + Total(); }\n" +
-                    "    int Total() { return 2; }\n};\nint Four()\n{\n    return Triple(2);\n}\n" },
+                    "    int Total();\n};\nint Calc::Total()\n{\n    return 2;\n}\nint Four()\n{\n    return Triple(2);\n}\n" },
             };
             foreach (KeyValuePair<string, string> file in files)
                 File.WriteAllText(Path.Combine(source, file.Key), file.Value);
@@ -60,8 +60,8 @@ namespace CsTests
                 Assert.StartsWith("using geo;\n\npublic static partial class GlobalMembers\n{\n    public static int Twice(int x)", cs["geo.cs"].TrimStart('\uFEFF'));
                 Assert.Contains("        return GlobalMembers.Add(1, 2) + GlobalMembers.Twice(3);", cs["geo.cs"]);
                 // A global function that only an included header declares (a prototype) is called
-                // there too; a method the header declares in its class, a macro and a call in the
-                // globals class itself stay as they are.
+                // there too; a method the header declares in its class, one the file defines
+                // outside its class, a macro and a call in the globals class itself stay as they are.
                 Assert.Contains("        return GlobalMembers.Triple(x) + ((x) * (x)) + Total();", cs["main.cs"]);
                 Assert.Contains("        return Triple(2);", cs["main.cs"]);
             }
