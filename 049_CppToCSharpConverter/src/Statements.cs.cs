@@ -780,8 +780,9 @@ static partial class Statements
                         }
                     case LineCodeType.FileLevelDeclaration: {
                             if (statementsPass == TypeNameClassMemberLevel.Members) {
-                                // Extern declarations are not recorded.
-                                if (SymbolSearcher.IndexOf(lineCSharp, SymbolSearcherStringConstants.ExternString, 0) <= -1) {
+                                // Extern declarations are not recorded, nor the definition of a
+                                // static member (int Counter::count = 0;), which MainPass leaves out.
+                                if (SymbolSearcher.IndexOf(lineCSharp, SymbolSearcherStringConstants.ExternString, 0) <= -1 && !Conversion.StaticDefinition.IsMatch(lineCSharp)) {
                                     bool isPotentialOperatorOverload = false;
 
                                     if (isOptimizedMethodCollectionParsing && structTypeSkipMembersStack.Count == 0 && !isInterface) {

@@ -23,7 +23,7 @@ internal static class Conversion
 	}
 
 	// The definition of a static member outside its class: "int Counter::count = 0;".
-	private static readonly Regex StaticDefinition = new Regex(@"^[ \t]*(?!(return|delete|throw|case|goto)\b)[\w:<>,\*& \t]*[\w>\*&][ \t]+[\*&]*(\w+)\s*::\s*(\w+)\s*(=\s*([^;]+))?;\s*$", RegexOptions.Multiline);
+	internal static readonly Regex StaticDefinition = new Regex(@"^[ \t]*(?!(return|delete|throw|case|goto)\b)[\w:<>,\*& \t]*[\w>\*&][ \t]+[\*&]*(\w+)\s*::\s*(\w+)\s*(=\s*([^;]+))?;\s*$", RegexOptions.Multiline);
 
 	/// <summary>
 	/// A static member declared without a value ("static int count;") takes the value its
