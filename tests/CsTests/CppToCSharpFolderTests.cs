@@ -32,8 +32,8 @@ namespace CsTests
                     "int Add(int a, int b)\n{\n    return a + b;\n}\nclass P\n{\npublic:\n    int Get() { return Add(1, 2) + geo::Twice(3); }\n};\n" },
                 { "util.h", "#define SQUARE(x) ((x) * (x))\nint Triple(int n);\nclass Counter\n{\npublic:\n    int Total() const;\n};\n" },
                 { "util.cpp", "#include \"util.h\"\nint Triple(int n)\n{\n    return n * 3;\n}\nint Counter::Total() const\n{\n    return 1;\n}\n" },
-                { "main.cpp", "#include \"util.h\"\nclass Calc\n{\npublic:\n    int Run(int x) { return Triple(x) + SQUARE(x) + Total(); }\n" +
-                    "    int Total();\n};\nint Calc::Total()\n{\n    return 2;\n}\nint Four()\n{\n    return Triple(2);\n}\n" },
+                { "main.cpp", "#include \"util.h\"\nclass Calc\n{\npublic:\n    int Run(int x) { return Triple(x) + SQUARE(x) + Total() + Calc::made; }\n" +
+                    "    int Total();\n    static int made;\n};\nint Calc::made = 0;\nint Calc::Total()\n{\n    return 2;\n}\nint Four()\n{\n    return Triple(2);\n}\n" },
             };
             foreach (KeyValuePair<string, string> file in files)
                 File.WriteAllText(Path.Combine(source, file.Key), file.Value);
@@ -61,8 +61,9 @@ namespace CsTests
                 Assert.Contains("        return GlobalMembers.Add(1, 2) + GlobalMembers.Twice(3);", cs["geo.cs"]);
                 // A global function that only an included header declares (a prototype) is called
                 // there too; a method the header declares in its class, one the file defines
-                // outside its class, a macro and a call in the globals class itself stay as they are.
-                Assert.Contains("        return GlobalMembers.Triple(x) + ((x) * (x)) + Total();", cs["main.cs"]);
+                // outside its class, the class of a static member's definition, a macro and a call
+                // in the globals class itself stay as they are.
+                Assert.Contains("        return GlobalMembers.Triple(x) + ((x) * (x)) + Total() + Calc.made;", cs["main.cs"]);
                 Assert.Contains("        return Triple(2);", cs["main.cs"]);
             }
             finally
