@@ -954,7 +954,7 @@ namespace Dorbevo
                                                     Conversion.ApplyNameChanges(ref line, nameChanges, methodSignatures, trailingLines);
                                                     if (activeText == globalsText && !context.InMethodBody)
                                                         Conversion.RegisterGlobalVariables(ref line, globalVariables);
-                                                    Conversion.QualifyGlobalVariables(ref line, globalVariables, variableComment, context.CurrentClassName);
+                                                    Conversion.QualifyGlobalVariables(ref line, globalVariables, variableComment, context.MethodClassName);
                                                     TypeConverter.QualifyEnumValues(ref line);
                                                     Conversion.ConvertMemberPointerCalls(ref line);
                                                     // Once reference parameters have been converted, the
