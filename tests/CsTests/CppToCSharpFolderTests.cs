@@ -33,7 +33,7 @@ namespace CsTests
                 { "util.h", "#define SQUARE(x) ((x) * (x))\nint Triple(int n);\nclass Counter\n{\npublic:\n    int Total() const;\n};\n" },
                 { "util.cpp", "#include \"util.h\"\nint Triple(int n)\n{\n    return n * 3;\n}\nint Counter::Total() const\n{\n    return 1;\n}\n" },
                 { "main.cpp", "#include \"util.h\"\nclass Calc\n{\npublic:\n    int Run(int x) { return Triple(x) + SQUARE(x) + Total() + Calc::made; }\n" +
-                    "    int Total();\n    static int made;\n};\nint Calc::made = 0;\nint Calc::Total()\n{\n    return 2;\n}\nint Four()\n{\n    return Triple(2);\n}\n" },
+                    "    int Total();\n    static int made;\n};\nint Calc::made = 0;\nint Calc::Total()\n{\n    return Triple(3);\n}\nint Four()\n{\n    return Triple(2);\n}\n" },
             };
             foreach (KeyValuePair<string, string> file in files)
                 File.WriteAllText(Path.Combine(source, file.Key), file.Value);
@@ -65,6 +65,8 @@ namespace CsTests
                 // in the globals class itself stay as they are.
                 Assert.Contains("        return GlobalMembers.Triple(x) + ((x) * (x)) + Total() + Calc.made;", cs["main.cs"]);
                 Assert.Contains("        return Triple(2);", cs["main.cs"]);
+                // So is it from a method defined outside its class.
+                Assert.Contains("        return GlobalMembers.Triple(3);", cs["main.cs"]);
             }
             finally
             {
