@@ -390,10 +390,11 @@ static partial class Statements
                                         currentClassHeader, namespaceName, ref outputArgsString, ref outputExtraCodeBefore, out bool isReturningFunctionPointer, out bool isCreatingObject, out string returnType,
                                         out bool isVoidFuncPtr, out bool isReturningFunctionPointerArray, out bool isConvertedPercentSign, out bool isArrayDeclaration, out bool isTemplateDeclaration, out bool isOperatorDeclaration,
                                         new ExtractFunctionPointerReturnTypeMethod(CodeConverter.ExtractFunctionPointerReturnType), new ConvertFunctionPointerReturnTypeMethod(AttributeConverter.RetrieveAndConvertFunctionPointerReturnType), out bool isMultipleDeclaration, null);
-                                    if (isReturningFunctionPointer)
+                                    if (isReturningFunctionPointer && statementType != LineCodeType.MethodHeaderDeclaration)
                                     {
                                         // Headers that return function pointers skip both the
-                                        // declaration step and the second switch.
+                                        // declaration step and the second switch; a prototype,
+                                        // which the conversion leaves out, is still recorded.
                                         continue;
                                     }
 
@@ -508,9 +509,10 @@ static partial class Statements
                                     BlockHelpers.TranslateFillSpecialMethods(ref lineCSharp, out string tempStr);
 
                                     bool blockDefinitionIsClassNameScopeResolved = false;
-                                    int paramStartIndex = lineCSharp.IndexOf('(');
-                                    if (paramStartIndex > -1
-                                        && SymbolSearcher.CleanStatement(lineCSharp.Substring(0, paramStartIndex)).Contains("::"))
+                                    // Read from the header as written, as MainPass reads it: the
+                                    // conversion above drops the class qualifier.
+                                    Conversion.CheckOrphanedImplementation(statementType, generatedCSharpFileData[statementStartIndex], structTypeSkipMembersStack.Count, out bool isOrphaned);
+                                    if (isOrphaned)
                                     {
                                         // A "::" before the parameter list marks an out-of-class
                                         // definition. Such definitions are not added here; only
@@ -550,6 +552,11 @@ static partial class Statements
                         else if (statementsPass == TypeNameClassMemberLevel.Members)
                         {
                             string declaredMethodName = StatementDetection.RetrieveFunctionPointerName(lineCSharp);
+                            // A prototype outside any type declares a global function, as an
+                            // included header's does for the file that defines or calls it.
+                            if (isOptimizedMethodCollectionParsing && structTypeSkipMembersStack.Count == 0 && !isInterface && declaredMethodName.Length > 0 && declaredMethodName != SymbolSearcherStringConstants.OperatorString) {
+                                methodsReturningAddressSpecifier.Add(new MethodReturningAddressSpecifierWhenParameterized(declaredMethodName, namespaceName));
+                            }
                             TypeConverter.RecordMethodHeaderFullParametersList(declaredMethodName, lineCSharp);
                         }
                         break;
@@ -773,8 +780,9 @@ static partial class Statements
                         }
                     case LineCodeType.FileLevelDeclaration: {
                             if (statementsPass == TypeNameClassMemberLevel.Members) {
-                                // Extern declarations are not recorded.
-                                if (SymbolSearcher.IndexOf(lineCSharp, SymbolSearcherStringConstants.ExternString, 0) <= -1) {
+                                // Extern declarations are not recorded, nor the definition of a
+                                // static member (int Counter::count = 0;), which MainPass leaves out.
+                                if (SymbolSearcher.IndexOf(lineCSharp, SymbolSearcherStringConstants.ExternString, 0) <= -1 && !Conversion.StaticDefinition.IsMatch(lineCSharp)) {
                                     bool isPotentialOperatorOverload = false;
 
                                     if (isOptimizedMethodCollectionParsing && structTypeSkipMembersStack.Count == 0 && !isInterface) {
