@@ -1408,7 +1408,7 @@ internal class SourceCleanup
 		// i < n; i++)" stays whole.
 		if (openParenIndex == -1)
 		{
-			int semicolonIndex = strings_CS.InStr(line, ";", 0);
+			int semicolonIndex = strings_CS.IndexOfCode(line, ";", 0);
 			if (semicolonIndex > -1 && semicolonIndex < line.Length - 1)
 			{
 				lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(semicolonIndex + 1).TrimStart());
@@ -1418,7 +1418,7 @@ internal class SourceCleanup
 		}
 		else
 		{
-			int semicolonIndex = strings_CS.InStr(line, ";", 0);
+			int semicolonIndex = strings_CS.IndexOfCode(line, ";", 0);
 			if (semicolonIndex > -1 && semicolonIndex < openParenIndex)
 			{
 				lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(semicolonIndex + 1).TrimStart());
@@ -1429,7 +1429,7 @@ internal class SourceCleanup
 			int closeParenIndex = strings_CS.parenthesisClosing(line, openParenIndex, strings_CS.inputType.Round);
 			if (closeParenIndex > -1)
 			{
-				semicolonIndex = strings_CS.InStr(line, ";", closeParenIndex);
+				semicolonIndex = strings_CS.IndexOfCode(line, ";", closeParenIndex);
 				if (semicolonIndex > closeParenIndex)
 				{
 					if (semicolonIndex < line.Length - 1)

@@ -1082,7 +1082,7 @@ internal class StylizeCode
 			string op = m.Groups[1].Value == "++" || m.Groups[2].Value == "++" ? "+" : "-";
 			return ConvertExpression(target) + " " + op + "= 1";
 		}
-		if ((m = Regex.Match(text, @"^(.+?)\s*(\+|-|\*|/|%|&|\||\^|<<|>>|\?\?)?=(?![=>])\s*(.*)$")).Success && !m.Groups[1].Value.Contains("(") || (m.Success && Regex.IsMatch(m.Groups[1].Value, @"^[\w.]+(\[.*\]|\(.*\))?$")))
+		if ((m = Regex.Match(text, @"^((?:[^""]|""[^""]*"")+?)\s*(\+|-|\*|/|%|&|\||\^|<<|>>|\?\?)?=(?![=>])\s*(.*)$")).Success && !m.Groups[1].Value.Contains("(") || (m.Success && Regex.IsMatch(m.Groups[1].Value, @"^[\w.]+(\[.*\]|\(.*\))?$")))
 		{
 			if (m.Success && m.Groups[1].Value.Trim().Length > 0 && !m.Groups[1].Value.EndsWith("!") && !m.Groups[1].Value.EndsWith("<") && !m.Groups[1].Value.EndsWith(">") && !m.Groups[1].Value.EndsWith("="))
 			{
