@@ -2558,12 +2558,14 @@ internal class TextHelper
                 MakeItInteger = true;
               break;
             }
+          // + before a number is arithmetic too, unless a + before may join a string to the literal
+          // or a cast before takes it (the cast's conversion writes a char's code).
           case '+':
             {
               int RightIndex = line.IndexOf(Right, index);
               string RightID = strings_CS.MonPathTest(line, RightIndex + 1, false);
               string RightIDType = Members.GetVariableConvertedType(RightID);
-              if (RightIDType == "Integer" || RightIDType == "System.Int32")
+              if (RightIDType == "Integer" || RightIDType == "System.Int32" || Left != '+' && Left != ')' && char.IsDigit(strings_CS.MonmediateChar(line, RightIndex + 1)))
                 MakeItInteger = true;
               break;
             }
