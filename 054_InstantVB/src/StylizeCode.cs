@@ -215,7 +215,7 @@ internal class StylizeCode
 			{
 				foreach (string member in strings_CS.split(text, ','))
 					if (member.Trim().Length > 0)
-						Write(output, indent, ConvertExpression(member.Trim()), piece.Comment);
+						Write(output, indent, Regex.Replace(ConvertExpression(member.Trim()), @"^\w+", n => EscapeName(n.Value)), piece.Comment);
 				continue;
 			}
 			if (current.Kind == "Select" && (text.StartsWith("case ") || text.StartsWith("default")))
