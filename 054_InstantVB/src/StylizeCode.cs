@@ -215,7 +215,7 @@ internal class StylizeCode
 			{
 				foreach (string member in strings_CS.split(text, ','))
 					if (member.Trim().Length > 0)
-						Write(output, indent, ConvertExpression(member.Trim()), piece.Comment);
+						Write(output, indent, Regex.Replace(ConvertExpression(member.Trim()), @"^\w+", n => EscapeName(n.Value)), piece.Comment);
 				continue;
 			}
 			if (current.Kind == "Select" && (text.StartsWith("case ") || text.StartsWith("default")))
@@ -1082,7 +1082,7 @@ internal class StylizeCode
 			string op = m.Groups[1].Value == "++" || m.Groups[2].Value == "++" ? "+" : "-";
 			return ConvertExpression(target) + " " + op + "= 1";
 		}
-		if ((m = Regex.Match(text, @"^(.+?)\s*(\+|-|\*|/|%|&|\||\^|<<|>>|\?\?)?=(?![=>])\s*(.*)$")).Success && !m.Groups[1].Value.Contains("(") || (m.Success && Regex.IsMatch(m.Groups[1].Value, @"^[\w.]+(\[.*\]|\(.*\))?$")))
+		if ((m = Regex.Match(text, @"^((?:[^""]|""[^""]*"")+?)\s*(\+|-|\*|/|%|&|\||\^|<<|>>|\?\?)?=(?![=>])\s*(.*)$")).Success && !m.Groups[1].Value.Contains("(") || (m.Success && Regex.IsMatch(m.Groups[1].Value, @"^[\w.]+(\[.*\]|\(.*\))?$")))
 		{
 			if (m.Success && m.Groups[1].Value.Trim().Length > 0 && !m.Groups[1].Value.EndsWith("!") && !m.Groups[1].Value.EndsWith("<") && !m.Groups[1].Value.EndsWith(">") && !m.Groups[1].Value.EndsWith("="))
 			{
@@ -1735,6 +1735,8 @@ internal class StylizeCode
 		}
 		// A '+' beside a string literal joins strings: VB's '&'.
 		s = Regex.Replace(s, @"(?<=\u0002(\d+)\u0003)\s*\+(?![+=])\s*|\s*(?<!\+)\+(?!=)\s*(?=\u0002(\d+)\u0003)", m => literals[int.Parse(m.Groups[1].Success ? m.Groups[1].Value : m.Groups[2].Value)].EndsWith("c") ? m.Value : " " + TextHelper.TempAmpersand + " ");
+		// A char literal beside '-' is its code, as C# subtracts chars as numbers: AscW.
+		s = Regex.Replace(s, @"(?<=-\s*)\u0002(\d+)\u0003|\u0002(\d+)\u0003(?=\s*-)", m => literals[int.Parse(m.Groups[1].Value + m.Groups[2].Value)].EndsWith("c") ? "AscW(" + m.Value + ")" : m.Value);
 		// So does a '+' beside a string variable, member or call (ToString()), and each '+' after a joined string.
 		s = Regex.Replace(s, @"(?<=(?:(?<![\w.])(?:\w+\.)*(\w+)(?:\(\))?)?)\s*(?<!\+)\+(?![+=])\s*(?=(?:(?:\w+\.)*(\w+)(?:\(\))?(?![\w.(\[]))?)", m => Array.Exists(new string[] { m.Groups[1].Value, m.Groups[2].Value }, n => stringNames.Contains(n) || n == "ToString") ? " " + TextHelper.TempAmpersand + " " : m.Value);
 		while (s != (s = Regex.Replace(s, @"(" + TextHelper.TempAmpersand + @"\s*(?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)\s*\+(?![+=])\s*", "$1 " + TextHelper.TempAmpersand + " ")))
