@@ -343,7 +343,7 @@ internal class StylizeCode
 
 	/// <summary>
 	/// The interfaces the converted code declares (kept for the code converted after it too, as
-	/// the files of a project are converted one by one).
+	/// the files of a project are converted one by one, until the next conversion: ClearDeclared).
 	/// </summary>
 	private static HashSet<string> declaredInterfaces = new HashSet<string>();
 
@@ -353,6 +353,15 @@ internal class StylizeCode
 	/// ("void Show"), so a call of a Sub is known.
 	/// </summary>
 	private static HashSet<string> declaredMethods = new HashSet<string>();
+
+	/// <summary>
+	/// Forgets the interfaces and methods of the code converted before (TextHelper.Reset).
+	/// </summary>
+	internal static void ClearDeclared()
+	{
+		declaredInterfaces.Clear();
+		declaredMethods.Clear();
+	}
 
 	/// <summary>
 	/// The events the code declares: a call of one raises it (RaiseEvent), and its test against

@@ -325,6 +325,7 @@ internal class TextHelper
   internal static void Reset()
   {
     Members.ClearAll();
+    StylizeCode.ClearDeclared();
     GlobalImports.ClearConfigNamespaces();
     Instant_VB_CS.Project.initialize();
   }

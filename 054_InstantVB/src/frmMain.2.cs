@@ -923,10 +923,13 @@ internal partial class frmMain : System.Windows.Forms.Form
             int depth = 0;
 
             frmConversionWizard.Initialize();
-            // The cancel flag and statistics are reset per run. Without this, a Cancel pressed
-            // during an earlier conversion or its counts would carry into this one.
+            // The cancel flag, statistics, the scans' records and the files copied are reset per
+            // run. Without this, a Cancel pressed during an earlier conversion, its counts or its
+            // declarations would carry into this one, and a folder converted before would be skipped.
             Instant_VB_CS.Project.IsConversionCanceled = false;
             ConversionStatistics.Reset();
+            TextHelper.Reset();
+            Instant_VB_CS.Project.clearCopyFilesList();
 
             int nASPLines = 0;
             int nCodeLines = 0;
