@@ -29,8 +29,13 @@ internal class DeclarationConverter
 		string modifiers, type, arrayBrackets, typeArguments;
 		List<string> names, initializers;
 		bool hasInitializers, isGeneric;
-		if (!TextHelper.ParseDeclaration(declaration, true, out modifiers, out type, out arrayBrackets, out names, out hasInitializers, out initializers, out isGeneric, out typeArguments))
+		// ParseDeclaration takes off the modifiers by the hidden string table, which this build
+		// lacks: they are taken off first, as the statement converter takes them, so that none is
+		// recorded as a type or a name (private readonly int v gives the field v).
+		string given = Regex.Match(declaration, @"^(?:(?:public|private|protected|internal|static|readonly|const|new)\s+)*").Value;
+		if (!TextHelper.ParseDeclaration(declaration.Substring(given.Length), true, out modifiers, out type, out arrayBrackets, out names, out hasInitializers, out initializers, out isGeneric, out typeArguments))
 			return;
+		modifiers = given + modifiers;
 		bool isPrivate = !Regex.IsMatch(modifiers, @"\b(public|protected|internal)\b") && !inStructure;
 		bool isConstant = Regex.IsMatch(modifiers, @"\bconst\b");
 		bool isStatic = isConstant || Regex.IsMatch(modifiers, @"\bstatic\b");
