@@ -13,6 +13,8 @@ namespace CsTests
     {
         internal static string Clean(string code, bool isAspNet)
         {
+            // As the snippet job does: no test takes what an earlier one's conversion recorded.
+            TextHelper.Reset();
             TextHelper.IndentString = "    ";
             Conversion.CurrentFile = "//";
             int lines;

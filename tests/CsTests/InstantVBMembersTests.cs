@@ -10,7 +10,6 @@ namespace CsTests
         [Fact]
         public void TypesJoinsCharsAndTheSetterValueKeepWhatTheCSharpMeans()
         {
-            TextHelper.Reset();
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(InstantVBConversionTests.Clean(
                 "enum Category { Tool, Food }\nclass Customer { public string Name; }\nclass Shelf\n{\n    private int value;\n" +
                 "    public int Value\n    {\n        get { return value; }\n        set { this.value = value; }\n    }\n" +

@@ -13,7 +13,6 @@ namespace CsTests
             Conversion.Mode = Conversion.eMode.Standard;
             try
             {
-                TextHelper.Reset();
                 string vb = StylizeCode.BeautifyAndStylizeSourceCode(InstantVBConversionTests.Clean(
                     "class Shop\n{\n    decimal price;\n    public decimal Price { get { return price; } }\n    public event EventHandler Changed;\n    int Sum(int[] values)\n    {\n        int sum = 0;\n" +
                     "        foreach (int next in values)\n            sum += next;\n        EventHandler handler = Changed;\n        return sum;\n    }\n" +

@@ -250,6 +250,34 @@ namespace CsTests
             Assert.True(File.Exists(Path.Combine(target, "Class1.vb")));
         }
 
+        // The sample's fields keep their modifiers (private readonly int v3), and a conversion
+        // leaves nothing to the next in one session: the sample's fields and methods, a folder's
+        // methods (void Total), the files a folder run has copied.
+        [Fact]
+        public void FolderIsConvertedAsAloneAfterASampleAndAnotherFolder()
+        {
+            string shapes = Path.Combine(dir, "shapes"), other = Path.Combine(dir, "other");
+            Directory.CreateDirectory(shapes);
+            Directory.CreateDirectory(other);
+            File.WriteAllText(Path.Combine(shapes, "Shape.cs"), "class Shape\r\n{\r\n    protected readonly string name;\r\n    int Total() { return 1; }\r\n    Func<int> Get() { return () => Total(); }\r\n}\r\n");
+            File.WriteAllText(Path.Combine(other, "A.cs"), "class A\r\n{\r\n    void Total() { }\r\n}\r\n");
+            Closing(() => Call("mnuSampleVariableDeclarations_Click"));
+            Assert.Contains("Private ReadOnly v3 As Integer", Get<RichTextBox>("txtVBTarget").Text);
+            var converted = new List<string>();
+            foreach (string source in new[] { shapes, other, shapes })
+            {
+                string target = Path.Combine(dir, "vb" + converted.Count);
+                Get<TextBox>("txtSourceFolder").Text = source;
+                Get<TextBox>("txtTargetFolder").Text = target;
+                Closing(() => Call("cmdConvertFolder_Click"));
+                string file = Path.Combine(target, "Shape.vb");
+                converted.Add(File.Exists(file) ? File.ReadAllText(file) : "");
+            }
+            Assert.Contains("    Protected ReadOnly name As String\r\n", converted[0]);
+            Assert.Contains("        Return Function() Total()\r\n", converted[0]);
+            Assert.Equal(converted[0], converted[2]);
+        }
+
         [Fact]
         public void AspNetScriptReachesTheConverterAfterTheDemoNotice()
         {
