@@ -1724,11 +1724,11 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\bdefault\s*\(([^()]*)\)", m => "CType(Nothing, " + ConvertType(m.Groups[1].Value) + ")");
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\||[?:]))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+as\s+(" + typePattern + @")", m => "TryCast(" + m.Groups[1].Value + ", " + ConvertType(m.Groups[2].Value) + ")");
-		// Casts to keyword types (of a negated operand too, and again for those within the operands) and simple casts "(Type)name", of an element too.
-		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?[\w.]+(?:\([^()]*\))?(?:\[[^\[\]]*\])*|\((?:[^()]|\([^()]*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value))))
+		// Casts to keyword types (of a negated operand too, and again for those within the operands) and simple casts "(Type)name", of an element or a member after a call or an element too.
+		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?[\w.]+(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\((?:[^()]|\([^()]*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value))))
 		{
 		}
-		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?(?:\[[,\s]*\])*)\)\s*([a-z_][\w.]*(?:\([^()]*\))?(?:\[[^\[\]]*\])*|\([^()]*\))", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
+		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?(?:\[[,\s]*\])*)\)\s*([a-z_][\w.]*(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\([^()]*\))", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
 		// Object creation with initializers and arrays.
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]*)\]((?:\s*\[[\s,]*\])*)(\s*\{)?", m => "New " + ConvertType(m.Groups[1].Value) + "(" + UpperBounds(m.Groups[2].Value) + ")" + m.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + (m.Groups[4].Success ? " {" : " {}"));
 		s = Regex.Replace(s, @"\bnew\s*\[\s*\]\s*\{", "{");
