@@ -944,7 +944,7 @@ internal class SourceCleanup
 
 		int position = -1;
 
-		while ((position = strings_CS.InStr(line, "?", position + 1, true, true)) > -1)
+		while ((position = strings_CS.InStrUnquoted(line, "?", position + 1, true, true)) > -1)
 		{
 			// "??" is stepped over as a pair, so neither '?' is taken as a nullable suffix.
 			if (position + 1 < line.Length && line[position + 1] == '?')
