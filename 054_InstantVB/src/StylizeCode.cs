@@ -1015,12 +1015,12 @@ internal class StylizeCode
 		// An increment within a statement of a member: a prefix one is done on the line before
 		// the statement, a postfix one on the line after it.
 		string plain = Regex.Replace(text, @"""[^""]*""|'[^']*'", lit => new string(' ', lit.Length));
-		Match inc = Regex.Match(plain, @"(?<![\w.\])])([A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(\+\+|--)|(\+\+|--)([A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(?![\w.\[(])");
+		Match inc = Regex.Match(plain, @"(?<![\w.\])])(@?[A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(\+\+|--)|(\+\+|--)(@?[A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(?![\w.\[(])");
 		if (inc.Success && Regex.Matches(plain, @"\+\+|--").Count == 1 && !Regex.IsMatch(plain, @"^(\+\+|--)?[\w.\[\]]+(\+\+|--)?$|=>") && !Regex.IsMatch(current.Kind, "^(Class|Structure|Module|Interface|Namespace|Enum)?$"))
 		{
 			bool postfix = inc.Groups[1].Success && inc.Groups[1].Length > 0;
 			string target = postfix ? inc.Groups[1].Value : inc.Groups[4].Value;
-			string rest = postfix && Regex.IsMatch(text, @"^(return|throw|yield)\b") || Regex.Matches(plain, @"(?<![\w.])" + Regex.Escape(Regex.Match(target, @"^[\w.]+").Value) + @"\b").Count > 1 ? null : ConvertStatement(text.Substring(0, inc.Index) + target + text.Substring(inc.Index + inc.Length), current, blocks);
+			string rest = postfix && Regex.IsMatch(text, @"^(return|throw|yield)\b") || Regex.Matches(plain, @"(?<![\w.])" + Regex.Escape(Regex.Match(target, @"^@?[\w.]+").Value) + @"\b").Count > 1 ? null : ConvertStatement(text.Substring(0, inc.Index) + target + text.Substring(inc.Index + inc.Length), current, blocks);
 			string step = ConvertExpression(target) + ((postfix ? inc.Groups[2].Value : inc.Groups[3].Value) == "++" ? " += 1" : " -= 1");
 			if (rest != null)
 				return postfix ? rest + "\n" + step : step + "\n" + rest;
