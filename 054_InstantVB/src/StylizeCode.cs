@@ -1100,9 +1100,11 @@ internal class StylizeCode
 				if (Regex.IsMatch(target, @"^\w+$") && target != m.Groups[3].Value.Trim() && string.Equals(target, m.Groups[3].Value.Trim(), StringComparison.OrdinalIgnoreCase))
 					target = "Me." + target;
 				string value = ConvertExpression(m.Groups[3].Value);
+				// A chained assignment ("a = b = 3"): VB reads the second '=' as a comparison, so b is set first, then a from it.
+				Match chained = Regex.Match(m.Groups[3].Value, @"^(@?[\w.]+(?:\[[^\[\]]*\])?)\s*=(?![=>])");
 				switch (m.Groups[2].Value)
 				{
-					case "": return target + " = " + value;
+					case "": return chained.Success ? ConvertStatement(m.Groups[3].Value, current, blocks) + "\n" + target + " = " + ConvertExpression(chained.Groups[1].Value) : target + " = " + value;
 					case "%": return target + " = " + target + " Mod " + value;
 					case "&": return target + " = " + target + " And " + value;
 					case "|": return target + " = " + target + " Or " + value;
