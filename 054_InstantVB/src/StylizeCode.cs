@@ -845,7 +845,8 @@ internal class StylizeCode
 		if (init.Groups[1].Value.Length > 0)
 			AddLocal(variable, ConvertType(init.Groups[1].Value));
 		Match cond = Regex.Match(parts[1].Trim(), @"^" + variable + @"\s*(<=|<|>=|>)\s*(.+)$");
-		if (!cond.Success)
+		// VB has no Char loop variable: a loop over a char is a While loop.
+		if (!cond.Success || Members.GetVariableConvertedType(variable) == "Char")
 			return false;
 		string step = Regex.Replace(parts[2], @"\s+", "");
 		string stepValue;
@@ -1021,7 +1022,7 @@ internal class StylizeCode
 			bool postfix = inc.Groups[1].Success && inc.Groups[1].Length > 0;
 			string target = postfix ? inc.Groups[1].Value : inc.Groups[4].Value;
 			string rest = postfix && Regex.IsMatch(text, @"^(return|throw|yield)\b") || Regex.Matches(plain, @"(?<![\w.])" + Regex.Escape(Regex.Match(target, @"^@?[\w.]+").Value) + @"\b").Count > 1 ? null : ConvertStatement(text.Substring(0, inc.Index) + target + text.Substring(inc.Index + inc.Length), current, blocks);
-			string step = ConvertExpression(target) + ((postfix ? inc.Groups[2].Value : inc.Groups[3].Value) == "++" ? " += 1" : " -= 1");
+			string step = ConvertStatement(target + ((postfix ? inc.Groups[2].Value : inc.Groups[3].Value) == "++" ? " += 1" : " -= 1"), current, blocks);
 			if (rest != null)
 				return postfix ? rest + "\n" + step : step + "\n" + rest;
 		}
@@ -1089,7 +1090,7 @@ internal class StylizeCode
 		{
 			string target = m.Groups[1].Value == "++" || m.Groups[1].Value == "--" ? m.Groups[2].Value : m.Groups[1].Value;
 			string op = m.Groups[1].Value == "++" || m.Groups[2].Value == "++" ? "+" : "-";
-			return ConvertExpression(target) + " " + op + "= 1";
+			return ConvertStatement(target + " " + op + "= 1", current, blocks);
 		}
 		if ((m = Regex.Match(text, @"^((?:[^""]|""[^""]*"")+?)\s*(\+|-|\*|/|%|&|\||\^|<<|>>|\?\?)?=(?![=>])\s*(.*)$")).Success && !m.Groups[1].Value.Contains("(") || (m.Success && Regex.IsMatch(m.Groups[1].Value, @"^[\w.]+(\[.*\]|\(.*\))?$")))
 		{
@@ -1102,6 +1103,9 @@ internal class StylizeCode
 				string value = ConvertExpression(m.Groups[3].Value);
 				// A chained assignment ("a = b = 3"): VB reads the second '=' as a comparison, so b is set first, then a from it.
 				Match chained = Regex.Match(m.Groups[3].Value, @"^(@?[\w.]+(?:\[[^\[\]]*\])?)\s*=(?![=>])");
+				// Char arithmetic is on the codes: c += 1 (c++) gives c = ChrW(AscW(c) + 1).
+				if ((m.Groups[2].Value == "+" || m.Groups[2].Value == "-") && Members.GetVariableConvertedType(target) == "Char")
+					return target + " = ChrW(AscW(" + target + ") " + m.Groups[2].Value + " " + value + ")";
 				switch (m.Groups[2].Value)
 				{
 					case "": return chained.Success ? ConvertStatement(m.Groups[3].Value, current, blocks) + "\n" + target + " = " + ConvertExpression(chained.Groups[1].Value) : target + " = " + value;
