@@ -276,7 +276,7 @@ internal class StylizeCode
 			if (opensBlock)
 			{
 				bool continuing = i > 0 && pieces[i - 1].Kind == '}' && Regex.IsMatch(text, @"^(else|catch|finally)\b");
-				FindAccessors(pieces, i, out nextPropertyHasGet, out nextPropertyHasSet);
+				FindAccessors(pieces, i, out nextPropertyHasGet, out nextPropertyHasSet, out nextMemberIsIterator);
 				Context block = OpenBlockFor(text, current, continuing, stmtIndent, indentIn, output, piece.Comment);
 				nextPropertyHasGet = nextPropertyHasSet = true;
 				block.Own = stmtIndent;
@@ -322,16 +322,18 @@ internal class StylizeCode
 	}
 
 	/// <summary>
-	/// Which accessors the property block opened after index holds.
+	/// Which accessors the property block opened after index holds, and whether the block yields its values (an iterator).
 	/// </summary>
-	private static void FindAccessors(List<Piece> pieces, int index, out bool hasGet, out bool hasSet)
+	private static void FindAccessors(List<Piece> pieces, int index, out bool hasGet, out bool hasSet, out bool hasYield)
 	{
-		hasGet = false; hasSet = false;
+		hasGet = false; hasSet = false; hasYield = false;
 		int depth = 0;
 		for (int i = index + 1; i < pieces.Count; i++)
 		{
 			if (pieces[i].Kind == '{') depth++;
 			else if (pieces[i].Kind == '}') { if (--depth == 0) return; }
+			else if (pieces[i].Kind == 's' && Regex.IsMatch(pieces[i].Text, @"\byield\s+(return|break)\b"))
+				hasYield = true;
 			else if (pieces[i].Kind == 's' && depth == 1)
 			{
 				Match m = Regex.Match(pieces[i].Text, @"^(?:\w+\s+)*(get|set)$");
@@ -369,7 +371,7 @@ internal class StylizeCode
 	/// </summary>
 	private static HashSet<string> declaredEvents = new HashSet<string>();
 
-	private static bool nextPropertyHasGet = true, nextPropertyHasSet = true;
+	private static bool nextPropertyHasGet = true, nextPropertyHasSet = true, nextMemberIsIterator;
 
 	/// <summary>
 	/// Writes one VB line with any notes gathered for it above it.
@@ -775,6 +777,9 @@ internal class StylizeCode
 		string memberHeader;
 		if (ConvertMemberHeader(text, parent, true, out memberHeader, out block.Kind, out block.PropertyType))
 		{
+			// A method or property with yield return is an iterator in VB.
+			if (nextMemberIsIterator)
+				memberHeader = new Regex(@"\b(?=(Function|Property)\s)").Replace(memberHeader, "Iterator ", 1);
 			block.Name = Regex.Match(memberHeader, @"\b(?:Sub|Function|Property|Operator|Event)\s+\[?(\w+)").Groups[1].Value;
 			block.Shared = parent.Kind == "Module" || Regex.IsMatch(memberHeader, @"^[^(]*\bShared\s");
 			Write(output, ownIndent, memberHeader, comment);
