@@ -1763,6 +1763,8 @@ internal class StylizeCode
 		while (s != (s = Regex.Replace(s, @"(" + TextHelper.TempAmpersand + @"\s*(?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)\s*\+(?![+=])\s*", "$1 " + TextHelper.TempAmpersand + " ")))
 		{
 		}
+		// A negation joined to a string keeps its operand: VB's Not binds weaker than &.
+		s = Regex.Replace(s, @"(?<=" + TextHelper.TempAmpersand + @"\s*)!(?!=)\s*((?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)|!(?!=)\s*((?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)(?=\s*" + TextHelper.TempAmpersand + ")", "(!$1$2)");
 		// Operators.
 		s = ConvertConditional(s);
 		s = Regex.Replace(s, @"\?\?", " ?? ");
