@@ -276,7 +276,7 @@ internal class StylizeCode
 			if (opensBlock)
 			{
 				bool continuing = i > 0 && pieces[i - 1].Kind == '}' && Regex.IsMatch(text, @"^(else|catch|finally)\b");
-				FindAccessors(pieces, i, out nextPropertyHasGet, out nextPropertyHasSet);
+				FindAccessors(pieces, i, out nextPropertyHasGet, out nextPropertyHasSet, out nextMemberIsIterator);
 				Context block = OpenBlockFor(text, current, continuing, stmtIndent, indentIn, output, piece.Comment);
 				nextPropertyHasGet = nextPropertyHasSet = true;
 				block.Own = stmtIndent;
@@ -322,16 +322,18 @@ internal class StylizeCode
 	}
 
 	/// <summary>
-	/// Which accessors the property block opened after index holds.
+	/// Which accessors the property block opened after index holds, and whether the block yields its values (an iterator).
 	/// </summary>
-	private static void FindAccessors(List<Piece> pieces, int index, out bool hasGet, out bool hasSet)
+	private static void FindAccessors(List<Piece> pieces, int index, out bool hasGet, out bool hasSet, out bool hasYield)
 	{
-		hasGet = false; hasSet = false;
+		hasGet = false; hasSet = false; hasYield = false;
 		int depth = 0;
 		for (int i = index + 1; i < pieces.Count; i++)
 		{
 			if (pieces[i].Kind == '{') depth++;
 			else if (pieces[i].Kind == '}') { if (--depth == 0) return; }
+			else if (pieces[i].Kind == 's' && Regex.IsMatch(pieces[i].Text, @"\byield\s+(return|break)\b"))
+				hasYield = true;
 			else if (pieces[i].Kind == 's' && depth == 1)
 			{
 				Match m = Regex.Match(pieces[i].Text, @"^(?:\w+\s+)*(get|set)$");
@@ -369,7 +371,7 @@ internal class StylizeCode
 	/// </summary>
 	private static HashSet<string> declaredEvents = new HashSet<string>();
 
-	private static bool nextPropertyHasGet = true, nextPropertyHasSet = true;
+	private static bool nextPropertyHasGet = true, nextPropertyHasSet = true, nextMemberIsIterator;
 
 	/// <summary>
 	/// Writes one VB line with any notes gathered for it above it.
@@ -775,6 +777,9 @@ internal class StylizeCode
 		string memberHeader;
 		if (ConvertMemberHeader(text, parent, true, out memberHeader, out block.Kind, out block.PropertyType))
 		{
+			// A method or property with yield return is an iterator in VB.
+			if (nextMemberIsIterator)
+				memberHeader = new Regex(@"\b(?=(Function|Property)\s)").Replace(memberHeader, "Iterator ", 1);
 			block.Name = Regex.Match(memberHeader, @"\b(?:Sub|Function|Property|Operator|Event)\s+\[?(\w+)").Groups[1].Value;
 			block.Shared = parent.Kind == "Module" || Regex.IsMatch(memberHeader, @"^[^(]*\bShared\s");
 			Write(output, ownIndent, memberHeader, comment);
@@ -845,7 +850,8 @@ internal class StylizeCode
 		if (init.Groups[1].Value.Length > 0)
 			AddLocal(variable, ConvertType(init.Groups[1].Value));
 		Match cond = Regex.Match(parts[1].Trim(), @"^" + variable + @"\s*(<=|<|>=|>)\s*(.+)$");
-		if (!cond.Success)
+		// VB has no Char loop variable: a loop over a char is a While loop.
+		if (!cond.Success || Members.GetVariableConvertedType(variable) == "Char")
 			return false;
 		string step = Regex.Replace(parts[2], @"\s+", "");
 		string stepValue;
@@ -1015,13 +1021,13 @@ internal class StylizeCode
 		// An increment within a statement of a member: a prefix one is done on the line before
 		// the statement, a postfix one on the line after it.
 		string plain = Regex.Replace(text, @"""[^""]*""|'[^']*'", lit => new string(' ', lit.Length));
-		Match inc = Regex.Match(plain, @"(?<![\w.\])])([A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(\+\+|--)|(\+\+|--)([A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(?![\w.\[(])");
+		Match inc = Regex.Match(plain, @"(?<![\w.\])])(@?[A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(\+\+|--)|(\+\+|--)(@?[A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(?![\w.\[(])");
 		if (inc.Success && Regex.Matches(plain, @"\+\+|--").Count == 1 && !Regex.IsMatch(plain, @"^(\+\+|--)?[\w.\[\]]+(\+\+|--)?$|=>") && !Regex.IsMatch(current.Kind, "^(Class|Structure|Module|Interface|Namespace|Enum)?$"))
 		{
 			bool postfix = inc.Groups[1].Success && inc.Groups[1].Length > 0;
 			string target = postfix ? inc.Groups[1].Value : inc.Groups[4].Value;
-			string rest = postfix && Regex.IsMatch(text, @"^(return|throw|yield)\b") || Regex.Matches(plain, @"(?<![\w.])" + Regex.Escape(Regex.Match(target, @"^[\w.]+").Value) + @"\b").Count > 1 ? null : ConvertStatement(text.Substring(0, inc.Index) + target + text.Substring(inc.Index + inc.Length), current, blocks);
-			string step = ConvertExpression(target) + ((postfix ? inc.Groups[2].Value : inc.Groups[3].Value) == "++" ? " += 1" : " -= 1");
+			string rest = postfix && Regex.IsMatch(text, @"^(return|throw|yield)\b") || Regex.Matches(plain, @"(?<![\w.])" + Regex.Escape(Regex.Match(target, @"^@?[\w.]+").Value) + @"\b").Count > 1 ? null : ConvertStatement(text.Substring(0, inc.Index) + target + text.Substring(inc.Index + inc.Length), current, blocks);
+			string step = ConvertStatement(target + ((postfix ? inc.Groups[2].Value : inc.Groups[3].Value) == "++" ? " += 1" : " -= 1"), current, blocks);
 			if (rest != null)
 				return postfix ? rest + "\n" + step : step + "\n" + rest;
 		}
@@ -1089,7 +1095,7 @@ internal class StylizeCode
 		{
 			string target = m.Groups[1].Value == "++" || m.Groups[1].Value == "--" ? m.Groups[2].Value : m.Groups[1].Value;
 			string op = m.Groups[1].Value == "++" || m.Groups[2].Value == "++" ? "+" : "-";
-			return ConvertExpression(target) + " " + op + "= 1";
+			return ConvertStatement(target + " " + op + "= 1", current, blocks);
 		}
 		if ((m = Regex.Match(text, @"^((?:[^""]|""[^""]*"")+?)\s*(\+|-|\*|/|%|&|\||\^|<<|>>|\?\?)?=(?![=>])\s*(.*)$")).Success && !m.Groups[1].Value.Contains("(") || (m.Success && Regex.IsMatch(m.Groups[1].Value, @"^[\w.]+(\[.*\]|\(.*\))?$")))
 		{
@@ -1100,9 +1106,14 @@ internal class StylizeCode
 				if (Regex.IsMatch(target, @"^\w+$") && target != m.Groups[3].Value.Trim() && string.Equals(target, m.Groups[3].Value.Trim(), StringComparison.OrdinalIgnoreCase))
 					target = "Me." + target;
 				string value = ConvertExpression(m.Groups[3].Value);
+				// A chained assignment ("a = b = 3"): VB reads the second '=' as a comparison, so b is set first, then a from it.
+				Match chained = Regex.Match(m.Groups[3].Value, @"^(@?[\w.]+(?:\[[^\[\]]*\])?)\s*=(?![=>])");
+				// Char arithmetic is on the codes: c += 1 (c++) gives c = ChrW(AscW(c) + 1).
+				if ((m.Groups[2].Value == "+" || m.Groups[2].Value == "-") && Members.GetVariableConvertedType(target) == "Char")
+					return target + " = ChrW(AscW(" + target + ") " + m.Groups[2].Value + " " + value + ")";
 				switch (m.Groups[2].Value)
 				{
-					case "": return target + " = " + value;
+					case "": return chained.Success ? ConvertStatement(m.Groups[3].Value, current, blocks) + "\n" + target + " = " + ConvertExpression(chained.Groups[1].Value) : target + " = " + value;
 					case "%": return target + " = " + target + " Mod " + value;
 					case "&": return target + " = " + target + " And " + value;
 					case "|": return target + " = " + target + " Or " + value;
@@ -1733,7 +1744,8 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]*)\]((?:\s*\[[\s,]*\])*)(\s*\{)?", m => "New " + ConvertType(m.Groups[1].Value) + "(" + UpperBounds(m.Groups[2].Value) + ")" + m.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + (m.Groups[4].Success ? " {" : " {}"));
 		s = Regex.Replace(s, @"\bnew\s*\[\s*\]\s*\{", "{");
 		s = Regex.Replace(s, @"\bnew\s*\{([^{}]*)\}", m => "New With {" + Regex.Replace(m.Groups[1].Value, @"(^|,)\s*(\w+)\s*=(?!=)", "$1 .$2 =").Trim() + "}");
-		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*(\(([^()]*)\))?\s*\{([^{}]*)\}", m => "New " + ConvertType(m.Groups[1].Value) + (m.Groups[2].Success ? "(" + m.Groups[3].Value + ")" : "") + (Regex.IsMatch(m.Groups[4].Value, @"^\s*\w+\s*=[^=]") ? " With {" + Regex.Replace(m.Groups[4].Value, @"(^|,)\s*(\w+)\s*=(?!=)", "$1 .$2 =") : " From {" + m.Groups[4].Value) + "}");
+		// A collection initializer's elements may be in braces of their own (a dictionary's pairs).
+		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*(\(([^()]*)\))?\s*\{((?:[^{}]|(?<=[{,]\s*)\{[^{}]*\})*)\}", m => "New " + ConvertType(m.Groups[1].Value) + (m.Groups[2].Success ? "(" + m.Groups[3].Value + ")" : "") + (Regex.IsMatch(m.Groups[4].Value, @"^\s*\w+\s*=[^=]") ? " With {" + Regex.Replace(m.Groups[4].Value, @"(^|,)\s*(\w+)\s*=(?!=)", "$1 .$2 =") : " From {" + m.Groups[4].Value) + "}");
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*\(\s*(?:this\.)?(\w+)\s*\)", m => declaredMethods.Contains(m.Groups[2].Value) || declaredMethods.Contains("new " + m.Groups[1].Value) || Regex.IsMatch(m.Groups[1].Value, @"(EventHandler|Callback|ThreadStart)$") ? "New " + ConvertType(m.Groups[1].Value) + "(AddressOf " + m.Groups[2].Value + ")" : m.Value);
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")", m => "New " + ConvertType(m.Groups[1].Value));
 		// Generic arguments in calls and type names.
@@ -1751,6 +1763,8 @@ internal class StylizeCode
 		while (s != (s = Regex.Replace(s, @"(" + TextHelper.TempAmpersand + @"\s*(?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)\s*\+(?![+=])\s*", "$1 " + TextHelper.TempAmpersand + " ")))
 		{
 		}
+		// A negation joined to a string keeps its operand: VB's Not binds weaker than &.
+		s = Regex.Replace(s, @"(?<=" + TextHelper.TempAmpersand + @"\s*)!(?!=)\s*((?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)|!(?!=)\s*((?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)(?=\s*" + TextHelper.TempAmpersand + ")", "(!$1$2)");
 		// Operators.
 		s = ConvertConditional(s);
 		s = Regex.Replace(s, @"\?\?", " ?? ");
