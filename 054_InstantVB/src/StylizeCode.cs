@@ -425,13 +425,13 @@ internal class StylizeCode
 				// The pass never meets the C# null test ("If E != Nothing Then") it looks ahead
 				// from, and gets no lines to look ahead in.
 				Members.ConvertEventReferences(ref line, passLineType, className, new List<string>(), 0);
-				// An enum joined to a string: a variable (named as C# names it) or a property of the enum's type, or one of its values.
-				line = Regex.Replace(line, @"(?<=&=?\s*)[\w.]*\w(?![\w.(])|(?<![\w.])[\w.]*\w(?=\s*&(?!=))", m =>
+				// An enum or an object joined to a string, or an enum Console writes (by its name, as C# writes it): a variable (named as C# names it), a property or a call of that type, or an enum's value.
+				string joinedOperand = @"[\w.]*\w(?:\((?:[^()]|\([^()]*\))*\))?";
+				line = Regex.Replace(line, @"(?<=&=?\s*)" + joinedOperand + @"(?![\w.(])|(?<![\w.])" + joinedOperand + @"(?=\s*&(?!=))|(?<=\bConsole\.Write(?:Line)?\()" + joinedOperand + @"(?=\))", m =>
 				{
-					string joined = Members.GetVariableConvertedType(Regex.Replace(m.Value, Members.Renamed_Suffix + "$", ""));
-					if (joined.Length == 0)
-						joined = Members.GetFunctionConvertedType(Regex.Replace(m.Value, @"^(?=\w+$)", Constants.Me + "."));
-					return Members.IsEnumType(joined) || Members.IsEnumType(Regex.Replace(m.Value, @"\.?\w+$", "")) ? m.Value + ".ToString()" : m.Value;
+					string joined = OperandType(m.Value);
+					bool isObject = !(Regex.IsMatch(line.Substring(0, m.Index), @"\bConsole\.Write(?:Line)?\($") && line.Substring(m.Index + m.Length).StartsWith(")")) && joined.Length > 0 && !Conversion.VBTypeKeywords.ContainsKey(joined) && !Regex.IsMatch(joined, @"^(var|Nullable\(.*|T([A-Z]\w*)?)$");
+					return isObject || Members.IsEnumType(joined) || Members.IsEnumType(Regex.Replace(m.Value, @"\.?\w+$", "")) ? m.Value + ".ToString()" : m.Value;
 				});
 				// The passes escape a name as C# does (@name) and mark string joins; VB writes [name] and &.
 				line = Regex.Replace(line, @"\[@(\w+)\]|@(\w+)", m => "[" + m.Groups[1].Value + m.Groups[2].Value + "]");
@@ -827,7 +827,25 @@ internal class StylizeCode
 	private static bool IsIntegerOperand(string operand)
 	{
 		operand = operand.Trim();
-		return Regex.IsMatch(operand, @"^\d+[lLuU]*$") || integerNames.Contains(operand) || (operand.StartsWith("this.") && integerNames.Contains(operand.Substring(5)));
+		string type = OperandType(operand);
+		return Regex.IsMatch(operand, @"^\d+[lLuU]*$") || integerNames.Contains(operand) || (operand.StartsWith("this.") && integerNames.Contains(operand.Substring(5))) ||
+			Regex.IsMatch(type, @"^(Integer|Long|Short|Byte|UInteger|ULong|UShort|SByte)$") || type.Length == 0 && Regex.IsMatch(operand, @"\.(Count|Length)(\(\))?$");
+	}
+
+	/// <summary>
+	/// The VB type of a variable, property or method the code declares, as written on a C# or VB
+	/// line (a call with its arguments), or "".
+	/// </summary>
+	private static string OperandType(string operand)
+	{
+		string name = Regex.Replace(Regex.Replace(operand, @"\s*\(.*", ""), @"^this\.", Constants.Me + "."), method = name.Substring(name.LastIndexOf('.') + 1);
+		string type = operand.EndsWith(")") ? "" : Members.GetVariableConvertedType(Regex.Replace(name, Members.Renamed_Suffix + "$", ""));
+		if (type.Length == 0)
+			type = Members.GetFunctionConvertedType(Regex.Replace(name, @"^(?=\w+$)", Constants.Me + "."));
+		foreach (string declared in declaredMethods)
+			if (type.Length == 0 && operand.EndsWith(")") && Regex.IsMatch(declared, @"^(?!void |new )\S+ " + method + "$"))
+				type = ConvertType(declared.Substring(0, declared.Length - method.Length - 1));
+		return type;
 	}
 
 	private static string AccessKeyword()
@@ -1773,7 +1791,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\^", " Xor ");
 		s = Regex.Replace(s, @"%", " Mod ");
 		// Division of two integers stays an integer division.
-		s = Regex.Replace(s, @"(?<![\w.)])([\w.]+)\s*/(?![/=*])\s*([\w.]+)(?![\w.(])", m => IsIntegerOperand(m.Groups[1].Value) && IsIntegerOperand(m.Groups[2].Value) ? m.Groups[1].Value + " \\ " + m.Groups[2].Value : m.Value);
+		s = Regex.Replace(s, @"(?<![\w.)])([\w.]+(?:\((?:[^()]|\([^()]*\))*\))?)\s*/(?![/=*])\s*([\w.]+(?:\((?:[^()]|\([^()]*\))*\))?)(?![\w.(])", m => IsIntegerOperand(m.Groups[1].Value) && IsIntegerOperand(m.Groups[2].Value) ? m.Groups[1].Value + " \\ " + m.Groups[2].Value : m.Value);
 		s = Regex.Replace(s, @"~", " Not ");
 		s = s.Replace(TextHelper.TempAmpersandEquals, "&=").Replace(TextHelper.TempAmpersand, "&");
 		if (Regex.IsMatch(masked.ToString(), @"\(\s*[\w.]+\s*=[^=>]"))
