@@ -1746,6 +1746,8 @@ internal class StylizeCode
 		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?[\w.]+(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\((?:[^()]|\([^()]*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value))))
 		{
 		}
+		// A cast to an enum of a literal or a call.
+		s = Regex.Replace(s, @"\(([A-Z][\w.]*)\)\s*(\d+|[A-Z][\w.]*\((?:[^()]|\([^()]*\))*\))", m => Members.IsEnumType(m.Groups[1].Value) ? "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")" : m.Value);
 		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?(?:\[[,\s]*\])*)\)\s*([a-z_][\w.]*(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\([^()]*\))", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
 		// Object creation with initializers and arrays.
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]*)\]((?:\s*\[[\s,]*\])*)(\s*\{)?", m => "New " + ConvertType(m.Groups[1].Value) + "(" + UpperBounds(m.Groups[2].Value) + ")" + m.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + (m.Groups[4].Success ? " {" : " {}"));
@@ -1808,6 +1810,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\bawait\b", "Await");
 		s = Regex.Replace(s, @"(?<=\bfrom\s+\w+\s+in\s.*)\b" + Constants.OrderBy + @"\b", Constants.VbOrderBy);
 		s = Regex.Replace(s, @"\b(int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)\.(?=\w)", m => ConvertType(m.Groups[1].Value) + ".");
+		s = Regex.Replace(s, @"(?<![\w.])Enum\.(?=\w)", "[Enum].");
 		s = Regex.Replace(s, @"\bout\s+|\bref\s+", "");
 		// Numeric suffixes.
 		s = Regex.Replace(s, @"\b(\d+(?:\.\d+)?)[fF]\b", "$1F");
