@@ -98,6 +98,7 @@ internal class StylizeCode
 		internal List<string> Implements = new List<string>();
 		internal string BaseName = ""; // the class a Class inherits
 		internal bool Shared;          // a Shared member (or one of a Module), and the blocks within it
+		internal string Methods = " ", Calls = " "; // the methods a Class or Structure declares (" Show override ToString "), and the names its bodies call
 	}
 
 	/// <summary>
@@ -466,12 +467,18 @@ internal class StylizeCode
 	/// <summary>
 	/// Records a local or parameter of the member being converted with the members scan, which
 	/// renames one named like its Function or Property (or, but for case, like another local)
-	/// and escapes one named like a VB keyword, with its note.
+	/// and escapes one named like a VB keyword, with its note; one named like a method of its
+	/// class but for case that the class calls is renamed too.
 	/// </summary>
 	private static void AddLocal(string name, string vbType, bool isParameter, string memberName, bool isFunction)
 	{
 		bool renamed;
 		Members.AddVariable(name, Members.VariableScope.Local, ClassNameOf(passBlocks), vbType, isParameter, 0, false, false, vbType.Contains("(Of "), true, out renamed, memberName, isFunction);
+		// One named like a method of its class but for case would hide it from the class's calls.
+		Context type = TypeOf(passBlocks);
+		Match method = Regex.Match(type == null ? "" : type.Methods, " (" + name + ") ", RegexOptions.IgnoreCase);
+		if (method.Success && method.Groups[1].Value != name && type.Calls.Contains(" " + method.Groups[1].Value + " "))
+			Members.GetVariable(name).IsRenamed = true;
 	}
 
 	/// <summary>
@@ -502,7 +509,8 @@ internal class StylizeCode
 	/// <summary>
 	/// Gives the members scan the properties of a type before its lines are written (the scan
 	/// can't tell a type's members: their keywords are in the hidden string table), so that its
-	/// rule renames a field named like one but for case where the field is declared.
+	/// rule renames a field named like one but for case where the field is declared; and keeps
+	/// the type's methods and the names its bodies call (type.Methods, type.Calls).
 	/// </summary>
 	private static void AddProperties(List<Piece> pieces, int start, Context type)
 	{
@@ -511,6 +519,11 @@ internal class StylizeCode
 		{
 			if (depth == 0 && pieces[i].Kind == 's' && (p = Regex.Match(pieces[i].Text.Trim(), @"^(?:\[.*?\]\s*)*((?:(?:public|private|protected|internal|static|virtual|override|abstract|sealed|new|extern|unsafe)\s+)*)(?!class\b|struct\b|interface\b|enum\b)" + typePattern + @"\s+(\w+)\s*(\{.*\})?$")).Success && (p.Groups[3].Success || i + 1 < pieces.Count && pieces[i + 1].Kind == '{'))
 				Members.AddFunction(pieces[i].Text.Trim(), p.Groups[2].Value, "", type.Name, !Regex.IsMatch(p.Groups[1].Value, @"^(public|internal|protected)\b"), true, p.Groups[1].Value.Contains("static") || type.Kind == "Module", 0, "");
+			else if (depth == 0 && pieces[i].Kind == 's' && (p = Regex.Match(pieces[i].Text, @"^[^=(]*?\b[\w.<>\[\]]+\s+(\w+)\s*\(")).Success && p.Groups[1].Value != type.Name)
+				type.Methods += (Regex.IsMatch(pieces[i].Text, @"\boverride\s") ? "override " : "") + p.Groups[1].Value + " ";
+			else if (depth > 0 && pieces[i].Kind == 's')
+				foreach (Match call in Regex.Matches(pieces[i].Text, @"(?<![\w.])(\w+)\s*\("))
+					type.Calls += call.Groups[1].Value + " ";
 			depth += pieces[i].Kind == '{' ? 1 : pieces[i].Kind == '}' ? -1 : 0;
 		}
 	}
@@ -791,15 +804,16 @@ internal class StylizeCode
 
 	/// <summary>
 	/// Members of the interfaces a class implements (those the code declares, and a few of the
-	/// framework's), so a public member of the same name gets its "Implements" clause.
+	/// framework's), so a public member of the same name gets its "Implements" clause (a method of
+	/// a generic one where it takes the type argument: Equals(Money) of IEquatable(Of Money)).
 	/// </summary>
 	private static Dictionary<string, string> interfaceMembers = new Dictionary<string, string>
 	{
 		{"IDisposable", " Dispose "}, {"IComparable", " CompareTo "}, {"ICloneable", " Clone "},
-		{"IEnumerable", " GetEnumerator "}, {"INotifyPropertyChanged", " PropertyChanged "}
+		{"IEnumerable", " GetEnumerator "}, {"INotifyPropertyChanged", " PropertyChanged "}, {"IEquatable", " Equals "}
 	};
 
-	private static string ImplementsClause(Context parent, string name, List<string> mods)
+	private static string ImplementsClause(Context parent, string name, List<string> mods, string parameters = "")
 	{
 		if (!mods.Contains("public"))
 			return "";
@@ -808,7 +822,7 @@ internal class StylizeCode
 			string simple = Regex.Replace(implemented, @"\(Of .*\)$", "");
 			simple = simple.Substring(simple.LastIndexOf('.') + 1);
 			string names;
-			if (interfaceMembers.TryGetValue(simple, out names) && names.Contains(" " + name + " "))
+			if (interfaceMembers.TryGetValue(simple, out names) && names.Contains(" " + name + " ") && (!implemented.EndsWith(")") || parameters.Trim().Length == 0 || implemented.EndsWith("(Of " + ConvertType(Regex.Match(parameters, @"^\s*(.+?)\s+\w+\s*(,|$)").Groups[1].Value) + ")")))
 				return " Implements " + implemented + "." + name;
 		}
 		return "";
@@ -968,10 +982,11 @@ internal class StylizeCode
 				mods.Add("private");
 			}
 			else
-				implements = ImplementsClause(parent, name, mods);
+				implements = ImplementsClause(parent, name, mods, c.Groups[4].Value);
 			if (!hasBody && mods.Contains("abstract") == false && !inInterface && !mods.Contains("extern") && !mods.Contains("partial"))
 				comment_tag.AddErrorComment(comment_tag.Type.Note, "A method without a body was converted to a declaration.");
-			string modifiers = inInterface ? "" : ConvertModifiers(mods, kind);
+			// An overload of a method its class overrides: Overloads, as VB needs.
+			string modifiers = inInterface ? "" : ConvertModifiers(mods, kind) + (parent.Methods.Contains(" override " + name + " ") && !mods.Contains("override") && !mods.Contains("new") ? "Overloads " : "");
 			// An extern method (DllImport) gets the empty body VB requires.
 			string externBody = mods.Contains("extern") && !hasBody ? strings_CS.NewLine + "End " + kind : "";
 			// An extension method ("this T x" first) carries VB's Extension attribute.
