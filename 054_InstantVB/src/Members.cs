@@ -2986,9 +2986,11 @@ class Members
                                     }
                                 }
                             }
-                            // Any other use refers to the backing field, so for example Click
-                            // becomes ClickEvent.
-                            strings_CS.ReplaceAt(ref line, index, name.Length, name + strings_CS.Capitalize(Constants.Event));
+                            // Any other use of this object's event refers to the backing field,
+                            // so for example Click becomes ClickEvent. Another qualifier names
+                            // another class's member (Plant.Planted, a property).
+                            if (!isQualified || qualifier == Constants.Me)
+                                strings_CS.ReplaceAt(ref line, index, name.Length, name + strings_CS.Capitalize(Constants.Event));
                         }
                     }
                 }
