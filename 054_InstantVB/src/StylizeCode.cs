@@ -98,6 +98,7 @@ internal class StylizeCode
 		internal List<string> Implements = new List<string>();
 		internal string BaseName = ""; // the class a Class inherits
 		internal bool Shared;          // a Shared member (or one of a Module), and the blocks within it
+		internal string Methods = " ", Calls = " "; // the methods a Class or Structure declares (" Show override ToString "), and the names its bodies call
 	}
 
 	/// <summary>
@@ -427,13 +428,13 @@ internal class StylizeCode
 				// The pass never meets the C# null test ("If E != Nothing Then") it looks ahead
 				// from, and gets no lines to look ahead in.
 				Members.ConvertEventReferences(ref line, passLineType, className, new List<string>(), 0);
-				// An enum joined to a string: a variable (named as C# names it) or a property of the enum's type, or one of its values.
-				line = Regex.Replace(line, @"(?<=&=?\s*)[\w.]*\w(?![\w.(])|(?<![\w.])[\w.]*\w(?=\s*&(?!=))", m =>
+				// An enum or an object joined to a string, or an enum Console writes (by its name, as C# writes it): a variable (named as C# names it), a property or a call of that type, or an enum's value.
+				string joinedOperand = @"[\w.]*\w(?:\((?:[^()]|\([^()]*\))*\))?";
+				line = Regex.Replace(line, @"(?<=&=?\s*)" + joinedOperand + @"(?![\w.(])|(?<![\w.])" + joinedOperand + @"(?=\s*&(?!=))|(?<=\bConsole\.Write(?:Line)?\()" + joinedOperand + @"(?=\))", m =>
 				{
-					string joined = Members.GetVariableConvertedType(Regex.Replace(m.Value, Members.Renamed_Suffix + "$", ""));
-					if (joined.Length == 0)
-						joined = Members.GetFunctionConvertedType(Regex.Replace(m.Value, @"^(?=\w+$)", Constants.Me + "."));
-					return Members.IsEnumType(joined) || Members.IsEnumType(Regex.Replace(m.Value, @"\.?\w+$", "")) ? m.Value + ".ToString()" : m.Value;
+					string joined = OperandType(m.Value);
+					bool isObject = !(Regex.IsMatch(line.Substring(0, m.Index), @"\bConsole\.Write(?:Line)?\($") && line.Substring(m.Index + m.Length).StartsWith(")")) && joined.Length > 0 && !Conversion.VBTypeKeywords.ContainsKey(joined) && !Regex.IsMatch(joined, @"^(var|Nullable\(.*|T([A-Z]\w*)?)$");
+					return isObject || Members.IsEnumType(joined) || Members.IsEnumType(Regex.Replace(m.Value, @"\.?\w+$", "")) ? m.Value + ".ToString()" : m.Value;
 				});
 				// The passes escape a name as C# does (@name) and mark string joins; VB writes [name] and &.
 				line = Regex.Replace(line, @"\[@(\w+)\]|@(\w+)", m => "[" + m.Groups[1].Value + m.Groups[2].Value + "]");
@@ -468,12 +469,18 @@ internal class StylizeCode
 	/// <summary>
 	/// Records a local or parameter of the member being converted with the members scan, which
 	/// renames one named like its Function or Property (or, but for case, like another local)
-	/// and escapes one named like a VB keyword, with its note.
+	/// and escapes one named like a VB keyword, with its note; one named like a method of its
+	/// class but for case that the class calls is renamed too.
 	/// </summary>
 	private static void AddLocal(string name, string vbType, bool isParameter, string memberName, bool isFunction)
 	{
 		bool renamed;
 		Members.AddVariable(name, Members.VariableScope.Local, ClassNameOf(passBlocks), vbType, isParameter, 0, false, false, vbType.Contains("(Of "), true, out renamed, memberName, isFunction);
+		// One named like a method of its class but for case would hide it from the class's calls.
+		Context type = TypeOf(passBlocks);
+		Match method = Regex.Match(type == null ? "" : type.Methods, " (" + name + ") ", RegexOptions.IgnoreCase);
+		if (method.Success && method.Groups[1].Value != name && type.Calls.Contains(" " + method.Groups[1].Value + " "))
+			Members.GetVariable(name).IsRenamed = true;
 	}
 
 	/// <summary>
@@ -504,7 +511,8 @@ internal class StylizeCode
 	/// <summary>
 	/// Gives the members scan the properties of a type before its lines are written (the scan
 	/// can't tell a type's members: their keywords are in the hidden string table), so that its
-	/// rule renames a field named like one but for case where the field is declared.
+	/// rule renames a field named like one but for case where the field is declared; and keeps
+	/// the type's methods and the names its bodies call (type.Methods, type.Calls).
 	/// </summary>
 	private static void AddProperties(List<Piece> pieces, int start, Context type)
 	{
@@ -513,6 +521,11 @@ internal class StylizeCode
 		{
 			if (depth == 0 && pieces[i].Kind == 's' && (p = Regex.Match(pieces[i].Text.Trim(), @"^(?:\[.*?\]\s*)*((?:(?:public|private|protected|internal|static|virtual|override|abstract|sealed|new|extern|unsafe)\s+)*)(?!class\b|struct\b|interface\b|enum\b)" + typePattern + @"\s+(\w+)\s*(\{.*\})?$")).Success && (p.Groups[3].Success || i + 1 < pieces.Count && pieces[i + 1].Kind == '{'))
 				Members.AddFunction(pieces[i].Text.Trim(), p.Groups[2].Value, "", type.Name, !Regex.IsMatch(p.Groups[1].Value, @"^(public|internal|protected)\b"), true, p.Groups[1].Value.Contains("static") || type.Kind == "Module", 0, "");
+			else if (depth == 0 && pieces[i].Kind == 's' && (p = Regex.Match(pieces[i].Text, @"^[^=(]*?\b[\w.<>\[\]]+\s+(\w+)\s*\(")).Success && p.Groups[1].Value != type.Name)
+				type.Methods += (Regex.IsMatch(pieces[i].Text, @"\boverride\s") ? "override " : "") + p.Groups[1].Value + " ";
+			else if (depth > 0 && pieces[i].Kind == 's')
+				foreach (Match call in Regex.Matches(pieces[i].Text, @"(?<![\w.])(\w+)\s*\("))
+					type.Calls += call.Groups[1].Value + " ";
 			depth += pieces[i].Kind == '{' ? 1 : pieces[i].Kind == '}' ? -1 : 0;
 		}
 	}
@@ -796,15 +809,16 @@ internal class StylizeCode
 
 	/// <summary>
 	/// Members of the interfaces a class implements (those the code declares, and a few of the
-	/// framework's), so a public member of the same name gets its "Implements" clause.
+	/// framework's), so a public member of the same name gets its "Implements" clause (a method of
+	/// a generic one where it takes the type argument: Equals(Money) of IEquatable(Of Money)).
 	/// </summary>
 	private static Dictionary<string, string> interfaceMembers = new Dictionary<string, string>
 	{
 		{"IDisposable", " Dispose "}, {"IComparable", " CompareTo "}, {"ICloneable", " Clone "},
-		{"IEnumerable", " GetEnumerator "}, {"INotifyPropertyChanged", " PropertyChanged "}
+		{"IEnumerable", " GetEnumerator "}, {"INotifyPropertyChanged", " PropertyChanged "}, {"IEquatable", " Equals "}
 	};
 
-	private static string ImplementsClause(Context parent, string name, List<string> mods)
+	private static string ImplementsClause(Context parent, string name, List<string> mods, string parameters = "")
 	{
 		if (!mods.Contains("public"))
 			return "";
@@ -813,7 +827,7 @@ internal class StylizeCode
 			string simple = Regex.Replace(implemented, @"\(Of .*\)$", "");
 			simple = simple.Substring(simple.LastIndexOf('.') + 1);
 			string names;
-			if (interfaceMembers.TryGetValue(simple, out names) && names.Contains(" " + name + " "))
+			if (interfaceMembers.TryGetValue(simple, out names) && names.Contains(" " + name + " ") && (!implemented.EndsWith(")") || parameters.Trim().Length == 0 || implemented.EndsWith("(Of " + ConvertType(Regex.Match(parameters, @"^\s*(.+?)\s+\w+\s*(,|$)").Groups[1].Value) + ")")))
 				return " Implements " + implemented + "." + name;
 		}
 		return "";
@@ -832,7 +846,25 @@ internal class StylizeCode
 	private static bool IsIntegerOperand(string operand)
 	{
 		operand = operand.Trim();
-		return Regex.IsMatch(operand, @"^\d+[lLuU]*$") || integerNames.Contains(operand) || (operand.StartsWith("this.") && integerNames.Contains(operand.Substring(5)));
+		string type = OperandType(operand);
+		return Regex.IsMatch(operand, @"^\d+[lLuU]*$") || integerNames.Contains(operand) || (operand.StartsWith("this.") && integerNames.Contains(operand.Substring(5))) ||
+			Regex.IsMatch(type, @"^(Integer|Long|Short|Byte|UInteger|ULong|UShort|SByte)$") || type.Length == 0 && Regex.IsMatch(operand, @"\.(Count|Length)(\(\))?$");
+	}
+
+	/// <summary>
+	/// The VB type of a variable, property or method the code declares, as written on a C# or VB
+	/// line (a call with its arguments), or "".
+	/// </summary>
+	private static string OperandType(string operand)
+	{
+		string name = Regex.Replace(Regex.Replace(operand, @"\s*\(.*", ""), @"^this\.", Constants.Me + "."), method = name.Substring(name.LastIndexOf('.') + 1);
+		string type = operand.EndsWith(")") ? "" : Members.GetVariableConvertedType(Regex.Replace(name, Members.Renamed_Suffix + "$", ""));
+		if (type.Length == 0)
+			type = Members.GetFunctionConvertedType(Regex.Replace(name, @"^(?=\w+$)", Constants.Me + "."));
+		foreach (string declared in declaredMethods)
+			if (type.Length == 0 && operand.EndsWith(")") && Regex.IsMatch(declared, @"^(?!void |new )\S+ " + method + "$"))
+				type = ConvertType(declared.Substring(0, declared.Length - method.Length - 1));
+		return type;
 	}
 
 	private static string AccessKeyword()
@@ -956,10 +988,11 @@ internal class StylizeCode
 				mods.Add("private");
 			}
 			else
-				implements = ImplementsClause(parent, name, mods);
+				implements = ImplementsClause(parent, name, mods, c.Groups[4].Value);
 			if (!hasBody && mods.Contains("abstract") == false && !inInterface && !mods.Contains("extern") && !mods.Contains("partial"))
 				comment_tag.AddErrorComment(comment_tag.Type.Note, "A method without a body was converted to a declaration.");
-			string modifiers = inInterface ? "" : ConvertModifiers(mods, kind);
+			// An overload of a method its class overrides: Overloads, as VB needs.
+			string modifiers = inInterface ? "" : ConvertModifiers(mods, kind) + (parent.Methods.Contains(" override " + name + " ") && !mods.Contains("override") && !mods.Contains("new") ? "Overloads " : "");
 			// An extern method (DllImport) gets the empty body VB requires.
 			string externBody = mods.Contains("extern") && !hasBody ? strings_CS.NewLine + "End " + kind : "";
 			// An extension method ("this T x" first) carries VB's Extension attribute.
@@ -1739,6 +1772,8 @@ internal class StylizeCode
 		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?[\w.]+(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\((?:[^()]|\([^()]*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value))))
 		{
 		}
+		// A cast to an enum of a literal or a call.
+		s = Regex.Replace(s, @"\(([A-Z][\w.]*)\)\s*(\d+|[A-Z][\w.]*\((?:[^()]|\([^()]*\))*\))", m => Members.IsEnumType(m.Groups[1].Value) ? "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")" : m.Value);
 		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?(?:\[[,\s]*\])*)\)\s*([a-z_][\w.]*(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\([^()]*\))", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
 		// Object creation with initializers and arrays.
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]*)\]((?:\s*\[[\s,]*\])*)(\s*\{)?", m => "New " + ConvertType(m.Groups[1].Value) + "(" + UpperBounds(m.Groups[2].Value) + ")" + m.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + (m.Groups[4].Success ? " {" : " {}"));
@@ -1787,7 +1822,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\^", " Xor ");
 		s = Regex.Replace(s, @"%", " Mod ");
 		// Division of two integers stays an integer division.
-		s = Regex.Replace(s, @"(?<![\w.)])([\w.]+)\s*/(?![/=*])\s*([\w.]+)(?![\w.(])", m => IsIntegerOperand(m.Groups[1].Value) && IsIntegerOperand(m.Groups[2].Value) ? m.Groups[1].Value + " \\ " + m.Groups[2].Value : m.Value);
+		s = Regex.Replace(s, @"(?<![\w.)])([\w.]+(?:\((?:[^()]|\([^()]*\))*\))?)\s*/(?![/=*])\s*([\w.]+(?:\((?:[^()]|\([^()]*\))*\))?)(?![\w.(])", m => IsIntegerOperand(m.Groups[1].Value) && IsIntegerOperand(m.Groups[2].Value) ? m.Groups[1].Value + " \\ " + m.Groups[2].Value : m.Value);
 		s = Regex.Replace(s, @"~", " Not ");
 		s = s.Replace(TextHelper.TempAmpersandEquals, "&=").Replace(TextHelper.TempAmpersand, "&");
 		if (Regex.IsMatch(masked.ToString(), @"\(\s*[\w.]+\s*=[^=>]"))
@@ -1804,6 +1839,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\bawait\b", "Await");
 		s = Regex.Replace(s, @"(?<=\bfrom\s+\w+\s+in\s.*)\b" + Constants.OrderBy + @"\b", Constants.VbOrderBy);
 		s = Regex.Replace(s, @"\b(int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)\.(?=\w)", m => ConvertType(m.Groups[1].Value) + ".");
+		s = Regex.Replace(s, @"(?<![\w.])Enum\.(?=\w)", "[Enum].");
 		s = Regex.Replace(s, @"\bout\s+|\bref\s+", "");
 		// Numeric suffixes.
 		s = Regex.Replace(s, @"\b(\d+(?:\.\d+)?)[fF]\b", "$1F");
