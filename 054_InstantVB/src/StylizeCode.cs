@@ -858,6 +858,9 @@ internal class StylizeCode
 	private static string OperandType(string operand)
 	{
 		string name = Regex.Replace(Regex.Replace(operand, @"\s*\(.*", ""), @"^this\.", Constants.Me + "."), method = name.Substring(name.LastIndexOf('.') + 1);
+		Match cast = Regex.Match(operand, @"^CType\(.*,\s*([\w.]+)\)$");
+		if (cast.Success)
+			return cast.Groups[1].Value;
 		string type = operand.EndsWith(")") ? "" : Members.GetVariableConvertedType(Regex.Replace(name, Members.Renamed_Suffix + "$", ""));
 		if (type.Length == 0)
 			type = Members.GetFunctionConvertedType(Regex.Replace(name, @"^(?=\w+$)", Constants.Me + "."));
@@ -1143,7 +1146,7 @@ internal class StylizeCode
 				Match chained = Regex.Match(m.Groups[3].Value, @"^(@?[\w.]+(?:\[[^\[\]]*\])?)\s*=(?![=>])");
 				// Char arithmetic is on the codes: c += 1 (c++) gives c = ChrW(AscW(c) + 1).
 				if ((m.Groups[2].Value == "+" || m.Groups[2].Value == "-") && Members.GetVariableConvertedType(target) == "Char")
-					return target + " = ChrW(AscW(" + target + ") " + m.Groups[2].Value + " " + value + ")";
+					return target + " = ChrW(AscW(" + target + ") " + m.Groups[2].Value + " " + Regex.Replace(value, @"^ChrW\((.*)\)$", "$1") + ")";
 				switch (m.Groups[2].Value)
 				{
 					case "": return chained.Success ? ConvertStatement(m.Groups[3].Value, current, blocks) + "\n" + target + " = " + ConvertExpression(chained.Groups[1].Value) : target + " = " + value;
