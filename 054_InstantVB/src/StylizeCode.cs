@@ -125,7 +125,7 @@ internal class StylizeCode
 				declaredInterfaces.Add(declared.Groups[1].Value);
 			// The members scan can't tell an event declaration (its keyword is in the hidden
 			// string table), so the events found here are given to it for its passes.
-			foreach (Match declared in Regex.Matches(piece.Kind == 's' ? piece.Text : "", @"\bevent\s+\S+\s+(\w+)"))
+			foreach (Match declared in Regex.Matches(piece.Kind == 's' ? piece.Text : "", @"(?<!@)\bevent\s+\S+\s+(\w+)"))
 				if (declaredEvents.Add(declared.Groups[1].Value))
 					Members.AddEvent(declared.Groups[1].Value, true, "", false);
 			foreach (Match declared in Regex.Matches(piece.Text, @"\bdelegate\s+\S+\s+(\w+)"))
@@ -1113,7 +1113,7 @@ internal class StylizeCode
 		}
 
 		// Declarations: [modifiers] type name [= value][, name [= value]].
-		m = Regex.Match(text, @"^((?:\[.*?\]\s*)*)((?:(?:public|private|protected|internal|static|readonly|const|new|volatile|fixed)\s+)*)(" + typePattern + @")\s+(\w+\s*(?:=.*|,.*)?)$");
+		m = Regex.Match(text, @"^((?:\[.*?\]\s*)*)((?:(?:public|private|protected|internal|static|readonly|const|new|volatile|fixed)\s+)*)(" + typePattern + @")\s+(@?\w+\s*(?:=.*|,.*)?)$");
 		if (m.Success && !IsExpressionStart(m.Groups[3].Value) && (m.Groups[2].Value.Length > 0 || inType || !Regex.IsMatch(m.Groups[4].Value, @"^\w+\s*=\s*=")))
 			return ConvertDeclaration(ConvertAttributes(m.Groups[1].Value), current.Kind == "Module" ? Regex.Replace(m.Groups[2].Value, @"\bstatic\s+", "") : m.Groups[2].Value, m.Groups[3].Value, m.Groups[4].Value, inMember);
 
@@ -1193,7 +1193,7 @@ internal class StylizeCode
 		List<string> names = new List<string>();
 		foreach (string part in SplitTopLevel(rest, ','))
 		{
-			Match v = Regex.Match(part.Trim(), @"^(\w+)\s*(?:=\s*(.*))?$", RegexOptions.Singleline);
+			Match v = Regex.Match(part.Trim(), @"^@?(\w+)\s*(?:=\s*(.*))?$", RegexOptions.Singleline);
 			if (!v.Success)
 				return modifiers + ConvertExpression(rest);
 			string name = EscapeName(v.Groups[1].Value);
@@ -1798,11 +1798,11 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"(?<=-\s*)\u0002(\d+)\u0003|\u0002(\d+)\u0003(?=\s*-)", m => literals[int.Parse(m.Groups[1].Value + m.Groups[2].Value)].EndsWith("c") ? "AscW(" + m.Value + ")" : m.Value);
 		// So does a '+' beside a string variable, member or call (ToString()), and each '+' after a joined string.
 		s = Regex.Replace(s, @"(?<=(?:(?<![\w.])(?:\w+\.)*(\w+)(?:\(\))?)?)\s*(?<!\+)\+(?![+=])\s*(?=(?:(?:\w+\.)*(\w+)(?:\(\))?(?![\w.(\[]))?)", m => Array.Exists(new string[] { m.Groups[1].Value, m.Groups[2].Value }, n => stringNames.Contains(n) || n == "ToString") ? " " + TextHelper.TempAmpersand + " " : m.Value);
-		while (s != (s = Regex.Replace(s, @"(" + TextHelper.TempAmpersand + @"\s*(?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)\s*\+(?![+=])\s*", "$1 " + TextHelper.TempAmpersand + " ")))
+		while (s != (s = Regex.Replace(s, @"(" + TextHelper.TempAmpersand + @"\s*(?:!(?!=)\s*)?(?:[\w.@]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)\s*\+(?![+=])\s*", "$1 " + TextHelper.TempAmpersand + " ")))
 		{
 		}
 		// A negation joined to a string keeps its operand: VB's Not binds weaker than &.
-		s = Regex.Replace(s, @"(?<=" + TextHelper.TempAmpersand + @"\s*)!(?!=)\s*((?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)|!(?!=)\s*((?:[\w.]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)(?=\s*" + TextHelper.TempAmpersand + ")", "(!$1$2)");
+		s = Regex.Replace(s, @"(?<=" + TextHelper.TempAmpersand + @"\s*)!(?!=)\s*((?:[\w.@]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)|!(?!=)\s*((?:[\w.@]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)(?=\s*" + TextHelper.TempAmpersand + ")", "(!$1$2)");
 		// Operators.
 		s = ConvertConditional(s);
 		s = Regex.Replace(s, @"\?\?", " ?? ");
