@@ -846,14 +846,17 @@ internal class StylizeCode
 	private static bool IsIntegerOperand(string operand)
 	{
 		operand = operand.Trim();
+		// A bracketed sum, difference or product of integers.
+		if (Regex.IsMatch(operand, @"^\([^()]+\)$"))
+			return Array.TrueForAll(Regex.Split(operand.Trim('(', ')'), @"[-+*%]|\bMod\b"), IsIntegerOperand);
 		string type = OperandType(operand);
 		return Regex.IsMatch(operand, @"^\d+[lLuU]*$") || integerNames.Contains(operand) || (operand.StartsWith("this.") && integerNames.Contains(operand.Substring(5))) ||
 			Regex.IsMatch(type, @"^(Integer|Long|Short|Byte|UInteger|ULong|UShort|SByte)$") || type.Length == 0 && Regex.IsMatch(operand, @"\.(Count|Length)(\(\))?$");
 	}
 
 	/// <summary>
-	/// The VB type of a variable, property or method the code declares, as written on a C# or VB
-	/// line (a call with its arguments), or "".
+	/// The VB type of a variable, property or method the code declares, or of an element of its
+	/// list or array or a pair's value, as written on a C# or VB line (a call with its arguments), or "".
 	/// </summary>
 	private static string OperandType(string operand)
 	{
@@ -867,7 +870,11 @@ internal class StylizeCode
 		foreach (string declared in declaredMethods)
 			if (type.Length == 0 && operand.EndsWith(")") && Regex.IsMatch(declared, @"^(?!void |new )\S+ " + method + "$"))
 				type = ConvertType(declared.Substring(0, declared.Length - method.Length - 1));
-		return type;
+		// An element of a list or an array, the value of a dictionary's pair.
+		Match element = Regex.Match(type.Length == 0 && operand.EndsWith(")") ? Members.GetVariableConvertedType(method) : "", @"^(?:List\(Of (.+)\)|(.+)\(\))$");
+		if (!element.Success && name.EndsWith(".Value"))
+			element = Regex.Match(Members.GetVariableConvertedType(name.Substring(0, name.Length - 6)), @"^KeyValuePair\(Of [^,]+, (.+)\)()$");
+		return element.Success ? element.Groups[1].Value + element.Groups[2].Value : type;
 	}
 
 	private static string AccessKeyword()
@@ -1825,7 +1832,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\^", " Xor ");
 		s = Regex.Replace(s, @"%", " Mod ");
 		// Division of two integers stays an integer division.
-		s = Regex.Replace(s, @"(?<![\w.)])([\w.]+(?:\((?:[^()]|\([^()]*\))*\))?)\s*/(?![/=*])\s*([\w.]+(?:\((?:[^()]|\([^()]*\))*\))?)(?![\w.(])", m => IsIntegerOperand(m.Groups[1].Value) && IsIntegerOperand(m.Groups[2].Value) ? m.Groups[1].Value + " \\ " + m.Groups[2].Value : m.Value);
+		s = Regex.Replace(s, @"(?<![\w.)])([\w.]+(?:\((?:[^()]|\([^()]*\))*\))?|\([^()]+\))\s*/(?![/=*])\s*([\w.]+(?:\((?:[^()]|\([^()]*\))*\))?)(?![\w.(])", m => IsIntegerOperand(m.Groups[1].Value) && IsIntegerOperand(m.Groups[2].Value) ? m.Groups[1].Value + " \\ " + m.Groups[2].Value : m.Value);
 		s = Regex.Replace(s, @"~", " Not ");
 		s = s.Replace(TextHelper.TempAmpersandEquals, "&=").Replace(TextHelper.TempAmpersand, "&");
 		if (Regex.IsMatch(masked.ToString(), @"\(\s*[\w.]+\s*=[^=>]"))

@@ -36,17 +36,18 @@ namespace CsTests
                 "enum Color { Red, Green }\nclass Money : IEquatable<Money>\n{\n    public int Cents;\n    public static int Made { get { return 0; } }\n" +
                 "    public bool Equals(Money other) { return other != null; }\n    public override bool Equals(object obj) { return Equals(obj as Money); }\n" +
                 "    public override string ToString() { return Cents + \"c\"; }\n}\nclass Bed\n{\n    public event EventHandler Made;\n}\nclass Program\n{\n" +
-                "    static Color Pick(int i) { return (Color)i; }\n    static int Total() { return 10; }\n    static void Main()\n    {\n        Money m = new Money();\n" +
+                "    static List<Money> all;\n    static Dictionary<int, Color> map;\n    static Color Pick(int i) { return (Color)i; }\n    static int Total() { return 10; }\n    static void Main()\n    {\n        Money m = new Money();\n" +
                 "        Color c = (Color)Enum.Parse(typeof(Color), \"Green\"), d = (Color)1;\n        Console.WriteLine(c);\n" +
                 "        Console.WriteLine(\"money \" + m + \" picked \" + Pick(1) + (Color)0);\n        int total = 10, count = 4;\n" +
-                "        Console.WriteLine(Total() / count + \" made \" + Money.Made);\n    }\n}\n", false), true, false, false, false);
+                "        Console.WriteLine(Total() / count + \" made \" + Money.Made + (total + 1) / count + \" \" + all[0]);\n        foreach (KeyValuePair<int, Color> pair in map) Console.WriteLine(pair.Key + \" \" + pair.Value);\n    }\n}\n", false), true, false, false, false);
             // Equals of IEquatable beside the override; an enum cast of a call or a literal.
             Assert.Contains("    Public Overloads Function Equals(ByVal other As Money) As Boolean Implements IEquatable(Of Money).Equals\r\n", vb);
             Assert.Contains("        Dim c As Color = CType([Enum].Parse(GetType(Color), \"Green\"), Color), d As Color = CType(1, Color)\r\n", vb);
-            // Enums and objects joined or written by their names; a call's integer division (a local named like the method renamed);
+            // Enums, objects and a list's element or a pair's value joined or written by their names; a call's and a bracketed sum's integer division (a local named like the method renamed);
             // another class's property named like Bed's event.
             Assert.Contains("        Console.WriteLine(c.ToString())\r\n        Console.WriteLine(\"money \" & m.ToString() & \" picked \" & Pick(1).ToString() & CType(0, Color).ToString())\r\n", vb);
-            Assert.Contains("        Dim total_Renamed As Integer = 10, count As Integer = 4\r\n        Console.WriteLine(Total() \\ count & \" made \" & Money.Made)\r\n", vb);
+            Assert.Contains("        Dim total_Renamed As Integer = 10, count As Integer = 4\r\n        Console.WriteLine(Total() \\ count & \" made \" & Money.Made & (total_Renamed + 1) \\ count & \" \" & all(0).ToString())\r\n", vb);
+            Assert.Contains("            Console.WriteLine(pair.Key & \" \" & pair.Value.ToString())\r\n", vb);
         }
     }
 }
