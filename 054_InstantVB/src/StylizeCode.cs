@@ -98,6 +98,7 @@ internal class StylizeCode
 		internal List<string> Implements = new List<string>();
 		internal string BaseName = ""; // the class a Class inherits
 		internal bool Shared;          // a Shared member (or one of a Module), and the blocks within it
+		internal string Declared = " "; // the names the start statements of for loops written as While loops declare in this block
 		internal string Methods = " ", Calls = " "; // the methods a Class or Structure declares (" Show override ToString "), and the names its bodies call
 	}
 
@@ -721,7 +722,15 @@ internal class StylizeCode
 			if (parts.Length == 3)
 			{
 				// "int i = 0, j = 10" declares every name; "i = 0, j = 10" is a list of statements.
-				foreach (string init in Regex.IsMatch(parts[0].Trim(), @"^" + typePattern + @"\s+\w+\s*=") ? new List<string> { parts[0] } : SplitTopLevel(parts[0], ','))
+				// Names that an earlier loop of this block or an enclosing one declared are set again.
+				Match typed = Regex.Match(parts[0].Trim(), @"^" + typePattern + @"\s+(?=\w+\s*=)");
+				bool again = typed.Success;
+				foreach (Match n in Regex.Matches(parts[0].Trim().Substring(typed.Length), @"(?:^|,)\s*(\w+)\s*=(?!=)"))
+				{
+					again &= new List<Context>(passBlocks).Exists(c => c.Declared.Contains(" " + n.Groups[1].Value + " "));
+					parent.Declared += n.Groups[1].Value + " ";
+				}
+				foreach (string init in typed.Success && !again ? new List<string> { parts[0] } : SplitTopLevel(parts[0].Trim().Substring(typed.Length), ','))
 					if (init.Trim().Length > 0)
 						Write(output, ownIndent, ConvertStatement(init.Trim(), new Context { Kind = "Sub" }, null), "");
 				Write(output, ownIndent, (frmConversionWizard.t_bUseDoWhile ? "Do While " : "While ") + (parts[1].Trim().Length > 0 ? ConvertExpression(parts[1]) : "True"), comment);

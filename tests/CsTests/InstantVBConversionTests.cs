@@ -227,14 +227,14 @@ namespace CsTests
                 "class Order\n{\n    private static int next = 1, @event = 2;\n    public int Number;\n    public Order() { Number = next++; }\n" +
                 "    static IEnumerable<int> Evens(int n) { for (int i = 0; i < n; i += 2) yield return i; }\n" +
                 "    static string M(string q, bool done)\n    {\n        Console.WriteLine(\"Continue? \" + q);\n        int a, b;\n        a = b = 3;\n" +
-                "        char c = 'a';\n        c++;\n        c += (char)2;\n        for (char ch = 'a'; ch <= 'c'; ch++) Console.Write(ch);\n        Console.WriteLine(\"done \" + done + \" \" + !done + !a.Equals(b));\n" +
+                "        char c = 'a';\n        c++;\n        c += (char)2;\n        for (char ch = 'a'; ch <= 'c'; ch++) Console.Write(ch);\n        for (char ch = 'x'; ch <= 'z'; ch++) Console.Write(ch);\n        Console.WriteLine(\"done \" + done + \" \" + !done + !a.Equals(b));\n" +
                 "        Dictionary<string, int> ages = new Dictionary<string, int> { { \"ann\", 31 } };\n        return \"?\";\n    }\n}\n", false), true, false, false, false);
             Assert.Contains("    Private Shared [next] As Integer = 1, [event] As Integer = 2\r\n", vb);
             Assert.Contains("        Number = [next]\r\n        [next] += 1\r\n", vb);
             Assert.Contains("    Shared Iterator Function Evens(ByVal n As Integer) As IEnumerable(Of Integer)", vb);
             Assert.Contains("        Console.WriteLine(\"Continue? \" & q)\r\n", vb);
             Assert.Contains("        b = 3\r\n        a = b\r\n", vb);
-            Assert.Contains("        c = ChrW(AscW(c) + 1)\r\n        c = ChrW(AscW(c) + 2)\r\n        Dim ch As Char = \"a\"c\r\n        While ch <= \"c\"c\r\n            Console.Write(ch)\r\n            ch = ChrW(AscW(ch) + 1)\r\n        End While", vb);
+            Assert.Contains("        c = ChrW(AscW(c) + 1)\r\n        c = ChrW(AscW(c) + 2)\r\n        Dim ch As Char = \"a\"c\r\n        While ch <= \"c\"c\r\n            Console.Write(ch)\r\n            ch = ChrW(AscW(ch) + 1)\r\n        End While\r\n        ch = \"x\"c\r\n        While", vb);
             Assert.Contains("        Console.WriteLine(\"done \" & done & \" \" & (Not done) & (Not a.Equals(b)))\r\n", vb);
             Assert.Contains(" = New Dictionary(Of String, Integer) From { { \"ann\", 31 } }\r\n        Return \"?\"\r\n", vb);
         }
