@@ -359,6 +359,11 @@ internal class StylizeCode
 	private static HashSet<string> declaredMethods = new HashSet<string>();
 
 	/// <summary>
+	/// The type parameters of the member whose header was converted last ("<T>" of Swap<T>).
+	/// </summary>
+	private static string typeParameters = "";
+
+	/// <summary>
 	/// Forgets the interfaces and methods of the code converted before (TextHelper.Reset).
 	/// </summary>
 	internal static void ClearDeclared()
@@ -481,6 +486,9 @@ internal class StylizeCode
 		Context type = TypeOf(passBlocks);
 		Match method = Regex.Match(type == null ? "" : type.Methods, " (" + name + ") ", RegexOptions.IgnoreCase);
 		if (method.Success && method.Groups[1].Value != name && type.Calls.Contains(" " + method.Groups[1].Value + " "))
+			Members.GetVariable(name).IsRenamed = true;
+		// So is one named like a type parameter of its method but for case (t of Swap<T>).
+		if (Regex.IsMatch(typeParameters, @"\b" + name + @"\b", RegexOptions.IgnoreCase))
 			Members.GetVariable(name).IsRenamed = true;
 	}
 
@@ -934,7 +942,7 @@ internal class StylizeCode
 	/// </summary>
 	private static bool ConvertMemberHeader(string text, Context parent, bool hasBody, out string header, out string kind, out string propertyType)
 	{
-		header = ""; kind = ""; propertyType = "";
+		header = ""; kind = ""; propertyType = ""; typeParameters = "";
 		Match m = Regex.Match(text, @"^((?:\[.*?\]\s*)*)((?:(?:public|private|protected|internal|static|virtual|override|abstract|sealed|new|extern|unsafe|partial|async|implicit|explicit|readonly)\s+)*)(.*)$");
 		// Return-value attributes ("[return: X]") go before the return type ("As <X> T").
 		string returnAttributes = "";
@@ -998,12 +1006,15 @@ internal class StylizeCode
 			bool isSub = c.Groups[1].Value == "void";
 			kind = isSub ? "Sub" : "Function";
 			string name = c.Groups[2].Value;
+			typeParameters = c.Groups[3].Value;
 			string implements = "";
 			if (name.Contains("."))
 			{
-				// Explicit interface implementation.
+				// Explicit interface implementation; named apart from a method of its class of that name (IEnumerable_GetEnumerator).
 				implements = " Implements " + name;
 				name = name.Substring(name.LastIndexOf('.') + 1);
+				if (Regex.IsMatch(parent.Methods, " " + name + " ", RegexOptions.IgnoreCase))
+					name = Regex.Match(implements, @"(\w+)\.\w+$").Groups[1].Value + "_" + name;
 				mods.Add("private");
 			}
 			else
@@ -1086,7 +1097,7 @@ internal class StylizeCode
 		if ((m = Regex.Match(text, @"^return\s*(.*)$")).Success)
 		{
 			bool inSub = blocks != null && InnermostMember(blocks) == "Sub";
-			return m.Groups[1].Value.Length == 0 ? (inSub || blocks == null ? "Return" : "Return") : "Return " + ConvertExpression(m.Groups[1].Value);
+			return m.Groups[1].Value.Length == 0 ? (inSub || blocks == null ? "Return" : "Return") : "Return " + ConvertExpression(m.Groups[1].Value, true);
 		}
 		if ((m = Regex.Match(text, @"^throw\s*(.*)$")).Success)
 			return "Throw" + (m.Groups[1].Value.Length > 0 ? " " + ConvertExpression(m.Groups[1].Value) : "");
@@ -1158,8 +1169,8 @@ internal class StylizeCode
 				if (Regex.IsMatch(target, @"^\w+$") && target != m.Groups[3].Value.Trim() && string.Equals(target, m.Groups[3].Value.Trim(), StringComparison.OrdinalIgnoreCase))
 					target = "Me." + target;
 				string value = ConvertExpression(m.Groups[3].Value);
-				// A chained assignment ("a = b = 3"): VB reads the second '=' as a comparison, so b is set first, then a from it.
-				Match chained = Regex.Match(m.Groups[3].Value, @"^(@?[\w.]+(?:\[[^\[\]]*\])?)\s*=(?![=>])");
+				// A chained assignment ("a = b = 3", "rows[i][0] = rows[i][i] = 1"): VB reads the second '=' as a comparison, so b is set first, then a from it.
+				Match chained = Regex.Match(m.Groups[3].Value, @"^(@?[\w.]+(?:\[[^\[\]]*\][\w.]*)*)\s*=(?![=>])");
 				// Char arithmetic is on the codes: c += 1 (c++) gives c = ChrW(AscW(c) + 1).
 				if ((m.Groups[2].Value == "+" || m.Groups[2].Value == "-") && Members.GetVariableConvertedType(target) == "Char")
 					return target + " = ChrW(AscW(" + target + ") " + m.Groups[2].Value + " " + Regex.Replace(value, @"^ChrW\((.*)\)$", "$1") + ")";
@@ -1241,7 +1252,7 @@ internal class StylizeCode
 				names.Add(name + " As " + ConvertExpression(value));
 				continue;
 			}
-			names.Add(name + (type == "var" ? "" : " As " + vbType) + " = " + ConvertExpression(value));
+			names.Add(name + (type == "var" ? "" : " As " + vbType) + " = " + ConvertExpression(value, type.StartsWith("Func<")));
 		}
 		return attributes + modifiers + string.Join(", ", names.ToArray());
 	}
@@ -1726,9 +1737,10 @@ internal class StylizeCode
 	}
 
 	/// <summary>
-	/// Converts a C# expression: operators, literals, casts, generic arguments, indexers, lambdas.
+	/// Converts a C# expression: operators, literals, casts, generic arguments, indexers, lambdas
+	/// (valueWanted: its value is returned or a Func's).
 	/// </summary>
-	internal static string ConvertExpression(string text)
+	internal static string ConvertExpression(string text, bool valueWanted = false)
 	{
 		text = text.Trim();
 		if (text.Length == 0)
@@ -1764,6 +1776,9 @@ internal class StylizeCode
 		// when it returns a value).
 		List<string> bodies = new List<string>();
 		Match lambda;
+		// A lambda whose value is an increment (() => ++n) makes it a statement and returns the value after it, or,
+		// where the value is wanted (returned, a Func's), the value before a postfix one (() => n++).
+		s = Regex.Replace(s, @"=>\s*(\+\+|--)?\s*(@?[\w.]+(?:\[[^\[\]]*\])*)(\+\+|--)?(?=\s*(?:[),]|$))", m => m.Groups[1].Success || m.Groups[3].Success && valueWanted ? "=> { " + m.Value.Substring(2) + "; return " + m.Groups[2].Value + (m.Groups[3].Value == "++" ? " - 1" : m.Groups[3].Value == "--" ? " + 1" : "") + "; }" : m.Value);
 		while ((lambda = Regex.Match(s, @"(=>|\bdelegate\s*(\([^()]*\))?)\s*\{")).Success && FindClose(s, lambda.Index + lambda.Length - 1) > 0)
 		{
 			int open = lambda.Index + lambda.Length - 1, close = FindClose(s, open);
@@ -1798,8 +1813,15 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]*)\]((?:\s*\[[\s,]*\])*)(\s*\{)?", m => "New " + ConvertType(m.Groups[1].Value) + "(" + UpperBounds(m.Groups[2].Value) + ")" + m.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + (m.Groups[4].Success ? " {" : " {}"));
 		s = Regex.Replace(s, @"\bnew\s*\[\s*\]\s*\{", "{");
 		s = Regex.Replace(s, @"\bnew\s*\{([^{}]*)\}", m => "New With {" + Regex.Replace(m.Groups[1].Value, @"(^|,)\s*(\w+)\s*=(?!=)", "$1 .$2 =").Trim() + "}");
-		// A collection initializer's elements may be in braces of their own (a dictionary's pairs).
-		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*(\(([^()]*)\))?\s*\{((?:[^{}]|(?<=[{,]\s*)\{[^{}]*\})*)\}", m => "New " + ConvertType(m.Groups[1].Value) + (m.Groups[2].Success ? "(" + m.Groups[3].Value + ")" : "") + (Regex.IsMatch(m.Groups[4].Value, @"^\s*\w+\s*=[^=]") ? " With {" + Regex.Replace(m.Groups[4].Value, @"(^|,)\s*(\w+)\s*=(?!=)", "$1 .$2 =") : " From {" + m.Groups[4].Value) + "}");
+		// A collection initializer's elements may be in braces of their own (a dictionary's pairs), or be objects or
+		// collections with initializers, converted first; a comma after the last element goes.
+		while (s != (s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*(\(([^()]*)\))?\s*\{((?:[^{}]|(?<=[{,]\s*|\b(?:With|From)\s*)\{(?>[^{}]|\{(?<d>)|\}(?<-d>))*(?(d)(?!))\})*)\}", m =>
+		{
+			string items = Regex.Replace(m.Groups[4].Value, @",(\s*)$", "$1");
+			return "New " + ConvertType(m.Groups[1].Value) + (m.Groups[2].Success ? "(" + m.Groups[3].Value + ")" : "") + (Regex.IsMatch(items, @"^\s*\w+\s*=[^=]") ? " With {" + Regex.Replace(items, @"(^|,)\s*(\w+)\s*=(?!=)", "$1 .$2 =") : " From {" + items) + "}";
+		})))
+		{
+		}
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")\s*\(\s*(?:this\.)?(\w+)\s*\)", m => declaredMethods.Contains(m.Groups[2].Value) || declaredMethods.Contains("new " + m.Groups[1].Value) || Regex.IsMatch(m.Groups[1].Value, @"(EventHandler|Callback|ThreadStart)$") ? "New " + ConvertType(m.Groups[1].Value) + "(AddressOf " + m.Groups[2].Value + ")" : m.Value);
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern + @")", m => "New " + ConvertType(m.Groups[1].Value));
 		// Generic arguments in calls and type names.

@@ -238,5 +238,23 @@ namespace CsTests
             Assert.Contains("        Console.WriteLine(\"done \" & done & \" \" & (Not done) & (Not a.Equals(b)))\r\n", vb);
             Assert.Contains(" = New Dictionary(Of String, Integer) From { { \"ann\", 31 } }\r\n        Return \"?\"\r\n", vb);
         }
+
+        [Fact]
+        public void EnumeratorsTypeParameterLocalsInitializerListsJaggedChainsAndIncrementLambdasBecomeValidVB()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
+                "class Bag<T> : IEnumerable<T>\n{\n    List<T> items = new List<T>();\n    public IEnumerator<T> GetEnumerator() { return items.GetEnumerator(); }\n" +
+                "    System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return GetEnumerator(); }\n" +
+                "    static void Swap<T>(ref T a, ref T b) { T t = a; a = b; b = t; }\n" +
+                "    static Func<int> Counter(int n) { return () => ++n; }\n" +
+                "    static void M(int[][] rows, int i, int id)\n    {\n        rows[i][0] = rows[i][i] = 1;\n        Func<int> next = () => id++;\n" +
+                "        List<Item> list = new List<Item> { new Item { Name = \"a\" }, new Item { Tags = new List<int> { 1, 2, } }, };\n    }\n}\n", false), true, false, false, false);
+            Assert.Contains("    Private Function IEnumerable_GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator\r\n        Return GetEnumerator()\r\n", vb);
+            Assert.Contains("        Dim t_Renamed As T = a\r\n        a = b\r\n        b = t_Renamed\r\n", vb);
+            Assert.Contains("        Return Function()\r\n            n += 1\r\n            Return n\r\n        End Function\r\n", vb);
+            Assert.Contains("        rows(i)(i) = 1\r\n        rows(i)(0) = rows(i)(i)\r\n", vb);
+            Assert.Contains("        Dim [next] As Func(Of Integer) = Function()\r\n            id += 1\r\n            Return id - 1\r\n        End Function\r\n", vb);
+            Assert.Contains(" = New List(Of Item) From { New Item With { .Name = \"a\" }, New Item With { .Tags = New List(Of Integer) From { 1, 2 } } }\r\n", vb);
+        }
     }
 }
