@@ -429,13 +429,15 @@ internal class StylizeCode
 				// The pass never meets the C# null test ("If E != Nothing Then") it looks ahead
 				// from, and gets no lines to look ahead in.
 				Members.ConvertEventReferences(ref line, passLineType, className, new List<string>(), 0);
-				// An enum or an object joined to a string, or an enum Console writes (by its name, as C# writes it): a variable (named as C# names it), a property or a call of that type, or an enum's value.
-				string joinedOperand = @"[\w.]*\w(?:\((?:[^()]|\([^()]*\))*\))?";
-				line = Regex.Replace(line, @"(?<=&=?\s*)" + joinedOperand + @"(?![\w.(])|(?<![\w.])" + joinedOperand + @"(?=\s*&(?!=))|(?<=\bConsole\.Write(?:Line)?\()" + joinedOperand + @"(?=\))", m =>
+				// An enum or an object joined to a string, or an enum Console writes (by its name, as C# writes it): a variable (named as C# names it), a property or a call of that type (read from a call or an element too), or an enum's value; a bracketed operation of such an object.
+				string joinedOperand = @"[\w.]*\w(?:\((?:[^()]|\([^()]*\))*\)\.\w+)*(?:\((?:[^()]|\([^()]*\))*\))?", bracketed = @"|\((?:[^()]|\([^()]*\))*\)";
+				line = Regex.Replace(line, @"(?<=&=?\s*)(?:" + joinedOperand + bracketed + @")(?![\w.(])|(?<![\w.])(?:" + joinedOperand + bracketed + @")(?=\s*&(?!=))|(?<=\bConsole\.Write(?:Line)?\()" + joinedOperand + @"(?=\))", m =>
 				{
-					string joined = OperandType(m.Value);
-					bool isObject = !(Regex.IsMatch(line.Substring(0, m.Index), @"\bConsole\.Write(?:Line)?\($") && line.Substring(m.Index + m.Length).StartsWith(")")) && joined.Length > 0 && !Conversion.VBTypeKeywords.ContainsKey(joined) && !Regex.IsMatch(joined, @"^(var|Nullable\(.*|T([A-Z]\w*)?)$");
-					return isObject || Members.IsEnumType(joined) || Members.IsEnumType(Regex.Replace(m.Value, @"\.?\w+$", "")) ? m.Value + ".ToString()" : m.Value;
+					Predicate<string> isObject = t => t.Length > 0 && !Conversion.VBTypeKeywords.ContainsKey(t) && !Regex.IsMatch(t, @"^(var|Nullable\(.*|T([A-Z]\w*)?)$");
+					string joined = "";
+					foreach (Match operand in Regex.Matches(m.Value, m.Value.StartsWith("(") ? @"(?<=^\(\s*|(?:[-+*/\\]|\bMod)\s*)" + joinedOperand + @"(?=\s*(?:[-+*/\\]|Mod\b|\)$))" : "^.*$"))
+						joined = isObject(joined) ? joined : OperandType(operand.Value);
+					return isObject(joined) && !(Regex.IsMatch(line.Substring(0, m.Index), @"\bConsole\.Write(?:Line)?\($") && line.Substring(m.Index + m.Length).StartsWith(")")) || Members.IsEnumType(joined) || Members.IsEnumType(Regex.Replace(m.Value, @"\.?\w+$", "")) ? m.Value + ".ToString()" : m.Value;
 				});
 				// The passes escape a name as C# does (@name) and mark string joins; VB writes [name] and &.
 				line = Regex.Replace(line, @"\[@(\w+)\]|@(\w+)", m => "[" + m.Groups[1].Value + m.Groups[2].Value + "]");
@@ -865,11 +867,12 @@ internal class StylizeCode
 
 	/// <summary>
 	/// The VB type of a variable, property or method the code declares, or of an element of its
-	/// list or array or a pair's value, as written on a C# or VB line (a call with its arguments), or "".
+	/// list or array or a pair's value, as written on a C# or VB line (a call with its arguments;
+	/// a member read from a call or an element is taken by its name), or "".
 	/// </summary>
 	private static string OperandType(string operand)
 	{
-		string name = Regex.Replace(Regex.Replace(operand, @"\s*\(.*", ""), @"^this\.", Constants.Me + "."), method = name.Substring(name.LastIndexOf('.') + 1);
+		string name = Regex.Replace(Regex.Replace(operand, @"\s*\((?:[^()]|\([^()]*\))*\)(?=\.)|\s*\(.*", ""), @"^this\.", Constants.Me + "."), method = name.Substring(name.LastIndexOf('.') + 1);
 		Match cast = Regex.Match(operand, @"^CType\(.*,\s*([\w.]+)\)$");
 		if (cast.Success)
 			return cast.Groups[1].Value;
