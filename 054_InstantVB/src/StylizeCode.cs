@@ -1077,10 +1077,10 @@ internal class StylizeCode
 		// the statement, a postfix one on the line after it.
 		string plain = Regex.Replace(text, @"""[^""]*""|'[^']*'", lit => new string(' ', lit.Length));
 		Match inc = Regex.Match(plain, @"(?<![\w.\])])(@?[A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(\+\+|--)|(\+\+|--)(@?[A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(?![\w.\[(])");
-		if (inc.Success && Regex.Matches(plain, @"\+\+|--").Count == 1 && !Regex.IsMatch(plain, @"^(\+\+|--)?[\w.\[\]]+(\+\+|--)?$|=>") && !Regex.IsMatch(current.Kind, "^(Class|Structure|Module|Interface|Namespace|Enum)?$"))
+		if (inc.Success && Regex.Matches(plain, @"\+\+|--").Count == 1 && !Regex.IsMatch(plain, @"^(\+\+|--)?(?:[\w.]|\[[^\[\]]*\])+(\+\+|--)?$|=>") && !Regex.IsMatch(current.Kind, "^(Class|Structure|Module|Interface|Namespace|Enum)?$"))
 		{
 			bool postfix = inc.Groups[1].Success && inc.Groups[1].Length > 0;
-			string target = postfix ? inc.Groups[1].Value : inc.Groups[4].Value;
+			string target = text.Substring(inc.Groups[postfix ? 1 : 4].Index, inc.Groups[postfix ? 1 : 4].Length);
 			string rest = postfix && Regex.IsMatch(text, @"^(return|throw|yield)\b") || Regex.Matches(plain, @"(?<![\w.])" + Regex.Escape(Regex.Match(target, @"^@?[\w.]+").Value) + @"\b").Count > 1 ? null : ConvertStatement(text.Substring(0, inc.Index) + target + text.Substring(inc.Index + inc.Length), current, blocks);
 			string step = ConvertStatement(target + ((postfix ? inc.Groups[2].Value : inc.Groups[3].Value) == "++" ? " += 1" : " -= 1"), current, blocks);
 			if (rest != null)
@@ -1762,6 +1762,8 @@ internal class StylizeCode
 			masked.Append(c);
 		}
 		string s = masked.ToString();
+		// A char literal's code, where C# takes the char as a number: AscW.
+		MatchEvaluator charCode = m => literals[int.Parse(m.Value.Trim('\u0002', '\u0003'))].EndsWith("c") ? "AscW(" + m.Value + ")" : m.Value;
 
 		// Lambdas; a statement body becomes VB lines of its own, ended by End Sub (End Function
 		// when it returns a value).
@@ -1791,7 +1793,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\||[?:]))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+as\s+(" + typePattern + @")", m => "TryCast(" + m.Groups[1].Value + ", " + ConvertType(m.Groups[2].Value) + ")");
 		// Casts to keyword types (of a negated operand too, and again for those within the operands) and simple casts "(Type)name", of an element or a member after a call or an element too.
-		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?[\w.]+(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\((?:[^()]|\([^()]*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value))))
+		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?@?[\w.]+(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\u0002\d+\u0003|\((?:[^()]|\((?:[^()]|\([^()]*\))*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value, charCode))))
 		{
 		}
 		// A cast to an enum of a literal or a call.
@@ -1814,7 +1816,7 @@ internal class StylizeCode
 		// A '+' beside a string literal joins strings: VB's '&'.
 		s = Regex.Replace(s, @"(?<=\u0002(\d+)\u0003)\s*\+(?![+=])\s*|\s*(?<!\+)\+(?!=)\s*(?=\u0002(\d+)\u0003)", m => literals[int.Parse(m.Groups[1].Success ? m.Groups[1].Value : m.Groups[2].Value)].EndsWith("c") ? m.Value : " " + TextHelper.TempAmpersand + " ");
 		// A char literal beside '-' is its code, as C# subtracts chars as numbers: AscW.
-		s = Regex.Replace(s, @"(?<=-\s*)\u0002(\d+)\u0003|\u0002(\d+)\u0003(?=\s*-)", m => literals[int.Parse(m.Groups[1].Value + m.Groups[2].Value)].EndsWith("c") ? "AscW(" + m.Value + ")" : m.Value);
+		s = Regex.Replace(s, @"(?<=-\s*)\u0002\d+\u0003|\u0002\d+\u0003(?=\s*-)", charCode);
 		// So does a '+' beside a string variable, member or call (ToString()), and each '+' after a joined string.
 		s = Regex.Replace(s, @"(?<=(?:(?<![\w.])(?:\w+\.)*(\w+)(?:\(\))?)?)\s*(?<!\+)\+(?![+=])\s*(?=(?:(?:\w+\.)*(\w+)(?:\(\))?(?![\w.(\[]))?)", m => Array.Exists(new string[] { m.Groups[1].Value, m.Groups[2].Value }, n => stringNames.Contains(n) || n == "ToString") ? " " + TextHelper.TempAmpersand + " " : m.Value);
 		while (s != (s = Regex.Replace(s, @"(" + TextHelper.TempAmpersand + @"\s*(?:!(?!=)\s*)?(?:[\w.@]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)\s*\+(?![+=])\s*", "$1 " + TextHelper.TempAmpersand + " ")))
@@ -1930,17 +1932,19 @@ internal class StylizeCode
 		return string.Join(", ", args.ToArray());
 	}
 
-	private static string ConvertCast(string type, string operand)
+	private static string ConvertCast(string type, string operand, MatchEvaluator charCode)
 	{
+		// A char's code (of a char literal or variable, or a string's char): AscW, cast on where the type is another; a char literal added within a cast to char is its code too.
+		if (type != "object" && (Regex.Replace(operand, @"^\u0002\d+\u0003$", charCode) != operand || OperandType(operand.TrimStart('@')) == "Char" || Regex.IsMatch(operand, @"\.Chars\[[^\[\]]*\]$")))
+			operand = "AscW(" + operand + ")";
+		if (type == "char")
+			operand = Regex.Replace(operand, @"(?<=\+\s*)\u0002\d+\u0003|\u0002\d+\u0003(?=\s*\+)", charCode);
 		// C# drops the fraction where VB's CInt, CLng, ... round: an operand that may hold one is cut with Fix first.
-		if (Regex.IsMatch(type, @"^(u?int|u?long|u?short|s?byte)$") && !IsIntegerOperand(operand) && Regex.IsMatch(Members.GetVariableConvertedType(operand), @"^(Double|Single|Decimal)?$"))
+		if (Regex.IsMatch(type, @"^(u?int|u?long|u?short|s?byte)$") && !operand.StartsWith("AscW(") && !IsIntegerOperand(operand) && Regex.IsMatch(Members.GetVariableConvertedType(operand), @"^(Double|Single|Decimal)?$"))
 			operand = "Fix(" + operand + ")";
-		// A char's code: AscW.
-		if (type == "int" && Members.GetVariableConvertedType(operand) == "Char")
-			return "AscW(" + operand + ")";
 		switch (type)
 		{
-			case "int": return "CInt(" + operand + ")";
+			case "int": return operand.StartsWith("AscW(") ? operand : "CInt(" + operand + ")";
 			case "long": return "CLng(" + operand + ")";
 			case "short": return "CShort(" + operand + ")";
 			case "byte": return "CByte(" + operand + ")";

@@ -49,5 +49,22 @@ namespace CsTests
             Assert.Contains("        Dim total_Renamed As Integer = 10, count As Integer = 4\r\n        Console.WriteLine(Total() \\ count & \" made \" & Money.Made & (total_Renamed + 1) \\ count & \" \" & all(0).ToString())\r\n", vb);
             Assert.Contains("            Console.WriteLine(pair.Key & \" \" & pair.Value.ToString())\r\n", vb);
         }
+
+        [Fact]
+        public void JoinedObjectsAndCharCastsBecomeValidVB()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(InstantVBConversionTests.Clean(
+                "enum Kind { Start, End }\nstruct Point\n{\n    public int X;\n    public static Point operator +(Point a, Point b) { a.X += b.X; return a; }\n}\n" +
+                "class Item\n{\n    public Point Where { get; set; }\n    public Kind Type { get; set; }\n}\nclass Program\n{\n    static void Main()\n    {\n" +
+                "        List<Item> items = new List<Item>();\n        Item[] all = items.ToArray();\n        Point a = new Point(), b = new Point();\n" +
+                "        Console.WriteLine(\" \" + items[1].Where + \" \" + all[all.Length - 1].Type + \" sum \" + (a + b));\n" +
+                "        char next = 'b', c = 'x';\n        int code = (int)'A' + (int)next;\n        int[] counts = new int[26];\n" +
+                "        counts[c - 'a']++;\n        Console.WriteLine((char)('a' + (c - 'a' + 3) % 26));\n    }\n}\n", false), true, false, false, false);
+            // A class's property read from a list's element, an enum member of an element at an expression, a bracketed operation of a structure declaring it.
+            Assert.Contains("        Console.WriteLine(\" \" & items(1).Where.ToString() & \" \" & all(all.Length - 1).Type.ToString() & \" sum \" & (a + b).ToString())\r\n", vb);
+            // A char's code cast to int, char arithmetic within a cast to char and in an element's index.
+            Assert.Contains("        Dim code As Integer = AscW(\"A\"c) + AscW([next])\r\n", vb);
+            Assert.Contains("        counts(AscW(c) - AscW(\"a\"c)) += 1\r\n        Console.WriteLine(ChrW((AscW(\"a\"c) + (AscW(c) - AscW(\"a\"c) + 3) Mod 26)))\r\n", vb);
+        }
     }
 }
