@@ -434,13 +434,15 @@ internal class StylizeCode
 				// The pass never meets the C# null test ("If E != Nothing Then") it looks ahead
 				// from, and gets no lines to look ahead in.
 				Members.ConvertEventReferences(ref line, passLineType, className, new List<string>(), 0);
-				// An enum or an object joined to a string, or an enum Console writes (by its name, as C# writes it): a variable (named as C# names it), a property or a call of that type, or an enum's value.
-				string joinedOperand = @"[\w.]*\w(?:\((?:[^()]|\([^()]*\))*\))?";
-				line = Regex.Replace(line, @"(?<=&=?\s*)" + joinedOperand + @"(?![\w.(])|(?<![\w.])" + joinedOperand + @"(?=\s*&(?!=))|(?<=\bConsole\.Write(?:Line)?\()" + joinedOperand + @"(?=\))", m =>
+				// An enum or an object joined to a string, or an enum Console writes (by its name, as C# writes it): a variable (named as C# names it), a property or a call of that type (read from a call or an element too), or an enum's value; a bracketed operation of such an object.
+				string joinedOperand = @"[\w.]*\w(?:\((?:[^()]|\([^()]*\))*\)\.\w+)*(?:\((?:[^()]|\([^()]*\))*\))?", bracketed = @"|\((?:[^()]|\([^()]*\))*\)";
+				line = Regex.Replace(line, @"(?<=&=?\s*)(?:" + joinedOperand + bracketed + @")(?![\w.(])|(?<![\w.])(?:" + joinedOperand + bracketed + @")(?=\s*&(?!=))|(?<=\bConsole\.Write(?:Line)?\()" + joinedOperand + @"(?=\))", m =>
 				{
-					string joined = OperandType(m.Value);
-					bool isObject = !(Regex.IsMatch(line.Substring(0, m.Index), @"\bConsole\.Write(?:Line)?\($") && line.Substring(m.Index + m.Length).StartsWith(")")) && joined.Length > 0 && !Conversion.VBTypeKeywords.ContainsKey(joined) && !Regex.IsMatch(joined, @"^(var|Nullable\(.*|T([A-Z]\w*)?)$");
-					return isObject || Members.IsEnumType(joined) || Members.IsEnumType(Regex.Replace(m.Value, @"\.?\w+$", "")) ? m.Value + ".ToString()" : m.Value;
+					Predicate<string> isObject = t => t.Length > 0 && !Conversion.VBTypeKeywords.ContainsKey(t) && !Regex.IsMatch(t, @"^(var|Nullable\(.*|T([A-Z]\w*)?)$");
+					string joined = "";
+					foreach (Match operand in Regex.Matches(m.Value, m.Value.StartsWith("(") ? @"(?<=^\(\s*|(?:[-+*/\\]|\bMod)\s*)" + joinedOperand + @"(?=\s*(?:[-+*/\\]|Mod\b|\)$))" : "^.*$"))
+						joined = isObject(joined) ? joined : OperandType(operand.Value);
+					return isObject(joined) && !(Regex.IsMatch(line.Substring(0, m.Index), @"\bConsole\.Write(?:Line)?\($") && line.Substring(m.Index + m.Length).StartsWith(")")) || Members.IsEnumType(joined) || Members.IsEnumType(Regex.Replace(m.Value, @"\.?\w+$", "")) ? m.Value + ".ToString()" : m.Value;
 				});
 				// The passes escape a name as C# does (@name) and mark string joins; VB writes [name] and &.
 				line = Regex.Replace(line, @"\[@(\w+)\]|@(\w+)", m => "[" + m.Groups[1].Value + m.Groups[2].Value + "]");
@@ -873,11 +875,12 @@ internal class StylizeCode
 
 	/// <summary>
 	/// The VB type of a variable, property or method the code declares, or of an element of its
-	/// list or array or a pair's value, as written on a C# or VB line (a call with its arguments), or "".
+	/// list or array or a pair's value, as written on a C# or VB line (a call with its arguments;
+	/// a member read from a call or an element is taken by its name), or "".
 	/// </summary>
 	private static string OperandType(string operand)
 	{
-		string name = Regex.Replace(Regex.Replace(operand, @"\s*\(.*", ""), @"^this\.", Constants.Me + "."), method = name.Substring(name.LastIndexOf('.') + 1);
+		string name = Regex.Replace(Regex.Replace(operand, @"\s*\((?:[^()]|\([^()]*\))*\)(?=\.)|\s*\(.*", ""), @"^this\.", Constants.Me + "."), method = name.Substring(name.LastIndexOf('.') + 1);
 		Match cast = Regex.Match(operand, @"^CType\(.*,\s*([\w.]+)\)$");
 		if (cast.Success)
 			return cast.Groups[1].Value;
@@ -1085,10 +1088,10 @@ internal class StylizeCode
 		// the statement, a postfix one on the line after it.
 		string plain = Regex.Replace(text, @"""[^""]*""|'[^']*'", lit => new string(' ', lit.Length));
 		Match inc = Regex.Match(plain, @"(?<![\w.\])])(@?[A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(\+\+|--)|(\+\+|--)(@?[A-Za-z_][\w.]*(?:\[[^\[\]]*\])?)(?![\w.\[(])");
-		if (inc.Success && Regex.Matches(plain, @"\+\+|--").Count == 1 && !Regex.IsMatch(plain, @"^(\+\+|--)?[\w.\[\]]+(\+\+|--)?$|=>") && !Regex.IsMatch(current.Kind, "^(Class|Structure|Module|Interface|Namespace|Enum)?$"))
+		if (inc.Success && Regex.Matches(plain, @"\+\+|--").Count == 1 && !Regex.IsMatch(plain, @"^(\+\+|--)?(?:[\w.]|\[[^\[\]]*\])+(\+\+|--)?$|=>") && !Regex.IsMatch(current.Kind, "^(Class|Structure|Module|Interface|Namespace|Enum)?$"))
 		{
 			bool postfix = inc.Groups[1].Success && inc.Groups[1].Length > 0;
-			string target = postfix ? inc.Groups[1].Value : inc.Groups[4].Value;
+			string target = text.Substring(inc.Groups[postfix ? 1 : 4].Index, inc.Groups[postfix ? 1 : 4].Length);
 			string rest = postfix && Regex.IsMatch(text, @"^(return|throw|yield)\b") || Regex.Matches(plain, @"(?<![\w.])" + Regex.Escape(Regex.Match(target, @"^@?[\w.]+").Value) + @"\b").Count > 1 ? null : ConvertStatement(text.Substring(0, inc.Index) + target + text.Substring(inc.Index + inc.Length), current, blocks);
 			string step = ConvertStatement(target + ((postfix ? inc.Groups[2].Value : inc.Groups[3].Value) == "++" ? " += 1" : " -= 1"), current, blocks);
 			if (rest != null)
@@ -1771,6 +1774,8 @@ internal class StylizeCode
 			masked.Append(c);
 		}
 		string s = masked.ToString();
+		// A char literal's code, where C# takes the char as a number: AscW.
+		MatchEvaluator charCode = m => literals[int.Parse(m.Value.Trim('\u0002', '\u0003'))].EndsWith("c") ? "AscW(" + m.Value + ")" : m.Value;
 
 		// Lambdas; a statement body becomes VB lines of its own, ended by End Sub (End Function
 		// when it returns a value).
@@ -1803,7 +1808,7 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\||[?:]))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+as\s+(" + typePattern + @")", m => "TryCast(" + m.Groups[1].Value + ", " + ConvertType(m.Groups[2].Value) + ")");
 		// Casts to keyword types (of a negated operand too, and again for those within the operands) and simple casts "(Type)name", of an element or a member after a call or an element too.
-		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?[\w.]+(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\((?:[^()]|\([^()]*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value))))
+		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?@?[\w.]+(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\u0002\d+\u0003|\((?:[^()]|\((?:[^()]|\([^()]*\))*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value, charCode))))
 		{
 		}
 		// A cast to an enum of a literal or a call.
@@ -1833,7 +1838,7 @@ internal class StylizeCode
 		// A '+' beside a string literal joins strings: VB's '&'.
 		s = Regex.Replace(s, @"(?<=\u0002(\d+)\u0003)\s*\+(?![+=])\s*|\s*(?<!\+)\+(?!=)\s*(?=\u0002(\d+)\u0003)", m => literals[int.Parse(m.Groups[1].Success ? m.Groups[1].Value : m.Groups[2].Value)].EndsWith("c") ? m.Value : " " + TextHelper.TempAmpersand + " ");
 		// A char literal beside '-' is its code, as C# subtracts chars as numbers: AscW.
-		s = Regex.Replace(s, @"(?<=-\s*)\u0002(\d+)\u0003|\u0002(\d+)\u0003(?=\s*-)", m => literals[int.Parse(m.Groups[1].Value + m.Groups[2].Value)].EndsWith("c") ? "AscW(" + m.Value + ")" : m.Value);
+		s = Regex.Replace(s, @"(?<=-\s*)\u0002\d+\u0003|\u0002\d+\u0003(?=\s*-)", charCode);
 		// So does a '+' beside a string variable, member or call (ToString()), and each '+' after a joined string.
 		s = Regex.Replace(s, @"(?<=(?:(?<![\w.])(?:\w+\.)*(\w+)(?:\(\))?)?)\s*(?<!\+)\+(?![+=])\s*(?=(?:(?:\w+\.)*(\w+)(?:\(\))?(?![\w.(\[]))?)", m => Array.Exists(new string[] { m.Groups[1].Value, m.Groups[2].Value }, n => stringNames.Contains(n) || n == "ToString") ? " " + TextHelper.TempAmpersand + " " : m.Value);
 		while (s != (s = Regex.Replace(s, @"(" + TextHelper.TempAmpersand + @"\s*(?:!(?!=)\s*)?(?:[\w.@]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)\s*\+(?![+=])\s*", "$1 " + TextHelper.TempAmpersand + " ")))
@@ -1949,17 +1954,19 @@ internal class StylizeCode
 		return string.Join(", ", args.ToArray());
 	}
 
-	private static string ConvertCast(string type, string operand)
+	private static string ConvertCast(string type, string operand, MatchEvaluator charCode)
 	{
+		// A char's code (of a char literal or variable, or a string's char): AscW, cast on where the type is another; a char literal added within a cast to char is its code too.
+		if (type != "object" && (Regex.Replace(operand, @"^\u0002\d+\u0003$", charCode) != operand || OperandType(operand.TrimStart('@')) == "Char" || Regex.IsMatch(operand, @"\.Chars\[[^\[\]]*\]$")))
+			operand = "AscW(" + operand + ")";
+		if (type == "char")
+			operand = Regex.Replace(operand, @"(?<=\+\s*)\u0002\d+\u0003|\u0002\d+\u0003(?=\s*\+)", charCode);
 		// C# drops the fraction where VB's CInt, CLng, ... round: an operand that may hold one is cut with Fix first.
-		if (Regex.IsMatch(type, @"^(u?int|u?long|u?short|s?byte)$") && !IsIntegerOperand(operand) && Regex.IsMatch(Members.GetVariableConvertedType(operand), @"^(Double|Single|Decimal)?$"))
+		if (Regex.IsMatch(type, @"^(u?int|u?long|u?short|s?byte)$") && !operand.StartsWith("AscW(") && !IsIntegerOperand(operand) && Regex.IsMatch(Members.GetVariableConvertedType(operand), @"^(Double|Single|Decimal)?$"))
 			operand = "Fix(" + operand + ")";
-		// A char's code: AscW.
-		if (type == "int" && Members.GetVariableConvertedType(operand) == "Char")
-			return "AscW(" + operand + ")";
 		switch (type)
 		{
-			case "int": return "CInt(" + operand + ")";
+			case "int": return operand.StartsWith("AscW(") ? operand : "CInt(" + operand + ")";
 			case "long": return "CLng(" + operand + ")";
 			case "short": return "CShort(" + operand + ")";
 			case "byte": return "CByte(" + operand + ")";
