@@ -84,6 +84,10 @@ internal class StylizeCode
 	};
 
 	private const string typePattern = @"[A-Za-z_][\w.]*(?:<[\w\s,.<>\[\]?]*>)?(?:\[[,\s]*\])*\??";
+	/// <summary>
+	/// A bracketed part with any brackets of its own: a call's arguments.
+	/// </summary>
+	private const string bracketsPattern = @"\((?>[^()]+|\((?<open>)|\)(?<-open>))*(?(open)(?!))\)";
 
 	private class Context
 	{
@@ -430,7 +434,7 @@ internal class StylizeCode
 				// from, and gets no lines to look ahead in.
 				Members.ConvertEventReferences(ref line, passLineType, className, new List<string>(), 0);
 				// An enum or an object joined to a string, or an enum Console writes (by its name, as C# writes it): a variable (named as C# names it), a property or a call of that type, or an enum's value.
-				string joinedOperand = @"[\w.]*\w(?:\((?:[^()]|\([^()]*\))*\))?";
+				string joinedOperand = @"[\w.]*\w(?:" + bracketsPattern + ")?";
 				line = Regex.Replace(line, @"(?<=&=?\s*)" + joinedOperand + @"(?![\w.(])|(?<![\w.])" + joinedOperand + @"(?=\s*&(?!=))|(?<=\bConsole\.Write(?:Line)?\()" + joinedOperand + @"(?=\))", m =>
 				{
 					string joined = OperandType(m.Value);
@@ -1788,12 +1792,12 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\||[?:]))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+as\s+(" + typePattern + @")", m => "TryCast(" + m.Groups[1].Value + ", " + ConvertType(m.Groups[2].Value) + ")");
 		// Casts to keyword types (of a negated operand too, and again for those within the operands) and simple casts "(Type)name", of an element or a member after a call or an element too.
-		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?[\w.]+(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\((?:[^()]|\([^()]*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value))))
+		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?[\w.]+(?:" + bracketsPattern + @"|\[[^\[\]]*\]|\.\w+)*|\((?:[^()]|\([^()]*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value))))
 		{
 		}
 		// A cast to an enum of a literal or a call.
-		s = Regex.Replace(s, @"\(([A-Z][\w.]*)\)\s*(\d+|[A-Z][\w.]*\((?:[^()]|\([^()]*\))*\))", m => Members.IsEnumType(m.Groups[1].Value) ? "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")" : m.Value);
-		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?(?:\[[,\s]*\])*)\)\s*([a-z_][\w.]*(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\([^()]*\))", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
+		s = Regex.Replace(s, @"\(([A-Z][\w.]*)\)\s*(\d+|[A-Z][\w.]*" + bracketsPattern + @")", m => Members.IsEnumType(m.Groups[1].Value) ? "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")" : m.Value);
+		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?(?:\[[,\s]*\])*)\)\s*([a-z_][\w.]*(?:" + bracketsPattern + @"|\[[^\[\]]*\]|\.\w+)*|" + bracketsPattern + @")", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
 		// Object creation with initializers and arrays.
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]*)\]((?:\s*\[[\s,]*\])*)(\s*\{)?", m => "New " + ConvertType(m.Groups[1].Value) + "(" + UpperBounds(m.Groups[2].Value) + ")" + m.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + (m.Groups[4].Success ? " {" : " {}"));
 		s = Regex.Replace(s, @"\bnew\s*\[\s*\]\s*\{", "{");
