@@ -1139,7 +1139,7 @@ internal class StylizeCode
 
 		// Event wiring.
 		if ((m = Regex.Match(text, @"^([\w.\[\]()]+)\s*(\+|-)=\s*new\s+[\w.]+\s*\(\s*([\w.]+)\s*\)$")).Success)
-			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", AddressOf " + ConvertExpression(m.Groups[3].Value);
+			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", " + Regex.Replace(ConvertExpression(m.Groups[3].Value), "^(?!AddressOf )", "AddressOf ");
 		if ((m = Regex.Match(text, @"^([\w.]+)\s*(\+|-)=\s*((?:\(.*\)|\w+)\s*=>.*|delegate\b.*)$")).Success)
 			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", " + Regex.Replace(ConvertExpression(m.Groups[3].Value), @"^Function(?=\([^()]*\) [^\n]*$)", "Sub");
 
@@ -1786,6 +1786,8 @@ internal class StylizeCode
 		// LINQ's Count, First, Last, Min or Max given a lambda: in VB a collection's own property of
 		// that name (a List's Count, a LinkedList's First) hides it, so it is called on AsEnumerable().
 		s = Regex.Replace(s, @"(?<=[\w)\]\u0003])\.(Count|First|Last|Min|Max)(?=\s*\(\s*(?:Function|Sub)\()", ".AsEnumerable()$0");
+		// A method named without "(" is handed on as a value (a method group): AddressOf.
+		s = Regex.Replace(s, @"(?<![\w.@])((?:@?\w+\.)*)(\w+)(?![\w.(\[<]|\s*\()", m => IsMethodGroup(m.Groups[1].Value.TrimEnd('.').Replace("@", ""), m.Groups[2].Value) ? "AddressOf " + m.Value : m.Value);
 		// typeof, default, sizeof, is, as.
 		s = Regex.Replace(s, @"\btypeof\s*\(([^()]*)\)", m => "GetType(" + ConvertType(m.Groups[1].Value) + ")");
 		s = Regex.Replace(s, @"\bdefault\s*\(([^()]*)\)", m => "CType(Nothing, " + ConvertType(m.Groups[1].Value) + ")");
@@ -1875,6 +1877,37 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\u0002(\d+)\u0003", m => literals[int.Parse(m.Groups[1].Value)]);
 		s = Regex.Replace(s, @"Function(\([^()]*\)) ?\u0004(\d+)\u0005", m => bodies[int.Parse(m.Groups[2].Value)].Substring(bodies[int.Parse(m.Groups[2].Value)].LastIndexOf(' ') + 1) + m.Groups[1].Value + bodies[int.Parse(m.Groups[2].Value)]);
 		return s.Trim();
+	}
+
+	private static Dictionary<string, Type> frameworkTypes;
+
+	/// <summary>
+	/// Whether a name on a C# line is a method: one its class declares, named alone or after
+	/// this (not an enum's member); or one of a framework type (its members read by reflection),
+	/// named after the type or after a variable of that type (Math.Sqrt, int.Parse, seen.Add
+	/// with a List(Of Double) seen).
+	/// </summary>
+	private static bool IsMethodGroup(string qualifier, string name)
+	{
+		Context current = passBlocks == null ? null : TypeOf(passBlocks);
+		if (qualifier.Length == 0 || qualifier == "this")
+			return current != null && passBlocks.Peek().Kind != "Enum" && current.Methods.Contains(" " + name + " ") && !TypeParser.IsTypeName(name) && Members.GetVariableConvertedType(name).Length == 0;
+		string type = Members.GetVariableConvertedType(qualifier.Replace("this.", Constants.Me + "."));
+		Match generic = Regex.Match(type.Length > 0 ? type : ConvertType(qualifier), @"^(?:[\w.]*\.)?(\w+)(?:\(Of (.*)\))?$");
+		if (!generic.Success || TypeParser.IsTypeName(generic.Groups[1].Value))
+			return false;
+		if (frameworkTypes == null)
+		{
+			frameworkTypes = new Dictionary<string, Type>();
+			foreach (System.Reflection.Assembly assembly in new System.Reflection.Assembly[] { typeof(object).Assembly, typeof(Uri).Assembly, typeof(System.Linq.Enumerable).Assembly })
+				foreach (Type t in assembly.GetExportedTypes())
+					if (!frameworkTypes.ContainsKey(t.Name))
+						frameworkTypes[t.Name] = t;
+		}
+		string systemName = Microsoft.VisualBasic.Information.SystemTypeName(generic.Groups[1].Value);
+		Type found;
+		System.Reflection.MemberInfo[] members = frameworkTypes.TryGetValue(systemName != null ? systemName.Substring(7) : generic.Groups[1].Value + (generic.Groups[2].Success ? "`" + SplitTopLevel(generic.Groups[2].Value, ',').Count : ""), out found) ? found.GetMember(name) : new System.Reflection.MemberInfo[0];
+		return members.Length > 0 && Array.TrueForAll(members, member => member is System.Reflection.MethodInfo);
 	}
 
 	/// <summary>

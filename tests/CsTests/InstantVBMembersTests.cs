@@ -49,5 +49,20 @@ namespace CsTests
             Assert.Contains("        Dim total_Renamed As Integer = 10, count As Integer = 4\r\n        Console.WriteLine(Total() \\ count & \" made \" & Money.Made & (total_Renamed + 1) \\ count & \" \" & all(0).ToString())\r\n", vb);
             Assert.Contains("            Console.WriteLine(pair.Key & \" \" & pair.Value.ToString())\r\n", vb);
         }
+        [Fact]
+        public void MethodGroupsAndCastsOfCallsBecomeValidVB()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(InstantVBConversionTests.Clean(
+                "enum Level { Low, High }\nclass Person { public Level Rank; }\nclass Meter { public event Action<double> Changed; }\nclass Program\n{\n" +
+                "    static int Twice(int x) { return x * 2; }\n    static void Main()\n    {\n        List<double> seen = new List<double>();\n        List<Person> people = new List<Person>();\n" +
+                "        int[] nums = Array.ConvertAll(\"1,2\".Split(','), int.Parse);\n        Array.ForEach(nums, Console.WriteLine);\n        Func<double, double> f = Math.Sqrt;\n" +
+                "        Func<int, int> g = Twice;\n        Meter t = new Meter();\n        t.Changed += seen.Add;\n        Console.WriteLine(\"top \" + (Level)people.Max(p => (int)p.Rank));\n    }\n}\n", false), true, false, false, false);
+            // A method of a framework type, of a variable of one or of the class, handed on as a value.
+            Assert.Contains("        Dim nums As Integer() = Array.ConvertAll(\"1,2\".Split(\",\"c), AddressOf Integer.Parse)\r\n        Array.ForEach(nums, AddressOf Console.WriteLine)\r\n" +
+                "        Dim f As Func(Of Double, Double) = AddressOf Math.Sqrt\r\n        Dim g As Func(Of Integer, Integer) = AddressOf Twice\r\n", vb);
+            Assert.Contains("        AddHandler t.Changed, AddressOf seen.Add\r\n", vb);
+            // A cast of a call whose argument holds brackets of its own, joined to a string by its name.
+            Assert.Contains("        Console.WriteLine(\"top \" & CType(people.AsEnumerable().Max(Function(p) CInt(p.Rank)), Level).ToString())\r\n", vb);
+        }
     }
 }
