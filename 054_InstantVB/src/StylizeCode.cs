@@ -84,6 +84,10 @@ internal class StylizeCode
 	};
 
 	private const string typePattern = @"[A-Za-z_][\w.]*(?:<[\w\s,.<>\[\]?]*>)?(?:\[[,\s]*\])*\??";
+	/// <summary>
+	/// A bracketed part with any brackets of its own: a call's arguments.
+	/// </summary>
+	private const string bracketsPattern = @"\((?>[^()]+|\((?<open>)|\)(?<-open>))*(?(open)(?!))\)";
 
 	private class Context
 	{
@@ -435,7 +439,7 @@ internal class StylizeCode
 				// from, and gets no lines to look ahead in.
 				Members.ConvertEventReferences(ref line, passLineType, className, new List<string>(), 0);
 				// An enum or an object joined to a string, or an enum Console writes (by its name, as C# writes it): a variable (named as C# names it), a property or a call of that type (read from a call or an element too), or an enum's value; a bracketed operation of such an object.
-				string joinedOperand = @"[\w.]*\w(?:\((?:[^()]|\([^()]*\))*\)\.\w+)*(?:\((?:[^()]|\([^()]*\))*\))?", bracketed = @"|\((?:[^()]|\([^()]*\))*\)";
+				string joinedOperand = @"[\w.]*\w(?:" + bracketsPattern + @"\.\w+)*(?:" + bracketsPattern + ")?", bracketed = "|" + bracketsPattern;
 				line = Regex.Replace(line, @"(?<=&=?\s*)(?:" + joinedOperand + bracketed + @")(?![\w.(])|(?<![\w.])(?:" + joinedOperand + bracketed + @")(?=\s*&(?!=))|(?<=\bConsole\.Write(?:Line)?\()" + joinedOperand + @"(?=\))", m =>
 				{
 					Predicate<string> isObject = t => t.Length > 0 && !Conversion.VBTypeKeywords.ContainsKey(t) && !Regex.IsMatch(t, @"^(var|Nullable\(.*|T([A-Z]\w*)?)$");
@@ -1149,7 +1153,7 @@ internal class StylizeCode
 
 		// Event wiring.
 		if ((m = Regex.Match(text, @"^([\w.\[\]()]+)\s*(\+|-)=\s*new\s+[\w.]+\s*\(\s*([\w.]+)\s*\)$")).Success)
-			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", AddressOf " + ConvertExpression(m.Groups[3].Value);
+			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", " + Regex.Replace(ConvertExpression(m.Groups[3].Value), "^(?!AddressOf )", "AddressOf ");
 		if ((m = Regex.Match(text, @"^([\w.]+)\s*(\+|-)=\s*((?:\(.*\)|\w+)\s*=>.*|delegate\b.*)$")).Success)
 			return (m.Groups[2].Value == "+" ? "AddHandler " : "RemoveHandler ") + ConvertExpression(m.Groups[1].Value) + ", " + Regex.Replace(ConvertExpression(m.Groups[3].Value), @"^Function(?=\([^()]*\) [^\n]*$)", "Sub");
 
@@ -1802,18 +1806,20 @@ internal class StylizeCode
 		// LINQ's Count, First, Last, Min or Max given a lambda: in VB a collection's own property of
 		// that name (a List's Count, a LinkedList's First) hides it, so it is called on AsEnumerable().
 		s = Regex.Replace(s, @"(?<=[\w)\]\u0003])\.(Count|First|Last|Min|Max)(?=\s*\(\s*(?:Function|Sub)\()", ".AsEnumerable()$0");
+		// A method named without "(" is handed on as a value (a method group): AddressOf.
+		s = Regex.Replace(s, @"(?<![\w.@])((?:@?\w+\.)*)(\w+)(?![\w.(\[<]|\s*\()", m => IsMethodGroup(m.Groups[1].Value.TrimEnd('.').Replace("@", ""), m.Groups[2].Value) ? "AddressOf " + m.Value : m.Value);
 		// typeof, default, sizeof, is, as.
 		s = Regex.Replace(s, @"\btypeof\s*\(([^()]*)\)", m => "GetType(" + ConvertType(m.Groups[1].Value) + ")");
 		s = Regex.Replace(s, @"\bdefault\s*\(([^()]*)\)", m => "CType(Nothing, " + ConvertType(m.Groups[1].Value) + ")");
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+is\s+(" + typePattern + @")(?=\s*($|\)|&&|\|\||[?:]))", m => "TypeOf " + m.Groups[1].Value + " Is " + ConvertType(m.Groups[2].Value));
 		s = Regex.Replace(s, @"((?:[\w.]|\([^()]*\)|\[[^\[\]]*\])+)\s+as\s+(" + typePattern + @")", m => "TryCast(" + m.Groups[1].Value + ", " + ConvertType(m.Groups[2].Value) + ")");
 		// Casts to keyword types (of a negated operand too, and again for those within the operands) and simple casts "(Type)name", of an element or a member after a call or an element too.
-		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?@?[\w.]+(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\u0002\d+\u0003|\((?:[^()]|\((?:[^()]|\([^()]*\))*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value, charCode))))
+		while (s != (s = Regex.Replace(s, @"\(((?:int|long|short|byte|bool|string|object|double|float|decimal|char|uint|ulong|ushort|sbyte)(?:\[[,\s]*\])*)\)\s*(-?@?[\w.]+(?:" + bracketsPattern + @"|\[[^\[\]]*\]|\.\w+)*|\u0002\d+\u0003|\((?:[^()]|\((?:[^()]|\([^()]*\))*\))*\))", m => ConvertCast(m.Groups[1].Value, m.Groups[2].Value, charCode))))
 		{
 		}
 		// A cast to an enum of a literal or a call.
-		s = Regex.Replace(s, @"\(([A-Z][\w.]*)\)\s*(\d+|[A-Z][\w.]*\((?:[^()]|\([^()]*\))*\))", m => Members.IsEnumType(m.Groups[1].Value) ? "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")" : m.Value);
-		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?(?:\[[,\s]*\])*)\)\s*([a-z_][\w.]*(?:\([^()]*\)|\[[^\[\]]*\]|\.\w+)*|\([^()]*\))", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
+		s = Regex.Replace(s, @"\(([A-Z][\w.]*)\)\s*(\d+|[A-Z][\w.]*" + bracketsPattern + @")", m => Members.IsEnumType(m.Groups[1].Value) ? "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")" : m.Value);
+		s = Regex.Replace(s, @"\(([A-Z][\w.]*(?:<[\w\s,<>]*>)?(?:\[[,\s]*\])*)\)\s*([a-z_][\w.]*(?:" + bracketsPattern + @"|\[[^\[\]]*\]|\.\w+)*|" + bracketsPattern + @")", m => "CType(" + m.Groups[2].Value + ", " + ConvertType(m.Groups[1].Value) + ")");
 		// Object creation with initializers and arrays.
 		s = Regex.Replace(s, @"\bnew\s+(" + typePattern.Replace(@"(?:\[[,\s]*\])*\??", "") + @")\s*\[([^\]]*)\]((?:\s*\[[\s,]*\])*)(\s*\{)?", m => "New " + ConvertType(m.Groups[1].Value) + "(" + UpperBounds(m.Groups[2].Value) + ")" + m.Groups[3].Value.Replace(" ", "").Replace('[', '(').Replace(']', ')') + (m.Groups[4].Success ? " {" : " {}"));
 		s = Regex.Replace(s, @"\bnew\s*\[\s*\]\s*\{", "{");
@@ -1898,6 +1904,37 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"\u0002(\d+)\u0003", m => literals[int.Parse(m.Groups[1].Value)]);
 		s = Regex.Replace(s, @"Function(\([^()]*\)) ?\u0004(\d+)\u0005", m => bodies[int.Parse(m.Groups[2].Value)].Substring(bodies[int.Parse(m.Groups[2].Value)].LastIndexOf(' ') + 1) + m.Groups[1].Value + bodies[int.Parse(m.Groups[2].Value)]);
 		return s.Trim();
+	}
+
+	private static Dictionary<string, Type> frameworkTypes;
+
+	/// <summary>
+	/// Whether a name on a C# line is a method: one its class declares, named alone or after
+	/// this (not an enum's member); or one of a framework type (its members read by reflection),
+	/// named after the type or after a variable of that type (Math.Sqrt, int.Parse, seen.Add
+	/// with a List(Of Double) seen).
+	/// </summary>
+	private static bool IsMethodGroup(string qualifier, string name)
+	{
+		Context current = passBlocks == null ? null : TypeOf(passBlocks);
+		if (qualifier.Length == 0 || qualifier == "this")
+			return current != null && passBlocks.Peek().Kind != "Enum" && current.Methods.Contains(" " + name + " ") && !TypeParser.IsTypeName(name) && Members.GetVariableConvertedType(name).Length == 0;
+		string type = Members.GetVariableConvertedType(qualifier.Replace("this.", Constants.Me + "."));
+		Match generic = Regex.Match(type.Length > 0 ? type : ConvertType(qualifier), @"^(?:[\w.]*\.)?(\w+)(?:\(Of (.*)\))?$");
+		if (!generic.Success || TypeParser.IsTypeName(generic.Groups[1].Value))
+			return false;
+		if (frameworkTypes == null)
+		{
+			frameworkTypes = new Dictionary<string, Type>();
+			foreach (System.Reflection.Assembly assembly in new System.Reflection.Assembly[] { typeof(object).Assembly, typeof(Uri).Assembly, typeof(System.Linq.Enumerable).Assembly })
+				foreach (Type t in assembly.GetExportedTypes())
+					if (!frameworkTypes.ContainsKey(t.Name))
+						frameworkTypes[t.Name] = t;
+		}
+		string systemName = Microsoft.VisualBasic.Information.SystemTypeName(generic.Groups[1].Value);
+		Type found;
+		System.Reflection.MemberInfo[] members = frameworkTypes.TryGetValue(systemName != null ? systemName.Substring(7) : generic.Groups[1].Value + (generic.Groups[2].Success ? "`" + SplitTopLevel(generic.Groups[2].Value, ',').Count : ""), out found) ? found.GetMember(name) : new System.Reflection.MemberInfo[0];
+		return members.Length > 0 && Array.TrueForAll(members, member => member is System.Reflection.MethodInfo);
 	}
 
 	/// <summary>

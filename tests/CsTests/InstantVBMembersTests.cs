@@ -51,15 +51,24 @@ namespace CsTests
         }
 
         [Fact]
-        public void JoinedObjectsAndCharCastsBecomeValidVB()
+        public void MethodGroupsJoinedObjectsCharCastsAndCastsOfCallsBecomeValidVB()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(InstantVBConversionTests.Clean(
-                "enum Kind { Start, End }\nstruct Point\n{\n    public int X;\n    public static Point operator +(Point a, Point b) { a.X += b.X; return a; }\n}\n" +
-                "class Item\n{\n    public Point Where { get; set; }\n    public Kind Type { get; set; }\n}\nclass Program\n{\n    static void Main()\n    {\n" +
+                "enum Kind { Start, End }\nenum Level { Low, High }\nstruct Point\n{\n    public int X;\n    public static Point operator +(Point a, Point b) { a.X += b.X; return a; }\n}\n" +
+                "class Item\n{\n    public Point Where { get; set; }\n    public Kind Type { get; set; }\n}\nclass Person { public Level Rank; }\nclass Meter { public event Action<double> Changed; }\nclass Program\n{\n" +
+                "    static int Twice(int x) { return x * 2; }\n    static void Main()\n    {\n        List<double> seen = new List<double>();\n        List<Person> people = new List<Person>();\n" +
+                "        int[] nums = Array.ConvertAll(\"1,2\".Split(','), int.Parse);\n        Array.ForEach(nums, Console.WriteLine);\n        Func<double, double> f = Math.Sqrt;\n" +
+                "        Func<int, int> g = Twice;\n        Meter t = new Meter();\n        t.Changed += seen.Add;\n        Console.WriteLine(\"top \" + (Level)people.Max(p => (int)p.Rank));\n" +
                 "        List<Item> items = new List<Item>();\n        Item[] all = items.ToArray();\n        Point a = new Point(), b = new Point();\n" +
                 "        Console.WriteLine(\" \" + items[1].Where + \" \" + all[all.Length - 1].Type + \" sum \" + (a + b));\n" +
                 "        char next = 'b', c = 'x';\n        int code = (int)'A' + (int)next;\n        int[] counts = new int[26];\n" +
                 "        counts[c - 'a']++;\n        Console.WriteLine((char)('a' + (c - 'a' + 3) % 26));\n    }\n}\n", false), true, false, false, false);
+            // A method of a framework type, of a variable of one or of the class, handed on as a value.
+            Assert.Contains("        Dim nums As Integer() = Array.ConvertAll(\"1,2\".Split(\",\"c), AddressOf Integer.Parse)\r\n        Array.ForEach(nums, AddressOf Console.WriteLine)\r\n" +
+                "        Dim f As Func(Of Double, Double) = AddressOf Math.Sqrt\r\n        Dim g As Func(Of Integer, Integer) = AddressOf Twice\r\n", vb);
+            Assert.Contains("        AddHandler t.Changed, AddressOf seen.Add\r\n", vb);
+            // A cast of a call whose argument holds brackets of its own, joined to a string by its name.
+            Assert.Contains("        Console.WriteLine(\"top \" & CType(people.AsEnumerable().Max(Function(p) CInt(p.Rank)), Level).ToString())\r\n", vb);
             // A class's property read from a list's element, an enum member of an element at an expression, a bracketed operation of a structure declaring it.
             Assert.Contains("        Console.WriteLine(\" \" & items(1).Where.ToString() & \" \" & all(all.Length - 1).Type.ToString() & \" sum \" & (a + b).ToString())\r\n", vb);
             // A char's code cast to int, char arithmetic within a cast to char and in an element's index.
