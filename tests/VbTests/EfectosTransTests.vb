@@ -28,20 +28,24 @@ Public Class EfectosTransTests
                      et.Efecto = EfectosTrans.EfectosTrans.TipoEfecto.CortinaHorizontal
                      et.Intervalo = 5
 
+                     Dim start As Image = pic.Image
                      Click(form, "btnReproducir_Click")
                      Assert.Equal("Efecto Iniciado...", estado.Text)
-                     ' Sample each frame: left of the curtain Dibujo1, right of it the white start fading out
-                     Dim seen As Image = Nothing, curtain As Boolean = False
+                     ' Every frame seen before the end: left of the curtain Dibujo1 opaque, right of it the
+                     ' white start fading out (under an alpha GDI+ rounds its white a little below 255)
+                     Dim seen As Image = start, frames As Integer = 0, wrong As Integer = 0
                      PumpUntil(Function()
                                    If pic.Image IsNot seen AndAlso estado.Text <> "Efecto Terminado" Then
                                        seen = pic.Image
+                                       frames += 1
                                        Dim b As Bitmap = CType(seen, Bitmap)
                                        Dim l As Color = b.GetPixel(5, 300), r As Color = b.GetPixel(795, 300)
-                                       If l.A = 255 AndAlso l.B < 200 AndAlso r.A > 0 AndAlso r.A < 255 AndAlso r.R = 255 AndAlso r.B = 255 Then curtain = True
+                                       If Not (l.A = 255 AndAlso l.B < 200 AndAlso r.A > 0 AndAlso r.A < 255 AndAlso Math.Min(r.R, Math.Min(r.G, r.B)) > 200) Then wrong += 1
                                    End If
                                    Return estado.Text = "Efecto Terminado"
                                End Function)
-                     Assert.True(curtain)
+                     Assert.True(frames > 0)
+                     Assert.Equal(0, wrong)
                      Assert.Equal("Efecto Terminado", estado.Text)
                      Dim final As Bitmap = CType(pic.Image, Bitmap)
                      Assert.Equal(255, final.GetPixel(795, 300).A)
