@@ -13,16 +13,17 @@ internal class ConversionHelpers
 
 	/// <summary>
 	/// "name / x" where name holds an integer becomes an integer division ("name \ x"), and
-	/// "x / name" too when checkLeftSide is set. An indexer or a call of name is stepped over.
+	/// "x / name" too when checkLeftSide is set. An indexer or a call of name is stepped over. A
+	/// literal with a decimal point or a real suffix (100m, 2.5) on the other side is no integer.
 	/// </summary>
 	internal static void ConvertIntegerDivision(ref string line, string name, bool checkLeftSide, bool requireQualifier, bool hasArguments, bool hasIndexer)
 	{
 		// A name cast before it ("(double)n / 3") is no integer.
 		string prefix = requireQualifier ? @"(?<=\.)" : @"(?<![\w.)])";
 		string operand = Regex.Escape(name) + (hasArguments || hasIndexer ? @"\s*(\([^()]*\)|\[[^\[\]]*\])?" : "");
-		line = Regex.Replace(line, prefix + "(" + operand + @")\s*/(?![/=*])\s*", m => m.Groups[1].Value + " \\ ");
+		line = Regex.Replace(line, prefix + "(" + operand + @")\s*/(?![/=*]|\s*(?:\d*\.\d|\d+[mMdDfFrR]\b))\s*", m => m.Groups[1].Value + " \\ ");
 		if (checkLeftSide)
-			line = Regex.Replace(line, @"(?<![/*])/(?![/=*])\s*(" + Regex.Escape(name) + @")\b", m => "\\ " + m.Groups[1].Value);
+			line = Regex.Replace(line, @"(?<![/*]|(?:\.\d+|\b\d+[mMdDfFrR])\s*)/(?![/=*])\s*(" + Regex.Escape(name) + @")\b", m => "\\ " + m.Groups[1].Value);
 	}
 
 	/// <summary>

@@ -264,18 +264,18 @@ internal class StylizeCode
 			string tail;
 			if (SplitControlHeader(text, out header, out tail) && tail.Length > 0)
 			{
-				// "if (x) y;" without braces: the statement becomes a one-line block.
+				// "if (x) y;" without braces: the statement, or the block that follows it, becomes a block.
 				text = header;
 				pieces.Insert(i + 1, new Piece { Kind = '{' });
-				pieces.Insert(i + 2, new Piece { Kind = 's', Text = tail, EndsWithSemicolon = true });
-				pieces.Insert(i + 3, new Piece { Kind = '}' });
+				pieces.Insert(i + 2, new Piece { Kind = 's', Text = tail, EndsWithSemicolon = !opensBlock });
+				pieces.Insert(StatementEnd(pieces, i + 2), new Piece { Kind = '}' });
 				opensBlock = true;
 			}
 			else if (!opensBlock && !piece.EndsWithSemicolon && SplitControlHeader(text, out header, out tail) && i + 1 < pieces.Count && pieces[i + 1].Kind == 's')
 			{
 				// "if (x)" with the statement on the next line.
 				pieces.Insert(i + 1, new Piece { Kind = '{' });
-				pieces.Insert(i + 3, new Piece { Kind = '}' });
+				pieces.Insert(StatementEnd(pieces, i + 2), new Piece { Kind = '}' });
 				opensBlock = true;
 			}
 
@@ -1197,11 +1197,12 @@ internal class StylizeCode
 		if ((m = Regex.Match(text, @"^(?:this\.)?(\w+)\s*\((.*)\)$")).Success && declaredEvents.Contains(m.Groups[1].Value))
 			return "RaiseEvent " + m.Groups[1].Value + "(" + ConvertExpression(m.Groups[2].Value) + ")";
 		string expression = ConvertExpression(text);
-		// A statement can't start with '(' in VB: "((Circle)obj).Draw()" loses its outer brackets.
+		// A statement can't start with '(' in VB: "((Circle)obj).Draw()" loses its outer brackets,
+		// and "(a * b).Print()" or "(a ?? b).Print()" is called.
 		int closing = expression.StartsWith("(") ? FindClose(expression, 0) : -1;
 		if (closing > 0 && SplitTopLevel(expression.Substring(1, closing - 1), ' ').Count == 1)
 			expression = expression.Substring(1, closing - 1) + expression.Substring(closing + 1);
-		if (Regex.IsMatch(text, @"^new\s"))
+		if (Regex.IsMatch(text, @"^new\s") || Regex.IsMatch(expression, @"^(\(|If\()"))
 			return "Call " + expression;
 		return expression;
 	}
@@ -1339,6 +1340,31 @@ internal class StylizeCode
 			return true;
 		}
 		return false;
+	}
+
+	/// <summary>
+	/// The index after the statement that starts at pieces[index]: one that opens a block ends
+	/// with it, a control header without braces with the statement after it, and an if or a try
+	/// with its else, catch or finally (the last of headers that follow each other: "for (...) if (...)").
+	/// </summary>
+	private static int StatementEnd(List<Piece> pieces, int index)
+	{
+		string header, tail, last = pieces[index].Text.Trim();
+		while (!pieces[index].EndsWithSemicolon && SplitControlHeader(last, out header, out tail) && tail.Length > 0)
+			last = tail;
+		int end = index + 1;
+		if (end < pieces.Count && pieces[end].Kind == '{')
+			for (int depth = 0; end < pieces.Count; end++)
+			{
+				if (pieces[end].Kind == '{') depth++;
+				else if (pieces[end].Kind == '}' && --depth == 0) { end++; break; }
+			}
+		else if (end < pieces.Count && pieces[end].Kind == 's' && !pieces[index].EndsWithSemicolon && SplitControlHeader(last, out header, out tail) && tail.Length == 0)
+			end = StatementEnd(pieces, end);
+		if (end < pieces.Count && pieces[end].Kind == 's' && (Regex.IsMatch(last, @"^(else\s+)?if\b") && Regex.IsMatch(pieces[end].Text.Trim(), @"^else\b") ||
+			Regex.IsMatch(last, @"^(try|catch)\b") && Regex.IsMatch(pieces[end].Text.Trim(), @"^(catch|finally)\b")))
+			end = StatementEnd(pieces, end);
+		return end;
 	}
 
 	private static int FindClose(string text, int open)
@@ -1847,6 +1873,12 @@ internal class StylizeCode
 		s = Regex.Replace(s, @"(?<=-\s*)\u0002\d+\u0003|\u0002\d+\u0003(?=\s*-)", charCode);
 		// So does a '+' beside a string variable, member or call (ToString()), and each '+' after a joined string.
 		s = Regex.Replace(s, @"(?<=(?:(?<![\w.])(?:\w+\.)*(\w+)(?:\(\))?)?)\s*(?<!\+)\+(?![+=])\s*(?=(?:(?:\w+\.)*(\w+)(?:\(\))?(?![\w.(\[]))?)", m => Array.Exists(new string[] { m.Groups[1].Value, m.Groups[2].Value }, n => stringNames.Contains(n) || n == "ToString") ? " " + TextHelper.TempAmpersand + " " : m.Value);
+		// So does a '+' beside a bracketed conditional with a string literal for a result.
+		s = Regex.Replace(s, @"(?<![\w\])])(" + bracketsPattern + @")\s*\+(?![+=])\s*|\s*(?<!\+)\+(?!=)\s*(?=(" + bracketsPattern + "))", m =>
+		{
+			Match c = Regex.Match(m.Groups[1].Value + m.Groups[2].Value, @"^\((?:[^()?]|" + bracketsPattern + @")*\?\s*\u0002(\d+)\u0003\s*:|:\s*\u0002(\d+)\u0003\s*\)$");
+			return c.Success && !literals[int.Parse(c.Groups[1].Value + c.Groups[2].Value)].EndsWith("c") ? m.Groups[1].Value + " " + TextHelper.TempAmpersand + " " : m.Value;
+		});
 		while (s != (s = Regex.Replace(s, @"(" + TextHelper.TempAmpersand + @"\s*(?:!(?!=)\s*)?(?:[\w.@]|\u0002\d+\u0003|\((?:[^()]|\([^()]*\))*\))+)\s*\+(?![+=])\s*", "$1 " + TextHelper.TempAmpersand + " ")))
 		{
 		}

@@ -256,5 +256,18 @@ namespace CsTests
             Assert.Contains("        Dim [next] As Func(Of Integer) = Function()\r\n            id += 1\r\n            Return id - 1\r\n        End Function\r\n", vb);
             Assert.Contains(" = New List(Of Item) From { New Item With { .Name = \"a\" }, New Item With { .Tags = New List(Of Integer) From { 1, 2 } } }\r\n", vb);
         }
+
+        [Fact]
+        public void RealLiteralDivisionsNestedBracelessLoopsBracketStatementsAndBracketedStringConditionalsBecomeValidVB()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(Clean(
+                "class M\n{\n    static void F(decimal price, int percent, double[,] cells, M a)\n    {\n        price = price * percent / 100m;\n" +
+                "        for (int i = 0; i < 2; i++)\n            for (int j = 0; j < 2; j++)\n                if (i == j)\n                {\n                    cells[i, j] = 1;\n                }\n                else\n                    cells[i, j] = 0;\n" +
+                "        (a * a).Print();\n        string row = \"\";\n        row += (percent > 0 ? \" \" : \"\") + cells[0, 0];\n    }\n}\n", false), true, false, false, false);
+            Assert.Contains("        price = price * percent / 100D\r\n", vb);
+            Assert.Contains("        For i As Integer = 0 To 1\r\n            For j As Integer = 0 To 1\r\n                If i = j Then\r\n                    cells(i, j) = 1\r\n                Else\r\n" +
+                "                    cells(i, j) = 0\r\n                End If\r\n            Next\r\n        Next\r\n        Call (a * a).Print()\r\n", vb);
+            Assert.Contains("        row &= (If(percent > 0, \" \", \"\")) & cells(0, 0)\r\n", vb);
+        }
     }
 }
