@@ -130,7 +130,7 @@ namespace WifiExample
 
                 // This one name is the profile name, the SSID in both profile XMLs and the profile
                 // that WlanConnect is told to use, so all three always stay in step.
-                wlan = "this is wifi lan name";
+                wlan = sNetSSId;
 
                 // The name and key go into the XML unescaped, so they must not hold XML markup
                 // characters such as < or &. Under WPA a passPhrase key must also be 8 to 63
@@ -148,7 +148,7 @@ namespace WifiExample
                     flags = 0 //IN, Flags used for connection
                 };
 
-                // Only open and WPA networks are handled. Any other algorithm leaves the switch
+                // Only open and WPA-PSK networks are handled. Any other algorithm leaves the switch
                 // without saving a profile or connecting.
                 switch (connType) {
 
@@ -201,7 +201,7 @@ namespace WifiExample
 
                                 // set connection to network
                                 IntPtr pConnectionParameters = System.Runtime.InteropServices.Marshal.AllocHGlobal(System.Runtime.InteropServices.Marshal.SizeOf(wlanConnectionParameters));
-                                System.Runtime.InteropServices.Marshal.StructureToPtr(wlanConnectionParameters, pConnectionParameters, true);
+                                System.Runtime.InteropServices.Marshal.StructureToPtr(wlanConnectionParameters, pConnectionParameters, false);
 
                                 IntPtr pInterfaceGuid = System.Runtime.InteropServices.Marshal.AllocHGlobal(System.Runtime.InteropServices.Marshal.SizeOf(InterfaceGuid));
                                 System.Runtime.InteropServices.Marshal.StructureToPtr(InterfaceGuid, pInterfaceGuid, true);
@@ -222,7 +222,7 @@ namespace WifiExample
                             break;
                         }
 
-                    case Wlan.DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_WPA: {
+                    case Wlan.DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_WPA_PSK: {
                             // WPA connection
                             sProfileXMLData = String.Format("<?xml version=\"1.0\"?>" +
                                     "<WLANProfile xmlns=\"http://www.microsoft.com/networking/WLAN/profile/v1\">" +
@@ -270,7 +270,7 @@ namespace WifiExample
 
                                 // set connection to network
                                 IntPtr pConnectionParameters = System.Runtime.InteropServices.Marshal.AllocHGlobal(System.Runtime.InteropServices.Marshal.SizeOf(wlanConnectionParameters));
-                                System.Runtime.InteropServices.Marshal.StructureToPtr(wlanConnectionParameters, pConnectionParameters, true);
+                                System.Runtime.InteropServices.Marshal.StructureToPtr(wlanConnectionParameters, pConnectionParameters, false);
 
                                 IntPtr pInterfaceGuid = System.Runtime.InteropServices.Marshal.AllocHGlobal(System.Runtime.InteropServices.Marshal.SizeOf(InterfaceGuid));
                                 System.Runtime.InteropServices.Marshal.StructureToPtr(InterfaceGuid, pInterfaceGuid, true);
@@ -311,7 +311,7 @@ namespace WifiExample
                 // Only the first uSSIDLength bytes are read. If reading throws, the error is
                 // logged and whatever was built so far is returned.
                 for (int i = 0; i < ssid.uSSIDLength; i++) {
-                    sTmp = sTmp + ssid.ucSSID[i];
+                    sTmp = sTmp + (char)ssid.ucSSID[i];
                 }
             } catch (Exception err) {
                 LogWrite(err.Message, System.Reflection.MethodBase.GetCurrentMethod().Name);

@@ -5,7 +5,7 @@
 //
 // File format, one entry a line ('#' starts a comment):
 //   interface[|<label>]
-//   network|<SSID>|<auth: open, wpa, rsna_psk>|<rssi dBm>[|<profile name>]
+//   network|<SSID>|<auth: open, wpa, wpa_psk, rsna_psk>|<rssi dBm>[|<profile name>]
 // Each network belongs to the interface above it.
 using System;
 using System.Collections.Generic;
@@ -23,7 +23,7 @@ namespace NativeWifi
 
     public enum DOT11_AUTH_ALGORITHM : uint
     {
-      DOT11_AUTH_ALGO_80211_OPEN = 1, DOT11_AUTH_ALGO_WPA = 3, DOT11_AUTH_ALGO_RSNA_PSK = 7
+      DOT11_AUTH_ALGO_80211_OPEN = 1, DOT11_AUTH_ALGO_WPA = 3, DOT11_AUTH_ALGO_WPA_PSK = 4, DOT11_AUTH_ALGO_RSNA_PSK = 7
     }
 
     [Flags]
@@ -94,6 +94,7 @@ namespace NativeWifi
       {
         case "open": return DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_80211_OPEN;
         case "wpa": return DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_WPA;
+        case "wpa_psk": return DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_WPA_PSK;
         case "rsna_psk": return DOT11_AUTH_ALGORITHM.DOT11_AUTH_ALGO_RSNA_PSK;
         default: throw new InvalidDataException("WLAN_NETWORKS: unknown authentication " + name);
       }

@@ -38,9 +38,10 @@ namespace CsTests
         [Fact]
         public void SetsAProfileAndConnectsForEachOpenOrWpaNetwork()
         {
-            var log = Run("interface|wlan0\nnetwork|HomeNet|open|-48\nnetwork|Cafe|wpa|-67\nnetwork|Other|rsna_psk|-81\n");
-            Assert.Equal(2, log.Count(l => l == "Info: Wifi network <this is wifi lan name> enabled to connection."));
-            Assert.Equal(2, log.Count(l => l == "Info: Connected to <this is wifi lan name>."));
+            var log = Run("interface|wlan0\nnetwork|HomeNet|open|-48\nnetwork|Cafe|wpa_psk|-67\nnetwork|Office|wpa|-81\n");
+            Assert.Equal(new[] { "Info: Wifi network <HomeNet> enabled to connection.", "Info: Wifi network <Cafe> enabled to connection." },
+                log.Where(l => l.EndsWith("enabled to connection.")));
+            Assert.Equal(new[] { "Info: Connected to <HomeNet>.", "Info: Connected to <Cafe>." }, log.Where(l => l.StartsWith("Info: Connected")));
             Assert.Equal(3, log.Count(l => l == "Info: Start [Wifi_SetProfile]"));
             Assert.Equal("Info: End [GetListiWifiConnection]", log.Last());
         }
