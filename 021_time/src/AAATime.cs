@@ -110,10 +110,10 @@ namespace time
     public TimeManager (int d) { delay_=d; me = new Thread(run); }
 
     public void addTimed(Timed el)
-    { clocked = ImmutableList.add(clocked,el) ; }
+    { lock (this) { clocked = ImmutableList.add(clocked,el) ; } }
 
     public void removeTimed(Timed el)
-    { clocked = ImmutableList.remove(clocked,el) ; }
+    { lock (this) { clocked = ImmutableList.remove(clocked,el) ; } }
 
     /* Multithread */
 
@@ -125,9 +125,11 @@ namespace time
         // Each foreach takes the list head current at its start, so a participant added or removed
         // during a pass only counts from the next loop; removals in pretick already apply to the
         // tick loop.
-        try { foreach ( Timed t in clocked ) 
+        try { ImmutableList l = clocked ;
+              if ( l != null ) foreach ( Timed t in l ) 
               { t.pretick() ; }
-              foreach ( Timed t in clocked ) { t.tick() ; }
+              l = clocked ;
+              if ( l != null ) foreach ( Timed t in l ) { t.tick() ; }
             }
         catch ( TimeStop )
         { Console.WriteLine("*** TimeStop") ; return ; }

@@ -26,5 +26,24 @@ namespace CsTests
                 "Tick consumer True", "Tick producer", "Transfer", "*** TimeStop" },
                 output.ToString().Replace("\r", "").TrimEnd('\n').Split('\n'));
         }
+
+        class Stopper : time.Timed
+        {
+            public bool ticked;
+            public void pretick() { }
+            public void tick() { ticked = true; throw new time.TimeStop(); }
+        }
+
+        [Fact]
+        public void ClockStartedBeforeAnyParticipantTicksOneAddedLater()
+        {
+            var clock = new time.TimeManager(5);
+            var stopper = new Stopper();
+            clock.me.Start();
+            Thread.Sleep(100);
+            clock.addTimed(stopper);
+            Assert.True(clock.me.Join(20000));
+            Assert.True(stopper.ticked);
+        }
     }
 }
