@@ -189,17 +189,23 @@ namespace invaders
     public int shields {
       get { return shields_; }
       set { shields_= value;
-	label1.Text= "Shields: " + shields_ + "    Aliens: " + aliens_;
-	label1.Invalidate();
+	showCounts();
       }
     }
     int aliens_= 0;
     public int aliensN {
       get { return aliens_; }
       set { aliens_= value;
-	label1.Text= "Shields: " + shields_ + "    Aliens: " + aliens_;
-	label1.Invalidate();
+	showCounts();
       }
+    }
+    private void showCounts() {
+      if (label1.InvokeRequired) {
+	label1.BeginInvoke(new MethodInvoker(showCounts));
+	return;
+      }
+      label1.Text= "Shields: " + shields_ + "    Aliens: " + aliens_;
+      label1.Invalidate();
     }
     /** Called from ship when hit by an alien.
      */
