@@ -19,13 +19,13 @@ internal static class CastConversionFunctions
 		int intStartingSafeCastIdx = - 1;
 		int intStartingDynamicCastIdx = - 1;
 		
-		while ((intStartingStaticCastIdx = _g1152._g1207(line, "static_cast<", intSearchStartingIdx + 1, false, true)) > - 1 || ((intStartingSafeCastIdx = _g1152._g1207(line, "safe_cast<", intSearchStartingIdx + 1, false, true)) > - 1 || ((intStartingDynamicCastIdx = _g1152._g1207(line, "dynamic_cast<", intSearchStartingIdx + 1, false, true)) > - 1)))
+		while ((intStartingStaticCastIdx = _g1152._g1207(line, "static_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingSafeCastIdx = _g1152._g1207(line, "safe_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingDynamicCastIdx = _g1152._g1207(line, "dynamic_cast<", intSearchStartingIdx + 1, false, true)) > - 1)))
 		{
-			if (intStartingStaticCastIdx > - 1)
+			if (intStartingStaticCastIdx > - 1 && (intStartingSafeCastIdx == - 1 || intStartingStaticCastIdx < intStartingSafeCastIdx) && (intStartingDynamicCastIdx == - 1 || intStartingStaticCastIdx < intStartingDynamicCastIdx))
 			{
 				intSearchStartingIdx = intStartingStaticCastIdx;
 			}
-			else if (intStartingSafeCastIdx > - 1)
+			else if (intStartingSafeCastIdx > - 1 && (intStartingDynamicCastIdx == - 1 || intStartingSafeCastIdx < intStartingDynamicCastIdx))
 			{
 				intSearchStartingIdx = intStartingSafeCastIdx;
 			}
@@ -63,13 +63,13 @@ internal static class CastConversionFunctions
 			} //end if
 		}
 		intSearchStartingIdx = - 1;
-		while ((intStartingStaticCastIdx = _g1152._g1207(line, "(static_cast<", intSearchStartingIdx + 1, false, true)) > - 1 || ((intStartingSafeCastIdx = _g1152._g1207(line, "(safe_cast<", intSearchStartingIdx + 1, false, true)) > - 1 || ((intStartingDynamicCastIdx = _g1152._g1207(line, "(dynamic_cast<", intSearchStartingIdx + 1, false, true)) > - 1)))
+		while ((intStartingStaticCastIdx = _g1152._g1207(line, "(static_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingSafeCastIdx = _g1152._g1207(line, "(safe_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingDynamicCastIdx = _g1152._g1207(line, "(dynamic_cast<", intSearchStartingIdx + 1, false, true)) > - 1)))
 		{
-			if (intStartingStaticCastIdx > - 1)
+			if (intStartingStaticCastIdx > - 1 && (intStartingSafeCastIdx == - 1 || intStartingStaticCastIdx < intStartingSafeCastIdx) && (intStartingDynamicCastIdx == - 1 || intStartingStaticCastIdx < intStartingDynamicCastIdx))
 			{
 				intSearchStartingIdx = intStartingStaticCastIdx;
 			}
-			else if (intStartingSafeCastIdx > - 1)
+			else if (intStartingSafeCastIdx > - 1 && (intStartingDynamicCastIdx == - 1 || intStartingSafeCastIdx < intStartingDynamicCastIdx))
 			{
 				intSearchStartingIdx = intStartingSafeCastIdx;
 			}
