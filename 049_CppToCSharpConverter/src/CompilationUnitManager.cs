@@ -174,7 +174,7 @@ internal static class CompilationUnitManager
 					{
 						_dctDirectiveFiles[strDirective].Add(fileName);
 					}
-					return;
+					break;
 				} //end if
 			}
 		}
