@@ -137,7 +137,7 @@ namespace CppToCSharpConverter
                 {
                     foreach (var item in fileMacros[name])
                     {
-                        if ((item.Define == -1 || item.Define == definedVal.Define) && item.Value == definedVal.Value && item.Parameters == definedVal.Parameters)
+                        if ((item.Define == -1 || item.Define == definedVal.Define) && item.Value == definedVal.Value && SameParameters(item.Parameters, definedVal.Parameters))
                             return;
                     }
                     if (!conditionalNames.Contains(name))
@@ -159,6 +159,17 @@ namespace CppToCSharpConverter
                     conditionalNames.Add(name);
             }
             fileMacros[name].Add(definedVal);
+        }
+
+        private static bool SameParameters(string[] first, string[] second)
+        {
+            if (first == null || second == null) return first == second;
+            if (first.Length != second.Length) return false;
+            for (int i = 0; i < first.Length; i++)
+            {
+                if (first[i] != second[i]) return false;
+            }
+            return true;
         }
 
         /// <summary>
@@ -342,8 +353,10 @@ namespace CppToCSharpConverter
                     {
                         if (fileMacros[name][index - 1].Valid == false) continue;
                         var temp = line;
-                        ExpandMacro(ref temp, name, fileMacros[name][index - 1], defineIndex, ref replaced, conditionalNames, skipScoped);
-                        if (!replaced) continue;
+                        var tempExpanded = false;
+                        ExpandMacro(ref temp, name, fileMacros[name][index - 1], defineIndex, ref tempExpanded, conditionalNames, skipScoped);
+                        if (!tempExpanded) continue;
+                        replaced = true;
                         if (alternativeLines == null)
                             alternativeLines = new List<string>();
                         hasAlternatives = true;
