@@ -2876,7 +2876,7 @@ namespace Dorbevo
                         // A method needing disposal gets a Dispose call on DisposeTarget as its
                         // last statement, one level deeper than the brace.
                         if (context.RequiresDispose)
-                            mainText.Append(Strings.NewLine + Strings.GetIndent(line) + StringServices.Indent + Keywords.DisposeTarget + ".Dispose();");
+                            activeText.Append(Strings.NewLine + (activeText != mainText ? StringServices.Indent : "") + Strings.GetIndent(line) + StringServices.Indent + Keywords.DisposeTarget + ".Dispose();");
                         ResetMethodContext(context, lines, index, orphanedMethods, localVariables);
                         // After an event method closes, its extracted raise lines are inserted
                         // after lastIndex. The first two lines and the last are re-indented to the
