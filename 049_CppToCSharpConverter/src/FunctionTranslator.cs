@@ -45,7 +45,7 @@ internal static partial class FunctionTranslator
 						if (rest2 == firstVar2 + "=" + firstVar2) {
 							if (allowAnyTarget || UtilityClass.IsIdentifier(firstVar2)) {
 								bCopyLate = true;
-								commandLate = firstVar2 + " = ";
+								commandLate = firstVar2 + " += ";
 							}
 						}
 					}
@@ -1777,13 +1777,7 @@ internal static partial class FunctionTranslator
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("fmod", 2)) {
-			if (LanguageDifferences.Language == CodeType.JavaCode) {
-				theirMath = "Math.IEEEremainder";
-			}
-			else {
-				theirMath = "Math.IEEERemainder";
-			}
-			if (FunctionReplacer.ReplaceFunctionCall(ref line, "fmod", theirMath, 2))
+			if (TranslateFmod(ref line))
 				convertedSomething = true;
 		}
 		if (! UserFunctions.IsUserDefined("labs", 1)) {
@@ -1907,6 +1901,27 @@ internal static partial class FunctionTranslator
 			if (FunctionReplacer.ReplaceFunctionCall(ref line, "tanh", theirMath, 1)
 				|| FunctionReplacer.ReplaceFunctionCall(ref line, "std::tanh", theirMath, 1))
 				convertedSomething = true;
+		}
+		return convertedSomething;
+	}
+
+	// Translates fmod calls to the remainder operator, which truncates the quotient as fmod does.
+	private static bool TranslateFmod(ref string line) {
+		bool convertedSomething = false;
+		int i = - 1;
+		while ((i = ConverterUtility.IndexOfTextOutsideStrings(line, "fmod", i + 1, false, true)) > - 1) {
+			if (ConverterUtility.NextCharInLine(line, i + "fmod".Length) == '(') {
+				int j = line.IndexOf('(', i);
+				string s6 = ConverterUtility.ContentInsideBrackets(line, j, ArgumentGrouping.Round).Trim();
+				if (s6.Length == 0) continue;
+				string[] args = ConverterUtility.SplitCommaDelimited(s6, ',');
+				if (args.Length != 2) continue;
+				int k = ConverterUtility.IndexOfClosingBracket(line, j, ArgumentGrouping.Round);
+				if (k == - 1) continue;
+				string op = LanguageDifferences.Language == CodeType.VBCode ? " Mod " : " % ";
+				ConverterUtility.ReplaceAt(ref line, i, 1 + k - i, "((" + args[0].Trim() + ")" + op + "(" + args[1].Trim() + "))");
+				convertedSomething = true;
+			}
 		}
 		return convertedSomething;
 	}
@@ -3256,7 +3271,7 @@ internal static partial class FunctionTranslator
 							string arg2_17 = line.Substring(commaIndex + 1, rParen93 - commaIndex - 1).Trim();
 							if (arg2_17 == varName + ".end()") {
 								int tempStart = line.LastIndexOf("std.min_element", subIndex9);
-								ConverterUtility.ReplaceAt(ref line, tempStart, 1 + rParen93 - tempStart, varName + ".Min");
+								ConverterUtility.ReplaceAt(ref line, tempStart, 1 + rParen93 - tempStart, varName + ".Min()");
 								// min_element returns an iterator that the source dereferences,
 								// while Min returns the value, so a '*' directly before it is
 								// removed and tempStart moves back with it.
@@ -3273,7 +3288,7 @@ internal static partial class FunctionTranslator
 							string arg2_17 = line.Substring(commaIndex + 1, rParen93 - commaIndex - 1).Trim();
 							if (arg2_17 == varName + ".end()") {
 								int tempStart = line.LastIndexOf("std.max_element", subIndex9);
-								ConverterUtility.ReplaceAt(ref line, tempStart, 1 + rParen93 - tempStart, varName + ".Max");
+								ConverterUtility.ReplaceAt(ref line, tempStart, 1 + rParen93 - tempStart, varName + ".Max()");
 								if (tempStart > 0 && line[tempStart - 1] == '*') {
 									line = line.Remove(tempStart - 1, 1);
 									tempStart--;
@@ -4219,7 +4234,7 @@ internal static partial class FunctionTranslator
 		{ "ClassicQueueIterator", "Queue" },
 		{ "ClassicLinkedListIterator", "LinkedList" },
 		{ "ClassicStackIterator", "Stack" },
-		{ "ClassicSetIterator", "Set" } };
+		{ "ClassicSetIterator", "HashSet" } };
 
 	// Formatting settings made on cout.
 	private class FormatState {

@@ -30,5 +30,14 @@ namespace CsTests
             Assert.Contains("        } while (n != 0);\r\n        return digits;\r\n    }\r\n    public static long Mul(long a, uint n)\r\n    {\r\n" +
                 "        long r = a;\r\n        for (uint i = 0; i < n; i++) r += i;\r\n        string s = \"\";\r\n        s += \"x\";\r\n        return r;\r\n    }", cs);
         }
+
+        [Fact]
+        public void FmodKeepsTheTruncatedRemainderAndSprintfAddedToACountAddsItsLength()
+        {
+            string cs = Engine.ConvertCode("double Wrap(double a, double b)\n{\n    return fmod(a, b);\n}\n" +
+                "int Fill(char* buf, int len, int n)\n{\n    len = len + sprintf(buf, \"%d\", n);\n    return len;\n}\n");
+            Assert.Contains("        return ((a) % (b));\r\n", cs);
+            Assert.Contains("        buf = string.Format(\"{0:D}\", n);\r\n        len += buf.Length;\r\n", cs);
+        }
     }
 }
