@@ -984,7 +984,7 @@ static class _g1497
         }
         else if (_g19._g35)
         {
-            result = indent + modifiers + " " + typeName + genericArguments + arrayBrackets + " " + propertyName + " {get; set;}";
+            result = indent + modifiers + " " + (isStatic ? _g1560._g1617 + " " : "") + typeName + genericArguments + arrayBrackets + " " + propertyName + " {get; set;}";
         }
         else
         {
