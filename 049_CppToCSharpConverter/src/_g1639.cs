@@ -419,7 +419,7 @@ partial class _g1639 {
 					_g1407._g1439(ref line, expression);
 					// end + 3 skips " = ". The "F;" suffix is added only when _g1009 accepts the
 					// value, and it goes at the end of the trimmed line.
-					if (line.Substring(end).StartsWith(" =")) {
+					if (line.Substring(end).StartsWith(" =") && line.Length >= end + 3) {
 						string initializer = line.Substring(end + 3).Trim();
 						string value = initializer.TrimEnd(';', ' ');
 						if (_g1007._g1009(value)) {
