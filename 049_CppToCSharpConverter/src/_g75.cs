@@ -2706,7 +2706,7 @@ internal static class _g75
 				{
 					//Join the continued directive lines:
 					int joinIndex = index;
-					while (lines[index].TrimEnd().EndsWith("\\", StringComparison.Ordinal))
+					while (joinIndex < lines.Count - 1 && lines[index].TrimEnd().EndsWith("\\", StringComparison.Ordinal))
 					{
 						int backslashIndex = lines[index].LastIndexOf('\\');
 						joinIndex++;

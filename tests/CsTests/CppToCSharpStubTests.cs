@@ -35,6 +35,8 @@ namespace CsTests
             Assert.Contains("public static partial class GlobalMembers\r\n{\r\n    public static int Twice(int n)", cs);
             cs = Engine.ConvertCode("#ifdef WIDE\nclass Cell\n{\npublic:\n    long v;\n};\n#else\nclass Cell\n{\npublic:\n    int v;\n};\n#endif\n");
             Assert.Contains("#if WIDE\r\npublic partial class Cell\r\n{\r\n    public long v;\r\n}\r\n#else\r\npublic partial class Cell\r\n", cs);
+            cs = Engine.ConvertCode("int Two()\n{\n    return 2;\n}\n#define ADD(a, b) \\\n    ((a) + (b)) \\");
+            Assert.Contains("    public static int Two()\r\n", cs);
         }
 
         [Fact]
