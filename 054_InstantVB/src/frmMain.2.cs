@@ -869,7 +869,7 @@ internal partial class frmMain : System.Windows.Forms.Form
             return;
         }
 
-        if (sourceFolderPath == targetFolderPath)
+        if (string.Equals(sourceFolderPath.TrimEnd('\\', '/'), targetFolderPath.TrimEnd('\\', '/'), StringComparison.OrdinalIgnoreCase))
         {
             MessageBox.Show(this, "The target folder cannot be the same as the source folder.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
             return;

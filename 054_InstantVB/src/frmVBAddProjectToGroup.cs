@@ -236,11 +236,10 @@ class frmVBAddProjectToGroup : System.Windows.Forms.Form
                     return;
                 }
             }
-            // DirectoryName has no trailing separator. For example, C:\Src\App\App.csproj gives
-            // C:\Src\App, and the comparison is exact text.
+            // Both folders are compared in full form, ignoring case and any trailing separator.
             FileInfo projectFileInfo = new FileInfo(projectFile);
             string projectFolder = projectFileInfo.DirectoryName;
-            if (vbFolder == projectFolder)
+            if (string.Equals(Path.GetFullPath(vbFolder).TrimEnd('\\', '/'), projectFolder.TrimEnd('\\', '/'), StringComparison.OrdinalIgnoreCase))
             {
                 MessageBox.Show(this, "The VB project path cannot be the same as the C# project path.", Application.ProductName, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Asterisk);
                 return;

@@ -228,6 +228,9 @@ namespace CsTests
             File.WriteAllText(solution, "Microsoft Visual Studio Solution File, Format Version 9.00\r\nProject(\"{FAE04EC0-301F-11D3-BF4B-00C04F79EFBC}\") = \"App\", \"App\\App.csproj\", \"{11111111-2222-3333-4444-555555555555}\"\r\nEndProject\r\n");
             string target = Path.Combine(dir, "vb");
             Get<TextBox>("txtCSharpProjectFile").Text = solution;
+            Get<TextBox>("txtVBProjectDirectory").Text = Path.Combine(dir, "src") + "/";
+            Assert.Contains(Closing(() => Call("cmdConvertProject_Click")), d => d.Contains("cannot be the same as the C# solution path"));
+            Assert.Contains("App\\App.csproj", File.ReadAllText(solution));
             Get<TextBox>("txtVBProjectDirectory").Text = target;
             Closing(() => Call("cmdConvertProject_Click"));
             Assert.Contains("App\\App.vbproj", File.ReadAllText(Path.Combine(target, "All.sln")));

@@ -583,9 +583,8 @@ using System.Windows.Forms;
 			string sCSSolutionDirectory = f.DirectoryName;
 			string sNewSolutionFileName = sNewTargetDirectory + "\\" + f.Name;
 
-			// This is a plain string comparison against FileInfo.DirectoryName, which has no
-			// trailing backslash.
-			if (sNewTargetDirectory == sCSSolutionDirectory)
+			// Both paths are compared in full form, ignoring case and any trailing backslash.
+			if (string.Equals(Path.GetFullPath(sNewTargetDirectory).TrimEnd('\\', '/'), sCSSolutionDirectory.TrimEnd('\\', '/'), StringComparison.OrdinalIgnoreCase))
 			{
 				MessageBox.Show(this, "The VB solution path cannot be the same as the C# solution path.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
 				return;
@@ -808,7 +807,7 @@ using System.Windows.Forms;
 			sCSFileName = StringHelper.ReplaceEx(sCSFileName, ".csdproj", ".vbdproj", false);
 
 			string sNewProjectFileName = sTargetDirectory + "\\" + sCSFileName;
-			if (sTargetDirectory == sCSProjectDirectory)
+			if (string.Equals(Path.GetFullPath(sTargetDirectory).TrimEnd('\\', '/'), sCSProjectDirectory.TrimEnd('\\', '/'), StringComparison.OrdinalIgnoreCase))
 			{
 				MessageBox.Show(this, "The VB project path cannot be the same as the C# project path.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
 				return;
