@@ -513,8 +513,8 @@ internal class TypeCatalog {
          foreach (Type type in assembly.GetExportedTypes()) {
             AddType (type, isProjectReference);
             foreach (Type nestedType in type.GetNestedTypes(BindingFlags.Instance | BindingFlags.Public | BindingFlags.NonPublic)) {
-               // Private and internal nested types are skipped.
-               if (! nestedType.IsNestedPrivate && ! nestedType.IsNestedAssembly) {
+               // Private and internal nested types are skipped, and public ones are already in the exported list.
+               if (! nestedType.IsNestedPublic && ! nestedType.IsNestedPrivate && ! nestedType.IsNestedAssembly) {
                   AddType (nestedType, isProjectReference);
                }
             }
