@@ -1870,7 +1870,7 @@ internal class strings_CS
 
         int opened = 0;
         int closed = 0;
-        for (int i = start - 1; i > 0; i--)
+        for (int i = start - 1; i > -1; i--)
         {
             if (value[i] == open)
             {
@@ -2089,7 +2089,7 @@ internal class strings_CS
                 break;
             case inputType.Angle:
                 int nTest = pos;
-                while ((nTest = RevInStr(expr, "<", nTest - 1)) > -1)
+                while (nTest > 0 && (nTest = RevInStr(expr, "<", nTest - 1)) > -1)
                 {
                     if (nTest < nFrom)
                         return false;
@@ -2136,7 +2136,7 @@ internal class strings_CS
             // Walks back over each '<' and checks whether its matching '>' lies after pos.
             case inputType.Angle:
                 int nTest = pos;
-                while ((nTest = RevInStr(expr, "<", nTest - 1)) > -1)
+                while (nTest > 0 && (nTest = RevInStr(expr, "<", nTest - 1)) > -1)
                 {
                     int nPos = parenthesisClosing(expr, nTest, inputType.Angle);
                     if (nPos > pos)
