@@ -414,11 +414,16 @@ namespace DirectSound3DDemo
 					(float)(Math.Sin((a * Math.PI) / 180) * r), h);
 				// Set them
 				sound3D.Position = p;
-				// Update label
-				lblSoundPos.Text	= string.Format("{0:N0}", p.X) + ", " + 
-					string.Format("{0:N0}", p.Y) + ", " + h;
-				// Update drawing
-				pnlMain.Refresh();
+				// Update label and drawing on the UI thread
+				try
+				{
+					if (! IsDisposed)
+						BeginInvoke(new MethodInvoker(updateRotationDisplay));
+				}
+				catch (InvalidOperationException)
+				{
+					// the form handle is gone once the form has closed
+				}
 				// If we got a round, reset angle
 				a += 2;
 				// The angle is kept even before stepping by 2, so it lands exactly on 360 and
@@ -430,6 +435,17 @@ namespace DirectSound3DDemo
 				// At 2 degrees every 50 ms, one full circle takes 180 steps, about 9 seconds.
 				Thread.Sleep(50);
 			}
+		}
+
+		/// <summary>
+		/// Shows the current sound source position; runs on the UI thread
+		/// </summary>
+		private void updateRotationDisplay()
+		{
+			Vector3 p = sound3D.Position;
+			lblSoundPos.Text	= string.Format("{0:N0}", p.X) + ", " + 
+				string.Format("{0:N0}", p.Y) + ", " + h;
+			pnlMain.Refresh();
 		}
 
 		/// <summary>
