@@ -119,7 +119,7 @@ partial class frmMain : Form {
 		if (!Conversion.IsConverting) {
 			// The wait dialog is shown only when the type information is not yet extracted. z_a17
 			// is the delegate it is given.
-			z_a34 waitForm=new z_a34("Extracting .NET Framework Type Information...", "Please wait for the extraction of .NET framework type information", new z_a34.WaitCompletedDelegate(z_a17));
+			frmWait waitForm=new frmWait("Extracting .NET Framework Type Information...", "Please wait for the extraction of .NET framework type information", new frmWait.WaitCompletedDelegate(z_a17));
 			
 			waitForm.ShowDialog(this);
 		}
@@ -334,7 +334,7 @@ partial class frmMain : Form {
 	private void linkCompare_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
 		linkCompare.LinkVisited = true;
 		
-		new z_a0(this, z_b14, z_b15, "C#", Conversion.VBKeywords, "//", "'", "VB", Conversion.PreprocessorDirectives, true, false);
+		new frmCompareCode(this, z_b14, z_b15, "C#", Conversion.VBKeywords, "//", "'", "VB", Conversion.PreprocessorDirectives, true, false);
 	}
 
 	private void linkViewConvertedProjectFolder_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
@@ -501,7 +501,7 @@ partial class frmMain : Form {
 				
 				// The dialog opens with the last term and options, and every search calls back
 				// into z_a2.
-				z_a4 findForm=new z_a4(title, z_b429, z_b430, z_b431, new z_a4.SearchMethodDelegate(z_a2));			
+				frmFind findForm=new frmFind(title, z_b429, z_b430, z_b431, new frmFind.SearchMethodDelegate(z_a2));			
 				findForm.ShowDialog(this);
 				
 				break;

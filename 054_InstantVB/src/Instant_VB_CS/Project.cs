@@ -377,7 +377,7 @@ namespace Instant_VB_CS
 				bool continueConversion = true;
 				FileInfo projectFileInfo = new FileInfo(projectFilePath);
 				string projectFileName = projectFileInfo.Name;
-				new z_a10(Conversion.MainForm, projectFolderPath, projectFileName, referenceList, ref continueConversion);
+				new frmAssemblyResolution(Conversion.MainForm, projectFolderPath, projectFileName, referenceList, ref continueConversion);
 				if (!continueConversion)
 				{
 					return;

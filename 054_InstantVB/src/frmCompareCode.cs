@@ -11,7 +11,7 @@ using System.Windows.Forms;
 /// converted side is coloured with the target language's keywords when highlightConverted is
 /// set, the original side with its own comment delimiter when highlightOriginal is set.
 /// </summary>
-internal class z_a0 : Form
+internal class frmCompareCode : Form
 {
 	private readonly List<string> m_oOriginalFiles;
 	private readonly List<string> m_oConvertedFiles;
@@ -25,7 +25,7 @@ internal class z_a0 : Form
 	private RichTextBox txtOriginal;
 	private RichTextBox txtConverted;
 
-	internal z_a0(Form owner, List<string> originalFiles, List<string> convertedFiles, string originalLanguage, Dictionary<string, string> keywords, string originalComment, string convertedComment, string convertedLanguage, List<string> directives, bool highlightConverted, bool highlightOriginal)
+	internal frmCompareCode(Form owner, List<string> originalFiles, List<string> convertedFiles, string originalLanguage, Dictionary<string, string> keywords, string originalComment, string convertedComment, string convertedLanguage, List<string> directives, bool highlightConverted, bool highlightOriginal)
 	{
 		m_oOriginalFiles = originalFiles;
 		m_oConvertedFiles = convertedFiles;

@@ -8,7 +8,7 @@ using System.Windows.Forms;
 /// Dialog where the user picks a DLL for each unresolved reference; each pick is saved under the
 /// project's path.
 /// </summary>
-internal class z_a10 : Form
+internal class frmAssemblyResolution : Form
 {
 	private string projectPath;
 	private bool continueConversion = true;
@@ -27,7 +27,7 @@ internal class z_a10 : Form
 	/// <summary>
 	/// Shows modally. After it closes, shouldContinue holds the choice made in Form_Closing.
 	/// </summary>
-	internal z_a10(Form owner, string sourcePath, string projectName, List<AssemblyReferenceList.AssemblyReference> references, ref bool shouldContinue)
+	internal frmAssemblyResolution(Form owner, string sourcePath, string projectName, List<AssemblyReferenceList.AssemblyReference> references, ref bool shouldContinue)
 	{
 		this.InitializeComponent();
 		this.Text = this.Text + " in " + projectName;
@@ -69,7 +69,7 @@ internal class z_a10 : Form
 
 	private void InitializeComponent()
 	{
-		ComponentResourceManager resources = new ComponentResourceManager(typeof(z_a10));
+		ComponentResourceManager resources = new ComponentResourceManager(typeof(frmAssemblyResolution));
 		this.resolvedList = new ListView();
 		this.resolvedColumn = new ColumnHeader();
 		this.unresolvedList = new ListView();

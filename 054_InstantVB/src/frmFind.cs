@@ -6,7 +6,7 @@ using System.Windows.Forms;
 /// The find dialog of the snippet and ASP.NET tabs: each Find Next hands the term and its options
 /// to the form's search method, which marks the next match in the box being searched.
 /// </summary>
-internal class z_a4 : Form
+internal class frmFind : Form
 {
 	internal delegate void SearchMethodDelegate(string term, bool matchCase, bool wholeWord);
 
@@ -17,7 +17,7 @@ internal class z_a4 : Form
 	private Button cmdFindNext;
 	private Button cmdClose;
 
-	internal z_a4(string title, string term, bool matchCase, bool wholeWord, SearchMethodDelegate search)
+	internal frmFind(string title, string term, bool matchCase, bool wholeWord, SearchMethodDelegate search)
 	{
 		m_oSearch = search;
 		InitializeComponent();

@@ -5,14 +5,14 @@ using System.Windows.Forms;
 /// <summary>
 /// A wait dialog shown modally until its delegate reports the awaited work done.
 /// </summary>
-internal class z_a34 : Form
+internal class frmWait : Form
 {
 	internal delegate bool WaitCompletedDelegate();
 
 	private readonly WaitCompletedDelegate m_oCompleted;
 	private readonly Timer m_oTimer = new Timer();
 
-	internal z_a34(string title, string text, WaitCompletedDelegate completed)
+	internal frmWait(string title, string text, WaitCompletedDelegate completed)
 	{
 		m_oCompleted = completed;
 		Label lblText = new Label();
