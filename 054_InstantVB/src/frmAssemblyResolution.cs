@@ -240,7 +240,7 @@ internal class frmAssemblyResolution : Form
 					string settingsKey = "Resolved Assembly Files\\" + this.projectPath.Replace("\\", "/");
 					RegistryStore.SetSetting("Instant VB", settingsKey, item.Text, this.assemblyPathText.Text);
 					System.IO.FileInfo fileInfo = new System.IO.FileInfo(dialog.FileName);
-					z_a266.z_a274 = fileInfo.DirectoryName;
+					RecentHistory.ReferencedAssembliesFolder = fileInfo.DirectoryName;
 					BusyCursor.Remove();
 					if (this.unresolvedList.Items.Count == 0)
 					{

@@ -480,9 +480,9 @@ internal partial class frmMain : System.Windows.Forms.Form
         {
             // Re-adding the chosen entry before reloading the recent list and the quick links
             // keeps the list in step with the registry.
-            z_a266.AddRecentlyConvertedProjectToList(lsvProjects.SelectedItems[0].Text);
-            z_a266.LoadRecentlyConvertedListFromRegistry(lsvProjects);
-            z_a266.LoadQuickLinksFromRegistry(lsvProjects);
+            RecentHistory.AddRecentlyConvertedProjectToList(lsvProjects.SelectedItems[0].Text);
+            RecentHistory.LoadRecentlyConvertedListFromRegistry(lsvProjects);
+            RecentHistory.LoadQuickLinksFromRegistry(lsvProjects);
         }
     }
 
@@ -555,7 +555,7 @@ internal partial class frmMain : System.Windows.Forms.Form
         // defaults, and a chosen file is neither loaded nor converted.
         if (tabMain.SelectedIndex == 1)
         {
-            openFileDialog1.InitialDirectory = z_a266.RecentlyOpenedVBFolder;
+            openFileDialog1.InitialDirectory = RecentHistory.RecentlyOpenedVBFolder;
             openFileDialog1.DefaultExt = ".cs";
             openFileDialog1.Filter = "C# Code Files (*.cs)|*.cs|All Files (*.*)|*.*";
             openFileDialog1.Title = "Select a C# Code File to Convert";
@@ -564,7 +564,7 @@ internal partial class frmMain : System.Windows.Forms.Form
         {
             if (tabMain.SelectedIndex == 3)
             {
-                openFileDialog1.InitialDirectory = z_a266.RecentlyOpenedASPFolder;
+                openFileDialog1.InitialDirectory = RecentHistory.RecentlyOpenedASPFolder;
                 openFileDialog1.DefaultExt = ".aspx";
                 openFileDialog1.Filter = "ASP Code Files (*.aspx)|*.aspx|All Files (*.*)|*.*";
                 openFileDialog1.Title = "Select an ASP.NET File to Convert";
@@ -593,13 +593,13 @@ internal partial class frmMain : System.Windows.Forms.Form
 
             if (tabMain.SelectedIndex == 1)
             {
-                z_a266.RecentlyOpenedVBFolder = oFileInfo.DirectoryName;
+                RecentHistory.RecentlyOpenedVBFolder = oFileInfo.DirectoryName;
             }
             else
             {
                 if (tabMain.SelectedIndex == 3)
                 {
-                    z_a266.RecentlyOpenedASPFolder = oFileInfo.DirectoryName;
+                    RecentHistory.RecentlyOpenedASPFolder = oFileInfo.DirectoryName;
                 }
             }
 
@@ -769,9 +769,9 @@ internal partial class frmMain : System.Windows.Forms.Form
         // inside the loop, so its count stays fixed while iterating.
         for (int i = 0; i < lsvProjects.Items.Count; i++)
         {
-            z_a266.AddRecentlyConvertedProjectToList(lsvProjects.Items[i].Text);
+            RecentHistory.AddRecentlyConvertedProjectToList(lsvProjects.Items[i].Text);
         }
-        z_a266.LoadRecentlyConvertedListFromRegistry(lsvProjects);
+        RecentHistory.LoadRecentlyConvertedListFromRegistry(lsvProjects);
         BusyCursor.Remove();
     }
 
@@ -907,8 +907,8 @@ internal partial class frmMain : System.Windows.Forms.Form
 
             // The chosen folders are saved before the size checks, so they are remembered even
             // when the run is refused.
-            z_a266.SourceFolder = sourceFolderPath;
-            z_a266.TargetFolder = targetFolderPath;
+            RecentHistory.SourceFolder = sourceFolderPath;
+            RecentHistory.TargetFolder = targetFolderPath;
 
             linkViewTargetFolder.Enabled = false;
             linkFolderNotesWarningsAndTasks.Enabled = false;
@@ -1014,7 +1014,7 @@ internal partial class frmMain : System.Windows.Forms.Form
 
             BusyCursor.Remove();
 
-            z_a266.AddRecentlyConvertedFolderToList(targetFolderPath, ConversionStatistics.FileCount, ConversionStatistics.LineCount, ConversionStatistics.WarningCount);
+            RecentHistory.AddRecentlyConvertedFolderToList(targetFolderPath, ConversionStatistics.FileCount, ConversionStatistics.LineCount, ConversionStatistics.WarningCount);
 
             // An unattended run started from the command line exits as soon as the recent-folder
             // list is updated. It skips the completion message, and the finally block skips
@@ -1030,8 +1030,8 @@ internal partial class frmMain : System.Windows.Forms.Form
             linkFolderNotesWarningsAndTasks.Enabled = true;
 
             BusyCursor.Add();
-            z_a266.LoadRecentlyConvertedFoldersFromRegistry(lsvFolders);
-            z_a266.LoadQuickLinksFromRegistry(lsvFolders);
+            RecentHistory.LoadRecentlyConvertedFoldersFromRegistry(lsvFolders);
+            RecentHistory.LoadQuickLinksFromRegistry(lsvFolders);
             BusyCursor.Remove();
         }
         finally
@@ -1061,9 +1061,9 @@ internal partial class frmMain : System.Windows.Forms.Form
         {
             folderBrowserDialog1.SelectedPath = frmConversionWizard.LastSourceFolder;
         }
-        else if (z_a266.SourceFolder.Length > 0)
+        else if (RecentHistory.SourceFolder.Length > 0)
         {
-            folderBrowserDialog1.SelectedPath = z_a266.SourceFolder;
+            folderBrowserDialog1.SelectedPath = RecentHistory.SourceFolder;
         }
         else
         {
@@ -1094,9 +1094,9 @@ internal partial class frmMain : System.Windows.Forms.Form
         {
             folderBrowserDialog1.SelectedPath = frmConversionWizard.LastTargetFolder;
         }
-        else if (z_a266.TargetFolder.Length > 0)
+        else if (RecentHistory.TargetFolder.Length > 0)
         {
-            folderBrowserDialog1.SelectedPath = z_a266.TargetFolder;
+            folderBrowserDialog1.SelectedPath = RecentHistory.TargetFolder;
         }
         else
         {
@@ -1136,8 +1136,8 @@ internal partial class frmMain : System.Windows.Forms.Form
 
     private void frmMain_Load(System.Object sender, System.EventArgs e)
     {
-        z_a266.LoadQuickLinksFromRegistry(lsvProjects);
-        z_a266.LoadQuickLinksFromRegistry(lsvFolders);
+        RecentHistory.LoadQuickLinksFromRegistry(lsvProjects);
+        RecentHistory.LoadQuickLinksFromRegistry(lsvFolders);
 
         EnableButtons();
         EnableButtons2();

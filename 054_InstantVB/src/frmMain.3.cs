@@ -75,10 +75,10 @@ partial class frmMain : Form {
 	///</summary>
 	private void mnuFolderDeleteFromList_Click(object sender, EventArgs e) {
 		if (lsvFolders.SelectedItems.Count > 0) {
-			// Removes the entry, then calls z_a276 and z_a277 on lsvFolders.
-			z_a266.z_a281(lsvFolders.SelectedItems[0].Text);
-			z_a266.LoadRecentlyConvertedFoldersFromRegistry(lsvFolders);
-			z_a266.LoadQuickLinksFromRegistry(lsvFolders);
+			// Removes the entry, then calls LoadRecentlyConvertedFoldersFromRegistry and LoadQuickLinksFromRegistry on lsvFolders.
+			RecentHistory.RemoveFromHistory(lsvFolders.SelectedItems[0].Text);
+			RecentHistory.LoadRecentlyConvertedFoldersFromRegistry(lsvFolders);
+			RecentHistory.LoadQuickLinksFromRegistry(lsvFolders);
 		}
 	}
 	
@@ -88,13 +88,13 @@ partial class frmMain : Form {
 	private void mnuFolderClearEntireList_Click(object sender, EventArgs e) {
 		BusyCursor.Add();
 		
-		// Every entry is removed first and z_a276 refreshes the list once afterwards. Calling it
+		// Every entry is removed first and LoadRecentlyConvertedFoldersFromRegistry refreshes the list once afterwards. Calling it
 		// inside the loop would change lsvFolders.Items while indexing through it.
 		for (int index=0; index<lsvFolders.Items.Count; index++) {
-			z_a266.z_a281(lsvFolders.Items[index].Text);
+			RecentHistory.RemoveFromHistory(lsvFolders.Items[index].Text);
 		}
 		
-		z_a266.LoadRecentlyConvertedFoldersFromRegistry(lsvFolders);
+		RecentHistory.LoadRecentlyConvertedFoldersFromRegistry(lsvFolders);
 		
 		BusyCursor.Remove();
 	}
@@ -166,8 +166,8 @@ partial class frmMain : Form {
 			dialog.AddExtension=true;
 			dialog.OverwritePrompt=true;
 			
-			if (z_a266.z_a270.Length > 0) {
-				dialog.InitialDirectory=z_a266.z_a270;
+			if (RecentHistory.SavedSnippetsFolder.Length > 0) {
+				dialog.InitialDirectory=RecentHistory.SavedSnippetsFolder;
 			}
 			
 			if (dialog.ShowDialog(this) == DialogResult.OK) {
@@ -204,7 +204,7 @@ partial class frmMain : Form {
 				
 				FileInfo fileInfo=new FileInfo(fileName);
 				// This folder becomes the InitialDirectory for the next save dialog.
-				z_a266.z_a270=fileInfo.DirectoryName;
+				RecentHistory.SavedSnippetsFolder=fileInfo.DirectoryName;
 			}
 		}
 	}

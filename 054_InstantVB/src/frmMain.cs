@@ -414,8 +414,8 @@ internal partial class frmMain: System.Windows.Forms.Form {
     {
         frmConversionWizard.Initialize();
         TextHelper.IndentString = "".PadLeft(frmConversionWizard.t_iTabIndent, ' ');
-        z_a266.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
-        z_a266.LoadRecentlyConvertedFoldersFromRegistry(this.lsvFolders);
+        RecentHistory.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
+        RecentHistory.LoadRecentlyConvertedFoldersFromRegistry(this.lsvFolders);
     }
 
     /// <summary>
@@ -436,9 +436,9 @@ internal partial class frmMain: System.Windows.Forms.Form {
     void mnuProjectDeleteFromList_Click(object sender, System.EventArgs e)
     {
         if (this.lsvProjects.SelectedItems.Count > 0) {
-            z_a266.z_a281(this.lsvProjects.SelectedItems[0].Text);
-            z_a266.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
-            z_a266.LoadQuickLinksFromRegistry(this.lsvProjects);
+            RecentHistory.RemoveFromHistory(this.lsvProjects.SelectedItems[0].Text);
+            RecentHistory.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
+            RecentHistory.LoadQuickLinksFromRegistry(this.lsvProjects);
         }
     }
 
@@ -446,9 +446,9 @@ internal partial class frmMain: System.Windows.Forms.Form {
     {
         BusyCursor.Add();
         for (int i = 0; i < this.lsvProjects.Items.Count; i++) {
-            z_a266.z_a281(this.lsvProjects.Items[i].Text);
+            RecentHistory.RemoveFromHistory(this.lsvProjects.Items[i].Text);
         }
-        z_a266.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
+        RecentHistory.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
         BusyCursor.Remove();
     }
 

@@ -29,11 +29,11 @@ namespace CsTests
             // The histories live in the registry: the entries of this test's folders go again.
             var projects = new ListView();
             var folders = new ListView();
-            z_a266.LoadRecentlyConvertedListFromRegistry(projects);
-            z_a266.LoadRecentlyConvertedFoldersFromRegistry(folders);
+            RecentHistory.LoadRecentlyConvertedListFromRegistry(projects);
+            RecentHistory.LoadRecentlyConvertedFoldersFromRegistry(folders);
             foreach (ListViewItem item in projects.Items.Cast<ListViewItem>().Concat(folders.Items.Cast<ListViewItem>()))
             {
-                if (item.Text.StartsWith(dir)) z_a266.z_a281(item.Text);
+                if (item.Text.StartsWith(dir)) RecentHistory.RemoveFromHistory(item.Text);
             }
             form.Dispose();
             try { Directory.Delete(dir, true); } catch { }

@@ -733,8 +733,8 @@ using System.Windows.Forms;
 					this.linkViewConvertedProjectFolder.Text = "View converted solution folder";
 
 					BusyCursor.Add();
-					z_a266.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
-					z_a266.LoadQuickLinksFromRegistry(this.lsvProjects);
+					RecentHistory.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
+					RecentHistory.LoadQuickLinksFromRegistry(this.lsvProjects);
 					BusyCursor.Remove();
 
 					// Integer division truncates, so 2,999 ms reports as 2 seconds. The int
@@ -900,8 +900,8 @@ using System.Windows.Forms;
 						if (!bSuppressMessages)
 						{
 							BusyCursor.Add();
-							z_a266.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
-							z_a266.LoadQuickLinksFromRegistry(this.lsvProjects);
+							RecentHistory.LoadRecentlyConvertedListFromRegistry(this.lsvProjects);
+							RecentHistory.LoadQuickLinksFromRegistry(this.lsvProjects);
 							BusyCursor.Remove();
 
 							int l_seconds = (Environment.TickCount - l_tStartTime) / 1000;

@@ -6,7 +6,7 @@ using System.Windows.Forms;
 /// The recently used folders and the conversion histories of the project and folder tabs, kept
 /// in the registry (RegistryStore) between runs.
 /// </summary>
-internal class z_a266
+internal class RecentHistory
 {
 	private const string AppName = "Instant VB";
 	private const string FolderSection = "Recent Folders";
@@ -15,7 +15,7 @@ internal class z_a266
 	private const int MaxEntries = 20;
 	private const char FieldSeparator = '\u001f';
 
-	private z_a266()
+	private RecentHistory()
 	{
 	}
 
@@ -37,12 +37,12 @@ internal class z_a266
 	/// <summary>
 	/// Folder of the last saved snippet.
 	/// </summary>
-	internal static string z_a270 { get { return Get("Saved Snippets"); } set { Set("Saved Snippets", value); } }
+	internal static string SavedSnippetsFolder { get { return Get("Saved Snippets"); } set { Set("Saved Snippets", value); } }
 
 	/// <summary>
 	/// Folder the last unresolved assembly reference was found in.
 	/// </summary>
-	internal static string z_a274 { get { return Get("Referenced Assemblies"); } set { Set("Referenced Assemblies", value); } }
+	internal static string ReferencedAssembliesFolder { get { return Get("Referenced Assemblies"); } set { Set("Referenced Assemblies", value); } }
 
 	/// <summary>
 	/// The entries of a history, newest first: path and three counts each.
@@ -151,7 +151,7 @@ internal class z_a266
 	/// <summary>
 	/// Removes a path from the histories.
 	/// </summary>
-	internal static void z_a281(string sPath)
+	internal static void RemoveFromHistory(string sPath)
 	{
 		foreach (string sSection in new string[] { ProjectHistory, FolderHistory })
 		{
@@ -204,12 +204,12 @@ internal class ConversionSession
 	/// </summary>
 	internal static string ReferenceFolder
 	{
-		get { return z_a266.z_a274; }
+		get { return RecentHistory.ReferencedAssembliesFolder; }
 	}
 
 	internal static void logProjectConversion(string sProjectFile, int iLines, int iWarnings, int iNotes)
 	{
-		z_a266.AddRecentlyConvertedProjectToList(sProjectFile, iNotes, iWarnings, comment_tag.ToDoCount);
+		RecentHistory.AddRecentlyConvertedProjectToList(sProjectFile, iNotes, iWarnings, comment_tag.ToDoCount);
 	}
 }
 
