@@ -698,7 +698,7 @@ internal partial class frmMain : System.Windows.Forms.Form
 
         // Menus are disabled for the whole run, and the finally block re-enables them even if the
         // conversion throws.
-        z_b454(false);
+        EnableASPConversion(false);
 
         try
         {
@@ -737,7 +737,7 @@ internal partial class frmMain : System.Windows.Forms.Form
         }
         finally
         {
-            z_b454(true);
+            EnableASPConversion(true);
         }
     }
 
@@ -899,7 +899,7 @@ internal partial class frmMain : System.Windows.Forms.Form
             }
         }
 
-        z_b453(false);
+        EnableFolderConversion(false);
 
         try
         {
@@ -913,7 +913,7 @@ internal partial class frmMain : System.Windows.Forms.Form
             linkViewTargetFolder.Enabled = false;
             linkFolderNotesWarningsAndTasks.Enabled = false;
 
-            z_b16 = targetFolderPath;
+            lastTargetFolder = targetFolderPath;
 
             if (Conversion.Mode == Conversion.eMode.Demo)
             {
@@ -1040,7 +1040,7 @@ internal partial class frmMain : System.Windows.Forms.Form
             // requested above.
             if ( !bExitWhenDone )
             {
-                z_b453(true);
+                EnableFolderConversion(true);
             }
         }
     }
@@ -1227,7 +1227,7 @@ internal partial class frmMain : System.Windows.Forms.Form
     private void txtVBTarget_Enter(object sender, EventArgs e)
     {
         txtCSharpSource.SelectionLength = 0;
-        z_b432 = txtVBTarget;
+        searchBox = txtVBTarget;
     }
 
     private void mnuSourceCut_Click(object sender, EventArgs e)

@@ -15,19 +15,19 @@ partial class frmMain : Form {
 	// Purchase date (ticks) of the registered copy; 0 while none is registered.
 	private static long z_b11=0;
 	// Original and converted files of the last project conversion, for the compare dialog.
-	private List<string> z_b14=new List<string>();
-	private List<string> z_b15=new List<string>();
+	private List<string> lastOriginalFiles=new List<string>();
+	private List<string> lastConvertedFiles=new List<string>();
 	// Target folder of the last folder conversion.
-	private string z_b16="";
+	private string lastTargetFolder="";
 	// Last find term and options, and the box searched.
-	private string z_b429="";
-	private bool z_b430;
-	private bool z_b431;
-	private RichTextBox z_b432;
+	private string findTerm="";
+	private bool findMatchCase;
+	private bool findWholeWord;
+	private RichTextBox searchBox;
 	// First double-click on the toolbar seen (diagnostics mode).
-	private bool z_b458;
+	private bool toolbarDoubleClickSeen;
 	
-	private enum z_b17 {
+	private enum ConversionKind {
 		Project,
 		Snippet,
 		Folder,
@@ -37,8 +37,8 @@ partial class frmMain : Form {
 	///<summary>
 	///Converts all the Visual Basic .NET files in a given directory.
 	///</summary>
-	private void z_b400(string folder) {
-		// A missing folder only shows a message, and neither z_a36 call is made.
+	private void ShowFolderNotesWarningsAndTasks(string folder) {
+		// A missing folder only shows a message, and neither BusyCursor call is made.
 		if (Directory.Exists(folder)) {
 			BusyCursor.Add();
 
@@ -66,7 +66,7 @@ partial class frmMain : Form {
 	private void mnuFolderNotesWarningsAndTasks_Click(object sender, EventArgs e) {
 		if (lsvFolders.SelectedItems.Count > 0) {
 			string folder = lsvFolders.SelectedItems[0].Text;
-			z_b400(folder);
+			ShowFolderNotesWarningsAndTasks(folder);
 		}
 	}
 	
@@ -102,7 +102,7 @@ partial class frmMain : Form {
 	///<summary>
 	///Adds ignore warning comment marks.
 	///</summary>
-	private void z_b404(string text) {
+	private void ShowConvertedCode(string text) {
 		TextHelper.HighlightSyntax(txtVBTarget, text, Conversion.VBKeywords, Conversion.PreprocessorDirectives, "'", false);
 		
 		EnableButtons();
@@ -115,11 +115,11 @@ partial class frmMain : Form {
 	///<summary>
 	///gets .NET Framework Type Information.
 	///</summary>
-	private void z_b406() {
+	private void WaitForTypeInformation() {
 		if (!Conversion.IsConverting) {
-			// The wait dialog is shown only when the type information is not yet extracted. z_a17
+			// The wait dialog is shown only when the type information is not yet extracted. IsTypeInformationExtracted
 			// is the delegate it is given.
-			frmWait waitForm=new frmWait("Extracting .NET Framework Type Information...", "Please wait for the extraction of .NET framework type information", new frmWait.WaitCompletedDelegate(z_a17));
+			frmWait waitForm=new frmWait("Extracting .NET Framework Type Information...", "Please wait for the extraction of .NET framework type information", new frmWait.WaitCompletedDelegate(IsTypeInformationExtracted));
 			
 			waitForm.ShowDialog(this);
 		}
@@ -128,7 +128,7 @@ partial class frmMain : Form {
 	///<summary>
 	///Checks if .NET Framework Type Information has been extracted.
 	///</summary>
-	internal bool z_a17() {
+	internal bool IsTypeInformationExtracted() {
 		return Conversion.IsConverting;
 	}
 
@@ -136,20 +136,20 @@ partial class frmMain : Form {
 	///Saves the converted code.
 	///</summary>
 	private void mnuTargetSave_Click(object sender, EventArgs e) {
-		z_b409();
+		SaveConvertedCode();
 	}
 
 	///<summary>
 	///Saves the converted code.
 	///</summary>
 	private void mnuMainMenuSave_Click(object sender, EventArgs e) {
-		z_b409();
+		SaveConvertedCode();
 	}
 
 	///<summary>
 	///Saves the converted code.
 	///</summary>
-	private void z_b409() {
+	private void SaveConvertedCode() {
 		// Whitespace-only results count as nothing to save.
 		if (txtVBTarget.Text.Trim().Length == 0) {
 			MessageBox.Show(this, "There are no conversion results to save at this time", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
@@ -212,7 +212,7 @@ partial class frmMain : Form {
 	///<summary>
 	///Shows the folder for a project file.
 	///</summary>
-	private void z_b410(string projectFile) {
+	private void ShowProjectFolder(string projectFile) {
 		if (File.Exists(projectFile)) {
 			FileInfo fileInfo=new FileInfo(projectFile);
 			string folder=fileInfo.DirectoryName;
@@ -235,14 +235,14 @@ partial class frmMain : Form {
 	private void mnuViewProjectFolder_Click(object sender, EventArgs e) {
 		if (lsvProjects.SelectedItems.Count > 0) {
 			string projectFile=lsvProjects.SelectedItems[0].SubItems[0].Text;
-			z_b410(projectFile);
+			ShowProjectFolder(projectFile);
 		}
 	}
 	
 	///<summary>
 	///Shows the selected folder item.
 	///</summary>
-	private void z_b412(string folder) {
+	private void ShowFolder(string folder) {
 		if (Directory.Exists(folder)) {
 			Process process=new Process();
 			process.StartInfo=Environment.OSVersion.Platform == PlatformID.Unix ? new ProcessStartInfo("xdg-open", "\"" + folder.Replace('\\', '/') + "\"") : new ProcessStartInfo(folder);
@@ -258,7 +258,7 @@ partial class frmMain : Form {
 	private void mnuViewFolder_Click(object sender, EventArgs e) {
 		if (lsvFolders.SelectedItems.Count > 0) {
 			string folder=lsvFolders.SelectedItems[0].SubItems[0].Text;
-			z_b412(folder);
+			ShowFolder(folder);
 		}
 	}
 	
@@ -334,14 +334,14 @@ partial class frmMain : Form {
 	private void linkCompare_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
 		linkCompare.LinkVisited = true;
 		
-		new frmCompareCode(this, z_b14, z_b15, "C#", Conversion.VBKeywords, "//", "'", "VB", Conversion.PreprocessorDirectives, true, false);
+		new frmCompareCode(this, lastOriginalFiles, lastConvertedFiles, "C#", Conversion.VBKeywords, "//", "'", "VB", Conversion.PreprocessorDirectives, true, false);
 	}
 
 	private void linkViewConvertedProjectFolder_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
 		linkViewConvertedProjectFolder.LinkVisited=true;
 		string projectFile=linkConvertedProject.Tag.ToString();
 		
-		z_b410(projectFile);
+		ShowProjectFolder(projectFile);
 	}
 
 	private void linkNotesWarningsAndTasks_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
@@ -354,22 +354,22 @@ partial class frmMain : Form {
 	private void linkViewTargetFolder_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
 		linkViewTargetFolder.LinkVisited=true;
 		
-		z_b412(z_b16);
+		ShowFolder(lastTargetFolder);
 	}
 
 	private void linkFolderNotesWarningsAndTasks_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
 		linkFolderNotesWarningsAndTasks.LinkVisited=true;
 		
-		z_b400(z_b16);
+		ShowFolderNotesWarningsAndTasks(lastTargetFolder);
 	}
 
 	///<summary>
 	///Finds all instances of search term.
 	///</summary>
-	internal void z_a2(string term, bool matchCase, bool wholeWord) {
-		z_b429=term;
-		z_b430=matchCase;
-		z_b431=wholeWord;
+	internal void FindInCode(string term, bool matchCase, bool wholeWord) {
+		findTerm=term;
+		findMatchCase=matchCase;
+		findWholeWord=wholeWord;
 		
 		RichTextBoxFinds options;
 		
@@ -388,12 +388,12 @@ partial class frmMain : Form {
 		// The search starts one character past the current selection, so Find Next does not land
 		// on the match just found. It wraps to the start when nothing is found or the caret is at
 		// the end.
-		if (z_b432.SelectionStart + 1 < z_b432.Text.Length) {
-			position=z_b432.Find(term, z_b432.SelectionStart + 1, options);
+		if (searchBox.SelectionStart + 1 < searchBox.Text.Length) {
+			position=searchBox.Find(term, searchBox.SelectionStart + 1, options);
 		}
 		
 		if (position == -1) {
-			position=z_b432.Find(term, 0, options);
+			position=searchBox.Find(term, 0, options);
 			
 			// The message appears only after the wrapped search from position 0 also fails.
 			if (position == -1) {
@@ -403,57 +403,57 @@ partial class frmMain : Form {
 		
 		// The match is selected here: Mono's RichTextBox.Find only returns its position.
 		if (position > -1) {
-			z_b432.Select(position, term.Length);
+			searchBox.Select(position, term.Length);
 		}
 		
 		// Find Next is enabled only while a non-empty term is stored.
-		mnuMainMenuFindAgain.Enabled=(z_b429.Length > 0);
+		mnuMainMenuFindAgain.Enabled=(findTerm.Length > 0);
 	}
 
 	///<summary>
 	///Find in converted code.
 	///</summary>
 	private void mnuTargetFind_Click(object sender, EventArgs e) {
-		z_b440(txtVBTarget);
+		ShowFindDialog(txtVBTarget);
 	}
 	
 	///<summary>
 	///Find in original code.
 	///</summary>
 	private void mnuSourceFind_Click(object sender, EventArgs e) {
-		z_b440(txtCSharpSource);
+		ShowFindDialog(txtCSharpSource);
 	}
 	
 	///<summary>
 	///Find in original code.
 	///</summary>
 	private void mnuASPSourceFind_Click(object sender, EventArgs e) {
-		z_b440(txtASPSource);
+		ShowFindDialog(txtASPSource);
 	}
 	
 	///<summary>
 	///Find in converted code.
 	///</summary>
 	private void mnuASPTargetFind_Click(object sender, EventArgs e) {
-		z_b440(txtASPTarget);
+		ShowFindDialog(txtASPTarget);
 	}
 
 	private void txtASPSource_Enter(object sender, EventArgs e) {
-		z_b432=txtASPSource;
+		searchBox=txtASPSource;
 	}
 
 	private void txtASPTarget_Enter(object sender, EventArgs e) {
-		z_b432=txtASPTarget;
+		searchBox=txtASPTarget;
 	}
 
 	private void txtCSharpSource_Enter(object sender, EventArgs e) {
-		z_b432=txtCSharpSource;
+		searchBox=txtCSharpSource;
 	}
 	
 	///<summary>
 	///Shows the find dialog for the current code.
 	///</summary>
-	private void z_b440(RichTextBox target) {
+	private void ShowFindDialog(RichTextBox target) {
 		// Only tabs 1 and 3 hold searchable text, and any other tab does nothing. With a null
 		// target, the focused original-code box is searched, otherwise the converted box of that
 		// tab.
@@ -463,45 +463,45 @@ partial class frmMain : Form {
 				if (target == null) {
 					if (tabMain.SelectedIndex == 1) {
 						if (txtCSharpSource.Focused) {
-							z_b432=txtCSharpSource;
+							searchBox=txtCSharpSource;
 						} else {
-							z_b432=txtVBTarget;
+							searchBox=txtVBTarget;
 						}
 					} else if (tabMain.SelectedIndex == 3) {
 						if (txtASPSource.Focused) {
-							z_b432=txtASPSource;
+							searchBox=txtASPSource;
 						} else {
-							z_b432=txtASPTarget;
+							searchBox=txtASPTarget;
 						}
 					}
 				} else {
-					z_b432=target;
+					searchBox=target;
 				}
 				
 				// Empty text shows a message and returns without opening the dialog. Focus still
 				// moves to the chosen box.
-				if (z_b432.Text.Trim().Length == 0) {
-					if (z_b432 == txtCSharpSource || z_b432 == txtASPSource) {
+				if (searchBox.Text.Trim().Length == 0) {
+					if (searchBox == txtCSharpSource || searchBox == txtASPSource) {
 						MessageBox.Show(this, "There is no original code to search.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
 					} else {
 						MessageBox.Show(this, "There is no converted code to search.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
 					}
 
-					z_b432.Focus();
+					searchBox.Focus();
 					return;
 				}
 				
 				string title;
 				
-				if (z_b432 == txtCSharpSource || z_b432 == txtASPSource) {
+				if (searchBox == txtCSharpSource || searchBox == txtASPSource) {
 					title="Find in Original Code";
 				} else {
 					title="Find in Converted Code";
 				}
 				
 				// The dialog opens with the last term and options, and every search calls back
-				// into z_a2.
-				frmFind findForm=new frmFind(title, z_b429, z_b430, z_b431, new frmFind.SearchMethodDelegate(z_a2));			
+				// into FindInCode.
+				frmFind findForm=new frmFind(title, findTerm, findMatchCase, findWholeWord, new frmFind.SearchMethodDelegate(FindInCode));			
 				findForm.ShowDialog(this);
 				
 				break;
@@ -512,15 +512,15 @@ partial class frmMain : Form {
 	///Shows the find dialog for the current code.
 	///</summary>
 	private void mnuMainMenuFind_Click(object sender, EventArgs e) {
-		z_b440(null);
+		ShowFindDialog(null);
 	}
 
 	///<summary>
 	///Finds next instance of search term.
 	///</summary>
 	private void mnuMainMenuFindAgain_Click(object sender, EventArgs e) {
-		if (z_b429.Length > 0) {
-			z_a2(z_b429, z_b430, z_b431);
+		if (findTerm.Length > 0) {
+			FindInCode(findTerm, findMatchCase, findWholeWord);
 		}
 	}
 
@@ -585,7 +585,7 @@ partial class frmMain : Form {
 	
 	private void mnuPasteAndConvert_Click(object sender, EventArgs e) {
 		if (tabMain.SelectedIndex == 1) {
-			z_b460();
+			PasteSnippetSource();
 			
 			// The conversion runs only if the paste left any text.
 			if (txtCSharpSource.Text.Length > 0) {
@@ -596,7 +596,7 @@ partial class frmMain : Form {
 
 	private void mnuASPPasteAndConvert_Click(object sender, EventArgs e) {
 		if (tabMain.SelectedIndex == 3) {
-			z_b461();
+			PasteASPSource();
 
 			if (txtASPSource.Text.Length > 0) {
 				ConvertSelectedVBTextToCSharpASP();
@@ -604,13 +604,13 @@ partial class frmMain : Form {
 		}
 	}
 
-	private void z_b451(bool enabled) {
+	private void EnableSnippetConversion(bool enabled) {
 		tbConvert.Enabled=enabled;
 		mnuConvertSnippet.Enabled=enabled;
 		mnuSourceConvert.Enabled=enabled;
 	}
 
-	private void z_b452(bool enabled) {
+	private void EnableProjectConversion(bool enabled) {
 		tbConvert.Enabled=enabled;
 		
 		// While disabled, the convert button's caption reads "Cancel".
@@ -623,13 +623,13 @@ partial class frmMain : Form {
 		mnuConvertProject.Enabled=enabled;
 	}
 
-	private void z_b453(bool enabled) {
+	private void EnableFolderConversion(bool enabled) {
 		tbConvert.Enabled=enabled;
 		cmdConvertFolder.Enabled=enabled;
 		mnuConvertFolder.Enabled=enabled;
 	}
 
-	private void z_b454(bool enabled) {
+	private void EnableASPConversion(bool enabled) {
 		tbConvert.Enabled=enabled;
 		mnuConvertASPSnippet.Enabled=enabled;
 		mnuASPSourceConvert.Enabled=enabled;
@@ -656,22 +656,22 @@ partial class frmMain : Form {
 			if (MessageBox.Show(this, "Leave diagnostics mode?", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) == DialogResult.Yes) {
 				frmConversionWizard.CreateLogFiles=false;
 			}
-		} else if (z_b458) {
+		} else if (toolbarDoubleClickSeen) {
 			if (MessageBox.Show(this, "Enter diagnostics mode? (running on .NET version: " + Conversion.RuntimeVersion + ")", Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) == DialogResult.Yes) {
 				frmConversionWizard.CreateLogFiles=true;
 			}
 		} else {
-			z_b458=true;
+			toolbarDoubleClickSeen=true;
 		}
 	}
 
-	private void z_b460() {
+	private void PasteSnippetSource() {
 		// Pasting as Unicode text drops any rich formatting from the clipboard.
 		DataFormats.Format format=DataFormats.GetFormat(DataFormats.UnicodeText);
 		txtCSharpSource.Paste(format);
 	}
 	
-	private void z_b461() {
+	private void PasteASPSource() {
 		DataFormats.Format format=DataFormats.GetFormat(DataFormats.UnicodeText);
 		txtASPSource.Paste(format);
 	}

@@ -454,21 +454,21 @@ internal partial class frmMain: System.Windows.Forms.Form {
 
     void mnuSourcePaste_Click(object sender, System.EventArgs e)
     {
-        this.z_b460();
+        this.PasteSnippetSource();
     }
 
     void mnuASPSourcePaste_Click(object sender, System.EventArgs e)
     {
-        this.z_b461();
+        this.PasteASPSource();
     }
 
     void mnuPaste_Click(object sender, System.EventArgs e)
     {
         if (this.tabMain.SelectedIndex == 1) {
-            this.z_b460();
+            this.PasteSnippetSource();
         }
         else if (this.tabMain.SelectedIndex == 3) {
-            this.z_b461();
+            this.PasteASPSource();
         }
     }
 

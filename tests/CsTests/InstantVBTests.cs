@@ -124,7 +124,7 @@ namespace CsTests
             var box = Get<RichTextBox>("txtVBTarget");
             box.Text = "one two one two one";
             Call("txtVBTarget_Enter");
-            Call("z_a2", "two", false, false);
+            Call("FindInCode", "two", false, false);
             Assert.Equal(4, box.SelectionStart);
             Call("mnuMainMenuFindAgain_Click");
             Assert.Equal(12, box.SelectionStart);

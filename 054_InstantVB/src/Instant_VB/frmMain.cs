@@ -177,7 +177,7 @@ using System.Windows.Forms;
 			}
 			if (bRefreshUI)
 			{
-				z_b404(sFinal);
+				ShowConvertedCode(sFinal);
 			}
 		}
 
@@ -187,8 +187,8 @@ using System.Windows.Forms;
 		private void ResetLastConvertedInfo()
 		{
 			this.linkConvertedProject.Tag = "";
-			this.z_b14.Clear();
-			this.z_b15.Clear();
+			this.lastOriginalFiles.Clear();
+			this.lastConvertedFiles.Clear();
 		}
 
 		/// <summary>
@@ -277,7 +277,7 @@ using System.Windows.Forms;
 				new DemoNagForm(z_b12);
 			}
 
-			this.z_b451(false);
+			this.EnableSnippetConversion(false);
 			try
 			{
 				ResetLastConvertedInfo();
@@ -324,7 +324,7 @@ using System.Windows.Forms;
 						sFinalText = StylizeCode.AppendImportsTo(sFinalText);
 					}
 
-					z_b404(sFinalText);
+					ShowConvertedCode(sFinalText);
 				}
 				else
 				{
@@ -335,7 +335,7 @@ using System.Windows.Forms;
 			}
 			finally
 			{
-				this.z_b451(true);
+				this.EnableSnippetConversion(true);
 			}
 		}
 
@@ -603,7 +603,7 @@ using System.Windows.Forms;
 				}
 			}
 
-			z_b452(false);
+			EnableProjectConversion(false);
 
 			try
 			{
@@ -654,8 +654,8 @@ using System.Windows.Forms;
 				this.linkConvertedProject.Enabled = false;
 				this.linkConvertedProject.Tag = "";
 				this.linkCompare.Enabled = false;
-				this.z_b14.Clear();
-				this.z_b15.Clear();
+				this.lastOriginalFiles.Clear();
+				this.lastConvertedFiles.Clear();
 				this.linkNotesWarningsAndTasks.Enabled = false;
 				this.linkViewConvertedProjectFolder.Enabled = false;
 
@@ -691,7 +691,7 @@ using System.Windows.Forms;
 
 						bool bConversionCancelled;
 						int l_l;
-						Instant_VB_CS.Project.convertProject(finf.DirectoryName, sFile, sNewProjectDirectory, sVBProjectPath, false, this.prgConvertProgress, this.lblProgress, out l_l, out sNewFileNamePath, bDoNotAskAboutOverwrite, this.z_b14, this.z_b15, out bConversionCancelled);
+						Instant_VB_CS.Project.convertProject(finf.DirectoryName, sFile, sNewProjectDirectory, sVBProjectPath, false, this.prgConvertProgress, this.lblProgress, out l_l, out sNewFileNamePath, bDoNotAskAboutOverwrite, this.lastOriginalFiles, this.lastConvertedFiles, out bConversionCancelled);
 
 						l_lConvertedLines += l_l;
 
@@ -752,7 +752,7 @@ using System.Windows.Forms;
 				Instant_VB_CS.Project.ConvertingSolutionProjects = false;
 				if (!bDoNotAskAboutOverwrite)
 				{
-					z_b452(true);
+					EnableProjectConversion(true);
 				}
 			}
 		}
@@ -828,7 +828,7 @@ using System.Windows.Forms;
 				}
 			}
 
-			z_b452(false);
+			EnableProjectConversion(false);
 
 			try
 			{
@@ -840,8 +840,8 @@ using System.Windows.Forms;
 				this.linkConvertedProject.Enabled = false;
 				this.linkConvertedProject.Tag = "";
 				this.linkCompare.Enabled = false;
-				this.z_b14.Clear();
-				this.z_b15.Clear();
+				this.lastOriginalFiles.Clear();
+				this.lastConvertedFiles.Clear();
 				this.linkNotesWarningsAndTasks.Enabled = false;
 				this.linkViewConvertedProjectFolder.Enabled = false;
 
@@ -857,7 +857,7 @@ using System.Windows.Forms;
 				string sLaunchFile = "";
 				int l_lConvertedLines;
 				bool bConversionCancelled;
-				Instant_VB_CS.Project.convertProject(sCSProjectDirectory, sProjectFile, sTargetDirectory, sNewProjectFileName, false, this.prgConvertProgress, this.lblProgress, out l_lConvertedLines, out sLaunchFile, bSuppressMessages || bRegAsmMode, this.z_b14, this.z_b15, out bConversionCancelled);
+				Instant_VB_CS.Project.convertProject(sCSProjectDirectory, sProjectFile, sTargetDirectory, sNewProjectFileName, false, this.prgConvertProgress, this.lblProgress, out l_lConvertedLines, out sLaunchFile, bSuppressMessages || bRegAsmMode, this.lastOriginalFiles, this.lastConvertedFiles, out bConversionCancelled);
 
 				this.prgConvertProgress.Visible = false;
 				this.lblStatus.Visible = false;
@@ -918,7 +918,7 @@ using System.Windows.Forms;
 			{
 				if (!bRegAsmMode)
 				{
-					z_b452(true);
+					EnableProjectConversion(true);
 				}
 			}
 		}
@@ -1114,7 +1114,7 @@ using System.Windows.Forms;
 				}
 				if (e.ClickedItem == this.tbSave)
 				{
-					z_b409();
+					SaveConvertedCode();
 					return;
 				}
 				if (e.ClickedItem == this.tbClear)
@@ -1129,7 +1129,7 @@ using System.Windows.Forms;
 				}
 				if (e.ClickedItem == this.tbFind)
 				{
-					z_b440(null);
+					ShowFindDialog(null);
 					return;
 				}
 				if (e.ClickedItem == this.tbOptions)
