@@ -236,7 +236,7 @@ internal class AspNetPageConverter
 			// Only C# values are rewritten; VB values stay as they are.
 			if (languageValue.Replace(" ", "").StartsWith("=\"C#\"") || languageValue.Replace(" ", "").StartsWith("=C#"))
 			{
-				int languagePosition = strings_CS.z_a491(content, "C#", position);
+				int languagePosition = strings_CS.IndexOfIgnoreCase(content, "C#", position);
 				if (languagePosition > -1)
 				{
 					strings_CS.InsertCS(ref content, languagePosition, 2, "vb");

@@ -287,7 +287,7 @@ class CodeBlockHelper
                             comment_tag.AddFirstComment();
                         }
 
-                        line = strings_CS.z_a496(line) + line.Substring(end + 2).Trim();
+                        line = strings_CS.LeadingWhitespace(line) + line.Substring(end + 2).Trim();
                         return;
                     }
                 }
@@ -355,7 +355,7 @@ class CodeBlockHelper
                                 if (atLineStart)
                                 {
                                     //Only the beginning can be maintained
-                                    line = strings_CS.z_a496(line) + line.Substring(end + 2).Trim();
+                                    line = strings_CS.LeadingWhitespace(line) + line.Substring(end + 2).Trim();
 
                                     comment_tag.AddErrorComment(comment_tag.Type.Note, "Beginning of line comments are not maintained by " + Application.ProductName);
                                 }
@@ -509,7 +509,7 @@ class CodeBlockHelper
                     if (matchStart)
                     {
                         //Test for beginning
-                        if (strings_CS.z_a486(text, term))
+                        if (strings_CS.StartsWithIgnoreCase(text, term))
                         {
                             found.Add(lines[index]);
                         }
@@ -573,7 +573,7 @@ class CodeBlockHelper
                         string accelerator;
                         TextHelper.SplitOffComment(ref text, out accelerator);
 
-                        if (strings_CS.z_a486(text, term))
+                        if (strings_CS.StartsWithIgnoreCase(text, term))
                         {
                             foundIndex = index;
                             return true;
@@ -638,7 +638,7 @@ class CodeBlockHelper
                     if (matchStart)
                     {
                         //Test for beginning
-                        if (strings_CS.z_a486(text, term))
+                        if (strings_CS.StartsWithIgnoreCase(text, term))
                         {
                             foundIndex = index;
                             return true;
@@ -738,7 +738,7 @@ class CodeBlockHelper
                         for (int term = 0; term < terms.Length; term++)
                         {
                             //Test for beginning
-                            if (strings_CS.z_a486(text, terms[term]))
+                            if (strings_CS.StartsWithIgnoreCase(text, terms[term]))
                             {
                                 foundIndex = index;
                                 return true;
@@ -1420,11 +1420,11 @@ class CodeBlockHelper
                         //Functions
                         int open = strings_CS.RevparenthesisClosing(line, index, strings_CS.inputType.Round);
                         // The expression starts right after the ')' only when Conversion.Target is 0
-                        // and strings_CS.z_a550 of the text before the '(' equals "Function".
+                        // and strings_CS.LastWordOf of the text before the '(' equals "Function".
                         // Otherwise the whole bracket group is stepped over.
                         if ((int)Conversion.Target == 0)
                         {
-                            if (strings_CS.z_a550(line.Substring(0, open)) == "Function")
+                            if (strings_CS.LastWordOf(line.Substring(0, open)) == "Function")
                             {
                                 found = true;
                                 start = index + 1;
@@ -1514,7 +1514,7 @@ class CodeBlockHelper
                             index = strings_CS.parenthesisClosing(line, index, strings_CS.inputType.Square);
                             break;
                         case '"':
-                            index += strings_CS.z_a509(line.Substring(index)).Length - 1;
+                            index += strings_CS.LeadingStringLiteral(line.Substring(index)).Length - 1;
                             break;
                     }
 

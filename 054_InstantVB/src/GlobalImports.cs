@@ -28,7 +28,7 @@ internal class GlobalImports
 		while ((position = strings_CS.InStr(configText, "add namespace=\"", position + 1, false, false)) > -1)
 		{
 			int valueStart = position + "add namespace=".Length;
-			string namespaceName = strings_CS.z_a509(configText.Substring(valueStart));
+			string namespaceName = strings_CS.LeadingStringLiteral(configText.Substring(valueStart));
 			namespaceName = namespaceName.Substring(1, namespaceName.Length - 2);
 			if (!GlobalImports.configNamespaces.Contains(namespaceName))
 			{

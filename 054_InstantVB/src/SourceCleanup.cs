@@ -413,7 +413,7 @@ internal class SourceCleanup
 							insertIndex++;
 							lines.Insert(insertIndex, "%>");
 							insertIndex++;
-							lines.Insert(insertIndex, strings_CS.z_a496(line) + line.Substring(closeIndex + 2));
+							lines.Insert(insertIndex, strings_CS.LeadingWhitespace(line) + line.Substring(closeIndex + 2));
 
 							line = line.Substring(0, closeIndex);
 						}
@@ -426,7 +426,7 @@ internal class SourceCleanup
 							if (marker != '-' && marker != '#' && marker != '@' && marker != '=' && marker != '$')
 							{
 								insertIndex++;
-								lines.Insert(insertIndex, strings_CS.z_a496(line) + line.Substring(openIndex));
+								lines.Insert(insertIndex, strings_CS.LeadingWhitespace(line) + line.Substring(openIndex));
 								line = line.Substring(0, openIndex);
 							}
 						}
@@ -440,7 +440,7 @@ internal class SourceCleanup
 								insertIndex++;
 								// The code after "<%" moves to a new entry two spaces deeper. This
 								// line keeps only "<%", and the script is marked open.
-								lines.Insert(insertIndex, strings_CS.z_a496(line) + "  " + line.Substring(openIndex + 2));
+								lines.Insert(insertIndex, strings_CS.LeadingWhitespace(line) + "  " + line.Substring(openIndex + 2));
 								line = "<%";
 							}
 						}
@@ -482,7 +482,7 @@ internal class SourceCleanup
 									else
 									{
 										inDocComment = true;
-										docCommentIndent = strings_CS.z_a496(line);
+										docCommentIndent = strings_CS.LeadingWhitespace(line);
 										strings_CS.InsertCS(ref line, "///", "//" + DocCommentStart, false, false, true);
 									}
 								}
@@ -544,7 +544,7 @@ internal class SourceCleanup
 										// opening brace.
 										if (line.Trim() == "{;")
 										{
-											line = strings_CS.z_a496(line) + "{";
+											line = strings_CS.LeadingWhitespace(line) + "{";
 										}
 										strings_CS.InsertCS(ref line, "} ;", "};", true, true, true);
 
@@ -707,7 +707,7 @@ internal class SourceCleanup
 									if (bodyIndex > -1 && !lines[bodyIndex].Trim().StartsWith("{"))
 									{
 										// insert opening brace
-										lines.Insert(bodyIndex, strings_CS.z_a496(line) + "{");
+										lines.Insert(bodyIndex, strings_CS.LeadingWhitespace(line) + "{");
 
 										// find the matching loop condition and insert the closing brace
 										int nestingLevel = 0;
@@ -970,7 +970,7 @@ internal class SourceCleanup
 					}
 				}
 
-				string typeName = strings_CS.z_a551(line.Substring(0, position));
+				string typeName = strings_CS.LeadingExpression(line.Substring(0, position));
 				// Every occurrence of typeName + "?" on the line is replaced. For example, "int?
 				// x" becomes "Nullable<int> x".
 				strings_CS.InsertCS(ref line, typeName + "?", "Nullable<" + typeName + ">", false);
@@ -1021,7 +1021,7 @@ internal class SourceCleanup
 		{
 			// The indent of a lone "{" is kept in blockIndent and reused for "}" pieces split off
 			// later.
-			blockIndent = strings_CS.z_a496(line);
+			blockIndent = strings_CS.LeadingWhitespace(line);
 			return false;
 		}
 		else if (line.Trim() == "}" || line.Trim() == "};")
@@ -1033,7 +1033,7 @@ internal class SourceCleanup
 		// the next entry, one TextHelper.IndentString deeper when indentRest is set.
 		int keywordLength = 0;
 		bool indentRest = false;
-		string firstWord = strings_CS.z_a549(line.TrimStart());
+		string firstWord = strings_CS.FirstWordOf(line.TrimStart());
 
 		if (firstWord == z_a555.z_a595)
 		{
@@ -1113,7 +1113,7 @@ internal class SourceCleanup
 			{
 				// For example, with keywordLength 4 the line "  abcd x();" keeps "  abcd", and
 				// "x();" moves to the next entry at the same indent.
-				string indent = strings_CS.z_a496(line);
+				string indent = strings_CS.LeadingWhitespace(line);
 				lines.Insert(index + 1, indent + (indentRest ? TextHelper.IndentString : "") + line.Trim().Substring(keywordLength).TrimStart());
 				line = indent + line.Trim().Substring(0, keywordLength);
 				return true;
@@ -1146,7 +1146,7 @@ internal class SourceCleanup
 
 			if (bodyIndex > -1)
 			{
-				lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(bodyIndex).TrimStart());
+				lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + line.Substring(bodyIndex).TrimStart());
 				line = line.Substring(0, bodyIndex);
 				return true;
 			}
@@ -1166,7 +1166,7 @@ internal class SourceCleanup
 					string rest = line.Substring(semicolonIndex + 1).Trim();
 					if (rest.Trim().Length > 0)
 					{
-						lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(semicolonIndex + 1).Trim());
+						lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + line.Substring(semicolonIndex + 1).Trim());
 						line = line.Substring(0, semicolonIndex + 1).TrimEnd();
 						return true;
 					}
@@ -1219,7 +1219,7 @@ internal class SourceCleanup
 				}
 				else
 				{
-					lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(closingBrace + 1).TrimStart());
+					lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + line.Substring(closingBrace + 1).TrimStart());
 					line = blockIndent + line.Substring(0, closingBrace + 1).Trim();
 					return true;
 				}
@@ -1247,8 +1247,8 @@ internal class SourceCleanup
 				{
 					line = line.TrimEnd(';');
 
-					lines.Insert(index + 1, strings_CS.z_a496(line) + TextHelper.IndentString + line.TrimStart().Substring(1).TrimStart());
-					line = strings_CS.z_a496(line) + "{";
+					lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + TextHelper.IndentString + line.TrimStart().Substring(1).TrimStart());
+					line = strings_CS.LeadingWhitespace(line) + "{";
 					return true;
 				}
 
@@ -1262,13 +1262,13 @@ internal class SourceCleanup
 						if (compactLine.StartsWith("{"))
 						{
 							//block of the form {...};
-							lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(openBrace + 1));
+							lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + line.Substring(openBrace + 1));
 							line = line.Substring(0, openBrace + 1).TrimEnd();
 						}
 						else
 						{
 							//method or property declaration
-							lines.Insert(index + 1, strings_CS.z_a496(line) + TextHelper.IndentString + line.Substring(openBrace));
+							lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + TextHelper.IndentString + line.Substring(openBrace));
 							line = line.Substring(0, openBrace).TrimEnd();
 						}
 						return true;
@@ -1303,9 +1303,9 @@ internal class SourceCleanup
 					// After ')', a body ending in ";};" or "{};" is split before its "{".
 					if (compactLine.EndsWith(";};") || compactLine.EndsWith("{};"))
 					{
-						lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(openBrace));
+						lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + line.Substring(openBrace));
 						line = line.Substring(0, openBrace).TrimEnd();
-						blockIndent = strings_CS.z_a496(line);
+						blockIndent = strings_CS.LeadingWhitespace(line);
 						return true;
 					}
 				}
@@ -1371,7 +1371,7 @@ internal class SourceCleanup
 			{
 				if (line.Substring(openBrace + 1).Trim().Length > 0)
 				{
-					lines.Insert(index + 1, strings_CS.z_a496(line) + TextHelper.IndentString + line.Substring(openBrace + 1).TrimStart());
+					lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + TextHelper.IndentString + line.Substring(openBrace + 1).TrimStart());
 					line = line.Substring(0, openBrace + 1);
 					return true;
 				}
@@ -1380,7 +1380,7 @@ internal class SourceCleanup
 				return false;
 			}
 
-			blockIndent = strings_CS.z_a496(line);
+			blockIndent = strings_CS.LeadingWhitespace(line);
 			string block = line.Substring(openBrace).TrimEnd();
 			// A "{" directly after z_a658 is not split.
 			if (!strings_CS.EndsWith(line.Substring(0, openBrace).TrimEnd(), z_a555.z_a658, false, true))
@@ -1411,7 +1411,7 @@ internal class SourceCleanup
 			int semicolonIndex = strings_CS.IndexOfCode(line, ";", 0);
 			if (semicolonIndex > -1 && semicolonIndex < line.Length - 1)
 			{
-				lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(semicolonIndex + 1).TrimStart());
+				lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + line.Substring(semicolonIndex + 1).TrimStart());
 				line = line.Substring(0, semicolonIndex + 1);
 				return true;
 			}
@@ -1421,7 +1421,7 @@ internal class SourceCleanup
 			int semicolonIndex = strings_CS.IndexOfCode(line, ";", 0);
 			if (semicolonIndex > -1 && semicolonIndex < openParenIndex)
 			{
-				lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(semicolonIndex + 1).TrimStart());
+				lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + line.Substring(semicolonIndex + 1).TrimStart());
 				line = line.Substring(0, semicolonIndex + 1);
 				return true;
 			}
@@ -1434,7 +1434,7 @@ internal class SourceCleanup
 				{
 					if (semicolonIndex < line.Length - 1)
 					{
-						lines.Insert(index + 1, strings_CS.z_a496(line) + line.Substring(semicolonIndex + 1).TrimStart());
+						lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + line.Substring(semicolonIndex + 1).TrimStart());
 						line = line.Substring(0, semicolonIndex + 1);
 						return true;
 					}
@@ -1442,7 +1442,7 @@ internal class SourceCleanup
 					// controlled statement moves to its own entry one level deeper.
 					if (StartsWithStatementKeyword(line))
 					{
-						lines.Insert(index + 1, strings_CS.z_a496(line) + TextHelper.IndentString + line.Substring(closeParenIndex + 1).TrimStart());
+						lines.Insert(index + 1, strings_CS.LeadingWhitespace(line) + TextHelper.IndentString + line.Substring(closeParenIndex + 1).TrimStart());
 						line = line.Substring(0, closeParenIndex + 1);
 						return true;
 					}
@@ -1580,7 +1580,7 @@ internal class SourceCleanup
 					return true;
 				}
 
-				string typeName = strings_CS.z_a549(line.Substring(newIndex + z_a555.z_a658.Length));
+				string typeName = strings_CS.FirstWordOf(line.Substring(newIndex + z_a555.z_a658.Length));
 				if (typeName.Length > 0)
 				{
 					if (strings_CS.EndsWith(line, z_a555.z_a658 + " " + typeName))
@@ -1695,7 +1695,7 @@ internal class SourceCleanup
 					{
 						return true;
 					}
-					else if (strings_CS.z_a547(line.Substring(0, callOpenParen)) == z_a555.z_a687)
+					else if (strings_CS.WordBefore(line.Substring(0, callOpenParen)) == z_a555.z_a687)
 					{
 						return true;
 					}
@@ -1938,8 +1938,8 @@ internal class SourceCleanup
 			}
 
 			int assignIndex = strings_CS.InStr(line, "=", 0);
-			// When z_a551 returns the left side of '=' unchanged, the line is a plain assignment.
-			if (assignIndex > -1 && strings_CS.z_a551(line.Substring(0, assignIndex).Trim()) == line.Substring(0, assignIndex).Trim())
+			// When LeadingExpression returns the left side of '=' unchanged, the line is a plain assignment.
+			if (assignIndex > -1 && strings_CS.LeadingExpression(line.Substring(0, assignIndex).Trim()) == line.Substring(0, assignIndex).Trim())
 			{
 				// plain assignment
 				return LineType.Other;
@@ -2205,10 +2205,10 @@ internal class SourceCleanup
 		int colonIndex = -1;
 		while ((colonIndex = line.IndexOf(":", colonIndex + 1)) > -1)
 		{
-			string label = strings_CS.z_a551(line.Substring(0, colonIndex));
+			string label = strings_CS.LeadingExpression(line.Substring(0, colonIndex));
 			// Colons whose preceding word contains '.' or follows z_a721 are skipped. The result
 			// is -1 if no other colon exists.
-			if (label.IndexOf(".") == -1 && (strings_CS.z_a550(line.Substring(0, colonIndex - label.Length - 1)) != z_a555.z_a721))
+			if (label.IndexOf(".") == -1 && (strings_CS.LastWordOf(line.Substring(0, colonIndex - label.Length - 1)) != z_a555.z_a721))
 			{
 				break;
 			}
@@ -2221,12 +2221,12 @@ internal class SourceCleanup
 		int assignIndex = strings_CS.InStr(line, "=", 0);
 		if (assignIndex > -1)
 		{
-			return (strings_CS.z_a550(line.Substring(0, assignIndex)));
+			return (strings_CS.LastWordOf(line.Substring(0, assignIndex)));
 		}
 		else
 		{
 			line = line.TrimEnd(';');
-			return (strings_CS.z_a550(line));
+			return (strings_CS.LastWordOf(line));
 		}
 	}
 
@@ -2235,7 +2235,7 @@ internal class SourceCleanup
 		if (strings_CS.StringIndex(line, z_a555.z_a582 + " ", 0) > -1)
 		{
 			int nameIndex = strings_CS.StringIndex(line, z_a555.z_a582 + " ", 0) + z_a555.z_a582.Length + 1;
-			return (strings_CS.z_a548(line.Substring(nameIndex)));
+			return (strings_CS.LeadingWord(line.Substring(nameIndex)));
 		}
 		else
 		{
@@ -2248,7 +2248,7 @@ internal class SourceCleanup
 		if (strings_CS.StringIndex(line, z_a555.z_a697 + " ", 0) > -1)
 		{
 			int nameIndex = strings_CS.StringIndex(line, z_a555.z_a697 + " ", 0) + z_a555.z_a697.Length + 1;
-			return (strings_CS.z_a548(line.Substring(nameIndex)));
+			return (strings_CS.LeadingWord(line.Substring(nameIndex)));
 		}
 		else
 		{
@@ -2261,7 +2261,7 @@ internal class SourceCleanup
 		if (strings_CS.StringIndex(line, z_a555.z_a646 + " ", 0) > -1)
 		{
 			int nameIndex = strings_CS.StringIndex(line, z_a555.z_a646 + " ", 0) + z_a555.z_a646.Length + 1;
-			return (strings_CS.z_a548(line.Substring(nameIndex)));
+			return (strings_CS.LeadingWord(line.Substring(nameIndex)));
 		}
 		else
 		{
@@ -2275,11 +2275,11 @@ internal class SourceCleanup
 		if (colonIndex > -1)
 		{
 			// class inheritance or label
-			return (strings_CS.z_a550(line.Substring(0, colonIndex)));
+			return (strings_CS.LastWordOf(line.Substring(0, colonIndex)));
 		}
 		else
 		{
-			return (strings_CS.z_a550(line));
+			return (strings_CS.LastWordOf(line));
 		}
 	}
 
@@ -2287,7 +2287,7 @@ internal class SourceCleanup
 	{
 		// The line must contain '('. Otherwise Substring receives -1 and throws.
 		int parenIndex = line.IndexOf("(");
-		return (strings_CS.z_a551(line.Substring(0, parenIndex)));
+		return (strings_CS.LeadingExpression(line.Substring(0, parenIndex)));
 	}
 
 	internal static bool IsFieldDeclaration(string line, RemoveGenericListMethod removeGenericList)
@@ -2307,7 +2307,7 @@ internal class SourceCleanup
 			line = line.Substring(z_a555.z_a583.Length + 1);
 		}
 
-		string firstWord = strings_CS.z_a549(line);
+		string firstWord = strings_CS.FirstWordOf(line);
 		int spaceIndex;
 		string typeName;
 		// An array type, up to its matching ']', counts as the type name.
@@ -2346,7 +2346,7 @@ internal class SourceCleanup
 		int nextSpace = strings_CS.InStr(line, " ", spaceIndex + 1);
 		if (nextSpace == -1)
 		{
-			string fieldName = strings_CS.z_a548(line.Substring(spaceIndex + 1));
+			string fieldName = strings_CS.LeadingWord(line.Substring(spaceIndex + 1));
 			// With no second space, "T name;" and "T name,..." are accepted.
 			if (line.TrimEnd(';') == typeName + " " + fieldName)
 			{
@@ -2359,7 +2359,7 @@ internal class SourceCleanup
 			return false;
 		}
 
-		string name = strings_CS.z_a548(line.Substring(spaceIndex + 1));
+		string name = strings_CS.LeadingWord(line.Substring(spaceIndex + 1));
 		if (line.StartsWith(typeName + " " + name + " ="))
 		{
 			return true;

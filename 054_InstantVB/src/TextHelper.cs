@@ -140,7 +140,7 @@ internal class TextHelper
         // so positions still match the box.
         Index = -1;
         while ((Index = text.IndexOf("\\\"", Index + 1)) > -1)
-          if (strings_CS.z_a493(text, Index + 1))
+          if (strings_CS.IsInString(text, Index + 1))
             strings_CS.InsertCS(ref text, Index, 2, "**");
       }
 
@@ -348,7 +348,7 @@ internal class TextHelper
   {
     int Index = -1;
     while ((Index = line.IndexOf("\"(", Index + 1)) > -1)
-      if (!strings_CS.z_a538(line, Index + 1))
+      if (!strings_CS.IsInsideString(line, Index + 1))
         line = line.Insert(Index + 1, ".Chars");
   }
 
@@ -367,19 +367,19 @@ internal class TextHelper
     // Literal-then-plus cases. The replaced length covers the '+' and the spaces around it.
     // Example: "\"a\"+b" becomes "\"a\" & b".
     while ((Index = line.IndexOf("\" + ", Index + 1)) > -1)
-      if (!strings_CS.z_a538(line, Index + 2))
+      if (!strings_CS.IsInsideString(line, Index + 2))
         strings_CS.InsertCS(ref line, Index + 1, 3, " & ");
     Index = -1;
     while ((Index = line.IndexOf("\"+ ", Index + 1)) > -1)
-      if (!strings_CS.z_a538(line, Index + 1))
+      if (!strings_CS.IsInsideString(line, Index + 1))
         strings_CS.InsertCS(ref line, Index + 1, 2, " & ");
     Index = -1;
     while ((Index = line.IndexOf("\" +", Index + 1)) > -1)
-      if (!strings_CS.z_a538(line, Index + 2))
+      if (!strings_CS.IsInsideString(line, Index + 2))
         strings_CS.InsertCS(ref line, Index + 1, 2, " & ");
     Index = -1;
     while ((Index = line.IndexOf("\"+", Index + 1)) > -1)
-      if (!strings_CS.z_a538(line, Index + 1))
+      if (!strings_CS.IsInsideString(line, Index + 1))
         strings_CS.InsertCS(ref line, Index + 1, 1, " & ");
   }
 
@@ -395,7 +395,7 @@ internal class TextHelper
         if (!(oldSuffix == "U" && Index + 2 < line.Length &&
             line[Index + 2].ToString().ToUpper() == "L"))
         {
-          string Word = strings_CS.z_a507(line.Substring(0, Index + 1));
+          string Word = strings_CS.TrailingWord(line.Substring(0, Index + 1));
           int WordStartIndex = Index + 1 - Word.Length;
           // A digit at the start of the line, or one preceded by "_" before its word, is never
           // changed.
@@ -547,7 +547,7 @@ internal class TextHelper
               MethodType = z_a555.z_a635;
               break;
             case StylizeCode.BlockType.PropertyBlock:
-              MethodType = strings_CS.z_a511(z_a555.z_a679);
+              MethodType = strings_CS.CapitalizeWord(z_a555.z_a679);
               break;
             default:
               MethodType = "";
@@ -582,8 +582,8 @@ internal class TextHelper
   internal static string SubtractOne(string expression)
   {
     expression = expression.Trim();
-    if (strings_CS.z_a504(expression))
-      return (strings_CS.z_a482(expression) - 1).ToString();
+    if (strings_CS.IsInteger(expression))
+      return (strings_CS.ToInteger(expression) - 1).ToString();
     else
     {
       // Trailing "+ 1 - 1" and "- 1 - 1" are folded. Example: "n + 1" gives "n", "n - 1" gives "n
@@ -600,8 +600,8 @@ internal class TextHelper
   internal static string AddOne(string expression)
   {
     expression = expression.Trim();
-    if (strings_CS.z_a504(expression))
-      return (strings_CS.z_a482(expression) + 1).ToString();
+    if (strings_CS.IsInteger(expression))
+      return (strings_CS.ToInteger(expression) + 1).ToString();
     else
     {
       // This mirrors SubtractOne. Example: "n - 1" gives "n", "n + 1" gives "n + 2", and "5" gives
@@ -621,7 +621,7 @@ internal class TextHelper
     while ((Index = strings_CS.StringIndex(line, z_a555.z_a658 + " ", Index + 1)) > -1)
     {
       string Part = line.Substring(Index + z_a555.z_a658.Length + 1);
-      string TypeName = strings_CS.z_a549(Part);
+      string TypeName = strings_CS.FirstWordOf(Part);
       bool NextCharacterBelongsToMember = strings_CS.RevLastChar(line, Index - 1) == '=';
       int TypeEndIndex;
       if (Part.Replace(" ", "").StartsWith(TypeName + "(Of"))
@@ -673,12 +673,12 @@ internal class TextHelper
           {
             string Rank = Ranks[Count].Trim();
             string NewRank;
-            if (strings_CS.z_a504(Rank))
+            if (strings_CS.IsInteger(Rank))
             {
               // C# gives array lengths and VB gives upper bounds, so each numeric size is lowered
               // by one. Example: [5] becomes 4, [1] becomes 0, [0] becomes empty, and [3, n]
               // becomes "2, n - 1".
-              double RankNumber = strings_CS.z_a484(Rank) - 1;
+              double RankNumber = strings_CS.ToDouble(Rank) - 1;
               if (RankNumber == -1)
                 NewRank = "";
               else
@@ -700,7 +700,7 @@ internal class TextHelper
         {
           if (frmConversionWizard.t_bUseShortArrayCreation)
           {
-            string FirstWord = strings_CS.z_a549(line);
+            string FirstWord = strings_CS.FirstWordOf(line);
             if (FirstWord == z_a555.z_a594 || FirstWord == z_a555.z_a693 || Conversion.IsUnsafeCode(line))
             {
               int EqualsIndex = line.LastIndexOf("=", Index);
@@ -730,7 +730,7 @@ internal class TextHelper
                     int SquaresEndIndex = strings_CS.parenthesisClosing(line, FirstLeftSquare, strings_CS.inputType.Square);
                     if (NewTypeIndexes.Length == 0)
                       NewTypeIndexes = "-1";
-                    else if (!strings_CS.z_a514(NewTypeIndexes, ", "))
+                    else if (!strings_CS.ConsistsOf(NewTypeIndexes, ", "))
                     {
                       // A "-1" goes before each comma and one at the end. Example: "," becomes
                       // "-1,-1".
@@ -808,9 +808,9 @@ internal class TextHelper
       while ((LineIndex = strings_CS.InStr(line, methodName, LineIndex + 1, false, true)) > -1)
       {
         Index1 = LineIndex;
-        if (strings_CS.z_a503(line, LineIndex))
+        if (strings_CS.IsOutsideString(line, LineIndex))
         {
-          if (!(strings_CS.z_a551(line.Substring(0, LineIndex - 1)) == z_a555.z_a653))
+          if (!(strings_CS.LeadingExpression(line.Substring(0, LineIndex - 1)) == z_a555.z_a653))
             continue;
           else
             Index1 = LineIndex - z_a555.z_a653.Length - 1;
@@ -827,7 +827,7 @@ internal class TextHelper
                 int SomeRelatedMethodIndex = strings_CS.RevOpeningPosition(line, LineIndex, strings_CS.inputType.Round);
                 if (SomeRelatedMethodIndex > -1)
                 {
-                  string SomeRelatedMethod = strings_CS.z_a551(line.Substring(0, SomeRelatedMethodIndex));
+                  string SomeRelatedMethod = strings_CS.LeadingExpression(line.Substring(0, SomeRelatedMethodIndex));
                   if (!Conversion.IsCasedVBKeyword(SomeRelatedMethod) || SomeRelatedMethod == z_a555.z_a588)
                   {
                     line = line.Insert(Index1, z_a555.z_a569 + " ");
@@ -852,7 +852,7 @@ internal class TextHelper
       int LeftParenthesesIndex = strings_CS.InStr(line, "(", Index);
       if (LeftParenthesesIndex == -1)
         return;
-      string Type = strings_CS.z_a549(line.Substring(Index + z_a555.z_a658.Length));
+      string Type = strings_CS.FirstWordOf(line.Substring(Index + z_a555.z_a658.Length));
       // This is where "(" would be if it came right after the keyword, one space and the type
       // name. The check below also allows one extra space.
       int RightParenthesesIndex = Index + z_a555.z_a658.Length + 1 + Type.Length;
@@ -865,7 +865,7 @@ internal class TextHelper
           if (LeftParenthesesIndex == -1)
             return;
         }
-        string QualifiedType = strings_CS.z_a550(Type);
+        string QualifiedType = strings_CS.LastWordOf(Type);
         if (Conversion.IsEventHandler(QualifiedType))
         {
           string CreationArgs = strings_CS.InputArea(line, LeftParenthesesIndex, strings_CS.inputType.Round);
@@ -938,7 +938,7 @@ internal class TextHelper
     if (strings_CS.StringIndex(declaration, z_a555.z_a583, 0, false, true) > -1)
     {
       HasConst = true;
-      strings_CS.InsertLegal(ref declaration, z_a555.z_a583, strings_CS.z_a511(z_a555.z_a583), false);
+      strings_CS.InsertLegal(ref declaration, z_a555.z_a583, strings_CS.CapitalizeWord(z_a555.z_a583), false);
     }
     else
       HasConst = false;
@@ -953,7 +953,7 @@ internal class TextHelper
         string Keyword = declaration.Substring(0, SpaceIndex);
         if (Keyword == z_a555.z_a717 || Keyword == z_a555.z_a715 ||
             Keyword == z_a555.z_a633 || Keyword == z_a555.z_a716 || Keyword == z_a555.z_a718 ||
-            Keyword == strings_CS.z_a511(z_a555.z_a583) || Keyword == z_a555.z_a693 || Keyword == z_a555.z_a692 || Keyword == z_a555.z_a594)
+            Keyword == strings_CS.CapitalizeWord(z_a555.z_a583) || Keyword == z_a555.z_a693 || Keyword == z_a555.z_a692 || Keyword == z_a555.z_a594)
         {
           if (modifiers.Length == 0)
             modifiers = Keyword;
@@ -977,7 +977,7 @@ internal class TextHelper
       while ((SpaceIndex = strings_CS.InStr(declaration, " ", 0)) > -1)
       {
         string Keyword = declaration.Substring(0, SpaceIndex);
-        if (Keyword == strings_CS.z_a511(z_a555.z_a583))
+        if (Keyword == strings_CS.CapitalizeWord(z_a555.z_a583))
         {
           if (modifiers.Length == 0)
             modifiers = Keyword;
@@ -996,7 +996,7 @@ internal class TextHelper
       }
     }
 
-    string Type = strings_CS.z_a549(declaration);
+    string Type = strings_CS.FirstWordOf(declaration);
     // The declaration is rejected when there is no type word, when the type is not followed by a
     // space or "[", or when any variable has no name.
     if (Type.Length == 0)
@@ -1015,7 +1015,7 @@ internal class TextHelper
         // typeArguments and only "A" remains as the type.
         if (Remainder.Length > ParenthesesEndIndex + 1 && Remainder[ParenthesesEndIndex + 1] == '.')
         {
-          string NameOfType = strings_CS.z_a549(Remainder.Substring(ParenthesesEndIndex + 2));
+          string NameOfType = strings_CS.FirstWordOf(Remainder.Substring(ParenthesesEndIndex + 2));
           typeArguments += "." + NameOfType;
           Remainder = Remainder.Remove(ParenthesesEndIndex + 1, NameOfType.Length + 1);
         }
@@ -1074,7 +1074,7 @@ internal class TextHelper
     for (int Count = 0; Count < Variables.Length; Count++)
     {
       string Variable = Variables[Count].Trim();
-      string Name = strings_CS.z_a548(Variable);
+      string Name = strings_CS.LeadingWord(Variable);
       if (Name.Length == 0)
         return false;
       // names and initializers stay parallel, with "" for a variable that has no initializer.
@@ -1136,7 +1136,7 @@ internal class TextHelper
     // Only "&H" literals with at least one digit are checked, so "&H" alone and non-hex text both
     // return false.
     if (strings_CS.StartsWith(literal, "&H", true, false) && literal.Length > 2)
-      if (strings_CS.z_a514(literal.Substring(2), "0123456789abcdefABCDEF"))
+      if (strings_CS.ConsistsOf(literal.Substring(2), "0123456789abcdefABCDEF"))
         return false;
       else
         return true;
@@ -1190,12 +1190,12 @@ internal class TextHelper
       string Space1 = "";
       if (text[Index - 1] == ' ')
         Space1 = " ";
-      string FirstPart = strings_CS.z_a551(text.Substring(0, Index));
+      string FirstPart = strings_CS.LeadingExpression(text.Substring(0, Index));
       string SecondPart = text.Substring(Index);
       return FirstPart + Space1 + SecondPart;
     }
     else
-      return strings_CS.z_a551(text);
+      return strings_CS.LeadingExpression(text);
   }
 
   internal static void ParseEventSubscription(string line, out string eventName, out string handler, out bool isLambda)
@@ -1244,7 +1244,7 @@ internal class TextHelper
         if (Remainder.StartsWith(z_a555.z_a569 + " AnonymousMethod"))
         {
           eventName = line.Substring(0, PlusEqualsIndex).Trim();
-          handler = strings_CS.z_a549(Remainder.Substring(
+          handler = strings_CS.FirstWordOf(Remainder.Substring(
               z_a555.z_a569.Length));
           strings_CS.InsertLegal(ref handler, z_a555.z_a653 + ".", "", false);
         }
@@ -1256,7 +1256,7 @@ internal class TextHelper
         }
         else
         {
-          string Type = strings_CS.z_a549(Remainder);
+          string Type = strings_CS.FirstWordOf(Remainder);
           if (Members.IsEventHandler(Type))
           {
             eventName = line.Substring(0, PlusEqualsIndex).Trim();
@@ -1305,12 +1305,12 @@ internal class TextHelper
         if (Remainder.StartsWith(z_a555.z_a569 + " AnonymousMethod"))
         {
           eventName = line.Substring(0, MinusEqualsIndex).Trim();
-          handler = strings_CS.z_a549(Remainder.Substring(z_a555.z_a569.Length));
+          handler = strings_CS.FirstWordOf(Remainder.Substring(z_a555.z_a569.Length));
           strings_CS.InsertLegal(ref handler, z_a555.z_a653 + ".", "", false);
         }
         else
         {
-          string Type = strings_CS.z_a549(Remainder);
+          string Type = strings_CS.FirstWordOf(Remainder);
           if (Members.IsEventHandler(Type))
           {
             eventName = line.Substring(0, MinusEqualsIndex).Trim();
@@ -1615,7 +1615,7 @@ internal class TextHelper
     {
       if (text.Length < Index + 2)
         return;
-      if (strings_CS.z_a538(text, Index))
+      if (strings_CS.IsInsideString(text, Index))
         if (text.Length > Index + 3 && text.Substring(Index, 4) == "\\r\\n")
         {
           // \r\n is taken as one pair so it becomes a single vbCrLf rather than two separate
@@ -1782,9 +1782,9 @@ internal class TextHelper
       return;
     int Index = -1;
     while ((Index = strings_CS.InStr(line, Conversion.CurrentFile, Index + 1)) > -1)
-      if (!strings_CS.z_a538(line, Index))
+      if (!strings_CS.IsInsideString(line, Index))
       {
-        // The comment excludes the marker itself. Only the first marker for which z_a538 is false
+        // The comment excludes the marker itself. Only the first marker for which IsInsideString is false
         // splits the line.
         comment = line.Substring(Index + Conversion.CurrentFile.Length);
         line = line.Substring(0, Index).TrimEnd(' ');
@@ -1808,7 +1808,7 @@ internal class TextHelper
       if (NewType.EndsWith("{"))
       {
         insertIndex++;
-        lines.Insert(insertIndex, strings_CS.z_a496(line) + IndentString + NewType);
+        lines.Insert(insertIndex, strings_CS.LeadingWhitespace(line) + IndentString + NewType);
       }
       else
       {
@@ -1872,12 +1872,12 @@ internal class TextHelper
         // If the brace line holds more than "{", it is split into the brace alone, the call, and
         // then the rest of the line.
         if (Line.Trim() == "{")
-          lines.Insert(SubLineIndex + 1, strings_CS.z_a496(line) + IndentString + NewType);
+          lines.Insert(SubLineIndex + 1, strings_CS.LeadingWhitespace(line) + IndentString + NewType);
         else
         {
-          lines.Insert(SubLineIndex + 1, strings_CS.z_a496(line) + IndentString + NewType);
-          lines[SubLineIndex] = strings_CS.z_a496(Line) + "{";
-          lines.Insert(SubLineIndex + 2, strings_CS.z_a496(Line) + Line.Trim().Substring(1));
+          lines.Insert(SubLineIndex + 1, strings_CS.LeadingWhitespace(line) + IndentString + NewType);
+          lines[SubLineIndex] = strings_CS.LeadingWhitespace(Line) + "{";
+          lines.Insert(SubLineIndex + 2, strings_CS.LeadingWhitespace(Line) + Line.Trim().Substring(1));
         }
       }
     }
@@ -1899,11 +1899,11 @@ internal class TextHelper
       return;
     // "!=" gets its own operator only when Conversion.SupportsUnsignedTypes is set. Otherwise it reuses the "=="
     // replacement with a negation prefix.
-    ReplaceComparisons(ref line, identifier, "==", strings_CS.z_a511(z_a555.z_a648), "", checkLeftSide, requireQualifier, hasArguments, hasIndexer, qualifier);
+    ReplaceComparisons(ref line, identifier, "==", strings_CS.CapitalizeWord(z_a555.z_a648), "", checkLeftSide, requireQualifier, hasArguments, hasIndexer, qualifier);
     if (Conversion.SupportsUnsignedTypes)
       ReplaceComparisons(ref line, identifier, "!=", z_a555.z_a649, "", checkLeftSide, requireQualifier, hasArguments, hasIndexer, qualifier);
     else
-      ReplaceComparisons(ref line, identifier, "!=", strings_CS.z_a511(z_a555.z_a648), "", checkLeftSide, requireQualifier, hasArguments, hasIndexer, qualifier);
+      ReplaceComparisons(ref line, identifier, "!=", strings_CS.CapitalizeWord(z_a555.z_a648), "", checkLeftSide, requireQualifier, hasArguments, hasIndexer, qualifier);
   }
 
   /// <summary>
@@ -1925,7 +1925,7 @@ internal class TextHelper
           {
             int Index1 = line.IndexOf("[", RightRoundBracket + 1);
             int Index2 = CodeBlockHelper.FindClosingSquareBracket(line, Index1);
-            if (strings_CS.StartsWith(strings_CS.z_a544(line.Substring(Index2 + 1)), op))
+            if (strings_CS.StartsWith(strings_CS.TrimLeft(line.Substring(Index2 + 1)), op))
             {
               expression = line.Substring(index, 1 + Index2 - index);
               return line.IndexOf(op, Index2);
@@ -1938,7 +1938,7 @@ internal class TextHelper
         }
         else
         {
-          if (strings_CS.StartsWith(strings_CS.z_a544(line.Substring(RightRoundBracket + 1)), op))
+          if (strings_CS.StartsWith(strings_CS.TrimLeft(line.Substring(RightRoundBracket + 1)), op))
           {
             expression = line.Substring(index, 1 + RightRoundBracket - index);
             return line.IndexOf(op, RightRoundBracket);
@@ -1956,7 +1956,7 @@ internal class TextHelper
       {
         int Index1 = line.IndexOf("[", index);
         int RightSquareBracket = CodeBlockHelper.FindClosingSquareBracket(line, Index1);
-        if (strings_CS.StartsWith(strings_CS.z_a544(line.Substring(RightSquareBracket + 1)), op))
+        if (strings_CS.StartsWith(strings_CS.TrimLeft(line.Substring(RightSquareBracket + 1)), op))
         {
           expression = line.Substring(index, 1 + RightSquareBracket - index);
           return line.IndexOf(op, RightSquareBracket);
@@ -1967,7 +1967,7 @@ internal class TextHelper
       else
         return -1;
     }
-    if (strings_CS.StartsWith(strings_CS.z_a544(line.Substring(index + identifier.Length)), op))
+    if (strings_CS.StartsWith(strings_CS.TrimLeft(line.Substring(index + identifier.Length)), op))
       return line.IndexOf(op, index + identifier.Length);
     else
       return -1;
@@ -1995,9 +1995,9 @@ internal class TextHelper
         {
           string ToReplace;
           int Index1;
-          if (strings_CS.z_a503(line, Index))
+          if (strings_CS.IsOutsideString(line, Index))
           {
-            string NextObject = strings_CS.z_a551(line.Substring(0, Index - 1));
+            string NextObject = strings_CS.LeadingExpression(line.Substring(0, Index - 1));
             Index1 = Index - NextObject.Length - 1;
             ToReplace = NextObject + "." + identifier;
           }
@@ -2027,7 +2027,7 @@ internal class TextHelper
         {
           string ID;
           int IDIndex = FindOperatorAfter(line, Index, identifier, op, hasArguments, hasIndexer, out ID);
-          if (IDIndex != -1 && !strings_CS.z_a504(ID))
+          if (IDIndex != -1 && !strings_CS.IsInteger(ID))
           {
             // The operator is padded with spaces on both sides so the four-character replacement
             // below lines up.
@@ -2043,9 +2043,9 @@ internal class TextHelper
             if (!(qualifier.Length > 0 && Left != qualifier + "." + identifier))
             {
               string Right = strings_CS.MonPathTest(line, IDIndex + OpLength - 1, false).Trim();
-              if (!strings_CS.z_a504(Right) && !strings_CS.z_a498(Right))
+              if (!strings_CS.IsInteger(Right) && !strings_CS.IsQuotedString(Right))
               {
-                string RightWord = strings_CS.z_a548(Right);
+                string RightWord = strings_CS.LeadingWord(Right);
                 if (!Conversion.IsKnownType(RightWord))
                 {
                   Replaced = true;
@@ -2062,7 +2062,7 @@ internal class TextHelper
                     // b)" and then "a.Equals(b)".
                     strings_CS.InsertCS(ref line, IDIndex - 1, 4, "." + method + "(");
                   }
-                  if (op == "!=" && !strings_CS.z_a504(Left) && replacementOperator != z_a555.z_a649)
+                  if (op == "!=" && !strings_CS.IsInteger(Left) && replacementOperator != z_a555.z_a649)
                   {
                     int NotIndex = strings_CS.RevInStr(line, Left, IDIndex);
                     strings_CS.InsertCS(ref line, NotIndex, Left.Length, z_a555.z_a660 + " " + Left);
@@ -2083,7 +2083,7 @@ internal class TextHelper
       {
         string Right;
         int IDIndex = FindOperatorAfter(line, Index, identifier, op, hasArguments, hasIndexer, out Right);
-        if (IDIndex != -1 && !strings_CS.z_a504(Right))
+        if (IDIndex != -1 && !strings_CS.IsInteger(Right))
         {
           if (line[IDIndex - 1] != ' ')
           {
@@ -2094,9 +2094,9 @@ internal class TextHelper
             if (line[IDIndex + OpLength] != ' ')
               line = line.Insert(IDIndex + OpLength, " ");
           string Right1 = strings_CS.MonPathTest(line, IDIndex + OpLength - 1, false).Trim();
-          if (!(strings_CS.z_a504(Right1) || strings_CS.z_a498(Right1)))
+          if (!(strings_CS.IsInteger(Right1) || strings_CS.IsQuotedString(Right1)))
           {
-            string RightWord = strings_CS.z_a548(Right1);
+            string RightWord = strings_CS.LeadingWord(Right1);
             if (!Conversion.IsKnownType(RightWord))
             {
               Replaced = true;
@@ -2111,7 +2111,7 @@ internal class TextHelper
               if (op == "!=")
               {
                 string Left1 = strings_CS.RevPathTest(line, IDIndex - 1, true).Trim();
-                if (!strings_CS.z_a504(Left1))
+                if (!strings_CS.IsInteger(Left1))
                   if (replacementOperator != z_a555.z_a649)
                   {
                     int NotIndex = strings_CS.RevInStr(line, Left1, IDIndex);
@@ -2176,19 +2176,19 @@ internal class TextHelper
             Index++;
           }
           string Left = strings_CS.RevPathTest(line, Index - 1, false).Trim();
-          if (!strings_CS.z_a504(Left))
+          if (!strings_CS.IsInteger(Left))
           {
             if (Left.Length > 0 && Left.IndexOf(".") > -1 && method != "Equals")
             {
-              string NameOfType = strings_CS.z_a550(Left);
-              if (NameOfType.Length > 0 && Conversion.FrameworkData.IsValueOnlyMember(NameOfType) && !strings_CS.z_a486(identifier, z_a555.z_a661))
+              string NameOfType = strings_CS.LastWordOf(Left);
+              if (NameOfType.Length > 0 && Conversion.FrameworkData.IsValueOnlyMember(NameOfType) && !strings_CS.StartsWithIgnoreCase(identifier, z_a555.z_a661))
                 continue;
             }
             if ((ID == identifier && !requireQualifier) || ID.EndsWith("." + identifier))
             {
               if (ID.EndsWith("." + identifier))
               {
-                string WordInIndex = strings_CS.z_a548(Right);
+                string WordInIndex = strings_CS.LeadingWord(Right);
                 if (Conversion.IsKnownType(WordInIndex))
                   continue;
               }
@@ -2205,8 +2205,8 @@ internal class TextHelper
               }
               if (op == "!=")
               {
-                string Subject = strings_CS.z_a548(Left);
-                if (!Conversion.IsKnownType(Subject) || strings_CS.z_a486(identifier, z_a555.z_a661))
+                string Subject = strings_CS.LeadingWord(Left);
+                if (!Conversion.IsKnownType(Subject) || strings_CS.StartsWithIgnoreCase(identifier, z_a555.z_a661))
                   if (replacementOperator != z_a555.z_a649)
                   {
                     int NotIndex = strings_CS.RevInStr(line, Left, Index);
@@ -2238,10 +2238,10 @@ internal class TextHelper
             continue;
         }
         string Left = strings_CS.RevPathTest(line, Index, false).Trim();
-        if (!strings_CS.z_a504(Left))
+        if (!strings_CS.IsInteger(Left))
         {
-          string Subject = strings_CS.z_a548(Left);
-          if (!Conversion.IsKnownType(Subject) || strings_CS.z_a486(identifier, z_a555.z_a661))
+          string Subject = strings_CS.LeadingWord(Left);
+          if (!Conversion.IsKnownType(Subject) || strings_CS.StartsWithIgnoreCase(identifier, z_a555.z_a661))
           {
             if (Index > 0 && line[Index - 1] != ' ')
             {
@@ -2252,8 +2252,8 @@ internal class TextHelper
             string NameOfType;
             if (Left.Length > 0 && Left.IndexOf(".") > -1 && method != "Equals")
             {
-              NameOfType = strings_CS.z_a550(Left);
-              if (NameOfType.Length > 0 && Conversion.FrameworkData.IsValueOnlyMember(NameOfType) && !strings_CS.z_a486(identifier, z_a555.z_a661))
+              NameOfType = strings_CS.LastWordOf(Left);
+              if (NameOfType.Length > 0 && Conversion.FrameworkData.IsValueOnlyMember(NameOfType) && !strings_CS.StartsWithIgnoreCase(identifier, z_a555.z_a661))
                 continue;
             }
             bool Continue = false;
@@ -2653,8 +2653,8 @@ internal class TextHelper
       if (line.Substring(index + expression.Length, 1) == ")")
       {
         int LeftRoundBracketIndex = strings_CS.RevparenthesisClosing(line, index + expression.Length, strings_CS.inputType.Round);
-        string WordBeforeBracket = strings_CS.z_a550(line.Substring(0, LeftRoundBracketIndex));
-        if (strings_CS.z_a486(WordBeforeBracket, z_a555.z_a588) || strings_CS.z_a486(WordBeforeBracket, "TryCast"))
+        string WordBeforeBracket = strings_CS.LastWordOf(line.Substring(0, LeftRoundBracketIndex));
+        if (strings_CS.StartsWithIgnoreCase(WordBeforeBracket, z_a555.z_a588) || strings_CS.StartsWithIgnoreCase(WordBeforeBracket, "TryCast"))
           return true;
       }
     return false;
@@ -2687,7 +2687,7 @@ internal class TextHelper
               line = line.Remove(EqualsIndex, 1 + IndexEnd - EqualsIndex);
               line = line.Remove(Index, 1);
               strings_CS.CondenseSpace(ref line);
-              string StartOfLine = strings_CS.z_a496(line);
+              string StartOfLine = strings_CS.LeadingWhitespace(line);
               List<string> Lines = new List<string>();
               // The semicolon lets the statement converter treat the extracted assignment as a
               // full statement. If it splits into several lines, those lines replace the single
@@ -2772,7 +2772,7 @@ internal class TextHelper
         int Index10 = Index1;
         while ((Index10 = strings_CS.StringIndex(line, z_a555.z_a562, Index10 + 1, false, true)) > -1 && Index10 < Index2)
         {
-          string Variable = strings_CS.z_a549(line.Substring(Index10 + z_a555.z_a562.Length));
+          string Variable = strings_CS.FirstWordOf(line.Substring(Index10 + z_a555.z_a562.Length));
           strings_CS.InsertLegal(ref line, Variable, Variable + " = Group", false, false, true);
           string Key = "";
           string Key1 = "";
@@ -2799,8 +2799,8 @@ internal class TextHelper
           }
           if (Key.Length == 0)
           {
-            Key = strings_CS.z_a551(line.Substring(0, Index10));
-            Key1 = strings_CS.z_a550(Key);
+            Key = strings_CS.LeadingExpression(line.Substring(0, Index10));
+            Key1 = strings_CS.LastWordOf(Key);
           }
           string IDKey = Variable + ".Key";
           strings_CS.InsertLegal(ref line, IDKey, Key1, true, false, true);
@@ -2840,20 +2840,20 @@ internal class TextHelper
     // Keywords are recased only when the line held at least one query.
     if (HandledAny)
     {
-      strings_CS.InsertLegal(ref line, z_a555.z_a557, strings_CS.z_a511(z_a555.z_a557), true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a558, strings_CS.z_a511(z_a555.z_a558), true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a559, strings_CS.z_a511(z_a555.z_a559), true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a560, strings_CS.z_a511(z_a555.z_a560), true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a634, strings_CS.z_a511(z_a555.z_a634), true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a561, strings_CS.z_a511(z_a555.z_a561), true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a645, strings_CS.z_a511(z_a555.z_a645), true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a562, strings_CS.z_a511(z_a555.z_a562), true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a563, strings_CS.z_a511(z_a555.z_a563), true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a564, strings_CS.z_a511(z_a555.z_a564), true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a565, strings_CS.z_a511(z_a555.z_a565), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a557, strings_CS.CapitalizeWord(z_a555.z_a557), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a558, strings_CS.CapitalizeWord(z_a555.z_a558), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a559, strings_CS.CapitalizeWord(z_a555.z_a559), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a560, strings_CS.CapitalizeWord(z_a555.z_a560), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a634, strings_CS.CapitalizeWord(z_a555.z_a634), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a561, strings_CS.CapitalizeWord(z_a555.z_a561), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a645, strings_CS.CapitalizeWord(z_a555.z_a645), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a562, strings_CS.CapitalizeWord(z_a555.z_a562), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a563, strings_CS.CapitalizeWord(z_a555.z_a563), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a564, strings_CS.CapitalizeWord(z_a555.z_a564), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a565, strings_CS.CapitalizeWord(z_a555.z_a565), true, false, true);
       strings_CS.InsertLegal(ref line, z_a555.z_a566, z_a555.z_a567, true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a690, strings_CS.z_a511(z_a555.z_a690), true, false, true);
-      strings_CS.InsertLegal(ref line, z_a555.z_a721, strings_CS.z_a511(z_a555.z_a721), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a690, strings_CS.CapitalizeWord(z_a555.z_a690), true, false, true);
+      strings_CS.InsertLegal(ref line, z_a555.z_a721, strings_CS.CapitalizeWord(z_a555.z_a721), true, false, true);
     }
   }
 
@@ -2916,7 +2916,7 @@ internal class TextHelper
             {
               int Index3 = Count;
               lines.Insert(Index3, SingleLine);
-              lines.Insert(Index3, strings_CS.z_a496(lines[startIndex]) + "#Else");
+              lines.Insert(Index3, strings_CS.LeadingWhitespace(lines[startIndex]) + "#Else");
             }
             // Branches are processed from last to first so inserting lines does not shift the
             // indexes still to be used.

@@ -458,8 +458,8 @@ internal class WebDirectoryConverter
 		{
 			FileInfo fileInfo = new FileInfo(projectFiles[index]);
 			string projectName = fileInfo.Name;
-			projectName = strings_CS.z_a523(projectName, ".csproj", ".vbproj", false);
-			projectName = strings_CS.z_a523(projectName, ".csdproj", ".vbdproj", false);
+			projectName = strings_CS.ReplaceEnding(projectName, ".csproj", ".vbproj", false);
+			projectName = strings_CS.ReplaceEnding(projectName, ".csdproj", ".vbdproj", false);
 			string targetProject = targetDirectory + "\\" + projectName;
 			int lineCount;
 			string projectResult;

@@ -2448,7 +2448,7 @@ internal class strings_CS
         return GetIndentation(line);
     }
 
-    internal static string z_a496(string line)
+    internal static string LeadingWhitespace(string line)
     {
         return GetIndentation(line);
     }
@@ -2458,7 +2458,7 @@ internal class strings_CS
         return word.Length == 0 ? word : char.ToUpper(word[0]) + word.Substring(1);
     }
 
-    internal static string z_a511(string word)
+    internal static string CapitalizeWord(string word)
     {
         return Capitalize(word);
     }
@@ -2475,12 +2475,12 @@ internal class strings_CS
         return text.Substring(0, end);
     }
 
-    internal static string z_a549(string text)
+    internal static string FirstWordOf(string text)
     {
         return GetFirstWord(text);
     }
 
-    internal static string z_a548(string text)
+    internal static string LeadingWord(string text)
     {
         return GetFirstWord(text);
     }
@@ -2507,17 +2507,17 @@ internal class strings_CS
         return text.Substring(start);
     }
 
-    internal static string z_a550(string text)
+    internal static string LastWordOf(string text)
     {
         return GetLastWord(text);
     }
 
-    internal static string z_a547(string text)
+    internal static string WordBefore(string text)
     {
         return GetLastWord(text);
     }
 
-    internal static string z_a507(string text)
+    internal static string TrailingWord(string text)
     {
         return GetLastWord(text);
     }
@@ -2559,7 +2559,7 @@ internal class strings_CS
         return MonPathTest(trimmed, -1, false).Trim();
     }
 
-    internal static string z_a551(string text)
+    internal static string LeadingExpression(string text)
     {
         return GetLeadingExpression(text);
     }
@@ -2674,7 +2674,7 @@ internal class strings_CS
         return text.IndexOf(term, StringComparison.OrdinalIgnoreCase);
     }
 
-    internal static int z_a491(string text, string term, int start)
+    internal static int IndexOfIgnoreCase(string text, string term, int start)
     {
         return InStr(text, term, start, true, false);
     }
@@ -2689,7 +2689,7 @@ internal class strings_CS
         return StartsWith(text, term, !wholeWord, !ignoreCase);
     }
 
-    internal static bool z_a486(string text, string term)
+    internal static bool StartsWithIgnoreCase(string text, string term)
     {
         return StartsWith(text, term, true, false);
     }
@@ -2737,7 +2737,7 @@ internal class strings_CS
         return RevLastChar(text, index);
     }
 
-    internal static string z_a544(string text)
+    internal static string TrimLeft(string text)
     {
         return text.TrimStart();
     }
@@ -2765,38 +2765,38 @@ internal class strings_CS
         return System.Text.RegularExpressions.Regex.IsMatch(text.Trim(), @"^-?(\d+(\.\d*)?|\.\d+|&H[0-9A-Fa-f]+|0x[0-9A-Fa-f]+)([eE][-+]?\d+)?[A-Za-z]{0,2}$");
     }
 
-    internal static bool z_a504(string text)
+    internal static bool IsInteger(string text)
     {
         int value;
         return int.TryParse(text.Trim(), out value);
     }
 
-    internal static int z_a482(string text)
+    internal static int ToInteger(string text)
     {
         return int.Parse(text.Trim());
     }
 
-    internal static double z_a484(string text)
+    internal static double ToDouble(string text)
     {
         return GetDbl(text);
     }
 
-    internal static bool z_a498(string text)
+    internal static bool IsQuotedString(string text)
     {
         return isQuotedCS(text.Trim());
     }
 
-    internal static bool z_a493(string text, int index)
+    internal static bool IsInString(string text, int index)
     {
         return inQuotation(text, index);
     }
 
-    internal static bool z_a538(string text, int index)
+    internal static bool IsInsideString(string text, int index)
     {
         return inQuotation(text, index);
     }
 
-    internal static bool z_a503(string text, int index)
+    internal static bool IsOutsideString(string text, int index)
     {
         return !inQuotation(text, index);
     }
@@ -2804,7 +2804,7 @@ internal class strings_CS
     /// <summary>
     /// The string literal the text opens with, quotes included.
     /// </summary>
-    internal static string z_a509(string text)
+    internal static string LeadingStringLiteral(string text)
     {
         int end = QuotedStringEndCS(text, 0);
         return end > -1 ? text.Substring(0, end + 1) : text;
@@ -2813,7 +2813,7 @@ internal class strings_CS
     /// <summary>
     /// True when every character of the text is one of chars.
     /// </summary>
-    internal static bool z_a514(string text, string chars)
+    internal static bool ConsistsOf(string text, string chars)
     {
         foreach (char c in text)
             if (chars.IndexOf(c) < 0)
@@ -2842,7 +2842,7 @@ internal class strings_CS
         return text;
     }
 
-    internal static string z_a523(string text, string suffix, string replacement, bool caseSensitive)
+    internal static string ReplaceEnding(string text, string suffix, string replacement, bool caseSensitive)
     {
         return replaceSuffix(text, suffix, replacement, !caseSensitive);
     }
