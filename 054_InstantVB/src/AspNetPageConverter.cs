@@ -259,7 +259,7 @@ internal class AspNetPageConverter
 		Conversion.CurrentFile = "//";
 
 		int lineCount;
-		string converted = SourceCleanup.Cleanup(content, out lineCount, true, true, false, new SourceCleanup.RemoveConstructorCallsFromConstructorHeaderMethod(TextHelper.MoveConstructorCall), new SourceCleanup.DetermineASPScriptStatusMethod(DetermineAspScriptStatus), new SourceCleanup.InsertASPContentEmissionSegmentMethod(InsertContentEmissionSegment), new SourceCleanup.MiscCharacterCleanupMethod(TextHelper.ConvertStringLiterals), new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(IncrementConversion.z_a208));
+		string converted = SourceCleanup.Cleanup(content, out lineCount, true, true, false, new SourceCleanup.RemoveConstructorCallsFromConstructorHeaderMethod(TextHelper.MoveConstructorCall), new SourceCleanup.DetermineASPScriptStatusMethod(DetermineAspScriptStatus), new SourceCleanup.InsertASPContentEmissionSegmentMethod(InsertContentEmissionSegment), new SourceCleanup.MiscCharacterCleanupMethod(TextHelper.ConvertStringLiterals), new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(IncrementConversion.ConvertIncrements));
 
 		Conversion.CurrentFile = "'";
 

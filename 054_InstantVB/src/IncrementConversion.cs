@@ -27,7 +27,7 @@ internal class IncrementConversion
 	/// <summary>
 	/// The delegate form used by the cleanup pass for a single line.
 	/// </summary>
-	internal static void z_a208(ref string line, bool isStatement, List<string> lines, int index)
+	internal static void ConvertIncrements(ref string line, bool isStatement, List<string> lines, int index)
 	{
 		convertPostfixAndPrefixIncrements(ref line, isStatement, lines, index);
 	}
@@ -35,7 +35,7 @@ internal class IncrementConversion
 	/// <summary>
 	/// An increment statement on its own line.
 	/// </summary>
-	internal static void z_a215(ref string line)
+	internal static void ConvertIncrementStatement(ref string line)
 	{
 		convertPostfixAndPrefixIncrements(ref line, true, null, -1);
 	}
@@ -43,7 +43,7 @@ internal class IncrementConversion
 	/// <summary>
 	/// A documentation comment ("/// text") becomes a VB one ("''' text").
 	/// </summary>
-	internal static void z_a182(ref string line)
+	internal static void ConvertDocComment(ref string line)
 	{
 		int index = line.IndexOf("///", StringComparison.Ordinal);
 		if (index > -1)
@@ -53,7 +53,7 @@ internal class IncrementConversion
 	/// <summary>
 	/// The condition of a directive line (#if, #elif): C# operators become VB ones.
 	/// </summary>
-	internal static void z_a207(ref string line)
+	internal static void ConvertDirectiveCondition(ref string line)
 	{
 		Match m = Regex.Match(line, @"^(\s*#\s*(?:if|elif)\s+)(.*)$");
 		if (!m.Success)
@@ -66,7 +66,7 @@ internal class IncrementConversion
 	/// <summary>
 	/// Splits off a trailing comment, handed back in saved.
 	/// </summary>
-	internal static void z_a209(ref string line, out string saved)
+	internal static void SplitOffTrailingComment(ref string line, out string saved)
 	{
 		TextHelper.SplitOffComment(ref line, out saved);
 	}
@@ -74,7 +74,7 @@ internal class IncrementConversion
 	/// <summary>
 	/// Char literals ('a', '\n' already converted) become VB char literals ("a"c).
 	/// </summary>
-	internal static void z_a205(ref string line)
+	internal static void ConvertCharLiterals(ref string line)
 	{
 		line = Regex.Replace(line, @"(?<![\w""])'([^'\\])'", m => m.Groups[1].Value == "\"" ? "\"\"\"\"c" : "\"" + m.Groups[1].Value + "\"c");
 	}
@@ -82,7 +82,7 @@ internal class IncrementConversion
 	/// <summary>
 	/// typeof(X) in attribute arguments becomes GetType(X).
 	/// </summary>
-	internal static void z_a216(ref string text)
+	internal static void ConvertTypeOf(ref string text)
 	{
 		text = Regex.Replace(text, @"\btypeof\s*\(", "GetType(");
 	}
@@ -90,7 +90,7 @@ internal class IncrementConversion
 	/// <summary>
 	/// The literal keywords: true, false, null.
 	/// </summary>
-	internal static void z_a196(ref string text, bool isStatement)
+	internal static void ConvertLiteralKeywords(ref string text, bool isStatement)
 	{
 		text = Regex.Replace(text, @"\btrue\b", "True");
 		text = Regex.Replace(text, @"\bfalse\b", "False");
@@ -101,7 +101,7 @@ internal class IncrementConversion
 	/// Array arguments ("new string[] { ... }") become VB array literals; without the VB 2008
 	/// target the element type is kept ("New String() {...}").
 	/// </summary>
-	internal static void z_a214(ref string text, bool keepType, List<string> lines)
+	internal static void ConvertArrayArguments(ref string text, bool keepType, List<string> lines)
 	{
 		text = Regex.Replace(text, @"\bnew\s+([\w.]+)\s*\[\s*\]\s*\{", m => keepType ? "New " + StylizeCode.ConvertType(m.Groups[1].Value) + "() {" : "{");
 	}
@@ -109,7 +109,7 @@ internal class IncrementConversion
 	/// <summary>
 	/// The operators of an expression: ==, !=, &amp;&amp;, ||, !.
 	/// </summary>
-	internal static void z_a213(ref string text, bool isStatement, List<string> lines, ref int lineIndex, out bool changed, string unused)
+	internal static void ConvertOperators(ref string text, bool isStatement, List<string> lines, ref int lineIndex, out bool changed, string unused)
 	{
 		string before = text;
 		text = text.Replace("==", " = ").Replace("!=", " <> ").Replace("&&", " AndAlso ").Replace("||", " OrElse ");

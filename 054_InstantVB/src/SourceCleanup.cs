@@ -468,7 +468,7 @@ internal class SourceCleanup
 							// make an ordinary comment.
 							if (line.TrimStart().StartsWith("///") && !line.TrimStart().StartsWith("////"))
 							{
-								IncrementConversion.z_a182(ref line);
+								IncrementConversion.ConvertDocComment(ref line);
 								// Documentation markers are written only for the TargetJava
 								// target.
 								if (Conversion.Target == Conversion.eTarget.TargetJava)
@@ -787,16 +787,16 @@ internal class SourceCleanup
 								}
 
 								// Directive lines skip the spacing fixes below. Only their
-								// trailing comment is split off before IncrementConversion.z_a207 runs.
+								// trailing comment is split off before IncrementConversion.ConvertDirectiveCondition runs.
 								if (line.Trim().StartsWith("#"))
 								{
 									TextHelper.SplitOffComment(ref line, out trailingComment);
-									IncrementConversion.z_a207(ref line);
+									IncrementConversion.ConvertDirectiveCondition(ref line);
 								}
 								else
 								{
 									string savedComment;
-									IncrementConversion.z_a209(ref line, out savedComment);
+									IncrementConversion.SplitOffTrailingComment(ref line, out savedComment);
 
 									if (savedComment.Length > 0)
 									{
@@ -813,7 +813,7 @@ internal class SourceCleanup
 										}
 									}
 
-									IncrementConversion.z_a215(ref line);
+									IncrementConversion.ConvertIncrementStatement(ref line);
 									// These replacements run in order, and each result feeds the
 									// later ones. For example, "( a , b )" becomes "(a, b)".
 									strings_CS.InsertCS(ref line, "< =", "<=", true, false, true);

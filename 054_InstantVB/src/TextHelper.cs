@@ -201,7 +201,7 @@ internal class TextHelper
       strings_CS.InsertCS(ref line, "'\\\"'", "\"\"\"\"c", true);
       strings_CS.InsertCS(ref line, "'\"'", "\"\"\"\"c", true);
       ConvertEscapeSequences(ref line);
-      IncrementConversion.z_a205(ref line);
+      IncrementConversion.ConvertCharLiterals(ref line);
     }
   }
 
@@ -2431,13 +2431,13 @@ internal class TextHelper
     strings_CS.InsertCS(ref attributes, "<assembly:", "<Assembly:", false);
     strings_CS.InsertCS(ref attributes, "assembly: CLSCompliantAttribute", "assembly: CLSCompliant", false);
     string NewLines;
-    IncrementConversion.z_a209(ref attributes, out NewLines);
-    IncrementConversion.z_a216(ref attributes);
-    IncrementConversion.z_a196(ref attributes, false);
-    IncrementConversion.z_a214(ref attributes, !Conversion.SupportsVB2008Features, new List<string>());
+    IncrementConversion.SplitOffTrailingComment(ref attributes, out NewLines);
+    IncrementConversion.ConvertTypeOf(ref attributes);
+    IncrementConversion.ConvertLiteralKeywords(ref attributes, false);
+    IncrementConversion.ConvertArrayArguments(ref attributes, !Conversion.SupportsVB2008Features, new List<string>());
     bool Unknown;
     int LineIndex = 0;
-    IncrementConversion.z_a213(ref attributes, false, new List<string>(), ref LineIndex, out Unknown, null);
+    IncrementConversion.ConvertOperators(ref attributes, false, new List<string>(), ref LineIndex, out Unknown, null);
   }
 
   internal static void WrapInAscW(ref string line, int index, string charLiteral)
@@ -2694,7 +2694,7 @@ internal class TextHelper
               // one.
               Right += ";";
               Lines.Add(Right);
-              IncrementConversion.z_a208(ref Right, true, Lines, 0);
+              IncrementConversion.ConvertIncrements(ref Right, true, Lines, 0);
               if (Lines.Count > 1)
               {
                 Right = "";
