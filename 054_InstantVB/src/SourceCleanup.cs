@@ -225,17 +225,17 @@ internal class SourceCleanup
 		return true;
 	}
 
-	internal delegate void RemoveGenericListMethod(ref string z_c0);
+	internal delegate void RemoveGenericListMethod(ref string line);
 
-	internal delegate void RemoveConstructorCallsFromConstructorHeaderMethod(ref string z_c0, List<string> z_c1, int z_c2, ref int z_c3, string z_c4);
+	internal delegate void RemoveConstructorCallsFromConstructorHeaderMethod(ref string line, List<string> lines, int lineIndex, ref int insertIndex, string keyword);
 
-	internal delegate void DetermineASPScriptStatusMethod(ref string z_c0, bool z_c1, ref bool z_c2, ref bool z_c3, ref int z_c4, ref int z_c5, ref string z_c6, ref bool z_c7, ref bool z_c8, out bool z_c9, out bool z_c10, out bool z_c11, out bool z_c12, out bool z_c13, out bool z_c14);
+	internal delegate void DetermineASPScriptStatusMethod(ref string line, bool omitSemicolon, ref bool insideCodeBlock, ref bool insideServerScript, ref int emissionStart, ref int emissionEnd, ref string originalLine, ref bool treatAsCode, ref bool treatAsMarkup, out bool serverScriptStarted, out bool serverScriptEnded, out bool codeBlockStartsWithCode, out bool codeBlockEndsWithCode, out bool codeBlockStartsInLine, out bool codeBlockEndsInLine);
 
-	internal delegate void InsertASPContentEmissionSegmentMethod(ref string z_c0, string z_c1, int z_c2, int z_c3);
+	internal delegate void InsertASPContentEmissionSegmentMethod(ref string line, string originalLine, int emissionStart, int emissionEnd);
 
-	internal delegate void MiscCharacterCleanupMethod(ref string z_c0);
+	internal delegate void MiscCharacterCleanupMethod(ref string line);
 
-	internal delegate void ConvertPostfixAndPrefixIncrementsMethod(ref string z_c0, bool z_c1, List<string> z_c2, int z_c3);
+	internal delegate void ConvertPostfixAndPrefixIncrementsMethod(ref string line, bool isStatement, List<string> lines, int index);
 
 	/// <summary>
 	/// Converts the source one entry at a time into the returned text, with each line prefixed by

@@ -2710,7 +2710,7 @@ internal class TextHelper
                 Right = StartOfLine + Right.TrimEnd(';');
               Right = StylizeCode.BeautifyAndStylizeSourceCode(Right, true, true, true, false);
               output.Append(strings_CS.NewLine + Right);
-              // For while blocks the assignment is also added to the block's z_a382 text, which
+              // For while blocks the assignment is also added to the block's AddedLines text, which
               // CloseBlocks copies onto the closed block.
               if (block.Kind == StylizeCode.BlockType.WhileBlock)
                 if (Lines.Count > 1)
