@@ -322,7 +322,7 @@ partial class frmMain : Form {
 			// Moves the caret in txtCSharpSource to the same relative position as in txtVBTarget. For example,
 			// caret 250 of 1000 gives 0.25, so with 2000 characters the target is 500. Both
 			// lengths must be non-zero, which keeps the division valid.
-			double ratio=(double)txtVBTarget.SelectionStart / (double)txtVBTarget.Text.Length;
+			double ratio=(double)txtVBTarget.SelectionStart / txtVBTarget.Text.Length;
 
 			txtCSharpSource.SelectionStart=(int)(Math.Floor(ratio * txtCSharpSource.Text.Length));
 
