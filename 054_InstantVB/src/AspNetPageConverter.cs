@@ -236,7 +236,7 @@ internal class AspNetPageConverter
 			// Only C# values are rewritten; VB values stay as they are.
 			if (languageValue.Replace(" ", "").StartsWith("=\"C#\"") || languageValue.Replace(" ", "").StartsWith("=C#"))
 			{
-				int languagePosition = strings_CS.z_a491(content, "C#", position);
+				int languagePosition = strings_CS.IndexOfIgnoreCase(content, "C#", position);
 				if (languagePosition > -1)
 				{
 					strings_CS.InsertCS(ref content, languagePosition, 2, "vb");
@@ -259,7 +259,7 @@ internal class AspNetPageConverter
 		Conversion.CurrentFile = "//";
 
 		int lineCount;
-		string converted = SourceCleanup.Cleanup(content, out lineCount, true, true, false, new SourceCleanup.RemoveConstructorCallsFromConstructorHeaderMethod(TextHelper.MoveConstructorCall), new SourceCleanup.DetermineASPScriptStatusMethod(DetermineAspScriptStatus), new SourceCleanup.InsertASPContentEmissionSegmentMethod(InsertContentEmissionSegment), new SourceCleanup.MiscCharacterCleanupMethod(TextHelper.ConvertStringLiterals), new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(IncrementConversion.z_a208));
+		string converted = SourceCleanup.Cleanup(content, out lineCount, true, true, false, new SourceCleanup.RemoveConstructorCallsFromConstructorHeaderMethod(TextHelper.MoveConstructorCall), new SourceCleanup.DetermineASPScriptStatusMethod(DetermineAspScriptStatus), new SourceCleanup.InsertASPContentEmissionSegmentMethod(InsertContentEmissionSegment), new SourceCleanup.MiscCharacterCleanupMethod(TextHelper.ConvertStringLiterals), new SourceCleanup.ConvertPostfixAndPrefixIncrementsMethod(IncrementConversion.ConvertIncrements));
 
 		Conversion.CurrentFile = "'";
 
