@@ -19,7 +19,7 @@ internal static class CastConversionFunctions
 		int intStartingSafeCastIdx = - 1;
 		int intStartingDynamicCastIdx = - 1;
 		
-		while ((intStartingStaticCastIdx = _g1152._g1207(line, "static_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingSafeCastIdx = _g1152._g1207(line, "safe_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingDynamicCastIdx = _g1152._g1207(line, "dynamic_cast<", intSearchStartingIdx + 1, false, true)) > - 1)))
+		while ((intStartingStaticCastIdx = StringHelpers.IndexOf(line, "static_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingSafeCastIdx = StringHelpers.IndexOf(line, "safe_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingDynamicCastIdx = StringHelpers.IndexOf(line, "dynamic_cast<", intSearchStartingIdx + 1, false, true)) > - 1)))
 		{
 			if (intStartingStaticCastIdx > - 1 && (intStartingSafeCastIdx == - 1 || intStartingStaticCastIdx < intStartingSafeCastIdx) && (intStartingDynamicCastIdx == - 1 || intStartingStaticCastIdx < intStartingDynamicCastIdx))
 			{
@@ -38,20 +38,20 @@ internal static class CastConversionFunctions
 				break;
 			} //end if
 			//don't handle double casts
-			if (intSearchStartingIdx == 0 || (_g1152._g1237(line, intSearchStartingIdx - 1) != '('))
+			if (intSearchStartingIdx == 0 || (StringHelpers.PreviousNonSpaceChar(line, intSearchStartingIdx - 1) != '('))
 			{
 				int intStartingTemplateBracketIdx = line.IndexOf('<', intSearchStartingIdx);
-				int intEndingTemplateBracketIdx = _g1152._g1253(line, intStartingTemplateBracketIdx);
-				if (intEndingTemplateBracketIdx > - 1 && (_g1152._g1235(line, intEndingTemplateBracketIdx + 1) == '('))
+				int intEndingTemplateBracketIdx = StringHelpers.GetTemplateClosingIndex(line, intStartingTemplateBracketIdx);
+				if (intEndingTemplateBracketIdx > - 1 && (StringHelpers.NextNonSpaceChar(line, intEndingTemplateBracketIdx + 1) == '('))
 				{ //find the end of the parentheses
 					int intStartingBracketIdx = line.IndexOf('(', intEndingTemplateBracketIdx + 1);
-					int intEndingBracketIdx = _g1152._g1216(line, intStartingBracketIdx, ArgumentGrouping.Round);
+					int intEndingBracketIdx = StringHelpers.GetClosingIndex(line, intStartingBracketIdx, ArgumentGrouping.Round);
 					if (intEndingBracketIdx > - 1)
 					{
 						int intCurrPos = intEndingBracketIdx + 1;
 						if (intCurrPos < line.Length)
 						{
-							if ((_g1152._g1235(line, intCurrPos) == '.') || line.Substring(intCurrPos).StartsWith("->"))
+							if ((StringHelpers.NextNonSpaceChar(line, intCurrPos) == '.') || line.Substring(intCurrPos).StartsWith("->"))
 							{ //wrap the cast expression in parentheses before a member access
 								line = line.Insert(intCurrPos, ")");
 								line = line.Insert(intSearchStartingIdx, "(");
@@ -63,7 +63,7 @@ internal static class CastConversionFunctions
 			} //end if
 		}
 		intSearchStartingIdx = - 1;
-		while ((intStartingStaticCastIdx = _g1152._g1207(line, "(static_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingSafeCastIdx = _g1152._g1207(line, "(safe_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingDynamicCastIdx = _g1152._g1207(line, "(dynamic_cast<", intSearchStartingIdx + 1, false, true)) > - 1)))
+		while ((intStartingStaticCastIdx = StringHelpers.IndexOf(line, "(static_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingSafeCastIdx = StringHelpers.IndexOf(line, "(safe_cast<", intSearchStartingIdx + 1, false, true)) > - 1 | ((intStartingDynamicCastIdx = StringHelpers.IndexOf(line, "(dynamic_cast<", intSearchStartingIdx + 1, false, true)) > - 1)))
 		{
 			if (intStartingStaticCastIdx > - 1 && (intStartingSafeCastIdx == - 1 || intStartingStaticCastIdx < intStartingSafeCastIdx) && (intStartingDynamicCastIdx == - 1 || intStartingStaticCastIdx < intStartingDynamicCastIdx))
 			{
@@ -81,21 +81,21 @@ internal static class CastConversionFunctions
 			{
 				break;
 			} //end if
-			int intEndingExpressionCastingBracketIdx = _g1152._g1216(line, intSearchStartingIdx, ArgumentGrouping.Round);
+			int intEndingExpressionCastingBracketIdx = StringHelpers.GetClosingIndex(line, intSearchStartingIdx, ArgumentGrouping.Round);
 			if (intEndingExpressionCastingBracketIdx == - 1)
 			{
 				return;
 			} //end if
 			int intEndingExpressionBracketIdx = intEndingExpressionCastingBracketIdx + 1;
-			bool blnMemberAccessFound = (_g1152._g1235(line, intEndingExpressionBracketIdx) == '.');
+			bool blnMemberAccessFound = (StringHelpers.NextNonSpaceChar(line, intEndingExpressionBracketIdx) == '.');
 			if (!blnMemberAccessFound && line.Substring(intEndingExpressionBracketIdx).StartsWith("->"))
 			{
-				_g1152._g1195(ref line, intEndingExpressionBracketIdx, "->".Length, ".");
+				StringHelpers.ReplaceRange(ref line, intEndingExpressionBracketIdx, "->".Length, ".");
 				blnMemberAccessFound = true;
 			} //end if
 			
 			int intStartingTemplateBracketIdx = line.IndexOf('<', intSearchStartingIdx);
-			string strInBetweenText = _g1152._g1248(line, intStartingTemplateBracketIdx, ArgumentGrouping.Angle).Trim();
+			string strInBetweenText = StringHelpers.GetInnerText(line, intStartingTemplateBracketIdx, ArgumentGrouping.Angle).Trim();
 			bool blnIsPointer = strInBetweenText.EndsWith("*");
 			bool blnIsZCHandle = strInBetweenText.EndsWith("^");
 			

@@ -61,13 +61,13 @@ internal static class CompilationUnitManager
 			string strFunctionName = _g176._g237(line);
 			if (strFunctionName.Length > 0)
 			{
-				int intStartingSquaredBracketIdx = _g1152._g1217(line, intEndingSquaredBracketIdx, ArgumentGrouping.Square);
+				int intStartingSquaredBracketIdx = StringHelpers.GetOpeningIndex(line, intEndingSquaredBracketIdx, ArgumentGrouping.Square);
 				if (intStartingSquaredBracketIdx > -1)
 				{
-					string strParameters = _g1152._g1248(line, intStartingSquaredBracketIdx, intEndingSquaredBracketIdx).Trim();
+					string strParameters = StringHelpers.GetInnerText(line, intStartingSquaredBracketIdx, intEndingSquaredBracketIdx).Trim();
 					if (strParameters.Length > 0)
 					{
-						int intNParameters = _g1152._g1205(strParameters, ',').Length;
+						int intNParameters = StringHelpers.SplitArguments(strParameters, ',').Length;
 						if (intNParameters > 0)
 						{
 							string strFunctionNameUsed;
@@ -79,7 +79,7 @@ internal static class CompilationUnitManager
 							{
 								strFunctionNameUsed = strFunctionName;
 							}
-							int intStartingIdxFunctionName = _g1152._g1209(line, strFunctionName, 0, false, true);
+							int intStartingIdxFunctionName = StringHelpers.IndexOfWord(line, strFunctionName, 0, false, true);
 							if (intStartingIdxFunctionName > -1)
 							{
 								string strDefinitionPrefix = _g176._g186(line, intStartingIdxFunctionName);
@@ -94,16 +94,16 @@ internal static class CompilationUnitManager
 	internal static void AddDefaultIndexer(string line, string typeName, int startIdx)
 	{
 		int intEndingSquaredBracketIdx = line.IndexOf(']', startIdx);
-		if (intEndingSquaredBracketIdx + 1 < line.Length && _g1152._g1235(line, intEndingSquaredBracketIdx + 1) == '(')
+		if (intEndingSquaredBracketIdx + 1 < line.Length && StringHelpers.NextNonSpaceChar(line, intEndingSquaredBracketIdx + 1) == '(')
 		{
 			int intStartingBracketIdx = line.IndexOf('(', intEndingSquaredBracketIdx + 1);
-			int intEndingBracketIdx = _g1152._g1216(line, intStartingBracketIdx, ArgumentGrouping.Round);
+			int intEndingBracketIdx = StringHelpers.GetClosingIndex(line, intStartingBracketIdx, ArgumentGrouping.Round);
 			if (intEndingBracketIdx > -1)
 			{
-				string strParameters = _g1152._g1248(line, intStartingBracketIdx, intEndingBracketIdx).Trim();
+				string strParameters = StringHelpers.GetInnerText(line, intStartingBracketIdx, intEndingBracketIdx).Trim();
 				if (strParameters.Length > 0)
 				{
-					int intNParameters = _g1152._g1205(strParameters, ',').Length;
+					int intNParameters = StringHelpers.SplitArguments(strParameters, ',').Length;
 					if (intNParameters > 0)
 					{
 						string strDefinitionPrefix = _g176._g186(line, startIdx);
@@ -128,12 +128,12 @@ internal static class CompilationUnitManager
 			return false;
 		} //end if
 		_g399._g447(ref typeName);
-		return _dctIndexers.ContainsKey(_g1152._g1244(typeName));
+		return _dctIndexers.ContainsKey(StringHelpers.GetShortTypeName(typeName));
 	}
 	internal static List<_g303> GetIndexers(string typeName)
 	{
 		_g399._g447(ref typeName);
-		string strInsideText = _g1152._g1244(typeName);
+		string strInsideText = StringHelpers.GetShortTypeName(typeName);
 		if (_dctIndexers.ContainsKey(strInsideText))
 		{
 			return _dctIndexers[strInsideText];
@@ -147,7 +147,7 @@ internal static class CompilationUnitManager
 		{
 			//take off ending end-of-statement character
 			string strDirectiveName;
-			strDirectiveName = _g1152._g1245(line.TrimEnd(';', ' '));
+			strDirectiveName = StringHelpers.GetLastWord(line.TrimEnd(';', ' '));
 			if (strDirectiveName.Length > 0)
 			{
 				if (! _dctDirectiveFiles.ContainsKey(strDirectiveName))
@@ -218,7 +218,7 @@ internal static class CompilationUnitManager
 		if (aliasDefinition.Length > 0)
 		{
 			string strBaseType = GetBaseTypeName(aliasDefinition);
-			_dctStructures[fullName]._g315 = new _g1399(_g1152._g1244(aliasDefinition), aliasDefinition, strBaseType, context);
+			_dctStructures[fullName]._g315 = new _g1399(StringHelpers.GetShortTypeName(aliasDefinition), aliasDefinition, strBaseType, context);
 		} //end if
 	} //end sub
 	internal static Dictionary<string, _g313> Structures
@@ -384,11 +384,11 @@ internal static class CompilationUnitManager
 			string stringName;
 			if (line.TrimStart().StartsWith("throw new "))
 			{
-				stringName = _g1152._g1241(line.TrimStart().Substring("throw new ".Length));
+				stringName = StringHelpers._g1241(line.TrimStart().Substring("throw new ".Length));
 			}
 			else
 			{
-				stringName = _g1152._g1241(line.TrimStart().Substring("throw ".Length));
+				stringName = StringHelpers._g1241(line.TrimStart().Substring("throw ".Length));
 			} //end if
 			if (stringName.Length > 0 && _g1407._g1446(stringName))
 			{
@@ -442,7 +442,7 @@ internal static class CompilationUnitManager
 	}
 	internal static bool IsValueStruct(string typeName)
 	{
-		if (_lstValueStructNames.Contains(_g1152._g1244(typeName)))
+		if (_lstValueStructNames.Contains(StringHelpers.GetShortTypeName(typeName)))
 		{
 			return true;
 		}
@@ -455,7 +455,7 @@ internal static class CompilationUnitManager
 		{
 			return _dctValueTypeCache[typeName];
 		} //end if
-		if (_lstValueStructNames.Contains(_g1152._g1244(typeName)))
+		if (_lstValueStructNames.Contains(StringHelpers.GetShortTypeName(typeName)))
 		{
 			_dctValueTypeCache.Add(typeName, true);
 			return true;
@@ -628,13 +628,13 @@ internal static class CompilationUnitManager
 		{
 			if (_dctStructures[key]._g316 == ParameterType.ClassicType || _dctStructures[key]._g316 == ParameterType.Ref2003Type || _dctStructures[key]._g316 == ParameterType.RefCLIType)
 			{
-				strName = _g1152._g1244(key);
+				strName = StringHelpers.GetShortTypeName(key);
 				intStartingBracketIdx = - 1;
-				while ((intStartingBracketIdx = _g1152._g1207(line, strName, intStartingBracketIdx + 1, false, true)) > - 1)
+				while ((intStartingBracketIdx = StringHelpers.IndexOf(line, strName, intStartingBracketIdx + 1, false, true)) > - 1)
 				{
-					if (_g1152._g1179(line, intStartingBracketIdx, out intQualifierEndIdx))
+					if (StringHelpers.IsQualified(line, intStartingBracketIdx, out intQualifierEndIdx))
 					{
-						strQualifier = _g1152._g1246(line.Substring(0, intQualifierEndIdx));
+						strQualifier = StringHelpers._g1246(line.Substring(0, intQualifierEndIdx));
 						intPrefixIdx = line.LastIndexOf(strQualifier, intQualifierEndIdx);
 					}
 					else
@@ -646,15 +646,15 @@ internal static class CompilationUnitManager
 					{
 						break;
 					}
-					chrNext = _g1152._g1235(line, intEndingIdx);
+					chrNext = StringHelpers.NextNonSpaceChar(line, intEndingIdx);
 					if (chrNext == '(' || chrNext == '<')
 					{
 						//case of class<T>(
 						if (chrNext == '<')
 						{
 							intStartingTemplateIdx = line.IndexOf('<', intEndingIdx);
-							int intEndingTemplateIdx = _g1152._g1253(line, intStartingTemplateIdx);
-							if (intEndingTemplateIdx == - 1 || (intEndingTemplateIdx + 1 == line.Length) || (_g1152._g1235(line, intEndingTemplateIdx + 1) != '('))
+							int intEndingTemplateIdx = StringHelpers.GetTemplateClosingIndex(line, intStartingTemplateIdx);
+							if (intEndingTemplateIdx == - 1 || (intEndingTemplateIdx + 1 == line.Length) || (StringHelpers.NextNonSpaceChar(line, intEndingTemplateIdx + 1) != '('))
 							{
 								continue;
 							}
@@ -663,14 +663,14 @@ internal static class CompilationUnitManager
 						{ //only for constructors
 							if (_g1521._g1529 == 0)
 							{ //only if not already preceded by the New keyword or an As clause
-								strPrefix = _g1152._g1246(line.Substring(0, intPrefixIdx));
+								strPrefix = StringHelpers._g1246(line.Substring(0, intPrefixIdx));
 								if (strPrefix.ToUpper() != _g1560._g1601.ToUpper() && strPrefix.ToUpper() != "AS")
 								{
 									line = line.Insert(intPrefixIdx, "New ");
 									intStartingBracketIdx = intStartingBracketIdx + (_g1560._g1601.Length + 1);
 								} //end if
 							}
-							else if (_g1152._g1246(line.Substring(0, intPrefixIdx)) != _g1560._g1601)
+							else if (StringHelpers._g1246(line.Substring(0, intPrefixIdx)) != _g1560._g1601)
 							{
 								line = line.Insert(intPrefixIdx, _g1560._g1601 + " ");
 								intStartingBracketIdx = intStartingBracketIdx + (_g1560._g1601.Length + 1);
@@ -809,10 +809,10 @@ internal static class CompilationUnitManager
 	//hack needs to be applied as well
 	internal static void RegisterOperator(string line)
 	{
-		if (_g1152._g1209(line, _g1560._g1617, 0, false, true) == - 1)
+		if (StringHelpers.IndexOfWord(line, _g1560._g1617, 0, false, true) == - 1)
 		{
 			string strFunctionName = _g176._g237(line);
-			if (_g1152._g1164(strFunctionName, _g1560._g1604, false, true))
+			if (StringHelpers.StartsWithKeyword(strFunctionName, _g1560._g1604, false, true))
 			{
 				string strCurrStructure = _g1031._g1062;
 				if (strFunctionName == "operator !" && _dctStructures.ContainsKey(strCurrStructure))
@@ -829,7 +829,7 @@ internal static class CompilationUnitManager
 					int intStartingBracketIdx = line.IndexOf('(', intIdxOfOperator);
 					if (intStartingBracketIdx > - 1)
 					{
-						string strParams = _g1152._g1248(line, intStartingBracketIdx, ArgumentGrouping.Round).Trim();
+						string strParams = StringHelpers.GetInnerText(line, intStartingBracketIdx, ArgumentGrouping.Round).Trim();
 						if (strParams.Length == 0)
 						{
 							_dctStructures[strCurrStructure]._g327 = true;

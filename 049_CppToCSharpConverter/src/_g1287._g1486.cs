@@ -40,14 +40,14 @@ internal static class _g1486 {
             {
                 _g908._g933(ref line);
                 bool declarationFlag;
-                if (_g176._g197(line, out declarationFlag) && _g1152._g1164(line.Trim(), _g1560._g1617 + " ", false, true))
+                if (_g176._g197(line, out declarationFlag) && StringHelpers.StartsWithKeyword(line.Trim(), _g1560._g1617 + " ", false, true))
                 {
                     lines[i] = _g1407._g1438(lines[i]);
                     _g823._g840(lines, i, MessageTypes.Note, "This static local variable declaration (not allowed in C#) has been moved just prior to the method:");
                     i++;
                     _g823._g839(movedDeclarations, MessageTypes.Note, "This was formerly a static local variable declaration (not allowed in C#):");
-                    _g1152._g1196(ref line, _g1560._g1617 + " ", "", false);
-                    string typeText = _g1152._g1185(line, -1, true, false);
+                    StringHelpers.ReplaceAll(ref line, _g1560._g1617 + " ", "", false);
+                    string typeText = StringHelpers.TokenAfter(line, -1, true, false);
                     // Drops trailing pointer stars and spaces, so " int **" gives the base type
                     // "int".
                     string baseType = typeText.TrimEnd('*', ' ').TrimStart();
@@ -58,7 +58,7 @@ internal static class _g1486 {
                     staticLocalNames.Add(variableName);
                     // The moved declaration takes the method's indent because it is placed just
                     // before the method.
-                    string indent = _g1152._g1168(lines[methodLineIndex]);
+                    string indent = StringHelpers.GetIndent(lines[methodLineIndex]);
                     string declaration = indent;
                     declaration += line.Trim();
                     bool firstFlag = false;
@@ -69,9 +69,9 @@ internal static class _g1486 {
                     // Prefixing the method name keeps statics with the same name in different
                     // methods apart once they share class scope. A static "calls" in method
                     // "Count" becomes "Count_calls".
-                    _g1152._g1198(ref declaration, variableName, methodName + "_" + variableName, true, false, true);
+                    StringHelpers.ReplaceWord(ref declaration, variableName, methodName + "_" + variableName, true, false, true);
                     _g106._g108(ref declaration, _g1560._g1606, true, false);
-                    movedDeclarations.Append(_g1152._g1157 + declaration);
+                    movedDeclarations.Append(StringHelpers.NewLine + declaration);
                 }
             }
         }
@@ -125,7 +125,7 @@ internal static class _g1486 {
             nextLine = _g1407._g1454(lines, lineIndex + 1, false);
             // When the next line found starts with the _g1560._g1577 token, popping stops so the
             // enclosing blocks stay open. A result of -1 or below means no line was found.
-            if (nextLine <= -1 || !_g1152._g1164(lines[nextLine].Trim(), _g1560._g1577, false, true))
+            if (nextLine <= -1 || !StringHelpers.StartsWithKeyword(lines[nextLine].Trim(), _g1560._g1577, false, true))
                 return;
             continuePopping = false;
             return;
@@ -133,7 +133,7 @@ internal static class _g1486 {
         case BlockType.CatchBlock:
             nextLine = _g1407._g1454(lines, lineIndex + 1, false);
             // Same rule as above, with either of two following tokens.
-            if (nextLine <= -1 || !_g1152._g1164(lines[nextLine].Trim(), _g1560._g1569, false, true) && !_g1152._g1164(lines[nextLine].Trim(), _g1560._g1585, false, true))
+            if (nextLine <= -1 || !StringHelpers.StartsWithKeyword(lines[nextLine].Trim(), _g1560._g1569, false, true) && !StringHelpers.StartsWithKeyword(lines[nextLine].Trim(), _g1560._g1585, false, true))
                 return;
             continuePopping = false;
             return;
@@ -165,7 +165,7 @@ internal static class _g1486 {
         if (openIndex == -1) {
             return;
         }
-        int closeIndex = _g1152._g1253(text, openIndex);
+        int closeIndex = StringHelpers.GetTemplateClosingIndex(text, openIndex);
         if (closeIndex == -1) {
             return;
         }
@@ -175,8 +175,8 @@ internal static class _g1486 {
         // The remainder stays empty when the close is the last character.
         if (closeIndex + 1 < text.Length) {
             remainder = text.Substring(closeIndex + 1).Trim();
-            _g1152._g1196(ref remainder, _g1560._g1611 + " " + _g1560._g1570, _g1560._g1570, true);
-            _g1152._g1196(ref remainder, _g1560._g1629 + " " + _g1560._g1570, _g1560._g1618, true);
+            StringHelpers.ReplaceAll(ref remainder, _g1560._g1611 + " " + _g1560._g1570, _g1560._g1570, true);
+            StringHelpers.ReplaceAll(ref remainder, _g1560._g1629 + " " + _g1560._g1570, _g1560._g1618, true);
             remainder = remainder.Replace("^", "");
         }
     }
@@ -202,7 +202,7 @@ internal static class _g1486 {
             string delegateDeclaration = _g1560._g1606 + " " + declaration.Insert(parenIndex, "Delegate") + ";";
             // With a null output no text is written, but the delegate is still registered below.
             if (output != null) {
-                output.Append(_g1152._g1157 + _g1152._g1168(line) + delegateDeclaration);
+                output.Append(StringHelpers.NewLine + StringHelpers.GetIndent(line) + delegateDeclaration);
             }
             string delegateName = pointerName + "Delegate";
             string namespaceName = _g1031._g1062;
@@ -216,10 +216,10 @@ internal static class _g1486 {
             }
             CompilationUnitManager.AddStructure(delegateName, qualifiedName, "", ParameterType.FunctionPointerType, null, "");
             int openIndex = line.IndexOf('(');
-            int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+            int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
             // The line is left unchanged when no matching round bracket is found.
             if (closeIndex > -1) {
-                _g1152._g1195(ref line, 0, closeIndex + 1, _g1152._g1168(line) + delegateName + " " + pointerName);
+                StringHelpers.ReplaceRange(ref line, 0, closeIndex + 1, StringHelpers.GetIndent(line) + delegateName + " " + pointerName);
             }
         }
     }

@@ -37,7 +37,7 @@ static class _g1497
             }
             else
             {
-                line = _g1152._g1168(line) + "volatile " + line.Trim();
+                line = StringHelpers.GetIndent(line) + "volatile " + line.Trim();
             }
         }
 
@@ -47,24 +47,24 @@ static class _g1497
             // get the same modifier as init-only fields below. Only an initialized non-array takes
             // _g1560._g1571. The test reads the converted line, so an '=' added by
             // ConvertDeclaration counts.
-            if (hasArray || _g1152._g1207(line, '=', 0, false) == -1)
+            if (hasArray || StringHelpers.IndexOf(line, '=', 0, false) == -1)
             {
-                line = _g1152._g1168(line) + _g1560._g1610 + " " + line.Trim();
+                line = StringHelpers.GetIndent(line) + _g1560._g1610 + " " + line.Trim();
             }
             else
             {
-                line = _g1152._g1168(line) + _g1560._g1571 + " " + line.Trim();
+                line = StringHelpers.GetIndent(line) + _g1560._g1571 + " " + line.Trim();
             }
         }
 
         if (isStatic)
         {
-            line = _g1152._g1168(line) + _g1560._g1617 + " " + line.Trim();
+            line = StringHelpers.GetIndent(line) + _g1560._g1617 + " " + line.Trim();
         }
 
         if (isInitOnly)
         {
-            line = _g1152._g1168(line) + _g1560._g1610 + " " + line.Trim();
+            line = StringHelpers.GetIndent(line) + _g1560._g1610 + " " + line.Trim();
         }
 
         if (identifier.Length != 0)
@@ -141,7 +141,7 @@ static class _g1497
 
         int typeIndex = line.IndexOf(typeName);
 
-        if (_g1152._g1235(line, typeIndex + typeName.Length) == '[')
+        if (StringHelpers.NextNonSpaceChar(line, typeIndex + typeName.Length) == '[')
         {
             // Ignore the square brackets and text within them, for now:
             int openBracket, closeBracket, bracketLength;
@@ -149,11 +149,11 @@ static class _g1497
             // grid;" yields "[2][3]", leaves "int grid;" and finds one "][", so dimensionCount is
             // 2.
             openBracket = line.IndexOf('[');
-            closeBracket = _g1152._g1256(line, openBracket, ArgumentGrouping.Square);
+            closeBracket = StringHelpers.GetLastClosingIndex(line, openBracket, ArgumentGrouping.Square);
             bracketLength = 1 + closeBracket - openBracket;
             fixedSize = line.Substring(openBracket, bracketLength);
             line = line.Remove(openBracket, bracketLength);
-            dimensionCount = 1 + _g1152._g1233(fixedSize, "][", false);
+            dimensionCount = 1 + StringHelpers.CountOf(fixedSize, "][", false);
             hasFixedSize = true;
         }
         else
@@ -163,7 +163,7 @@ static class _g1497
         }
 
         // Get everything on the line before the type declaration starts:
-        string indent = _g1152._g1168(line);
+        string indent = StringHelpers.GetIndent(line);
 
         if (typeName == "pin_ptr")
         {
@@ -176,7 +176,7 @@ static class _g1497
 
         // Splits what follows the type. "int a, *b, c = 3;" yields " a", " *b" and " c = 3"; only
         // the first is converted here.
-        string[] declarators = _g1152._g1205(trimmedLine.TrimEnd(new char[] { ';' }).Substring(typeName.Length), ',');
+        string[] declarators = StringHelpers.SplitArguments(trimmedLine.TrimEnd(new char[] { ';' }).Substring(typeName.Length), ',');
 
         if (declarators.Length > 1)
         {
@@ -220,9 +220,9 @@ static class _g1497
                 {
                     // A const declarator that starts with '^' or already contains the const word
                     // drops the repeated modifier from its new line.
-                    if (declarator.StartsWith("^") || _g1152._g1209(declarator, _g1560._g1571, 0, false, true) > -1)
+                    if (declarator.StartsWith("^") || StringHelpers.IndexOfWord(declarator, _g1560._g1571, 0, false, true) > -1)
                     {
-                        _g1152._g1198(ref newLine, _g1560._g1571 + " ", "", false, false, true);
+                        StringHelpers.ReplaceWord(ref newLine, _g1560._g1571 + " ", "", false, false, true);
                     }
                 }
 
@@ -266,7 +266,7 @@ static class _g1497
 
             // A pointer of a non-string type that _g176._g222 reports in use as an array becomes
             // an array declaration. The '*' is dropped here and "[]" is added further down.
-            if (!hasBracket && _g1152._g1207(typeName, "string", 0) == -1 && _g176._g222(identifier, lines, insertIndex, typeName, line, isField))
+            if (!hasBracket && StringHelpers.IndexOf(typeName, "string", 0) == -1 && _g176._g222(identifier, lines, insertIndex, typeName, line, isField))
             {
                 pointerPrefix = "";
                 isPointer = false;
@@ -336,7 +336,7 @@ static class _g1497
             }
         }
 
-        int equalsIndex = _g1152._g1207(declaration, '=', 0, false);
+        int equalsIndex = StringHelpers.IndexOf(declaration, '=', 0, false);
 
         if (declaresArray)
         {
@@ -345,7 +345,7 @@ static class _g1497
                 // The insertion shifts the '=' right by three, so its index is found again. "buf =
                 // data" becomes "buf [] = data"; without an initializer, "buf" becomes "buf[]".
                 declaration = declaration.Insert(equalsIndex, "[] ");
-                equalsIndex = _g1152._g1207(declaration, '=', 0, false);
+                equalsIndex = StringHelpers.IndexOf(declaration, '=', 0, false);
             }
             else
             {
@@ -359,7 +359,7 @@ static class _g1497
             // This needs the _g275._g278 switch, an initial value that _g1407._g1446 accepts, and
             // a derived type equal to typeName. The value is then wrapped in an explicit
             // construction and a warning is logged.
-            if (_g275._g278 && _g1407._g1446(initialValue) && _g1152._g1244(_g1350._g1292(initialValue)) == typeName)
+            if (_g275._g278 && _g1407._g1446(initialValue) && StringHelpers.GetShortTypeName(_g1350._g1292(initialValue)) == typeName)
             {
                 declaration = declaration.Substring(0, equalsIndex).TrimEnd(new char[0]) + " = new " + typeName + genericArguments + "(" + initialValue + ")";
 
@@ -369,7 +369,7 @@ static class _g1497
         }
 
         // Handle brace initializers:
-        if (equalsIndex > -1 && _g1152._g1235(declaration, equalsIndex + 1) == '{')
+        if (equalsIndex > -1 && StringHelpers.NextNonSpaceChar(declaration, equalsIndex + 1) == '{')
         {
             _g106._g153(ref declaration, equalsIndex, typeName, genericArguments, fixedSize);
         }
@@ -380,10 +380,10 @@ static class _g1497
 
         string arraySize = "";
 
-        bool initializesSameType = equalsIndex > -1 && _g1152._g1241(declaration.Substring(equalsIndex + 1)).Trim() == typeName;
+        bool initializesSameType = equalsIndex > -1 && StringHelpers._g1241(declaration.Substring(equalsIndex + 1)).Trim() == typeName;
         if (initializesSameType && declaration.EndsWith(">"))
         {
-            int angleIndex = _g1152._g1217(declaration, declaration.Length - 1, ArgumentGrouping.Angle);
+            int angleIndex = StringHelpers.GetOpeningIndex(declaration, declaration.Length - 1, ArgumentGrouping.Angle);
             if (angleIndex > -1 && declaration.Substring(equalsIndex + 1, angleIndex - equalsIndex - 1).Trim() == typeName)
             {
                 // e.g. vector<int> listSum = vector<int>
@@ -401,7 +401,7 @@ static class _g1497
             {
                 // A whole call needs the first '(' to close at the last character. "x(1, 2)"
                 // qualifies; "x = f(a) + g(b)" does not and is appended as written.
-                isWholeCall = _g1152._g1216(declaration, parenIndex, ArgumentGrouping.Round) == declaration.Length - 1;
+                isWholeCall = StringHelpers.GetClosingIndex(declaration, parenIndex, ArgumentGrouping.Round) == declaration.Length - 1;
             }
             else
             {
@@ -419,7 +419,7 @@ static class _g1497
                 parenIndex = declaration.IndexOf('(');
                 if (parenIndex > -1)
                 {
-                    string arguments = _g1152._g1248(declaration, parenIndex, ArgumentGrouping.Round).Trim();
+                    string arguments = StringHelpers.GetInnerText(declaration, parenIndex, ArgumentGrouping.Round).Trim();
 
                     if (arrayBrackets.Length > 0)
                     {
@@ -445,7 +445,7 @@ static class _g1497
                         line = line + " ";
                     }
 
-                    string[] argumentList = _g1152._g1205(arguments, ',');
+                    string[] argumentList = StringHelpers.SplitArguments(arguments, ',');
 
                     // A primitive with one argument is a conversion: "int n(5)" gives "n = 5", and
                     // an empty argument text gives "n = 0".
@@ -585,10 +585,10 @@ static class _g1497
 
                 if (equalsIndex > -1)
                 {
-                    _g1152._g1196(ref declaration, typeName + " *[", typeName + "*[", false);
-                    _g1152._g1196(ref declaration, typeName + " * [", typeName + "*[", false);
-                    _g1152._g1196(ref declaration, typeName + "* [", typeName + "*[", false);
-                    _g1152._g1196(ref declaration, _g1560._g1601 + " " + typeName + "*[", _g1560._g1601 + " " + typeName + "[", false);
+                    StringHelpers.ReplaceAll(ref declaration, typeName + " *[", typeName + "*[", false);
+                    StringHelpers.ReplaceAll(ref declaration, typeName + " * [", typeName + "*[", false);
+                    StringHelpers.ReplaceAll(ref declaration, typeName + "* [", typeName + "*[", false);
+                    StringHelpers.ReplaceAll(ref declaration, _g1560._g1601 + " " + typeName + "*[", _g1560._g1601 + " " + typeName + "[", false);
                 }
             }
 
@@ -628,11 +628,11 @@ static class _g1497
                     else if (declaration.Replace(" ", "").IndexOf("={'") > -1)
                     {
                         // Convert e.g. char text[3] = {'a', 'b', 'c'} to a string literal:
-                        equalsIndex = _g1152._g1207(declaration, '=', 0, false);
+                        equalsIndex = StringHelpers.IndexOf(declaration, '=', 0, false);
 
                         int braceOpen = declaration.IndexOf('{', equalsIndex);
-                        int braceClose = _g1152._g1216(declaration, braceOpen, ArgumentGrouping.Curly);
-                        string characters = _g1152._g1248(declaration, braceOpen, ArgumentGrouping.Curly);
+                        int braceClose = StringHelpers.GetClosingIndex(declaration, braceOpen, ArgumentGrouping.Curly);
+                        string characters = StringHelpers.GetInnerText(declaration, braceOpen, ArgumentGrouping.Curly);
 
                         int separatorIndex = -1;
                         int quoteCount = 0, previousIndex = 0;
@@ -643,7 +643,7 @@ static class _g1497
                         // 'a',',','b' becomes 'a', ',', 'b'.
                         while ((separatorIndex = characters.IndexOf("','", separatorIndex + 1)) > -1)
                         {
-                            quoteCount = quoteCount + _g1152._g1233(characters.Substring(previousIndex, separatorIndex - previousIndex), '\'', false);
+                            quoteCount = quoteCount + StringHelpers.CountOf(characters.Substring(previousIndex, separatorIndex - previousIndex), '\'', false);
 
                             if (quoteCount % 2 != 0)
                             {
@@ -653,7 +653,7 @@ static class _g1497
                             previousIndex = separatorIndex;
                         }
 
-                        string[] characterList = _g1152._g1205(characters, ',');
+                        string[] characterList = StringHelpers.SplitArguments(characters, ',');
                         string literal = "\"";
 
                         for (int charIndex = 0; charIndex < characterList.Length; charIndex++)
@@ -670,7 +670,7 @@ static class _g1497
                         }
                         literal = literal + "\"";
 
-                        _g1152._g1195(ref declaration, braceOpen, 1 + braceClose - braceOpen, literal);
+                        StringHelpers.ReplaceRange(ref declaration, braceOpen, 1 + braceClose - braceOpen, literal);
 
                         isCharString = true;
                     }
@@ -683,21 +683,21 @@ static class _g1497
                     {
                         // Multi-dimensional char arrays map to string arrays:
                         isStringArray = true;
-                        int rank = 1 + _g1152._g1233(arrayBrackets, "][", false);
+                        int rank = 1 + StringHelpers.CountOf(arrayBrackets, "][", false);
                         if (rank == 1)
                         {
                             stringArrayBrackets = "[]";
                         }
                         else
                         {
-                            stringArrayBrackets = "[" + _g1152._g1251(rank - 1, "][") + "]";
+                            stringArrayBrackets = "[" + StringHelpers.Repeat(rank - 1, "][") + "]";
                         }
                     }
                     else
                     {
                         // A non-pointer array of _g908._g919 with more than one dimension stays an
                         // array of that type.
-                        int dimensions = 1 + _g1152._g1233(arrayBrackets, ',', false);
+                        int dimensions = 1 + StringHelpers.CountOf(arrayBrackets, ',', false);
                         if (dimensions <= 1)
                         {
                             isCharString = true;
@@ -737,7 +737,7 @@ static class _g1497
             if (isString)
             {
                 // Replace the C++ char type with the .NET string type:
-                _g1152._g1198(ref line, _g908._g919, "string", false, false, true);
+                StringHelpers.ReplaceWord(ref line, _g908._g919, "string", false, false, true);
                 // _g106._g148 is applied to the declarator only on this string path.
                 _g106._g148(ref declaration);
 
@@ -746,7 +746,7 @@ static class _g1497
             else if (isStringArray)
             {
                 // Special case for string arrays:
-                _g1152._g1198(ref line, _g908._g919, "string" + stringArrayBrackets, false, false, true);
+                StringHelpers.ReplaceWord(ref line, _g908._g919, "string" + stringArrayBrackets, false, false, true);
 
                 line = line + " " + declaration.Trim();
             }
@@ -827,7 +827,7 @@ static class _g1497
         // Escape type names that are C# keywords:
         if (_g736._g748(typeName) && !_g1350._g1382(typeName) && typeName != "var")
         {
-            _g1152._g1198(ref line, typeName, "@" + typeName, false, false, true);
+            StringHelpers.ReplaceWord(ref line, typeName, "@" + typeName, false, false, true);
         }
     }
 
@@ -842,7 +842,7 @@ static class _g1497
         // 'auto' declarations not matched by _g908._g990:
         if (line.TrimStart(new char[0]).StartsWith(_g1560._g1565 + " "))
         {
-            _g1152._g1198(ref line, _g1560._g1565, "var", false, false, true);
+            StringHelpers.ReplaceWord(ref line, _g1560._g1565, "var", false, false, true);
         }
 
         bool keepType;
@@ -889,7 +889,7 @@ static class _g1497
                 // Only when addInitializer is set; range-based for loops pass false.
                 line = line.TrimEnd(new char[] { ';', ' ' }) + " = " + _g1560._g1601 + " " + typeName + genericArguments + "();";
             }
-            else if (addInitializer && typeName == "string" && _g1152._g1207(line, '=', 0, true) == -1 && _g1152._g1207(line, '(', 0, true) == -1)
+            else if (addInitializer && typeName == "string" && StringHelpers.IndexOf(line, '=', 0, true) == -1 && StringHelpers.IndexOf(line, '(', 0, true) == -1)
             {
                 // A C++ string is constructed empty, where C# leaves the variable unassigned.
                 line = line.TrimEnd(new char[] { ';', ' ' }) + " = \"\";";
@@ -911,7 +911,7 @@ static class _g1497
         {
             // Const arrays stay plain locals, since a C# const cannot hold an array. const is
             // added last, so it leads the line.
-            line = _g1152._g1168(line) + _g1560._g1571 + " " + line.Trim();
+            line = StringHelpers.GetIndent(line) + _g1560._g1571 + " " + line.Trim();
         }
     }
 
@@ -927,7 +927,7 @@ static class _g1497
         if (line.TrimStart(new char[0]).StartsWith(_g1560._g1617 + " "))
         {
             isStatic = true;
-            _g1152._g1198(ref line, _g1560._g1617 + " ", "", false, false, true);
+            StringHelpers.ReplaceWord(ref line, _g1560._g1617 + " ", "", false, false, true);
         }
         else
         {
@@ -939,8 +939,8 @@ static class _g1497
 
         // Split up the type and property name:
         string withoutSemicolon = declaration.TrimEnd(new char[] { ';' });
-        string typeName = _g1152._g1241(withoutSemicolon);
-        string propertyName = _g1152._g1245(withoutSemicolon);
+        string typeName = StringHelpers._g1241(withoutSemicolon);
+        string propertyName = StringHelpers.GetLastWord(withoutSemicolon);
 
         string genericArguments = "";
         int searchStart;
@@ -949,7 +949,7 @@ static class _g1497
         int angleIndex = line.IndexOf('<');
         if (angleIndex > -1)
         {
-            int closeAngle = _g1152._g1253(line, angleIndex);
+            int closeAngle = StringHelpers.GetTemplateClosingIndex(line, angleIndex);
 
             if (closeAngle > -1)
             {
@@ -967,14 +967,14 @@ static class _g1497
 
         if (bracketIndex > -1)
         {
-            int closeBracket = _g1152._g1216(line, bracketIndex, ArgumentGrouping.Square);
+            int closeBracket = StringHelpers.GetClosingIndex(line, bracketIndex, ArgumentGrouping.Square);
             if (closeBracket > -1)
             {
                 arrayBrackets = line.Substring(bracketIndex, 1 + closeBracket - bracketIndex);
             }
         }
 
-        string indent = _g1152._g1168(line);
+        string indent = StringHelpers.GetIndent(line);
         string result;
 
         if (isInterface)
@@ -997,30 +997,30 @@ static class _g1497
 
             if (modifiers.Length > 0)
             {
-                result = result + _g1152._g1157 + indent + modifiers + " " + (isStatic ? _g1560._g1617 + " " : "") + typeName + genericArguments + arrayBrackets + " " + propertyName;
+                result = result + StringHelpers.NewLine + indent + modifiers + " " + (isStatic ? _g1560._g1617 + " " : "") + typeName + genericArguments + arrayBrackets + " " + propertyName;
             }
             else
             {
-                result = result + _g1152._g1157 + indent + (isStatic ? _g1560._g1617 + " " : "") + typeName + genericArguments + arrayBrackets + " " + propertyName;
+                result = result + StringHelpers.NewLine + indent + (isStatic ? _g1560._g1617 + " " : "") + typeName + genericArguments + arrayBrackets + " " + propertyName;
             }
 
-            result = result + _g1152._g1157 + indent + "{";
-            result = result + _g1152._g1157 + _g1407._g1435 + indent + _g1560._g1589;
-            result = result + _g1152._g1157 + _g1407._g1435 + indent + "{";
-            result = result + _g1152._g1157 + _g1407._g1435 + _g1407._g1435 + indent + _g1560._g1614 + " " + fieldName + ";";
-            result = result + _g1152._g1157 + _g1407._g1435 + indent + "}";
-            result = result + _g1152._g1157 + _g1407._g1435 + indent + _g1560._g1616;
-            result = result + _g1152._g1157 + _g1407._g1435 + indent + "{";
-            result = result + _g1152._g1157 + _g1407._g1435 + _g1407._g1435 + indent + fieldName + " = " + _g1560._g1629 + ";";
-            result = result + _g1152._g1157 + _g1407._g1435 + indent + "}";
-            result = result + _g1152._g1157 + indent + "}";
+            result = result + StringHelpers.NewLine + indent + "{";
+            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + _g1560._g1589;
+            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + "{";
+            result = result + StringHelpers.NewLine + _g1407._g1435 + _g1407._g1435 + indent + _g1560._g1614 + " " + fieldName + ";";
+            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + "}";
+            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + _g1560._g1616;
+            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + "{";
+            result = result + StringHelpers.NewLine + _g1407._g1435 + _g1407._g1435 + indent + fieldName + " = " + _g1560._g1629 + ";";
+            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + "}";
+            result = result + StringHelpers.NewLine + indent + "}";
         }
 
         // The result goes only to extraCode. line is passed by value, so with a null extraCode
         // nothing is produced.
         if (extraCode != null)
         {
-            extraCode.Append(_g1152._g1157 + result);
+            extraCode.Append(StringHelpers.NewLine + result);
         }
     }
 
@@ -1042,8 +1042,8 @@ static class _g1497
                 // Remove everything following the '=':
                 line = line.Substring(0, assignIndex).TrimEnd(new char[0]) + ";";
 
-                _g1152._g1198(ref line, _g1560._g1630 + " ", "", false);
-                _g1152._g1198(ref line, _g1560._g1615 + " ", "", false);
+                StringHelpers.ReplaceWord(ref line, _g1560._g1630 + " ", "", false);
+                StringHelpers.ReplaceWord(ref line, _g1560._g1615 + " ", "", false);
             }
         }
     }
@@ -1074,8 +1074,8 @@ static class _g1497
 
         _g908._g995(ref line, isPrototype, isPreScan);
         // 'extern "C"' has no meaning in C#:
-        _g1152._g1198(ref line, _g1560._g1582 + " \"C\" ", "", false);
-        _g1152._g1198(ref line, _g1560._g1582 + " \"C++\" ", "", false);
+        StringHelpers.ReplaceWord(ref line, _g1560._g1582 + " \"C\" ", "", false);
+        StringHelpers.ReplaceWord(ref line, _g1560._g1582 + " \"C++\" ", "", false);
 
         int throwIndex = _g176._g206(line);
         // Remove throw clauses (with a warning):
@@ -1084,10 +1084,10 @@ static class _g1497
             // The clause is removed from its keyword through the matching ')'. The warning is
             // logged only outside the pre-scan.
             int throwOpen = line.IndexOf('(', throwIndex);
-            int throwClose = _g1152._g1216(line, throwOpen, ArgumentGrouping.Round);
+            int throwClose = StringHelpers.GetClosingIndex(line, throwOpen, ArgumentGrouping.Round);
             if (throwClose > -1)
             {
-                _g1152._g1195(ref line, throwIndex, throwClose - throwIndex + 1, "");
+                StringHelpers.ReplaceRange(ref line, throwIndex, throwClose - throwIndex + 1, "");
                 if (!isPreScan)
                 {
                     _g823._g838(MessageTypes.Warning, "Throw clauses are not available in C#:");
@@ -1103,7 +1103,7 @@ static class _g1497
         {
             // For an indexer, the parameter list is the first '[' pair.
             openIndex = line.IndexOf('[');
-            parameterText = _g1152._g1248(line, openIndex, ArgumentGrouping.Square);
+            parameterText = StringHelpers.GetInnerText(line, openIndex, ArgumentGrouping.Square);
         }
         else if (line.Replace(" ", "").IndexOf(_g1560._g1604 + "()") > -1)
         {
@@ -1113,8 +1113,8 @@ static class _g1497
             // parenthesis pair on the line.
             if (closeIndex > -1)
             {
-                openIndex = _g1152._g1217(line, closeIndex, ArgumentGrouping.Round);
-                parameterText = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
+                openIndex = StringHelpers.GetOpeningIndex(line, closeIndex, ArgumentGrouping.Round);
+                parameterText = StringHelpers.GetInnerText(line, openIndex, ArgumentGrouping.Round);
             }
             else
             {
@@ -1127,7 +1127,7 @@ static class _g1497
 
             if (openIndex > -1)
             {
-                parameterText = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
+                parameterText = StringHelpers.GetInnerText(line, openIndex, ArgumentGrouping.Round);
 
                 // Check for a typedef function type:
                 if (_g908._g932(ref line, openIndex))
@@ -1153,13 +1153,13 @@ static class _g1497
                 // A trailing "..." with no comma before it, as in "int n ...", gets one inserted
                 // so it splits into its own parameter. A list that is only "..." is left alone.
                 int ellipsisIndex = parameterText.LastIndexOf("...");
-                if (_g1152._g1237(parameterText, ellipsisIndex - 1) != ',')
+                if (StringHelpers.PreviousNonSpaceChar(parameterText, ellipsisIndex - 1) != ',')
                 {
                     parameterText = parameterText.Insert(ellipsisIndex, ",");
                 }
             }
 
-            parameters = _g1152._g1205(parameterText, ',');
+            parameters = StringHelpers.SplitArguments(parameterText, ',');
 
             parameterInfos = new _g1712[parameters.Length];
 
@@ -1192,7 +1192,7 @@ static class _g1497
         int scopeIndex = line.IndexOf("::");
 
         // Special case for delegate with class identifier:
-        if (scopeIndex > -1 && _g1152._g1230(line, scopeIndex, ArgumentGrouping.Round))
+        if (scopeIndex > -1 && StringHelpers.IsInsideBrackets(line, scopeIndex, ArgumentGrouping.Round))
         {
             scopeIndex = -1;
         }
@@ -1221,7 +1221,7 @@ static class _g1497
                     line = line + ";";
                 }
 
-                string[] implementedMembers = _g1152._g1205(implementedText, ',');
+                string[] implementedMembers = StringHelpers.SplitArguments(implementedText, ',');
                 // Argument names are read after the tail is cut; they feed the forwarding calls
                 // below.
                 string[] argumentNames = _g176._g218(line);
@@ -1243,19 +1243,19 @@ static class _g1497
                 {
                     implementedMembers[memberIndex] = implementedMembers[memberIndex].Trim();
 
-                    string memberName = _g1152._g1245(implementedMembers[memberIndex]);
+                    string memberName = StringHelpers.GetLastWord(implementedMembers[memberIndex]);
 
                     if (memberName == methodName)
                     {
                         // Qualify the method with the implemented interface member:
-                        _g1152._g1198(ref line, _g1560._g1630 + " ", "", false);
-                        _g1152._g1198(ref line, _g1560._g1615 + " ", "", false);
+                        StringHelpers.ReplaceWord(ref line, _g1560._g1630 + " ", "", false);
+                        StringHelpers.ReplaceWord(ref line, _g1560._g1615 + " ", "", false);
 
                         // The name is searched backwards from the end, so its last occurrence is
                         // replaced by the qualified member.
-                        int nameIndex = _g1152._g1220(line, methodName, line.Length - 1, false, true);
+                        int nameIndex = StringHelpers._g1220(line, methodName, line.Length - 1, false, true);
 
-                        _g1152._g1195(ref line, nameIndex, methodName.Length, implementedMembers[memberIndex]);
+                        StringHelpers.ReplaceRange(ref line, nameIndex, methodName.Length, implementedMembers[memberIndex]);
 
                         isExplicitImplementation = true;
                     }
@@ -1269,11 +1269,11 @@ static class _g1497
                         // in front unless the wrapper contains the _g1560._g1631 word.
                         bool isOverride = false;
                         string targetName;
-                        if (_g1152._g1207(wrapper, _g1560._g1561, 0, false, true) > -1)
+                        if (StringHelpers.IndexOf(wrapper, _g1560._g1561, 0, false, true) > -1)
                         {
                             // With the _g1560._g1561 word present, the word is removed and the
                             // wrapper is named after the full implemented text.
-                            _g1152._g1196(ref wrapper, _g1560._g1561, "", false);
+                            StringHelpers.ReplaceAll(ref wrapper, _g1560._g1561, "", false);
                             wrapper = wrapper.TrimEnd(new char[0]);
                             targetName = implementedMembers[memberIndex];
                         }
@@ -1282,7 +1282,7 @@ static class _g1497
                             // Without that word, each such member must contain "::"; otherwise
                             // LastIndexOf returns -1 and Substring throws.
                             int qualifierIndex = implementedMembers[memberIndex].LastIndexOf("::");
-                            string qualifierName = _g1152._g1245(implementedMembers[memberIndex].Substring(0, qualifierIndex));
+                            string qualifierName = StringHelpers.GetLastWord(implementedMembers[memberIndex].Substring(0, qualifierIndex));
 
                             if (CompilationUnitManager.TypeExists(qualifierName))
                             {
@@ -1300,23 +1300,23 @@ static class _g1497
 
                         if (isOverride)
                         {
-                            _g1152._g1198(ref wrapper, _g1560._g1630, _g1560._g1605, false);
+                            StringHelpers.ReplaceWord(ref wrapper, _g1560._g1630, _g1560._g1605, false);
                             _g106._g108(ref wrapper, accessModifier, true, false);
                         }
                         else
                         {
-                            _g1152._g1198(ref wrapper, _g1560._g1630 + " ", "", false);
+                            StringHelpers.ReplaceWord(ref wrapper, _g1560._g1630 + " ", "", false);
                         }
 
-                        _g1152._g1198(ref wrapper, _g1560._g1615 + " ", "", false);
+                        StringHelpers.ReplaceWord(ref wrapper, _g1560._g1615 + " ", "", false);
 
-                        _g1152._g1196(ref wrapper, methodName, targetName, false);
+                        StringHelpers.ReplaceAll(ref wrapper, methodName, targetName, false);
 
-                        string wrapperIndent = _g1152._g1168(line);
+                        string wrapperIndent = StringHelpers.GetIndent(line);
 
                         if (extraCode != null)
                         {
-                            extraCode.Append(_g1152._g1157 + wrapper + _g1152._g1157 + wrapperIndent + "{" + _g1152._g1157 + wrapperIndent + _g1407._g1435 + (_g1152._g1209(wrapper, _g1560._g1631, 0, false, true) > -1 ? "" : _g1560._g1614 + " ") + methodName + "(" + argumentList + ");" + _g1152._g1157 + wrapperIndent + "}");
+                            extraCode.Append(StringHelpers.NewLine + wrapper + StringHelpers.NewLine + wrapperIndent + "{" + StringHelpers.NewLine + wrapperIndent + _g1407._g1435 + (StringHelpers.IndexOfWord(wrapper, _g1560._g1631, 0, false, true) > -1 ? "" : _g1560._g1614 + " ") + methodName + "(" + argumentList + ");" + StringHelpers.NewLine + wrapperIndent + "}");
                         }
                     }
                 }
@@ -1329,13 +1329,13 @@ static class _g1497
             _g908._g962(ref line, ref openIndex);
 
             // Check whether this is a constructor with initializers:
-            int closeParen = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+            int closeParen = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
             int colonIndex;
             if (closeParen > -1)
             {
                 // The first ':' after the closing ')' starts the initializer list, unless it
                 // begins a "::", in which case there is no list.
-                colonIndex = _g1152._g1207(line, ':', closeParen, false);
+                colonIndex = StringHelpers.IndexOf(line, ':', closeParen, false);
                 // Ignore the scope operator:
                 if (colonIndex > -1 && line.Length > colonIndex + 1 && line[colonIndex + 1] == ':')
                 {
@@ -1441,9 +1441,9 @@ static class _g1497
                 line = line.Substring(0, colonIndex);
 
                 // Assignments are indented one _g1407._g1435 deeper than the header.
-                string bodyIndent = _g1152._g1168(line) + _g1407._g1435;
+                string bodyIndent = StringHelpers.GetIndent(line) + _g1407._g1435;
 
-                string[] initializers = _g1152._g1205(initializerText, ',');
+                string[] initializers = StringHelpers.SplitArguments(initializerText, ',');
 
                 int baseMatchCount = 0;
 
@@ -1568,16 +1568,16 @@ static class _g1497
                                 // The value is the text inside the parentheses, and a brace list
                                 // inside them is split into its elements: "data({1,2})" has the
                                 // values 1 and 2.
-                                string value = _g1152._g1248(initializers[index], parenPosition, ArgumentGrouping.Round).Trim();
+                                string value = StringHelpers.GetInnerText(initializers[index], parenPosition, ArgumentGrouping.Round).Trim();
                                 bool isBraceList = value.StartsWith("{");
                                 string[] values;
                                 if (isBraceList)
                                 {
-                                    values = _g1152._g1205(_g1152._g1248(value, 0, ArgumentGrouping.Curly), ',');
+                                    values = StringHelpers.SplitArguments(StringHelpers.GetInnerText(value, 0, ArgumentGrouping.Curly), ',');
                                 }
                                 else
                                 {
-                                    values = _g1152._g1205(value, ',');
+                                    values = StringHelpers.SplitArguments(value, ',');
                                 }
 
                                 string memberType, memberGenerics, memberArray;
@@ -1684,16 +1684,16 @@ static class _g1497
             {
                 // Searching backwards from the '(' finds the occurrence of the name nearest before
                 // it. Failing that, a forward match is moved to the start of its word.
-                namePosition = _g1152._g1220(line, methodName, openIndex, false, true);
+                namePosition = StringHelpers._g1220(line, methodName, openIndex, false, true);
             }
             else
             {
-                namePosition = _g1152._g1220(line, methodName, line.Length - 1, false, true);
+                namePosition = StringHelpers._g1220(line, methodName, line.Length - 1, false, true);
             }
 
             if (namePosition == -1)
             {
-                namePosition = _g1152._g1207(line, methodName, 0, false, true);
+                namePosition = StringHelpers.IndexOf(line, methodName, 0, false, true);
 
                 if (namePosition > -1)
                 {
@@ -1708,7 +1708,7 @@ static class _g1497
 
             if (namePosition > -1 && line.Length > namePosition - 1)
             {
-                char previousChar = _g1152._g1237(line, namePosition - 1);
+                char previousChar = StringHelpers.PreviousNonSpaceChar(line, namePosition - 1);
 
                 if (previousChar == '*')
                 {
@@ -1719,13 +1719,13 @@ static class _g1497
                     // and return type "int".
                     int starIndex = line.LastIndexOf('*', namePosition);
 
-                    while (_g1152._g1237(line, starIndex - 1) == '*')
+                    while (StringHelpers.PreviousNonSpaceChar(line, starIndex - 1) == '*')
                     {
                         starCount = starCount + 1;
                         starIndex = line.LastIndexOf('*', starIndex - 1);
                     }
 
-                    returnType = _g1152._g1184(line, starIndex, false).Trim();
+                    returnType = StringHelpers.TextBefore(line, starIndex, false).Trim();
 
                     if (returnType.Length > 0)
                     {
@@ -1734,7 +1734,7 @@ static class _g1497
 
                         _g1407._g1444(ref line, starIndex);
 
-                        _g1152._g1218(ref line);
+                        StringHelpers.CollapseSpaces(ref line);
 
                         returnsArray = true;
 
@@ -1767,7 +1767,7 @@ static class _g1497
                         // "char*" is replaced with "string":
                         if (returnType == _g908._g919)
                         {
-                            _g1152._g1198(ref line, _g908._g919, "string", false);
+                            StringHelpers.ReplaceWord(ref line, _g908._g919, "string", false);
                             returnsString = true;
                         }
                         else if (_g1521._g363(returnType))
@@ -1782,22 +1782,22 @@ static class _g1497
                     // The method returns a C++ reference:
                     int ampersandIndex = line.LastIndexOf('&', namePosition);
                     // A '&' return is dropped without a warning, unlike '%' below.
-                    returnType = _g1152._g1184(line, ampersandIndex, false).Trim();
+                    returnType = StringHelpers.TextBefore(line, ampersandIndex, false).Trim();
                     line = line.Remove(ampersandIndex, 1);
 
                     _g1407._g1444(ref line, ampersandIndex);
 
-                    _g1152._g1218(ref line);
+                    StringHelpers.CollapseSpaces(ref line);
                 }
                 else if (previousChar == '%')
                 {
                     int percentIndex = line.LastIndexOf('%', namePosition);
-                    returnType = _g1152._g1184(line, percentIndex, false).Trim();
+                    returnType = StringHelpers.TextBefore(line, percentIndex, false).Trim();
                     line = line.Remove(percentIndex, 1);
 
                     _g1407._g1444(ref line, percentIndex);
 
-                    _g1152._g1218(ref line);
+                    StringHelpers.CollapseSpaces(ref line);
 
                     _g823._g838(MessageTypes.Warning, _g1521._g1532 + " does not allow returning a 'tracking reference':");
                     _g823._g844();
@@ -1809,25 +1809,25 @@ static class _g1497
                     returnsFixedArray = true;
 
                     int closeBracket = line.LastIndexOf(']', namePosition);
-                    int openBracket = _g1152._g1257(line, closeBracket, ArgumentGrouping.Square);
+                    int openBracket = StringHelpers._g1257(line, closeBracket, ArgumentGrouping.Square);
 
                     if (openBracket > -1)
                     {
-                        returnType = _g1152._g1184(line, openBracket, false).Trim();
+                        returnType = StringHelpers.TextBefore(line, openBracket, false).Trim();
                         arraySuffix = line.Substring(openBracket, 1 + closeBracket - openBracket);
 
-                        rank = 1 + _g1152._g1233(arraySuffix, "][", false);
+                        rank = 1 + StringHelpers.CountOf(arraySuffix, "][", false);
                     }
                 }
                 else
                 {
-                    returnType = _g1152._g1184(line, namePosition, false).Trim();
+                    returnType = StringHelpers.TextBefore(line, namePosition, false).Trim();
                 }
 
                 if (returnType.EndsWith(">"))
                 {
                     // Remove pointers from the generic arguments of the return type:
-                    int angleIndex = _g1152._g1217(returnType, returnType.Length - 1, ArgumentGrouping.Angle);
+                    int angleIndex = StringHelpers.GetOpeningIndex(returnType, returnType.Length - 1, ArgumentGrouping.Angle);
 
                     if (angleIndex > -1)
                     {
@@ -1841,7 +1841,7 @@ static class _g1497
                             string originalSuffix = genericSuffix;
                             genericSuffix = genericSuffix.Replace("*", "");
 
-                            _g1152._g1218(ref genericSuffix);
+                            StringHelpers.CollapseSpaces(ref genericSuffix);
 
                             line = line.Replace(originalSuffix, genericSuffix);
                         }
@@ -1873,25 +1873,25 @@ static class _g1497
             // "static" can reach here as a return type and is never escaped.
             if (returnType != "static")
             {
-                _g1152._g1198(ref line, returnType, "@" + returnType, false, false, true);
+                StringHelpers.ReplaceWord(ref line, returnType, "@" + returnType, false, false, true);
             }
         }
 
         if (line.EndsWith("]") && !isIndexer && declarationKind != LineCodeType._g192 && declarationKind != LineCodeType.Property2005)
         {
             // Move the array brackets from the identifier to the return type:
-            _g1152._g1196(ref line, " * " + methodName, " " + methodName, false);
-            _g1152._g1196(ref line, " *" + methodName, " " + methodName, false);
-            _g1152._g1196(ref line, "* " + methodName, " " + methodName, false);
-            _g1152._g1196(ref line, "*" + methodName, " " + methodName, false);
+            StringHelpers.ReplaceAll(ref line, " * " + methodName, " " + methodName, false);
+            StringHelpers.ReplaceAll(ref line, " *" + methodName, " " + methodName, false);
+            StringHelpers.ReplaceAll(ref line, "* " + methodName, " " + methodName, false);
+            StringHelpers.ReplaceAll(ref line, "*" + methodName, " " + methodName, false);
 
             int bracketStart;
-            bracketStart = _g1152._g1217(line, line.Length - 1, ArgumentGrouping.Square);
+            bracketStart = StringHelpers.GetOpeningIndex(line, line.Length - 1, ArgumentGrouping.Square);
             arraySuffix = line.Substring(bracketStart);
 
-            line = _g1152._g1168(line) + line.Substring(0, bracketStart).Trim();
+            line = StringHelpers.GetIndent(line) + line.Substring(0, bracketStart).Trim();
 
-            _g1152._g1198(ref line, returnType, returnType + arraySuffix, false, false, true);
+            StringHelpers.ReplaceWord(ref line, returnType, returnType + arraySuffix, false, false, true);
         }
 
         if (methodName.Length > 0)
@@ -1930,21 +1930,21 @@ static class _g1497
 
         if (declarationKind == LineCodeType.FunctionPointer)
         {
-            line = _g1152._g1168(line) + _g1560._g1574 + " " + line.TrimStart(new char[0]);
+            line = StringHelpers.GetIndent(line) + _g1560._g1574 + " " + line.TrimStart(new char[0]);
         }
 
         if (declarationKind == LineCodeType.APIDeclaration)
         {
             // API declarations get the word that was stripped before "C" above added after
             // _g1560._g1617.
-            _g1152._g1198(ref line, _g1560._g1617, _g1560._g1617 + " " + _g1560._g1582, false);
+            StringHelpers.ReplaceWord(ref line, _g1560._g1617, _g1560._g1617 + " " + _g1560._g1582, false);
         }
 
         // Escape method names that are C# keywords:
         if (methodName.Length > 0 && _g736._g748(methodName) && methodName != _g1560._g1573)
         {
             // Only a name directly followed by '(' is escaped; _g1560._g1573 is exempt.
-            _g1152._g1198(ref line, methodName + "(", "@" + methodName + "(", false);
+            StringHelpers.ReplaceWord(ref line, methodName + "(", "@" + methodName + "(", false);
         }
     }
 
@@ -2003,7 +2003,7 @@ static class _g1497
                     string delegateDeclaration = _g1560._g1606 + " " + parameters[index].Insert(parenIndex, "Delegate") + ";";
                     if (extraCode != null)
                     {
-                        extraCode.Append(_g1152._g1157 + _g1152._g1168(line) + delegateDeclaration);
+                        extraCode.Append(StringHelpers.NewLine + StringHelpers.GetIndent(line) + delegateDeclaration);
                     }
 
                     string delegateName = pointerName + "Delegate";
@@ -2034,7 +2034,7 @@ static class _g1497
             if (parameters[index].StartsWith("["))
             {
                 // The parameter has an attribute:
-                int attributeEnd = _g1152._g1216(parameters[index], 0, ArgumentGrouping.Square);
+                int attributeEnd = StringHelpers.GetClosingIndex(parameters[index], 0, ArgumentGrouping.Square);
 
                 if (attributeEnd > -1)
                 {
@@ -2045,15 +2045,15 @@ static class _g1497
                     // the list is rebuilt.
                     if (compact.StartsWith("[ParamArray]object*") || compact.StartsWith("[ParamArrayAttribute]object*") || compact.StartsWith("[System::ParamArrayAttribute]object*"))
                     {
-                        string paramArrayName = _g1152._g1245(parameters[index].TrimEnd(new char[] { ']', '[' }));
+                        string paramArrayName = StringHelpers.GetLastWord(parameters[index].TrimEnd(new char[] { ']', '[' }));
                         parameters[index] = "params object[] " + paramArrayName;
                         changed = true;
                     }
                     else if (compact.StartsWith("[ParamArray]array<") || compact.StartsWith("[ParamArrayAttribute]array<") || compact.StartsWith("[System::ParamArrayAttribute]array<"))
                     {
-                        string paramArrayName = _g1152._g1245(parameters[index].TrimEnd(new char[] { ']', '[' }));
+                        string paramArrayName = StringHelpers.GetLastWord(parameters[index].TrimEnd(new char[] { ']', '[' }));
                         int angleIndex = parameters[index].IndexOf('<');
-                        string elementType = _g1152._g1248(parameters[index], angleIndex, ArgumentGrouping.Angle);
+                        string elementType = StringHelpers.GetInnerText(parameters[index], angleIndex, ArgumentGrouping.Angle);
                         parameters[index] = "params " + elementType + "[] " + paramArrayName;
                         changed = true;
                     }
@@ -2066,11 +2066,11 @@ static class _g1497
             }
 
             // C# parameters cannot be volatile, so the word is dropped without a warning.
-            _g1152._g1198(ref parameters[index], "volatile ", "", false, false, true);
+            StringHelpers.ReplaceWord(ref parameters[index], "volatile ", "", false, false, true);
 
             // isConst is taken before the removal. It decides later whether a reference or pointer
             // gets the _g1713 flag.
-            bool isConst = _g1152._g1209(parameters[index], _g1560._g1571, 0, false, true) > -1;
+            bool isConst = StringHelpers.IndexOfWord(parameters[index], _g1560._g1571, 0, false, true) > -1;
 
             if (isConst)
             {
@@ -2093,8 +2093,8 @@ static class _g1497
                     parameterInfos[index]._g1713 = true;
                 }
 
-                _g1152._g1196(ref parameters[index], " % ", " ", false);
-                _g1152._g1196(ref parameters[index], "%", "", false);
+                StringHelpers.ReplaceAll(ref parameters[index], " % ", " ", false);
+                StringHelpers.ReplaceAll(ref parameters[index], "%", "", false);
 
                 // Keep a space between the type and the name:
                 if (percentIndex < parameters[index].Length && parameters[index][percentIndex] != ' ' && parameters[index][percentIndex - 1] != ' ')
@@ -2105,7 +2105,7 @@ static class _g1497
                     parameters[index] = parameters[index].Insert(percentIndex, " ");
                 }
 
-                _g1152._g1218(ref parameters[index]);
+                StringHelpers.CollapseSpaces(ref parameters[index]);
 
                 changed = true;
             }
@@ -2124,8 +2124,8 @@ static class _g1497
                         parameterInfos[index]._g1713 = true;
                     }
 
-                    _g1152._g1196(ref parameters[index], " & ", " ", false);
-                    _g1152._g1196(ref parameters[index], "&", "", false);
+                    StringHelpers.ReplaceAll(ref parameters[index], " & ", " ", false);
+                    StringHelpers.ReplaceAll(ref parameters[index], "&", "", false);
 
                     // Keep a space between the type and the name:
                     if (ampersandIndex < parameters[index].Length && parameters[index][ampersandIndex] != ' ' && parameters[index][ampersandIndex - 1] != ' ' && parameters[index][ampersandIndex - 1] != '*')
@@ -2135,7 +2135,7 @@ static class _g1497
                         parameters[index] = parameters[index].Insert(ampersandIndex, " ");
                     }
 
-                    _g1152._g1218(ref parameters[index]);
+                    StringHelpers.CollapseSpaces(ref parameters[index]);
 
                     changed = true;
                 }
@@ -2156,7 +2156,7 @@ static class _g1497
                 }
             }
 
-            int defaultIndex = _g1152._g1207(parameters[index], '=', 0, false);
+            int defaultIndex = StringHelpers.IndexOf(parameters[index], '=', 0, false);
 
             bool hasDefault;
 
@@ -2191,9 +2191,9 @@ static class _g1497
 
             if (parameters[index].Replace(" ", "").StartsWith("...array<"))
             {
-                string paramArrayName = _g1152._g1245(parameters[index].TrimEnd(new char[] { ']', '[' }));
+                string paramArrayName = StringHelpers.GetLastWord(parameters[index].TrimEnd(new char[] { ']', '[' }));
                 int angleIndex = parameters[index].IndexOf('<');
-                string elementType = _g1152._g1248(parameters[index], angleIndex, ArgumentGrouping.Angle);
+                string elementType = StringHelpers.GetInnerText(parameters[index], angleIndex, ArgumentGrouping.Angle);
                 // Spaces are ignored, so "... array<int>^ rest" becomes "params int[] rest".
                 parameters[index] = "params " + elementType + "[] " + paramArrayName;
                 changed = true;
@@ -2238,7 +2238,7 @@ static class _g1497
                         // The parameter has no name when the text before '[', ignoring spaces and
                         // stars, is the whole type. Its generated name shares a counter with the
                         // unnamed case further down, so the names never repeat.
-                        if (prefix.TrimEnd(new char[] { ' ', '*' }) == _g1152._g1241(parameters[index]))
+                        if (prefix.TrimEnd(new char[] { ' ', '*' }) == StringHelpers._g1241(parameters[index]))
                         {
                             // Unnamed array parameter:
                             int closeBracket = parameters[index].LastIndexOf(']');
@@ -2261,14 +2261,14 @@ static class _g1497
                     int firstBracket = parameters[index].IndexOf('[');
 
                     int matchingBracket;
-                    matchingBracket = _g1152._g1256(parameters[index], firstBracket, ArgumentGrouping.Square);
+                    matchingBracket = StringHelpers.GetLastClosingIndex(parameters[index], firstBracket, ArgumentGrouping.Square);
 
                     int bracketLength;
                     bracketLength = 1 + matchingBracket - firstBracket;
 
                     arrayBrackets = parameters[index].Substring(firstBracket, bracketLength);
 
-                    rank = 1 + _g1152._g1233(arrayBrackets, "][", false);
+                    rank = 1 + StringHelpers.CountOf(arrayBrackets, "][", false);
 
                     isMultiDimensional = true;
                     changed = true;
@@ -2289,7 +2289,7 @@ static class _g1497
 
                     parameters[index] = parameters[index].Replace(" *", " * ");
 
-                    if (_g1152._g1209(parameters[index], _g908._g919, 0, false, true) > -1)
+                    if (StringHelpers.IndexOfWord(parameters[index], _g908._g919, 0, false, true) > -1)
                     {
                         // Char arrays are converted to strings:
                         if (parameters[index].IndexOf('*') > -1)
@@ -2298,25 +2298,25 @@ static class _g1497
                             // Otherwise one dimension folds into the string: two dimensions give
                             // string[] and three give string[,], since PadLeft adds dimensions - 2
                             // commas.
-                            _g1152._g1198(ref parameters[index], _g908._g919, "string" + arrayBrackets, false, false, true);
+                            StringHelpers.ReplaceWord(ref parameters[index], _g908._g919, "string" + arrayBrackets, false, false, true);
                         }
                         else if (arrayBrackets.IndexOf(',') > -1)
                         {
                             int dimensions;
-                            dimensions = 1 + _g1152._g1233(arrayBrackets, ',', false);
+                            dimensions = 1 + StringHelpers.CountOf(arrayBrackets, ',', false);
 
                             if (dimensions == 2)
                             {
-                                _g1152._g1198(ref parameters[index], _g908._g919, "string[]", false, false, true);
+                                StringHelpers.ReplaceWord(ref parameters[index], _g908._g919, "string[]", false, false, true);
                             }
                             else
                             {
-                                _g1152._g1198(ref parameters[index], _g908._g919, "string[" + "".PadLeft(dimensions - 2, ',') + "]", false, false, true);
+                                StringHelpers.ReplaceWord(ref parameters[index], _g908._g919, "string[" + "".PadLeft(dimensions - 2, ',') + "]", false, false, true);
                             }
                         }
                         else
                         {
-                            _g1152._g1198(ref parameters[index], _g908._g919, "string", false, false, true);
+                            StringHelpers.ReplaceWord(ref parameters[index], _g908._g919, "string", false, false, true);
                             isCharString = true;
                         }
 
@@ -2332,7 +2332,7 @@ static class _g1497
                         if (parameters[index].EndsWith(")"))
                         {
                             // e.g. int (name[]) (int)
-                            int parenOpen = _g1152._g1217(parameters[index], parameters[index].Length - 1, ArgumentGrouping.Round);
+                            int parenOpen = StringHelpers.GetOpeningIndex(parameters[index], parameters[index].Length - 1, ArgumentGrouping.Round);
                             if (parenOpen > -1)
                             {
                                 parameterInfos[index]._g1713 = false;
@@ -2355,7 +2355,7 @@ static class _g1497
                         }
 
                         // Move the brackets from the identifier to the type:
-                        string identifierName = _g1152._g1245(parameters[index]);
+                        string identifierName = StringHelpers.GetLastWord(parameters[index]);
 
                         // The brackets go just before the space that precedes the name. For "int
                         // values" with "[]" the index is 10 - 6 - 1 = 3, giving "int[] values";
@@ -2367,7 +2367,7 @@ static class _g1497
                         parameters[index] = parameters[index].Replace("  [", "[");
                         parameters[index] = parameters[index].Replace(" [", "[");
 
-                        _g1152._g1218(ref parameters[index]);
+                        StringHelpers.CollapseSpaces(ref parameters[index]);
                     }
 
                     changed = true;
@@ -2393,7 +2393,7 @@ static class _g1497
             }
             else
             {
-                typeName = _g1152._g1241(parameters[index]);
+                typeName = StringHelpers._g1241(parameters[index]);
             }
 
             string genericArguments = "";
@@ -2402,7 +2402,7 @@ static class _g1497
 
             if (genericStart > -1)
             {
-                int genericEnd = _g1152._g1253(parameters[index], genericStart);
+                int genericEnd = StringHelpers.GetTemplateClosingIndex(parameters[index], genericStart);
 
                 if (genericEnd > -1)
                 {
@@ -2422,7 +2422,7 @@ static class _g1497
                         // marks this, and _g1716 keeps the element type from inside the angle
                         // brackets.
                         parameterInfos[index]._g1715 = true;
-                        parameterInfos[index]._g1716 = _g1152._g1248(genericArguments, 0, ArgumentGrouping.Angle).Trim();
+                        parameterInfos[index]._g1716 = StringHelpers.GetInnerText(genericArguments, 0, ArgumentGrouping.Angle).Trim();
 
                         string vectorType = "ClassicVector";
                         if (typeName == "std::initializer_list")
@@ -2461,7 +2461,7 @@ static class _g1497
             }
             else
             {
-                argumentName = _g1152._g1245(parameters[index]);
+                argumentName = StringHelpers.GetLastWord(parameters[index]);
             }
 
             if (argumentName.Length != 0 || isPrototype)
@@ -2491,7 +2491,7 @@ static class _g1497
 
                     // A '*' inside angle brackets belongs to a generic argument and is not a
                     // pointer.
-                    if (starIndex > -1 && !_g1152._g1230(parameters[index], starIndex, ArgumentGrouping.Angle))
+                    if (starIndex > -1 && !StringHelpers.IsInsideBrackets(parameters[index], starIndex, ArgumentGrouping.Angle))
                     {
                         isPointer = true;
                     }
@@ -2521,9 +2521,9 @@ static class _g1497
                         else if (_g908._g940(ref parameters[index], argumentName))
                         {
                             // "char*" becomes string:
-                            if (_g1152._g1209(parameters[index], _g908._g919, 0, false, true) > -1)
+                            if (StringHelpers.IndexOfWord(parameters[index], _g908._g919, 0, false, true) > -1)
                             {
-                                _g1152._g1198(ref parameters[index], _g908._g919, "string", false, false, true);
+                                StringHelpers.ReplaceWord(ref parameters[index], _g908._g919, "string", false, false, true);
                                 isCharString = true;
                             }
                             changed = true;
@@ -2531,20 +2531,20 @@ static class _g1497
                             // A pointer that _g176._g222 reports in use as an array becomes
                             // "Type[] name" instead of being flagged. String types and char
                             // strings are excluded.
-                            if (!isCharString && !parameters[index].Contains("[") && _g1152._g1207(typeName, "string", 0) == -1 && _g176._g222(argumentName, lines, lineIndex, typeName, "", false))
+                            if (!isCharString && !parameters[index].Contains("[") && StringHelpers.IndexOf(typeName, "string", 0) == -1 && _g176._g222(argumentName, lines, lineIndex, typeName, "", false))
                             {
                                 // The pointer is used as an array:
                                 isPointer = false;
                                 isArray = true;
 
-                                string arrayName = _g1152._g1245(parameters[index]);
+                                string arrayName = StringHelpers.GetLastWord(parameters[index]);
 
                                 parameters[index] = parameters[index].Insert(parameters[index].Length - arrayName.Length - 1, "[] ");
 
                                 parameters[index] = parameters[index].Replace("  [", "[");
                                 parameters[index] = parameters[index].Replace(" [", "[");
 
-                                _g1152._g1218(ref parameters[index]);
+                                StringHelpers.CollapseSpaces(ref parameters[index]);
                             }
                             else if (!isConst && !isMainArguments)
                             {
@@ -2581,14 +2581,14 @@ static class _g1497
             // Escape names that are C# keywords:
             if (_g736._g748(argumentName))
             {
-                _g1152._g1198(ref parameters[index], argumentName, "@" + argumentName, true, false, true);
+                StringHelpers.ReplaceWord(ref parameters[index], argumentName, "@" + argumentName, true, false, true);
                 changed = true;
             }
 
             // typeName can read "params" after the params rewrites, so that word is not escaped.
             if (_g736._g748(typeName) && !_g1350._g1382(typeName) && typeName != "params")
             {
-                _g1152._g1198(ref parameters[index], typeName, "@" + typeName, false, false, true);
+                StringHelpers.ReplaceWord(ref parameters[index], typeName, "@" + typeName, false, false, true);
                 changed = true;
             }
         }
@@ -2619,7 +2619,7 @@ static class _g1497
                 // openIndex + 1 skips the '(' or '['. parameterText is the unaltered text between
                 // the brackets, so exactly the old list is overwritten. For "F(int a)", openIndex
                 // is 1 and five characters from index 2 are replaced.
-                _g1152._g1195(ref line, openIndex + 1, parameterText.Length, parameterList);
+                StringHelpers.ReplaceRange(ref line, openIndex + 1, parameterText.Length, parameterList);
             }
 
             if (isFunctionPointerEntry)
@@ -2637,24 +2637,24 @@ static class _g1497
     {
         int depth = 0;
 
-        string indent = _g1152._g1168(line);
+        string indent = StringHelpers.GetIndent(line);
 
         // The spacing variants are collapsed first so the two replaces below match. The '&' form
         // is replaced before the plain one, so the '&' disappears with it.
         line = line.Replace("& " + _g1560._g1604, "&" + _g1560._g1604);
         line = line.Replace(_g1560._g1604 + " [", _g1560._g1604 + "[");
         line = line.Replace(_g1560._g1604 + "[ ", _g1560._g1604 + "[");
-        _g1152._g1196(ref line, "&" + _g1560._g1604 + "[]", _g1560._g1621, false);
-        _g1152._g1196(ref line, _g1560._g1604 + "[]", _g1560._g1621, false);
+        StringHelpers.ReplaceAll(ref line, "&" + _g1560._g1604 + "[]", _g1560._g1621, false);
+        StringHelpers.ReplaceAll(ref line, _g1560._g1604 + "[]", _g1560._g1621, false);
 
         // Turn the parameter parentheses into indexer brackets:
         int closeParen = line.LastIndexOf(')');
-        int openParen = _g1152._g1217(line, closeParen, ArgumentGrouping.Round);
+        int openParen = StringHelpers.GetOpeningIndex(line, closeParen, ArgumentGrouping.Round);
         if (closeParen > -1 && openParen > -1)
         {
             // Both are one-character swaps, so replacing the '(' does not shift closeParen.
-            _g1152._g1195(ref line, openParen, 1, "[");
-            _g1152._g1195(ref line, closeParen, 1, "]");
+            StringHelpers.ReplaceRange(ref line, openParen, 1, "[");
+            StringHelpers.ReplaceRange(ref line, closeParen, 1, "]");
         }
 
         if (isPrototype)
@@ -2740,10 +2740,10 @@ static class _g1497
 
         bool hasSetter = false;
 
-        int nameIndex = _g1152._g1209(line, propertyName, 0, false, true);
+        int nameIndex = StringHelpers.IndexOfWord(line, propertyName, 0, false, true);
 
         // Remove a '^' before the property name:
-        if (_g1152._g1237(line, nameIndex - 1) == '^')
+        if (StringHelpers.PreviousNonSpaceChar(line, nameIndex - 1) == '^')
         {
             // The caret is the last one before the name; afterwards the name's index is found
             // again with a plain search.
@@ -2752,7 +2752,7 @@ static class _g1497
             {
                 line = line.Remove(caretIndex, 1);
 
-                _g1152._g1218(ref line);
+                StringHelpers.CollapseSpaces(ref line);
 
                 nameIndex = line.IndexOf(propertyName);
             }
@@ -2788,36 +2788,36 @@ static class _g1497
                     break;
                 }
             }
-            else if (_g1152._g1207(text, _g1560._g1631 + " " + _g1560._g1616, 0, false, true) > -1)
+            else if (StringHelpers.IndexOf(text, _g1560._g1631 + " " + _g1560._g1616, 0, false, true) > -1)
             {
                 // A setter is recognised by the _g1631 word followed by _g1616, and a getter by
                 // _g1589 after a space or a '^'.
                 hasSetter = true;
             }
-            else if (_g1152._g1207(text, " " + _g1560._g1589, 0, false, true) > -1 || _g1152._g1207(text, "^" + _g1560._g1589, 0, false, true) > -1)
+            else if (StringHelpers.IndexOf(text, " " + _g1560._g1589, 0, false, true) > -1 || StringHelpers.IndexOf(text, "^" + _g1560._g1589, 0, false, true) > -1)
             {
                 hasGetter = true;
                 if (isIndexer)
                 {
                     // Use the getter's parameter as the index:
-                    int parenIndex = _g1152._g1207(text, '(', 0, false);
+                    int parenIndex = StringHelpers.IndexOf(text, '(', 0, false);
 
                     if (parenIndex > -1)
                     {
-                        string getterParameters = _g1152._g1248(text, parenIndex, ArgumentGrouping.Round).Trim();
+                        string getterParameters = StringHelpers.GetInnerText(text, parenIndex, ArgumentGrouping.Round).Trim();
 
                         int closeBracket = line.LastIndexOf(']');
                         if (closeBracket > -1)
                         {
-                            int openBracket = _g1152._g1217(line, closeBracket, ArgumentGrouping.Square);
+                            int openBracket = StringHelpers.GetOpeningIndex(line, closeBracket, ArgumentGrouping.Square);
 
                             if (openBracket > -1)
                             {
                                 indexParameter = getterParameters;
                                 // '^' marks in the index parameter become spaces.
-                                _g1152._g1196(ref indexParameter, "^", " ", true);
+                                StringHelpers.ReplaceAll(ref indexParameter, "^", " ", true);
 
-                                _g1152._g1218(ref indexParameter);
+                                StringHelpers.CollapseSpaces(ref indexParameter);
                             }
                         }
                     }
@@ -2836,7 +2836,7 @@ static class _g1497
 
                 if (closeBracket > -1)
                 {
-                    int openBracket = _g1152._g1217(line, closeBracket, ArgumentGrouping.Square);
+                    int openBracket = StringHelpers.GetOpeningIndex(line, closeBracket, ArgumentGrouping.Square);
 
                     if (openBracket > -1)
                     {
@@ -2846,7 +2846,7 @@ static class _g1497
             }
         }
 
-        line = _g1152._g1168(line);
+        line = StringHelpers.GetIndent(line);
 
         if (!isInterface)
         {
@@ -2913,7 +2913,7 @@ static class _g1497
         bool isSealed = false;
         bool isNew = false;
 
-        _g1152._g1196(ref line, _g1560._g1607 + " ", "", false);
+        StringHelpers.ReplaceAll(ref line, _g1560._g1607 + " ", "", false);
 
         string implementedName = "";
 
@@ -2942,14 +2942,14 @@ static class _g1497
                 }
 
                 // String properties: replace the char pointer type in the accessor:
-                if (typeName == "string" && _g1152._g1209(text, _g1560._g1589, 0, false, true) > -1)
+                if (typeName == "string" && StringHelpers.IndexOfWord(text, _g1560._g1589, 0, false, true) > -1)
                 {
                     // Only getter lines of string properties have their _g908._g919 pointer type
                     // replaced.
-                    _g1152._g1198(ref text, _g908._g919 + "*", "string ", false, false, true);
-                    _g1152._g1198(ref text, _g908._g919 + " *", "string ", false, false, true);
+                    StringHelpers.ReplaceWord(ref text, _g908._g919 + "*", "string ", false, false, true);
+                    StringHelpers.ReplaceWord(ref text, _g908._g919 + " *", "string ", false, false, true);
 
-                    _g1152._g1218(ref text);
+                    StringHelpers.CollapseSpaces(ref text);
                 }
 
                 if (text.Trim() == "{")
@@ -2964,7 +2964,7 @@ static class _g1497
                         break;
                     }
                 }
-                else if (_g1152._g1207(text, _g1560._g1631 + " " + _g1560._g1616, 0, false, true) > -1)
+                else if (StringHelpers.IndexOf(text, _g1560._g1631 + " " + _g1560._g1616, 0, false, true) > -1)
                 {
                     inSetter = true;
                     string target = _g176._g187(text);
@@ -2987,21 +2987,21 @@ static class _g1497
                         }
                     }
 
-                    if (_g1152._g1209(text, _g1560._g1605, 0, false, true) > -1)
+                    if (StringHelpers.IndexOfWord(text, _g1560._g1605, 0, false, true) > -1)
                     {
                         // Modifier words seen on either accessor are collected for the property
                         // header.
                         isOverride = true;
                     }
-                    if (_g1152._g1209(text, _g1560._g1630, 0, false, true) > -1)
+                    if (StringHelpers.IndexOfWord(text, _g1560._g1630, 0, false, true) > -1)
                     {
                         isVirtual = true;
                     }
-                    if (_g1152._g1209(text, _g1560._g1615, 0, false, true) > -1)
+                    if (StringHelpers.IndexOfWord(text, _g1560._g1615, 0, false, true) > -1)
                     {
                         isSealed = true;
                     }
-                    if (_g1152._g1209(text, _g1560._g1601, 0, false, true) > -1)
+                    if (StringHelpers.IndexOfWord(text, _g1560._g1601, 0, false, true) > -1)
                     {
                         isNew = true;
                     }
@@ -3021,18 +3021,18 @@ static class _g1497
                     {
                         // setterModifiers take precedence over a type found by _g908._g929 or
                         // _g908._g951.
-                        text = _g1152._g1168(text) + setterModifiers + " " + _g1560._g1616;
+                        text = StringHelpers.GetIndent(text) + setterModifiers + " " + _g1560._g1616;
                     }
                     else if (accessorType.Length > 0)
                     {
-                        text = _g1152._g1168(text) + accessorType + " " + _g1560._g1616;
+                        text = StringHelpers.GetIndent(text) + accessorType + " " + _g1560._g1616;
                     }
                     else
                     {
-                        text = _g1152._g1168(text) + _g1560._g1616;
+                        text = StringHelpers.GetIndent(text) + _g1560._g1616;
                     }
                 }
-                else if (_g1152._g1207(text, " " + _g1560._g1589, 0, false, true) > -1 || _g1152._g1207(text, "^" + _g1560._g1589, 0, false, true) > -1)
+                else if (StringHelpers.IndexOf(text, " " + _g1560._g1589, 0, false, true) > -1 || StringHelpers.IndexOf(text, "^" + _g1560._g1589, 0, false, true) > -1)
                 {
                     inSetter = false;
 
@@ -3057,22 +3057,22 @@ static class _g1497
                         }
                     }
 
-                    if (_g1152._g1209(text, _g1560._g1605, 0, false, true) > -1)
+                    if (StringHelpers.IndexOfWord(text, _g1560._g1605, 0, false, true) > -1)
                     {
                         isOverride = true;
                     }
 
-                    if (_g1152._g1209(text, _g1560._g1630, 0, false, true) > -1)
+                    if (StringHelpers.IndexOfWord(text, _g1560._g1630, 0, false, true) > -1)
                     {
                         isVirtual = true;
                     }
 
-                    if (_g1152._g1209(text, _g1560._g1615, 0, false, true) > -1)
+                    if (StringHelpers.IndexOfWord(text, _g1560._g1615, 0, false, true) > -1)
                     {
                         isSealed = true;
                     }
 
-                    if (_g1152._g1209(text, _g1560._g1601, 0, false, true) > -1)
+                    if (StringHelpers.IndexOfWord(text, _g1560._g1601, 0, false, true) > -1)
                     {
                         isNew = true;
                     }
@@ -3080,27 +3080,27 @@ static class _g1497
                     if (isIndexer)
                     {
                         // Use the getter's parameter as the index:
-                        int parenIndex = _g1152._g1207(text, '(', 0, false);
+                        int parenIndex = StringHelpers.IndexOf(text, '(', 0, false);
 
                         if (parenIndex > -1)
                         {
-                            string getterParameters = _g1152._g1248(text, parenIndex, ArgumentGrouping.Round);
+                            string getterParameters = StringHelpers.GetInnerText(text, parenIndex, ArgumentGrouping.Round);
 
                             int closeBracket = line.LastIndexOf(']');
                             if (closeBracket > -1)
                             {
-                                int openBracket = _g1152._g1217(line, closeBracket, ArgumentGrouping.Square);
+                                int openBracket = StringHelpers.GetOpeningIndex(line, closeBracket, ArgumentGrouping.Square);
 
                                 if (openBracket > -1)
                                 {
                                     // Remove any pointer character from the index:
-                                    _g1152._g1196(ref getterParameters, "^", " ", true);
+                                    StringHelpers.ReplaceAll(ref getterParameters, "^", " ", true);
 
-                                    _g1152._g1218(ref getterParameters);
+                                    StringHelpers.CollapseSpaces(ref getterParameters);
 
                                     // The property's brackets are replaced with the getter's
                                     // parameters.
-                                    _g1152._g1195(ref line, openBracket, 1 + closeBracket - openBracket, "[" + getterParameters + "]");
+                                    StringHelpers.ReplaceRange(ref line, openBracket, 1 + closeBracket - openBracket, "[" + getterParameters + "]");
                                 }
                             }
                         }
@@ -3108,21 +3108,21 @@ static class _g1497
 
                     if (getterModifiers.Length > 0)
                     {
-                        text = _g1152._g1168(text) + getterModifiers + " " + _g1560._g1589;
+                        text = StringHelpers.GetIndent(text) + getterModifiers + " " + _g1560._g1589;
                     }
                     else if (accessorType.Length > 0)
                     {
-                        text = _g1152._g1168(text) + accessorType + " " + _g1560._g1589;
+                        text = StringHelpers.GetIndent(text) + accessorType + " " + _g1560._g1589;
                     }
                     else
                     {
-                        text = _g1152._g1168(text) + _g1560._g1589;
+                        text = StringHelpers.GetIndent(text) + _g1560._g1589;
                     }
                 }
                 else if (inSetter && valueName.Length > 0)
                 {
                     // Use 'value' in the setter body:
-                    _g1152._g1196(ref text, valueName, _g1560._g1629, true);
+                    StringHelpers.ReplaceAll(ref text, valueName, _g1560._g1629, true);
                 }
 
                 // Restore the comment that was removed for parsing:
@@ -3155,26 +3155,26 @@ static class _g1497
             isExplicitImplementation = true;
 
             nameIndex = line.LastIndexOf(propertyName);
-            _g1152._g1195(ref line, nameIndex, propertyName.Length, implementedName);
+            StringHelpers.ReplaceRange(ref line, nameIndex, propertyName.Length, implementedName);
 
-            _g1152._g1198(ref line, _g1560._g1605 + " ", "", false, false, true);
-            _g1152._g1198(ref line, _g1560._g1630 + " ", "", false, false, true);
-            _g1152._g1198(ref line, _g1560._g1601 + " ", "", false, false, true);
-            _g1152._g1198(ref line, _g1560._g1615 + " ", "", false, false, true);
+            StringHelpers.ReplaceWord(ref line, _g1560._g1605 + " ", "", false, false, true);
+            StringHelpers.ReplaceWord(ref line, _g1560._g1630 + " ", "", false, false, true);
+            StringHelpers.ReplaceWord(ref line, _g1560._g1601 + " ", "", false, false, true);
+            StringHelpers.ReplaceWord(ref line, _g1560._g1615 + " ", "", false, false, true);
 
             return;
         }
 
-        if (isOverride && _g1152._g1209(line, _g1560._g1605, 0, false, true) == -1)
+        if (isOverride && StringHelpers.IndexOfWord(line, _g1560._g1605, 0, false, true) == -1)
         {
             // override goes in front, and sealed, when added, goes in front of that.
-            line = _g1152._g1168(line) + _g1560._g1605 + " " + line.TrimStart(new char[0]);
+            line = StringHelpers.GetIndent(line) + _g1560._g1605 + " " + line.TrimStart(new char[0]);
 
             if (isSealed)
             {
-                if (_g1152._g1209(line, _g1560._g1615, 0, false, true) == -1)
+                if (StringHelpers.IndexOfWord(line, _g1560._g1615, 0, false, true) == -1)
                 {
-                    line = _g1152._g1168(line) + _g1560._g1615 + " " + line.TrimStart(new char[0]);
+                    line = StringHelpers.GetIndent(line) + _g1560._g1615 + " " + line.TrimStart(new char[0]);
                 }
             }
         }
@@ -3182,7 +3182,7 @@ static class _g1497
         {
             bool hasVirtual;
 
-            if (_g1152._g1209(line, _g1560._g1630, 0, false, true) > -1)
+            if (StringHelpers.IndexOfWord(line, _g1560._g1630, 0, false, true) > -1)
             {
                 hasVirtual = true;
             }
@@ -3197,18 +3197,18 @@ static class _g1497
                 {
                     // sealed without override leaves the member non-virtual, since C# seals only
                     // overrides.
-                    _g1152._g1198(ref line, _g1560._g1630 + " ", "", false, false, true);
+                    StringHelpers.ReplaceWord(ref line, _g1560._g1630 + " ", "", false, false, true);
                 }
             }
             else if (isVirtual && !hasVirtual)
             {
-                line = _g1152._g1168(line) + _g1560._g1630 + " " + line.TrimStart(new char[0]);
+                line = StringHelpers.GetIndent(line) + _g1560._g1630 + " " + line.TrimStart(new char[0]);
             }
 
-            if (isNew && _g1152._g1209(line, _g1560._g1601, 0, false, true) == -1)
+            if (isNew && StringHelpers.IndexOfWord(line, _g1560._g1601, 0, false, true) == -1)
             {
                 // new is added last, so it ends leftmost.
-                line = _g1152._g1168(line) + _g1560._g1601 + " " + line.TrimStart(new char[0]);
+                line = StringHelpers.GetIndent(line) + _g1560._g1601 + " " + line.TrimStart(new char[0]);
             }
         }
     }
@@ -3229,22 +3229,22 @@ static class _g1497
         string commentType = "";
 
         int closingIndex = lineIndex + 1;
-        string indent = _g1152._g1168(line);
+        string indent = StringHelpers.GetIndent(line);
 
         string accessorIndent = "";
 
-        _g1152._g1196(ref line, _g1560._g1607 + " ", "", false);
-        _g1152._g1196(ref line, propertyName, _g1560._g1589 + "_" + propertyName, false);
+        StringHelpers.ReplaceAll(ref line, _g1560._g1607 + " ", "", false);
+        StringHelpers.ReplaceAll(ref line, propertyName, _g1560._g1589 + "_" + propertyName, false);
 
         // Turn the indexer brackets into parentheses:
         int closeBracket = line.LastIndexOf(']');
 
-        int openBracket = _g1152._g1217(line, closeBracket, ArgumentGrouping.Square);
+        int openBracket = StringHelpers.GetOpeningIndex(line, closeBracket, ArgumentGrouping.Square);
 
         // Both are one-character swaps, so neither index shifts. The getter's parameters are later
         // written between these two positions.
-        _g1152._g1195(ref line, closeBracket, 1, ")");
-        _g1152._g1195(ref line, openBracket, 1, "(");
+        StringHelpers.ReplaceRange(ref line, closeBracket, 1, ")");
+        StringHelpers.ReplaceRange(ref line, openBracket, 1, "(");
 
         if (isPrototype)
         {
@@ -3312,25 +3312,25 @@ static class _g1497
                     int parenIndex = text.IndexOf('(');
                     if (parenIndex > -1)
                     {
-                        setterParameters = _g1152._g1248(text, parenIndex, ArgumentGrouping.Round);
+                        setterParameters = StringHelpers.GetInnerText(text, parenIndex, ArgumentGrouping.Round);
                     }
 
                     lines.RemoveAt(index);
                     index--;
                 }
-                else if (_g1152._g1207(text, " " + _g1560._g1589, 0, false, true) > -1 || _g1152._g1207(text, "^" + _g1560._g1589, 0, false, true) > -1)
+                else if (StringHelpers.IndexOf(text, " " + _g1560._g1589, 0, false, true) > -1 || StringHelpers.IndexOf(text, "^" + _g1560._g1589, 0, false, true) > -1)
                 {
                     inSetter = false;
                     accessorIndent = _g1407._g1442(indent, text);
                     int parenIndex = text.IndexOf('(');
                     if (parenIndex > -1)
                     {
-                        string getterParameters = _g1152._g1248(text, parenIndex, ArgumentGrouping.Round);
-                        _g1152._g1196(ref getterParameters, "^", " ", true);
+                        string getterParameters = StringHelpers.GetInnerText(text, parenIndex, ArgumentGrouping.Round);
+                        StringHelpers.ReplaceAll(ref getterParameters, "^", " ", true);
 
-                        _g1152._g1218(ref getterParameters);
+                        StringHelpers.CollapseSpaces(ref getterParameters);
 
-                        _g1152._g1195(ref line, openBracket + 1, closeBracket - openBracket - 1, getterParameters);
+                        StringHelpers.ReplaceRange(ref line, openBracket + 1, closeBracket - openBracket - 1, getterParameters);
 
                         if (getterModifiers.Length > 0)
                         {
@@ -3349,7 +3349,7 @@ static class _g1497
                     // Remove the accessor's extra indentation:
                     if (text != "ignore" && accessorIndent.Length > 0)
                     {
-                        _g1152._g1196(ref text, accessorIndent, "", false);
+                        StringHelpers.ReplaceAll(ref text, accessorIndent, "", false);
                     }
 
                     if (inSetter)
@@ -3428,14 +3428,14 @@ static class _g1497
             if (parameterTypes.Length == 0)
             {
                 int startIndex = lineIndex + 1;
-                string indent = _g1152._g1168(line);
+                string indent = StringHelpers.GetIndent(line);
 
                 // The body is wrapped in an accessor block, and closingIndex comes back on the
                 // accessor's closing brace.
                 AddAccessorBody(lines, _g1560._g1589, "", startIndex, indent, out closingIndex);
 
                 int nameIndex = line.IndexOf(propertyName);
-                string returnType = _g1152._g1184(line, nameIndex, false).Trim();
+                string returnType = StringHelpers.TextBefore(line, nameIndex, false).Trim();
 
                 string getterType;
                 int bracketIndex = returnType.IndexOf('[');
@@ -3463,7 +3463,7 @@ static class _g1497
             if (parameterTypes.Length == 1)
             {
                 int startIndex = lineIndex + 1;
-                string indent = _g1152._g1168(line);
+                string indent = StringHelpers.GetIndent(line);
 
                 string[] parameterNames = _g176._g218(line);
                 string valueName;
@@ -3480,7 +3480,7 @@ static class _g1497
 
                 // The _g1560._g1631 text is replaced by the parameter type, so the header carries
                 // the property type.
-                _g1152._g1196(ref line, _g1560._g1631, parameterTypes[0], false);
+                StringHelpers.ReplaceAll(ref line, _g1560._g1631, parameterTypes[0], false);
                 int nameIndex = line.IndexOf(propertyName);
 
                 line = line.Substring(0, nameIndex + propertyName.Length);
@@ -3520,16 +3520,16 @@ static class _g1497
         if (hasParameters)
         {
             // Keep it as a method, without the get_/set_ prefix:
-            _g1152._g1196(ref line, " " + propertyName, " " + name, false);
+            StringHelpers.ReplaceAll(ref line, " " + propertyName, " " + name, false);
 
-            _g1152._g1196(ref line, "__" + _g1560._g1607 + " ", "", false);
+            StringHelpers.ReplaceAll(ref line, "__" + _g1560._g1607 + " ", "", false);
 
             _g908._g937(ref line);
 
             if (!isInterface)
             {
                 // Outside interfaces the _g1630 word is dropped.
-                _g1152._g1198(ref line, _g1560._g1630 + " ", "", false, false, true);
+                StringHelpers.ReplaceWord(ref line, _g1560._g1630 + " ", "", false, false, true);
             }
         }
         else
@@ -3561,11 +3561,11 @@ static class _g1497
 
             if (isInterface)
             {
-                line = _g1152._g1168(line) + typeName + " " + name;
+                line = StringHelpers.GetIndent(line) + typeName + " " + name;
             }
             else
             {
-                line = _g1152._g1168(line) + _g1560._g1561 + " " + typeName + " " + name;
+                line = StringHelpers.GetIndent(line) + _g1560._g1561 + " " + typeName + " " + name;
             }
 
             if (hasOtherAccessor)
@@ -3648,7 +3648,7 @@ static class _g1497
                 {
                     // Use 'value' instead of the setter's parameter:
                     string updatedLine = lines[index];
-                    _g1152._g1196(ref updatedLine, valueName, _g1560._g1629, true, false, true);
+                    StringHelpers.ReplaceAll(ref updatedLine, valueName, _g1560._g1629, true, false, true);
                     lines[index] = updatedLine;
                 }
             }
@@ -3661,11 +3661,11 @@ static class _g1497
         {
             if (line.TrimStart(new char[0]).StartsWith("#pragma region"))
             {
-                _g1152._g1196(ref line, "#pragma region", "#region", false);
+                StringHelpers.ReplaceAll(ref line, "#pragma region", "#region", false);
             }
             else if (line.TrimStart(new char[0]).StartsWith("#pragma endregion"))
             {
-                _g1152._g1196(ref line, "#pragma endregion", "#endregion", false);
+                StringHelpers.ReplaceAll(ref line, "#pragma endregion", "#endregion", false);
             }
             else
             {
@@ -3681,18 +3681,18 @@ static class _g1497
         else
         {
             // "#else if" becomes "#elif" first, so the checks below treat it as #elif.
-            _g1152._g1196(ref line, "#else if", "#elif", true, false, true);
+            StringHelpers.ReplaceAll(ref line, "#else if", "#elif", true, false, true);
 
             // Remove 'defined' and its parentheses:
             int definedIndex = -1;
-            while ((definedIndex = _g1152._g1209(line, "defined", 0, false, true)) > -1)
+            while ((definedIndex = StringHelpers.IndexOfWord(line, "defined", 0, false, true)) > -1)
             {
-                if (_g1152._g1235(line, definedIndex + "defined".Length) == '(')
+                if (StringHelpers.NextNonSpaceChar(line, definedIndex + "defined".Length) == '(')
                 {
                     int openParen = line.IndexOf('(', definedIndex);
                     if (openParen > -1)
                     {
-                        int closeParen = _g1152._g1216(line, openParen, ArgumentGrouping.Round);
+                        int closeParen = StringHelpers.GetClosingIndex(line, openParen, ArgumentGrouping.Round);
                         if (closeParen > -1)
                         {
                             // The ')' is removed before the '(' so openParen stays valid; "#if
@@ -3707,11 +3707,11 @@ static class _g1497
                 line = line.Remove(definedIndex, "defined".Length);
             }
 
-            _g1152._g1218(ref line);
+            StringHelpers.CollapseSpaces(ref line);
 
-            _g1152._g1196(ref line, "#ifdef ", "#if ", true, false, true);
+            StringHelpers.ReplaceAll(ref line, "#ifdef ", "#if ", true, false, true);
             // "#ifndef X" gives "#if ! X", which C# accepts.
-            _g1152._g1196(ref line, "#ifndef", "#if !", true, false, true);
+            StringHelpers.ReplaceAll(ref line, "#ifndef", "#if !", true, false, true);
 
             if (line.TrimStart(new char[0]).StartsWith("#if") || line.TrimStart(new char[0]).StartsWith("#elif"))
             {
@@ -3719,11 +3719,11 @@ static class _g1497
                 // 0" and "#elif 0" are rewritten; other numbers are left as they are.
                 if (line.Trim() == "#if 0")
                 {
-                    _g1152._g1196(ref line, "#if 0", "#if false", false, false, true);
+                    StringHelpers.ReplaceAll(ref line, "#if 0", "#if false", false, false, true);
                 }
                 else if (line.Trim() == "#elif 0")
                 {
-                    _g1152._g1196(ref line, "#elif 0", "#elif false", false, false, true);
+                    StringHelpers.ReplaceAll(ref line, "#elif 0", "#elif false", false, false, true);
                 }
 
                 if (line.IndexOf("==") > -1 || line.IndexOf("!=") > -1 || line.IndexOf('>') > -1 || line.IndexOf('<') > -1)
@@ -3739,15 +3739,15 @@ static class _g1497
         int castIndex = -1;
         // The search resumes just after the replaced start, so a dynamic_cast inside the operand
         // is converted on a later pass.
-        while ((castIndex = _g1152._g1207(line, "dynamic_cast", castIndex + 1, false, true)) > -1)
+        while ((castIndex = StringHelpers.IndexOf(line, "dynamic_cast", castIndex + 1, false, true)) > -1)
         {
             int angleOpen = line.IndexOf('<', castIndex);
             if (angleOpen != -1)
             {
-                int angleClose = _g1152._g1253(line, angleOpen);
+                int angleClose = StringHelpers.GetTemplateClosingIndex(line, angleOpen);
                 if (angleClose != -1)
                 {
-                    string targetType = _g1152._g1248(line, angleOpen, ArgumentGrouping.Angle).Trim();
+                    string targetType = StringHelpers.GetInnerText(line, angleOpen, ArgumentGrouping.Angle).Trim();
 
                     bool isPointerCast;
                     if (targetType.EndsWith("*"))
@@ -3764,10 +3764,10 @@ static class _g1497
                     int parenOpen = line.IndexOf('(', angleClose);
                     if (parenOpen != -1)
                     {
-                        int parenClose = _g1152._g1216(line, parenOpen, ArgumentGrouping.Round);
+                        int parenClose = StringHelpers.GetClosingIndex(line, parenOpen, ArgumentGrouping.Round);
                         if (parenClose != -1)
                         {
-                            string operand = _g1152._g1248(line, parenOpen, ArgumentGrouping.Round).Trim();
+                            string operand = StringHelpers.GetInnerText(line, parenOpen, ArgumentGrouping.Round).Trim();
 
                             if (isPointerCast)
                             {
@@ -3776,20 +3776,20 @@ static class _g1497
                                 operand = operand.TrimStart(new char[] { '&', ' ' });
                             }
 
-                            _g1152._g1195(ref line, castIndex, parenClose - castIndex + 1, operand + " as " + targetType);
+                            StringHelpers.ReplaceRange(ref line, castIndex, parenClose - castIndex + 1, operand + " as " + targetType);
 
                             // Comparisons of the cast result with null become 'is' checks:
-                            _g1152._g1196(ref line, " !=" + _g1560._g1602, " != " + _g1560._g1602, true);
+                            StringHelpers.ReplaceAll(ref line, " !=" + _g1560._g1602, " != " + _g1560._g1602, true);
                             // Spacing is made uniform first so the full "operand as Type != …"
                             // text matches. Only "!=" comparisons become "is" checks; "=="
                             // comparisons stay as "as" expressions.
-                            _g1152._g1196(ref line, "!=" + _g1560._g1602, " != " + _g1560._g1602, true);
-                            _g1152._g1196(ref line, operand + " as " + targetType + " != " + _g1560._g1602, operand + " is " + targetType, false);
+                            StringHelpers.ReplaceAll(ref line, "!=" + _g1560._g1602, " != " + _g1560._g1602, true);
+                            StringHelpers.ReplaceAll(ref line, operand + " as " + targetType + " != " + _g1560._g1602, operand + " is " + targetType, false);
 
-                            _g1152._g1196(ref line, " !=0", " != 0", true);
-                            _g1152._g1196(ref line, "!=0", " != 0", true);
+                            StringHelpers.ReplaceAll(ref line, " !=0", " != 0", true);
+                            StringHelpers.ReplaceAll(ref line, "!=0", " != 0", true);
                             // "!= 0" gets the same treatment.
-                            _g1152._g1196(ref line, operand + " as " + targetType + " != 0", operand + " is " + targetType, false);
+                            StringHelpers.ReplaceAll(ref line, operand + " as " + targetType + " != 0", operand + " is " + targetType, false);
                         }
                     }
                 }
@@ -3815,7 +3815,7 @@ static class _g1497
         int atIndex = -1;
         // A '@' is kept only where _g736._g748 accepts the word after it. The next search starts
         // one past the removed '@', which skips only the word's first letter.
-        while ((atIndex = _g1152._g1207(line, '@', atIndex + 1, true)) >= 0)
+        while ((atIndex = StringHelpers.IndexOf(line, '@', atIndex + 1, true)) >= 0)
         {
             if ((atIndex + 1) == line.Length)
             {
@@ -3824,7 +3824,7 @@ static class _g1497
             }
             else
             {
-                string word = _g1152._g1240(line.Substring(atIndex + 1));
+                string word = StringHelpers.GetFirstWord(line.Substring(atIndex + 1));
                 if (word.Length > 0 && !_g736._g748(word))
                 {
                     // Remove the '@' character, since the word is not a keyword:
@@ -3886,10 +3886,10 @@ static class _g1497
             isGetAccessor = true;
             return;
         }
-        else if (_g1152._g1207(trimmed, _g1560._g1589, 0, false, true) > -1)
+        else if (StringHelpers.IndexOf(trimmed, _g1560._g1589, 0, false, true) > -1)
         {
-            _g1152._g1196(ref line, " ^" + _g1560._g1589, " " + _g1560._g1589, false, false, true);
-            _g1152._g1196(ref line, "^ " + _g1560._g1589, " " + _g1560._g1589, false, false, true);
+            StringHelpers.ReplaceAll(ref line, " ^" + _g1560._g1589, " " + _g1560._g1589, false, false, true);
+            StringHelpers.ReplaceAll(ref line, "^ " + _g1560._g1589, " " + _g1560._g1589, false, false, true);
             // An accessor preceded by an access modifier, or by _g1608 with _g1596, also counts.
             if (trimmed == _g1560._g1606 + " " + _g1560._g1589 || trimmed == _g1560._g1609 + " " + _g1560._g1589 || trimmed == _g1560._g1596 + " " +
                 _g1560._g1589 || trimmed == _g1560._g1608 + " " + _g1560._g1589 || trimmed == _g1560._g1608 + " " + _g1560._g1596 + " " + _g1560._g1589)
@@ -3903,7 +3903,7 @@ static class _g1497
             isSetAccessor = true;
             return;
         }
-        else if (_g1152._g1207(trimmed, _g1560._g1616, 0, false, true) > -1)
+        else if (StringHelpers.IndexOf(trimmed, _g1560._g1616, 0, false, true) > -1)
         {
             if (trimmed == _g1560._g1606 + " " + _g1560._g1616 || trimmed == _g1560._g1609 + " " + _g1560._g1616 || trimmed == _g1560._g1596 +
                 " " + _g1560._g1616 || trimmed == _g1560._g1608 + " " + _g1560._g1616 || trimmed == _g1560._g1608 + " " + _g1560._g1596 + " " + _g1560._g1616)
@@ -3964,7 +3964,7 @@ static class _g1497
 
         int parenIndex = line.IndexOf('(');
 
-        string header = _g1152._g1248(line, parenIndex, ArgumentGrouping.Round).Trim();
+        string header = StringHelpers.GetInnerText(line, parenIndex, ArgumentGrouping.Round).Trim();
 
         if (header.Length == 0)
         {
@@ -3977,7 +3977,7 @@ static class _g1497
             header = header.Substring("const ".Length);
         }
 
-        string[] parts = _g1152._g1205(header, ';');
+        string[] parts = StringHelpers.SplitArguments(header, ';');
 
         if (parts.Length == 1)
         {
@@ -3993,7 +3993,7 @@ static class _g1497
                 // The '&' becomes a space, so "auto&x" still starts with "auto ".
                 variable = variable.Replace("&", " ");
 
-                _g1152._g1218(ref variable);
+                StringHelpers.CollapseSpaces(ref variable);
 
                 isAuto = variable.StartsWith("auto ");
 
@@ -4005,10 +4005,10 @@ static class _g1497
                 {
                     if (isAuto)
                     {
-                        string elements = _g1152._g1248(collection, 0, ArgumentGrouping.Curly).Trim();
+                        string elements = StringHelpers.GetInnerText(collection, 0, ArgumentGrouping.Curly).Trim();
                         if (elements.Length > 0)
                         {
-                            string[] elementList = _g1152._g1205(elements, ',');
+                            string[] elementList = StringHelpers.SplitArguments(elements, ',');
 
                             // Use the first element to determine the element type:
                             firstElement = elementList[0].Trim();
@@ -4066,7 +4066,7 @@ static class _g1497
                 }
 
                 // A braceless body that follows the header on its line stays after it.
-                line = _g1152._g1168(line) + "foreach (" + declaration + " in " + collection + ")" + line.Substring(_g1152._g1216(line, parenIndex, ArgumentGrouping.Round) + 1);
+                line = StringHelpers.GetIndent(line) + "foreach (" + declaration + " in " + collection + ")" + line.Substring(StringHelpers.GetClosingIndex(line, parenIndex, ArgumentGrouping.Round) + 1);
 
                 return;
             }
@@ -4077,7 +4077,7 @@ static class _g1497
         // Convert string iteration with begin()/end() to foreach:
         if (parts.Length == 3)
         {
-            if (isCharEnumerator || (parts[0].Trim().Length > 0 && Statements.GetVariableTypeName(_g1152._g1241(parts[0].Trim())) == "CharEnumerator"))
+            if (isCharEnumerator || (parts[0].Trim().Length > 0 && Statements.GetVariableTypeName(StringHelpers._g1241(parts[0].Trim())) == "CharEnumerator"))
             {
                 // begin(), end() and ++ must refer to the same string and iterator: "for
                 // (CharEnumerator it = s.begin(); it != s.end(); it++)" becomes "foreach (char it
@@ -4088,22 +4088,22 @@ static class _g1497
 
                     if (isCharEnumerator)
                     {
-                        iteratorName = _g1152._g1240(parts[0].TrimStart(new char[0]).Substring("CharEnumerator".Length));
+                        iteratorName = StringHelpers.GetFirstWord(parts[0].TrimStart(new char[0]).Substring("CharEnumerator".Length));
                     }
                     else
                     {
-                        iteratorName = _g1152._g1241(parts[0].Trim());
+                        iteratorName = StringHelpers._g1241(parts[0].Trim());
                     }
 
                     int beginIndex = parts[0].LastIndexOf(".begin()");
 
-                    string stringName = _g1152._g1246(parts[0].Substring(0, beginIndex));
+                    string stringName = StringHelpers._g1246(parts[0].Substring(0, beginIndex));
                     // "it ++" is normalised before the check.
                     parts[2] = parts[2].Replace(iteratorName + " ++", iteratorName + "++");
 
                     if (iteratorName.Length > 0 && stringName.Length > 0 && parts[1].TrimEnd(new char[0]).EndsWith(stringName + ".end()") && parts[2].TrimEnd(new char[0]).EndsWith(iteratorName + "++"))
                     {
-                        line = _g1152._g1168(line) + "foreach (char " + iteratorName + " in " + stringName + ")";
+                        line = StringHelpers.GetIndent(line) + "foreach (char " + iteratorName + " in " + stringName + ")";
 
                         // The iterator is registered one nesting level deeper, as a variable of
                         // the loop body.
@@ -4128,7 +4128,7 @@ static class _g1497
 
         if (parts[0].Trim().Length > 0)
         {
-            string[] initializers = _g1152._g1205(parts[0], ',');
+            string[] initializers = StringHelpers.SplitArguments(parts[0], ',');
             string firstType = "";
             for (int index = 0; index < initializers.Length; index++)
             {
@@ -4200,15 +4200,15 @@ static class _g1497
                     int angleIndex;
                     // Stars and carets are stripped from the generic arguments, and line is
                     // updated to match.
-                    angleIndex = _g1152._g1217(variableType, variableType.Length - 1, ArgumentGrouping.Angle);
+                    angleIndex = StringHelpers.GetOpeningIndex(variableType, variableType.Length - 1, ArgumentGrouping.Angle);
 
                     if (angleIndex > -1)
                     {
                         string typeArguments;
-                        typeArguments = _g1152._g1248(variableType, angleIndex, ArgumentGrouping.Angle).Trim();
+                        typeArguments = StringHelpers.GetInnerText(variableType, angleIndex, ArgumentGrouping.Angle).Trim();
 
                         typeArguments = typeArguments.Replace("*", "").Replace("^", "");
-                        _g1152._g1218(ref typeArguments);
+                        StringHelpers.CollapseSpaces(ref typeArguments);
 
                         string cleanType;
                         cleanType = variableType.Substring(0, angleIndex) + "<" + typeArguments + ">";
@@ -4236,9 +4236,9 @@ static class _g1497
                 if (isHandle)
                 {
                     // Drop the '^' after the type:
-                    _g1152._g1196(ref line, variableType + "^ ", variableType + " ", false, false, true);
-                    _g1152._g1196(ref line, variableType + " ^", variableType + " ", false, false, true);
-                    _g1152._g1196(ref line, variableType + "^", variableType + " ", false, false, true);
+                    StringHelpers.ReplaceAll(ref line, variableType + "^ ", variableType + " ", false, false, true);
+                    StringHelpers.ReplaceAll(ref line, variableType + " ^", variableType + " ", false, false, true);
+                    StringHelpers.ReplaceAll(ref line, variableType + "^", variableType + " ", false, false, true);
                 }
 
                 string baseType;
@@ -4257,9 +4257,9 @@ static class _g1497
         {
             if (declarations.Length > 0)
             {
-                string[] sections = _g1152._g1205(header, ';');
+                string[] sections = StringHelpers.SplitArguments(header, ';');
 
-                line = _g1152._g1168(line) + _g1560._g1587 + " (" + declarations + "; " + sections[1].Trim() + "; " + sections[2].Trim() + ")";
+                line = StringHelpers.GetIndent(line) + _g1560._g1587 + " (" + declarations + "; " + sections[1].Trim() + "; " + sections[2].Trim() + ")";
             }
         }
     }
@@ -4267,13 +4267,13 @@ static class _g1497
     internal static void _g1517(ref string line)
     {
         // Qualified names go first, so "System::Int64" becomes "long" and not "System::long".
-        _g1152._g1198(ref line, "System::Int64", "long", true, false, true);
-        _g1152._g1198(ref line, "Int64", "long", true, false, true);
-        _g1152._g1198(ref line, "System::Void", "void", true, false, true);
-        _g1152._g1198(ref line, "System::Object", "object", true, false, true);
-        _g1152._g1198(ref line, "Object", "object", true, false, true);
-        _g1152._g1198(ref line, "System::Decimal", "decimal", true, false, true);
-        _g1152._g1198(ref line, "Decimal", "decimal", true, false, true);
+        StringHelpers.ReplaceWord(ref line, "System::Int64", "long", true, false, true);
+        StringHelpers.ReplaceWord(ref line, "Int64", "long", true, false, true);
+        StringHelpers.ReplaceWord(ref line, "System::Void", "void", true, false, true);
+        StringHelpers.ReplaceWord(ref line, "System::Object", "object", true, false, true);
+        StringHelpers.ReplaceWord(ref line, "Object", "object", true, false, true);
+        StringHelpers.ReplaceWord(ref line, "System::Decimal", "decimal", true, false, true);
+        StringHelpers.ReplaceWord(ref line, "Decimal", "decimal", true, false, true);
     }
 
 
@@ -4288,16 +4288,16 @@ static class _g1497
 
         if (line.Trim().Length > 0 && line.Trim() != "{" && line.Trim() != "};")
         {
-            string indent = _g1152._g1168(line);
+            string indent = StringHelpers.GetIndent(line);
 
             if (appendHeader)
             {
-                output.Append(_g1152._g1157 + indent + header);
+                output.Append(StringHelpers.NewLine + indent + header);
             }
 
             // A trailing comma leaves an empty last piece, which is skipped but still counts, so
             // every real member keeps its comma: "Red, Green," gives "Red," and "Green,".
-            string[] members = _g1152._g1205(line, ',');
+            string[] members = StringHelpers.SplitArguments(line, ',');
 
             for (int index = 0; index < members.Length; index++)
             {
@@ -4337,7 +4337,7 @@ static class _g1497
                     }
 
                     // Prefix member names that are C# keywords with '@':
-                    string memberName = _g1152._g1240(member);
+                    string memberName = StringHelpers.GetFirstWord(member);
                     if (_g736._g748(memberName))
                     {
                         member = "@" + member;
@@ -4347,19 +4347,19 @@ static class _g1497
                     {
                         if (attribute.Length > 0)
                         {
-                            output.Append(_g1152._g1157 + indent + attribute);
+                            output.Append(StringHelpers.NewLine + indent + attribute);
                         }
 
-                        output.Append(_g1152._g1157 + indent + member + ",");
+                        output.Append(StringHelpers.NewLine + indent + member + ",");
                     }
                     else
                     {
                         if (attribute.Length > 0)
                         {
-                            output.Append(_g1152._g1157 + indent + attribute);
+                            output.Append(StringHelpers.NewLine + indent + attribute);
                         }
 
-                        output.Append(_g1152._g1157 + indent + member);
+                        output.Append(StringHelpers.NewLine + indent + member);
                     }
                 }
             }

@@ -32,9 +32,9 @@ partial class _g1639 {
 		} else if (arrayBrackets.Length > 0) {
 			_g1643 = true;
 			_g1646 = true;
-			// For bracket text, the rank is one more than what _g1233 returns for the "]["
+			// For bracket text, the rank is one more than what CountOf returns for the "]["
 			// separator.
-			_g1644 = 1 + _g1152._g1233(arrayBrackets, "][", false);
+			_g1644 = 1 + StringHelpers.CountOf(arrayBrackets, "][", false);
 			// A comma inside the brackets sets _g1647. _g1694 acts on that flag only when a '['
 			// follows the expression.
 			_g1647 = arrayBrackets.Contains(",");
@@ -175,7 +175,7 @@ partial class _g1639 {
 			string itemTemplateArguments;
 			string itemArrayBrackets;
 			_g1407._g1469(_g1686[0]._g306, out itemTypeName, out itemTemplateArguments, out itemArrayBrackets);
-			string shortName = _g1152._g1244(_g1640);
+			string shortName = StringHelpers.GetShortTypeName(_g1640);
 			// _resolvingItemType is static and is set before the nested construction. If the
 			// indexer's item type names this same type, the nested instance skips this branch, so
 			// the recursion stops after one level.
@@ -303,24 +303,24 @@ partial class _g1639 {
 			if (firstPass) {
 				firstPass = false;
 				if (!skipStatementChecks) {
-					// The bracket text is passed to _g1196 with "][" and ", ". The result is
+					// The bracket text is passed to ReplaceAll with "][" and ", ". The result is
 					// written back over the original span.
-					if (info._g1647 && _g1152._g1235(line, end) == '[') {
+					if (info._g1647 && StringHelpers.NextNonSpaceChar(line, end) == '[') {
 						int openIndex = line.IndexOf('[', end);
-						int closeIndex = _g1152._g1256(line, openIndex, ArgumentGrouping.Square);
+						int closeIndex = StringHelpers.GetLastClosingIndex(line, openIndex, ArgumentGrouping.Square);
 						if (closeIndex > -1) {
 							string brackets = line.Substring(openIndex, 1 + closeIndex - openIndex);
 							string replacement = brackets;
-							_g1152._g1196(ref replacement, "][", ", ", true);
-							_g1152._g1195(ref line, openIndex, brackets.Length, replacement);
+							StringHelpers.ReplaceAll(ref replacement, "][", ", ", true);
+							StringHelpers.ReplaceRange(ref line, openIndex, brackets.Length, replacement);
 						}
 					}
-					if (info._g1673 && !info._g1677 && _g1152._g1235(line, end) == '[') {
+					if (info._g1673 && !info._g1677 && StringHelpers.NextNonSpaceChar(line, end) == '[') {
 						int openIndex = line.IndexOf('[', end);
-						int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Square);
+						int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Square);
 						// The closing bracket must be followed by "=". Then _g114 takes over the
 						// whole statement.
-						if (closeIndex > -1 && closeIndex < line.Length - 1 && _g1152._g1238(line.Substring(closeIndex + 1)) == "=") {
+						if (closeIndex > -1 && closeIndex < line.Length - 1 && StringHelpers.GetFirstToken(line.Substring(closeIndex + 1)) == "=") {
 							_g106._g114(ref line, expression, openIndex, closeIndex, ref handled);
 							return;
 						}
@@ -331,11 +331,11 @@ partial class _g1639 {
 					return;
 				}
 				info = info._g1690;
-				if (end >= line.Length || _g1152._g1235(line, end) != '[') {
+				if (end >= line.Length || StringHelpers.NextNonSpaceChar(line, end) != '[') {
 					break;
 				}
 				int openIndex = line.IndexOf('[', end);
-				int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Square);
+				int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Square);
 				if (closeIndex <= -1) {
 					break;
 				}
@@ -343,15 +343,15 @@ partial class _g1639 {
 				end = closeIndex + 1;
 			} else if (info._g1688 != null) {
 				info = info._g1688;
-				if (end >= line.Length || _g1152._g1235(line, end) != '[') {
+				if (end >= line.Length || StringHelpers.NextNonSpaceChar(line, end) != '[') {
 					break;
 				}
 				int openIndex = line.IndexOf('[', end);
 				// Empty brackets "[]" end the walk.
-				if (_g1152._g1235(line, openIndex + 1) == ']') {
+				if (StringHelpers.NextNonSpaceChar(line, openIndex + 1) == ']') {
 					break;
 				}
-				int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Square);
+				int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Square);
 				if (closeIndex <= -1) {
 					break;
 				}
@@ -381,11 +381,11 @@ partial class _g1639 {
 					if (_g106._g150(ref line, expression, _g1640, start)) {
 						return;
 					}
-					if (_g1152._g1235(line, end) != '[') {
+					if (StringHelpers.NextNonSpaceChar(line, end) != '[') {
 						break;
 					}
 					int openIndex = line.IndexOf('[', end);
-					if (_g1152._g1235(line, openIndex + 1) == ']') {
+					if (StringHelpers.NextNonSpaceChar(line, openIndex + 1) == ']') {
 						break;
 					}
 					// _g1471 gets the rank, so the closing bracket found can span several
@@ -438,8 +438,8 @@ partial class _g1639 {
 						// A bare "delete x;" becomes a null check plus Dispose. start and end are
 						// moved to the last occurrence of the expression.
 						if (line.Trim() == "delete " + expression + ";") {
-							string indent = _g1152._g1168(line);
-							line = indent + "if (" + expression + " != null)" + _g1152._g1157 + indent + _g1407._g1435 + expression + ".Dispose();";
+							string indent = StringHelpers.GetIndent(line);
+							line = indent + "if (" + expression + " != null)" + StringHelpers.NewLine + indent + _g1407._g1435 + expression + ".Dispose();";
 							start = line.LastIndexOf(expression);
 							end = start + expression.Length;
 							return;
@@ -479,7 +479,7 @@ partial class _g1639 {
 	private void _convertValue(ref string line, _g1639 info, string name, ref int start, ref int end) {
 		_g1407._g1439(ref line, name);
 		if (info._g1646) {
-			_g1152._g1196(ref line, "]=", "] =", true);
+			StringHelpers.ReplaceAll(ref line, "]=", "] =", true);
 		}
 		bool assignmentConverted = false;
 		if (info._g1677 || info._g1668 || info._g1646) {
@@ -487,7 +487,7 @@ partial class _g1639 {
 				_g908._g927(ref line, name, start);
 				_g908._g928(ref line, name, ref start, ref end);
 			} else if (line.Substring(end).StartsWith(" = &")) {
-				_g1152._g1195(ref line, end, " = &".Length, " = ");
+				StringHelpers.ReplaceRange(ref line, end, " = &".Length, " = ");
 			}
 			assignmentConverted = _g908._g940(ref line, name, ref start, ref end);
 			if (info._g1646) {
@@ -499,7 +499,7 @@ partial class _g1639 {
 			// name is this or base.
 			if (assignmentConverted || !info._g1677 || name == "this" || name == "base") {
 				// Spaces are removed before the name+"=" test, so "x = 1" and "x=1" both match.
-				if (_g275._g278 && !info._g1668 && !info._g1673 && _g1152._g1164(line.TrimStart().Replace(" ", ""), name + "=", false, true)) {
+				if (_g275._g278 && !info._g1668 && !info._g1673 && StringHelpers.StartsWithKeyword(line.TrimStart().Replace(" ", ""), name + "=", false, true)) {
 					_g908._g926(ref line, info._g1674, info._g1640, info._g1641);
 				}
 			}

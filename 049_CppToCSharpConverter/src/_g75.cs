@@ -250,7 +250,7 @@ internal static class _g75
 		}
 		else
 		{
-			result.Append(_g1152._g1157 + line);
+			result.Append(StringHelpers.NewLine + line);
 		}
 
 		if (comment.Length > 0)
@@ -263,7 +263,7 @@ internal static class _g75
 		{
 			for (int i = 0; i < commentLines.Count; i++)
 			{
-				result.Append(_g1152._g1157 + commentLines[i]);
+				result.Append(StringHelpers.NewLine + commentLines[i]);
 			}
 
 			commentLines.Clear();
@@ -299,7 +299,7 @@ internal static class _g75
 		properties = new List<PropertyAccessors>();
 
 		List<string> lines = new List<string>();
-		lines.AddRange(_g1152._g1162(code));
+		lines.AddRange(StringHelpers.SplitLines(code));
 
 		_g399._g403(lines);
 
@@ -356,9 +356,9 @@ internal static class _g75
 
 				//Make sure no carriage-returns linger:
 				line = lines[currentLine].TrimEnd('\r');
-				// Drops the last of two trailing semicolons unless _g1152._g1225 holds at that
+				// Drops the last of two trailing semicolons unless StringHelpers.IsInLiteralOrComment holds at that
 				// position.
-				if (line.EndsWith(";;", StringComparison.Ordinal) && !_g1152._g1225(line, line.Length - 1))
+				if (line.EndsWith(";;", StringComparison.Ordinal) && !StringHelpers.IsInLiteralOrComment(line, line.Length - 1))
 				{
 					line = line.Substring(0, line.Length - 1);
 				}
@@ -404,7 +404,7 @@ internal static class _g75
 				}
 				else if (!continuedInString)
 				{
-					_g1152._g1196(ref line, "\t", _g1407._g1435, true);
+					StringHelpers.ReplaceAll(ref line, "\t", _g1407._g1435, true);
 				}
 
 				comment = "";
@@ -539,12 +539,12 @@ internal static class _g75
 
 						// Removes each __attribute__((...)) from the keyword through the matching
 						// ')'. Without "((" or a match, the search just moves one character on.
-						while ((attributeIndex = _g1152._g1209(line, "__attribute__", attributeIndex + 1, false, true)) > -1)
+						while ((attributeIndex = StringHelpers.IndexOfWord(line, "__attribute__", attributeIndex + 1, false, true)) > -1)
 						{
 							if (line.Substring(attributeIndex + "__attribute__".Length).TrimStart().StartsWith("(("))
 							{
 								int openParen = line.IndexOf('(', attributeIndex);
-								int closeParen = _g1152._g1216(line, openParen, ArgumentGrouping.Round);
+								int closeParen = StringHelpers.GetClosingIndex(line, openParen, ArgumentGrouping.Round);
 								if (closeParen > -1)
 								{
 									line = line.Remove(attributeIndex, 1 + closeParen - attributeIndex);
@@ -557,18 +557,18 @@ internal static class _g75
 							}
 						}
 
-						_g1152._g1198(ref line, _g1560._g1598 + " [", _g1560._g1598 + "[", false, false, true);
-						_g1152._g1198(ref line, _g1560._g1573 + " [", _g1560._g1573 + "[", false, false, true);
+						StringHelpers.ReplaceWord(ref line, _g1560._g1598 + " [", _g1560._g1598 + "[", false, false, true);
+						StringHelpers.ReplaceWord(ref line, _g1560._g1573 + " [", _g1560._g1573 + "[", false, false, true);
 
 						// A "{;" line keeps its indentation and loses the ';'.
 						if (line.Trim() == "{;")
 						{
-							line = _g1152._g1168(line) + "{";
+							line = StringHelpers.GetIndent(line) + "{";
 						}
 
 						line = line.Replace("} ;", "};");
 
-						_g1152._g1218(ref line);
+						StringHelpers.CollapseSpaces(ref line);
 					}
 
 					if (line.Trim().Length == 0)
@@ -584,13 +584,13 @@ internal static class _g75
 					else
 					{
 						//Move trailing #define directives to their own lines:
-						while (_g1152._g1206(line.TrimStart(), "#define", line.Length - 1, true, true) > 0)
+						while (StringHelpers._g1206(line.TrimStart(), "#define", line.Length - 1, true, true) > 0)
 						{
 							// Trailing #define directives move to lines of their own right below,
 							// with the same indentation. This repeats until no #define follows
 							// other text.
-							int defineIndex = _g1152._g1206(line, "#define", line.Length - 1, true, true);
-							lines.Insert(currentLine + 1, _g1152._g1168(line) + line.Substring(defineIndex).Trim());
+							int defineIndex = StringHelpers._g1206(line, "#define", line.Length - 1, true, true);
+							lines.Insert(currentLine + 1, StringHelpers.GetIndent(line) + line.Substring(defineIndex).Trim());
 							line = line.Substring(0, defineIndex).TrimEnd();
 							_g823._g843 = line;
 						}
@@ -600,7 +600,7 @@ internal static class _g75
 						//Handle preprocessor directives:
 						if (line.TrimStart().StartsWith("#", StringComparison.Ordinal))
 						{
-							_g1152._g1198(ref line, "_DEBUG", "DEBUG", true, false, true);
+							StringHelpers.ReplaceWord(ref line, "_DEBUG", "DEBUG", true, false, true);
 
 							bool excluded;
 							CheckExcludedDefines(line, lines, currentLine, out excluded);
@@ -641,7 +641,7 @@ internal static class _g75
 
 									if (nextDirective.StartsWith("#define", StringComparison.Ordinal))
 									{
-										_g1152._g1218(ref nextDirective);
+										StringHelpers.CollapseSpaces(ref nextDirective);
 
 										bool isSameDefine = (nextDirective == "#define " + guardName);
 										bool isValueDefine = (nextDirective.StartsWith("#define " + guardName + " ", StringComparison.Ordinal));
@@ -691,7 +691,7 @@ internal static class _g75
 								continue;
 							}
 
-							_g1152._g1218(ref line);
+							StringHelpers.CollapseSpaces(ref line);
 
 							if (line.TrimStart().StartsWith("#include", StringComparison.Ordinal))
 							{
@@ -757,9 +757,9 @@ internal static class _g75
 
 							// Closes up "kw :" to "kw:" for three keywords so later checks can
 							// match "kw:" exactly.
-							_g1152._g1198(ref line, _g1560._g1609 + " :", _g1560._g1609 + ":", false);
-							_g1152._g1198(ref line, _g1560._g1606 + " :", _g1560._g1606 + ":", false);
-							_g1152._g1198(ref line, _g1560._g1608 + " :", _g1560._g1608 + ":", false);
+							StringHelpers.ReplaceWord(ref line, _g1560._g1609 + " :", _g1560._g1609 + ":", false);
+							StringHelpers.ReplaceWord(ref line, _g1560._g1606 + " :", _g1560._g1606 + ":", false);
+							StringHelpers.ReplaceWord(ref line, _g1560._g1608 + " :", _g1560._g1608 + ":", false);
 
 							string nextLine = "";
 							// nextLine is the line found by _g1407._g1454 with its trailing
@@ -784,9 +784,9 @@ internal static class _g75
 
 							if (usingBrace && closingBrace > -1)
 							{
-								// alreadyReplaced holds when _g1152._g1237 gives '=' just before
+								// alreadyReplaced holds when StringHelpers.PreviousNonSpaceChar gives '=' just before
 								// the unmatched '{'.
-								bool alreadyReplaced = (closingBrace > 0 && _g1152._g1237(line, closingBrace - 1) == '=');
+								bool alreadyReplaced = (closingBrace > 0 && StringHelpers.PreviousNonSpaceChar(line, closingBrace - 1) == '=');
 
 								bool openBraceFollows;
 								if (_g399._g404(ref line, lines, ref currentLine, closingBrace, alreadyReplaced, out openBraceFollows))
@@ -821,7 +821,7 @@ internal static class _g75
 									string remainder = line.Substring(firstBrace + 1).TrimStart();
 									// A remainder of just ';' after a line starting with
 									// _g1560._g1633 stays on the line.
-									if (!(((remainder.TrimEnd()) == ";") && _g1152._g1164(line.TrimStart(), _g1560._g1633, false, true)))
+									if (!(((remainder.TrimEnd()) == ";") && StringHelpers.StartsWithKeyword(line.TrimStart(), _g1560._g1633, false, true)))
 									{
 										line = line.Substring(0, firstBrace + 1).TrimEnd();
 										bool atBraceIndent = false;
@@ -876,7 +876,7 @@ internal static class _g75
 										}
 										else
 										{
-											lines.Insert(currentLine + 1, _g1152._g1168(line) + (indentRemainder ? _g1407._g1435 : "") + remainder);
+											lines.Insert(currentLine + 1, StringHelpers.GetIndent(line) + (indentRemainder ? _g1407._g1435 : "") + remainder);
 										}
 									}
 								}
@@ -930,16 +930,16 @@ internal static class _g75
 										else if (line.EndsWith("\\", StringComparison.Ordinal))
 										{
 											// A trailing backslash inside a string means the
-											// literal goes on (for VB, _g1152._g1227 is also
+											// literal goes on (for VB, StringHelpers._g1227 is also
 											// checked). The backslash is removed, and
 											// continuedInString makes the next line join without a
 											// space.
-											if ((_g1521._g1529 == CodeType.VBCode && _g1152._g1227(line, line.Length - 1)) || _g1152._g1226(line, line.Length - 1))
+											if ((_g1521._g1529 == CodeType.VBCode && StringHelpers._g1227(line, line.Length - 1)) || StringHelpers.IsInOpenLiteral(line, line.Length - 1))
 											{
 												continuedInString = true;
 												line = line.Substring(0, line.Length - 1);
 											}
-											else if (_g1152._g1237(line, line.Length - 2) == System.Convert.ToChar("\""))
+											else if (StringHelpers.PreviousNonSpaceChar(line, line.Length - 2) == System.Convert.ToChar("\""))
 											{
 												// After a closing quote, the backslash becomes a '+'
 												// concatenation.
@@ -1009,7 +1009,7 @@ internal static class _g75
 						int zeroIndex = -1;
 						// Adds at most one octal note per line. A '0' found at index 0 ends the
 						// scan, since the loop needs an index above 0.
-						while ((zeroIndex = _g1152._g1207(line, '0', zeroIndex + 1, true)) > 0)
+						while ((zeroIndex = StringHelpers.IndexOf(line, '0', zeroIndex + 1, true)) > 0)
 						{
 							if (_g1407._g1417(line, zeroIndex))
 							{
@@ -1109,16 +1109,16 @@ internal static class _g75
 							{
 								int defineStart = line.IndexOf("#define ", StringComparison.Ordinal);
 								string rest = line.Substring(defineStart + "#define ".Length).Trim();
-								string name = _g1152._g1240(rest);
+								string name = StringHelpers.GetFirstWord(rest);
 
-								int nameIndex = _g1152._g1207(rest, name, 0, false, true);
+								int nameIndex = StringHelpers.IndexOf(rest, name, 0, false, true);
 								bool handled = false;
 								// A function-like macro has '(' right after its name. With
 								// _g275._g279 unset, it is dropped with a note.
-								if (nameIndex + name.Length < rest.Length && _g1152._g1235(rest, nameIndex + name.Length) == '(')
+								if (nameIndex + name.Length < rest.Length && StringHelpers.NextNonSpaceChar(rest, nameIndex + name.Length) == '(')
 								{
 									int openIndex = rest.IndexOf('(');
-									int closeIndex = _g1152._g1216(rest, openIndex, ArgumentGrouping.Round);
+									int closeIndex = StringHelpers.GetClosingIndex(rest, openIndex, ArgumentGrouping.Round);
 									if (closeIndex > -1)
 									{
 										if (closeIndex + 1 < rest.Length)
@@ -1130,7 +1130,7 @@ internal static class _g75
 												{
 													bool hasEllipsis = false;
 
-													string arguments = _g1152._g1248(rest, openIndex, closeIndex);
+													string arguments = StringHelpers.GetInnerText(rest, openIndex, closeIndex);
 
 													// A macro is registered only when its body contains
 													// at least one parameter name, by plain substring
@@ -1140,7 +1140,7 @@ internal static class _g75
 													string[] args;
 													if (arguments.Trim().Length > 0)
 													{
-														args = _g1152._g1205(arguments, ',');
+														args = StringHelpers.SplitArguments(arguments, ',');
 														for (int j = 0; j < args.Length; j++)
 														{
 															args[j] = args[j].Trim();
@@ -1165,7 +1165,7 @@ internal static class _g75
 														// "DorbevoTempFlag_", so the re-run above does not
 														// take it as the macro again. The flag is removed
 														// further down.
-														_g1152._g1198(ref body, name, name + "DorbevoTempFlag_", true, false, true);
+														StringHelpers.ReplaceWord(ref body, name, name + "DorbevoTempFlag_", true, false, true);
 
 														macroHandler.AddMacro(name, args, body, hasEllipsis, processOnly, macroNames, ifDepth);
 
@@ -1250,7 +1250,7 @@ internal static class _g75
 									value = originalValue;
 								}
 
-								if (_g1152._g1173(value) || TryExtractStringValue(ref value))
+								if (StringHelpers.IsStringLiteral(value) || TryExtractStringValue(ref value))
 								{
 									matched = true;
 
@@ -1278,7 +1278,7 @@ internal static class _g75
 										declaration = modifier + " static final String " + name + " = " + value + ";";
 									}
 								}
-								else if (_g1152._g1170(value))
+								else if (StringHelpers.IsCharLiteral(value))
 								{
 									matched = true;
 
@@ -1311,13 +1311,13 @@ internal static class _g75
 									matched = true;
 
 									string typeName;
-									// A trailing 'L' or 'l', or _g1152._g1187 at index 0, selects
+									// A trailing 'L' or 'l', or StringHelpers.IsBeyondIntRange at index 0, selects
 									// the long type; otherwise the int type is used.
 									if (value.EndsWith("L", StringComparison.Ordinal) || value.EndsWith("l", StringComparison.Ordinal))
 									{
 										typeName = _g1350._g1383(equivalenttype.Long);
 									}
-									else if (_g1152._g1187(value, 0))
+									else if (StringHelpers.IsBeyondIntRange(value, 0))
 									{
 										typeName = _g1350._g1383(equivalenttype.Long);
 									}
@@ -1345,7 +1345,7 @@ internal static class _g75
 								}
 								else
 								{
-									bool isNumber = _g1152._g1181(value, "-.0123456789");
+									bool isNumber = StringHelpers.ConsistsOf(value, "-.0123456789");
 									bool isDouble = false;
 									bool isFloat = false;
 									bool isUnsignedLong = false;
@@ -1363,31 +1363,31 @@ internal static class _g75
 											// as ending in just 'L'. Each branch strips its
 											// suffix, for example "1000UL" gives "1000" flagged
 											// unsigned.
-											if (_g1152._g1166(value, "F", true, false) && !_g1152._g1181(value.Substring(0, value.Length - 1), "-.0123456789"))
+											if (StringHelpers.EndsWithKeyword(value, "F", true, false) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 1), "-.0123456789"))
 											{
 												isFloat = true;
 											}
-											else if (_g1152._g1166(value, "ULL", true, false) && !_g1152._g1181(value.Substring(0, value.Length - 3), "-.0123456789"))
+											else if (StringHelpers.EndsWithKeyword(value, "ULL", true, false) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 3), "-.0123456789"))
 											{
 												isUnsignedLong = true;
 												value = value.Substring(0, value.Length - 3);
 											}
-											else if ((_g1152._g1166(value, "UL", true, false) || _g1152._g1166(value, "LU", true, false)) && !_g1152._g1181(value.Substring(0, value.Length - 2), "-.0123456789"))
+											else if ((StringHelpers.EndsWithKeyword(value, "UL", true, false) || StringHelpers.EndsWithKeyword(value, "LU", true, false)) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 2), "-.0123456789"))
 											{
 												isUnsigned = true;
 												value = value.Substring(0, value.Length - 2);
 											}
-											else if (_g1152._g1166(value, "U", true, false) && !_g1152._g1181(value.Substring(0, value.Length - 1), "-.0123456789"))
+											else if (StringHelpers.EndsWithKeyword(value, "U", true, false) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 1), "-.0123456789"))
 											{
 												isUnsigned = true;
 												value = value.Substring(0, value.Length - 1);
 											}
-											else if (_g1152._g1166(value, "LL", true, false) && !_g1152._g1181(value.Substring(0, value.Length - 2), "-.0123456789"))
+											else if (StringHelpers.EndsWithKeyword(value, "LL", true, false) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 2), "-.0123456789"))
 											{
 												isLongLong = true;
 												value = value.Substring(0, value.Length - 2);
 											}
-											else if (_g1152._g1166(value, "L", true, false) && !_g1152._g1181(value.Substring(0, value.Length - 1), "-.0123456789"))
+											else if (StringHelpers.EndsWithKeyword(value, "L", true, false) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 1), "-.0123456789"))
 											{
 												isLong = true;
 												value = value.Substring(0, value.Length - 1);
@@ -1400,7 +1400,7 @@ internal static class _g75
 												if (value.StartsWith("(unsigned long long)", StringComparison.Ordinal) && value != "(unsigned long long)")
 												{
 													string temp = value.Substring("(unsigned long long)".Length);
-													if (!_g1152._g1181(temp, "-0123456789"))
+													if (!StringHelpers.ConsistsOf(temp, "-0123456789"))
 													{
 														isUnsignedLong = true;
 														value = temp;
@@ -1409,7 +1409,7 @@ internal static class _g75
 												else if (value.StartsWith("(unsigned long)", StringComparison.Ordinal) && value != "(unsigned long)")
 												{
 													string temp = value.Substring("(unsigned long)".Length);
-													if (!_g1152._g1181(temp, "-0123456789"))
+													if (!StringHelpers.ConsistsOf(temp, "-0123456789"))
 													{
 														isUnsigned = true;
 														value = temp;
@@ -1418,7 +1418,7 @@ internal static class _g75
 												else if (value.StartsWith("(unsigned)", StringComparison.Ordinal) && value != "(unsigned)")
 												{
 													string temp = value.Substring("(unsigned)".Length);
-													if (!_g1152._g1181(temp, "-0123456789"))
+													if (!StringHelpers.ConsistsOf(temp, "-0123456789"))
 													{
 														isUnsigned = true;
 														value = temp;
@@ -1427,7 +1427,7 @@ internal static class _g75
 												else if (value.StartsWith("(long long)", StringComparison.Ordinal) && value != "(long long)")
 												{
 													string temp = value.Substring("(long long)".Length);
-													if (!_g1152._g1181(temp, "-0123456789"))
+													if (!StringHelpers.ConsistsOf(temp, "-0123456789"))
 													{
 														isLongLong = true;
 														value = temp;
@@ -1436,7 +1436,7 @@ internal static class _g75
 												else if (value.StartsWith("(long)", StringComparison.Ordinal) && value != "(long)")
 												{
 													string temp = value.Substring("(long)".Length);
-													if (!_g1152._g1181(temp, "-0123456789"))
+													if (!StringHelpers.ConsistsOf(temp, "-0123456789"))
 													{
 														isLong = true;
 														value = temp;
@@ -1646,7 +1646,7 @@ internal static class _g75
 								// replaced by one indent level.
 								if (isPrivate && localDeclaration.Length > 0)
 								{
-									string indent = _g1152._g1168(line);
+									string indent = StringHelpers.GetIndent(line);
 									if (indent.Length == 0)
 									{
 										indent = _g1407._g1435;
@@ -1665,11 +1665,11 @@ internal static class _g75
 
 								if (_g1521._g1529 == CodeType.CSharpCode)
 								{
-									line = _g1152._g1168(line) + "#define " + name;
+									line = StringHelpers.GetIndent(line) + "#define " + name;
 								}
 								else if (_g1521._g1529 == CodeType.VBCode)
 								{
-									line = _g1152._g1168(line) + "#Const " + name + " = " + _g1152._g1178(_g1560._g1623);
+									line = StringHelpers.GetIndent(line) + "#Const " + name + " = " + StringHelpers._g1178(_g1560._g1623);
 								}
 								else if (_g1521._g1529 == CodeType.JavaCode)
 								{
@@ -1684,9 +1684,9 @@ internal static class _g75
 						int attributeStart = -1;
 
 						// Each [[...]] attribute is removed with a note.
-						while ((attributeStart = _g1152._g1207(line, "[[", attributeStart + 1, false, true)) > -1)
+						while ((attributeStart = StringHelpers.IndexOf(line, "[[", attributeStart + 1, false, true)) > -1)
 						{
-							int attributeEnd = _g1152._g1216(line, attributeStart, ArgumentGrouping.Square);
+							int attributeEnd = StringHelpers.GetClosingIndex(line, attributeStart, ArgumentGrouping.Square);
 							if (attributeEnd > -1)
 							{
 								_g823._g844();
@@ -1695,7 +1695,7 @@ internal static class _g75
 							}
 						}
 
-						_g1152._g1198(ref line, "decltype (", "decltype(", true, false, true);
+						StringHelpers.ReplaceWord(ref line, "decltype (", "decltype(", true, false, true);
 
 						//Convert alias declarations to typedefs:
 						if (line.TrimStart().StartsWith("using ", StringComparison.Ordinal))
@@ -1722,7 +1722,7 @@ internal static class _g75
 							}
 						}
 
-						if (_g1152._g1164(line.Trim(), _g1560._g1625 + " ", false, true))
+						if (StringHelpers.StartsWithKeyword(line.Trim(), _g1560._g1625 + " ", false, true))
 						{
 							line = line.Replace(" [", "[");
 
@@ -1735,23 +1735,23 @@ internal static class _g75
 								// and _g1618 are the keywords used below for classes and structs.
 								if (!line.EndsWith(";", StringComparison.Ordinal))
 								{
-									if (_g1152._g1207(line, _g1560._g1570, 0, false, true) > -1)
+									if (StringHelpers.IndexOf(line, _g1560._g1570, 0, false, true) > -1)
 									{
 										typeKeyword = _g1560._g1570;
 									}
-									else if (_g1152._g1207(line, _g1560._g1618, 0, false, true) > -1)
+									else if (StringHelpers.IndexOf(line, _g1560._g1618, 0, false, true) > -1)
 									{
 										typeKeyword = _g1560._g1618;
 									}
-									else if (_g1152._g1207(line, _g1560._g1628, 0, false, true) > -1)
+									else if (StringHelpers.IndexOf(line, _g1560._g1628, 0, false, true) > -1)
 									{
 										typeKeyword = _g1560._g1628;
 									}
-									else if (_g1152._g1207(line, _g1560._g1595, 0, false, true) > -1)
+									else if (StringHelpers.IndexOf(line, _g1560._g1595, 0, false, true) > -1)
 									{
 										typeKeyword = _g1560._g1595;
 									}
-									else if (_g1152._g1207(line, _g1560._g1579, 0, false, true) > -1)
+									else if (StringHelpers.IndexOf(line, _g1560._g1579, 0, false, true) > -1)
 									{
 										typeKeyword = _g1560._g1579;
 									}
@@ -1773,22 +1773,22 @@ internal static class _g75
 									// the name gets no scope prefix.
 									if (line.TrimStart().StartsWith(_g1560._g1625 + " " + _g1560._g1609 + " ", StringComparison.Ordinal))
 									{
-										_g1152._g1196(ref line, _g1560._g1625 + " " + _g1560._g1609, _g1560._g1625, false, false, true);
+										StringHelpers.ReplaceAll(ref line, _g1560._g1625 + " " + _g1560._g1609, _g1560._g1625, false, false, true);
 									}
 									else if (line.TrimStart().StartsWith(_g1560._g1625 + " " + _g1560._g1606 + " ", StringComparison.Ordinal))
 									{
-										_g1152._g1196(ref line, _g1560._g1625 + " " + _g1560._g1606, _g1560._g1625, false, false, true);
+										StringHelpers.ReplaceAll(ref line, _g1560._g1625 + " " + _g1560._g1606, _g1560._g1625, false, false, true);
 										notVariableDefinition = true;
 									}
 									else if (line.TrimStart().StartsWith(_g1560._g1625 + " " + _g1560._g1608 + " ", StringComparison.Ordinal))
 									{
-										_g1152._g1196(ref line, _g1560._g1625 + " " + _g1560._g1608, _g1560._g1625, false, false, true);
+										StringHelpers.ReplaceAll(ref line, _g1560._g1625 + " " + _g1560._g1608, _g1560._g1625, false, false, true);
 									}
 
 									// Several declarators are split. The first stays here, ending
 									// with ';'. Each other one is inserted below, after the text
 									// of the first up to the token from CppToCSharpConverter.TypedefConverter.GetTypedefName.
-									string[] parts = _g1152._g1205(line.Trim().TrimEnd(';'), ',');
+									string[] parts = StringHelpers.SplitArguments(line.Trim().TrimEnd(';'), ',');
 									if (parts.Length > 1)
 									{
 										line = parts[0] + ";";
@@ -1847,7 +1847,7 @@ internal static class _g75
 									{
 										for (int j = 0; j < extraLines.Count; j++)
 										{
-											result.Append(_g1152._g1157 + extraLines[j]);
+											result.Append(StringHelpers.NewLine + extraLines[j]);
 										}
 										continue;
 									}
@@ -1925,12 +1925,12 @@ internal static class _g75
 									// words from _g1615, _g1561 and _g1625 are stripped from a
 									// copy. An empty name pushes no scope.
 									string temp = line;
-									_g1152._g1198(ref temp, " " + _g1560._g1615, "", false, false, true);
-									_g1152._g1198(ref temp, " " + _g1560._g1561, "", false, false, true);
-									_g1152._g1198(ref temp, _g1560._g1625 + " ", "", false, false, true);
+									StringHelpers.ReplaceWord(ref temp, " " + _g1560._g1615, "", false, false, true);
+									StringHelpers.ReplaceWord(ref temp, " " + _g1560._g1561, "", false, false, true);
+									StringHelpers.ReplaceWord(ref temp, _g1560._g1625 + " ", "", false, false, true);
 
-									int keywordIndex = _g1152._g1209(temp, keyword, 0, false, true);
-									string typeName = _g1152._g1240(temp.Substring(keywordIndex + keyword.Length));
+									int keywordIndex = StringHelpers.IndexOfWord(temp, keyword, 0, false, true);
+									string typeName = StringHelpers.GetFirstWord(temp.Substring(keywordIndex + keyword.Length));
 									if (typeName.Length != 0)
 									{
 										classScopes.Push(new ScopeEntry(typeName));
@@ -1975,7 +1975,7 @@ internal static class _g75
 							hasDeclarations = true;
 						}
 
-						_g1152._g1196(ref line, "array <", "array<", true, false, true);
+						StringHelpers.ReplaceAll(ref line, "array <", "array<", true, false, true);
 
 						// The first line that shows an array flavour decides it, and it stays
 						// fixed for the run.
@@ -2001,7 +2001,7 @@ internal static class _g75
 
 				if (!processOnly)
 				{
-					result.Append(_g1152._g1157 + _g823._g843);
+					result.Append(StringHelpers.NewLine + _g823._g843);
 				}
 			}
 		}
@@ -2039,7 +2039,7 @@ internal static class _g75
 	/// </summary>
 	private static void DetermineArrayKind(string line)
 	{
-		if (_g1152._g1209(line, "std::array", 0, false, true) > -1)
+		if (StringHelpers.IndexOfWord(line, "std::array", 0, false, true) > -1)
 		{
 			arrayKind = ArrayKind.CPlus11;
 			return;
@@ -2047,11 +2047,11 @@ internal static class _g75
 
 		int index = -1;
 
-		while ((index = _g1152._g1207(line, "array<", index + 1, false, true)) > -1)
+		while ((index = StringHelpers.IndexOf(line, "array<", index + 1, false, true)) > -1)
 		{
 			int opener = line.IndexOf('<', index);
-			string args = _g1152._g1248(line, opener, ArgumentGrouping.Angle).Trim();
-			if (_g1152._g1205(args, ',').Length == 1)
+			string args = StringHelpers.GetInnerText(line, opener, ArgumentGrouping.Angle).Trim();
+			if (StringHelpers.SplitArguments(args, ',').Length == 1)
 			{
 				arrayKind = ArrayKind.CPlusCLI;
 				return;
@@ -2060,7 +2060,7 @@ internal static class _g75
 
 		foreach (string indicator in CppCliIndicators)
 		{
-			if (_g1152._g1209(line, indicator, 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, indicator, 0, false, true) > -1)
 			{
 				arrayKind = ArrayKind.CPlusCLI;
 				return;
@@ -2082,7 +2082,7 @@ internal static class _g75
 		}
 
 		List<string> lines = new List<string>();
-		lines.AddRange(_g1152._g1162(code));
+		lines.AddRange(StringHelpers.SplitLines(code));
 
 		bool inMethodBody = false;
 		StringBuilder result = new StringBuilder();
@@ -2181,11 +2181,11 @@ internal static class _g75
 							{
 								if (_g1521._g1529 == CodeType.VBCode)
 								{
-									line = _g1152._g1168(line) + "Integer main()";
+									line = StringHelpers.GetIndent(line) + "Integer main()";
 								}
 								else
 								{
-									line = _g1152._g1168(line) + "int main()";
+									line = StringHelpers.GetIndent(line) + "int main()";
 								}
 							}
 
@@ -2193,27 +2193,27 @@ internal static class _g75
 							// ignored when matching.
 							if (line.Trim().Replace(" ", "") == "if(1)")
 							{
-								line = _g1152._g1168(line) + "if (true)";
+								line = StringHelpers.GetIndent(line) + "if (true)";
 							}
 							else if (line.Trim().Replace(" ", "") == "if(0)")
 							{
-								line = _g1152._g1168(line) + "if (false)";
+								line = StringHelpers.GetIndent(line) + "if (false)";
 							}
 							else if (line.Trim().Replace(" ", "") == "else if(1)")
 							{
-								line = _g1152._g1168(line) + "else if (true)";
+								line = StringHelpers.GetIndent(line) + "else if (true)";
 							}
 							else if (line.Trim().Replace(" ", "") == "else if(0)")
 							{
-								line = _g1152._g1168(line) + "else if (false)";
+								line = StringHelpers.GetIndent(line) + "else if (false)";
 							}
 							else if (line.Trim().Replace(" ", "") == "while(1)")
 							{
-								line = _g1152._g1168(line) + "while (true)";
+								line = StringHelpers.GetIndent(line) + "while (true)";
 							}
 							else if (line.Trim().Replace(" ", "") == "while(0)")
 							{
-								line = _g1152._g1168(line) + "while (false)";
+								line = StringHelpers.GetIndent(line) + "while (false)";
 							}
 
 							_g399._g460(ref line, lines, ref lineIndex);
@@ -2229,34 +2229,34 @@ internal static class _g75
 								continue;
 							}
 
-							if (_g1152._g1209(line, _g1560._g1625, 0, false, true) > -1)
+							if (StringHelpers.IndexOfWord(line, _g1560._g1625, 0, false, true) > -1)
 							{
-								_g1152._g1198(ref line, "_CRT_ALIGN(16) ", "", false, false, true);
-								_g1152._g1198(ref line, "_CRT_ALIGN(8) ", "", false, false, true);
+								StringHelpers.ReplaceWord(ref line, "_CRT_ALIGN(16) ", "", false, false, true);
+								StringHelpers.ReplaceWord(ref line, "_CRT_ALIGN(8) ", "", false, false, true);
 							}
 
 							ConvertAccessModifiers(ref line);
 
 							string tempstr = _g1560._g1607 + " " + _g1560._g1630;
-							_g1152._g1196(ref line, tempstr, _g1560._g1630 + " " + _g1560._g1607, false, false, true);
+							StringHelpers.ReplaceAll(ref line, tempstr, _g1560._g1630 + " " + _g1560._g1607, false, false, true);
 
 							if (arrayKind == ArrayKind.CPlusCLI)
 							{
 								ConvertArrayDeclarations(ref line);
 								ConvertArrayTypes(ref line);
 							}
-							else if (_g1152._g1209(line, "array<", 0, false, true) > -1)
+							else if (StringHelpers.IndexOfWord(line, "array<", 0, false, true) > -1)
 							{
 								_g823._g838(MessageTypes.ToDo, "C++11 std::array is not converted since " + _g1521._g1532 + " does not allow fixed-size arrays for method return types or parameters:");
 							}
 
-							if (_g1152._g1209(line, "static_assert(", 0, false, true) > -1 || _g1152._g1209(line, "static_assert (", 0, false, true) > -1)
+							if (StringHelpers.IndexOfWord(line, "static_assert(", 0, false, true) > -1 || StringHelpers.IndexOfWord(line, "static_assert (", 0, false, true) > -1)
 							{
 								line = _g1407._g1438(line);
 								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'static_assert':");
 							}
 
-							int inlineIndex = _g1152._g1209(line, "inline namespace ", 0, false, true);
+							int inlineIndex = StringHelpers.IndexOfWord(line, "inline namespace ", 0, false, true);
 							if (inlineIndex > -1)
 							{
 								line = line.Remove(inlineIndex, "inline ".Length);
@@ -2264,11 +2264,11 @@ internal static class _g75
 								_g823._g844();
 							}
 
-							int alignasIndex = _g1152._g1209(line, "alignas(", 0, false, true);
+							int alignasIndex = StringHelpers.IndexOfWord(line, "alignas(", 0, false, true);
 							if (alignasIndex > -1)
 							{
 								int openIndex = line.IndexOf('(', alignasIndex);
-								int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+								int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 								if (closeIndex > -1)
 								{
 									line = line.Remove(alignasIndex, 1 + closeIndex - alignasIndex);
@@ -2277,11 +2277,11 @@ internal static class _g75
 								}
 							}
 
-							int alignofIndex = _g1152._g1209(line, "alignof(", 0, false, true);
+							int alignofIndex = StringHelpers.IndexOfWord(line, "alignof(", 0, false, true);
 							if (alignofIndex > -1)
 							{
 								int openIndex = line.IndexOf('(', alignofIndex);
-								int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+								int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 								if (closeIndex > -1)
 								{
 									_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'alignof':");
@@ -2289,34 +2289,34 @@ internal static class _g75
 							}
 
 							//Remove C++/CLI tracking reference operators:
-							_g1152._g1196(ref line, " =% ", " = ", true);
+							StringHelpers.ReplaceAll(ref line, " =% ", " = ", true);
 							// A C++/CLI '%' after '=', '(' or ',' is removed.
-							_g1152._g1196(ref line, " =%", " = ", true);
-							_g1152._g1196(ref line, " = % ", " = ", true);
-							_g1152._g1196(ref line, " = %", " = ", true);
-							_g1152._g1196(ref line, "(%", "(", true);
-							_g1152._g1196(ref line, "( %", "(", true);
-							_g1152._g1196(ref line, ",%", ",", true);
-							_g1152._g1196(ref line, ", %", ", ", true);
+							StringHelpers.ReplaceAll(ref line, " =%", " = ", true);
+							StringHelpers.ReplaceAll(ref line, " = % ", " = ", true);
+							StringHelpers.ReplaceAll(ref line, " = %", " = ", true);
+							StringHelpers.ReplaceAll(ref line, "(%", "(", true);
+							StringHelpers.ReplaceAll(ref line, "( %", "(", true);
+							StringHelpers.ReplaceAll(ref line, ",%", ",", true);
+							StringHelpers.ReplaceAll(ref line, ", %", ", ", true);
 
-							_g1152._g1196(ref line, " =& ", " = &", true);
-							_g1152._g1196(ref line, " =&", " = &", true);
+							StringHelpers.ReplaceAll(ref line, " =& ", " = &", true);
+							StringHelpers.ReplaceAll(ref line, " =&", " = &", true);
 
 							// '->' and '::' are closed up first, so the scan below sees them
 							// without spaces.
-							_g1152._g1196(ref line, "-> ", "->", true, false, true);
-							_g1152._g1196(ref line, " ->", "->", true, false, true);
+							StringHelpers.ReplaceAll(ref line, "-> ", "->", true, false, true);
+							StringHelpers.ReplaceAll(ref line, " ->", "->", true, false, true);
 
-							_g1152._g1196(ref line, ":: ", "::", true, false, true);
+							StringHelpers.ReplaceAll(ref line, ":: ", "::", true, false, true);
 
 							//Leading '::' refers to the global namespace:
 							int scopeIndex = -1;
 							// A '::' is global at the start of the line, after _g1560._g1614, or
-							// after a character for which _g1152._g1159 and char.IsDigit both
+							// after a character for which StringHelpers.IsIdentifierStart and char.IsDigit both
 							// fail. '_', '>' and ']' end qualifiers and do not count. A ')' counts
 							// only when its matching '(' follows such a character. VB gets
 							// "Global.", C# the _g76 placeholder, and Java drops the '::'.
-							while ((scopeIndex = _g1152._g1207(line, "::", scopeIndex + 1, false, true)) > -1)
+							while ((scopeIndex = StringHelpers.IndexOf(line, "::", scopeIndex + 1, false, true)) > -1)
 							{
 								bool isGlobal = false;
 
@@ -2326,24 +2326,24 @@ internal static class _g75
 								{
 									isGlobal = true;
 								}
-								else if (_g1152._g1166(line.Substring(0, scopeIndex).TrimEnd(), _g1560._g1614))
+								else if (StringHelpers.EndsWithKeyword(line.Substring(0, scopeIndex).TrimEnd(), _g1560._g1614))
 								{
 									isGlobal = true;
 								}
 								else
 								{
-									char prevchar = _g1152._g1237(line, scopeIndex - 1);
-									if (!_g1152._g1159(prevchar) && !char.IsDigit(prevchar))
+									char prevchar = StringHelpers.PreviousNonSpaceChar(line, scopeIndex - 1);
+									if (!StringHelpers.IsIdentifierStart(prevchar) && !char.IsDigit(prevchar))
 									{
 										if (prevchar == ')')
 										{
 											int lastClosingIndex = line.LastIndexOf(')', scopeIndex - 1);
-											int matchingOpener = _g1152._g1217(line, lastClosingIndex, ArgumentGrouping.Round);
+											int matchingOpener = StringHelpers.GetOpeningIndex(line, lastClosingIndex, ArgumentGrouping.Round);
 
 											if (matchingOpener > -1 && matchingOpener > 0)
 											{
-												char beforeOpener = _g1152._g1237(line, matchingOpener - 1);
-												if (!_g1152._g1159(beforeOpener) && !char.IsDigit(beforeOpener))
+												char beforeOpener = StringHelpers.PreviousNonSpaceChar(line, matchingOpener - 1);
+												if (!StringHelpers.IsIdentifierStart(beforeOpener) && !char.IsDigit(beforeOpener))
 												{
 													isGlobal = true;
 												}
@@ -2364,33 +2364,33 @@ internal static class _g75
 								{
 									if (_g1521._g1529 == CodeType.VBCode)
 									{
-										_g1152._g1195(ref line, scopeIndex, 2, "Global.");
+										StringHelpers.ReplaceRange(ref line, scopeIndex, 2, "Global.");
 									}
 									else if (_g1521._g1529 == CodeType.CSharpCode)
 									{
-										_g1152._g1195(ref line, scopeIndex, 2, _g76 + ".");
+										StringHelpers.ReplaceRange(ref line, scopeIndex, 2, _g76 + ".");
 									}
 									else if (_g1521._g1529 == CodeType.JavaCode)
 									{
-										_g1152._g1195(ref line, scopeIndex, 2, "");
+										StringHelpers.ReplaceRange(ref line, scopeIndex, 2, "");
 									}
 								}
 								else if (removeSpace)
 								{
-									_g1152._g1195(ref line, scopeIndex - 1, 1, "");
+									StringHelpers.ReplaceRange(ref line, scopeIndex - 1, 1, "");
 								}
 							}
 
 							if (line.IndexOf(':') > -1)
 							{
-								_g1152._g1196(ref line, ":: ~", "::~", true, false, true);
-								_g1152._g1196(ref line, "::~ ", "::~", true, false, true);
-								_g1152._g1196(ref line, ":: !", "::!", true, false, true);
-								_g1152._g1196(ref line, "::! ", "::!", true, false, true);
+								StringHelpers.ReplaceAll(ref line, ":: ~", "::~", true, false, true);
+								StringHelpers.ReplaceAll(ref line, "::~ ", "::~", true, false, true);
+								StringHelpers.ReplaceAll(ref line, ":: !", "::!", true, false, true);
+								StringHelpers.ReplaceAll(ref line, "::! ", "::!", true, false, true);
 							}
 
-							_g1152._g1198(ref line, _g1560._g1630 + "~", _g1560._g1630 + " ~", false, false, true);
-							_g1152._g1198(ref line, _g1560._g1630 + "!", _g1560._g1630 + " !", false, false, true);
+							StringHelpers.ReplaceWord(ref line, _g1560._g1630 + "~", _g1560._g1630 + " ~", false, false, true);
+							StringHelpers.ReplaceWord(ref line, _g1560._g1630 + "!", _g1560._g1630 + " !", false, false, true);
 
 							bool isOperatorMethod = _g399._g411(line, lines, currentLine) && _g176._g214(line, "", true);
 
@@ -2398,7 +2398,7 @@ internal static class _g75
 							{
 								foreach (char symbol in OperatorSymbols)
 								{
-									_g1152._g1196(ref line, _g1560._g1604 + symbol, _g1560._g1604 + " " + symbol, false, false, true);
+									StringHelpers.ReplaceAll(ref line, _g1560._g1604 + symbol, _g1560._g1604 + " " + symbol, false, false, true);
 								}
 
 								if (!isOperatorMethod)
@@ -2407,9 +2407,9 @@ internal static class _g75
 									// Outside operator-method lines, an explicit call such as
 									// "v.operator [](2)" becomes "v[2]". The same applies after
 									// '->' or '::'.
-									while ((operatorIndex = _g1152._g1207(line, "operator []", operatorIndex + 1, false, true)) > 0)
+									while ((operatorIndex = StringHelpers.IndexOf(line, "operator []", operatorIndex + 1, false, true)) > 0)
 									{
-										char prev = _g1152._g1237(line, operatorIndex - 1);
+										char prev = StringHelpers.PreviousNonSpaceChar(line, operatorIndex - 1);
 										switch (prev)
 										{
 											case '.':
@@ -2422,14 +2422,14 @@ internal static class _g75
 
 										int bracketCloseIndex = line.IndexOf(']', operatorIndex);
 
-										if (bracketCloseIndex < line.Length - 1 && _g1152._g1235(line, bracketCloseIndex + 1) == '(')
+										if (bracketCloseIndex < line.Length - 1 && StringHelpers.NextNonSpaceChar(line, bracketCloseIndex + 1) == '(')
 										{
 											int openParenIndex = line.IndexOf('(', bracketCloseIndex + 1);
-											int closeParenIndex = _g1152._g1216(line, openParenIndex, ArgumentGrouping.Round);
+											int closeParenIndex = StringHelpers.GetClosingIndex(line, openParenIndex, ArgumentGrouping.Round);
 
 											if (closeParenIndex > -1)
 											{
-												string argument = _g1152._g1248(line, openParenIndex, closeParenIndex).Trim();
+												string argument = StringHelpers.GetInnerText(line, openParenIndex, closeParenIndex).Trim();
 
 												if (prev == '>')
 												{
@@ -2437,13 +2437,13 @@ internal static class _g75
 
 													if (accessIndex > -1)
 													{
-														_g1152._g1195(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
+														StringHelpers.ReplaceRange(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
 													}
 												}
 												else if (prev == '.')
 												{
 													int accessIndex = line.LastIndexOf('.', operatorIndex);
-													_g1152._g1195(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
+													StringHelpers.ReplaceRange(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
 												}
 												else if (prev == ':')
 												{
@@ -2451,7 +2451,7 @@ internal static class _g75
 
 													if (accessIndex > -1)
 													{
-														_g1152._g1195(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
+														StringHelpers.ReplaceRange(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
 													}
 												}
 											}
@@ -2465,7 +2465,7 @@ internal static class _g75
 								int defaultIndex = -1;
 								// "x->default[i]" and "x::default[i]" become "x[i]": the two
 								// access characters and 'default' are removed together.
-								while ((defaultIndex = _g1152._g1207(line, "default[", defaultIndex + 1, false, true)) > 0)
+								while ((defaultIndex = StringHelpers.IndexOf(line, "default[", defaultIndex + 1, false, true)) > 0)
 								{
 									if (line.Substring(0, defaultIndex).EndsWith("::") || line.Substring(0, defaultIndex).EndsWith("->"))
 									{
@@ -2475,9 +2475,9 @@ internal static class _g75
 							}
 
 							// ". " is closed up only when the line has no "...".
-							if (_g1152._g1207(line, ". ", 0, false, true) > -1 && !line.Contains("..."))
+							if (StringHelpers.IndexOf(line, ". ", 0, false, true) > -1 && !line.Contains("..."))
 							{
-								_g1152._g1196(ref line, ". ", ".", true, false, true);
+								StringHelpers.ReplaceAll(ref line, ". ", ".", true, false, true);
 							}
 
 							line = line.Replace(_g77, "");
@@ -2495,7 +2495,7 @@ internal static class _g75
 				}
 				else
 				{
-					result.Append(_g1152._g1157 + line);
+					result.Append(StringHelpers.NewLine + line);
 				}
 
 				if (comment.Length > 0)
@@ -2508,7 +2508,7 @@ internal static class _g75
 			{
 				_g823._g830 = false;
 				_g823._g839(result, MessageTypes.ToDo, "The following line could not be converted:");
-				result.Append(_g1152._g1157 + _g823._g843);
+				result.Append(StringHelpers.NewLine + _g823._g843);
 			}
 		}
 
@@ -2531,10 +2531,10 @@ internal static class _g75
 
 	private static void FixPointerToArrayDeclaration(ref string line)
 	{
-		int index = _g1152._g1207(line, ")[", 0, false, true);
+		int index = StringHelpers.IndexOf(line, ")[", 0, false, true);
 		if (index == -1)
 		{
-			index = _g1152._g1207(line, ") [", 0, false, true);
+			index = StringHelpers.IndexOf(line, ") [", 0, false, true);
 		}
 
 		if (index == -1)
@@ -2542,18 +2542,18 @@ internal static class _g75
 			return;
 		}
 
-		int openIndex = _g1152._g1217(line, index, ArgumentGrouping.Round);
+		int openIndex = StringHelpers.GetOpeningIndex(line, index, ArgumentGrouping.Round);
 		if (openIndex > -1)
 		{
-			char c = _g1152._g1235(line, openIndex + 1);
+			char c = StringHelpers.NextNonSpaceChar(line, openIndex + 1);
 			if (c == '&' || c == '*')
 			{
 				int bracketIndex = line.IndexOf('[', index);
-				int closerBracket = _g1152._g1216(line, bracketIndex, ArgumentGrouping.Square);
+				int closerBracket = StringHelpers.GetClosingIndex(line, bracketIndex, ArgumentGrouping.Square);
 
 				if (closerBracket > -1)
 				{
-					char next = closerBracket == line.Length - 1 ? '\0' : _g1152._g1235(line, closerBracket + 1);
+					char next = closerBracket == line.Length - 1 ? '\0' : StringHelpers.NextNonSpaceChar(line, closerBracket + 1);
 					if (next != '\0' && next != ';' && next != '=')
 					{
 						return;
@@ -2566,7 +2566,7 @@ internal static class _g75
 						int pointerIndex = line.IndexOf(c, openIndex + 1);
 						line = line.Remove(pointerIndex, 1);
 						line = line.Remove(openIndex, 1);
-						_g1152._g1218(ref line);
+						StringHelpers.CollapseSpaces(ref line);
 					}
 				}
 			}
@@ -2583,10 +2583,10 @@ internal static class _g75
 		while ((tagIndex = line.IndexOf(BraceInitializerTag, tagIndex + 1)) > -1)
 		{
 			int openCheck = tagIndex + BraceInitializerTag.Length;
-			if (openCheck < line.Length && _g1152._g1235(line, openCheck) == '{')
+			if (openCheck < line.Length && StringHelpers.NextNonSpaceChar(line, openCheck) == '{')
 			{
 				int open = line.IndexOf('{', openCheck);
-				int close = _g1152._g1216(line, open, ArgumentGrouping.Curly);
+				int close = StringHelpers.GetClosingIndex(line, open, ArgumentGrouping.Curly);
 
 				if (close > -1)
 				{
@@ -2599,25 +2599,25 @@ internal static class _g75
 
 		int index = -1;
 
-		// Inside each parenthesised group, a '{' right after a character passing _g1152._g1159, a
+		// Inside each parenthesised group, a '{' right after a character passing StringHelpers.IsIdentifierStart, a
 		// digit or '_' is wrapped the same way. Groups with "struct" from the '(' onward are left
 		// alone.
-		while ((index = _g1152._g1207(line, '(', index + 1, false)) > -1)
+		while ((index = StringHelpers.IndexOf(line, '(', index + 1, false)) > -1)
 		{
-			int closingParen = _g1152._g1216(line, index, ArgumentGrouping.Round);
+			int closingParen = StringHelpers.GetClosingIndex(line, index, ArgumentGrouping.Round);
 			int braceIndex = index + 1;
 
-			while ((braceIndex = _g1152._g1207(line, '{', braceIndex + 1, false)) > -1 && braceIndex < closingParen)
+			while ((braceIndex = StringHelpers.IndexOf(line, '{', braceIndex + 1, false)) > -1 && braceIndex < closingParen)
 			{
-				char prev = _g1152._g1237(line, braceIndex - 1);
-				if (_g1152._g1159(prev) || char.IsDigit(prev) || prev == '_')
+				char prev = StringHelpers.PreviousNonSpaceChar(line, braceIndex - 1);
+				if (StringHelpers.IsIdentifierStart(prev) || char.IsDigit(prev) || prev == '_')
 				{
-					if (_g1152._g1209(line, "struct", index, false, true) > -1)
+					if (StringHelpers.IndexOfWord(line, "struct", index, false, true) > -1)
 					{
 						break;
 					}
 
-					int closingBrace = _g1152._g1216(line, braceIndex, ArgumentGrouping.Curly);
+					int closingBrace = StringHelpers.GetClosingIndex(line, braceIndex, ArgumentGrouping.Curly);
 					if (closingBrace > -1 && closingBrace < closingParen)
 					{
 						line = line.Insert(closingBrace + 1, ")");
@@ -2640,26 +2640,26 @@ internal static class _g75
 
 		if (line.IndexOf(':') > -1)
 		{
-			_g1152._g1196(ref line, _g1560._g1606 + " " + _g1560._g1609 + ":", internalReplacement + ":", true, false, true);
-			_g1152._g1196(ref line, _g1560._g1609 + " " + _g1560._g1606 + ":", internalReplacement + ":", true, false, true);
-			_g1152._g1196(ref line, _g1560._g1608 + " " + _g1560._g1609 + ":", protectedReplacement + " " + internalReplacement + ":", true, false, true);
-			_g1152._g1196(ref line, _g1560._g1609 + " " + _g1560._g1608 + ":", protectedReplacement + " " + internalReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1606 + " " + _g1560._g1609 + ":", internalReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1609 + " " + _g1560._g1606 + ":", internalReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1608 + " " + _g1560._g1609 + ":", protectedReplacement + " " + internalReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1609 + " " + _g1560._g1608 + ":", protectedReplacement + " " + internalReplacement + ":", true, false, true);
 		}
 
-		if (_g1152._g1207(line, _g1560._g1608 + " " + _g1560._g1606, 0, false, true) > -1 || _g1152._g1207(line, _g1560._g1606 + " " + _g1560._g1608, 0, false, true) > -1)
+		if (StringHelpers.IndexOf(line, _g1560._g1608 + " " + _g1560._g1606, 0, false, true) > -1 || StringHelpers.IndexOf(line, _g1560._g1606 + " " + _g1560._g1608, 0, false, true) > -1)
 		{
 			_g823._g838(MessageTypes.ToDo, "The 'protected private' C++ modifier does not translate to any " + _g1521._g1532 + " access modifier:");
 			_g823._g844();
 
-			_g1152._g1196(ref line, _g1560._g1608 + " " + _g1560._g1606 + ":", protectedReplacement + ":", true, false, true);
-			_g1152._g1196(ref line, _g1560._g1606 + " " + _g1560._g1608 + ":", protectedReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1608 + " " + _g1560._g1606 + ":", protectedReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1606 + " " + _g1560._g1608 + ":", protectedReplacement + ":", true, false, true);
 		}
 
-		int start = _g1152._g1209(line, _g1560._g1606, 0, false, true);
+		int start = StringHelpers.IndexOfWord(line, _g1560._g1606, 0, false, true);
 		if (start > -1)
 		{
 			int afterIndex = start + _g1560._g1606.Length;
-			if (afterIndex < line.Length && _g1152._g1235(line, afterIndex) != ':')
+			if (afterIndex < line.Length && StringHelpers.NextNonSpaceChar(line, afterIndex) != ':')
 			{
 				bool change;
 				if (start == 0)
@@ -2668,7 +2668,7 @@ internal static class _g75
 				}
 				else
 				{
-					char prev = _g1152._g1237(line, start - 1);
+					char prev = StringHelpers.PreviousNonSpaceChar(line, start - 1);
 					if (prev != ':' && prev != ',')
 					{
 						change = true;
@@ -2681,7 +2681,7 @@ internal static class _g75
 
 				if (change)
 				{
-					_g1152._g1195(ref line, start, _g1560._g1606.Length, internalReplacement);
+					StringHelpers.ReplaceRange(ref line, start, _g1560._g1606.Length, internalReplacement);
 				}
 			}
 		}
@@ -2717,7 +2717,7 @@ internal static class _g75
 					//Remove block comments from the joined line:
 					int commentStart = -1;
 
-					while ((commentStart = _g1152._g1207(lines[index], "/*", commentStart + 1, false, true)) > -1)
+					while ((commentStart = StringHelpers.IndexOf(lines[index], "/*", commentStart + 1, false, true)) > -1)
 					{
 						int commentEnd = lines[index].IndexOf("*/", commentStart);
 						if (commentEnd > -1)
@@ -2737,14 +2737,14 @@ internal static class _g75
 		if (line.TrimStart().StartsWith("BOOST_FOREACH("))
 		{
 			int start = line.IndexOf('(');
-			int closingParen = _g1152._g1216(line, start, ArgumentGrouping.Round);
+			int closingParen = StringHelpers.GetClosingIndex(line, start, ArgumentGrouping.Round);
 			if (closingParen == line.Length - 1)
 			{
-				string argumentText = _g1152._g1248(line, start, closingParen).Trim();
-				string[] parts = _g1152._g1205(argumentText, ',');
+				string argumentText = StringHelpers.GetInnerText(line, start, closingParen).Trim();
+				string[] parts = StringHelpers.SplitArguments(argumentText, ',');
 				if (parts.Length == 2)
 				{
-					line = _g1152._g1168(line) + "for (" + parts[0].Trim() + " : " + parts[1].Trim() + ")";
+					line = StringHelpers.GetIndent(line) + "for (" + parts[0].Trim() + " : " + parts[1].Trim() + ")";
 				}
 			}
 		}
@@ -2754,17 +2754,17 @@ internal static class _g75
 		foreach (string prefix in SharedPointerPrefixes)
 		{
 			int index = -1;
-			while ((index = _g1152._g1209(line, prefix, index + 1, false, true)) > -1)
+			while ((index = StringHelpers.IndexOfWord(line, prefix, index + 1, false, true)) > -1)
 			{
 				int endIndex = index + prefix.Length;
-				if (_g1152._g1235(line, endIndex) == '<')
+				if (StringHelpers.NextNonSpaceChar(line, endIndex) == '<')
 				{
 					int opener = line.IndexOf('<', endIndex);
-					int closer = _g1152._g1253(line, opener);
+					int closer = StringHelpers.GetTemplateClosingIndex(line, opener);
 					if (closer > -1)
 					{
-						string typeArgument = _g1152._g1248(line, opener, closer).Trim();
-						_g1152._g1195(ref line, index, 1 + closer - index, typeArgument + "*");
+						string typeArgument = StringHelpers.GetInnerText(line, opener, closer).Trim();
+						StringHelpers.ReplaceRange(ref line, index, 1 + closer - index, typeArgument + "*");
 					}
 				}
 			}
@@ -2773,69 +2773,69 @@ internal static class _g75
 		foreach (string prefix in MakeSharedPrefixes)
 		{
 			int index = -1;
-			while ((index = _g1152._g1209(line, prefix, index + 1, false, true)) > -1)
+			while ((index = StringHelpers.IndexOfWord(line, prefix, index + 1, false, true)) > -1)
 			{
 				int endIndex = index + prefix.Length;
-				if (_g1152._g1235(line, endIndex) == '<')
+				if (StringHelpers.NextNonSpaceChar(line, endIndex) == '<')
 				{
 					int opener = line.IndexOf('<', endIndex);
-					int closer = _g1152._g1253(line, opener);
+					int closer = StringHelpers.GetTemplateClosingIndex(line, opener);
 					if (closer > -1)
 					{
-						string typeArgument = _g1152._g1248(line, opener, closer).Trim();
-						_g1152._g1195(ref line, index, 1 + closer - index, "new " + typeArgument);
+						string typeArgument = StringHelpers.GetInnerText(line, opener, closer).Trim();
+						StringHelpers.ReplaceRange(ref line, index, 1 + closer - index, "new " + typeArgument);
 					}
 				}
 			}
 		}
 
-		_g1152._g1196(ref line, "(string)\"", "\"", true, false, false);
-		_g1152._g1196(ref line, "* *", "**", true);
-		_g1152._g1198(ref line, "new struct ", "new ", true, false, true);
-		_g1152._g1198(ref line, "new class ", "new ", true, false, true);
-		_g1152._g1198(ref line, "cli::pin_ptr", "pin_ptr", true, false, true);
-		_g1152._g1198(ref line, "cli::array", "array", true, false, true);
-		_g1152._g1198(ref line, "cli::safe_cast", "safe_cast", true, false, true);
-		_g1152._g1198(ref line, "std::array", "array", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "(string)\"", "\"", true, false, false);
+		StringHelpers.ReplaceAll(ref line, "* *", "**", true);
+		StringHelpers.ReplaceWord(ref line, "new struct ", "new ", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "new class ", "new ", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "cli::pin_ptr", "pin_ptr", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "cli::array", "array", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "cli::safe_cast", "safe_cast", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "std::array", "array", true, false, true);
 
 		if (line.Contains("__"))
 		{
-			if (_g1152._g1209(line, "__LINE__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__LINE__", 0, false, true) > -1)
 			{
 				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __LINE__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__FILE__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__FILE__", 0, false, true) > -1)
 			{
 				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FILE__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__DATE__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__DATE__", 0, false, true) > -1)
 			{
 				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __DATE__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__TIME__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__TIME__", 0, false, true) > -1)
 			{
 				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __TIME__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__STDC__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__STDC__", 0, false, true) > -1)
 			{
 				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __STDC__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__cplusplus", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__cplusplus", 0, false, true) > -1)
 			{
 				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __cplusplus macro:");
 			}
 
-			if (_g1152._g1209(line, "__FUNCSIG__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__FUNCSIG__", 0, false, true) > -1)
 			{
 				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FUNCSIG__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__FUNCTION__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__FUNCTION__", 0, false, true) > -1)
 			{
 				if (_g1521._g1529 == CodeType.JavaCode)
 				{
@@ -2843,17 +2843,17 @@ internal static class _g75
 				}
 				else
 				{
-					_g1152._g1198(ref line, "__FUNCTION__", "System.Reflection.MethodBase.GetCurrentMethod().Name", true, false, true);
+					StringHelpers.ReplaceWord(ref line, "__FUNCTION__", "System.Reflection.MethodBase.GetCurrentMethod().Name", true, false, true);
 				}
 			}
 
 			//Remove the unnecessary __box keyword:
-			_g1152._g1198(ref line, "__box ", "", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "__box ", "", true, false, true);
 			int boxIndex = -1;
-			while ((boxIndex = _g1152._g1209(line, "__box(", boxIndex + 1, false, true)) > -1)
+			while ((boxIndex = StringHelpers.IndexOfWord(line, "__box(", boxIndex + 1, false, true)) > -1)
 			{
 				int openIndex = boxIndex + 5;
-				int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+				int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 
 				// Removing the ')' before "__box(" keeps closeIndex valid. boxIndex + 5 is the
 				// '('.
@@ -2865,12 +2865,12 @@ internal static class _g75
 			int identifierIndex = -1;
 			// "__identifier(x)" becomes "@x". The later characters are removed first so the
 			// earlier indexes stay valid.
-			while ((identifierIndex = _g1152._g1207(line, "__identifier", identifierIndex + 1, false, true)) > -1)
+			while ((identifierIndex = StringHelpers.IndexOf(line, "__identifier", identifierIndex + 1, false, true)) > -1)
 			{
-				if (_g1152._g1235(line, identifierIndex + "__identifier".Length) == '(')
+				if (StringHelpers.NextNonSpaceChar(line, identifierIndex + "__identifier".Length) == '(')
 				{
 					int start = line.IndexOf('(', identifierIndex);
-					int end = _g1152._g1216(line, start, ArgumentGrouping.Round);
+					int end = StringHelpers.GetClosingIndex(line, start, ArgumentGrouping.Round);
 
 					if (end > -1)
 					{
@@ -2883,32 +2883,32 @@ internal static class _g75
 			}
 		}
 
-		_g1152._g1196(ref line, _g1560._g1601 + " " + _g1560._g1584 + " ", _g1560._g1637 + " ", true, false, _g1521._g1529 != CodeType.VBCode);
+		StringHelpers.ReplaceAll(ref line, _g1560._g1601 + " " + _g1560._g1584 + " ", _g1560._g1637 + " ", true, false, _g1521._g1529 != CodeType.VBCode);
 
 		if (line.StartsWith("typename ", StringComparison.Ordinal))
 		{
-			_g1152._g1196(ref line, "typename ", "", false);
+			StringHelpers.ReplaceAll(ref line, "typename ", "", false);
 		}
 
-		_g1152._g1198(ref line, "__" + _g1560._g1619, _g1560._g1635, true, false, true);
-		_g1152._g1198(ref line, _g1560._g1619, _g1560._g1635, true, false, true);
-		_g1152._g1198(ref line, "S\"", "\"", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "__" + _g1560._g1619, _g1560._g1635, true, false, true);
+		StringHelpers.ReplaceWord(ref line, _g1560._g1619, _g1560._g1635, true, false, true);
+		StringHelpers.ReplaceWord(ref line, "S\"", "\"", true, false, true);
 
 		if (line.IndexOf('(') > -1)
 		{
 			string voidArgument = "(" + _g1560._g1631 + ")";
 
-			_g1152._g1196(ref line, "( " + _g1560._g1631 + " )", voidArgument, true, false, true);
+			StringHelpers.ReplaceAll(ref line, "( " + _g1560._g1631 + " )", voidArgument, true, false, true);
 			int voidIndex = -1;
 
 			// After '=', '(' or ',', the parenthesised _g1560._g1631 is a cast and is removed
 			// whole. Elsewhere it is an empty parameter list, so only the word inside goes and
 			// "()" remains.
-			while ((voidIndex = _g1152._g1207(line, voidArgument, voidIndex + 1, false, true)) > -1)
+			while ((voidIndex = StringHelpers.IndexOf(line, voidArgument, voidIndex + 1, false, true)) > -1)
 			{
 				if (voidIndex > 0)
 				{
-					char c = _g1152._g1237(line, voidIndex - 1);
+					char c = StringHelpers.PreviousNonSpaceChar(line, voidIndex - 1);
 					if (c == '=' || c == '(' || c == ',')
 					{
 						line = line.Remove(voidIndex, voidArgument.Length);
@@ -2923,44 +2923,44 @@ internal static class _g75
 
 		if (_g1521._g1529 == CodeType.VBCode)
 		{
-			_g1152._g1198(ref line, "endl", "ControlChars.Lf", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "endl", "ControlChars.Lf", true, false, true);
 		}
 		else
 		{
-			_g1152._g1198(ref line, "endl", "\"\\n\"", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "endl", "\"\\n\"", true, false, true);
 		}
 
 		if (_g1521._g1529 == CodeType.VBCode)
 		{
-			_g1152._g1198(ref line, "null", "Nothing", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "null", "Nothing", true, false, true);
 		}
 
-		_g1152._g1198(ref line, "NULL", _g1560._g1634, true, false, true);
-		_g1152._g1198(ref line, "TRUE", "1", true, false, true);
-		_g1152._g1198(ref line, "FALSE", "0", true, false, true);
-		_g1152._g1198(ref line, "OR", "|", true, false, true);
-		_g1152._g1198(ref line, "AND", "&", true, false, true);
-		_g1152._g1198(ref line, "nullptr", _g1560._g1634, true, false, true);
-		_g1152._g1198(ref line, "__nullptr", _g1560._g1634, true, false, true);
-		_g1152._g1198(ref line, "gcnew ", _g1560._g1637 + " ", true, false, true);
-		_g1152._g1198(ref line, "gcnew(", _g1560._g1637 + "(", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "NULL", _g1560._g1634, true, false, true);
+		StringHelpers.ReplaceWord(ref line, "TRUE", "1", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "FALSE", "0", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "OR", "|", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "AND", "&", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "nullptr", _g1560._g1634, true, false, true);
+		StringHelpers.ReplaceWord(ref line, "__nullptr", _g1560._g1634, true, false, true);
+		StringHelpers.ReplaceWord(ref line, "gcnew ", _g1560._g1637 + " ", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "gcnew(", _g1560._g1637 + "(", true, false, true);
 
 		//Reverse comparisons of the form 'null == x':
 		if (line.Contains("=="))
 		{
 			// With N as _g1560._g1634, "N == p" becomes "p == N". The text from after N through
-			// the token that _g1152._g1185 gives after "==" is removed, then that token and " == "
+			// the token that StringHelpers.TokenAfter gives after "==" is removed, then that token and " == "
 			// go in front of N.
 			int nullIndex = -1;
 
-			while ((nullIndex = _g1152._g1209(line, _g1560._g1634, nullIndex + 1, false, true)) > -1)
+			while ((nullIndex = StringHelpers.IndexOfWord(line, _g1560._g1634, nullIndex + 1, false, true)) > -1)
 			{
 				int afterNull = nullIndex + _g1560._g1634.Length;
 				if (afterNull < line.Length && line.Substring(afterNull).TrimStart().StartsWith("==", StringComparison.Ordinal))
 				{
 					int operatorIndex = line.IndexOf("==", afterNull);
 
-					string token = _g1152._g1185(line, operatorIndex + 1, true, true).Trim();
+					string token = StringHelpers.TokenAfter(line, operatorIndex + 1, true, true).Trim();
 
 					int tokenIndex = line.IndexOf(token, operatorIndex + 1, StringComparison.Ordinal);
 					int comparisonEnd = tokenIndex + token.Length;
@@ -2971,13 +2971,13 @@ internal static class _g75
 			}
 		}
 
-		if (line.IndexOf('(') > -1 && _g1152._g1209(line, "nothrow", 0, false, true) > -1)
+		if (line.IndexOf('(') > -1 && StringHelpers.IndexOfWord(line, "nothrow", 0, false, true) > -1)
 		{
-			_g1152._g1198(ref line, "new ( nothrow )", _g1560._g1637 + " ", true, false, true);
-			_g1152._g1198(ref line, "new (nothrow)", _g1560._g1637 + " ", true, false, true);
-			_g1152._g1198(ref line, "new( nothrow )", _g1560._g1637 + " ", true, false, true);
-			_g1152._g1198(ref line, "new(nothrow)", _g1560._g1637 + " ", true, false, true);
-			_g1152._g1218(ref line);
+			StringHelpers.ReplaceWord(ref line, "new ( nothrow )", _g1560._g1637 + " ", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "new (nothrow)", _g1560._g1637 + " ", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "new( nothrow )", _g1560._g1637 + " ", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "new(nothrow)", _g1560._g1637 + " ", true, false, true);
+			StringHelpers.CollapseSpaces(ref line);
 		}
 	}
 
@@ -2986,11 +2986,11 @@ internal static class _g75
 	/// </summary>
 	private static void ConvertDeclspec(ref string line, StringBuilder result)
 	{
-		int declspecIndex = _g1152._g1209(line, "__declspec", 0, false, true);
-		if (declspecIndex > -1 && _g1152._g1235(line, declspecIndex + "__declspec".Length) == '(')
+		int declspecIndex = StringHelpers.IndexOfWord(line, "__declspec", 0, false, true);
+		if (declspecIndex > -1 && StringHelpers.NextNonSpaceChar(line, declspecIndex + "__declspec".Length) == '(')
 		{
 			int openIndex = line.IndexOf('(', declspecIndex);
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
@@ -3004,7 +3004,7 @@ internal static class _g75
 
 				int fullRange = 1 + closeIndex - declspecIndex;
 
-				string command = _g1152._g1241(line.Substring(openIndex + 1));
+				string command = StringHelpers._g1241(line.Substring(openIndex + 1));
 				// A dllimport declaration gets an attribute with a placeholder dll name and a
 				// note. _g1560._g1617 is added in front when missing.
 				if (command == "dllimport")
@@ -3024,13 +3024,13 @@ internal static class _g75
 							}
 							_g823._g844();
 
-							if (_g1152._g1209(line, _g1560._g1617, 0, false, true) > -1)
+							if (StringHelpers.IndexOfWord(line, _g1560._g1617, 0, false, true) > -1)
 							{
-								line = _g1152._g1168(line) + "[DllImport(<dll file name>)]" + withoutDeclspec.TrimStart();
+								line = StringHelpers.GetIndent(line) + "[DllImport(<dll file name>)]" + withoutDeclspec.TrimStart();
 							}
 							else
 							{
-								line = _g1152._g1168(line) + "[DllImport(<dll file name>)]" + _g1560._g1617 + " " + withoutDeclspec.TrimStart();
+								line = StringHelpers.GetIndent(line) + "[DllImport(<dll file name>)]" + _g1560._g1617 + " " + withoutDeclspec.TrimStart();
 							}
 
 							foundMatch = true;
@@ -3042,11 +3042,11 @@ internal static class _g75
 					// This form records getter, setter and property name for _g102, and the line
 					// is dropped. Spaces in the accessor list are removed, so "get = GetX" matches
 					// as "get=GetX".
-					string propertyName = _g1152._g1246(line.TrimEnd(';', ' ', ']', '['));
+					string propertyName = StringHelpers._g1246(line.TrimEnd(';', ' ', ']', '['));
 					if (propertyName.Length > 0)
 					{
 						int start = line.IndexOf('(', openIndex + 1);
-						string accessors = _g1152._g1248(line, start, ArgumentGrouping.Round).Replace(" ", "");
+						string accessors = StringHelpers.GetInnerText(line, start, ArgumentGrouping.Round).Replace(" ", "");
 
 						int getIndex = accessors.IndexOf("get=", StringComparison.Ordinal);
 						int putIndex = accessors.IndexOf("put=", StringComparison.Ordinal);
@@ -3055,7 +3055,7 @@ internal static class _g75
 							string getterName;
 							if (getIndex > -1)
 							{
-								getterName = _g1152._g1241(accessors.Substring(getIndex + "get=".Length));
+								getterName = StringHelpers._g1241(accessors.Substring(getIndex + "get=".Length));
 							}
 							else
 							{
@@ -3065,7 +3065,7 @@ internal static class _g75
 							string setterName;
 							if (putIndex > -1)
 							{
-								setterName = _g1152._g1241(accessors.Substring(putIndex + "put=".Length));
+								setterName = StringHelpers._g1241(accessors.Substring(putIndex + "put=".Length));
 							}
 							else
 							{
@@ -3087,7 +3087,7 @@ internal static class _g75
 					string argument;
 					if (argumentIndex > -1 && argumentIndex < closeIndex)
 					{
-						argument = _g1152._g1248(line, argumentIndex, ArgumentGrouping.Round).Trim();
+						argument = StringHelpers.GetInnerText(line, argumentIndex, ArgumentGrouping.Round).Trim();
 					}
 					else
 					{
@@ -3096,7 +3096,7 @@ internal static class _g75
 
 					// The argument of deprecated becomes an "[Obsolete(...)]" prefix, and the
 					// __declspec is removed.
-					line = _g1152._g1168(line) + "[Obsolete(" + argument + ")]" + line.Remove(declspecIndex, fullRange);
+					line = StringHelpers.GetIndent(line) + "[Obsolete(" + argument + ")]" + line.Remove(declspecIndex, fullRange);
 				}
 
 				if (!foundMatch)
@@ -3129,7 +3129,7 @@ internal static class _g75
 
 		if (trimmed == "{")
 		{
-			braceIndents.Push(_g1152._g1168(line));
+			braceIndents.Push(StringHelpers.GetIndent(line));
 			return;
 		}
 
@@ -3144,7 +3144,7 @@ internal static class _g75
 
 		if (trimmed.StartsWith("{", StringComparison.Ordinal))
 		{
-			braceIndents.Push(_g1152._g1168(line));
+			braceIndents.Push(StringHelpers.GetIndent(line));
 			firstBrace = line.IndexOf('{');
 			return;
 		}
@@ -3182,11 +3182,11 @@ internal static class _g75
 			// moved that comma onto the end of the previous line.
 			if (trimmed.StartsWith(",", StringComparison.Ordinal))
 			{
-				line = _g1152._g1168(line) + line.TrimStart().TrimStart(',', ' ');
+				line = StringHelpers.GetIndent(line) + line.TrimStart().TrimStart(',', ' ');
 			}
 
-			int closerIndex = _g1152._g1207(line, '}', 0, false);
-			int openerIndex = _g1152._g1207(line, '{', 0, false);
+			int closerIndex = StringHelpers.IndexOf(line, '}', 0, false);
+			int openerIndex = StringHelpers.IndexOf(line, '{', 0, false);
 			bool isListInitializer;
 			if (closerIndex > -1 && (openerIndex == -1 || openerIndex > closerIndex || line.LastIndexOf('(', openerIndex) < line.LastIndexOf(')', openerIndex) && IsBlockOpener(line.Substring(0, openerIndex).TrimEnd(), out isListInitializer)))
 			{
@@ -3200,10 +3200,10 @@ internal static class _g75
 			}
 
 			// A line ending with a comma is neither joined nor split. The exception is a line that
-			// starts with '[' where _g1152._g1230 holds for its final character.
+			// starts with '[' where StringHelpers.IsInsideBrackets holds for its final character.
 			if (trimmed.EndsWith(",", StringComparison.Ordinal))
 			{
-				if (!trimmed.StartsWith("[", StringComparison.Ordinal) || !_g1152._g1230(trimmed, trimmed.Length - 1, ArgumentGrouping.Square))
+				if (!trimmed.StartsWith("[", StringComparison.Ordinal) || !StringHelpers.IsInsideBrackets(trimmed, trimmed.Length - 1, ArgumentGrouping.Square))
 				{
 					return;
 				}
@@ -3224,7 +3224,7 @@ internal static class _g75
 
 		int placement = 0;
 		bool matched = false;
-		string firstToken = _g1152._g1241(trimmed);
+		string firstToken = StringHelpers._g1241(trimmed);
 
 		if (firstToken == _g1560._g1575)
 		{
@@ -3242,7 +3242,7 @@ internal static class _g75
 		{
 			// _g1577 followed by _g1592 is handled like a _g1592 line. It is split after its
 			// condition rather than after the first keyword.
-			if (_g1152._g1164(trimmed.Substring(_g1560._g1577.Length).TrimStart(), _g1560._g1592, false, true))
+			if (StringHelpers.StartsWithKeyword(trimmed.Substring(_g1560._g1577.Length).TrimStart(), _g1560._g1592, false, true))
 			{
 				matched = true;
 			}
@@ -3259,7 +3259,7 @@ internal static class _g75
 		{
 			int indexOpener = line.IndexOf('<');
 
-			int indexCloser = _g1152._g1253(line, indexOpener);
+			int indexCloser = StringHelpers.GetTemplateClosingIndex(line, indexOpener);
 			if (indexCloser == -1)
 			{
 				usingBrace = true;
@@ -3293,33 +3293,33 @@ internal static class _g75
 				bool foundAny = false;
 
 				string token;
-				while ((token = _g1152._g1241(line.Substring(index))).Length > 0)
+				while ((token = StringHelpers._g1241(line.Substring(index))).Length > 0)
 				{
 					foundAny = true;
 
 					int tokenIndex = line.IndexOf(token, index, StringComparison.Ordinal);
 					index = tokenIndex + token.Length;
 
-					if (token == "gcnew" && _g1152._g1235(line, index) == '(')
+					if (token == "gcnew" && StringHelpers.NextNonSpaceChar(line, index) == '(')
 					{
 						int parenIndex = line.IndexOf('(', index);
 
-						if (_g1152._g1235(line, parenIndex + 1) == ')')
+						if (StringHelpers.NextNonSpaceChar(line, parenIndex + 1) == ')')
 						{
 							index = 1 + line.IndexOf(')', parenIndex);
 						}
 					}
 					else if (token == _g1560._g1611 || token == _g1560._g1629)
 					{
-						if (_g1152._g1241(line.Substring(index)) == _g1560._g1570)
+						if (StringHelpers._g1241(line.Substring(index)) == _g1560._g1570)
 						{
 							index = line.IndexOf(_g1560._g1570, index, StringComparison.Ordinal) + _g1560._g1570.Length;
 						}
 					}
-					else if (_g1152._g1235(line, index) == '<')
+					else if (StringHelpers.NextNonSpaceChar(line, index) == '<')
 					{
 						int angleOpen = line.IndexOf('<', index);
-						int angleClose = _g1152._g1253(line, angleOpen);
+						int angleClose = StringHelpers.GetTemplateClosingIndex(line, angleOpen);
 
 						if (angleClose > -1)
 						{
@@ -3332,7 +3332,7 @@ internal static class _g75
 						}
 					}
 
-					if (_g1152._g1235(line, index) == ',')
+					if (StringHelpers.NextNonSpaceChar(line, index) == ',')
 					{
 						int commaIndex = line.IndexOf(',', index);
 						if (commaIndex == line.Length - 1)
@@ -3370,13 +3370,13 @@ internal static class _g75
 			firstBrace = index - 1;
 			return;
 		}
-		else if (_g1152._g1164(trimmed, _g1560._g1568, false, true))
+		else if (StringHelpers.StartsWithKeyword(trimmed, _g1560._g1568, false, true))
 		{
 			//Look for an isolated colon (not part of '::'):
 			int colonIndex = -1;
 			// Starting each search at colonIndex + 2 skips the second character of a '::', so only
 			// a single colon is taken. A colon at the very end leaves nothing to split.
-			while ((colonIndex = _g1152._g1207(line, ':', colonIndex + 2, false)) > -1)
+			while ((colonIndex = StringHelpers.IndexOf(line, ':', colonIndex + 2, false)) > -1)
 			{
 				if (colonIndex == line.Length - 1)
 				{
@@ -3396,7 +3396,7 @@ internal static class _g75
 		}
 		else if (line.IndexOf(':') > -1)
 		{
-			int colonIndex = _g1152._g1207(trimmed, ':', 0, false);
+			int colonIndex = StringHelpers.IndexOf(trimmed, ':', 0, false);
 
 			if (colonIndex > -1)
 			{
@@ -3434,7 +3434,7 @@ internal static class _g75
 			int parenIndex = line.IndexOf('(');
 			if (parenIndex > -1)
 			{
-				int closingParen = _g1152._g1216(line, parenIndex, ArgumentGrouping.Round);
+				int closingParen = StringHelpers.GetClosingIndex(line, parenIndex, ArgumentGrouping.Round);
 				if (closingParen > -1 && closingParen < line.Length)
 				{
 					firstBrace = closingParen;
@@ -3458,14 +3458,14 @@ internal static class _g75
 				// Worked example: with 4 spaces of indentation and a placement of 4, firstBrace is
 				// 7, the last character of the keyword, so the remainder starts at index 8.
 				// Nothing is split when the trimmed line is no longer than the keyword.
-				firstBrace = _g1152._g1168(line).Length + placement - 1;
+				firstBrace = StringHelpers.GetIndent(line).Length + placement - 1;
 			}
 			return;
 		}
 
 		// The line is split before the first '{' that _g240._g241 accepts.
 		int braceIndex = -1;
-		while ((braceIndex = _g1152._g1207(line, '{', braceIndex + 1, false)) > -1)
+		while ((braceIndex = StringHelpers.IndexOf(line, '{', braceIndex + 1, false)) > -1)
 		{
 			if (_g240._g241(line, braceIndex, nextLine))
 			{
@@ -3482,7 +3482,7 @@ internal static class _g75
 		{
 			if (line[scanIndex] == '"')
 			{
-				scanIndex = _g1152._g1229(line, scanIndex);
+				scanIndex = StringHelpers.GetStringLiteralEnd(line, scanIndex);
 
 				//No closing quote was found:
 				if (scanIndex == -1)
@@ -3495,7 +3495,7 @@ internal static class _g75
 			}
 			else if (line[scanIndex] == '\'')
 			{
-				int charEnd = _g1152._g1228(line, scanIndex);
+				int charEnd = StringHelpers.GetCharLiteralEnd(line, scanIndex);
 				if (charEnd > -1)
 				{
 					scanIndex = charEnd;
@@ -3514,7 +3514,7 @@ internal static class _g75
 				{
 					// A '}' followed by _g1560._g1633 stays on this line. Otherwise the split puts
 					// the '}' at the start of the remainder.
-					if (scanIndex < line.Length - 1 && !_g1152._g1164(line.Substring(scanIndex + 1).TrimStart(), _g1560._g1633, false, true))
+					if (scanIndex < line.Length - 1 && !StringHelpers.StartsWithKeyword(line.Substring(scanIndex + 1).TrimStart(), _g1560._g1633, false, true))
 					{
 						firstBrace = scanIndex - 1;
 						return;
@@ -3540,7 +3540,7 @@ internal static class _g75
 					}
 
 					int openIndex = scanIndex;
-					scanIndex = _g1152._g1216(line, scanIndex, ArgumentGrouping.Curly);
+					scanIndex = StringHelpers.GetClosingIndex(line, scanIndex, ArgumentGrouping.Curly);
 
 					if (scanIndex == -1)
 					{
@@ -3553,7 +3553,7 @@ internal static class _g75
 				}
 				else if (line[scanIndex] == '[')
 				{
-					scanIndex = _g1152._g1256(line, scanIndex, ArgumentGrouping.Square);
+					scanIndex = StringHelpers.GetLastClosingIndex(line, scanIndex, ArgumentGrouping.Square);
 
 					if (scanIndex == -1)
 					{
@@ -3563,7 +3563,7 @@ internal static class _g75
 				}
 				else if (line[scanIndex] == '(')
 				{
-					scanIndex = _g1152._g1216(line, scanIndex, ArgumentGrouping.Round);
+					scanIndex = StringHelpers.GetClosingIndex(line, scanIndex, ArgumentGrouping.Round);
 
 					if (scanIndex == -1)
 					{
@@ -3627,16 +3627,16 @@ internal static class _g75
 		// starts its element list.
 		if (last == ']')
 		{
-			int openLoc = _g1152._g1217(text, text.Length - 1, ArgumentGrouping.Square);
+			int openLoc = StringHelpers.GetOpeningIndex(text, text.Length - 1, ArgumentGrouping.Square);
 			if (openLoc > -1)
 			{
 				int checkIndex = -1;
 
-				if (_g1152._g1237(text, openLoc - 1) == '>')
+				if (StringHelpers.PreviousNonSpaceChar(text, openLoc - 1) == '>')
 				{
 					int templateClose = text.LastIndexOf('>', openLoc - 1);
 
-					int templateOpen = _g1152._g1217(text, templateClose, ArgumentGrouping.Angle);
+					int templateOpen = StringHelpers.GetOpeningIndex(text, templateClose, ArgumentGrouping.Angle);
 
 					if (templateOpen > -1)
 					{
@@ -3650,12 +3650,12 @@ internal static class _g75
 
 				if (checkIndex > -1)
 				{
-					string lastToken = _g1152._g1246(text.Substring(0, checkIndex));
+					string lastToken = StringHelpers._g1246(text.Substring(0, checkIndex));
 					if (lastToken.Length > 0)
 					{
 						int tokenStart = text.LastIndexOf(lastToken, checkIndex);
 
-						if (_g1152._g1166(text.Substring(0, tokenStart), _g1560._g1601 + " ", false, true))
+						if (StringHelpers.EndsWithKeyword(text.Substring(0, tokenStart), _g1560._g1601 + " ", false, true))
 						{
 							return false;
 						}
@@ -3668,19 +3668,19 @@ internal static class _g75
 		// brace gives initial values.
 		if (last == ')' || last == '>')
 		{
-			int gcnewIndex = _g1152._g1220(text, "gcnew", text.Length - 1, false, true);
+			int gcnewIndex = StringHelpers._g1220(text, "gcnew", text.Length - 1, false, true);
 			if (gcnewIndex > -1 && text.IndexOf('{', gcnewIndex) == -1)
 			{
 				return false;
 			}
 		}
-		else if (_g1152._g1159(last) || char.IsDigit(last) || last == '_')
+		else if (StringHelpers.IsIdentifierStart(last) || char.IsDigit(last) || last == '_')
 		{
 			int index = text.IndexOf('(', 0);
 
 			if (index > -1)
 			{
-				int closerParen = _g1152._g1216(text, index, ArgumentGrouping.Round);
+				int closerParen = StringHelpers.GetClosingIndex(text, index, ArgumentGrouping.Round);
 
 				if (closerParen > -1)
 				{
@@ -3688,7 +3688,7 @@ internal static class _g75
 					// constructor initializer list. For "Foo() : m_x{1}" the text "Foo() : m_x"
 					// sets isInitializer. A group without the colon, as in "void f()", opens a
 					// body.
-					if (_g1152._g1235(text, closerParen + 1) == ':')
+					if (StringHelpers.NextNonSpaceChar(text, closerParen + 1) == ':')
 					{
 						isInitializer = true;
 						return false;
@@ -3701,7 +3701,7 @@ internal static class _g75
 			// Any other trailing identifier, as in "int x{5}", is a brace-initialized variable.
 			if (index == -1)
 			{
-				string token = _g1152._g1246(text);
+				string token = StringHelpers._g1246(text);
 
 				if (token.Length > 0)
 				{
@@ -3720,7 +3720,7 @@ internal static class _g75
 							return true;
 					}
 
-					if (_g1152._g1209(text, "class", 0, false, true) > -1 || _g1152._g1209(text, "struct", 0, false, true) > -1 || _g1152._g1209(text, "enum", 0, false, true) > -1 || _g1152._g1209(text, "union", 0, false, true) > -1 || _g1152._g1209(text, "namespace", 0, false, true) > -1 || _g1152._g1209(text, "property", 0, false, true) > -1 || _g1152._g1209(text, "event", 0, false, true) > -1 || _g1152._g1209(text, "interface", 0, false, true) > -1 || _g1152._g1209(text, "__interface", 0, false, true) > -1)
+					if (StringHelpers.IndexOfWord(text, "class", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "struct", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "enum", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "union", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "namespace", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "property", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "event", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "interface", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "__interface", 0, false, true) > -1)
 					{
 						return true;
 					}
@@ -3746,62 +3746,62 @@ internal static class _g75
 			return;
 		}
 
-		_g1152._g1196(ref line, "__delegate ", "delegate ", true, false, true);
-		_g1152._g1196(ref line, "__value class ", "temp2003value class ", true, false, true);
-		_g1152._g1196(ref line, "__value struct ", "temp2003value struct ", true, false, true);
-		_g1152._g1196(ref line, "__value enum ", "enum ", true, false, true);
-		_g1152._g1196(ref line, "__value ", "", true, false, true);
-		_g1152._g1196(ref line, "__gc class ", "temp2003ref class ", true, false, true);
-		_g1152._g1196(ref line, "__gc struct ", "temp2003ref struct ", true, false, true);
-		_g1152._g1196(ref line, "__gc __abstract class ", "temp2003abstract ref class ", true, false, true);
-		_g1152._g1196(ref line, "__gc __abstract struct ", "temp2003abstract ref struct ", true, false, true);
-		_g1152._g1196(ref line, "__nogc __abstract class ", "abstract class ", true, false, true);
-		_g1152._g1196(ref line, "__nogc __abstract struct ", "abstract struct ", true, false, true);
-		_g1152._g1196(ref line, "__abstract class ", "abstract class ", true, false, true);
-		_g1152._g1196(ref line, "__abstract struct ", "abstract struct ", true, false, true);
-		_g1152._g1196(ref line, "__abstract temp2003ref class ", "temp2003abstract ref class ", true, false, true);
-		_g1152._g1196(ref line, "__abstract temp2003ref struct ", "temp2003abstract ref struct ", true, false, true);
-		_g1152._g1196(ref line, "__abstract __nogc class ", "abstract class ", true, false, true);
-		_g1152._g1196(ref line, "__abstract __nogc struct ", "abstract struct ", true, false, true);
-		_g1152._g1196(ref line, "__gc __sealed class ", "temp2003sealed ref class ", true, false, true);
-		_g1152._g1196(ref line, "__gc __sealed struct ", "temp2003sealed ref struct ", true, false, true);
-		_g1152._g1196(ref line, "__nogc __sealed class ", "sealed class ", true, false, true);
-		_g1152._g1196(ref line, "__nogc __sealed struct ", "sealed struct ", true, false, true);
-		_g1152._g1196(ref line, "__sealed class ", "sealed class ", true, false, true);
-		_g1152._g1196(ref line, "__sealed struct ", "sealed struct ", true, false, true);
-		_g1152._g1196(ref line, "__sealed temp2003ref class ", "temp2003sealed ref class ", true, false, true);
-		_g1152._g1196(ref line, "__sealed temp2003ref struct ", "temp2003sealed ref struct ", true, false, true);
-		_g1152._g1196(ref line, "__sealed __nogc class ", "sealed class ", true, false, true);
-		_g1152._g1196(ref line, "__sealed __nogc struct ", "sealed struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__delegate ", "delegate ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__value class ", "temp2003value class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__value struct ", "temp2003value struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__value enum ", "enum ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__value ", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc class ", "temp2003ref class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc struct ", "temp2003ref struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc __abstract class ", "temp2003abstract ref class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc __abstract struct ", "temp2003abstract ref struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc __abstract class ", "abstract class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc __abstract struct ", "abstract struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract class ", "abstract class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract struct ", "abstract struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract temp2003ref class ", "temp2003abstract ref class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract temp2003ref struct ", "temp2003abstract ref struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract __nogc class ", "abstract class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract __nogc struct ", "abstract struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc __sealed class ", "temp2003sealed ref class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc __sealed struct ", "temp2003sealed ref struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc __sealed class ", "sealed class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc __sealed struct ", "sealed struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed class ", "sealed class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed struct ", "sealed struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed temp2003ref class ", "temp2003sealed ref class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed temp2003ref struct ", "temp2003sealed ref struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed __nogc class ", "sealed class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed __nogc struct ", "sealed struct ", true, false, true);
 		if (_g1521._g1529 == CodeType.JavaCode)
 		{
-			_g1152._g1196(ref line, "__sealed ", "final ", true, false, true);
+			StringHelpers.ReplaceAll(ref line, "__sealed ", "final ", true, false, true);
 		}
 		else
 		{
-			_g1152._g1196(ref line, "__sealed ", "sealed ", true, false, true);
+			StringHelpers.ReplaceAll(ref line, "__sealed ", "sealed ", true, false, true);
 		}
 
-		_g1152._g1196(ref line, "__nogc class ", "class ", true, false, true);
-		_g1152._g1196(ref line, "__nogc struct ", "struct ", true, false, true);
-		_g1152._g1196(ref line, "__gc __interface ", "interface ", true, false, true);
-		_g1152._g1196(ref line, "__nogc __interface ", "interface ", true, false, true);
-		_g1152._g1196(ref line, "__interface ", "interface ", true, false, true);
-		_g1152._g1196(ref line, " __gc[", "[", true, false, true);
-		_g1152._g1196(ref line, "__gc[", "[", true, false, true);
-		_g1152._g1196(ref line, " __nogc[", "[", true, false, true);
-		_g1152._g1196(ref line, "__nogc[", "[", true, false, true);
-		_g1152._g1196(ref line, "__gc* ", "", true, false, true);
-		_g1152._g1196(ref line, "__gc *", "", true, false, true);
-		_g1152._g1196(ref line, "__gc ", "", true, false, true);
-		_g1152._g1196(ref line, "__nogc* ", "", true, false, true);
-		_g1152._g1196(ref line, "__nogc *", "", true, false, true);
-		_g1152._g1196(ref line, "__nogc ", "", true, false, true);
-		_g1152._g1196(ref line, "__try", "try", true, false, true);
-		_g1152._g1196(ref line, "__finally", "finally", true, false, true);
-		_g1152._g1196(ref line, "__typeof", "typeof", true, false, true);
-		_g1152._g1196(ref line, "__inline", "inline", true, false, true);
-		_g1152._g1196(ref line, "__forceinline", "forceinline", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc class ", "class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc struct ", "struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc __interface ", "interface ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc __interface ", "interface ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__interface ", "interface ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, " __gc[", "[", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc[", "[", true, false, true);
+		StringHelpers.ReplaceAll(ref line, " __nogc[", "[", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc[", "[", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc* ", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc *", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc ", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc* ", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc *", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc ", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__try", "try", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__finally", "finally", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__typeof", "typeof", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__inline", "inline", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__forceinline", "forceinline", true, false, true);
 	}
 
 	/// <summary>
@@ -3835,8 +3835,8 @@ internal static class _g75
 				string line = lines[getterIndex].TrimEnd('\r');
 				if (line.Replace(" ", "").Contains(property.GetterName + "("))
 				{
-					_g1152._g1198(ref line, property.GetterName, "get" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
-					line = _g1152._g1168(line) + "__property " + line.TrimStart();
+					StringHelpers.ReplaceWord(ref line, property.GetterName, "get" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
+					line = StringHelpers.GetIndent(line) + "__property " + line.TrimStart();
 					lines[getterIndex] = line;
 				}
 
@@ -3845,7 +3845,7 @@ internal static class _g75
 					string line2 = lines[nextIndex].TrimEnd('\r');
 					if (line2.Replace(" ", "").Contains(property.GetterName + "("))
 					{
-						_g1152._g1196(ref line2, property.GetterName, "get" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
+						StringHelpers.ReplaceAll(ref line2, property.GetterName, "get" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
 						lines[nextIndex] = line2;
 					}
 				}
@@ -3856,8 +3856,8 @@ internal static class _g75
 				string line = lines[setterIndex];
 				if (line.Replace(" ", "").Contains(property.SetterName + "(") && line.Contains(_g1560._g1631))
 				{
-					_g1152._g1198(ref line, property.SetterName, "set" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
-					line = _g1152._g1168(line) + "__property " + line.TrimStart();
+					StringHelpers.ReplaceWord(ref line, property.SetterName, "set" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
+					line = StringHelpers.GetIndent(line) + "__property " + line.TrimStart();
 					lines[setterIndex] = line;
 
 					if (setterIsDeclaration && FindNextMethodDefinition(lines, property.SetterName, setterIndex + 1, out nextIndex))
@@ -3866,7 +3866,7 @@ internal static class _g75
 
 						if (line2.Replace(" ", "").Contains(property.SetterName + "(") && line2.Contains(_g1560._g1631))
 						{
-							_g1152._g1196(ref line2, property.SetterName, "set" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
+							StringHelpers.ReplaceAll(ref line2, property.SetterName, "set" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
 							lines[nextIndex] = line2;
 						}
 					}
@@ -3887,7 +3887,7 @@ internal static class _g75
 		for (int index = startIndex; index < lines.Count; index++)
 		{
 			string line = lines[index].Trim();
-			if (line.Length >= 2 && !line.StartsWith(_g1521._g1525, StringComparison.Ordinal) && _g1152._g1209(line, methodName, 0, false, true) > -1)
+			if (line.Length >= 2 && !line.StartsWith(_g1521._g1525, StringComparison.Ordinal) && StringHelpers.IndexOfWord(line, methodName, 0, false, true) > -1)
 			{
 				if (_g399._g411(line, lines, index))
 				{
@@ -3921,8 +3921,8 @@ internal static class _g75
 			string line = lines[index].Trim();
 			if (line.Length >= 2 && !line.StartsWith(_g1521._g1525, StringComparison.Ordinal))
 			{
-				int nameIndex = _g1152._g1207(line, methodName, 0, false, true);
-				if (nameIndex > -1 && _g1152._g1179(line, nameIndex) && _g399._g411(line, lines, index) && _g176._g214(line, "", true))
+				int nameIndex = StringHelpers.IndexOf(line, methodName, 0, false, true);
+				if (nameIndex > -1 && StringHelpers.IsQualified(line, nameIndex) && _g399._g411(line, lines, index) && _g176._g214(line, "", true))
 				{
 					foundIndex = index;
 					return true;
@@ -3935,19 +3935,19 @@ internal static class _g75
 
 	/// <summary>
 	/// Inserts a space before the symbol when it sits between an identifier character and a
-	/// character accepted by _g1152._g1160 or a digit. The symbol must be at index 2 or later.
+	/// character accepted by StringHelpers._g1160 or a digit. The symbol must be at index 2 or later.
 	/// After an insertion the symbol is found again, but now follows a space, so the scan moves on.
 	/// </summary>
 	private static void SeparatePointerOperator(ref string line, char symbol)
 	{
 		int index = -1;
-		while ((index = _g1152._g1207(line, symbol, index + 1, true)) > -1)
+		while ((index = StringHelpers.IndexOf(line, symbol, index + 1, true)) > -1)
 		{
 			if (index - 1 > 0 && index + 1 < line.Length)
 			{
-				if (_g1152._g1159(line[index - 1]) || char.IsDigit(line[index - 1]) || line[index - 1] == '_')
+				if (StringHelpers.IsIdentifierStart(line[index - 1]) || char.IsDigit(line[index - 1]) || line[index - 1] == '_')
 				{
-					if (_g1152._g1160(line[index + 1]) || char.IsDigit(line[index + 1]))
+					if (StringHelpers._g1160(line[index + 1]) || char.IsDigit(line[index + 1]))
 					{
 						line = line.Insert(index, " ");
 					}
@@ -3958,71 +3958,71 @@ internal static class _g75
 
 	private static void ConvertWindowsPointerTypes(ref string line)
 	{
-		_g1152._g1198(ref line, "LPBOOL", "BOOL *", true, false, true);
-		_g1152._g1198(ref line, "LPBYTE", "BYTE *", true, false, true);
-		_g1152._g1198(ref line, "LPCOLORREF", "DWORD *", true, false, true);
-		_g1152._g1198(ref line, "LPDWORD", "DWORD *", true, false, true);
-		_g1152._g1198(ref line, "LPINT", "int *", true, false, true);
-		_g1152._g1198(ref line, "LPLONG", "long *", true, false, true);
-		_g1152._g1198(ref line, "LPVOID", "void *", true, false, true);
-		_g1152._g1198(ref line, "LPWORD", "WORD *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPBOOL", "BOOL *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPBYTE", "BYTE *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPCOLORREF", "DWORD *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPDWORD", "DWORD *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPINT", "int *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPLONG", "long *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPVOID", "void *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPWORD", "WORD *", true, false, true);
 
-		_g1152._g1198(ref line, "PBOOL", "BOOL *", true, false, true);
-		_g1152._g1198(ref line, "PBOOLEAN", "BOOLEAN *", true, false, true);
-		_g1152._g1198(ref line, "PBYTE", "BYTE *", true, false, true);
-		_g1152._g1198(ref line, "PCHAR", "CHAR *", true, false, true);
-		_g1152._g1198(ref line, "PDWORD", "DWORD *", true, false, true);
-		_g1152._g1198(ref line, "PDWORDLONG", "DWORDLONG *", true, false, true);
-		_g1152._g1198(ref line, "PDWORD_PTR", "DWORD_PTR *", true, false, true);
-		_g1152._g1198(ref line, "PDWORD32", "DWORD32 *", true, false, true);
-		_g1152._g1198(ref line, "PDWORD64", "DWORD64 *", true, false, true);
-		_g1152._g1198(ref line, "PFLOAT", "FLOAT *", true, false, true);
-		_g1152._g1198(ref line, "PHANDLE", "HANDLE *", true, false, true);
-		_g1152._g1198(ref line, "PHKEY", "HKEY *", true, false, true);
-		_g1152._g1198(ref line, "PINT", "int *", true, false, true);
-		_g1152._g1198(ref line, "PINT_PTR", "INT_PTR *", true, false, true);
-		_g1152._g1198(ref line, "PINT32", "INT32 *", true, false, true);
-		_g1152._g1198(ref line, "PINT64", "INT64 *", true, false, true);
-		_g1152._g1198(ref line, "PLONG", "LONG *", true, false, true);
-		_g1152._g1198(ref line, "PLONGLONG", "LONGLONG *", true, false, true);
-		_g1152._g1198(ref line, "PLONG_PTR", "LONG_PTR *", true, false, true);
-		_g1152._g1198(ref line, "PLONG32", "LONG32 *", true, false, true);
-		_g1152._g1198(ref line, "PLONG64", "LONG64 *", true, false, true);
-		_g1152._g1198(ref line, "PSHORT", "SHORT *", true, false, true);
-		_g1152._g1198(ref line, "PSIZE_T", "SIZE_T *", true, false, true);
-		_g1152._g1198(ref line, "PSSIZE_T", "SSIZE_T *", true, false, true);
-		_g1152._g1198(ref line, "PSTR", "CHAR *", true, false, true);
-		_g1152._g1198(ref line, "PTBYTE", "TBYTE *", true, false, true);
-		_g1152._g1198(ref line, "PTCHAR", "TCHAR *", true, false, true);
-		_g1152._g1198(ref line, "PUCHAR", "UCHAR *", true, false, true);
-		_g1152._g1198(ref line, "PUINT", "UINT *", true, false, true);
-		_g1152._g1198(ref line, "PUINT_PTR", "UINT_PTR *", true, false, true);
-		_g1152._g1198(ref line, "PUINT32", "UINT32 *", true, false, true);
-		_g1152._g1198(ref line, "PUINT64", "UINT64 *", true, false, true);
-		_g1152._g1198(ref line, "PULONG", "ULONG *", true, false, true);
-		_g1152._g1198(ref line, "PULONGLONG", "ULONGLONG *", true, false, true);
-		_g1152._g1198(ref line, "PULONG_PTR", "ULONG_PTR *", true, false, true);
-		_g1152._g1198(ref line, "PULONG32", "ULONG32 *", true, false, true);
-		_g1152._g1198(ref line, "PULONG64", "ULONG64 *", true, false, true);
-		_g1152._g1198(ref line, "PUSHORT", "USHORT *", true, false, true);
-		_g1152._g1198(ref line, "PVOID", "void *", true, false, true);
-		_g1152._g1198(ref line, "PWCHAR", "WCHAR *", true, false, true);
-		_g1152._g1198(ref line, "PWORD", "WORD *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PBOOL", "BOOL *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PBOOLEAN", "BOOLEAN *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PBYTE", "BYTE *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PCHAR", "CHAR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PDWORD", "DWORD *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PDWORDLONG", "DWORDLONG *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PDWORD_PTR", "DWORD_PTR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PDWORD32", "DWORD32 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PDWORD64", "DWORD64 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PFLOAT", "FLOAT *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PHANDLE", "HANDLE *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PHKEY", "HKEY *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PINT", "int *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PINT_PTR", "INT_PTR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PINT32", "INT32 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PINT64", "INT64 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PLONG", "LONG *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PLONGLONG", "LONGLONG *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PLONG_PTR", "LONG_PTR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PLONG32", "LONG32 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PLONG64", "LONG64 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PSHORT", "SHORT *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PSIZE_T", "SIZE_T *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PSSIZE_T", "SSIZE_T *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PSTR", "CHAR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PTBYTE", "TBYTE *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PTCHAR", "TCHAR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUCHAR", "UCHAR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUINT", "UINT *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUINT_PTR", "UINT_PTR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUINT32", "UINT32 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUINT64", "UINT64 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PULONG", "ULONG *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PULONGLONG", "ULONGLONG *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PULONG_PTR", "ULONG_PTR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PULONG32", "ULONG32 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PULONG64", "ULONG64 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUSHORT", "USHORT *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PVOID", "void *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PWCHAR", "WCHAR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PWORD", "WORD *", true, false, true);
 	}
 
 	private static void ConvertAlternativeOperators(ref string line)
 	{
-		_g1152._g1198(ref line, "and", "&&", true, false, true);
-		_g1152._g1198(ref line, "and_eq", "&=", true, false, true);
-		_g1152._g1198(ref line, "bitand", "&", true, false, true);
-		_g1152._g1198(ref line, "bitor", "|", true, false, true);
-		_g1152._g1198(ref line, "compl", "~", true, false, true);
-		_g1152._g1198(ref line, "not", "!", true, false, true);
-		_g1152._g1198(ref line, "not_eq", "!=", true, false, true);
-		_g1152._g1198(ref line, "or", "||", true, false, true);
-		_g1152._g1198(ref line, "or_eq", "|=", true, false, true);
-		_g1152._g1198(ref line, "xor", "^", true, false, true);
-		_g1152._g1198(ref line, "xor_eq", "^=", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "and", "&&", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "and_eq", "&=", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "bitand", "&", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "bitor", "|", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "compl", "~", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "not", "!", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "not_eq", "!=", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "or", "||", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "or_eq", "|=", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "xor", "^", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "xor_eq", "^=", true, false, true);
 	}
 
 	/// <summary>
@@ -4041,14 +4041,14 @@ internal static class _g75
 		{
 			int macroIndex = line.IndexOf("STDMETHOD(", StringComparison.Ordinal);
 			int openIndex = line.IndexOf('(');
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
-				string methodName = _g1152._g1248(line, openIndex, closeIndex);
+				string methodName = StringHelpers.GetInnerText(line, openIndex, closeIndex);
 				if (methodName.Length > 0)
 				{
-					_g1152._g1195(ref line, macroIndex, 1 + closeIndex - macroIndex, "virtual HRESULT STDMETHODCALLTYPE " + methodName);
+					StringHelpers.ReplaceRange(ref line, macroIndex, 1 + closeIndex - macroIndex, "virtual HRESULT STDMETHODCALLTYPE " + methodName);
 				}
 			}
 		}
@@ -4056,18 +4056,18 @@ internal static class _g75
 		{
 			int macroIndex = line.IndexOf("STDMETHOD_(", StringComparison.Ordinal);
 			int openIndex = line.IndexOf('(');
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
-				string insideArguments = _g1152._g1248(line, openIndex, closeIndex);
-				string[] parts = _g1152._g1205(insideArguments, ',');
+				string insideArguments = StringHelpers.GetInnerText(line, openIndex, closeIndex);
+				string[] parts = StringHelpers.SplitArguments(insideArguments, ',');
 				if (parts.Length == 2)
 				{
 					string returnType = parts[0].Trim();
 					string methodName = parts[1].Trim();
 
-					_g1152._g1195(ref line, macroIndex, 1 + closeIndex - macroIndex, "virtual " + returnType + " STDMETHODCALLTYPE " + methodName);
+					StringHelpers.ReplaceRange(ref line, macroIndex, 1 + closeIndex - macroIndex, "virtual " + returnType + " STDMETHODCALLTYPE " + methodName);
 				}
 			}
 		}
@@ -4075,17 +4075,17 @@ internal static class _g75
 		{
 			int macroIndex = line.IndexOf("STDMETHODIMP_(", StringComparison.Ordinal);
 			int openIndex = line.IndexOf('(');
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
-				string insideArguments = _g1152._g1248(line, openIndex, closeIndex);
-				string[] parts = _g1152._g1205(insideArguments, ',');
+				string insideArguments = StringHelpers.GetInnerText(line, openIndex, closeIndex);
+				string[] parts = StringHelpers.SplitArguments(insideArguments, ',');
 				if (parts.Length == 1)
 				{
 					string returnType = parts[0].Trim();
 
-					_g1152._g1195(ref line, macroIndex, 1 + closeIndex - macroIndex, returnType + " STDMETHODCALLTYPE");
+					StringHelpers.ReplaceRange(ref line, macroIndex, 1 + closeIndex - macroIndex, returnType + " STDMETHODCALLTYPE");
 				}
 			}
 		}
@@ -4101,7 +4101,7 @@ internal static class _g75
 		string trimmedLine = line.Trim();
 		if (trimmedLine == "TRY")
 		{
-			line = _g1152._g1168(line) + _g1560._g1624;
+			line = StringHelpers.GetIndent(line) + _g1560._g1624;
 			return;
 		}
 		else if (trimmedLine == "END_CATCH" || trimmedLine == "END_CATCH_ALL")
@@ -4113,17 +4113,17 @@ internal static class _g75
 		{
 			int openIndex = line.IndexOf('(');
 
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 			if (closeIndex > -1)
 			{
-				string arguments = _g1152._g1248(line, openIndex, closeIndex);
+				string arguments = StringHelpers.GetInnerText(line, openIndex, closeIndex);
 
-				string[] parts = _g1152._g1205(arguments, ',');
+				string[] parts = StringHelpers.SplitArguments(arguments, ',');
 				if (parts.Length == 2)
 				{
 					string exceptionType = parts[0].Trim();
 					string exceptionName = parts[1].Trim();
-					line = _g1152._g1168(line) + _g1560._g1569 + " (" + exceptionType + " " + exceptionName + ")";
+					line = StringHelpers.GetIndent(line) + _g1560._g1569 + " (" + exceptionType + " " + exceptionName + ")";
 					return;
 				}
 			}
@@ -4132,34 +4132,34 @@ internal static class _g75
 		{
 			int openIndex = line.IndexOf('(');
 
-			string arguments = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
+			string arguments = StringHelpers.GetInnerText(line, openIndex, ArgumentGrouping.Round);
 
-			if (_g1152._g1205(arguments, ',').Length == 1)
+			if (StringHelpers.SplitArguments(arguments, ',').Length == 1)
 			{
 				if (_g1521._g1529 == CodeType.JavaCode)
 				{
-					line = _g1152._g1168(line) + _g1560._g1569 + " (Exception " + arguments + ")";
+					line = StringHelpers.GetIndent(line) + _g1560._g1569 + " (Exception " + arguments + ")";
 					return;
 				}
 
-				line = _g1152._g1168(line) + _g1560._g1569 + " (System.Exception " + arguments + ")";
+				line = StringHelpers.GetIndent(line) + _g1560._g1569 + " (System.Exception " + arguments + ")";
 				return;
 			}
 		}
 		else if (trimmedLine.Replace(" ", "") == "THROW_LAST();")
 		{
-			line = _g1152._g1168(line) + _g1560._g1622 + ";";
+			line = StringHelpers.GetIndent(line) + _g1560._g1622 + ";";
 			return;
 		}
 		else if (trimmedLine.StartsWith("THROW(", StringComparison.Ordinal))
 		{
 			int openIndex = line.IndexOf('(');
 
-			string arguments = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
+			string arguments = StringHelpers.GetInnerText(line, openIndex, ArgumentGrouping.Round);
 
-			if (_g1152._g1205(arguments, ',').Length == 1)
+			if (StringHelpers.SplitArguments(arguments, ',').Length == 1)
 			{
-				line = _g1152._g1168(line) + _g1560._g1622 + " " + arguments + ";";
+				line = StringHelpers.GetIndent(line) + _g1560._g1622 + " " + arguments + ";";
 			}
 		}
 	}
@@ -4172,7 +4172,7 @@ internal static class _g75
 	{
 		int searchStart = 0;
 		int index;
-		while ((index = _g1152._g1209(line, _g1560._g1601 + " array", searchStart, false, _g1521._g1529 != CodeType.VBCode)) > -1)
+		while ((index = StringHelpers.IndexOfWord(line, _g1560._g1601 + " array", searchStart, false, _g1521._g1529 != CodeType.VBCode)) > -1)
 		{
 			int templateOpener = line.IndexOf('<', index);
 			if (templateOpener == -1)
@@ -4181,32 +4181,32 @@ internal static class _g75
 				continue;
 			}
 
-			int closer = _g1152._g1253(line, templateOpener);
+			int closer = StringHelpers.GetTemplateClosingIndex(line, templateOpener);
 			if (closer == -1)
 			{
 				return;
 			}
 
-			string argumentText = _g1152._g1248(line, templateOpener, closer).Trim();
+			string argumentText = StringHelpers.GetInnerText(line, templateOpener, closer).Trim();
 			if (argumentText.Length == 0)
 			{
 				return;
 			}
 
-			string[] arguments = _g1152._g1205(argumentText, ',');
+			string[] arguments = StringHelpers.SplitArguments(argumentText, ',');
 
 			string elementType = arguments[0].Trim().TrimEnd(new char[] {'^', ' '});
 			string dimensions;
 			int typeEnd;
 
 			//Array dimensions given in parentheses:
-			if (((closer + 1) < line.Length) && _g1152._g1235(line, closer + 1) == '(')
+			if (((closer + 1) < line.Length) && StringHelpers.NextNonSpaceChar(line, closer + 1) == '(')
 			{
-				int parenIndex = _g1152._g1207(line, '(', closer, false);
+				int parenIndex = StringHelpers.IndexOf(line, '(', closer, false);
 				if (_g1521._g1529 == CodeType.JavaCode)
 				{
-					string sizes = _g1152._g1248(line, parenIndex, ArgumentGrouping.Round);
-					string[] sizeParts = _g1152._g1205(sizes, ',');
+					string sizes = StringHelpers.GetInnerText(line, parenIndex, ArgumentGrouping.Round);
+					string[] sizeParts = StringHelpers.SplitArguments(sizes, ',');
 					dimensions = "[";
 					for (int i = 0; i < sizeParts.Length; i++)
 					{
@@ -4220,14 +4220,14 @@ internal static class _g75
 				}
 				else
 				{
-					dimensions = "[" + _g1152._g1248(line, parenIndex, ArgumentGrouping.Round) + "]";
+					dimensions = "[" + StringHelpers.GetInnerText(line, parenIndex, ArgumentGrouping.Round) + "]";
 				}
 
-				typeEnd = _g1152._g1216(line, parenIndex, ArgumentGrouping.Round);
+				typeEnd = StringHelpers.GetClosingIndex(line, parenIndex, ArgumentGrouping.Round);
 			}
 			else
 			{
-				string[] parts = _g1152._g1205(argumentText, ',');
+				string[] parts = StringHelpers.SplitArguments(argumentText, ',');
 				if (parts.Length == 1)
 				{
 					dimensions = "[]";
@@ -4241,11 +4241,11 @@ internal static class _g75
 					{
 						if (_g1521._g1529 == CodeType.JavaCode)
 						{
-							dimensions = _g1152._g1251(rank, "[]");
+							dimensions = StringHelpers.Repeat(rank, "[]");
 						}
 						else
 						{
-							dimensions = "[" + _g1152._g1251(rank - 1, ",") + "]";
+							dimensions = "[" + StringHelpers.Repeat(rank - 1, ",") + "]";
 						}
 
 						_g1407._g1418(ref line, rank);
@@ -4259,33 +4259,33 @@ internal static class _g75
 				typeEnd = closer;
 			}
 
-			if (_g1152._g1235(line, typeEnd + 1) == '[')
+			if (StringHelpers.NextNonSpaceChar(line, typeEnd + 1) == '[')
 			{
 				int arrayOpen = line.IndexOf('[', typeEnd + 1);
-				int arrayClose = _g1152._g1256(line, arrayOpen, ArgumentGrouping.Square);
+				int arrayClose = StringHelpers.GetLastClosingIndex(line, arrayOpen, ArgumentGrouping.Square);
 
 				line = line.Insert(arrayClose + 1, dimensions);
 
-				_g1152._g1195(ref line, index, 1 + typeEnd - index, _g1560._g1601 + " " + elementType);
+				StringHelpers.ReplaceRange(ref line, index, 1 + typeEnd - index, _g1560._g1601 + " " + elementType);
 			}
 			else
 			{
 				//Remove an initializer consisting only of empty braces:
-				if ((dimensions.IndexOf('0') > -1) && dimensions.IndexOf(',') > -1 && !_g1152._g1181(dimensions, "[] ,0") && _g1152._g1235(line, typeEnd + 1) == '{')
+				if ((dimensions.IndexOf('0') > -1) && dimensions.IndexOf(',') > -1 && !StringHelpers.ConsistsOf(dimensions, "[] ,0") && StringHelpers.NextNonSpaceChar(line, typeEnd + 1) == '{')
 				{
 					int curlyOpen = line.IndexOf('{', typeEnd);
-					int curlyClose = _g1152._g1216(line, curlyOpen, ArgumentGrouping.Curly);
+					int curlyClose = StringHelpers.GetClosingIndex(line, curlyOpen, ArgumentGrouping.Curly);
 					if (curlyClose > -1)
 					{
 						string bracedValues = line.Substring(curlyOpen, 1 + curlyClose - curlyOpen);
-						if (!_g1152._g1181(bracedValues, "{} "))
+						if (!StringHelpers.ConsistsOf(bracedValues, "{} "))
 						{
 							line = line.Remove(curlyOpen, bracedValues.Length);
 						}
 					}
 				}
 
-				_g1152._g1195(ref line, index, 1 + typeEnd - index, _g1560._g1601 + " " + elementType + dimensions);
+				StringHelpers.ReplaceRange(ref line, index, 1 + typeEnd - index, _g1560._g1601 + " " + elementType + dimensions);
 			}
 		}
 	}
@@ -4303,27 +4303,27 @@ internal static class _g75
 		if (text.TrimStart().StartsWith("[", StringComparison.Ordinal))
 		{
 			int start = text.IndexOf('[');
-			int closing = _g1152._g1256(text, start, ArgumentGrouping.Square);
+			int closing = StringHelpers.GetLastClosingIndex(text, start, ArgumentGrouping.Square);
 			attributePrefix = text.Substring(0, closing + 1).Trim();
 			text = text.Substring(closing + 1);
 		}
 
 		bool changed = false;
 		int arrayIndex = text.Length;
-		while (arrayIndex > 0 && (arrayIndex = _g1152._g1220(text, "array<", arrayIndex - 1, false, true)) > -1)
+		while (arrayIndex > 0 && (arrayIndex = StringHelpers._g1220(text, "array<", arrayIndex - 1, false, true)) > -1)
 		{
 			string before = text.Substring(0, arrayIndex).TrimEnd();
 			// Occurrences after "..." or "]" are skipped.
 			if (!before.EndsWith("...", StringComparison.Ordinal) && !before.EndsWith("]", StringComparison.Ordinal))
 			{
 				int templateOpener = text.IndexOf('<', arrayIndex);
-				int closingAngle = _g1152._g1253(text, templateOpener);
+				int closingAngle = StringHelpers.GetTemplateClosingIndex(text, templateOpener);
 				if (closingAngle == -1)
 				{
 					return;
 				}
 
-				string argumentText = _g1152._g1248(text, templateOpener, closingAngle).Trim();
+				string argumentText = StringHelpers.GetInnerText(text, templateOpener, closingAngle).Trim();
 				if (argumentText.Length == 0)
 				{
 					return;
@@ -4331,7 +4331,7 @@ internal static class _g75
 
 				int rank = 0;
 
-				string[] arguments = _g1152._g1205(argumentText, ',');
+				string[] arguments = StringHelpers.SplitArguments(argumentText, ',');
 				string elementType = arguments[0].Trim().TrimEnd(new char[] { '^', ' ' });
 
 				if (arguments.Length == 1)
@@ -4351,18 +4351,18 @@ internal static class _g75
 					}
 				}
 
-				if (_g1152._g1235(text, closingAngle + 1) == '^')
+				if (StringHelpers.NextNonSpaceChar(text, closingAngle + 1) == '^')
 				{
 					int hat = text.IndexOf('^', closingAngle);
 					text = text.Remove(hat, 1);
 				}
 
-				string rankSuffix = "[" + _g1152._g1251(rank - 1, ",") + "]";
+				string rankSuffix = "[" + StringHelpers.Repeat(rank - 1, ",") + "]";
 
 				string convertedType;
 				if (elementType.EndsWith("]", StringComparison.Ordinal))
 				{
-					int bracketIndex = _g1152._g1257(elementType, elementType.Length - 1, ArgumentGrouping.Square);
+					int bracketIndex = StringHelpers._g1257(elementType, elementType.Length - 1, ArgumentGrouping.Square);
 					if (bracketIndex > -1)
 					{
 						convertedType = elementType.Substring(0, bracketIndex) + rankSuffix + elementType.Substring(bracketIndex);
@@ -4378,7 +4378,7 @@ internal static class _g75
 				}
 
 				//Replace 'array<type>^' with 'type[]':
-				_g1152._g1195(ref text, arrayIndex, 1 + closingAngle - arrayIndex, convertedType);
+				StringHelpers.ReplaceRange(ref text, arrayIndex, 1 + closingAngle - arrayIndex, convertedType);
 				_g1407._g1418(ref text, rank);
 				changed = true;
 			}
@@ -4386,7 +4386,7 @@ internal static class _g75
 
 		if (changed)
 		{
-			line = _g1152._g1168(text) + attributePrefix + text.TrimStart();
+			line = StringHelpers.GetIndent(text) + attributePrefix + text.TrimStart();
 		}
 	}
 
@@ -4397,37 +4397,37 @@ internal static class _g75
 	{
 		//Remove the 'L' prefix of wide string literals:
 		int prefixIndex = -1;
-		while ((prefixIndex = _g1152._g1207(line, "L\"", prefixIndex + 1)) > -1)
+		while ((prefixIndex = StringHelpers.IndexOf(line, "L\"", prefixIndex + 1)) > -1)
 		{
 			line = line.Remove(prefixIndex, 1);
 		}
 
 		int macroIndex = -1;
-		while ((macroIndex = _g1152._g1209(line, "_T(", macroIndex + 1, false, true)) > -1)
+		while ((macroIndex = StringHelpers.IndexOfWord(line, "_T(", macroIndex + 1, false, true)) > -1)
 		{
 			int openIndex = line.IndexOf('(', macroIndex);
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 			if (closeIndex > -1)
 			{
-				string argument = _g1152._g1248(line, openIndex, closeIndex).Trim();
+				string argument = StringHelpers.GetInnerText(line, openIndex, closeIndex).Trim();
 				if (argument.StartsWith("\"", StringComparison.Ordinal) && argument.EndsWith("\"", StringComparison.Ordinal))
 				{
-					_g1152._g1195(ref line, macroIndex, 1 + closeIndex - macroIndex, argument);
+					StringHelpers.ReplaceRange(ref line, macroIndex, 1 + closeIndex - macroIndex, argument);
 				}
 			}
 		}
 
 		int textIndex = -1;
-		while ((textIndex = _g1152._g1209(line, "TEXT(", textIndex + 1, false, true)) > -1)
+		while ((textIndex = StringHelpers.IndexOfWord(line, "TEXT(", textIndex + 1, false, true)) > -1)
 		{
 			int openIndex = line.IndexOf('(', textIndex);
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 			if (closeIndex > -1)
 			{
-				string argument = _g1152._g1248(line, openIndex, closeIndex).Trim();
+				string argument = StringHelpers.GetInnerText(line, openIndex, closeIndex).Trim();
 				if (argument.StartsWith("\"", StringComparison.Ordinal) && argument.EndsWith("\"", StringComparison.Ordinal))
 				{
-					_g1152._g1195(ref line, textIndex, 1 + closeIndex - textIndex, argument);
+					StringHelpers.ReplaceRange(ref line, textIndex, 1 + closeIndex - textIndex, argument);
 				}
 			}
 		}
@@ -4440,7 +4440,7 @@ internal static class _g75
 	private static void ConvertWideCharLiterals(ref string line)
 	{
 		int index = -1;
-		while ((index = _g1152._g1207(line, "L'", index + 1)) > -1)
+		while ((index = StringHelpers.IndexOf(line, "L'", index + 1)) > -1)
 		{
 			if (line.Length > index + 3 && line[index + 3] == '\'')
 			{
@@ -4502,19 +4502,19 @@ internal static class _g75
 	{
 		int newIndex = -1;
 
-		while ((newIndex = _g1152._g1209(line, _g1560._g1601 + " ", newIndex + 1, false, true)) > -1)
+		while ((newIndex = StringHelpers.IndexOfWord(line, _g1560._g1601 + " ", newIndex + 1, false, true)) > -1)
 		{
 			int afterNew = newIndex + _g1560._g1601.Length;
-			string typeToken = _g1152._g1241(line.Substring(afterNew));
+			string typeToken = StringHelpers._g1241(line.Substring(afterNew));
 
 			int tokenIndex = line.IndexOf(typeToken, afterNew, StringComparison.Ordinal);
 			int tokenEnd = tokenIndex + typeToken.Length;
 
 			int insertIndex;
-			if (_g1152._g1235(line, tokenEnd) == '<')
+			if (StringHelpers.NextNonSpaceChar(line, tokenEnd) == '<')
 			{
 				int angleOpen = line.IndexOf('<', tokenEnd);
-				int angleClose = _g1152._g1253(line, angleOpen);
+				int angleClose = StringHelpers.GetTemplateClosingIndex(line, angleOpen);
 
 				if (angleClose == -1)
 				{
@@ -4532,7 +4532,7 @@ internal static class _g75
 
 			if (newIndex > 0)
 			{
-				char prevchar = _g1152._g1237(line, newIndex - 1);
+				char prevchar = StringHelpers.PreviousNonSpaceChar(line, newIndex - 1);
 				if (prevchar == ')' || prevchar == ']')
 				{
 					return;
@@ -4545,7 +4545,7 @@ internal static class _g75
 			}
 			else
 			{
-				char next = _g1152._g1235(line, insertIndex);
+				char next = StringHelpers.NextNonSpaceChar(line, insertIndex);
 				switch (next)
 				{
 					case '&':
@@ -4555,7 +4555,7 @@ internal static class _g75
 					case '^':
 						break;
 					default:
-						if (!_g1152._g1159(next) && !char.IsDigit(next))
+						if (!StringHelpers.IsIdentifierStart(next) && !char.IsDigit(next))
 						{
 							shouldHaveParentheses = true;
 						}
@@ -4628,10 +4628,10 @@ internal static class _g75
 			int index = -1;
 			while ((index = trimmed.IndexOf("defined", index + 1, StringComparison.Ordinal)) > -1)
 			{
-				if (_g1152._g1235(trimmed, index + "defined".Length) == '(' && _g1152._g1237(trimmed, index - 1) != '!')
+				if (StringHelpers.NextNonSpaceChar(trimmed, index + "defined".Length) == '(' && StringHelpers.PreviousNonSpaceChar(trimmed, index - 1) != '!')
 				{
 					int openIndex = trimmed.IndexOf('(', index + "defined".Length);
-					string defineName = _g1152._g1248(trimmed, openIndex, ArgumentGrouping.Round).Trim();
+					string defineName = StringHelpers.GetInnerText(trimmed, openIndex, ArgumentGrouping.Round).Trim();
 					bool found = false;
 
 					for (int def = 0; def < defines.Length; def++)
@@ -4674,12 +4674,12 @@ internal static class _g75
 	{
 		if (value.EndsWith(")"))
 		{
-			int splitIndex = _g1152._g1217(value, value.Length - 1, ArgumentGrouping.Round);
+			int splitIndex = StringHelpers.GetOpeningIndex(value, value.Length - 1, ArgumentGrouping.Round);
 			if (splitIndex > -1)
 			{
-				string inner = _g1152._g1248(value, splitIndex, ArgumentGrouping.Round).Trim();
+				string inner = StringHelpers.GetInnerText(value, splitIndex, ArgumentGrouping.Round).Trim();
 
-				if (_g1152._g1173(inner))
+				if (StringHelpers.IsStringLiteral(inner))
 				{
 					string before = value.Substring(0, splitIndex).TrimEnd();
 					if (_g106._g127(before))
@@ -4706,7 +4706,7 @@ internal static class _g75
 		// characters past the previous match.
 		int index = -2;
 
-		while ((index = _g1152._g1207(line, "R\"", index + 2, false, true)) > -1)
+		while ((index = StringHelpers.IndexOf(line, "R\"", index + 2, false, true)) > -1)
 		{
 			// Worked example: R"(ab)" loses the R, then the '(' (the delimiter is empty), then the
 			// ')' of the closing tag. It ends as a quote, the open tag, ab, the close tag and a
@@ -4781,9 +4781,9 @@ internal static class _g75
 				closingIndex += VerbatimCloseTag.Length;
 
 				int joinIndex = -1;
-				while ((joinIndex = _g1152._g1207(line, "+ \"\" +", joinIndex + 1)) > -1)
+				while ((joinIndex = StringHelpers.IndexOf(line, "+ \"\" +", joinIndex + 1)) > -1)
 				{
-					_g1152._g1195(ref line, joinIndex, "+ \"\" +".Length, "+");
+					StringHelpers.ReplaceRange(ref line, joinIndex, "+ \"\" +".Length, "+");
 					closingIndex -= "+ \"\" +".Length - "+".Length;
 				}
 
@@ -4799,7 +4799,7 @@ internal static class _g75
 						break;
 					}
 
-					_g1152._g1195(ref line, backslashIndex, 1, VerbatimBackslash);
+					StringHelpers.ReplaceRange(ref line, backslashIndex, 1, VerbatimBackslash);
 					closingIndex += VerbatimBackslash.Length - 1;
 				}
 
@@ -4815,7 +4815,7 @@ internal static class _g75
 						break;
 					}
 
-					_g1152._g1195(ref line, quoteIndex, 1, VerbatimDoubleQuote);
+					StringHelpers.ReplaceRange(ref line, quoteIndex, 1, VerbatimDoubleQuote);
 					closingIndex += VerbatimDoubleQuote.Length - 1;
 				}
 			}
@@ -4842,7 +4842,7 @@ internal static class _g75
 			int contentStart = index + "\"".Length + VerbatimOpenTag.Length;
 			string content = line.Substring(contentStart, closeIndex - contentStart);
 			content = content.Replace(VerbatimDoubleQuote, "\"\"");
-			content = content.Replace(VerbatimLineJoin, _g1152._g1157);
+			content = content.Replace(VerbatimLineJoin, StringHelpers.NewLine);
 			content = content.Replace(VerbatimBackslash, "\\");
 
 			int quoteIndex = line.IndexOf("\"", closeIndex);
@@ -4850,7 +4850,7 @@ internal static class _g75
 			{
 				return;
 			}
-			_g1152._g1195(ref line, index, 1 + quoteIndex - index, "@\"" + content + "\"");
+			StringHelpers.ReplaceRange(ref line, index, 1 + quoteIndex - index, "@\"" + content + "\"");
 		}
 	}
 
@@ -4872,11 +4872,11 @@ internal static class _g75
 			}
 			else if (line.TrimStart().StartsWith(_g80))
 			{
-				line = _g1152._g1168(line) + line.TrimStart().Substring(_g80.Length).TrimEnd(';');
+				line = StringHelpers.GetIndent(line) + line.TrimStart().Substring(_g80.Length).TrimEnd(';');
 			}
 			else if (line.TrimStart() == CommentMarker + _g81)
 			{
-				line = _g1152._g1168(line) + "};";
+				line = StringHelpers.GetIndent(line) + "};";
 				doBrace = true;
 			}
 

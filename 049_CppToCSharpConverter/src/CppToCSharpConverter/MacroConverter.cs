@@ -108,7 +108,7 @@ namespace CppToCSharpConverter
             // Occurrences of the name inside its own value get the DorbevoTempFlag_ suffix before
             // the value is stored.
             if (flagSelfReference)
-                _g1152._g1198(ref value, name, name + "DorbevoTempFlag_", true, false, true);
+                StringHelpers.ReplaceWord(ref value, name, name + "DorbevoTempFlag_", true, false, true);
             fileDefines[name].Add(new SimpleDefine(value, define));
         }
 
@@ -278,7 +278,7 @@ namespace CppToCSharpConverter
 
             foreach (var name in fileDefines.Keys)
             {
-                if (_g1152._g1207(line, name, 0, false, true) <= -1) continue;
+                if (StringHelpers.IndexOf(line, name, 0, false, true) <= -1) continue;
                 // A single unconditional definition is substituted in place. If that definition is
                 // invalid, the name is left untouched.
                 if (fileDefines[name].Count == 1 && !fileDefines[name][0].HasDefine)
@@ -315,7 +315,7 @@ namespace CppToCSharpConverter
                 if (!hasAlternatives) continue;
                 var elseLine = line;
                 // The #else branch keeps the name, with the DorbevoTempImmunity suffix.
-                _g1152._g1196(ref elseLine, name, name + "DorbevoTempImmunity", true, false, true);
+                StringHelpers.ReplaceAll(ref elseLine, name, name + "DorbevoTempImmunity", true, false, true);
                 alternativeLines.Add("#else");
                 alternativeLines.Add(elseLine);
                 alternativeLines.Add("#endif");
@@ -338,7 +338,7 @@ namespace CppToCSharpConverter
                 }
                 foreach (var name in fileMacros.Keys)
                 {
-                    if (_g1152._g1207(line, name, 0, false, true) <= -1) continue;
+                    if (StringHelpers.IndexOf(line, name, 0, false, true) <= -1) continue;
                     if (fileMacros[name].Count == 1 && !fileMacros[name][0].HasDefine)
                     {
                         if (fileMacros[name][0].Valid)
@@ -369,7 +369,7 @@ namespace CppToCSharpConverter
                     }
                     if (!hasAlternatives) continue;
                     var elseLine = line;
-                    _g1152._g1196(ref elseLine, name, name + "DorbevoTempImmunity", true, false, true);
+                    StringHelpers.ReplaceAll(ref elseLine, name, name + "DorbevoTempImmunity", true, false, true);
                     alternativeLines.Add("#else");
                     alternativeLines.Add(elseLine);
                     alternativeLines.Add("#endif");
@@ -385,25 +385,25 @@ namespace CppToCSharpConverter
         private void ReplaceDefine(ref string line, string name, string value, bool isDefineLine, out bool replaced, List<string> conditionalNames, bool skipScoped)
         {
             replaced = false;
-            if (_g1152._g1207(line, name, 0, false, true) <= -1) return;
+            if (StringHelpers.IndexOf(line, name, 0, false, true) <= -1) return;
             if (isDefineLine)
             {
                 var defineIndex = line.IndexOf("#define ", StringComparison.Ordinal);
                 var definition = line.Substring(defineIndex + "#define ".Length).Trim();
-                var definedName = _g1152._g1240(definition);
+                var definedName = StringHelpers.GetFirstWord(definition);
                 var definedValue = definition.Substring(definedName.Length).Trim();
                 // If the value does not mention the name, the line is kept and replaced stays
                 // false.
-                if (_g1152._g1207(definedValue, name, 0, false, true) <= -1) return;
-                _g1152._g1196(ref definedValue, name, value, true, false, true);
-                line = _g1152._g1168(line) + "#define " + definedName + " " + definedValue;
+                if (StringHelpers.IndexOf(definedValue, name, 0, false, true) <= -1) return;
+                StringHelpers.ReplaceAll(ref definedValue, name, value, true, false, true);
+                line = StringHelpers.GetIndent(line) + "#define " + definedName + " " + definedValue;
                 replaced = true;
                 return;
             }
             // A line that starts with _g1560._g1625, a space and this value is left as it is.
             if (!line.TrimStart(new char[0]).StartsWith(_g1560._g1625 + " " + value, StringComparison.Ordinal))
             {
-                _g1152._g1196(ref line, name, value, true, false, true);
+                StringHelpers.ReplaceAll(ref line, name, value, true, false, true);
                 replaced = true;
             }
         }
@@ -416,11 +416,11 @@ namespace CppToCSharpConverter
         {
             if (line.IndexOf('(') > -1)
             {
-                _g1152._g1196(ref line, name + " (", name + "(", true, false, true);
+                StringHelpers.ReplaceAll(ref line, name + " (", name + "(", true, false, true);
             }
 
             int position = -1;
-            while ((position = _g1152._g1209(line, name + "(", position + 1, false, true)) > -1)
+            while ((position = StringHelpers.IndexOfWord(line, name + "(", position + 1, false, true)) > -1)
             {
                 // Calls starting within two characters after "#define " belong to the name being
                 // defined. With the directive at index 0, every position below 10 is skipped.
@@ -431,10 +431,10 @@ namespace CppToCSharpConverter
                 }
 
                 int openIndex = position + name.Length;
-                int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+                int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
                 // A call without its closing parenthesis is left as is.
                 if (closeIndex <= -1) continue;
-                string argumentText = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
+                string argumentText = StringHelpers.GetInnerText(line, openIndex, ArgumentGrouping.Round);
                 // An empty argument list on a parameterless macro is replaced by the body with
                 // every ## removed. The replacement runs from the name through the closing
                 // parenthesis.
@@ -442,22 +442,22 @@ namespace CppToCSharpConverter
                 {
                     // Macro with no arguments.
                     string body = macro.Value;
-                    _g1152._g1196(ref body, "##", "", true, true, true);
-                    _g1152._g1195(ref line, position, 1 + closeIndex - position, body);
+                    StringHelpers.ReplaceAll(ref body, "##", "", true, true, true);
+                    StringHelpers.ReplaceRange(ref line, position, 1 + closeIndex - position, body);
                     expanded = true;
                     continue;
                 }
-                string[] arguments = _g1152._g1205(argumentText, ',');
+                string[] arguments = StringHelpers.SplitArguments(argumentText, ',');
                 // "..." counts as a parameter, so a variadic (a, ...) needs at least two
                 // arguments; any other macro needs an exact count.
                 if (arguments.Length != macro.Parameters.Length && !(macro.IsVariadic && arguments.Length >= macro.Parameters.Length)) continue;
                 string expansion = macro.Value;
                 bool isPasting;
                 // With ## in the body every occurrence of a parameter is replaced, not only those
-                // _g1250 accepts, and the ## markers are dropped.
+                // IsWordAt accepts, and the ## markers are dropped.
                 if (expansion.Contains("##"))
                 {
-                    _g1152._g1196(ref expansion, "##", "", true, true, true);
+                    StringHelpers.ReplaceAll(ref expansion, "##", "", true, true, true);
                     isPasting = true;
                 }
                 else
@@ -481,16 +481,16 @@ namespace CppToCSharpConverter
                             }
                             variadicArguments += arguments[j].Trim();
                         }
-                        _g1152._g1198(ref expansion, "__VA_ARGS__", variadicArguments, false);
+                        StringHelpers.ReplaceWord(ref expansion, "__VA_ARGS__", variadicArguments, false);
                         break;
                     }
                     // Closing up "# p" and "#@ p" lets the checks below find the operator directly
                     // before the parameter.
-                    _g1152._g1196(ref expansion, "# " + macro.Parameters[i], "#" + macro.Parameters[i], true, true, true);
-                    _g1152._g1196(ref expansion, "#@ " + macro.Parameters[i], "#@" + macro.Parameters[i], true, true, true);
+                    StringHelpers.ReplaceAll(ref expansion, "# " + macro.Parameters[i], "#" + macro.Parameters[i], true, true, true);
+                    StringHelpers.ReplaceAll(ref expansion, "#@ " + macro.Parameters[i], "#@" + macro.Parameters[i], true, true, true);
                     int parameterIndex = -1;
                     bool replace;
-                    while ((parameterIndex = _g1152._g1209(expansion, macro.Parameters[i], parameterIndex + 1, true, true)) > -1)
+                    while ((parameterIndex = StringHelpers.IndexOfWord(expansion, macro.Parameters[i], parameterIndex + 1, true, true)) > -1)
                     {
                         // A single # before the parameter yields the argument in double quotes: #x
                         // with argument foo gives "foo".
@@ -498,20 +498,20 @@ namespace CppToCSharpConverter
                         {
                             if (parameterIndex < 2 || expansion[parameterIndex - 2] != '#')
                             {
-                                _g1152._g1195(ref expansion, parameterIndex - 1, 1 + macro.Parameters[i].Length, "\"" + arguments[i].Trim() + "\"");
+                                StringHelpers.ReplaceRange(ref expansion, parameterIndex - 1, 1 + macro.Parameters[i].Length, "\"" + arguments[i].Trim() + "\"");
                                 continue;
                             }
                         }
                         // #@ before the parameter yields the argument in single quotes.
                         if (parameterIndex > 1 && expansion[parameterIndex - 1] == '@' && expansion[parameterIndex - 2] == '#')
                         {
-                            _g1152._g1195(ref expansion, parameterIndex - 2, 2 + macro.Parameters[i].Length, "'" + arguments[i].Trim() + "'");
+                            StringHelpers.ReplaceRange(ref expansion, parameterIndex - 2, 2 + macro.Parameters[i].Length, "'" + arguments[i].Trim() + "'");
                         }
                         else
                         {
-                            replace = isPasting || _g1152._g1250(expansion, macro.Parameters[i], parameterIndex);
+                            replace = isPasting || StringHelpers.IsWordAt(expansion, macro.Parameters[i], parameterIndex);
                             if (!replace) continue;
-                            _g1152._g1195(ref expansion, parameterIndex, macro.Parameters[i].Length, arguments[i].Trim());
+                            StringHelpers.ReplaceRange(ref expansion, parameterIndex, macro.Parameters[i].Length, arguments[i].Trim());
                             parameterIndex += arguments[i].Trim().Length; // prevent replacing further text in a replacement (and infinite recursion) if the replacement string contains the word replaced.
                         }
                     }
@@ -519,7 +519,7 @@ namespace CppToCSharpConverter
                 // The call, from the name through the closing parenthesis, is replaced by the
                 // expansion. The search resumes one character after the call's start, so the
                 // inserted text is searched as well.
-                _g1152._g1195(ref line, position, 1 + closeIndex - position, expansion);
+                StringHelpers.ReplaceRange(ref line, position, 1 + closeIndex - position, expansion);
                 expanded = true;
             }
         }

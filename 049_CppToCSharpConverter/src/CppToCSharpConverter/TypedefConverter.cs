@@ -71,16 +71,16 @@ namespace CppToCSharpConverter
         {
             if (name.EndsWith("]", StringComparison.Ordinal))
             {
-                var endIndex = _g1152._g1257(name, name.Length - 1, ArgumentGrouping.Square);
+                var endIndex = StringHelpers._g1257(name, name.Length - 1, ArgumentGrouping.Square);
                 var squareSection = name.Substring(endIndex, name.Length - endIndex);
                 var baseName = name.Substring(0, endIndex).TrimEnd(new char[0]);
 
                 if (group.Length > 0)
                 {
-                    var parts = _g1152._g1205(group, '.');
+                    var parts = StringHelpers.SplitArguments(group, '.');
                     var prefix = "";
                     // Prefixes are built from the last group part backwards. Group "A.B" yields
-                    // "B::name" and then "B::A::name", and each is passed to _g1198 with the bare
+                    // "B::name" and then "B::A::name", and each is passed to ReplaceWord with the bare
                     // name.
                     for (var partIndex = parts.Length - 1; partIndex >= 0; partIndex--)
                     {
@@ -88,21 +88,21 @@ namespace CppToCSharpConverter
                             prefix += "::";
                         prefix += parts[partIndex];
 
-                        _g1152._g1198(ref line, prefix + "::" + baseName, baseName, true, false, true);
+                        StringHelpers.ReplaceWord(ref line, prefix + "::" + baseName, baseName, true, false, true);
                     }
                 }
 
                 var index = -1;
-                while ((index = _g1152._g1209(line, baseName, index + 1, false, true)) > -1)
+                while ((index = StringHelpers.IndexOfWord(line, baseName, index + 1, false, true)) > -1)
                 {
                     var rest = line.Substring(index + baseName.Length);
                     rest = rest.TrimStart(' ', '*', '&');
-                    var variable = _g1152._g1241(rest);
+                    var variable = StringHelpers._g1241(rest);
                     var variableIndex = line.IndexOf(variable, index + baseName.Length, StringComparison.Ordinal);
                     // The suffix is inserted first because it lies after the alias. Replacing the
                     // alias first would shift variableIndex.
                     line = line.Insert(variableIndex + variable.Length, squareSection);
-                    _g1152._g1195(ref line, index, baseName.Length, value);
+                    StringHelpers.ReplaceRange(ref line, index, baseName.Length, value);
                 }
             }
             else
@@ -111,7 +111,7 @@ namespace CppToCSharpConverter
 
                 if (group.Length > 0)
                 {
-                    var parts = _g1152._g1205(group, '.');
+                    var parts = StringHelpers.SplitArguments(group, '.');
                     var prefix = "";
                     for (var partIndex = parts.Length - 1; partIndex >= 0; partIndex--)
                     {
@@ -119,16 +119,16 @@ namespace CppToCSharpConverter
                             prefix += "::";
                         prefix += parts[partIndex];
 
-                        _g1152._g1198(ref line, prefix + "::" + name, name, true, false, true);
+                        StringHelpers.ReplaceWord(ref line, prefix + "::" + name, name, true, false, true);
                         // changed is set for any non-empty group, even when nothing matched.
                         changed = true;
                     }
                 }
 
                 var index = -1;
-                while ((index = _g1152._g1209(line, name, index + 1, false, true)) > -1)
+                while ((index = StringHelpers.IndexOfWord(line, name, index + 1, false, true)) > -1)
                 {
-                    _g1152._g1195(ref line, index, name.Length, value);
+                    StringHelpers.ReplaceRange(ref line, index, name.Length, value);
                     changed = true;
                 }
 
@@ -141,7 +141,7 @@ namespace CppToCSharpConverter
                 var declarators = line.Substring(valueIndex + value.Length);
                 if (declarators.Contains("(")) return;
                 // This isn't used for functions, since their arguments are in a list, rather than defined separately.
-                var declaratorList = _g1152._g1205(declarators, ',');
+                var declaratorList = StringHelpers.SplitArguments(declarators, ',');
                 // A single declarator needs no change.
                 if (declaratorList.Length <= 1) return;
                 var newLine = line.Substring(0, valueIndex + value.Length).TrimEnd(new char[0]) + " " + declaratorList[0].Trim();
@@ -181,7 +181,7 @@ namespace CppToCSharpConverter
                 // For array keys the occurrence test uses the name without its bracket section.
                 if (item.EndsWith("]", StringComparison.Ordinal))
                 {
-                    var bracketIndex = _g1152._g1217(item, item.Length - 1, ArgumentGrouping.Square);
+                    var bracketIndex = StringHelpers.GetOpeningIndex(item, item.Length - 1, ArgumentGrouping.Square);
                     if (bracketIndex > -1)
                         baseName = item.Substring(0, bracketIndex).TrimEnd(new char[0]);
                     else
@@ -190,7 +190,7 @@ namespace CppToCSharpConverter
                 else
                     baseName = item;
 
-                if (_g1152._g1207(line, baseName, 0, false, true) <= -1) continue;
+                if (StringHelpers.IndexOf(line, baseName, 0, false, true) <= -1) continue;
 
                 if (typedefs[item].Count == 1 && !typedefs[item][0].HasDefine)
                 {
@@ -240,7 +240,7 @@ namespace CppToCSharpConverter
                 }
                 if (!hasAlternatives) continue;
                 var elseLine = line;
-                _g1152._g1196(ref elseLine, item, item + "DorbevoTempImmunity", true, false, true);
+                StringHelpers.ReplaceAll(ref elseLine, item, item + "DorbevoTempImmunity", true, false, true);
                 if (useBasicDirectives && _g1521._g1529 == CodeType.VBCode)
                 {
                     alternativeLines.Add("#Else");
@@ -284,7 +284,7 @@ namespace CppToCSharpConverter
                 // Temporarily replace the defined name, to do the same transformations on the rest of the statement as on other statements.
                 var nameIndex = line.LastIndexOf(name);
                 var tempLine = line;
-                _g1152._g1195(ref tempLine, nameIndex, name.Length, "DorbevoFooTemp");
+                StringHelpers.ReplaceRange(ref tempLine, nameIndex, name.Length, "DorbevoFooTemp");
                 // The placeholder keeps the alias being defined from being substituted by an
                 // earlier definition of the same name. Aliases used inside the value are resolved,
                 // and conditional ones yield alternatives.
@@ -310,7 +310,7 @@ namespace CppToCSharpConverter
                 // unsigned int UINT" it is "unsigned int".
                 var oldValue = line.Substring(valueStart, nameIndex - valueStart).Trim();
                 // Occurrences of the name inside its own value get the DorbevoTempFlag_ suffix.
-                _g1152._g1198(ref oldValue, name, name + "DorbevoTempFlag_", true, false, true);
+                StringHelpers.ReplaceWord(ref oldValue, name, name + "DorbevoTempFlag_", true, false, true);
 
                 var removedExisting = false;
                 if (scopes.Count > 0)
@@ -377,9 +377,9 @@ namespace CppToCSharpConverter
                     searchName = item.TrimStart('*', ' ');
                 else
                     searchName = item;
-                if (_g1152._g1207(line, searchName, 0, false, true) <= -1) continue;
+                if (StringHelpers.IndexOf(line, searchName, 0, false, true) <= -1) continue;
                 if (item == typedefMap[item]) continue;
-                _g1152._g1198(ref line, searchName, typedefMap[item] + (isPointer ? "* " : ""), true, false, true);
+                StringHelpers.ReplaceWord(ref line, searchName, typedefMap[item] + (isPointer ? "* " : ""), true, false, true);
             }
         }
 
@@ -391,17 +391,17 @@ namespace CppToCSharpConverter
             var trimmed = line.TrimEnd(';').TrimEnd(new char[0]);
             if (trimmed.EndsWith("]", StringComparison.Ordinal))
             {
-                var bracketIndex = _g1152._g1257(trimmed, trimmed.Length - 1, ArgumentGrouping.Square);
+                var bracketIndex = StringHelpers._g1257(trimmed, trimmed.Length - 1, ArgumentGrouping.Square);
                 if (bracketIndex > -1)
                 {
                     var squareSection = trimmed.Substring(bracketIndex, trimmed.Length - bracketIndex);
                     var beforeBrackets = trimmed.Substring(0, bracketIndex).TrimEnd(new char[0]);
-                    var lastWord = _g1152._g1245(beforeBrackets);
+                    var lastWord = StringHelpers.GetLastWord(beforeBrackets);
                     return lastWord + squareSection;
                 }
-                return _g1152._g1245(trimmed);
+                return StringHelpers.GetLastWord(trimmed);
             }
-            return _g1152._g1245(trimmed);
+            return StringHelpers.GetLastWord(trimmed);
         }
 
         /// <summary>
@@ -412,9 +412,9 @@ namespace CppToCSharpConverter
         /// </summary>
         internal static void ConvertStructTypedef(ref string line, List<string> lines, int lineIndex, string className, Dictionary<string, string> typedefMap)
         {
-            if (_g1152._g1164(line.Trim(), _g1560._g1625, false, true))
+            if (StringHelpers.StartsWithKeyword(line.Trim(), _g1560._g1625, false, true))
             {
-                _g1152._g1196(ref line, _g1560._g1625 + " ", "", false);
+                StringHelpers.ReplaceAll(ref line, _g1560._g1625 + " ", "", false);
             }
             else
                 return;
@@ -424,24 +424,24 @@ namespace CppToCSharpConverter
             string closeComment;
             _g1407._g1447(ref closeLine, out closeComment);
             if (closeLine.Trim() != "}" || closeIndex + 1 >= lines.Count) return;
-            _g1152._g1196(ref closeLine, "}", "};", false);
+            StringHelpers.ReplaceAll(ref closeLine, "}", "};", false);
             if (closeComment.Length > 0)
                 closeLine = closeLine + " //" + closeComment;
-            lines[closeIndex] = _g1152._g1168(lines[closeIndex]) + closeLine;
+            lines[closeIndex] = StringHelpers.GetIndent(lines[closeIndex]) + closeLine;
             var declarationLine = lines[closeIndex + 1].Trim();
             string declarationComment;
             _g1407._g1447(ref declarationLine, out declarationComment);
             declarationLine = declarationLine.TrimEnd(';');
             if (declarationLine.Length <= 0) return;
             lines[closeIndex + 1] = "ignore";
-            var names = _g1152._g1205(declarationLine, ',');
-            var classIndex = _g1152._g1209(line, className, 0);
+            var names = StringHelpers.SplitArguments(declarationLine, ',');
+            var classIndex = StringHelpers.IndexOfWord(line, className, 0);
             var insertedName = false;
-            var nextChar = _g1152._g1235(line, classIndex + className.Length);
+            var nextChar = StringHelpers.NextNonSpaceChar(line, classIndex + className.Length);
             string typeName;
             // In this branch the first declarator becomes the type name inserted after className,
             // and it is not mapped again below.
-            if (_g1152._g1166(line.TrimEnd(new char[0]), className) || !_g1152._g1160(nextChar))
+            if (StringHelpers.EndsWithKeyword(line.TrimEnd(new char[0]), className) || !StringHelpers._g1160(nextChar))
             {
                 insertedName = true;
                 typeName = names[0].Trim();
@@ -449,7 +449,7 @@ namespace CppToCSharpConverter
             }
             else
             {
-                typeName = _g1152._g1241(line.Substring(classIndex + className.Length));
+                typeName = StringHelpers._g1241(line.Substring(classIndex + className.Length));
             }
 
             // Without a map only the lines are rewritten.
@@ -504,7 +504,7 @@ namespace CppToCSharpConverter
                     string baseName;
                     if (name.EndsWith("]", StringComparison.Ordinal))
                     {
-                        var bracketIndex = _g1152._g1217(name, name.Length - 1, ArgumentGrouping.Square);
+                        var bracketIndex = StringHelpers.GetOpeningIndex(name, name.Length - 1, ArgumentGrouping.Square);
                         if (bracketIndex > -1)
                             baseName = name.Substring(0, bracketIndex).TrimEnd(new char[0]);
                         else
@@ -514,13 +514,13 @@ namespace CppToCSharpConverter
                         baseName = name;
                     if (_g1521._g1529 == CodeType.CSharpCode)
                     {
-                        output.Add(_g1152._g1168(line) + "#define " + _g908._g920(baseName, count));
+                        output.Add(StringHelpers.GetIndent(line) + "#define " + _g908._g920(baseName, count));
                     }
                     else
                     {
                         if (_g1521._g1529 == CodeType.VBCode)
                         {
-                            output.Add(_g1152._g1168(line) + "#Const " + _g908._g920(baseName, count) + " = True");
+                            output.Add(StringHelpers.GetIndent(line) + "#Const " + _g908._g920(baseName, count) + " = True");
                         }
                     }
                 }

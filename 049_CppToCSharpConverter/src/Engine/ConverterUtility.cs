@@ -16,13 +16,13 @@ internal static class ConverterUtility
 
 	internal static string ContentInsideBrackets(string line, int openIndex, int closeIndex)
 	{
-		return _g1152._g1248(line, openIndex, closeIndex);
+		return StringHelpers.GetInnerText(line, openIndex, closeIndex);
 	}
 
 	// text ends with identifier (as a whole word when wholeWord).
 	internal static bool EndsWithIdentifier(string text, string identifier, bool ignoreCase, bool wholeWord)
 	{
-		return _g1152._g1166(text.TrimEnd(), identifier, ignoreCase, wholeWord);
+		return StringHelpers.EndsWithKeyword(text.TrimEnd(), identifier, ignoreCase, wholeWord);
 	}
 
 	// "obj.Method(args)" gives "obj.Method".
@@ -50,7 +50,7 @@ internal static class ConverterUtility
 	// The next name (qualified) after index, skipping spaces.
 	internal static string GetNextMainToken(string line, int index, bool qualified, bool withMarkers)
 	{
-		return _g1152._g1185(line, index - 1, withMarkers, false).Trim();
+		return StringHelpers.TokenAfter(line, index - 1, withMarkers, false).Trim();
 	}
 
 	internal static int IndexOfClosingAngleBracket(string line, int openIndex)
@@ -70,7 +70,7 @@ internal static class ConverterUtility
 
 	internal static int IndexOfOutsideStrings(string line, char c, int start, bool ignoreCase)
 	{
-		return _g1152._g1207(line, c, start, true);
+		return StringHelpers.IndexOf(line, c, start, true);
 	}
 
 	internal static int IndexOfTextOutsideStrings(string line, string text, int start, bool ignoreCase, bool wholeWord)
@@ -84,12 +84,12 @@ internal static class ConverterUtility
 
 	internal static bool IsCharInsideBrackets(string line, int index, ArgumentGrouping grouping)
 	{
-		return _g1152._g1230(line, index, grouping);
+		return StringHelpers.IsInsideBrackets(line, index, grouping);
 	}
 
 	internal static bool IsNumeric(string text)
 	{
-		return _g1152.IsNumericLiteral(text);
+		return StringHelpers.IsNumericLiteral(text);
 	}
 
 	/// <summary>
@@ -104,12 +104,12 @@ internal static class ConverterUtility
 
 	internal static char NextCharInLine(string line, int index)
 	{
-		return _g1152._g1235(line, index);
+		return StringHelpers.NextNonSpaceChar(line, index);
 	}
 
 	internal static char PreviousCharInLine(string line, int index)
 	{
-		return _g1152._g1237(line, index);
+		return StringHelpers.PreviousNonSpaceChar(line, index);
 	}
 
 	internal static void ReplaceAt(ref string line, int start, int length, string replacement)

@@ -62,7 +62,7 @@ internal static class Helpers
 	internal static bool IsConstantExpression(string expression, IsDefinedConstantOrEnumValue isDefined)
 	{
 		string text = expression.Trim();
-		return _g1152.IsNumericLiteral(text) || _g1152._g1173(text) || Regex.IsMatch(text, @"^'.*'$") || Regex.IsMatch(text, @"^[A-Za-z_][\w\.:]*$") && isDefined(text);
+		return StringHelpers.IsNumericLiteral(text) || StringHelpers.IsStringLiteral(text) || Regex.IsMatch(text, @"^'.*'$") || Regex.IsMatch(text, @"^[A-Za-z_][\w\.:]*$") && isDefined(text);
 	}
 }
 

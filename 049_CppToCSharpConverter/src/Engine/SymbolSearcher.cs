@@ -7,7 +7,7 @@ internal static class SymbolSearcher
 {
 	internal static int CountOf(string text, char c, bool outsideStrings)
 	{
-		return _g1152._g1233(text, c, outsideStrings);
+		return StringHelpers.CountOf(text, c, outsideStrings);
 	}
 
 	internal static int IndexOfKeyword(string text, string word, int start, bool ignoreCase, bool outsideStrings)
@@ -22,7 +22,7 @@ internal static class SymbolSearcher
 
 	internal static int IndexOf(string text, string value, int start)
 	{
-		return _g1152._g1207(text, value, start);
+		return StringHelpers.IndexOf(text, value, start);
 	}
 
 	internal static int IndexOf(string text, string word, int start, bool ignoreCase, bool outsideStrings)
@@ -32,7 +32,7 @@ internal static class SymbolSearcher
 
 	internal static int IndexOf(string text, char c, int start, bool outsideStrings)
 	{
-		return _g1152._g1207(text, c, start, outsideStrings);
+		return StringHelpers.IndexOf(text, c, start, outsideStrings);
 	}
 
 	// The statement without literals' contents, comments and runs of spaces.
@@ -50,7 +50,7 @@ internal static class SymbolSearcher
 	// "ns::Name<T>" gives "Name".
 	internal static string GetNameOnly(string name)
 	{
-		return _g1152._g1244(name);
+		return StringHelpers.GetShortTypeName(name);
 	}
 
 	// The type name that starts the text, with its qualifiers and template arguments.

@@ -114,7 +114,7 @@ internal static class _g106
 	// C# parameters take no const: the table's word goes from the parameter.
 	internal static void _g154(ref string p0)
 	{
-		_g1152._g1198(ref p0, _g1560._g1571 + " ", "", true, false, true);
+		StringHelpers.ReplaceWord(ref p0, _g1560._g1571 + " ", "", true, false, true);
 	}
 	internal static void _g110(ref string p0, string p1)
 	{

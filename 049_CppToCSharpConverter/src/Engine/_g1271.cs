@@ -16,7 +16,7 @@ internal static class _g1271
 		if (structures != null && structures.ContainsKey(name))
 			return name;
 		List<string> fullNames;
-		string shortName = _g1152._g1244(name);
+		string shortName = StringHelpers.GetShortTypeName(name);
 		if (names.TryGetValue(shortName, out fullNames) && fullNames.Count > 0) {
 			foreach (string fullName in fullNames)
 				if (fullName == name || fullName.EndsWith("." + name))
@@ -56,7 +56,7 @@ internal static class _g1271
 				continue;
 			visited.Add(info._g82);
 			foreach (string baseType in info._g322) {
-				if (_g1152._g1244(baseType) == _g1152._g1244(baseName))
+				if (StringHelpers.GetShortTypeName(baseType) == StringHelpers.GetShortTypeName(baseName))
 					return true;
 				pending.Enqueue(baseType);
 			}

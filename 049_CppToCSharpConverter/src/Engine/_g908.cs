@@ -79,7 +79,7 @@ internal static class _g908
 				p2 = offset.Index;
 				p3 = p2 + element.Length;
 			}
-		} else if (p2 > 0 && p0[p2 - 1] == '*' && Pointers.IsOperandStart(p0.Substring(0, p2 - 1)) && _g1152._g1235(p0, p3) != '[') {
+		} else if (p2 > 0 && p0[p2 - 1] == '*' && Pointers.IsOperandStart(p0.Substring(0, p2 - 1)) && StringHelpers.NextNonSpaceChar(p0, p3) != '[') {
 			p0 = p0.Substring(0, p2 - 1) + p1 + "[0]" + p0.Substring(p3);
 			p2--;
 			p3 = p2 + p1.Length + 3;
@@ -126,7 +126,7 @@ internal static class _g908
 		// variable of its type p2 is copied, as C++ assigns it, with the copy construction the
 		// declarations get: "a = b;" gives "a = new T(b);" under the copy warning.
 		System.Text.RegularExpressions.Match assignment = System.Text.RegularExpressions.Regex.Match(p0, @"^(\s*[A-Za-z_][\w.]*\s*=)\s*([A-Za-z_]\w*)\s*;");
-		if (p1 != ParameterType.ClassicType || !assignment.Success || _g1152._g1244(_g1350._g1292(assignment.Groups[2].Value)) != _g1152._g1244(p2))
+		if (p1 != ParameterType.ClassicType || !assignment.Success || StringHelpers.GetShortTypeName(_g1350._g1292(assignment.Groups[2].Value)) != StringHelpers.GetShortTypeName(p2))
 			return;
 		p0 = assignment.Groups[1].Value + " new " + p2 + p3 + "(" + assignment.Groups[2].Value + ");" + p0.Substring(assignment.Length);
 		_g823._g838(MessageTypes.Warning, _g925);
@@ -203,7 +203,7 @@ internal static class _g908
 		// pointers, handles and types whose default is a value (p7) need none.
 		if (p2 || p3 || p4 || p5 || p6 || p7 != "null")
 			return false;
-		if (_g1152._g1207(p0, '=', 0, true) > -1 || _g1152._g1207(p0, '(', 0, true) > -1 || _g1152._g1207(p0, '{', 0, true) > -1)
+		if (StringHelpers.IndexOf(p0, '=', 0, true) > -1 || StringHelpers.IndexOf(p0, '(', 0, true) > -1 || StringHelpers.IndexOf(p0, '{', 0, true) > -1)
 			return false;
 		// A container, a recorded ref type, or a class of the file met before the declaration
 		// and named in the C++ line (an alias, such as a typedef of a pointer, is left alone).

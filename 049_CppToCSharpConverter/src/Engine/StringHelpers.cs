@@ -6,13 +6,13 @@ using System.Text;
 /// String and line helpers of the obfuscated passes (the same concept as Strings, on which they
 /// build): words outside literals, bracket matching, literal scanning, small text pieces.
 /// </summary>
-internal static class _g1152
+internal static class StringHelpers
 {
 	// Line break of the converted text.
-	internal static readonly string _g1157 = Strings.NewLine;
+	internal static readonly string NewLine = Strings.NewLine;
 
 	// A letter or '_' (identifier start).
-	internal static bool _g1159(char c)
+	internal static bool IsIdentifierStart(char c)
 	{
 		return char.IsLetter(c) || c == '_';
 	}
@@ -22,19 +22,19 @@ internal static class _g1152
 		return char.IsLetter(c) || c == '_';
 	}
 
-	internal static IEnumerable<string> _g1162(string code)
+	internal static IEnumerable<string> SplitLines(string code)
 	{
 		return Strings.SplitLines(code);
 	}
 
 	// Starts with prefix (as a whole word when wholeWord).
-	internal static bool _g1164(string text, string prefix, bool ignoreCase, bool wholeWord)
+	internal static bool StartsWithKeyword(string text, string prefix, bool ignoreCase, bool wholeWord)
 	{
 		return Strings.StartsWithKeyword(text, prefix, ignoreCase, wholeWord);
 	}
 
 	// Ends with suffix (as a whole word when wholeWord).
-	internal static bool _g1166(string text, string suffix, bool ignoreCase, bool wholeWord)
+	internal static bool EndsWithKeyword(string text, string suffix, bool ignoreCase, bool wholeWord)
 	{
 		if (!text.EndsWith(suffix, ignoreCase ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal))
 			return false;
@@ -42,19 +42,19 @@ internal static class _g1152
 		return !wholeWord || before < 0 || suffix.Length == 0 || !Strings.IsIdentifierChar(suffix[0]) || !Strings.IsIdentifierChar(text[before]);
 	}
 
-	internal static bool _g1166(string text, string suffix)
+	internal static bool EndsWithKeyword(string text, string suffix)
 	{
-		return _g1166(text, suffix, false, true);
+		return EndsWithKeyword(text, suffix, false, true);
 	}
 
 	// Leading indent.
-	internal static string _g1168(string line)
+	internal static string GetIndent(string line)
 	{
 		return Strings.GetIndent(line);
 	}
 
 	// A character literal ('a', '\n', L'x'): a #define of one becomes a char constant.
-	internal static bool _g1170(string value)
+	internal static bool IsCharLiteral(string value)
 	{
 		return System.Text.RegularExpressions.Regex.IsMatch(value.Trim(), @"^[LuU]?'(\\.[^']*|[^'\\])'$");
 	}
@@ -64,11 +64,11 @@ internal static class _g1152
 	{
 		string text = value.Trim().TrimEnd('f', 'F', 'l', 'L', 'u', 'U', 'd', 'D');
 		double number;
-		return text.Length > 0 && (double.TryParse(text, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, out number) || _g1187(text, 0));
+		return text.Length > 0 && (double.TryParse(text, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, out number) || IsBeyondIntRange(text, 0));
 	}
 
 	// A string literal.
-	internal static bool _g1173(string value)
+	internal static bool IsStringLiteral(string value)
 	{
 		string text = value.Trim();
 		if (text.StartsWith("L"))
@@ -84,7 +84,7 @@ internal static class _g1152
 	/// <summary>
 	/// The name at nameIndex is qualified ("X::name"); qualifierEnd is the index of that "::".
 	/// </summary>
-	internal static bool _g1179(string line, int nameIndex, out int qualifierEnd)
+	internal static bool IsQualified(string line, int nameIndex, out int qualifierEnd)
 	{
 		qualifierEnd = -1;
 		int index = nameIndex - 1;
@@ -97,14 +97,14 @@ internal static class _g1152
 		return false;
 	}
 
-	internal static bool _g1179(string line, int nameIndex)
+	internal static bool IsQualified(string line, int nameIndex)
 	{
 		int qualifierEnd;
-		return _g1179(line, nameIndex, out qualifierEnd);
+		return IsQualified(line, nameIndex, out qualifierEnd);
 	}
 
 	// Every character of value is one of characters.
-	internal static bool _g1181(string value, string characters)
+	internal static bool ConsistsOf(string value, string characters)
 	{
 		if (value.Length == 0)
 			return false;
@@ -115,7 +115,7 @@ internal static class _g1152
 	}
 
 	// The text before index.
-	internal static string _g1184(string line, int index, bool fromLastWord)
+	internal static string TextBefore(string line, int index, bool fromLastWord)
 	{
 		if (index < 0)
 			return "";
@@ -126,7 +126,7 @@ internal static class _g1152
 	/// The token after index: its leading spaces, a (qualified, templated) name and, with
 	/// withMarkers, the pointer/reference markers and spaces after it.
 	/// </summary>
-	internal static string _g1185(string line, int index, bool withMarkers, bool operators)
+	internal static string TokenAfter(string line, int index, bool withMarkers, bool operators)
 	{
 		int start = index + 1, end = start;
 		while (end < line.Length && line[end] == ' ')
@@ -148,7 +148,7 @@ internal static class _g1152
 	}
 
 	// A number at index too large for int.
-	internal static bool _g1187(string value, int index)
+	internal static bool IsBeyondIntRange(string value, int index)
 	{
 		string text = value.Substring(index).Trim().TrimEnd('u', 'U', 'l', 'L');
 		long number;
@@ -157,34 +157,34 @@ internal static class _g1152
 		return long.TryParse(text, out number) && (number > int.MaxValue || number < int.MinValue);
 	}
 
-	internal static void _g1195(ref string line, int start, int length, string replacement)
+	internal static void ReplaceRange(ref string line, int start, int length, string replacement)
 	{
 		Strings.ReplaceRange(ref line, start, length, replacement);
 	}
 
 	// Replaces every occurrence (not as words), outside literals when outsideStrings.
-	internal static void _g1196(ref string line, string oldText, string replacement, bool outsideStrings)
+	internal static void ReplaceAll(ref string line, string oldText, string replacement, bool outsideStrings)
 	{
 		Strings.ReplaceAll(ref line, oldText, replacement, false, false, outsideStrings);
 	}
 
-	internal static void _g1196(ref string line, string oldText, string replacement, bool outsideStrings, bool ignoreCase, bool unused)
+	internal static void ReplaceAll(ref string line, string oldText, string replacement, bool outsideStrings, bool ignoreCase, bool unused)
 	{
 		Strings.ReplaceAll(ref line, oldText, replacement, false, ignoreCase, outsideStrings);
 	}
 
 	// Replaces every whole-word occurrence.
-	internal static void _g1198(ref string line, string oldText, string replacement, bool wholeWord, bool ignoreCase, bool outsideStrings)
+	internal static void ReplaceWord(ref string line, string oldText, string replacement, bool wholeWord, bool ignoreCase, bool outsideStrings)
 	{
 		Strings.ReplaceAll(ref line, oldText, replacement, wholeWord, ignoreCase, outsideStrings);
 	}
 
-	internal static void _g1198(ref string line, string oldText, string replacement, bool wholeWord)
+	internal static void ReplaceWord(ref string line, string oldText, string replacement, bool wholeWord)
 	{
 		Strings.ReplaceAll(ref line, oldText, replacement, wholeWord, false, true);
 	}
 
-	internal static string[] _g1205(string text, char separator)
+	internal static string[] SplitArguments(string text, char separator)
 	{
 		return Strings.SplitArguments(text, separator);
 	}
@@ -208,41 +208,41 @@ internal static class _g1152
 		return found;
 	}
 
-	internal static int _g1207(string text, string word, int start, bool ignoreCase, bool outsideStrings)
+	internal static int IndexOf(string text, string word, int start, bool ignoreCase, bool outsideStrings)
 	{
 		return Strings.IndexOfWord(text, word, start, ignoreCase, outsideStrings);
 	}
 
-	internal static int _g1207(string text, char c, int start, bool outsideStrings)
+	internal static int IndexOf(string text, char c, int start, bool outsideStrings)
 	{
 		if (start >= text.Length)
 			return -1;
 		return (outsideStrings ? Strings.CodeOnly(text) : text).IndexOf(c, Math.Max(start, 0));
 	}
 
-	internal static int _g1207(string text, string value, int start)
+	internal static int IndexOf(string text, string value, int start)
 	{
 		return start > text.Length ? -1 : text.IndexOf(value, Math.Max(start, 0), StringComparison.Ordinal);
 	}
 
-	internal static int _g1209(string text, string word, int start, bool ignoreCase, bool outsideStrings)
+	internal static int IndexOfWord(string text, string word, int start, bool ignoreCase, bool outsideStrings)
 	{
 		return Strings.IndexOfWord(text, word, start, ignoreCase, outsideStrings);
 	}
 
-	internal static int _g1209(string text, string word, int start)
+	internal static int IndexOfWord(string text, string word, int start)
 	{
 		return Strings.IndexOfWord(text, word, start, false, true);
 	}
 
-	internal static int _g1216(string text, int openIndex, ArgumentGrouping grouping)
+	internal static int GetClosingIndex(string text, int openIndex, ArgumentGrouping grouping)
 	{
 		return Strings.GetClosingIndex(text, openIndex, grouping);
 	}
 
 	// The closing bracket of the group at openIndex and of the groups that follow it directly:
 	// "[2][3]" is taken whole.
-	internal static int _g1256(string text, int openIndex, ArgumentGrouping grouping)
+	internal static int GetLastClosingIndex(string text, int openIndex, ArgumentGrouping grouping)
 	{
 		int closeIndex = Strings.GetClosingIndex(text, openIndex, grouping);
 		while (closeIndex > -1 && closeIndex + 1 < text.Length && text[closeIndex + 1] == text[openIndex] && Strings.GetClosingIndex(text, closeIndex + 1, grouping) > -1)
@@ -250,7 +250,7 @@ internal static class _g1152
 		return closeIndex;
 	}
 
-	internal static int _g1217(string text, int closeIndex, ArgumentGrouping grouping)
+	internal static int GetOpeningIndex(string text, int closeIndex, ArgumentGrouping grouping)
 	{
 		return Strings.GetOpeningIndex(text, closeIndex, grouping);
 	}
@@ -261,25 +261,25 @@ internal static class _g1152
 	}
 
 	// Closing '>' of the template argument list opened at openIndex.
-	internal static int _g1253(string text, int openIndex)
+	internal static int GetTemplateClosingIndex(string text, int openIndex)
 	{
 		return Strings.GetClosingIndex(text, openIndex, ArgumentGrouping.Angle);
 	}
 
-	internal static void _g1218(ref string line)
+	internal static void CollapseSpaces(ref string line)
 	{
 		Strings.CollapseSpaces(ref line);
 	}
 
 	// index lies inside a string or char literal or a // comment.
-	internal static bool _g1225(string line, int index)
+	internal static bool IsInLiteralOrComment(string line, int index)
 	{
 		string code = Strings.CodeOnly(line);
 		return index >= code.Length || index < line.Length && code[index] != line[index] || index > 0 && index < code.Length && code[index] == ' ' && InLiteral(line, index);
 	}
 
 	// index lies inside a string literal that the line leaves open.
-	internal static bool _g1226(string line, int index)
+	internal static bool IsInOpenLiteral(string line, int index)
 	{
 		return InLiteral(line, index);
 	}
@@ -308,13 +308,13 @@ internal static class _g1152
 	}
 
 	// End index of the char literal starting at index; -1 when unclosed.
-	internal static int _g1228(string line, int index)
+	internal static int GetCharLiteralEnd(string line, int index)
 	{
 		return LiteralEnd(line, index, '\'');
 	}
 
 	// End index of the string literal starting at index (the line's end when unclosed).
-	internal static int _g1229(string line, int index)
+	internal static int GetStringLiteralEnd(string line, int index)
 	{
 		int end = LiteralEnd(line, index, '"');
 		return end < 0 ? line.Length - 1 : end;
@@ -332,7 +332,7 @@ internal static class _g1152
 	}
 
 	// index lies inside an open bracket of the grouping.
-	internal static bool _g1230(string text, int index, ArgumentGrouping grouping)
+	internal static bool IsInsideBrackets(string text, int index, ArgumentGrouping grouping)
 	{
 		char open, close;
 		Strings.Brackets(grouping, out open, out close);
@@ -347,7 +347,7 @@ internal static class _g1152
 		return depth > 0;
 	}
 
-	internal static int _g1233(string text, string value, bool outsideStrings)
+	internal static int CountOf(string text, string value, bool outsideStrings)
 	{
 		string searched = outsideStrings ? Strings.CodeOnly(text) : text;
 		int count = 0, index = -1;
@@ -356,13 +356,13 @@ internal static class _g1152
 		return count;
 	}
 
-	internal static int _g1233(string text, char value, bool outsideStrings)
+	internal static int CountOf(string text, char value, bool outsideStrings)
 	{
-		return _g1233(text, value.ToString(), outsideStrings);
+		return CountOf(text, value.ToString(), outsideStrings);
 	}
 
 	// First non-space char at or after index ('\0' if none).
-	internal static char _g1235(string line, int index)
+	internal static char NextNonSpaceChar(string line, int index)
 	{
 		for (int i = Math.Max(index, 0); i < line.Length; i++)
 			if (!char.IsWhiteSpace(line[i]))
@@ -371,7 +371,7 @@ internal static class _g1152
 	}
 
 	// Last non-space char at or before index ('\0' if none).
-	internal static char _g1237(string line, int index)
+	internal static char PreviousNonSpaceChar(string line, int index)
 	{
 		for (int i = Math.Min(index, line.Length - 1); i >= 0; i--)
 			if (!char.IsWhiteSpace(line[i]))
@@ -380,7 +380,7 @@ internal static class _g1152
 	}
 
 	// First token: a word, or a run of operator characters.
-	internal static string _g1238(string text)
+	internal static string GetFirstToken(string text)
 	{
 		string trimmed = text.TrimStart();
 		if (trimmed.Length == 0)
@@ -393,7 +393,7 @@ internal static class _g1152
 	}
 
 	// First word.
-	internal static string _g1240(string text)
+	internal static string GetFirstWord(string text)
 	{
 		return Strings.GetFirstWord(text);
 	}
@@ -407,7 +407,7 @@ internal static class _g1152
 	/// Short name of a type: template arguments and pointer/reference markers dropped, the
 	/// last part of a qualified name.
 	/// </summary>
-	internal static string _g1244(string typeName)
+	internal static string GetShortTypeName(string typeName)
 	{
 		string name = typeName.Trim();
 		int angle = name.IndexOf('<');
@@ -419,7 +419,7 @@ internal static class _g1152
 	}
 
 	// Last word.
-	internal static string _g1245(string text)
+	internal static string GetLastWord(string text)
 	{
 		return Strings.GetLastWord(text);
 	}
@@ -430,25 +430,25 @@ internal static class _g1152
 	}
 
 	// Text between the bracket at openIndex and closeIndex.
-	internal static string _g1248(string line, int openIndex, int closeIndex)
+	internal static string GetInnerText(string line, int openIndex, int closeIndex)
 	{
 		if (openIndex < 0 || closeIndex <= openIndex)
 			return "";
 		return line.Substring(openIndex + 1, closeIndex - openIndex - 1);
 	}
 
-	internal static string _g1248(string line, int openIndex, ArgumentGrouping grouping)
+	internal static string GetInnerText(string line, int openIndex, ArgumentGrouping grouping)
 	{
 		return Strings.GetInnerText(line, openIndex, grouping);
 	}
 
 	// word stands as a whole word at index.
-	internal static bool _g1250(string text, string word, int index)
+	internal static bool IsWordAt(string text, string word, int index)
 	{
 		return Strings.IndexOfWord(text, word, index, false, false) == index;
 	}
 
-	internal static string _g1251(int count, string text)
+	internal static string Repeat(int count, string text)
 	{
 		StringBuilder result = new StringBuilder();
 		for (int i = 0; i < count; i++)
