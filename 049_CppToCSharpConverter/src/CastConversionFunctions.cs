@@ -105,7 +105,7 @@ internal static class CastConversionFunctions
 				return;
 			} //end if
 			string strPointedType, strPointedNamespace, strPointedVariable;
-			_g1407._g1469(strInBetweenText, out strPointedType, out strPointedNamespace, out strPointedVariable);
+			CodeHelpers.SplitTypeName(strInBetweenText, out strPointedType, out strPointedNamespace, out strPointedVariable);
 			_g1639 objInfo = new _g1639(strPointedType, false, blnIsPointer, blnIsZCHandle, ParameterType.ClassicType, false, strPointedNamespace, strPointedVariable, false, 0, - 1, false);
 			if (objInfo._g327 || objInfo._g328)
 			{

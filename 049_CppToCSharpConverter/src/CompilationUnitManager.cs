@@ -390,7 +390,7 @@ internal static class CompilationUnitManager
 			{
 				stringName = StringHelpers._g1241(line.TrimStart().Substring("throw ".Length));
 			} //end if
-			if (stringName.Length > 0 && _g1407._g1446(stringName))
+			if (stringName.Length > 0 && CodeHelpers.IsQualifiedName(stringName))
 			{
 				_g313 classInfo = FindStructure(stringName);
 				if (classInfo != null)
@@ -753,7 +753,7 @@ internal static class CompilationUnitManager
 	}
 	internal static bool HasSingleParameterDefinition(string name, Dictionary<string, List<MethodDetail>> currentDefinitions, KeyedLists<MethodDetail> otherDefinitions)
 	{
-		if (_g1407._g1446(name))
+		if (CodeHelpers.IsQualifiedName(name))
 		{ //currently maintained entries
 			string currStructure = _g1031._g1062;
 			if (currStructure.Length == 0)

@@ -18,7 +18,7 @@ internal static class _g1486 {
     internal static void _g1491() {
         Statements.ClearLocalVariables();
         FunctionTranslator.ResetCoutFormatting();
-        _g1407._g1474();
+        CodeHelpers.Reset();
     }
     internal static void _g1492(System.Collections.Generic.List<string> lines, int methodLineIndex, System.Text.StringBuilder movedDeclarations, bool keepStaticModifier, System.Collections.Generic.List<MethodReturningAddressSpecifierWhenParameterized> conversionItems, System.Collections.Generic.Dictionary<string, string> typeMappings, System.Collections.Generic.List<string> staticLocalNames, string methodName) {
         int depth = 0;
@@ -27,7 +27,7 @@ internal static class _g1486 {
         for (int i = methodLineIndex + 1; i < lines.Count; i++) {
             string line = lines[i];
             string comment;
-            _g1407._g1447(ref line, out comment);
+            CodeHelpers.ExtractComment(ref line, out comment);
             if (line.Trim() == "{")
                 depth++;
             else if (_g399._g413(line.Trim()))
@@ -42,7 +42,7 @@ internal static class _g1486 {
                 bool declarationFlag;
                 if (_g176._g197(line, out declarationFlag) && StringHelpers.StartsWithKeyword(line.Trim(), _g1560._g1617 + " ", false, true))
                 {
-                    lines[i] = _g1407._g1438(lines[i]);
+                    lines[i] = CodeHelpers.CommentOut(lines[i]);
                     _g823._g840(lines, i, MessageTypes.Note, "This static local variable declaration (not allowed in C#) has been moved just prior to the method:");
                     i++;
                     _g823._g839(movedDeclarations, MessageTypes.Note, "This was formerly a static local variable declaration (not allowed in C#):");
@@ -122,7 +122,7 @@ internal static class _g1486 {
         switch (block.Kind) {
         case BlockType.IfBlock:
         case BlockType.ElseIfBlock:
-            nextLine = _g1407._g1454(lines, lineIndex + 1, false);
+            nextLine = CodeHelpers.GetNextNonEmptyLineIndex(lines, lineIndex + 1, false);
             // When the next line found starts with the _g1560._g1577 token, popping stops so the
             // enclosing blocks stay open. A result of -1 or below means no line was found.
             if (nextLine <= -1 || !StringHelpers.StartsWithKeyword(lines[nextLine].Trim(), _g1560._g1577, false, true))
@@ -131,7 +131,7 @@ internal static class _g1486 {
             return;
         case BlockType.TryBlock:
         case BlockType.CatchBlock:
-            nextLine = _g1407._g1454(lines, lineIndex + 1, false);
+            nextLine = CodeHelpers.GetNextNonEmptyLineIndex(lines, lineIndex + 1, false);
             // Same rule as above, with either of two following tokens.
             if (nextLine <= -1 || !StringHelpers.StartsWithKeyword(lines[nextLine].Trim(), _g1560._g1569, false, true) && !StringHelpers.StartsWithKeyword(lines[nextLine].Trim(), _g1560._g1585, false, true))
                 return;

@@ -356,10 +356,10 @@ static class _g1497
         if (!isPointer && equalsIndex > -1 && typeKind == ParameterType.ClassicType)
         {
             string initialValue = declaration.Substring(equalsIndex + 1).TrimStart(new char[0]).TrimEnd(new char[] { ';', ' ' });
-            // This needs the _g275._g278 switch, an initial value that _g1407._g1446 accepts, and
+            // This needs the _g275._g278 switch, an initial value that CodeHelpers.IsQualifiedName accepts, and
             // a derived type equal to typeName. The value is then wrapped in an explicit
             // construction and a warning is logged.
-            if (_g275._g278 && _g1407._g1446(initialValue) && StringHelpers.GetShortTypeName(_g1350._g1292(initialValue)) == typeName)
+            if (_g275._g278 && CodeHelpers.IsQualifiedName(initialValue) && StringHelpers.GetShortTypeName(_g1350._g1292(initialValue)) == typeName)
             {
                 declaration = declaration.Substring(0, equalsIndex).TrimEnd(new char[0]) + " = new " + typeName + genericArguments + "(" + initialValue + ")";
 
@@ -1005,14 +1005,14 @@ static class _g1497
             }
 
             result = result + StringHelpers.NewLine + indent + "{";
-            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + _g1560._g1589;
-            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + "{";
-            result = result + StringHelpers.NewLine + _g1407._g1435 + _g1407._g1435 + indent + _g1560._g1614 + " " + fieldName + ";";
-            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + "}";
-            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + _g1560._g1616;
-            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + "{";
-            result = result + StringHelpers.NewLine + _g1407._g1435 + _g1407._g1435 + indent + fieldName + " = " + _g1560._g1629 + ";";
-            result = result + StringHelpers.NewLine + _g1407._g1435 + indent + "}";
+            result = result + StringHelpers.NewLine + CodeHelpers.Indent + indent + _g1560._g1589;
+            result = result + StringHelpers.NewLine + CodeHelpers.Indent + indent + "{";
+            result = result + StringHelpers.NewLine + CodeHelpers.Indent + CodeHelpers.Indent + indent + _g1560._g1614 + " " + fieldName + ";";
+            result = result + StringHelpers.NewLine + CodeHelpers.Indent + indent + "}";
+            result = result + StringHelpers.NewLine + CodeHelpers.Indent + indent + _g1560._g1616;
+            result = result + StringHelpers.NewLine + CodeHelpers.Indent + indent + "{";
+            result = result + StringHelpers.NewLine + CodeHelpers.Indent + CodeHelpers.Indent + indent + fieldName + " = " + _g1560._g1629 + ";";
+            result = result + StringHelpers.NewLine + CodeHelpers.Indent + indent + "}";
             result = result + StringHelpers.NewLine + indent + "}";
         }
 
@@ -1316,7 +1316,7 @@ static class _g1497
 
                         if (extraCode != null)
                         {
-                            extraCode.Append(StringHelpers.NewLine + wrapper + StringHelpers.NewLine + wrapperIndent + "{" + StringHelpers.NewLine + wrapperIndent + _g1407._g1435 + (StringHelpers.IndexOfWord(wrapper, _g1560._g1631, 0, false, true) > -1 ? "" : _g1560._g1614 + " ") + methodName + "(" + argumentList + ");" + StringHelpers.NewLine + wrapperIndent + "}");
+                            extraCode.Append(StringHelpers.NewLine + wrapper + StringHelpers.NewLine + wrapperIndent + "{" + StringHelpers.NewLine + wrapperIndent + CodeHelpers.Indent + (StringHelpers.IndexOfWord(wrapper, _g1560._g1631, 0, false, true) > -1 ? "" : _g1560._g1614 + " ") + methodName + "(" + argumentList + ");" + StringHelpers.NewLine + wrapperIndent + "}");
                         }
                     }
                 }
@@ -1356,7 +1356,7 @@ static class _g1497
 
                 // If the initializers are inside #if blocks, copy the '{' into each branch:
                 int endifIndex;
-                if (braceIndex > lineIndex + 1 && _g1407._g1445(lines, "#endif", lineIndex + 1, braceIndex - lineIndex, true, false, out endifIndex))
+                if (braceIndex > lineIndex + 1 && CodeHelpers.FindLineStartingWith(lines, "#endif", lineIndex + 1, braceIndex - lineIndex, true, false, out endifIndex))
                 {
                     string braceLine = lines[braceIndex];
                     // The old '{' line is overwritten with the marker "ignore" rather than
@@ -1440,8 +1440,8 @@ static class _g1497
                 // The header keeps only the text before the ':'.
                 line = line.Substring(0, colonIndex);
 
-                // Assignments are indented one _g1407._g1435 deeper than the header.
-                string bodyIndent = StringHelpers.GetIndent(line) + _g1407._g1435;
+                // Assignments are indented one CodeHelpers.Indent deeper than the header.
+                string bodyIndent = StringHelpers.GetIndent(line) + CodeHelpers.Indent;
 
                 string[] initializers = StringHelpers.SplitArguments(initializerText, ',');
 
@@ -1732,7 +1732,7 @@ static class _g1497
                         // All stars are removed before the array suffix is placed.
                         line = line.Remove(starIndex, starCount);
 
-                        _g1407._g1444(ref line, starIndex);
+                        CodeHelpers.KeepWordsApartAt(ref line, starIndex);
 
                         StringHelpers.CollapseSpaces(ref line);
 
@@ -1785,7 +1785,7 @@ static class _g1497
                     returnType = StringHelpers.TextBefore(line, ampersandIndex, false).Trim();
                     line = line.Remove(ampersandIndex, 1);
 
-                    _g1407._g1444(ref line, ampersandIndex);
+                    CodeHelpers.KeepWordsApartAt(ref line, ampersandIndex);
 
                     StringHelpers.CollapseSpaces(ref line);
                 }
@@ -1795,7 +1795,7 @@ static class _g1497
                     returnType = StringHelpers.TextBefore(line, percentIndex, false).Trim();
                     line = line.Remove(percentIndex, 1);
 
-                    _g1407._g1444(ref line, percentIndex);
+                    CodeHelpers.KeepWordsApartAt(ref line, percentIndex);
 
                     StringHelpers.CollapseSpaces(ref line);
 
@@ -2670,7 +2670,7 @@ static class _g1497
         {
             text = lines[index];
 
-            _g1407._g1447(ref text, out comment);
+            CodeHelpers.ExtractComment(ref text, out comment);
 
             if (text.Trim() == "{")
             {
@@ -2686,7 +2686,7 @@ static class _g1497
                 else
                 {
                     // Prefix normal code with tabs:
-                    lines[index] = _g1407._g1435 + lines[index];
+                    lines[index] = CodeHelpers.Indent + lines[index];
                 }
             }
             else if (_g399._g413(text.Trim()))
@@ -2697,7 +2697,7 @@ static class _g1497
                 {
                     // Inserting at index puts the accessor's '}' above the method's closing brace,
                     // which moves to index + 1. With a setter, the set stub goes between the two.
-                    lines.Insert(index, _g1407._g1435 + indent + "}");
+                    lines.Insert(index, CodeHelpers.Indent + indent + "}");
 
                     if (!hasSetter)
                     {
@@ -2705,25 +2705,25 @@ static class _g1497
                     }
                     else
                     {
-                        lines.Insert(index + 1, _g1407._g1435 + indent + _g1560._g1616);
-                        lines.Insert(index + 2, _g1407._g1435 + indent + "{");
+                        lines.Insert(index + 1, CodeHelpers.Indent + indent + _g1560._g1616);
+                        lines.Insert(index + 2, CodeHelpers.Indent + indent + "{");
                         // The stub holds only a comment line built from _g823._g826 and the
                         // Windows Forms product name; the method returns right after it.
                         lines.Insert(index + 3, "//" + _g823._g826 + System.Windows.Forms.Application.ProductName + " cannot determine the 'set' logic for this indexer:");
-                        lines.Insert(index + 4, _g1407._g1435 + indent + "}");
+                        lines.Insert(index + 4, CodeHelpers.Indent + indent + "}");
                         return;
                     }
                 }
                 else
                 {
                     // Prefix normal code with tabs:
-                    lines[index] = _g1407._g1435 + lines[index];
+                    lines[index] = CodeHelpers.Indent + lines[index];
                 }
             }
             else
             {
                 // Prefix normal code with tabs:
-                lines[index] = _g1407._g1435 + lines[index];
+                lines[index] = CodeHelpers.Indent + lines[index];
             }
         }
     }
@@ -2769,7 +2769,7 @@ static class _g1497
 
             string comment;
 
-            _g1407._g1447(ref text, out comment);
+            CodeHelpers.ExtractComment(ref text, out comment);
 
             // Every line of the block is removed, braces included, and index steps back so the
             // next line is read at the same position.
@@ -2923,7 +2923,7 @@ static class _g1497
 
             string comment;
 
-            _g1407._g1447(ref text, out comment);
+            CodeHelpers.ExtractComment(ref text, out comment);
 
             if (_g908._g929(text, out commentType))
             {
@@ -3257,7 +3257,7 @@ static class _g1497
         {
             string text = lines[index];
             string comment;
-            _g1407._g1447(ref text, out comment);
+            CodeHelpers.ExtractComment(ref text, out comment);
 
             if (_g908._g929(text, out commentType))
             {
@@ -3308,7 +3308,7 @@ static class _g1497
                 {
                     // Here the setter header must start the line, unlike the getter test below.
                     inSetter = true;
-                    accessorIndent = _g1407._g1442(indent, text);
+                    accessorIndent = CodeHelpers.GetExtraIndent(indent, text);
                     int parenIndex = text.IndexOf('(');
                     if (parenIndex > -1)
                     {
@@ -3321,7 +3321,7 @@ static class _g1497
                 else if (StringHelpers.IndexOf(text, " " + _g1560._g1589, 0, false, true) > -1 || StringHelpers.IndexOf(text, "^" + _g1560._g1589, 0, false, true) > -1)
                 {
                     inSetter = false;
-                    accessorIndent = _g1407._g1442(indent, text);
+                    accessorIndent = CodeHelpers.GetExtraIndent(indent, text);
                     int parenIndex = text.IndexOf('(');
                     if (parenIndex > -1)
                     {
@@ -3587,7 +3587,7 @@ static class _g1497
 
     /// <summary>
     /// Wraps a method body in an accessor block. After the opening '{' the accessor keyword and a
-    /// new '{' are inserted, inner lines gain one _g1407._g1435, and a '}' goes before the method's
+    /// new '{' are inserted, inner lines gain one CodeHelpers.Indent, and a '}' goes before the method's
     /// closing brace. For a setter, valueName becomes _g1560._g1629 in body lines.
     /// </summary>
     private static void AddAccessorBody(List<string> lines, string accessorKeyword, string valueName, int startIndex, string indent, out int closingIndex)
@@ -3602,7 +3602,7 @@ static class _g1497
 
             string comment;
 
-            _g1407._g1447(ref text, out comment);
+            CodeHelpers.ExtractComment(ref text, out comment);
 
             if (text.Trim() == "{")
             {
@@ -3617,7 +3617,7 @@ static class _g1497
                 else
                 {
                     // Prefix normal code with tabs:
-                    lines[index] = _g1407._g1435 + lines[index];
+                    lines[index] = CodeHelpers.Indent + lines[index];
                 }
             }
             else if (_g399._g413(text.Trim()))
@@ -3629,19 +3629,19 @@ static class _g1497
                     // '}', with the method's own '}' at closingIndex + 1. It stays -1 when the
                     // body never closes.
                     closingIndex = index;
-                    lines.Insert(index, _g1407._g1435 + indent + "}");
+                    lines.Insert(index, CodeHelpers.Indent + indent + "}");
                     break;
                 }
                 else
                 {
                     // Prefix normal code with tabs:
-                    lines[index] = _g1407._g1435 + lines[index];
+                    lines[index] = CodeHelpers.Indent + lines[index];
                 }
             }
             else
             {
                 // Prefix normal code with tabs:
-                lines[index] = _g1407._g1435 + lines[index];
+                lines[index] = CodeHelpers.Indent + lines[index];
 
                 // Brace lines are not touched; only ordinary lines have valueName replaced.
                 if (accessorKeyword == _g1560._g1616)
@@ -4245,7 +4245,7 @@ static class _g1497
                 string genericText;
                 string arrayText;
 
-                _g1407._g1469(firstType, out baseType, out genericText, out arrayText);
+                CodeHelpers.SplitTypeName(firstType, out baseType, out genericText, out arrayText);
 
                 Statements.RecordMemberDetail(variableName, true, false, false, "", false, baseType, false, nestingLevel + 1, false, isPointer, isHandle, ParameterType.None, false, false, 0, false, arrayText, genericText, false, "", _g1031._g1045(baseType), false, false);
             }

@@ -174,7 +174,7 @@ partial class _g1639 {
 			string itemTypeName;
 			string itemTemplateArguments;
 			string itemArrayBrackets;
-			_g1407._g1469(_g1686[0]._g306, out itemTypeName, out itemTemplateArguments, out itemArrayBrackets);
+			CodeHelpers.SplitTypeName(_g1686[0]._g306, out itemTypeName, out itemTemplateArguments, out itemArrayBrackets);
 			string shortName = StringHelpers.GetShortTypeName(_g1640);
 			// _resolvingItemType is static and is set before the nested construction. If the
 			// indexer's item type names this same type, the nested instance skips this branch, so
@@ -237,13 +237,13 @@ partial class _g1639 {
 	internal bool _g1689;
 	internal _g1639 _g1690;
 	/// <summary>
-	/// _g1689 stays true only when _g972 accepts the name and _g1467 yields a non-empty element
+	/// _g1689 stays true only when _g972 accepts the name and GetElementType yields a non-empty element
 	/// type. The element info it builds has no template index (-1).
 	/// </summary>
 	internal void _g1693() {
 		_g1689 = _g908._g972(_g1640);
 		if (_g1689) {
-			string elementType = _g1407._g1467(_g1641);
+			string elementType = CodeHelpers.GetElementType(_g1641);
 			if (elementType.Length == 0) {
 				_g1689 = false;
 				return;
@@ -251,7 +251,7 @@ partial class _g1639 {
 			string elementTypeName;
 			string elementTemplateArguments;
 			string elementArrayBrackets;
-			_g1407._g1469(elementType, out elementTypeName, out elementTemplateArguments, out elementArrayBrackets);
+			CodeHelpers.SplitTypeName(elementType, out elementTypeName, out elementTemplateArguments, out elementArrayBrackets);
 			ParameterType elementKind = CompilationUnitManager.GetTypeKind(elementTypeName);
 			_g1690 = new _g1639(elementTypeName, false, false, false, elementKind, false, elementTemplateArguments, elementArrayBrackets, false, 0, -1, false);
 		}
@@ -271,7 +271,7 @@ partial class _g1639 {
 					string argumentTypeName;
 					string argumentTemplateArguments;
 					string argumentArrayBrackets;
-					_g1407._g1469(argument, out argumentTypeName, out argumentTemplateArguments, out argumentArrayBrackets);
+					CodeHelpers.SplitTypeName(argument, out argumentTypeName, out argumentTemplateArguments, out argumentArrayBrackets);
 					ParameterType argumentKind = CompilationUnitManager.GetTypeKind(argumentTypeName);
 					info = new _g1639(argumentTypeName, false, false, false, argumentKind, false, argumentTemplateArguments, argumentArrayBrackets, false, 0, -1, false);
 				} else {
@@ -388,9 +388,9 @@ partial class _g1639 {
 					if (StringHelpers.NextNonSpaceChar(line, openIndex + 1) == ']') {
 						break;
 					}
-					// _g1471 gets the rank, so the closing bracket found can span several
+					// GetClosingIndex gets the rank, so the closing bracket found can span several
 					// dimensions.
-					int closeIndex = _g1407._g1471(line, openIndex, ArgumentGrouping.Square, info._g1644);
+					int closeIndex = CodeHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Square, info._g1644);
 					if (closeIndex <= -1) {
 						break;
 					}
@@ -416,7 +416,7 @@ partial class _g1639 {
 					_g106._g141(ref line, expression, ref start, ref end);
 				} else if (info._g1670) {
 					_g106._g142(ref line, expression, "0F", "", false, ref start, ref end);
-					_g1407._g1439(ref line, expression);
+					CodeHelpers._g1439(ref line, expression);
 					// end + 3 skips " = ". The "F;" suffix is added only when _g1009 accepts the
 					// value, and it goes at the end of the trimmed line.
 					if (line.Substring(end).StartsWith(" =") && line.Length >= end + 3) {
@@ -439,7 +439,7 @@ partial class _g1639 {
 						// moved to the last occurrence of the expression.
 						if (line.Trim() == "delete " + expression + ";") {
 							string indent = StringHelpers.GetIndent(line);
-							line = indent + "if (" + expression + " != null)" + StringHelpers.NewLine + indent + _g1407._g1435 + expression + ".Dispose();";
+							line = indent + "if (" + expression + " != null)" + StringHelpers.NewLine + indent + CodeHelpers.Indent + expression + ".Dispose();";
 							start = line.LastIndexOf(expression);
 							end = start + expression.Length;
 							return;
@@ -477,7 +477,7 @@ partial class _g1639 {
 	/// assignment is rewritten.
 	/// </summary>
 	private void _convertValue(ref string line, _g1639 info, string name, ref int start, ref int end) {
-		_g1407._g1439(ref line, name);
+		CodeHelpers._g1439(ref line, name);
 		if (info._g1646) {
 			StringHelpers.ReplaceAll(ref line, "]=", "] =", true);
 		}

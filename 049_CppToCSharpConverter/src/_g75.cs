@@ -379,7 +379,7 @@ internal static class _g75
 					_g656._g677(errorFile, line);
 				}
 
-				_g1407._g1475(ref line);
+				CodeHelpers._g1475(ref line);
 
 				bool isSplitLine;
 				if (splitLineCount > 0)
@@ -399,12 +399,12 @@ internal static class _g75
 					if (line.IndexOf("\t") > -1)
 					{
 						int indentLength = line.Length - line.TrimStart().Length;
-						line = line.Substring(0, indentLength).Replace("\t", _g1407._g1435) + line.Substring(indentLength);
+						line = line.Substring(0, indentLength).Replace("\t", CodeHelpers.Indent) + line.Substring(indentLength);
 					}
 				}
 				else if (!continuedInString)
 				{
-					StringHelpers.ReplaceAll(ref line, "\t", _g1407._g1435, true);
+					StringHelpers.ReplaceAll(ref line, "\t", CodeHelpers.Indent, true);
 				}
 
 				comment = "";
@@ -470,7 +470,7 @@ internal static class _g75
 					// when a step throws, and several branches restore the line from it. That is
 					// why it is refreshed after every join and every move of a #define.
 					_g823._g843 = line;
-					_g1407._g1447(ref line, out comment);
+					CodeHelpers.ExtractComment(ref line, out comment);
 
 					// A comment held from a joined line is attached to the finished line. When
 					// both comments exist they are joined with " - ".
@@ -618,7 +618,7 @@ internal static class _g75
 							//Detect include guards of the form #ifndef X / #define X:
 							string guardName;
 							// An include guard is "#ifndef X" or "#if !defined(X)" whose next line
-							// found by _g1407._g1452 is "#define X" or "#define X value".
+							// found by CodeHelpers.GetNextNonEmptyLineIndex is "#define X" or "#define X value".
 							if (line.TrimStart().StartsWith("#ifndef ", StringComparison.Ordinal))
 							{
 								guardName = line.TrimStart().Substring("#ifndef ".Length).Trim();
@@ -634,7 +634,7 @@ internal static class _g75
 
 							if (guardName.Length > 0)
 							{
-								int nextIndex = _g1407._g1452(lines, currentLine + 1);
+								int nextIndex = CodeHelpers.GetNextNonEmptyLineIndex(lines, currentLine + 1);
 								if (nextIndex > -1)
 								{
 									string nextDirective = lines[nextIndex].Trim();
@@ -658,7 +658,7 @@ internal static class _g75
 												// the #if, #define and #endif all become 'ignore'.
 												if (isValueDefine)
 												{
-													int afterDefineIndex = _g1407._g1452(lines, nextIndex + 1);
+													int afterDefineIndex = CodeHelpers.GetNextNonEmptyLineIndex(lines, nextIndex + 1);
 													if (afterDefineIndex == guardEndIndex)
 													{
 														keepGuard = true;
@@ -762,14 +762,14 @@ internal static class _g75
 							StringHelpers.ReplaceWord(ref line, _g1560._g1608 + " :", _g1560._g1608 + ":", false);
 
 							string nextLine = "";
-							// nextLine is the line found by _g1407._g1454 with its trailing
+							// nextLine is the line found by CodeHelpers.GetNextNonEmptyLineIndex with its trailing
 							// comment cut off. It drives the join and split decisions below.
-							int nextLineIndex = _g1407._g1454(lines, currentLine + 1, true);
+							int nextLineIndex = CodeHelpers.GetNextNonEmptyLineIndex(lines, currentLine + 1, true);
 							if (nextLineIndex > -1)
 							{
 								nextLine = lines[nextLineIndex].Trim();
 								string nextComment;
-								_g1407._g1447(ref nextLine, out nextComment);
+								CodeHelpers.ExtractComment(ref nextLine, out nextComment);
 							}
 
 							bool usingBrace = false;
@@ -813,7 +813,7 @@ internal static class _g75
 							{
 								// A split needs something after firstBrace. Worked example: "    {
 								// a = 1;" has firstBrace 4. The line becomes "    {", and "a = 1;"
-								// is inserted below one _g1407._g1435 deeper. splitLineCount marks
+								// is inserted below one CodeHelpers.Indent deeper. splitLineCount marks
 								// that inserted line.
 								if (firstBrace < line.Length - 1)
 								{
@@ -876,7 +876,7 @@ internal static class _g75
 										}
 										else
 										{
-											lines.Insert(currentLine + 1, StringHelpers.GetIndent(line) + (indentRemainder ? _g1407._g1435 : "") + remainder);
+											lines.Insert(currentLine + 1, StringHelpers.GetIndent(line) + (indentRemainder ? CodeHelpers.Indent : "") + remainder);
 										}
 									}
 								}
@@ -893,7 +893,7 @@ internal static class _g75
 									// #endif the line is output unjoined.
 									if (nextLineIndex > (currentLine + 1))
 									{
-										int tempIndex = _g1407._g1452(lines, currentLine + 1);
+										int tempIndex = CodeHelpers.GetNextNonEmptyLineIndex(lines, currentLine + 1);
 										string tempLine = lines[tempIndex].TrimStart().Replace(" ", "");
 
 										if (tempLine.StartsWith("#", StringComparison.Ordinal))
@@ -974,7 +974,7 @@ internal static class _g75
 								}
 							}
 
-							_g1407._g1466(ref line);
+							CodeHelpers._g1466(ref line);
 
 							if (inMethodBody)
 							{
@@ -1011,7 +1011,7 @@ internal static class _g75
 						// scan, since the loop needs an index above 0.
 						while ((zeroIndex = StringHelpers.IndexOf(line, '0', zeroIndex + 1, true)) > 0)
 						{
-							if (_g1407._g1417(line, zeroIndex))
+							if (CodeHelpers.IsOctalLiteralAt(line, zeroIndex))
 							{
 								_g823._g838(MessageTypes.ToDo, "Octal literals cannot be represented in C#:");
 								break;
@@ -1649,7 +1649,7 @@ internal static class _g75
 									string indent = StringHelpers.GetIndent(line);
 									if (indent.Length == 0)
 									{
-										indent = _g1407._g1435;
+										indent = CodeHelpers.Indent;
 									}
 
 									line = indent + localDeclaration;
@@ -2128,7 +2128,7 @@ internal static class _g75
 					{
 						_g823._g843 = line;
 						comment = "";
-						_g1407._g1447(ref line, out comment);
+						CodeHelpers.ExtractComment(ref line, out comment);
 						ProcessDeclarations(ref line);
 
 						if (!inMethodBody && _g176._g180(line) && _g399._g411(line, lines, currentLine))
@@ -2153,7 +2153,7 @@ internal static class _g75
 
 						if (line.Trim() == "BEGIN_INTERFACE" || line.Trim() == "END_INTERFACE")
 						{
-							line = _g1407._g1438(line);
+							line = CodeHelpers.CommentOut(line);
 						}
 						else
 						{
@@ -2252,7 +2252,7 @@ internal static class _g75
 
 							if (StringHelpers.IndexOfWord(line, "static_assert(", 0, false, true) > -1 || StringHelpers.IndexOfWord(line, "static_assert (", 0, false, true) > -1)
 							{
-								line = _g1407._g1438(line);
+								line = CodeHelpers.CommentOut(line);
 								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'static_assert':");
 							}
 
@@ -2560,7 +2560,7 @@ internal static class _g75
 					}
 
 					string beforeParen = line.Substring(0, openIndex).Trim();
-					if (_g1407._g1446(beforeParen))
+					if (CodeHelpers.IsQualifiedName(beforeParen))
 					{
 						line = line.Remove(index, 1);
 						int pointerIndex = line.IndexOf(c, openIndex + 1);
@@ -2701,7 +2701,7 @@ internal static class _g75
 
 			if (index < lines.Count - 1 && lines[index].TrimStart().StartsWith("#", StringComparison.Ordinal))
 			{
-				lines[index] = _g1407._g1484(lines[index]);
+				lines[index] = CodeHelpers.NormalizeDirective(lines[index]);
 				if (lines[index].TrimEnd().EndsWith("\\", StringComparison.Ordinal))
 				{
 					//Join the continued directive lines:
@@ -3410,7 +3410,7 @@ internal static class _g75
 					{
 						string firstPart = trimmed.Substring(0, colonIndex).TrimEnd();
 
-						if (_g1407._g1446(firstPart))
+						if (CodeHelpers.IsQualifiedName(firstPart))
 						{
 							placement = colonIndex + 1;
 						}
@@ -3900,7 +3900,7 @@ internal static class _g75
 				else
 				{
 					string lineComment;
-					_g1407._g1447(ref line, out lineComment);
+					CodeHelpers.ExtractComment(ref line, out lineComment);
 					if (line.EndsWith(";", StringComparison.Ordinal) && _g176._g214(line, "", false))
 					{
 						foundIndex = index;
@@ -4248,7 +4248,7 @@ internal static class _g75
 							dimensions = "[" + StringHelpers.Repeat(rank - 1, ",") + "]";
 						}
 
-						_g1407._g1418(ref line, rank);
+						CodeHelpers._g1418(ref line, rank);
 					}
 					else
 					{
@@ -4379,7 +4379,7 @@ internal static class _g75
 
 				//Replace 'array<type>^' with 'type[]':
 				StringHelpers.ReplaceRange(ref text, arrayIndex, 1 + closingAngle - arrayIndex, convertedType);
-				_g1407._g1418(ref text, rank);
+				CodeHelpers._g1418(ref text, rank);
 				changed = true;
 			}
 		}

@@ -422,7 +422,7 @@ namespace CppToCSharpConverter
             if (closeIndex <= -1) return;
             var closeLine = lines[closeIndex].Trim();
             string closeComment;
-            _g1407._g1447(ref closeLine, out closeComment);
+            CodeHelpers.ExtractComment(ref closeLine, out closeComment);
             if (closeLine.Trim() != "}" || closeIndex + 1 >= lines.Count) return;
             StringHelpers.ReplaceAll(ref closeLine, "}", "};", false);
             if (closeComment.Length > 0)
@@ -430,7 +430,7 @@ namespace CppToCSharpConverter
             lines[closeIndex] = StringHelpers.GetIndent(lines[closeIndex]) + closeLine;
             var declarationLine = lines[closeIndex + 1].Trim();
             string declarationComment;
-            _g1407._g1447(ref declarationLine, out declarationComment);
+            CodeHelpers.ExtractComment(ref declarationLine, out declarationComment);
             declarationLine = declarationLine.TrimEnd(';');
             if (declarationLine.Length <= 0) return;
             lines[closeIndex + 1] = "ignore";

@@ -350,7 +350,7 @@ internal static class _g908
 	{
 		// The type of the expression p0 (a literal's, a variable's), split into its name, its
 		// generic arguments and its array brackets; all "" when it is not known.
-		_g1407._g1469(_g1350._g1292(p0), out p1, out p2, out p3);
+		CodeHelpers.SplitTypeName(_g1350._g1292(p0), out p1, out p2, out p3);
 	}
 	internal static string _g920(string p0, int p1)
 	{
