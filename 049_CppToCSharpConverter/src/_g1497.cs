@@ -4311,7 +4311,7 @@ static class _g1497
                     {
                         // The attribute is split off first, so an added '@' lands on the name and
                         // not on the '['.
-                        _g1486._g1495(ref member, out attribute);
+                        PassHelpers.GetAndRemoveFirstAttribute(ref member, out attribute);
                     }
 
                     // assignIndex is taken before _g1512 rewrites the casts, which relies on the

@@ -47,7 +47,7 @@ namespace Dorbevo
             bool hasGlobalMembers = false;
             // Every file starts from empty structure, member, define, macro and class tables (the
             // scans record the classes of included headers too).
-            _g1486._g1488();
+            PassHelpers.ResetForConversion();
             ClassRegistry.Reset();
             _g724.ReadIncludingFiles(fileName);
             code = ctlCustomStringReplacements.Apply(code, "Before");
@@ -178,9 +178,9 @@ namespace Dorbevo
             {
                 Scope.Reset();
                 _g75._g100(lines);
-                _g1486._g336();
-                _g1486._g1491();
-                _g1486._g1489();
+                PassHelpers.ResetCaches();
+                PassHelpers.ResetMethodState();
+                PassHelpers._g1489();
                 _g75._g102(lines);
             }
 
@@ -270,7 +270,7 @@ namespace Dorbevo
                                 if (!compactLine.StartsWith("template<>"))
                                 {
                                     templateParameters = Analyzer.GetTemplateParameterNames(line);
-                                    _g1486._g1494(line, out context.PendingTypeParameters, out context.PendingConstraints);
+                                    PassHelpers.SplitTemplateHeader(line, out context.PendingTypeParameters, out context.PendingConstraints);
                                     Analyzer.RegisterTemplateParameters(line, context.PendingTypeParameters);
                                     if (heldLines.Count > 0)
                                         Conversion.FlushHeldLines(heldLines, activeText, activeText == globalsText, ref flushedCount, mainText, globalsText, false);
@@ -303,7 +303,7 @@ namespace Dorbevo
                                 if (line.TrimStart().StartsWith("["))
                                 {
                                     Messages.CurrentLine = line;
-                                    _g1486._g1495(ref line, out attributes);
+                                    PassHelpers.GetAndRemoveFirstAttribute(ref line, out attributes);
                                     if (line.Trim() == ";")
                                     {
                                         line = attributes;
@@ -503,7 +503,7 @@ namespace Dorbevo
                                                     case LineCodeType.UnionHeader:
                                                         activeText = mainText;
                                                         context.DeclarationsStarted = true;
-                                                        _g1486._g1491();
+                                                        PassHelpers.ResetMethodState();
                                                         ConvertTypeHeader(ref line, context, statementType, lines, index, renamedTypes, conflictingTypeNames, usings,
                                                                           typeRegistry, ref hasAttributes, ref attributes, ref interopUsingAdded, templateParameters);
                                                         break;
@@ -1218,10 +1218,10 @@ namespace Dorbevo
                     if (closeStatementBlock && context.Blocks.Count > 0)
                     {
                         bool blockClosed, classClosed, interfaceClosed, methodClosed, enumClosed, namespaceClosed;
-                        _g1486._g1493(context.Blocks, lines, index, false, out blockClosed, out classClosed, out interfaceClosed,
+                        PassHelpers.PopClosedBlocks(context.Blocks, lines, index, false, out blockClosed, out classClosed, out interfaceClosed,
                                               out methodClosed, out enumClosed, out namespaceClosed);
                         if (classClosed)
-                            _g1486._g1491();
+                            PassHelpers.ResetMethodState();
                     }
                 }
                 catch (Exception ex)
@@ -1355,7 +1355,7 @@ namespace Dorbevo
             context.OrphanClassName = "";
             Conversion.StoreOrphanedMethod(lines, index, orphanedMethods);
             localVariables.Clear();
-            _g1486._g1489();
+            PassHelpers._g1489();
         }
 
         /// <summary>
@@ -1947,7 +1947,7 @@ namespace Dorbevo
                 out context.CurrentMethodName, out returnsReference, out isPrototype, out isDestructor, out isConstructor,
                 out implementationMissing, out suppressModifiers,
                 new ExtractFunctionPointerReturnTypeMethod(Conversion.ExtractFunctionPointerReturnType),
-                new ConvertFunctionPointerReturnTypeMethod(_g1486._g1496),
+                new ConvertFunctionPointerReturnTypeMethod(PassHelpers.RetrieveAndConvertFunctionPointerReturnType),
                 out context.RequiresDispose, insertedLines);
 
             // If the signature conversion produced lines to insert, the caller inserts them and
@@ -2104,7 +2104,7 @@ namespace Dorbevo
 
             // Methods in the globals class count as static unless they are orphaned.
             if (!isFunctionPointer && !isPrototype && !suppressModifiers)
-                _g1486._g1492(lines, index, activeText, isStatic || (activeText == globalsText && !isOrphaned),
+                PassHelpers.MoveStaticLocalVariables(lines, index, activeText, isStatic || (activeText == globalsText && !isOrphaned),
                                           globalVariables, renamedTypes, localVariables, context.CurrentMethodName);
 
             bool isOperatorMethod = false;
@@ -2858,7 +2858,7 @@ namespace Dorbevo
                     }
 
                     bool blockClosed, classClosed, interfaceClosed, methodClosed, enumClosed, namespaceClosed;
-                    _g1486._g1493(context.Blocks, lines, index, true, out blockClosed, out classClosed, out interfaceClosed,
+                    PassHelpers.PopClosedBlocks(context.Blocks, lines, index, true, out blockClosed, out classClosed, out interfaceClosed,
                                           out methodClosed, out enumClosed, out namespaceClosed);
                     if (enumClosed)
                     {
@@ -2923,7 +2923,7 @@ namespace Dorbevo
                         }
                         else if (classClosed)
                         {
-                            _g1486._g1491();
+                            PassHelpers.ResetMethodState();
                             context.IsManagedRefType = false;
                             context.IsManagedValueType = false;
                             context.IsExplicitLayout = false;

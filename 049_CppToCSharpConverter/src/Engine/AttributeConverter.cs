@@ -7,11 +7,11 @@ internal static class AttributeConverter
 {
 	internal static void GetAndRemoveFirstAttribute(ref string p0, out string p1)
 	{
-		_g1486._g1495(ref p0, out p1);
+		PassHelpers.GetAndRemoveFirstAttribute(ref p0, out p1);
 	}
 	internal static void RetrieveAndConvertFunctionPointerReturnType(ref string line, ref string returnType, List<string> lines, int lineIndex, ref int lastLineIndex, StringBuilder output, string leadingComments)
 	{
-		_g1486._g1496(ref line, ref returnType, lines, lineIndex, ref lastLineIndex, output, leadingComments);
+		PassHelpers.RetrieveAndConvertFunctionPointerReturnType(ref line, ref returnType, lines, lineIndex, ref lastLineIndex, output, leadingComments);
 	}
 }
 

@@ -2,7 +2,7 @@ using System.Collections.Generic;
 
 /// <summary>
 /// One open block on a block stack (also called Statement by FunctionTranslator and _g1539 by
-/// _g1486): its kind, where it stands in its header/body, and its label.
+/// PassHelpers): its kind, where it stands in its header/body, and its label.
 /// </summary>
 internal class Block
 {

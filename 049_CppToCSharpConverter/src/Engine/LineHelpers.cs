@@ -55,7 +55,7 @@ internal static class Helpers
 {
 	internal static void GetAndRemoveFirstAttribute(ref string line, out string attribute)
 	{
-		_g1486._g1495(ref line, out attribute);
+		PassHelpers.GetAndRemoveFirstAttribute(ref line, out attribute);
 	}
 
 	// A literal, or a name that is a defined constant or enum value.

@@ -90,7 +90,7 @@ internal static class _g1271
 		return current;
 	}
 
-	internal static void _g336()
+	internal static void ResetCaches()
 	{
 		resolved.Clear();
 	}

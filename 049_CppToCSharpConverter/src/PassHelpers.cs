@@ -1,6 +1,6 @@
-internal static class _g1486 {
-    internal const string _g1487 = "ConverterTempAmpersandEquals";
-    internal static void _g1488() {
+internal static class PassHelpers {
+    internal const string AmpersandEqualsPlaceholder = "ConverterTempAmpersandEquals";
+    internal static void ResetForConversion() {
         Statements.Reset();
         CompilationUnitManager.Reset();
         _g724._g97();
@@ -11,16 +11,16 @@ internal static class _g1486 {
     internal static void _g1489() {
         _g466._g467();
     }
-    internal static void _g336() {
+    internal static void ResetCaches() {
         CompilationUnitManager.ResetCaches();
-        _g1271._g336();
+        _g1271.ResetCaches();
     }
-    internal static void _g1491() {
+    internal static void ResetMethodState() {
         Statements.ClearLocalVariables();
         FunctionTranslator.ResetCoutFormatting();
         CodeHelpers.Reset();
     }
-    internal static void _g1492(System.Collections.Generic.List<string> lines, int methodLineIndex, System.Text.StringBuilder movedDeclarations, bool keepStaticModifier, System.Collections.Generic.List<MethodReturningAddressSpecifierWhenParameterized> conversionItems, System.Collections.Generic.Dictionary<string, string> typeMappings, System.Collections.Generic.List<string> staticLocalNames, string methodName) {
+    internal static void MoveStaticLocalVariables(System.Collections.Generic.List<string> lines, int methodLineIndex, System.Text.StringBuilder movedDeclarations, bool keepStaticModifier, System.Collections.Generic.List<MethodReturningAddressSpecifierWhenParameterized> conversionItems, System.Collections.Generic.Dictionary<string, string> typeMappings, System.Collections.Generic.List<string> staticLocalNames, string methodName) {
         int depth = 0;
         // Counts only lines that are exactly "{" after trimming; the loop ends at the closing
         // brace that brings the depth back to zero.
@@ -80,7 +80,7 @@ internal static class _g1486 {
     /// Pops the block that the closing brace at lineIndex ends, then keeps popping enclosing blocks
     /// that are still waiting for a statement. The flags reflect only the last block examined.
     /// </summary>
-    internal static void _g1493(System.Collections.Generic.Stack<Block> blocks, System.Collections.Generic.List<string> lines, int lineIndex, bool requireClosingBrace, out bool blockClosed, out bool classClosed, out bool interfaceClosed, out bool methodClosed, out bool enumClosed, out bool namespaceClosed) {
+    internal static void PopClosedBlocks(System.Collections.Generic.Stack<Block> blocks, System.Collections.Generic.List<string> lines, int lineIndex, bool requireClosingBrace, out bool blockClosed, out bool classClosed, out bool interfaceClosed, out bool methodClosed, out bool enumClosed, out bool namespaceClosed) {
         blockClosed = false;
         classClosed = false;
         interfaceClosed = false;
@@ -158,7 +158,7 @@ internal static class _g1486 {
     /// With closeIndex at the '&gt;', "&lt;typename T, class U&gt; T Max" gives "&lt;T, U&gt;" and
     /// the remainder "T Max". Both outputs stay empty when there is no '&lt;' or no matching close.
     /// </summary>
-    internal static void _g1494(string text, out string templateParameters, out string remainder) {
+    internal static void SplitTemplateHeader(string text, out string templateParameters, out string remainder) {
         templateParameters = "";
         remainder = "";
         int openIndex = text.IndexOf('<');
@@ -180,12 +180,12 @@ internal static class _g1486 {
             remainder = remainder.Replace("^", "");
         }
     }
-    internal static void _g1495(ref string line, out string attribute) {
+    internal static void GetAndRemoveFirstAttribute(ref string line, out string attribute) {
         _g399._g408(ref line, out attribute);
         _g106._g137(ref attribute);
         attribute = "[" + attribute + "]";
     }
-    internal static void _g1496(ref string line, ref string declaration, System.Collections.Generic.List<string> lines, int lineIndex, ref int endIndex, System.Text.StringBuilder output, string sourceName) {
+    internal static void RetrieveAndConvertFunctionPointerReturnType(ref string line, ref string declaration, System.Collections.Generic.List<string> lines, int lineIndex, ref int endIndex, System.Text.StringBuilder output, string sourceName) {
         _g908._g955(ref declaration, lines, ref endIndex, false, false, true, sourceName);
         string pointerName = _g176._g237(declaration);
         bool firstFlag, secondFlag, thirdFlag;
