@@ -234,7 +234,7 @@ internal static class CompilationUnitManager
 		{
 			return _dctTypeExistsCache[typeName];
 		} //end if
-		bool blnFound = _g1271._g348(typeName, _dctStructureNames);
+		bool blnFound = StructureLookup.TypeExists(typeName, _dctStructureNames);
 		if (blnFound)
 		{
 			_dctTypeExistsCache.Add(typeName, true);
@@ -243,7 +243,7 @@ internal static class CompilationUnitManager
 	} //end function
 	internal static bool IsFunctionPointerType(string typeName)
 	{
-		_g313 objInfo = _g1271._g1283(typeName, _dctStructures, _dctStructureNames);
+		_g313 objInfo = StructureLookup.GetStructure(typeName, _dctStructures, _dctStructureNames);
 		return objInfo != null && objInfo._g316 == ParameterType.FunctionPointerType;
 	}
 	
@@ -253,7 +253,7 @@ internal static class CompilationUnitManager
 		{
 			return _dctStructureInfoCache[typeName];
 		} //end if
-		_g313 objInfo = _g1271._g1283(typeName, _dctStructures, _dctStructureNames);
+		_g313 objInfo = StructureLookup.GetStructure(typeName, _dctStructures, _dctStructureNames);
 		if (objInfo != null)
 		{
 			_dctStructureInfoCache.Add(typeName, objInfo);
@@ -491,7 +491,7 @@ internal static class CompilationUnitManager
 	}
 	internal static bool InheritsFrom(string typeName, string baseName)
 	{
-		return _g1271._g365(typeName, baseName, _dctStructures, _dctStructureNames);
+		return StructureLookup.InheritsFrom(typeName, baseName, _dctStructures, _dctStructureNames);
 	}
 	
 	internal static bool FindInterfaceMember(string functionName, string typeName, out bool isAbstract, out bool isInterface)
@@ -604,11 +604,11 @@ internal static class CompilationUnitManager
 	}
 	internal static string ResolveTypeName(string typeName)
 	{
-		return _g1271._g370(typeName, _dctStructures, _dctStructureNames);
+		return StructureLookup.ResolveTypeName(typeName, _dctStructures, _dctStructureNames);
 	}
 	internal static _g313 FindStructure(string typeName)
 	{
-		return _g1271._g371(typeName, _dctStructures, _dctStructureNames);
+		return StructureLookup.FindStructure(typeName, _dctStructures, _dctStructureNames);
 	}
 	internal static void InsertNewForConstructorCalls(ref string line, bool force)
 	{
@@ -788,7 +788,7 @@ internal static class CompilationUnitManager
 	} //end sub
 	internal static string GetBaseTypeName(string typeName)
 	{
-		return _g1271._g1284(typeName, _dctStructures, _dctStructureNames);
+		return StructureLookup.GetBaseTypeName(typeName, _dctStructures, _dctStructureNames);
 	}
 	internal static void GetOperatorFlags(string typeName, out bool hasNotOperator, out bool hasDereferenceOperator, out bool hasArrowOperator)
 	{

@@ -13,7 +13,7 @@ internal static class PassHelpers {
     }
     internal static void ResetCaches() {
         CompilationUnitManager.ResetCaches();
-        _g1271.ResetCaches();
+        StructureLookup.ResetCaches();
     }
     internal static void ResetMethodState() {
         Statements.ClearLocalVariables();

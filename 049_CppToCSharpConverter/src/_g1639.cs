@@ -98,7 +98,7 @@ partial class _g1639 {
 		}
 		if (basicType == equivalenttype.Unknown) {
 			string resolvedName;
-			// Names starting with "System." are matched as they are. Other names go through _g370,
+			// Names starting with "System." are matched as they are. Other names go through ResolveTypeName,
 			// and an empty result falls back to the original name.
 			if (typeName.StartsWith("System.")) {
 				resolvedName = typeName;
