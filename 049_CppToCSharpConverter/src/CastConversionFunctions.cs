@@ -107,7 +107,7 @@ internal static class CastConversionFunctions
 			string strPointedType, strPointedNamespace, strPointedVariable;
 			CodeHelpers.SplitTypeName(strInBetweenText, out strPointedType, out strPointedNamespace, out strPointedVariable);
 			_g1639 objInfo = new _g1639(strPointedType, false, blnIsPointer, blnIsZCHandle, ParameterType.ClassicType, false, strPointedNamespace, strPointedVariable, false, 0, - 1, false);
-			if (objInfo._g327 || objInfo._g328)
+			if (objInfo.HasDereferenceOperator || objInfo.HasArrowOperator)
 			{
 				objInfo._g1694(ref line, "", ref intSearchStartingIdx, ref intEndingExpressionBracketIdx, ref changed, false, true);
 			} //end if

@@ -11,12 +11,12 @@ internal static class CompilationUnitManager
 	private static List<string> _lstInterfaceNames = new List<string>();
 	
 	private static Dictionary<string, List<string>> _dctDirectiveFiles = new Dictionary<string, List<string>>();
-	private static Dictionary<string, List<_g303>> _dctIndexers = new Dictionary<string, List<_g303>>();
-	private static Dictionary<string, _g313> _dctStructures = new Dictionary<string, _g313>();
+	private static Dictionary<string, List<IndexerInfo>> _dctIndexers = new Dictionary<string, List<IndexerInfo>>();
+	private static Dictionary<string, StructureInfo> _dctStructures = new Dictionary<string, StructureInfo>();
 	private static Dictionary<string, List<string>> _dctStructureNames = new Dictionary<string, List<string>>();
 	private static Dictionary<string, bool> _dctTypeExistsCache = new Dictionary<string, bool>();
 	
-	private static Dictionary<string, _g313> _dctStructureInfoCache = new Dictionary<string, _g313>();
+	private static Dictionary<string, StructureInfo> _dctStructureInfoCache = new Dictionary<string, StructureInfo>();
 	private static Dictionary<string, bool> _dctValueTypeCache = new Dictionary<string, bool>();
 	private static Dictionary<string, bool> _dctAbstractCache = new Dictionary<string, bool>();
 	
@@ -117,9 +117,9 @@ internal static class CompilationUnitManager
 	{
 		if (! _dctIndexers.ContainsKey(typeName))
 		{
-			_dctIndexers.Add(typeName, new List<_g303>());
+			_dctIndexers.Add(typeName, new List<IndexerInfo>());
 		}
-		_dctIndexers[typeName].Add(new _g303(indexerName, parameterCount, definitionPrefix));
+		_dctIndexers[typeName].Add(new IndexerInfo(indexerName, parameterCount, definitionPrefix));
 	}
 	internal static bool HasIndexer(string typeName)
 	{
@@ -130,7 +130,7 @@ internal static class CompilationUnitManager
 		_g399._g447(ref typeName);
 		return _dctIndexers.ContainsKey(StringHelpers.GetShortTypeName(typeName));
 	}
-	internal static List<_g303> GetIndexers(string typeName)
+	internal static List<IndexerInfo> GetIndexers(string typeName)
 	{
 		_g399._g447(ref typeName);
 		string strInsideText = StringHelpers.GetShortTypeName(typeName);
@@ -199,14 +199,14 @@ internal static class CompilationUnitManager
 		//If the type already exists, then only update the underlying type
 		if (_dctStructures.ContainsKey(fullName))
 		{
-			if (_dctStructures[fullName]._g322 == null)
+			if (_dctStructures[fullName].BaseTypes == null)
 			{
-				_dctStructures[fullName]._g322 = baseTypes;
+				_dctStructures[fullName].BaseTypes = baseTypes;
 			} //end if
 		}
 		else
 		{
-			_dctStructures.Add(fullName, new _g313(name, kind, baseTypes, _g1031._g1047));
+			_dctStructures.Add(fullName, new StructureInfo(name, kind, baseTypes, _g1031._g1047));
 			if (! _dctStructureNames.ContainsKey(name))
 			{
 				_dctStructureNames.Add(name, new List<string>());
@@ -218,10 +218,10 @@ internal static class CompilationUnitManager
 		if (aliasDefinition.Length > 0)
 		{
 			string strBaseType = GetBaseTypeName(aliasDefinition);
-			_dctStructures[fullName]._g315 = new _g1399(StringHelpers.GetShortTypeName(aliasDefinition), aliasDefinition, strBaseType, context);
+			_dctStructures[fullName].Alias = new AliasInfo(StringHelpers.GetShortTypeName(aliasDefinition), aliasDefinition, strBaseType, context);
 		} //end if
 	} //end sub
-	internal static Dictionary<string, _g313> Structures
+	internal static Dictionary<string, StructureInfo> Structures
 	{
 		get
 		{
@@ -243,17 +243,17 @@ internal static class CompilationUnitManager
 	} //end function
 	internal static bool IsFunctionPointerType(string typeName)
 	{
-		_g313 objInfo = StructureLookup.GetStructure(typeName, _dctStructures, _dctStructureNames);
-		return objInfo != null && objInfo._g316 == ParameterType.FunctionPointerType;
+		StructureInfo objInfo = StructureLookup.GetStructure(typeName, _dctStructures, _dctStructureNames);
+		return objInfo != null && objInfo.Kind == ParameterType.FunctionPointerType;
 	}
 	
-	private static _g313 GetStructureInfo(string typeName)
+	private static StructureInfo GetStructureInfo(string typeName)
 	{
 		if (_dctStructureInfoCache.ContainsKey(typeName))
 		{
 			return _dctStructureInfoCache[typeName];
 		} //end if
-		_g313 objInfo = StructureLookup.GetStructure(typeName, _dctStructures, _dctStructureNames);
+		StructureInfo objInfo = StructureLookup.GetStructure(typeName, _dctStructures, _dctStructureNames);
 		if (objInfo != null)
 		{
 			_dctStructureInfoCache.Add(typeName, objInfo);
@@ -267,27 +267,27 @@ internal static class CompilationUnitManager
 		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
 		{
 			string strVariableType = _g176._g237(line);
-			_dctStructures[strCurrStructure]._g333(strVariableType, line, false);
+			_dctStructures[strCurrStructure].AddField(strVariableType, line, false);
 		} //end if
 	} //end sub
 	internal static void MergeInterfaceMembers(string interfaceName, string structName)
 	{
 		if (_dctStructures.ContainsKey(interfaceName) && _dctStructures.ContainsKey(structName))
 		{
-			_g313 objInterface = _dctStructures[interfaceName];
-			_g313 objObjectStruct = _dctStructures[structName];
+			StructureInfo objInterface = _dctStructures[interfaceName];
+			StructureInfo objObjectStruct = _dctStructures[structName];
 			bool blnAlReadyInserted0, blnAlreadyInserted1;
 			//can't replace interface names since they already are
-			foreach (string strMemberName0 in objInterface._g321.Keys)
+			foreach (string strMemberName0 in objInterface.PureMembers.Keys)
 			{
-				if (objObjectStruct._g320.ContainsKey(strMemberName0))
+				if (objObjectStruct.ImplementedMembers.ContainsKey(strMemberName0))
 				{
-					foreach (_g309 objInterfaceMember in objInterface._g321[strMemberName0])
+					foreach (MemberOverload objInterfaceMember in objInterface.PureMembers[strMemberName0])
 					{
 						blnAlReadyInserted0 = false;
-						foreach (_g309 objStructMember in objObjectStruct._g320[strMemberName0])
+						foreach (MemberOverload objStructMember in objObjectStruct.ImplementedMembers[strMemberName0])
 						{
-							if (_g908._g958(objInterfaceMember._g311, objStructMember._g311))
+							if (_g908._g958(objInterfaceMember.Signature, objStructMember.Signature))
 							{
 								blnAlReadyInserted0 = true;
 								break;
@@ -295,36 +295,36 @@ internal static class CompilationUnitManager
 						}
 						if (! blnAlReadyInserted0)
 						{
-							if (! objObjectStruct._g321.ContainsKey(strMemberName0))
+							if (! objObjectStruct.PureMembers.ContainsKey(strMemberName0))
 							{
-								objObjectStruct._g321.Add(strMemberName0, new List<_g309>());
+								objObjectStruct.PureMembers.Add(strMemberName0, new List<MemberOverload>());
 							} //end if
-							objObjectStruct._g321[strMemberName0].Add(new _g309(strMemberName0, objInterfaceMember._g311));
+							objObjectStruct.PureMembers[strMemberName0].Add(new MemberOverload(strMemberName0, objInterfaceMember.Signature));
 						}
 					}
 				}
 				else
 				{
-					if (! objObjectStruct._g321.ContainsKey(strMemberName0))
+					if (! objObjectStruct.PureMembers.ContainsKey(strMemberName0))
 					{
-						objObjectStruct._g321.Add(strMemberName0, new List<_g309>());
+						objObjectStruct.PureMembers.Add(strMemberName0, new List<MemberOverload>());
 					} //end if
-					foreach (_g309 objInterfaceMember in objInterface._g321[strMemberName0])
+					foreach (MemberOverload objInterfaceMember in objInterface.PureMembers[strMemberName0])
 					{
-						objObjectStruct._g321[strMemberName0].Add(new _g309(strMemberName0, objInterfaceMember._g311));
+						objObjectStruct.PureMembers[strMemberName0].Add(new MemberOverload(strMemberName0, objInterfaceMember.Signature));
 					}
 				} //end if
 			}
-			foreach (string strMemberName1 in objInterface._g320.Keys)
+			foreach (string strMemberName1 in objInterface.ImplementedMembers.Keys)
 			{
-				if (objObjectStruct._g320.ContainsKey(strMemberName1))
+				if (objObjectStruct.ImplementedMembers.ContainsKey(strMemberName1))
 				{
-					foreach (_g309 objInterfaceMember in objInterface._g320[strMemberName1])
+					foreach (MemberOverload objInterfaceMember in objInterface.ImplementedMembers[strMemberName1])
 					{
 						blnAlreadyInserted1 = false;
-						foreach (_g309 objStructMember in objObjectStruct._g320[strMemberName1])
+						foreach (MemberOverload objStructMember in objObjectStruct.ImplementedMembers[strMemberName1])
 						{
-							if (_g908._g958(objInterfaceMember._g311, objStructMember._g311))
+							if (_g908._g958(objInterfaceMember.Signature, objStructMember.Signature))
 							{
 								blnAlreadyInserted1 = true;
 								break;
@@ -332,23 +332,23 @@ internal static class CompilationUnitManager
 						}
 						if (! blnAlreadyInserted1)
 						{
-							if (! objObjectStruct._g320.ContainsKey(strMemberName1))
+							if (! objObjectStruct.ImplementedMembers.ContainsKey(strMemberName1))
 							{
-								objObjectStruct._g320.Add(strMemberName1, new List<_g309>());
+								objObjectStruct.ImplementedMembers.Add(strMemberName1, new List<MemberOverload>());
 							} //end if
-							objObjectStruct._g320[strMemberName1].Add(new _g309(strMemberName1, objInterfaceMember._g311));
+							objObjectStruct.ImplementedMembers[strMemberName1].Add(new MemberOverload(strMemberName1, objInterfaceMember.Signature));
 						}
 					}
 				}
 				else
 				{
-					if (! objObjectStruct._g320.ContainsKey(strMemberName1))
+					if (! objObjectStruct.ImplementedMembers.ContainsKey(strMemberName1))
 					{
-						objObjectStruct._g320.Add(strMemberName1, new List<_g309>());
+						objObjectStruct.ImplementedMembers.Add(strMemberName1, new List<MemberOverload>());
 					} //end if
-					foreach (_g309 objInterfaceMember in objInterface._g320[strMemberName1])
+					foreach (MemberOverload objInterfaceMember in objInterface.ImplementedMembers[strMemberName1])
 					{
-						objObjectStruct._g320[strMemberName1].Add(new _g309(strMemberName1, objInterfaceMember._g311));
+						objObjectStruct.ImplementedMembers[strMemberName1].Add(new MemberOverload(strMemberName1, objInterfaceMember.Signature));
 					}
 				} //end if
 			}
@@ -361,20 +361,20 @@ internal static class CompilationUnitManager
 		{
 			if (functionName == _g1031._g1056())
 			{ //first function (the class's constructor) can have anything as parameter, doesn't matter
-				_dctStructures[strCurrStructure]._g323 = true;
+				_dctStructures[strCurrStructure].HasConstructor = true;
 			}
 			else
 			{
-				_dctStructures[strCurrStructure]._g332(functionName, line, false);
+				_dctStructures[strCurrStructure].AddMethod(functionName, line, false);
 			} //end if
 		} //end if
 	} //end sub
 	internal static void AddStructureAttribute(string attribute)
 	{
 		string strCurrStructure = _g1031._g1062;
-		if (strCurrStructure.Length > 0 && _dctStructures.ContainsKey(strCurrStructure) && ! _dctStructures[strCurrStructure]._g319.Contains(attribute))
+		if (strCurrStructure.Length > 0 && _dctStructures.ContainsKey(strCurrStructure) && ! _dctStructures[strCurrStructure].Attributes.Contains(attribute))
 		{ //dup. attributes in partial class
-			_dctStructures[strCurrStructure]._g319.Add(attribute);
+			_dctStructures[strCurrStructure].Attributes.Add(attribute);
 		} //end if
 	} //end sub
 	internal static void RegisterThrownType(string line)
@@ -392,25 +392,25 @@ internal static class CompilationUnitManager
 			} //end if
 			if (stringName.Length > 0 && CodeHelpers.IsQualifiedName(stringName))
 			{
-				_g313 classInfo = FindStructure(stringName);
+				StructureInfo classInfo = FindStructure(stringName);
 				if (classInfo != null)
 				{
-					classInfo._g325 = true;
+					classInfo.IsThrown = true;
 				} //end if
 			} //end if
 		} //end if
 	} //end sub
 	internal static bool IsThrownType(string typeName)
 	{
-		_g313 classInfo = GetStructureInfo(typeName);
-		return classInfo != null && classInfo._g325;
+		StructureInfo classInfo = GetStructureInfo(typeName);
+		return classInfo != null && classInfo.IsThrown;
 	}
 	internal static void MarkStructureHasData()
 	{
 		string strCurrStructure = _g1031._g1062;
 		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
 		{
-			_dctStructures[strCurrStructure]._g317 = true;
+			_dctStructures[strCurrStructure].HasData = true;
 		} //end if
 	} //end sub
 	internal static void MarkStructureAbstract()
@@ -418,7 +418,7 @@ internal static class CompilationUnitManager
 		string strCurrStructure = _g1031._g1062;
 		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
 		{
-			_dctStructures[strCurrStructure]._g318 = true;
+			_dctStructures[strCurrStructure].IsAbstract = true;
 		} //end if
 	} //end sub
 	internal static void AddInterface(string interfaceName)
@@ -460,10 +460,10 @@ internal static class CompilationUnitManager
 			_dctValueTypeCache.Add(typeName, true);
 			return true;
 		} //end if
-		_g313 objInfo = GetStructureInfo(typeName);
+		StructureInfo objInfo = GetStructureInfo(typeName);
 		if (objInfo != null)
 		{
-			bool blnIsIt = (objInfo._g316 == ParameterType.Value2003Type || objInfo._g316 == ParameterType.ValueCLIType);
+			bool blnIsIt = (objInfo.Kind == ParameterType.Value2003Type || objInfo.Kind == ParameterType.ValueCLIType);
 			_dctValueTypeCache.Add(typeName, blnIsIt);
 			return blnIsIt;
 		} //end if
@@ -498,10 +498,10 @@ internal static class CompilationUnitManager
 	{
 		isAbstract = false;
 		isInterface = false;
-		_g313 objInfo = GetStructureInfo(typeName);
+		StructureInfo objInfo = GetStructureInfo(typeName);
 		if (objInfo != null)
 		{
-			List<string> objInterfaces = objInfo._g322;
+			List<string> objInterfaces = objInfo.BaseTypes;
 			if (objInterfaces != null)
 			{
 				foreach (string strInterface in objInterfaces)
@@ -526,32 +526,32 @@ internal static class CompilationUnitManager
 	private static bool InterfaceDeclaresMember(string typeName, string functionName, string signature, bool flag, out bool isAbstract)
 	{
 		isAbstract = false;
-		_g313 objInfo = GetStructureInfo(typeName);
+		StructureInfo objInfo = GetStructureInfo(typeName);
 		if (objInfo != null)
 		{
 			string[] arrStrOverloadSignature, arrStrParamTypesCLI;
-			if (objInfo._g321.Count > 0 && objInfo._g321.ContainsKey(functionName))
+			if (objInfo.PureMembers.Count > 0 && objInfo.PureMembers.ContainsKey(functionName))
 			{
 				arrStrOverloadSignature = new string[0];
 				arrStrParamTypesCLI = null;
 				_g176._g216(signature, flag, ref arrStrOverloadSignature, ref arrStrParamTypesCLI);
-				foreach (_g309 objOverload in objInfo._g321[functionName])
+				foreach (MemberOverload objOverload in objInfo.PureMembers[functionName])
 				{
-					if (_g908._g958(arrStrOverloadSignature, objOverload._g311))
+					if (_g908._g958(arrStrOverloadSignature, objOverload.Signature))
 					{
 						isAbstract = true;
 						return true;
 					} //end if
 				}
 			} //end if
-			if (objInfo._g320.Count > 0 && objInfo._g320.ContainsKey(functionName))
+			if (objInfo.ImplementedMembers.Count > 0 && objInfo.ImplementedMembers.ContainsKey(functionName))
 			{
 				arrStrOverloadSignature = new string[0];
 				arrStrParamTypesCLI = null;
 				_g176._g216(signature, flag, ref arrStrOverloadSignature, ref arrStrParamTypesCLI);
-				foreach (_g309 objOverload in objInfo._g320[functionName])
+				foreach (MemberOverload objOverload in objInfo.ImplementedMembers[functionName])
 				{
-					if (_g908._g958(arrStrOverloadSignature, objOverload._g311))
+					if (_g908._g958(arrStrOverloadSignature, objOverload.Signature))
 					{
 						isAbstract = false;
 						return true;
@@ -567,10 +567,10 @@ internal static class CompilationUnitManager
 		{
 			return _dctAbstractCache[typeName];
 		} //end if
-		_g313 objInfo = GetStructureInfo(typeName);
+		StructureInfo objInfo = GetStructureInfo(typeName);
 		if (objInfo != null)
 		{
-			bool blnRes = (objInfo._g321.Count > 0 || objInfo._g318);
+			bool blnRes = (objInfo.PureMembers.Count > 0 || objInfo.IsAbstract);
 			_dctAbstractCache.Add(typeName, blnRes);
 			return blnRes;
 		} //end if
@@ -583,10 +583,10 @@ internal static class CompilationUnitManager
 		{
 			return _dctPureInterfaceCache[typeName];
 		} //end if
-		_g313 objInfo = GetStructureInfo(typeName);
+		StructureInfo objInfo = GetStructureInfo(typeName);
 		if (objInfo != null)
 		{
-			bool blnRes = (objInfo._g321.Count > 0 || objInfo._g318) && ! objInfo._g323 && objInfo._g320.Count <= 0 && ! objInfo._g317;
+			bool blnRes = (objInfo.PureMembers.Count > 0 || objInfo.IsAbstract) && ! objInfo.HasConstructor && objInfo.ImplementedMembers.Count <= 0 && ! objInfo.HasData;
 			_dctPureInterfaceCache.Add(typeName, blnRes);
 			return blnRes;
 		} //end if
@@ -595,10 +595,10 @@ internal static class CompilationUnitManager
 	}
 	internal static List<string> GetBaseTypes(string typeName)
 	{
-		_g313 objInfo = GetStructureInfo(typeName);
+		StructureInfo objInfo = GetStructureInfo(typeName);
 		if (objInfo != null)
 		{
-			return objInfo._g322;
+			return objInfo.BaseTypes;
 		} //end if
 		return null;
 	}
@@ -606,7 +606,7 @@ internal static class CompilationUnitManager
 	{
 		return StructureLookup.ResolveTypeName(typeName, _dctStructures, _dctStructureNames);
 	}
-	internal static _g313 FindStructure(string typeName)
+	internal static StructureInfo FindStructure(string typeName)
 	{
 		return StructureLookup.FindStructure(typeName, _dctStructures, _dctStructureNames);
 	}
@@ -626,7 +626,7 @@ internal static class CompilationUnitManager
 		string strName;
 		foreach (string key in _dctStructures.Keys)
 		{
-			if (_dctStructures[key]._g316 == ParameterType.ClassicType || _dctStructures[key]._g316 == ParameterType.Ref2003Type || _dctStructures[key]._g316 == ParameterType.RefCLIType)
+			if (_dctStructures[key].Kind == ParameterType.ClassicType || _dctStructures[key].Kind == ParameterType.Ref2003Type || _dctStructures[key].Kind == ParameterType.RefCLIType)
 			{
 				strName = StringHelpers.GetShortTypeName(key);
 				intStartingBracketIdx = - 1;
@@ -687,24 +687,24 @@ internal static class CompilationUnitManager
 		{
 			return _dctAttributeCountCache[typeName];
 		} //end if
-		_g313 objInfo = GetStructureInfo(typeName);
+		StructureInfo objInfo = GetStructureInfo(typeName);
 		if (objInfo != null)
 		{
 			int intNAttributes;
-			if (objInfo._g319.Contains(_g1560._g1636))
+			if (objInfo.Attributes.Contains(_g1560._g1636))
 			{
-				if (objInfo._g319.Contains(_g1560._g1635))
+				if (objInfo.Attributes.Contains(_g1560._g1635))
 				{
-					intNAttributes = objInfo._g319.Count - 2;
+					intNAttributes = objInfo.Attributes.Count - 2;
 				}
 				else
 				{
-					intNAttributes = objInfo._g319.Count - 1;
+					intNAttributes = objInfo.Attributes.Count - 1;
 				} //end if
 			}
 			else
 			{
-				intNAttributes = objInfo._g319.Count;
+				intNAttributes = objInfo.Attributes.Count;
 			} //end if
 			_dctAttributeCountCache.Add(typeName, intNAttributes);
 			return intNAttributes;
@@ -740,10 +740,10 @@ internal static class CompilationUnitManager
 			case "ClassicSetIterator" : 
 				return ParameterType.ClassicType;
 			default: 
-				_g313 objInfo = GetStructureInfo(typeName);
+				StructureInfo objInfo = GetStructureInfo(typeName);
 				if (objInfo != null)
 				{
-					ParameterType typ = objInfo._g316;
+					ParameterType typ = objInfo.Kind;
 					_dctTypeKindCache.Add(typeName, typ);
 					return typ;
 				} break;
@@ -792,12 +792,12 @@ internal static class CompilationUnitManager
 	}
 	internal static void GetOperatorFlags(string typeName, out bool hasNotOperator, out bool hasDereferenceOperator, out bool hasArrowOperator)
 	{
-		_g313 objInfo = GetStructureInfo(typeName);
+		StructureInfo objInfo = GetStructureInfo(typeName);
 		if (objInfo != null)
 		{
-			hasNotOperator = objInfo._g326;
-			hasDereferenceOperator = objInfo._g327;
-			hasArrowOperator = objInfo._g328;
+			hasNotOperator = objInfo.HasNotOperator;
+			hasDereferenceOperator = objInfo.HasDereferenceOperator;
+			hasArrowOperator = objInfo.HasArrowOperator;
 			return;
 		} //end if
 		hasNotOperator = false;
@@ -817,11 +817,11 @@ internal static class CompilationUnitManager
 				string strCurrStructure = _g1031._g1062;
 				if (strFunctionName == "operator !" && _dctStructures.ContainsKey(strCurrStructure))
 				{
-					_dctStructures[strCurrStructure]._g326 = true;
+					_dctStructures[strCurrStructure].HasNotOperator = true;
 				}
 				else if (strFunctionName == "operator ->" && _dctStructures.ContainsKey(strCurrStructure))
 				{
-					_dctStructures[strCurrStructure]._g328 = true;
+					_dctStructures[strCurrStructure].HasArrowOperator = true;
 				}
 				else if (strFunctionName == "operator *" && _dctStructures.ContainsKey(strCurrStructure))
 				{
@@ -832,7 +832,7 @@ internal static class CompilationUnitManager
 						string strParams = StringHelpers.GetInnerText(line, intStartingBracketIdx, ArgumentGrouping.Round).Trim();
 						if (strParams.Length == 0)
 						{
-							_dctStructures[strCurrStructure]._g327 = true;
+							_dctStructures[strCurrStructure].HasDereferenceOperator = true;
 						} //end if
 					} //end if
 				} //end if

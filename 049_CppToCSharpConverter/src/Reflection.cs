@@ -63,13 +63,13 @@ internal class KeyedLists<T>
 
 internal class KeyedEntry
 {
-  internal _g313 Owner;
+  internal StructureInfo Owner;
 
   internal System.String Name;
 
   internal System.String Detail;
 
-  internal KeyedEntry(_g313 owner, System.String name, System.String detail)
+  internal KeyedEntry(StructureInfo owner, System.String name, System.String detail)
   {
     Owner = owner;
     Name = name;

@@ -80,7 +80,7 @@ partial class _g1639 {
 					_g1676 = CompilationUnitManager.IsValueStruct(typeName);
 					if (!_g1676) {
 						_g1675 = !_g1521._g363(typeName);
-						CompilationUnitManager.GetOperatorFlags(typeName, out _g326, out _g327, out _g328);
+						CompilationUnitManager.GetOperatorFlags(typeName, out HasNotOperator, out HasDereferenceOperator, out HasArrowOperator);
 					}
 				}
 				break;
@@ -89,12 +89,12 @@ partial class _g1639 {
 		}
 
 		// IntPtr and UIntPtr count as pointers even without isPointer. The step after this clears
-		// any _g327 or _g328 that _g379 set.
+		// any HasDereferenceOperator or HasArrowOperator that _g379 set.
 		_g1677 = isPointer || basicType == equivalenttype.IntPtr || basicType == equivalenttype.UIntPtr;
 		_g1678 = isReference;
 		if (_g1677) {
-			_g327 = false;
-			_g328 = false;
+			HasDereferenceOperator = false;
+			HasArrowOperator = false;
 		}
 		if (basicType == equivalenttype.Unknown) {
 			string resolvedName;
@@ -154,15 +154,15 @@ partial class _g1639 {
 			// none.
 			if (typeName == "System.Text.StringBuilder" || typeName == "StringBuilder") {
 				_g1687 = true;
-				_g1686 = new List<_g303>();
-				_g1686.Add(new _g303("Item", 1, "char"));
+				_g1686 = new List<IndexerInfo>();
+				_g1686.Add(new IndexerInfo("Item", 1, "char"));
 			} else if (CompilationUnitManager.HasIndexer(typeName)) {
 				_g1687 = true;
-				List<_g303> indexers = CompilationUnitManager.GetIndexers(typeName);
+				List<IndexerInfo> indexers = CompilationUnitManager.GetIndexers(typeName);
 				if (indexers != null) {
-					_g1686 = new List<_g303>();
-					foreach (_g303 indexer in indexers) {
-						_g1686.Add(new _g303(indexer._g82, indexer._g305, indexer._g306));
+					_g1686 = new List<IndexerInfo>();
+					foreach (IndexerInfo indexer in indexers) {
+						_g1686.Add(new IndexerInfo(indexer.Name, indexer.ParameterCount, indexer.DefinitionPrefix));
 					}
 				}
 			}
@@ -174,7 +174,7 @@ partial class _g1639 {
 			string itemTypeName;
 			string itemTemplateArguments;
 			string itemArrayBrackets;
-			CodeHelpers.SplitTypeName(_g1686[0]._g306, out itemTypeName, out itemTemplateArguments, out itemArrayBrackets);
+			CodeHelpers.SplitTypeName(_g1686[0].DefinitionPrefix, out itemTypeName, out itemTemplateArguments, out itemArrayBrackets);
 			string shortName = StringHelpers.GetShortTypeName(_g1640);
 			// _resolvingItemType is static and is set before the nested construction. If the
 			// indexer's item type names this same type, the nested instance skips this branch, so
@@ -227,11 +227,11 @@ partial class _g1639 {
 	internal bool _g1676;
 	internal bool _g1677;
 	internal bool _g1678;
-	internal bool _g326;
-	internal bool _g327;
-	internal bool _g328;
+	internal bool HasNotOperator;
+	internal bool HasDereferenceOperator;
+	internal bool HasArrowOperator;
 	internal bool _g1685;
-	internal List<_g303> _g1686;
+	internal List<IndexerInfo> _g1686;
 	internal bool _g1687;
 	internal _g1639 _g1688;
 	internal bool _g1689;
@@ -361,10 +361,10 @@ partial class _g1639 {
 			// In this mode, only non-pointer types get the indirection and dereference rewrites.
 			if (pointerOperationsOnly) {
 				if (!info._g1677) {
-					if (info._g327) {
+					if (info.HasDereferenceOperator) {
 						_g908._g997(ref line, expression, info._g1640, "Indirection", false, ref start, ref end);
 					}
-					if (info._g328) {
+					if (info.HasArrowOperator) {
 						_g908._g998(ref line, expression, info._g1640, "Dereference", ref start, ref end);
 					}
 				}
@@ -411,7 +411,7 @@ partial class _g1639 {
 				} else if (info._g1669) {
 					_g106._g142(ref line, expression, "0", "", false, ref start, ref end);
 				} else if (info._g1675) {
-					_g106._g142(ref line, expression, "null", "", info._g326, ref start, ref end);
+					_g106._g142(ref line, expression, "null", "", info.HasNotOperator, ref start, ref end);
 				} else if (info._g1676) {
 					_g106._g141(ref line, expression, ref start, ref end);
 				} else if (info._g1670) {
@@ -506,7 +506,7 @@ partial class _g1639 {
 		}
 		if (info._g1675) {
 			_g908._g942(ref line, name, ref start, ref end);
-			_g106._g142(ref line, name, "null", "", info._g326, ref start, ref end);
+			_g106._g142(ref line, name, "null", "", info.HasNotOperator, ref start, ref end);
 		}
 	}
 }

@@ -10,7 +10,7 @@ internal static class StructureLookup
 	private static readonly Dictionary<string, string> resolved = new Dictionary<string, string>();
 
 	// The full name a type name stands for; "" when it is no recorded structure.
-	private static string FullName(string typeName, Dictionary<string, _g313> structures, Dictionary<string, List<string>> names)
+	private static string FullName(string typeName, Dictionary<string, StructureInfo> structures, Dictionary<string, List<string>> names)
 	{
 		string name = typeName.Trim().Replace("::", ".").TrimEnd('*', '&', '^', ' ');
 		if (structures != null && structures.ContainsKey(name))
@@ -32,30 +32,30 @@ internal static class StructureLookup
 		return FullName(typeName, null, names).Length > 0;
 	}
 
-	internal static _g313 GetStructure(string typeName, Dictionary<string, _g313> structures, Dictionary<string, List<string>> names)
+	internal static StructureInfo GetStructure(string typeName, Dictionary<string, StructureInfo> structures, Dictionary<string, List<string>> names)
 	{
 		string fullName = FullName(typeName, structures, names);
-		_g313 info;
+		StructureInfo info;
 		return fullName.Length > 0 && structures.TryGetValue(fullName, out info) ? info : null;
 	}
 
-	internal static _g313 FindStructure(string typeName, Dictionary<string, _g313> structures, Dictionary<string, List<string>> names)
+	internal static StructureInfo FindStructure(string typeName, Dictionary<string, StructureInfo> structures, Dictionary<string, List<string>> names)
 	{
 		return GetStructure(typeName, structures, names);
 	}
 
 	// typeName has baseName among its bases, at any depth.
-	internal static bool InheritsFrom(string typeName, string baseName, Dictionary<string, _g313> structures, Dictionary<string, List<string>> names)
+	internal static bool InheritsFrom(string typeName, string baseName, Dictionary<string, StructureInfo> structures, Dictionary<string, List<string>> names)
 	{
 		List<string> visited = new List<string>();
 		Queue<string> pending = new Queue<string>();
 		pending.Enqueue(typeName);
 		while (pending.Count > 0) {
-			_g313 info = GetStructure(pending.Dequeue(), structures, names);
-			if (info == null || info._g322 == null || visited.Contains(info._g82))
+			StructureInfo info = GetStructure(pending.Dequeue(), structures, names);
+			if (info == null || info.BaseTypes == null || visited.Contains(info.Name))
 				continue;
-			visited.Add(info._g82);
-			foreach (string baseType in info._g322) {
+			visited.Add(info.Name);
+			foreach (string baseType in info.BaseTypes) {
 				if (StringHelpers.GetShortTypeName(baseType) == StringHelpers.GetShortTypeName(baseName))
 					return true;
 				pending.Enqueue(baseType);
@@ -65,27 +65,27 @@ internal static class StructureLookup
 	}
 
 	// The name an alias (typedef) resolves to; "" for other types.
-	internal static string ResolveTypeName(string typeName, Dictionary<string, _g313> structures, Dictionary<string, List<string>> names)
+	internal static string ResolveTypeName(string typeName, Dictionary<string, StructureInfo> structures, Dictionary<string, List<string>> names)
 	{
 		string key = typeName.Trim();
 		string result;
 		if (resolved.TryGetValue(key, out result))
 			return result;
-		_g313 info = GetStructure(typeName, structures, names);
-		result = info != null && info._g315 != null ? info._g315._g1403 : "";
+		StructureInfo info = GetStructure(typeName, structures, names);
+		result = info != null && info.Alias != null ? info.Alias.BaseType : "";
 		resolved[key] = result;
 		return result;
 	}
 
 	// The underlying type of an alias chain; the name itself for other types.
-	internal static string GetBaseTypeName(string typeName, Dictionary<string, _g313> structures, Dictionary<string, List<string>> names)
+	internal static string GetBaseTypeName(string typeName, Dictionary<string, StructureInfo> structures, Dictionary<string, List<string>> names)
 	{
 		string current = typeName;
 		for (int depth = 0; depth < 20; depth++) {
-			_g313 info = GetStructure(current, structures, names);
-			if (info == null || info._g315 == null || info._g315._g1402.Length == 0 || info._g315._g1402 == current)
+			StructureInfo info = GetStructure(current, structures, names);
+			if (info == null || info.Alias == null || info.Alias.Definition.Length == 0 || info.Alias.Definition == current)
 				break;
-			current = info._g315._g1402;
+			current = info.Alias.Definition;
 		}
 		return current;
 	}
