@@ -661,7 +661,7 @@ internal static class CompilationUnitManager
 						} //end first if
 						if (force || intPrefixIdx > (line.Length - line.TrimStart().Length))
 						{ //only for constructors
-							if (_g1521._g1529 == 0)
+							if (OutputLanguage.Language == 0)
 							{ //only if not already preceded by the New keyword or an As clause
 								strPrefix = StringHelpers._g1246(line.Substring(0, intPrefixIdx));
 								if (strPrefix.ToUpper() != _g1560._g1601.ToUpper() && strPrefix.ToUpper() != "AS")

@@ -82,7 +82,7 @@ static class _g1497
             {
                 _g908._g944(ref line, identifier, typeName, isReference, isPointer, isString, isStringArray);
             }
-            else if (!isPreScan && _g908._g974(line, typeName, hasArray, hasFixedSize, isReference, isPointer, isHandle, _g1521._g1535(typeName)))
+            else if (!isPreScan && _g908._g974(line, typeName, hasArray, hasFixedSize, isReference, isPointer, isHandle, OutputLanguage.GetDefaultValue(typeName)))
             {
                 // The type for the declaration needs an initializer:
                 if (isStatic || !deferInitializer)
@@ -884,7 +884,7 @@ static class _g1497
             {
                 _g908._g944(ref line, identifier, typeName, isReference, isPointer, isString, isStringArray);
             }
-            else if (addInitializer && _g908._g974(line, typeName, hasArray, hasFixedSize, isReference, isPointer, isHandle, _g1521._g1535(typeName)))
+            else if (addInitializer && _g908._g974(line, typeName, hasArray, hasFixedSize, isReference, isPointer, isHandle, OutputLanguage.GetDefaultValue(typeName)))
             {
                 // Only when addInitializer is set; range-based for loops pass false.
                 line = line.TrimEnd(new char[] { ';', ' ' }) + " = " + _g1560._g1601 + " " + typeName + genericArguments + "();";
@@ -1770,7 +1770,7 @@ static class _g1497
                             StringHelpers.ReplaceWord(ref line, _g908._g919, "string", false);
                             returnsString = true;
                         }
-                        else if (_g1521._g363(returnType))
+                        else if (OutputLanguage.IsValueType(returnType))
                         {
                             _g823._g838(MessageTypes.Warning, "C# has no equivalent to methods returning pointers to value types:");
                             _g823._g844();
@@ -1799,7 +1799,7 @@ static class _g1497
 
                     StringHelpers.CollapseSpaces(ref line);
 
-                    _g823._g838(MessageTypes.Warning, _g1521._g1532 + " does not allow returning a 'tracking reference':");
+                    _g823._g838(MessageTypes.Warning, OutputLanguage.Name + " does not allow returning a 'tracking reference':");
                     _g823._g844();
                 }
                 else if (previousChar == ']')
@@ -3669,7 +3669,7 @@ static class _g1497
             }
             else
             {
-                _g823._g838(MessageTypes.ToDo, "There is no equivalent to most " + _g1521._g1534 + " 'pragma' directives in C#:");
+                _g823._g838(MessageTypes.ToDo, "There is no equivalent to most " + OutputLanguage.InputLanguageName + " 'pragma' directives in C#:");
                 line = "//" + line;
             }
         }

@@ -79,7 +79,7 @@ partial class _g1639 {
 				} else if (!_g1673) {
 					_g1676 = CompilationUnitManager.IsValueStruct(typeName);
 					if (!_g1676) {
-						_g1675 = !_g1521._g363(typeName);
+						_g1675 = !OutputLanguage.IsValueType(typeName);
 						CompilationUnitManager.GetOperatorFlags(typeName, out HasNotOperator, out HasDereferenceOperator, out HasArrowOperator);
 					}
 				}

@@ -934,7 +934,7 @@ internal static class _g75
 											// checked). The backslash is removed, and
 											// continuedInString makes the next line join without a
 											// space.
-											if ((_g1521._g1529 == CodeType.VBCode && StringHelpers._g1227(line, line.Length - 1)) || StringHelpers.IsInOpenLiteral(line, line.Length - 1))
+											if ((OutputLanguage.Language == CodeType.VBCode && StringHelpers._g1227(line, line.Length - 1)) || StringHelpers.IsInOpenLiteral(line, line.Length - 1))
 											{
 												continuedInString = true;
 												line = line.Substring(0, line.Length - 1);
@@ -1256,7 +1256,7 @@ internal static class _g75
 
 									if (isPrivate)
 									{
-										if (_g1521._g1529 == CodeType.CSharpCode)
+										if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											localDeclaration = "const string " + name + " = " + value + ";";
 										}
@@ -1265,15 +1265,15 @@ internal static class _g75
 											localDeclaration = "const String " + name + " = " + value + ";";
 										}
 									}
-									else if (_g1521._g1529 == CodeType.CSharpCode)
+									else if (OutputLanguage.Language == CodeType.CSharpCode)
 									{
 										declaration = modifier + " const string " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == CodeType.VBCode)
+									else if (OutputLanguage.Language == CodeType.VBCode)
 									{
 										declaration = modifier + " Const " + name + " As String = " + value;
 									}
-									else if (_g1521._g1529 == CodeType.JavaCode)
+									else if (OutputLanguage.Language == CodeType.JavaCode)
 									{
 										declaration = modifier + " static final String " + name + " = " + value + ";";
 									}
@@ -1284,7 +1284,7 @@ internal static class _g75
 
 									if (isPrivate)
 									{
-										if (_g1521._g1529 == CodeType.VBCode)
+										if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											localDeclaration = "const Char " + name + " = " + value + ";";
 										}
@@ -1293,15 +1293,15 @@ internal static class _g75
 											localDeclaration = "const char " + name + " = " + value + ";";
 										}
 									}
-									else if (_g1521._g1529 == CodeType.CSharpCode)
+									else if (OutputLanguage.Language == CodeType.CSharpCode)
 									{
 										declaration = modifier + " const char " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == CodeType.VBCode)
+									else if (OutputLanguage.Language == CodeType.VBCode)
 									{
 										declaration = modifier + " Const " + name + " As Char = " + value;
 									}
-									else if (_g1521._g1529 == CodeType.JavaCode)
+									else if (OutputLanguage.Language == CodeType.JavaCode)
 									{
 										declaration = modifier + " static final char " + name + " = " + value + ";";
 									}
@@ -1330,15 +1330,15 @@ internal static class _g75
 									{
 										localDeclaration = "const " + typeName + " " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == CodeType.CSharpCode)
+									else if (OutputLanguage.Language == CodeType.CSharpCode)
 									{
 										declaration = modifier + " const " + typeName + " " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == CodeType.VBCode)
+									else if (OutputLanguage.Language == CodeType.VBCode)
 									{
 										declaration = modifier + " Const " + name + " As " + typeName + " = " + value;
 									}
-									else if (_g1521._g1529 == CodeType.JavaCode)
+									else if (OutputLanguage.Language == CodeType.JavaCode)
 									{
 										declaration = modifier + " static final " + typeName + " " + name + " = " + value + ";";
 									}
@@ -1459,7 +1459,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const Single " + name + " = " + value + ";";
 											}
@@ -1468,15 +1468,15 @@ internal static class _g75
 												localDeclaration = "const float " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const float " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Single = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final float " + name + " = " + value + ";";
 										}
@@ -1488,7 +1488,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const Double " + name + " = " + value + ";";
 											}
@@ -1497,15 +1497,15 @@ internal static class _g75
 												localDeclaration = "const double " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const double " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Double = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final double " + name + " = " + value + ";";
 										}
@@ -1516,11 +1516,11 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const ULong " + name + " = " + value + ";";
 											}
-											else if (_g1521._g1529 == CodeType.JavaCode)
+											else if (OutputLanguage.Language == CodeType.JavaCode)
 											{
 												localDeclaration = "const long " + name + " = " + value + ";";
 											}
@@ -1529,15 +1529,15 @@ internal static class _g75
 												localDeclaration = "const ulong " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const ulong " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As ULong = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											// Java has no unsigned integer types, so the signed
 											// type of the same width is used: long for ulong, int
@@ -1551,11 +1551,11 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const UInteger " + name + " = " + value + ";";
 											}
-											else if (_g1521._g1529 == CodeType.JavaCode)
+											else if (OutputLanguage.Language == CodeType.JavaCode)
 											{
 												localDeclaration = "const int " + name + " = " + value + ";";
 											}
@@ -1564,15 +1564,15 @@ internal static class _g75
 												localDeclaration = "const uint " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const uint " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As UInteger = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final int " + name + " = " + value + ";";
 										}
@@ -1583,7 +1583,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const Long " + name + " = " + value + ";";
 											}
@@ -1592,15 +1592,15 @@ internal static class _g75
 												localDeclaration = "const long " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const long " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Long = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final long " + name + " = " + value + ";";
 										}
@@ -1611,7 +1611,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const Integer " + name + " = " + value + ";";
 											}
@@ -1620,15 +1620,15 @@ internal static class _g75
 												localDeclaration = "const int " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const int " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Integer = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final int " + name + " = " + value + ";";
 										}
@@ -1663,15 +1663,15 @@ internal static class _g75
 								// Java the saved text with "#Const ".
 								defineHandler._g1070(name, new DefineVariant(name, declaration, (ifDepth > 0)));
 
-								if (_g1521._g1529 == CodeType.CSharpCode)
+								if (OutputLanguage.Language == CodeType.CSharpCode)
 								{
 									line = StringHelpers.GetIndent(line) + "#define " + name;
 								}
-								else if (_g1521._g1529 == CodeType.VBCode)
+								else if (OutputLanguage.Language == CodeType.VBCode)
 								{
 									line = StringHelpers.GetIndent(line) + "#Const " + name + " = " + StringHelpers._g1178(_g1560._g1623);
 								}
-								else if (_g1521._g1529 == CodeType.JavaCode)
+								else if (OutputLanguage.Language == CodeType.JavaCode)
 								{
 									line = _g823._g843.Replace("#define ", "#Const ");
 								}
@@ -1690,7 +1690,7 @@ internal static class _g75
 							if (attributeEnd > -1)
 							{
 								_g823._g844();
-								_g823._g838(MessageTypes.ToDo, "C++11 attributes are not converted to " + _g1521._g1532 + ":");
+								_g823._g838(MessageTypes.ToDo, "C++11 attributes are not converted to " + OutputLanguage.Name + ":");
 								line = line.Remove(attributeStart, 1 + attributeEnd - attributeStart);
 							}
 						}
@@ -1961,7 +1961,7 @@ internal static class _g75
 
 						if (!processOnly && line.IndexOf("\\?") > -1)
 						{
-							_g823._g838(MessageTypes.ToDo, "There is no equivalent to escaping the '?' character in " + _g1521._g1532 + ":");
+							_g823._g838(MessageTypes.ToDo, "There is no equivalent to escaping the '?' character in " + OutputLanguage.Name + ":");
 						}
 
 						// With a file path every line sets hasDeclarations; without one only
@@ -2179,7 +2179,7 @@ internal static class _g75
 
 							if (line.Trim() == "main()")
 							{
-								if (_g1521._g1529 == CodeType.VBCode)
+								if (OutputLanguage.Language == CodeType.VBCode)
 								{
 									line = StringHelpers.GetIndent(line) + "Integer main()";
 								}
@@ -2247,20 +2247,20 @@ internal static class _g75
 							}
 							else if (StringHelpers.IndexOfWord(line, "array<", 0, false, true) > -1)
 							{
-								_g823._g838(MessageTypes.ToDo, "C++11 std::array is not converted since " + _g1521._g1532 + " does not allow fixed-size arrays for method return types or parameters:");
+								_g823._g838(MessageTypes.ToDo, "C++11 std::array is not converted since " + OutputLanguage.Name + " does not allow fixed-size arrays for method return types or parameters:");
 							}
 
 							if (StringHelpers.IndexOfWord(line, "static_assert(", 0, false, true) > -1 || StringHelpers.IndexOfWord(line, "static_assert (", 0, false, true) > -1)
 							{
 								line = CodeHelpers.CommentOut(line);
-								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'static_assert':");
+								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + OutputLanguage.Name + " to 'static_assert':");
 							}
 
 							int inlineIndex = StringHelpers.IndexOfWord(line, "inline namespace ", 0, false, true);
 							if (inlineIndex > -1)
 							{
 								line = line.Remove(inlineIndex, "inline ".Length);
-								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'inline' namespaces:");
+								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + OutputLanguage.Name + " to 'inline' namespaces:");
 								_g823._g844();
 							}
 
@@ -2272,7 +2272,7 @@ internal static class _g75
 								if (closeIndex > -1)
 								{
 									line = line.Remove(alignasIndex, 1 + closeIndex - alignasIndex);
-									_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'alignas':");
+									_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + OutputLanguage.Name + " to 'alignas':");
 									_g823._g844();
 								}
 							}
@@ -2284,7 +2284,7 @@ internal static class _g75
 								int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 								if (closeIndex > -1)
 								{
-									_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'alignof':");
+									_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + OutputLanguage.Name + " to 'alignof':");
 								}
 							}
 
@@ -2362,15 +2362,15 @@ internal static class _g75
 
 								if (isGlobal)
 								{
-									if (_g1521._g1529 == CodeType.VBCode)
+									if (OutputLanguage.Language == CodeType.VBCode)
 									{
 										StringHelpers.ReplaceRange(ref line, scopeIndex, 2, "Global.");
 									}
-									else if (_g1521._g1529 == CodeType.CSharpCode)
+									else if (OutputLanguage.Language == CodeType.CSharpCode)
 									{
 										StringHelpers.ReplaceRange(ref line, scopeIndex, 2, _g76 + ".");
 									}
-									else if (_g1521._g1529 == CodeType.JavaCode)
+									else if (OutputLanguage.Language == CodeType.JavaCode)
 									{
 										StringHelpers.ReplaceRange(ref line, scopeIndex, 2, "");
 									}
@@ -2648,7 +2648,7 @@ internal static class _g75
 
 		if (StringHelpers.IndexOf(line, _g1560._g1608 + " " + _g1560._g1606, 0, false, true) > -1 || StringHelpers.IndexOf(line, _g1560._g1606 + " " + _g1560._g1608, 0, false, true) > -1)
 		{
-			_g823._g838(MessageTypes.ToDo, "The 'protected private' C++ modifier does not translate to any " + _g1521._g1532 + " access modifier:");
+			_g823._g838(MessageTypes.ToDo, "The 'protected private' C++ modifier does not translate to any " + OutputLanguage.Name + " access modifier:");
 			_g823._g844();
 
 			StringHelpers.ReplaceAll(ref line, _g1560._g1608 + " " + _g1560._g1606 + ":", protectedReplacement + ":", true, false, true);
@@ -2802,44 +2802,44 @@ internal static class _g75
 		{
 			if (StringHelpers.IndexOfWord(line, "__LINE__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __LINE__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __LINE__ macro:");
 			}
 
 			if (StringHelpers.IndexOfWord(line, "__FILE__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FILE__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __FILE__ macro:");
 			}
 
 			if (StringHelpers.IndexOfWord(line, "__DATE__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __DATE__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __DATE__ macro:");
 			}
 
 			if (StringHelpers.IndexOfWord(line, "__TIME__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __TIME__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __TIME__ macro:");
 			}
 
 			if (StringHelpers.IndexOfWord(line, "__STDC__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __STDC__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __STDC__ macro:");
 			}
 
 			if (StringHelpers.IndexOfWord(line, "__cplusplus", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __cplusplus macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __cplusplus macro:");
 			}
 
 			if (StringHelpers.IndexOfWord(line, "__FUNCSIG__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FUNCSIG__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __FUNCSIG__ macro:");
 			}
 
 			if (StringHelpers.IndexOfWord(line, "__FUNCTION__", 0, false, true) > -1)
 			{
-				if (_g1521._g1529 == CodeType.JavaCode)
+				if (OutputLanguage.Language == CodeType.JavaCode)
 				{
-					_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FUNCTION__ macro:");
+					_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __FUNCTION__ macro:");
 				}
 				else
 				{
@@ -2883,7 +2883,7 @@ internal static class _g75
 			}
 		}
 
-		StringHelpers.ReplaceAll(ref line, _g1560._g1601 + " " + _g1560._g1584 + " ", _g1560._g1637 + " ", true, false, _g1521._g1529 != CodeType.VBCode);
+		StringHelpers.ReplaceAll(ref line, _g1560._g1601 + " " + _g1560._g1584 + " ", _g1560._g1637 + " ", true, false, OutputLanguage.Language != CodeType.VBCode);
 
 		if (line.StartsWith("typename ", StringComparison.Ordinal))
 		{
@@ -2921,7 +2921,7 @@ internal static class _g75
 			}
 		}
 
-		if (_g1521._g1529 == CodeType.VBCode)
+		if (OutputLanguage.Language == CodeType.VBCode)
 		{
 			StringHelpers.ReplaceWord(ref line, "endl", "ControlChars.Lf", true, false, true);
 		}
@@ -2930,7 +2930,7 @@ internal static class _g75
 			StringHelpers.ReplaceWord(ref line, "endl", "\"\\n\"", true, false, true);
 		}
 
-		if (_g1521._g1529 == CodeType.VBCode)
+		if (OutputLanguage.Language == CodeType.VBCode)
 		{
 			StringHelpers.ReplaceWord(ref line, "null", "Nothing", true, false, true);
 		}
@@ -3014,7 +3014,7 @@ internal static class _g75
 						string withoutDeclspec = line.Remove(declspecIndex, fullRange);
 						if (_g176._g214(withoutDeclspec, "", false))
 						{
-							if (_g1521._g1529 == CodeType.JavaCode)
+							if (OutputLanguage.Language == CodeType.JavaCode)
 							{
 								_g823._g838(MessageTypes.ToDo, "Enter the dll name in the loadLibrary call for the dll containing this method:");
 							}
@@ -3105,7 +3105,7 @@ internal static class _g75
 					// __declspec(...) is removed.
 					_g823._g843 = line;
 					line = line.Remove(declspecIndex, fullRange);
-					_g823._g838(MessageTypes.Warning, "Most '__declspec' modifiers cannot be converted to " + _g1521._g1532 + ".");
+					_g823._g838(MessageTypes.Warning, "Most '__declspec' modifiers cannot be converted to " + OutputLanguage.Name + ".");
 					_g823._g844();
 				}
 			}
@@ -3773,7 +3773,7 @@ internal static class _g75
 		StringHelpers.ReplaceAll(ref line, "__sealed temp2003ref struct ", "temp2003sealed ref struct ", true, false, true);
 		StringHelpers.ReplaceAll(ref line, "__sealed __nogc class ", "sealed class ", true, false, true);
 		StringHelpers.ReplaceAll(ref line, "__sealed __nogc struct ", "sealed struct ", true, false, true);
-		if (_g1521._g1529 == CodeType.JavaCode)
+		if (OutputLanguage.Language == CodeType.JavaCode)
 		{
 			StringHelpers.ReplaceAll(ref line, "__sealed ", "final ", true, false, true);
 		}
@@ -3813,7 +3813,7 @@ internal static class _g75
 	internal static void _g102(List<string> lines)
 	{
 		bool usePrefix;
-		if (_g1521._g1529 == CodeType.JavaCode)
+		if (OutputLanguage.Language == CodeType.JavaCode)
 		{
 			usePrefix = false;
 		}
@@ -3877,7 +3877,7 @@ internal static class _g75
 
 	/// <summary>
 	/// Finds the first line from startIndex that names the method, skipping lines under two
-	/// characters and lines starting with _g1521._g1525. A definition must pass _g176._g214 with
+	/// characters and lines starting with OutputLanguage.LineCommentStart. A definition must pass _g176._g214 with
 	/// true; a declaration must end in ';' once its comment is cut. isDeclaration tells which was
 	/// found.
 	/// </summary>
@@ -3887,7 +3887,7 @@ internal static class _g75
 		for (int index = startIndex; index < lines.Count; index++)
 		{
 			string line = lines[index].Trim();
-			if (line.Length >= 2 && !line.StartsWith(_g1521._g1525, StringComparison.Ordinal) && StringHelpers.IndexOfWord(line, methodName, 0, false, true) > -1)
+			if (line.Length >= 2 && !line.StartsWith(OutputLanguage.LineCommentStart, StringComparison.Ordinal) && StringHelpers.IndexOfWord(line, methodName, 0, false, true) > -1)
 			{
 				if (_g399._g411(line, lines, index))
 				{
@@ -3919,7 +3919,7 @@ internal static class _g75
 		for (int index = startIndex; index < lines.Count; index++)
 		{
 			string line = lines[index].Trim();
-			if (line.Length >= 2 && !line.StartsWith(_g1521._g1525, StringComparison.Ordinal))
+			if (line.Length >= 2 && !line.StartsWith(OutputLanguage.LineCommentStart, StringComparison.Ordinal))
 			{
 				int nameIndex = StringHelpers.IndexOf(line, methodName, 0, false, true);
 				if (nameIndex > -1 && StringHelpers.IsQualified(line, nameIndex) && _g399._g411(line, lines, index) && _g176._g214(line, "", true))
@@ -4136,7 +4136,7 @@ internal static class _g75
 
 			if (StringHelpers.SplitArguments(arguments, ',').Length == 1)
 			{
-				if (_g1521._g1529 == CodeType.JavaCode)
+				if (OutputLanguage.Language == CodeType.JavaCode)
 				{
 					line = StringHelpers.GetIndent(line) + _g1560._g1569 + " (Exception " + arguments + ")";
 					return;
@@ -4172,7 +4172,7 @@ internal static class _g75
 	{
 		int searchStart = 0;
 		int index;
-		while ((index = StringHelpers.IndexOfWord(line, _g1560._g1601 + " array", searchStart, false, _g1521._g1529 != CodeType.VBCode)) > -1)
+		while ((index = StringHelpers.IndexOfWord(line, _g1560._g1601 + " array", searchStart, false, OutputLanguage.Language != CodeType.VBCode)) > -1)
 		{
 			int templateOpener = line.IndexOf('<', index);
 			if (templateOpener == -1)
@@ -4203,7 +4203,7 @@ internal static class _g75
 			if (((closer + 1) < line.Length) && StringHelpers.NextNonSpaceChar(line, closer + 1) == '(')
 			{
 				int parenIndex = StringHelpers.IndexOf(line, '(', closer, false);
-				if (_g1521._g1529 == CodeType.JavaCode)
+				if (OutputLanguage.Language == CodeType.JavaCode)
 				{
 					string sizes = StringHelpers.GetInnerText(line, parenIndex, ArgumentGrouping.Round);
 					string[] sizeParts = StringHelpers.SplitArguments(sizes, ',');
@@ -4239,7 +4239,7 @@ internal static class _g75
 
 					if (rank > 0)
 					{
-						if (_g1521._g1529 == CodeType.JavaCode)
+						if (OutputLanguage.Language == CodeType.JavaCode)
 						{
 							dimensions = StringHelpers.Repeat(rank, "[]");
 						}

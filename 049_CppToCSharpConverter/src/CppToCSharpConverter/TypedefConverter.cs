@@ -218,8 +218,8 @@ namespace CppToCSharpConverter
                     if (alternativeCount == 1)
                     {
                         // Basic directive forms are used only when useBasicDirectives is set and
-                        // _g1521._g1529 is CodeType.VBCode.
-                        if (useBasicDirectives && _g1521._g1529 == CodeType.VBCode)
+                        // OutputLanguage.Language is CodeType.VBCode.
+                        if (useBasicDirectives && OutputLanguage.Language == CodeType.VBCode)
                         {
                             alternativeLines.Add("#If " + _g908._g920(baseName, index) + " Then");
                         }
@@ -228,7 +228,7 @@ namespace CppToCSharpConverter
                             alternativeLines.Add("#if " + _g908._g920(baseName, index));
                         }
                     }
-                    else if (useBasicDirectives && _g1521._g1529 == CodeType.VBCode)
+                    else if (useBasicDirectives && OutputLanguage.Language == CodeType.VBCode)
                     {
                         alternativeLines.Add("#ElseIf " + _g908._g920(baseName, index) + " Then");
                     }
@@ -241,7 +241,7 @@ namespace CppToCSharpConverter
                 if (!hasAlternatives) continue;
                 var elseLine = line;
                 StringHelpers.ReplaceAll(ref elseLine, item, item + "DorbevoTempImmunity", true, false, true);
-                if (useBasicDirectives && _g1521._g1529 == CodeType.VBCode)
+                if (useBasicDirectives && OutputLanguage.Language == CodeType.VBCode)
                 {
                     alternativeLines.Add("#Else");
                 }
@@ -250,7 +250,7 @@ namespace CppToCSharpConverter
                     alternativeLines.Add("#else");
                 }
                 alternativeLines.Add(elseLine);
-                if (useBasicDirectives && _g1521._g1529 == CodeType.VBCode)
+                if (useBasicDirectives && OutputLanguage.Language == CodeType.VBCode)
                 {
                     alternativeLines.Add("#End If");
                 }
@@ -290,7 +290,7 @@ namespace CppToCSharpConverter
                 // and conditional ones yield alternatives.
                 ReplaceTypedefs(ref tempLine, lines, out alternativeLines, out hasAlternatives, true, false);
                 line = tempLine.Replace("DorbevoFooTemp", name);
-                if (hasAlternatives && !removeIfConditional && _g1521._g1529 != CodeType.JavaCode)
+                if (hasAlternatives && !removeIfConditional && OutputLanguage.Language != CodeType.JavaCode)
                 {
                     // Update a cached set of lines that will be used later.
                     for (var i = 0; i < alternativeLines.Count; i++)
@@ -512,13 +512,13 @@ namespace CppToCSharpConverter
                     }
                     else
                         baseName = name;
-                    if (_g1521._g1529 == CodeType.CSharpCode)
+                    if (OutputLanguage.Language == CodeType.CSharpCode)
                     {
                         output.Add(StringHelpers.GetIndent(line) + "#define " + _g908._g920(baseName, count));
                     }
                     else
                     {
-                        if (_g1521._g1529 == CodeType.VBCode)
+                        if (OutputLanguage.Language == CodeType.VBCode)
                         {
                             output.Add(StringHelpers.GetIndent(line) + "#Const " + _g908._g920(baseName, count) + " = True");
                         }

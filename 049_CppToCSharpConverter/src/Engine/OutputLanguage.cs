@@ -1,23 +1,23 @@
 /// <summary>
 /// The output language and its text (also read as LanguageDifferences): this program writes C#.
 /// </summary>
-internal static class _g1521
+internal static class OutputLanguage
 {
-	internal static readonly CodeType _g1529 = CodeType.CSharpCode;
-	internal static readonly string _g1532 = "C#";
+	internal static readonly CodeType Language = CodeType.CSharpCode;
+	internal static readonly string Name = "C#";
 	// Line comment start of the output language.
-	internal static readonly string _g1525 = "//";
+	internal static readonly string LineCommentStart = "//";
 	// The input language, named in notes.
-	internal static readonly string _g1534 = "C++";
+	internal static readonly string InputLanguageName = "C++";
 
 	// A value type of the output language.
-	internal static bool _g363(string typeName)
+	internal static bool IsValueType(string typeName)
 	{
 		return _g1350._g1374(typeName);
 	}
 
 	// Default value of a type in the output language.
-	internal static string _g1535(string typeName)
+	internal static string GetDefaultValue(string typeName)
 	{
 		equivalenttype type = _g1350._g1380(typeName);
 		switch (type) {
@@ -31,8 +31,8 @@ internal static class _g1521
 
 internal static class LanguageDifferences
 {
-	internal static readonly CodeType Language = _g1521._g1529;
-	internal static readonly string OutputLanguageName = _g1521._g1532;
+	internal static readonly CodeType Language = OutputLanguage.Language;
+	internal static readonly string OutputLanguageName = OutputLanguage.Name;
 }
 
 internal static class LanguageKeywords
