@@ -123,7 +123,7 @@ internal static class CompilationUnitManager
 	}
 	internal static bool HasIndexer(string typeName)
 	{
-		if (_g1350._g1374(typeName))
+		if (BasicTypeInfo.IsBasicValueType(typeName))
 		{
 			return false;
 		} //end if
@@ -718,7 +718,7 @@ internal static class CompilationUnitManager
 		{
 			return _dctTypeKindCache[typeName];
 		} 
-		if (_g1350._g1380(typeName) != _g904._g1375)
+		if (BasicTypeInfo.GetBasicType(typeName) != _g904._g1375)
 		{
 			_dctTypeKindCache.Add(typeName, ParameterType.None);
 			return ParameterType.None;

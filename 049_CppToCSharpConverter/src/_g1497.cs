@@ -329,8 +329,8 @@ static class _g1497
             // Only an exact trailing "= null" matches; the declarator carries no ';' because it
             // was split off the trimmed text. Numeric types other than SByte, plus Double, Float
             // and Decimal, get "= 0", so "count = null" becomes "count = 0".
-            equivalenttype primitiveType = _g1350._g1380(typeName);
-            if ((_g1350._g1362(primitiveType) && primitiveType != equivalenttype.SByte) || primitiveType == equivalenttype.Double || primitiveType == equivalenttype.Float || primitiveType == equivalenttype.Decimal)
+            equivalenttype primitiveType = BasicTypeInfo.GetBasicType(typeName);
+            if ((BasicTypeInfo.IsIntegerType(primitiveType) && primitiveType != equivalenttype.SByte) || primitiveType == equivalenttype.Double || primitiveType == equivalenttype.Float || primitiveType == equivalenttype.Decimal)
             {
                 declaration = declaration.Substring(0, declaration.Length - "= null".Length) + "= 0";
             }
@@ -359,7 +359,7 @@ static class _g1497
             // This needs the _g275._g278 switch, an initial value that CodeHelpers.IsQualifiedName accepts, and
             // a derived type equal to typeName. The value is then wrapped in an explicit
             // construction and a warning is logged.
-            if (_g275._g278 && CodeHelpers.IsQualifiedName(initialValue) && StringHelpers.GetShortTypeName(_g1350._g1292(initialValue)) == typeName)
+            if (_g275._g278 && CodeHelpers.IsQualifiedName(initialValue) && StringHelpers.GetShortTypeName(BasicTypeInfo.GetExpressionType(initialValue)) == typeName)
             {
                 declaration = declaration.Substring(0, equalsIndex).TrimEnd(new char[0]) + " = new " + typeName + genericArguments + "(" + initialValue + ")";
 
@@ -449,7 +449,7 @@ static class _g1497
 
                     // A primitive with one argument is a conversion: "int n(5)" gives "n = 5", and
                     // an empty argument text gives "n = 0".
-                    if (arraySize.Length == 0 && _g1350._g1374(typeName) && argumentList.Length == 1)
+                    if (arraySize.Length == 0 && BasicTypeInfo.IsBasicValueType(typeName) && argumentList.Length == 1)
                     {
                         // Primitive types: the constructor call is an explicit conversion in C++.
                         if (arguments.Length == 0)
@@ -479,7 +479,7 @@ static class _g1497
                             // string whose source is of unknown, string or _g908._g919 type
                             // therefore takes the source's ToCharArray(): "string s(buf, 0, n)"
                             // passes "buf.ToCharArray(), 0, n".
-                            string sourceType = _g1350._g1292(argumentList[0].Trim());
+                            string sourceType = BasicTypeInfo.GetExpressionType(argumentList[0].Trim());
 
                             // Special case: conversion from a C string:
                             if (sourceType.Length == 0 || sourceType == "string" || sourceType == _g908._g919)
@@ -755,9 +755,9 @@ static class _g1497
                 if (declaration.Replace(" ", "").IndexOf("={") > -1)
                 {
                     string defaultValue;
-                    // The default is "0" for types _g1350._g1362 accepts and _g1560._g1602 for
+                    // The default is "0" for types BasicTypeInfo.IsIntegerType accepts and _g1560._g1602 for
                     // others; either goes with arraySize to _g908._g947.
-                    if (_g1350._g1362(typeName))
+                    if (BasicTypeInfo.IsIntegerType(typeName))
                     {
                         defaultValue = "0";
                     }
@@ -825,7 +825,7 @@ static class _g1497
         }
 
         // Escape type names that are C# keywords:
-        if (_g736._g748(typeName) && !_g1350._g1382(typeName) && typeName != "var")
+        if (_g736._g748(typeName) && !BasicTypeInfo.IsBasicType(typeName) && typeName != "var")
         {
             StringHelpers.ReplaceWord(ref line, typeName, "@" + typeName, false, false, true);
         }
@@ -1868,7 +1868,7 @@ static class _g1497
             // An empty returnType also makes hasReturnType false in the registration below.
             returnType = "";
         }
-        else if (!isPreScan && !methodName.StartsWith(_g1560._g1604) && _g736._g748(returnType) && !_g1350._g1382(returnType))
+        else if (!isPreScan && !methodName.StartsWith(_g1560._g1604) && _g736._g748(returnType) && !BasicTypeInfo.IsBasicType(returnType))
         {
             // "static" can reach here as a return type and is never escaped.
             if (returnType != "static")
@@ -2474,9 +2474,9 @@ static class _g1497
 
                     bool isPrimitive;
 
-                    isPrimitive = _g1350._g1382(typeName);
+                    isPrimitive = BasicTypeInfo.IsBasicType(typeName);
 
-                    // A non-const '&' keeps its modifier only for types that _g1350._g1382
+                    // A non-const '&' keeps its modifier only for types that BasicTypeInfo.IsBasicType
                     // accepts. '%' parameters are unaffected because isNonConstReference is set
                     // only on the '&' path.
                     if (isNonConstReference && parameterInfos[index]._g1713 && !isPrimitive)
@@ -2586,7 +2586,7 @@ static class _g1497
             }
 
             // typeName can read "params" after the params rewrites, so that word is not escaped.
-            if (_g736._g748(typeName) && !_g1350._g1382(typeName) && typeName != "params")
+            if (_g736._g748(typeName) && !BasicTypeInfo.IsBasicType(typeName) && typeName != "params")
             {
                 StringHelpers.ReplaceWord(ref parameters[index], typeName, "@" + typeName, false, false, true);
                 changed = true;

@@ -48,8 +48,8 @@ partial class _g1639 {
 		if (_g1673) {
 			_g1675 = true;
 		}
-		equivalenttype basicType = _g1350._g1380(typeName);
-		_g1665 = _g1350._g1362(basicType);
+		equivalenttype basicType = BasicTypeInfo.GetBasicType(typeName);
+		_g1665 = BasicTypeInfo.IsIntegerType(basicType);
 		if (_g1665) {
 			_g1666 = basicType == equivalenttype.Byte || basicType == equivalenttype.SByte;
 			// _g1667 is only evaluated for non-byte integers, so it stays false for Byte and
@@ -429,7 +429,7 @@ partial class _g1639 {
 				}
 				if (info._g1673) {
 					if (!skipStatementChecks) {
-						_g106._g124(ref line, expression, new TypeIsAnIntegerType(_g1350._g1362), start, end);
+						_g106._g124(ref line, expression, new TypeIsAnIntegerType(BasicTypeInfo.IsIntegerType), start, end);
 					}
 					_g106._g142(ref line, expression, "null", "", false, ref start, ref end);
 				}

@@ -1315,15 +1315,15 @@ internal static class _g75
 									// the long type; otherwise the int type is used.
 									if (value.EndsWith("L", StringComparison.Ordinal) || value.EndsWith("l", StringComparison.Ordinal))
 									{
-										typeName = _g1350._g1383(equivalenttype.Long);
+										typeName = BasicTypeInfo.GetCSharpName(equivalenttype.Long);
 									}
 									else if (StringHelpers.IsBeyondIntRange(value, 0))
 									{
-										typeName = _g1350._g1383(equivalenttype.Long);
+										typeName = BasicTypeInfo.GetCSharpName(equivalenttype.Long);
 									}
 									else
 									{
-										typeName = _g1350._g1383(equivalenttype.Int);
+										typeName = BasicTypeInfo.GetCSharpName(equivalenttype.Int);
 									}
 
 									if (isPrivate)

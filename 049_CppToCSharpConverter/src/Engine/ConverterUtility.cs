@@ -163,7 +163,7 @@ internal static class TypeUtility
 	// The output language's name of a basic type.
 	internal static string FilterTypeName(equivalenttype type)
 	{
-		return _g1350._g1383(type);
+		return BasicTypeInfo.GetCSharpName(type);
 	}
 }
 

@@ -113,7 +113,7 @@ internal static class Converters
 	{
 		line = Regex.Replace(line, @"\bsizeof\s*\(\s*([^()]+?)\s*\)", m => {
 			string type = MemberConverter.ConvertType(m.Groups[1].Value);
-			return _g1350._g1374(type) ? "sizeof(" + type + ")" : "System.Runtime.InteropServices.Marshal.SizeOf(typeof(" + type + "))";
+			return BasicTypeInfo.IsBasicValueType(type) ? "sizeof(" + type + ")" : "System.Runtime.InteropServices.Marshal.SizeOf(typeof(" + type + "))";
 		});
 	}
 

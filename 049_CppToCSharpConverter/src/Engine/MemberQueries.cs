@@ -113,7 +113,7 @@ internal static class MemberQueries
 	internal static string GetExpressionType(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
 	{
 		string text = expression.Trim();
-		string type = _g1350._g1292(text);
+		string type = BasicTypeInfo.GetExpressionType(text);
 		if (type.Length > 0)
 			return type;
 		_g1695 variable;

@@ -13,13 +13,13 @@ internal static class OutputLanguage
 	// A value type of the output language.
 	internal static bool IsValueType(string typeName)
 	{
-		return _g1350._g1374(typeName);
+		return BasicTypeInfo.IsBasicValueType(typeName);
 	}
 
 	// Default value of a type in the output language.
 	internal static string GetDefaultValue(string typeName)
 	{
-		equivalenttype type = _g1350._g1380(typeName);
+		equivalenttype type = BasicTypeInfo.GetBasicType(typeName);
 		switch (type) {
 			case equivalenttype.Boolean: return "false";
 			case equivalenttype.Char: return "'\\0'";

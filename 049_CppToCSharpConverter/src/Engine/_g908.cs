@@ -126,7 +126,7 @@ internal static class _g908
 		// variable of its type p2 is copied, as C++ assigns it, with the copy construction the
 		// declarations get: "a = b;" gives "a = new T(b);" under the copy warning.
 		System.Text.RegularExpressions.Match assignment = System.Text.RegularExpressions.Regex.Match(p0, @"^(\s*[A-Za-z_][\w.]*\s*=)\s*([A-Za-z_]\w*)\s*;");
-		if (p1 != ParameterType.ClassicType || !assignment.Success || StringHelpers.GetShortTypeName(_g1350._g1292(assignment.Groups[2].Value)) != StringHelpers.GetShortTypeName(p2))
+		if (p1 != ParameterType.ClassicType || !assignment.Success || StringHelpers.GetShortTypeName(BasicTypeInfo.GetExpressionType(assignment.Groups[2].Value)) != StringHelpers.GetShortTypeName(p2))
 			return;
 		p0 = assignment.Groups[1].Value + " new " + p2 + p3 + "(" + assignment.Groups[2].Value + ");" + p0.Substring(assignment.Length);
 		_g823._g838(MessageTypes.Warning, _g925);
@@ -299,7 +299,7 @@ internal static class _g908
 		// ("size_t n" gives "uint n", "long long" gives "long").
 		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(__cdecl|__stdcall|__fastcall|__thiscall|__clrcall|__vectorcall|WINAPI|CALLBACK|APIENTRY|STDMETHODCALLTYPE|register)\s+", "");
 		string code = Strings.CodeOnly(p0);
-		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(((unsigned|signed|long|short)\s+)*(unsigned|signed|long|short|int|char|double)\b|[A-Za-z_]\w*)", m => code.Substring(m.Index, m.Length) == m.Value && _g1350._g1374(MemberConverter.ConvertType(m.Value)) ? MemberConverter.ConvertType(m.Value) : m.Value);
+		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"\b(((unsigned|signed|long|short)\s+)*(unsigned|signed|long|short|int|char|double)\b|[A-Za-z_]\w*)", m => code.Substring(m.Index, m.Length) == m.Value && BasicTypeInfo.IsBasicValueType(MemberConverter.ConvertType(m.Value)) ? MemberConverter.ConvertType(m.Value) : m.Value);
 	}
 	internal static void _g995(ref string p0, bool p1, bool p2)
 	{
@@ -350,7 +350,7 @@ internal static class _g908
 	{
 		// The type of the expression p0 (a literal's, a variable's), split into its name, its
 		// generic arguments and its array brackets; all "" when it is not known.
-		CodeHelpers.SplitTypeName(_g1350._g1292(p0), out p1, out p2, out p3);
+		CodeHelpers.SplitTypeName(BasicTypeInfo.GetExpressionType(p0), out p1, out p2, out p3);
 	}
 	internal static string _g920(string p0, int p1)
 	{

@@ -4,11 +4,11 @@ using System.Collections.Generic;
 /// Basic (primitive) type facts: the basic type behind a C++ or C# type name, its C# name, and
 /// the type of a literal.
 /// </summary>
-internal static class _g1350
+internal static class BasicTypeInfo
 {
 	private static readonly Dictionary<string, equivalenttype> BasicTypes = new Dictionary<string, equivalenttype>();
 
-	static _g1350()
+	static BasicTypeInfo()
 	{
 		Add(equivalenttype.Int, "int", "signed", "signed int", "long int", "INT", "BOOL", "Int32", "System.Int32", "__int32", "int32_t");
 		Add(equivalenttype.Long, "long", "long long", "__int64", "LONGLONG", "Int64", "System.Int64", "int64_t");
@@ -38,7 +38,7 @@ internal static class _g1350
 	/// <summary>
 	/// The basic type of a type name (qualifiers const/volatile left out); Unknown for other types.
 	/// </summary>
-	internal static equivalenttype _g1380(string typeName)
+	internal static equivalenttype GetBasicType(string typeName)
 	{
 		string name = typeName.Replace("const ", "").Replace("volatile ", "").Trim();
 		equivalenttype type;
@@ -48,12 +48,12 @@ internal static class _g1350
 	/// <summary>
 	/// An integer type (TypeIsAnIntegerType).
 	/// </summary>
-	internal static bool _g1362(string typeName)
+	internal static bool IsIntegerType(string typeName)
 	{
-		return _g1362(_g1380(typeName));
+		return IsIntegerType(GetBasicType(typeName));
 	}
 
-	internal static bool _g1362(equivalenttype type)
+	internal static bool IsIntegerType(equivalenttype type)
 	{
 		switch (type) {
 			case equivalenttype.Int: case equivalenttype.Long: case equivalenttype.Short: case equivalenttype.Byte: case equivalenttype.SByte:
@@ -66,21 +66,21 @@ internal static class _g1350
 	/// <summary>
 	/// A basic value type (strings and object are not).
 	/// </summary>
-	internal static bool _g1374(string typeName)
+	internal static bool IsBasicValueType(string typeName)
 	{
-		equivalenttype type = _g1380(typeName);
+		equivalenttype type = GetBasicType(typeName);
 		return type != equivalenttype.Unknown && type != equivalenttype.String && type != equivalenttype.Object;
 	}
 
-	internal static bool _g1382(string typeName)
+	internal static bool IsBasicType(string typeName)
 	{
-		return _g1380(typeName) != equivalenttype.Unknown;
+		return GetBasicType(typeName) != equivalenttype.Unknown;
 	}
 
 	/// <summary>
 	/// The C# name of a basic type.
 	/// </summary>
-	internal static string _g1383(equivalenttype type)
+	internal static string GetCSharpName(equivalenttype type)
 	{
 		switch (type) {
 			case equivalenttype.Int: return "int";
@@ -109,7 +109,7 @@ internal static class _g1350
 	/// The C# type of a literal expression, or of a variable the scan recorded; "" when unknown
 	/// (its callers tell a string source or a copy of an object by it).
 	/// </summary>
-	internal static string _g1292(string expression)
+	internal static string GetExpressionType(string expression)
 	{
 		string text = expression.Trim();
 		if (text.StartsWith("\"") || text.StartsWith("L\""))
