@@ -142,7 +142,7 @@ internal static class CompilationUnitManager
 	}
 	internal static void AddDirective(string line)
 	{
-		string strPath = _g1031._g1056();
+		string strPath = _g1031.GetConstructorName();
 		if (strPath.Length > 0)
 		{
 			//take off ending end-of-statement character
@@ -206,7 +206,7 @@ internal static class CompilationUnitManager
 		}
 		else
 		{
-			_dctStructures.Add(fullName, new StructureInfo(name, kind, baseTypes, _g1031._g1047));
+			_dctStructures.Add(fullName, new StructureInfo(name, kind, baseTypes, _g1031.InTemplateStructure));
 			if (! _dctStructureNames.ContainsKey(name))
 			{
 				_dctStructureNames.Add(name, new List<string>());
@@ -263,7 +263,7 @@ internal static class CompilationUnitManager
 	
 	internal static void AddStructureVariable(string line)
 	{
-		string strCurrStructure = _g1031._g1062;
+		string strCurrStructure = _g1031.CurrentTypeName;
 		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
 		{
 			string strVariableType = _g176._g237(line);
@@ -356,10 +356,10 @@ internal static class CompilationUnitManager
 	} //end sub
 	internal static void AddStructureFunction(string functionName, string line)
 	{
-		string strCurrStructure = _g1031._g1062;
+		string strCurrStructure = _g1031.CurrentTypeName;
 		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
 		{
-			if (functionName == _g1031._g1056())
+			if (functionName == _g1031.GetConstructorName())
 			{ //first function (the class's constructor) can have anything as parameter, doesn't matter
 				_dctStructures[strCurrStructure].HasConstructor = true;
 			}
@@ -371,7 +371,7 @@ internal static class CompilationUnitManager
 	} //end sub
 	internal static void AddStructureAttribute(string attribute)
 	{
-		string strCurrStructure = _g1031._g1062;
+		string strCurrStructure = _g1031.CurrentTypeName;
 		if (strCurrStructure.Length > 0 && _dctStructures.ContainsKey(strCurrStructure) && ! _dctStructures[strCurrStructure].Attributes.Contains(attribute))
 		{ //dup. attributes in partial class
 			_dctStructures[strCurrStructure].Attributes.Add(attribute);
@@ -407,7 +407,7 @@ internal static class CompilationUnitManager
 	}
 	internal static void MarkStructureHasData()
 	{
-		string strCurrStructure = _g1031._g1062;
+		string strCurrStructure = _g1031.CurrentTypeName;
 		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
 		{
 			_dctStructures[strCurrStructure].HasData = true;
@@ -415,7 +415,7 @@ internal static class CompilationUnitManager
 	} //end sub
 	internal static void MarkStructureAbstract()
 	{
-		string strCurrStructure = _g1031._g1062;
+		string strCurrStructure = _g1031.CurrentTypeName;
 		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
 		{
 			_dctStructures[strCurrStructure].IsAbstract = true;
@@ -755,7 +755,7 @@ internal static class CompilationUnitManager
 	{
 		if (CodeHelpers.IsQualifiedName(name))
 		{ //currently maintained entries
-			string currStructure = _g1031._g1062;
+			string currStructure = _g1031.CurrentTypeName;
 			if (currStructure.Length == 0)
 			{
 				currStructure = _g908._g981;
@@ -814,7 +814,7 @@ internal static class CompilationUnitManager
 			string strFunctionName = _g176._g237(line);
 			if (StringHelpers.StartsWithKeyword(strFunctionName, _g1560._g1604, false, true))
 			{
-				string strCurrStructure = _g1031._g1062;
+				string strCurrStructure = _g1031.CurrentTypeName;
 				if (strFunctionName == "operator !" && _dctStructures.ContainsKey(strCurrStructure))
 				{
 					_dctStructures[strCurrStructure].HasNotOperator = true;

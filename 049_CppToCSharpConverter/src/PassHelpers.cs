@@ -205,7 +205,7 @@ internal static class PassHelpers {
                 output.Append(StringHelpers.NewLine + StringHelpers.GetIndent(line) + delegateDeclaration);
             }
             string delegateName = pointerName + "Delegate";
-            string namespaceName = _g1031._g1062;
+            string namespaceName = _g1031.CurrentTypeName;
             string qualifiedName;
             // With namespace "N" the qualified name is "N.CallbackDelegate"; with no namespace it
             // is the bare name.

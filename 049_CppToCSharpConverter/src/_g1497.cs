@@ -100,8 +100,8 @@ static class _g1497
                 // compared constants leaves both access flags false.
                 isPrivate = accessModifier == _g1560._g1606;
                 isProtected = accessModifier == _g1560._g1608;
-                Statements.RecordMemberDetail(identifier, false, isPrivate, isProtected, className, _g1031._g1046, typeName, false, 0, isStatic, isPointer, isHandle, typeKind, isString, hasFixedSize, dimensionCount,
-                    false, arrayBrackets, genericArguments, isConst, "", _g1031._g1045(typeName), false, false);
+                Statements.RecordMemberDetail(identifier, false, isPrivate, isProtected, className, _g1031.InTemplate, typeName, false, 0, isStatic, isPointer, isHandle, typeKind, isString, hasFixedSize, dimensionCount,
+                    false, arrayBrackets, genericArguments, isConst, "", _g1031.GetTemplateParameterIndex(typeName), false, false);
             }
         }
     }
@@ -897,7 +897,7 @@ static class _g1497
 
             string initializerText = "";
 
-            Statements.RecordMemberDetail(identifier, true, false, false, "", false, typeName, false, nestingLevel, false, isPointer, isHandle, typeKind, isString, hasFixedSize, dimensionCount, false, arrayBrackets, genericArguments, isConst, initializerText, _g1031._g1045(typeName), false, false);
+            Statements.RecordMemberDetail(identifier, true, false, false, "", false, typeName, false, nestingLevel, false, isPointer, isHandle, typeKind, isString, hasFixedSize, dimensionCount, false, arrayBrackets, genericArguments, isConst, initializerText, _g1031.GetTemplateParameterIndex(typeName), false, false);
         }
 
         if (isVolatile)
@@ -1922,9 +1922,9 @@ static class _g1497
 
                 bool isPrivate = accessModifier == _g1560._g1606;
                 bool isProtected = accessModifier == _g1560._g1608;
-                Statements.RecordMethodDetail(methodName, className, _g1031._g1046, isPrivate, isProtected, omitThisQualifier, false, false, "", parameterCount, requiredCount, parameterInfos, returnsString, hasReturnType, isProperty,
+                Statements.RecordMethodDetail(methodName, className, _g1031.InTemplate, isPrivate, isProtected, omitThisQualifier, false, false, "", parameterCount, requiredCount, parameterInfos, returnsString, hasReturnType, isProperty,
                     returnType, genericSuffix, arraySuffix, returnKind, returnsArray, hadHandle,
-                    returnsFixedArray, rank, declarationKind == LineCodeType.AbstractMethodHeader, _g1031._g1045(returnType), false, false);
+                    returnsFixedArray, rank, declarationKind == LineCodeType.AbstractMethodHeader, _g1031.GetTemplateParameterIndex(returnType), false, false);
             }
         }
 
@@ -2008,7 +2008,7 @@ static class _g1497
 
                     string delegateName = pointerName + "Delegate";
 
-                    string namespaceName = _g1031._g1062;
+                    string namespaceName = _g1031.CurrentTypeName;
 
                     string fullName;
                     // The delegate type is registered under its namespace-qualified name when a
@@ -2563,7 +2563,7 @@ static class _g1497
                         // Parameters are registered only for real bodies: not for prototypes, not
                         // in the pre-scan and not for function pointer headers.
                         Statements.RecordMemberDetail(argumentName, true, false, false, "", false, typeName, true, 0, false, isPointer || isDoublePointer, hadHandle,
-                            typeKind, isCharString, isMultiDimensional, rank, false, isArray ? arrayBrackets : "", genericArguments, false, "", _g1031._g1045(typeName), false, false);
+                            typeKind, isCharString, isMultiDimensional, rank, false, isArray ? arrayBrackets : "", genericArguments, false, "", _g1031.GetTemplateParameterIndex(typeName), false, false);
                     }
 
                     if (_g1519._g1520)
@@ -4247,7 +4247,7 @@ static class _g1497
 
                 CodeHelpers.SplitTypeName(firstType, out baseType, out genericText, out arrayText);
 
-                Statements.RecordMemberDetail(variableName, true, false, false, "", false, baseType, false, nestingLevel + 1, false, isPointer, isHandle, ParameterType.None, false, false, 0, false, arrayText, genericText, false, "", _g1031._g1045(baseType), false, false);
+                Statements.RecordMemberDetail(variableName, true, false, false, "", false, baseType, false, nestingLevel + 1, false, isPointer, isHandle, ParameterType.None, false, false, 0, false, arrayText, genericText, false, "", _g1031.GetTemplateParameterIndex(baseType), false, false);
             }
         }
 

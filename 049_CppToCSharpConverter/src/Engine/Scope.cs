@@ -115,19 +115,19 @@ internal static class _g1031
 	// The demo line limit was checked for this text.
 	internal static bool _g1038;
 	// Structures are added inside a template.
-	internal static bool _g1047 { get { return Scope.InTemplate; } }
-	internal static bool _g1046 { get { return Scope.InTemplate; } }
+	internal static bool InTemplateStructure { get { return Scope.InTemplate; } }
+	internal static bool InTemplate { get { return Scope.InTemplate; } }
 	// The structure being declared.
-	internal static string _g1062 { get { return Scope.CurrentTypeName; } }
+	internal static string CurrentTypeName { get { return Scope.CurrentTypeName; } }
 
 	// A constructor bears the name of its structure.
-	internal static string _g1056()
+	internal static string GetConstructorName()
 	{
 		return Scope.CurrentTypeName;
 	}
 
-	internal static int _g1045(string typeName)
+	internal static int GetTemplateParameterIndex(string typeName)
 	{
-		return _g1046 ? Analyzer.TemplateParameterIndex(typeName) : -1;
+		return InTemplate ? Analyzer.TemplateParameterIndex(typeName) : -1;
 	}
 }
