@@ -3,8 +3,8 @@ internal static class PassHelpers {
     internal static void ResetForConversion() {
         Statements.Reset();
         CompilationUnitManager.Reset();
-        _g724._g97();
-        _g75._g97();
+        IncludeFiles.Reset();
+        _g75.Reset();
         _g466._g335();
         _g894._g899();
     }

@@ -218,7 +218,7 @@ internal static class _g75
 	/// Resets all shared state. _g98 resets only the macro table, the macro names and the property
 	/// list, and leaves variable names, defines and method info as they were.
 	/// </summary>
-	internal static void _g97()
+	internal static void Reset()
 	{
 		declarationHandler = new CppToCSharpConverter.TypedefConverter();
 		variableNames = new List<string>();
@@ -513,7 +513,7 @@ internal static class _g75
 								// go on with what follows.
 								if (line.TrimStart().StartsWith("#include", StringComparison.Ordinal))
 								{
-									_g724._g731(ref line, lines, currentLine, filePath, includeFolders, processOnly, headerFiles, out aborted, true);
+									IncludeFiles.InsertIncludedHeader(ref line, lines, currentLine, filePath, includeFolders, processOnly, headerFiles, out aborted, true);
 									if (aborted)
 									{
 										return "";
@@ -708,7 +708,7 @@ internal static class _g75
 									defineHandler._g1072(ref line);
 								}
 
-								_g724._g731(ref line, lines, currentLine, filePath, includeFolders, processOnly, headerFiles, out aborted, false);
+								IncludeFiles.InsertIncludedHeader(ref line, lines, currentLine, filePath, includeFolders, processOnly, headerFiles, out aborted, false);
 								if (aborted)
 								{
 									return "";

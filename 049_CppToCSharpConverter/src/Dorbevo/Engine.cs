@@ -49,7 +49,7 @@ namespace Dorbevo
             // scans record the classes of included headers too).
             PassHelpers.ResetForConversion();
             ClassRegistry.Reset();
-            _g724.ReadIncludingFiles(fileName);
+            IncludeFiles.ReadIncludingFiles(fileName);
             code = ctlCustomStringReplacements.Apply(code, "Before");
             string text = _g75._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
             if (text.Length > 0)
@@ -79,7 +79,7 @@ namespace Dorbevo
                 lines.AddRange(Strings.SplitLines(text));
                 Statements.AcquireCodeDetailsPass(lines, TypeNameClassMemberLevel.BaseClassMembers, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
                 // The lines of included headers were there for the scans; they are not converted.
-                text = _g724.RemoveIncludedLines(text);
+                text = IncludeFiles.RemoveIncludedLines(text);
 
                 // The anonymous type counters restart for every file, so numbering begins again at
                 // the unsuffixed name.

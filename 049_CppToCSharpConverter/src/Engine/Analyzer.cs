@@ -342,7 +342,7 @@ internal static class Analyzer
 		// parts are partial.
 		Regex outsideDefinition = new Regex(@"\b" + Regex.Escape(typeName) + @"\s*(<[^>]*>)?\s*::\s*~?\w+\s*\([^;]*$");
 		Predicate<string> definesMethod = l => outsideDefinition.IsMatch(Strings.CodeOnly(l));
-		if (typeName.Length > 0 && (lines.Exists(definesMethod) || _g724.IncludingLines.Exists(definesMethod)))
+		if (typeName.Length > 0 && (lines.Exists(definesMethod) || IncludeFiles.IncludingLines.Exists(definesMethod)))
 			text = Regex.Replace(text, @"\b" + typeKeyword + @"\s+" + Regex.Escape(typeName) + @"\b", "partial $0");
 		ClassRegistry.RecordType(typeName);
 		line = indent + text;

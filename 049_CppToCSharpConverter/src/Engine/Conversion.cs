@@ -32,7 +32,7 @@ internal static class Conversion
 	internal static string SetStaticInitializers(string text)
 	{
 		Dictionary<string, string> values = new Dictionary<string, string>();
-		foreach (Match definition in StaticDefinition.Matches(string.Join("\n", _g724.IncludingLines.ToArray()) + "\n" + text))
+		foreach (Match definition in StaticDefinition.Matches(string.Join("\n", IncludeFiles.IncludingLines.ToArray()) + "\n" + text))
 			values[definition.Groups[2].Value + "::" + definition.Groups[3].Value] = definition.Groups[5].Value.Trim();
 		string className = "", value;
 		return Regex.Replace(text, @"^([ \t]*(class|struct)\s+(\w+)[^;\n]*|[ \t]*static\s+[^;=(){}\n]*\b(\w+))(\s*;)?", m => {
@@ -369,10 +369,10 @@ internal static class Conversion
 			isForwardDeclaration = true;
 			string owner = className.Length > 0 ? className : "";
 			bool found = false;
-			for (int i = 0; i < lines.Count + _g724.IncludingLines.Count && !found; i++) {
+			for (int i = 0; i < lines.Count + IncludeFiles.IncludingLines.Count && !found; i++) {
 				if (i == index)
 					continue;
-				string other = Strings.CodeOnly(i < lines.Count ? lines[i] : _g724.IncludingLines[i - lines.Count]);
+				string other = Strings.CodeOnly(i < lines.Count ? lines[i] : IncludeFiles.IncludingLines[i - lines.Count]);
 				if (owner.Length > 0 ? Regex.IsMatch(other, @"\b" + Regex.Escape(owner) + @"\s*(<[^>]*>)?\s*::\s*" + Regex.Escape(methodName) + @"\s*\(") : Regex.IsMatch(other, @"\b" + Regex.Escape(methodName) + @"\s*\([^;]*$"))
 					found = true;
 			}

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Text;
 
-internal static class _g724
+internal static class IncludeFiles
 {
 	private const string ProcessOnlyStart = "Dorbevo Process Only Start";
 	private const string ProcessOnlyEnd = "Dorbevo Process Only End";
@@ -12,30 +12,30 @@ internal static class _g724
 	// The headers brought into the file being converted, each once.
 	private static readonly List<string> includedHeaders = new List<string>();
 
-	internal static void _g97()
+	internal static void Reset()
 	{
 		includedHeaders.Clear();
 	}
 
 	/// <summary>
-	/// An #include (p0, line p2 of p1) of a header found beside the file p3 (or beside the header
-	/// that includes it), or else in the include folders p4 (one a line), brings the header's
-	/// lines in below the line. Pass one then records what they define and declare, and the scans
-	/// read their types, but the lines are not converted: they stand between process-only
-	/// markers, or, inside such a section already (p5), end with a header marker. The header is
-	/// pushed on p6 until its end marker. A header not found, one already brought in and the file
-	/// itself leave the line as it is; p7 (aborted) is never set here.
+	/// An #include (line, line lineIndex of fileLines) of a header found beside the file filePath
+	/// (or beside the header that includes it), or else in the include folders includeFolders (one
+	/// a line), brings the header's lines in below the line. Pass one then records what they define
+	/// and declare, and the scans read their types, but the lines are not converted: they stand
+	/// between process-only markers, or, inside such a section already (processOnly), end with a
+	/// header marker. The header is pushed on headerFiles until its end marker. A header not found,
+	/// one already brought in and the file itself leave the line as it is; aborted is never set here.
 	/// </summary>
-	internal static void _g731(ref string p0, List<string> p1, int p2, string p3, string p4, bool p5, Stack<FileInfo> p6, out bool p7, bool p8)
+	internal static void InsertIncludedHeader(ref string line, List<string> fileLines, int lineIndex, string filePath, string includeFolders, bool processOnly, Stack<FileInfo> headerFiles, out bool aborted, bool p8)
 	{
-		p7 = false;
-		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0.Trim(), "^#\\s*include\\s*([\"<])\\s*([^\">]+?)\\s*[\">]");
+		aborted = false;
+		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(line.Trim(), "^#\\s*include\\s*([\"<])\\s*([^\">]+?)\\s*[\">]");
 		if (!match.Success)
 			return;
 		List<string> folders = new List<string>();
 		if (match.Groups[1].Value == "\"")
-			folders.Add(p6.Count > 0 ? p6.Peek().DirectoryName : p3.Length > 0 ? Path.GetDirectoryName(Path.GetFullPath(p3)) : "");
-		folders.AddRange(p4.Split(new char[] { '\n', '\r', ';' }, StringSplitOptions.RemoveEmptyEntries));
+			folders.Add(headerFiles.Count > 0 ? headerFiles.Peek().DirectoryName : filePath.Length > 0 ? Path.GetDirectoryName(Path.GetFullPath(filePath)) : "");
+		folders.AddRange(includeFolders.Split(new char[] { '\n', '\r', ';' }, StringSplitOptions.RemoveEmptyEntries));
 		string name = match.Groups[2].Value.Replace('\\', Path.DirectorySeparatorChar).Replace('/', Path.DirectorySeparatorChar);
 		foreach (string folder in folders) {
 			if (folder.Trim().Length == 0)
@@ -43,18 +43,18 @@ internal static class _g724
 			FileInfo header = new FileInfo(Path.Combine(folder.Trim(), name));
 			if (!header.Exists)
 				continue;
-			if (includedHeaders.Contains(header.FullName) || p3.Length > 0 && header.FullName == Path.GetFullPath(p3))
+			if (includedHeaders.Contains(header.FullName) || filePath.Length > 0 && header.FullName == Path.GetFullPath(filePath))
 				return;
 			includedHeaders.Add(header.FullName);
 			List<string> lines = new List<string>(Strings.SplitLines(File.ReadAllText(header.FullName)));
-			if (p5)
+			if (processOnly)
 				lines.Add("//" + HeaderFileEnd);
 			else {
 				lines.Insert(0, "//" + ProcessOnlyStart);
 				lines.Add("//" + ProcessOnlyEnd);
 			}
-			p1.InsertRange(p2 + 1, lines);
-			p6.Push(header);
+			fileLines.InsertRange(lineIndex + 1, lines);
+			headerFiles.Push(header);
 			return;
 		}
 	}
