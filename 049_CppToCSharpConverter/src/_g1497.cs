@@ -1050,7 +1050,7 @@ static class _g1497
 
     internal static void _g1502(ref string line, List<string> lines, ref int lineIndex, ref int insertIndex, StringBuilder extraCode, string
         methodName, bool isIndexer, out bool hasParamArray, List<string> defaultValues, string className, List<string> baseClassNames, bool isPrototype, bool omitThisQualifier, string genericParameters, string
-        genericConstraints, out bool returnsArray, out bool isExplicitImplementation, bool isOperator, Dictionary<string, _g905>
+        genericConstraints, out bool returnsArray, out bool isExplicitImplementation, bool isOperator, Dictionary<string, FunctionPointerSignature>
         functionPointers, string accessModifier, bool isPreScan, LineCodeType declarationKind, BlockStructure context)
     {
         hasParamArray = false;
@@ -1068,7 +1068,7 @@ static class _g1497
         {
             if (!functionPointers.ContainsKey(methodName))
             {
-                functionPointers.Add(methodName, new _g905());
+                functionPointers.Add(methodName, new FunctionPointerSignature());
             }
         }
 
@@ -1858,7 +1858,7 @@ static class _g1497
             {
                 // This runs before a void return type is blanked below, so the entry keeps the
                 // _g1560._g1631 text rather than an empty string.
-                functionPointers[methodName]._g906 = returnType;
+                functionPointers[methodName].ReturnType = returnType;
             }
         }
 
@@ -1952,7 +1952,7 @@ static class _g1497
     /// Rewrites each entry of parameters, fills parameterInfos and defaultValues, and replaces the
     /// list in line only when some parameter changed. parameterInfos must be as long as parameters.
     /// </summary>
-    internal static void _g1503(ref string line, int openIndex, string parameterText, string[] parameters, _g1712[] parameterInfos, string methodName, StringBuilder extraCode, List<string> lines, int lineIndex, ref int insertIndex, List<string> defaultValues, string className, List<string> baseClassNames, string accessModifier, bool isPreScan, bool isPrototype, LineCodeType declarationKind, bool isIndexer, ref bool hasParamArray, Dictionary<string, _g905> functionPointers)
+    internal static void _g1503(ref string line, int openIndex, string parameterText, string[] parameters, _g1712[] parameterInfos, string methodName, StringBuilder extraCode, List<string> lines, int lineIndex, ref int insertIndex, List<string> defaultValues, string className, List<string> baseClassNames, string accessModifier, bool isPreScan, bool isPrototype, LineCodeType declarationKind, bool isIndexer, ref bool hasParamArray, Dictionary<string, FunctionPointerSignature> functionPointers)
     {
         string[] attributes = new string[parameters.Length];
 
@@ -2624,7 +2624,7 @@ static class _g1497
 
             if (isFunctionPointerEntry)
             {
-                functionPointers[methodName]._g907 = parameterList;
+                functionPointers[methodName].ParameterList = parameterList;
             }
         }
     }

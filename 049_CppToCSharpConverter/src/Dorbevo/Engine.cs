@@ -124,7 +124,7 @@ namespace Dorbevo
 
             Dictionary<string, List<int>> methodCounts = new Dictionary<string, List<int>>();
             Dictionary<string, string> typeRegistry = new Dictionary<string, string>();
-            Dictionary<string, _g905> methodSignatures = new Dictionary<string, _g905>();
+            Dictionary<string, FunctionPointerSignature> methodSignatures = new Dictionary<string, FunctionPointerSignature>();
             List<List<string>> orphanedMethods = new List<List<string>>();
             List<string> localVariables = new List<string>();
             List<string> templateParameters = null;
@@ -1916,7 +1916,7 @@ namespace Dorbevo
         private static void ConvertMethodHeader(ref string line, BlockStructure context, ref LineCodeType statementType, bool hasGlobalMembers,
             ref StringBuilder activeText, StringBuilder globalsText, StringBuilder mainText, List<string> lines, ref int index, ref int lastIndex,
             bool isMethodDefinition, string attributes, bool isFunctionPointer, Dictionary<string, string> renamedTypes,
-            Dictionary<string, _g905> methodSignatures, ref string comment, List<MethodReturningAddressSpecifierWhenParameterized> globalVariables,
+            Dictionary<string, FunctionPointerSignature> methodSignatures, ref string comment, List<MethodReturningAddressSpecifierWhenParameterized> globalVariables,
             out bool skipLine, out bool emitLine, List<string> localVariables, List<string> insertedLines)
         {
             skipLine = false;

@@ -196,7 +196,7 @@ internal static class Conversion
 	/// <summary>
 	/// Renamed methods and types get their new names.
 	/// </summary>
-	internal static void ApplyNameChanges(ref string line, Dictionary<string, string> nameChanges, Dictionary<string, _g905> methodSignatures, List<string> trailingLines)
+	internal static void ApplyNameChanges(ref string line, Dictionary<string, string> nameChanges, Dictionary<string, FunctionPointerSignature> methodSignatures, List<string> trailingLines)
 	{
 		foreach (KeyValuePair<string, string> change in nameChanges)
 			Strings.ReplaceAll(ref line, change.Key, change.Value, true, false, true);

@@ -1,0 +1,13 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Text;
+
+internal class FunctionPointerSignature
+{
+	internal FunctionPointerSignature()
+	{
+	}
+	internal string ReturnType = "";
+	internal string ParameterList = "";
+}
