@@ -25,7 +25,7 @@ partial class _g1639 {
 		// The out arguments set _g1651, _g1658, _g1656 and _g1663. The returned key then selects
 		// the conversion list in _g1642.
 		string conversionKey = _g908._g993(_g1640, _g1641, out _g1651, out _g1658, out _g1656, out _g1663);
-		_g1642 = _g796._g808(conversionKey, _g1641.Length > 0);
+		_g1642 = MemberReplacements.GetMemberReplacements(conversionKey, _g1641.Length > 0);
 		if (isArray) {
 			_g1643 = true;
 			_g1644 = arrayRank;
@@ -190,7 +190,7 @@ partial class _g1639 {
 	private static bool _resolvingItemType;
 	internal string _g1640 = "";
 	internal string _g1641 = "";
-	internal List<_g776> _g1642;
+	internal List<MemberReplacement> _g1642;
 	internal bool _g1643;
 	internal int _g1644;
 	internal string _g1645 = "";
@@ -398,7 +398,7 @@ partial class _g1639 {
 					expression += line.Substring(openIndex, 1 + closeIndex - openIndex);
 				}
 				// A matching conversion from _g1642 completes the rewrite.
-				if (info._g1642 != null && _g796._g810(ref line, info._g1642, expression, ref start, ref end)) {
+				if (info._g1642 != null && MemberReplacements.ReplaceMemberAccess(ref line, info._g1642, expression, ref start, ref end)) {
 					return;
 				}
 				if (info._g1665) {

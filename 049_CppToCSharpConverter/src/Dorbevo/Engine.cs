@@ -1806,7 +1806,7 @@ namespace Dorbevo
                                 {
                                     StringServices.ExtractComment(ref line, out comment);
                                     Converters.QualifyConflictingTypeNames(ref line, conflictingTypeNames);
-                                    _g796.ReplaceTypes(ref line);
+                                    MemberReplacements.ReplaceTypes(ref line);
                                 }
                             }
                             if (!skipFormatting)

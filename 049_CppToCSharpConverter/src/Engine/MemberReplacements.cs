@@ -4,16 +4,16 @@ using System.IO;
 using System.Text;
 using System.Text.RegularExpressions;
 
-internal static class _g796
+internal static class MemberReplacements
 {
 	/// <summary>
-	/// The member replacements the options hold for the type p0: rows written "Type::Member" or
-	/// "Type.Member" (template arguments on the type are not compared).
+	/// The member replacements the options hold for the type typeName: rows written "Type::Member"
+	/// or "Type.Member" (template arguments on the type are not compared).
 	/// </summary>
-	internal static List<_g776> _g808(string p0, bool p1)
+	internal static List<MemberReplacement> GetMemberReplacements(string typeName, bool p1)
 	{
-		List<_g776> replacements = new List<_g776>();
-		string type = Regex.Replace(p0, @"<.*>", "").Trim();
+		List<MemberReplacement> replacements = new List<MemberReplacement>();
+		string type = Regex.Replace(typeName, @"<.*>", "").Trim();
 		if (type.Length == 0)
 			return replacements;
 		foreach (string[] row in ReplacementGrid.ReadRows("Type And Member Replacements")) {
@@ -24,7 +24,7 @@ internal static class _g796
 				continue;
 			string rowType = Regex.Replace(find.Groups[1].Value, @"<.*>", "").Trim().Replace("::", ".");
 			if (rowType == type.Replace("::", ".") || rowType == type.Substring(type.LastIndexOf('.') + 1)) {
-				_g776 replacement = new _g776();
+				MemberReplacement replacement = new MemberReplacement();
 				replacement.Member = find.Groups[3].Value;
 				replacement.Replacement = row[1].Trim();
 				replacements.Add(replacement);
@@ -45,22 +45,23 @@ internal static class _g796
 	}
 
 	/// <summary>
-	/// Where the expression p2 ending at p4 is followed by a member access (".", "->") to a member
-	/// p1 replaces, that member takes the replacement; p4 moves to its end. True when replaced.
+	/// Where the expression ending at end is followed by a member access (".", "->") to a member
+	/// that replacements replaces, that member takes the replacement; end moves to its end. True
+	/// when replaced.
 	/// </summary>
-	internal static bool _g810(ref string p0, List<_g776> p1, string p2, ref int p3, ref int p4)
+	internal static bool ReplaceMemberAccess(ref string line, List<MemberReplacement> replacements, string expression, ref int p3, ref int end)
 	{
-		if (p1.Count == 0 || p4 < 0 || p4 > p0.Length)
+		if (replacements.Count == 0 || end < 0 || end > line.Length)
 			return false;
-		Match access = Regex.Match(p0.Substring(p4), @"^\s*(\.|->)\s*(~?\w+)");
+		Match access = Regex.Match(line.Substring(end), @"^\s*(\.|->)\s*(~?\w+)");
 		if (!access.Success)
 			return false;
-		foreach (_g776 replacement in p1) {
+		foreach (MemberReplacement replacement in replacements) {
 			if (replacement.Member != access.Groups[2].Value)
 				continue;
 			string text = "." + replacement.Replacement;
-			p0 = p0.Substring(0, p4) + text + p0.Substring(p4 + access.Length);
-			p4 += text.Length;
+			line = line.Substring(0, end) + text + line.Substring(end + access.Length);
+			end += text.Length;
 			return true;
 		}
 		return false;

@@ -7,7 +7,7 @@ using System.Text;
 /// One member replacement of the options' "Type & Member Replacements": the C++ member of a type
 /// and the C# text that takes its place.
 /// </summary>
-internal class _g776
+internal class MemberReplacement
 {
 	internal string Member = "";
 	internal string Replacement = "";
