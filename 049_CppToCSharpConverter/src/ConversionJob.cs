@@ -26,7 +26,7 @@ internal class ConversionJob {
 		limit = limitValue;
 		secondLimit = secondLimitValue;
 		items = itemList;
-		sourceIsSpecial = _g736._g748(source);
+		sourceIsSpecial = KeywordCheck.IsCSharpKeyword(source);
 		lastOption = last;
 		if (primary || secondaryEnabled)
 			settings = new _g1639(settingsText, false, settingsFirstFlag, settingsSecondFlag, settingsKind, settingsFlag, settingsSecondText, skipThirdText ? "" : settingsThirdText, skipThirdText, settingsNumber, settingsSecondNumber, settingsLastFlag);

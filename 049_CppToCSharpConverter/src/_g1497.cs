@@ -825,7 +825,7 @@ static class _g1497
         }
 
         // Escape type names that are C# keywords:
-        if (_g736._g748(typeName) && !BasicTypeInfo.IsBasicType(typeName) && typeName != "var")
+        if (KeywordCheck.IsCSharpKeyword(typeName) && !BasicTypeInfo.IsBasicType(typeName) && typeName != "var")
         {
             StringHelpers.ReplaceWord(ref line, typeName, "@" + typeName, false, false, true);
         }
@@ -1868,7 +1868,7 @@ static class _g1497
             // An empty returnType also makes hasReturnType false in the registration below.
             returnType = "";
         }
-        else if (!isPreScan && !methodName.StartsWith(_g1560._g1604) && _g736._g748(returnType) && !BasicTypeInfo.IsBasicType(returnType))
+        else if (!isPreScan && !methodName.StartsWith(_g1560._g1604) && KeywordCheck.IsCSharpKeyword(returnType) && !BasicTypeInfo.IsBasicType(returnType))
         {
             // "static" can reach here as a return type and is never escaped.
             if (returnType != "static")
@@ -1941,7 +1941,7 @@ static class _g1497
         }
 
         // Escape method names that are C# keywords:
-        if (methodName.Length > 0 && _g736._g748(methodName) && methodName != _g1560._g1573)
+        if (methodName.Length > 0 && KeywordCheck.IsCSharpKeyword(methodName) && methodName != _g1560._g1573)
         {
             // Only a name directly followed by '(' is escaped; _g1560._g1573 is exempt.
             StringHelpers.ReplaceWord(ref line, methodName + "(", "@" + methodName + "(", false);
@@ -2579,14 +2579,14 @@ static class _g1497
             }
 
             // Escape names that are C# keywords:
-            if (_g736._g748(argumentName))
+            if (KeywordCheck.IsCSharpKeyword(argumentName))
             {
                 StringHelpers.ReplaceWord(ref parameters[index], argumentName, "@" + argumentName, true, false, true);
                 changed = true;
             }
 
             // typeName can read "params" after the params rewrites, so that word is not escaped.
-            if (_g736._g748(typeName) && !BasicTypeInfo.IsBasicType(typeName) && typeName != "params")
+            if (KeywordCheck.IsCSharpKeyword(typeName) && !BasicTypeInfo.IsBasicType(typeName) && typeName != "params")
             {
                 StringHelpers.ReplaceWord(ref parameters[index], typeName, "@" + typeName, false, false, true);
                 changed = true;
@@ -3813,7 +3813,7 @@ static class _g1497
     internal static void _g1514(ref string line)
     {
         int atIndex = -1;
-        // A '@' is kept only where _g736._g748 accepts the word after it. The next search starts
+        // A '@' is kept only where KeywordCheck.IsCSharpKeyword accepts the word after it. The next search starts
         // one past the removed '@', which skips only the word's first letter.
         while ((atIndex = StringHelpers.IndexOf(line, '@', atIndex + 1, true)) >= 0)
         {
@@ -3825,7 +3825,7 @@ static class _g1497
             else
             {
                 string word = StringHelpers.GetFirstWord(line.Substring(atIndex + 1));
-                if (word.Length > 0 && !_g736._g748(word))
+                if (word.Length > 0 && !KeywordCheck.IsCSharpKeyword(word))
                 {
                     // Remove the '@' character, since the word is not a keyword:
                     line = line.Remove(atIndex, 1);
@@ -4338,7 +4338,7 @@ static class _g1497
 
                     // Prefix member names that are C# keywords with '@':
                     string memberName = StringHelpers.GetFirstWord(member);
-                    if (_g736._g748(memberName))
+                    if (KeywordCheck.IsCSharpKeyword(memberName))
                     {
                         member = "@" + member;
                     }

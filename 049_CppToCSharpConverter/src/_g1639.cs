@@ -417,12 +417,12 @@ partial class _g1639 {
 				} else if (info._g1670) {
 					_g106._g142(ref line, expression, "0F", "", false, ref start, ref end);
 					CodeHelpers._g1439(ref line, expression);
-					// end + 3 skips " = ". The "F;" suffix is added only when _g1009 accepts the
+					// end + 3 skips " = ". The "F;" suffix is added only when NeedsFloatSuffix accepts the
 					// value, and it goes at the end of the trimmed line.
 					if (line.Substring(end).StartsWith(" =") && line.Length >= end + 3) {
 						string initializer = line.Substring(end + 3).Trim();
 						string value = initializer.TrimEnd(';', ' ');
-						if (_g1007._g1009(value)) {
+						if (LiteralChecks.NeedsFloatSuffix(value)) {
 							line = line.TrimEnd(';', ' ') + "F;";
 						}
 					}

@@ -14,9 +14,9 @@ partial class _g1695 {
 		_g1701 = isConst;
 		_g1703 = isParameter;
 		_g1704 = isLocal;
-		// && binds tighter than ||. So for members, names that pass _g748 are excluded only when
+		// && binds tighter than ||. So for members, names that pass IsCSharpKeyword are excluded only when
 		// they are "this" or "base".
-		_g1705 = _g736._g748(name) && (!isMember || name != "this" && name != "base");
+		_g1705 = KeywordCheck.IsCSharpKeyword(name) && (!isMember || name != "this" && name != "base");
 		_g1706 = depth;
 		_g1707 = isGlobal;
 		_g1709 = new _g1639(typeName, iteratorFlag, isPointer, isReference, typeKind, isNullable, templateArguments, arrayBrackets, isArray, arrayRank, templateArgumentIndex, resolveFromTemplate);

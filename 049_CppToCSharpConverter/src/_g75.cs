@@ -1306,7 +1306,7 @@ internal static class _g75
 										declaration = modifier + " static final char " + name + " = " + value + ";";
 									}
 								}
-								else if (_g1007._g1026(value))
+								else if (LiteralChecks.IsIntegerLiteral(value))
 								{
 									matched = true;
 
@@ -1355,7 +1355,7 @@ internal static class _g75
 
 									if (isNumber)
 									{
-										isDouble = _g1007._g1012(value);
+										isDouble = LiteralChecks.IsRealLiteral(value);
 										if (!isDouble)
 										{
 											// Suffixes are tried longest first: ULL, then UL or
@@ -4235,7 +4235,7 @@ internal static class _g75
 				else
 				{
 					string rankText = parts[1].Trim();
-					int rank = _g1007._g1019(rankText);
+					int rank = LiteralChecks._g1019(rankText);
 
 					if (rank > 0)
 					{
@@ -4345,9 +4345,9 @@ internal static class _g75
 						continue;
 					}
 
-					if (_g1007._g1013(arguments[1].Trim()))
+					if (LiteralChecks.IsArrayRank(arguments[1].Trim()))
 					{
-						rank = _g1007._g1016(arguments[1].Trim());
+						rank = LiteralChecks.GetArrayRank(arguments[1].Trim());
 					}
 				}
 

@@ -16,7 +16,7 @@ class MethodDetail {
 		OverloadKey = signature;
 		// A constructor bears its class's name (the last part of a qualified one).
 		IsConstructor = name == className || className.EndsWith("." + name) || className.EndsWith("::" + name);
-		IsKeywordName = _g736._g748(name);
+		IsKeywordName = KeywordCheck.IsCSharpKeyword(name);
 		if (returnType.Length > 0)
 			ReturnTypeInfo = new _g1639(returnType, false, isPointerReturn, isReferenceReturn, accessibility, false, templateClause, "", false, 0, -1, false);
 	}

@@ -3,11 +3,11 @@ using System.Collections.Generic;
 using System.IO;
 using System.Text;
 
-internal static class _g736
+internal static class KeywordCheck
 {
-	internal static bool _g748(string p0)
+	internal static bool IsCSharpKeyword(string text)
 	{
 		// A C# keyword that C++ code may use as a name, so it needs the '@' escape.
-		return CSharpKeywords.Keywords.ContainsKey(p0.Trim());
+		return CSharpKeywords.Keywords.ContainsKey(text.Trim());
 	}
 }
