@@ -356,10 +356,10 @@ static class _g1497
         if (!isPointer && equalsIndex > -1 && typeKind == ParameterType.ClassicType)
         {
             string initialValue = declaration.Substring(equalsIndex + 1).TrimStart(new char[0]).TrimEnd(new char[] { ';', ' ' });
-            // This needs the _g275._g278 switch, an initial value that CodeHelpers.IsQualifiedName accepts, and
+            // This needs the MiscOptions.DetectCopyAssignment switch, an initial value that CodeHelpers.IsQualifiedName accepts, and
             // a derived type equal to typeName. The value is then wrapped in an explicit
             // construction and a warning is logged.
-            if (_g275._g278 && CodeHelpers.IsQualifiedName(initialValue) && StringHelpers.GetShortTypeName(BasicTypeInfo.GetExpressionType(initialValue)) == typeName)
+            if (MiscOptions.DetectCopyAssignment && CodeHelpers.IsQualifiedName(initialValue) && StringHelpers.GetShortTypeName(BasicTypeInfo.GetExpressionType(initialValue)) == typeName)
             {
                 declaration = declaration.Substring(0, equalsIndex).TrimEnd(new char[0]) + " = new " + typeName + genericArguments + "(" + initialValue + ")";
 
@@ -2566,7 +2566,7 @@ static class _g1497
                             typeKind, isCharString, isMultiDimensional, rank, false, isArray ? arrayBrackets : "", genericArguments, false, "", _g1031.GetTemplateParameterIndex(typeName), false, false);
                     }
 
-                    if (_g1519._g1520)
+                    if (ParameterOptions.UseOptionalParameters)
                     {
                         if (hasDefault && defaultValues != null)
                         {

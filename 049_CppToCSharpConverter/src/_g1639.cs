@@ -499,7 +499,7 @@ partial class _g1639 {
 			// name is this or base.
 			if (assignmentConverted || !info._g1677 || name == "this" || name == "base") {
 				// Spaces are removed before the name+"=" test, so "x = 1" and "x=1" both match.
-				if (_g275._g278 && !info._g1668 && !info._g1673 && StringHelpers.StartsWithKeyword(line.TrimStart().Replace(" ", ""), name + "=", false, true)) {
+				if (MiscOptions.DetectCopyAssignment && !info._g1668 && !info._g1673 && StringHelpers.StartsWithKeyword(line.TrimStart().Replace(" ", ""), name + "=", false, true)) {
 					_g908._g926(ref line, info._g1674, info._g1640, info._g1641);
 				}
 			}

@@ -286,7 +286,7 @@ internal static class _g75
 		macroNames = new List<string>();
 
 		string errorFile = "";
-		if (_g60._g66)
+		if (_g60.WriteTraceFiles)
 		{
 			errorFile = System.Windows.Forms.Application.ExecutablePath + " CleanupPassOne.txt";
 		}
@@ -374,9 +374,9 @@ internal static class _g75
 					line = line.Substring(0, returnIndex);
 				}
 
-				if (_g60._g66)
+				if (_g60.WriteTraceFiles)
 				{
-					_g656._g677(errorFile, line);
+					TraceFile.AppendLine(errorFile, line);
 				}
 
 				CodeHelpers._g1475(ref line);
@@ -1114,7 +1114,7 @@ internal static class _g75
 								int nameIndex = StringHelpers.IndexOf(rest, name, 0, false, true);
 								bool handled = false;
 								// A function-like macro has '(' right after its name. With
-								// _g275._g279 unset, it is dropped with a note.
+								// MiscOptions.ExpandMacrosInline unset, it is dropped with a note.
 								if (nameIndex + name.Length < rest.Length && StringHelpers.NextNonSpaceChar(rest, nameIndex + name.Length) == '(')
 								{
 									int openIndex = rest.IndexOf('(');
@@ -1123,7 +1123,7 @@ internal static class _g75
 									{
 										if (closeIndex + 1 < rest.Length)
 										{
-											if (_g275._g279)
+											if (MiscOptions.ExpandMacrosInline)
 											{
 												string body = rest.Substring(closeIndex + 1).Trim();
 												if (body.Length > 0)
@@ -2024,7 +2024,7 @@ internal static class _g75
 		}
 
 		// Early returns leave the trace file in place.
-		if (_g60._g66)
+		if (_g60.WriteTraceFiles)
 		{
 			System.IO.File.Delete(errorFile);
 		}
@@ -2076,7 +2076,7 @@ internal static class _g75
 	internal static string _g99(string code, bool checkLimit)
 	{
 		string errorFile = "";
-		if (_g60._g66)
+		if (_g60.WriteTraceFiles)
 		{
 			errorFile = System.Windows.Forms.Application.ExecutablePath + " CleanupPassTwo.txt";
 		}
@@ -2110,9 +2110,9 @@ internal static class _g75
 				//Make sure no carriage-returns linger:
 				line = lines[currentLine].TrimEnd('\r');
 
-				if (_g60._g66)
+				if (_g60.WriteTraceFiles)
 				{
-					_g656._g677(errorFile, line);
+					TraceFile.AppendLine(errorFile, line);
 				}
 
 				if (line.Trim().Length != 0 && !line.TrimStart().StartsWith(CommentMarker, StringComparison.Ordinal) && !(line.Trim() == "{"))
@@ -2512,7 +2512,7 @@ internal static class _g75
 			}
 		}
 
-		if (_g60._g66)
+		if (_g60.WriteTraceFiles)
 		{
 			System.IO.File.Delete(errorFile);
 		}
@@ -4571,7 +4571,7 @@ internal static class _g75
 	}
 
 	/// <summary>
-	/// _g60._g61 is a ';'-separated list of names. Lines containing '&amp;' are never excluded.
+	/// _g60.OmitFromConversionTokens is a ';'-separated list of names. Lines containing '&amp;' are never excluded.
 	/// "#ifdef X" matches by exact name. For #if and #elif, every defined(NAME) not preceded by '!'
 	/// must be in the list; _g399._g459 then makes the final call.
 	/// </summary>
@@ -4579,7 +4579,7 @@ internal static class _g75
 	{
 		excluded = false;
 
-		if (_g60._g61.Length == 0)
+		if (_g60.OmitFromConversionTokens.Length == 0)
 		{
 			return;
 		}
@@ -4604,7 +4604,7 @@ internal static class _g75
 			}
 		}
 
-		string[] defines = _g60._g61.Split(';');
+		string[] defines = _g60.OmitFromConversionTokens.Split(';');
 
 		bool isMatch = false;
 

@@ -240,7 +240,7 @@ namespace CppToCSharpConverter
 
         /// <summary>
         /// Order matters: scoped defines, then file defines, then scoped and file macros when
-        /// _g275._g279 is set. The first file-level name that yields alternatives ends the call. So
+        /// MiscOptions.ExpandMacrosInline is set. The first file-level name that yields alternatives ends the call. So
         /// at most one name per call is split into #if/#elif/#else/#endif lines, and no macro is
         /// expanded on that line.
         /// </summary>
@@ -323,7 +323,7 @@ namespace CppToCSharpConverter
             }
 
             if (definesOnly) return;
-            if (_g275._g279)
+            if (MiscOptions.ExpandMacrosInline)
             {
                 if (!skipScoped && scopedMacros.Count > 0)
                 {

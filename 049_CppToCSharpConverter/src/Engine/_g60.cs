@@ -5,7 +5,7 @@ using System.Text;
 
 internal static class _g60
 {
-	internal static bool _g66 = false;
+	internal static bool WriteTraceFiles = false;
 	// The Misc option "Omit code regions for these preprocessor tokens" (';'-separated).
-	internal static string _g61 { get { return GeneralOptions.OmitFromConversionTokens; } }
+	internal static string OmitFromConversionTokens { get { return GeneralOptions.OmitFromConversionTokens; } }
 }

@@ -3,9 +3,9 @@ using System.Collections.Generic;
 using System.IO;
 using System.Text;
 
-internal static class _g656
+internal static class TraceFile
 {
-	internal static void _g677(string p0, string p1)
+	internal static void AppendLine(string p0, string p1)
 	{
 	}
 }

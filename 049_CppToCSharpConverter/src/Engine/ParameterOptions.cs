@@ -3,8 +3,8 @@ using System.Collections.Generic;
 using System.IO;
 using System.Text;
 
-internal static class _g1519
+internal static class ParameterOptions
 {
 	// Default parameter values stay on the parameters (options: optional parameters).
-	internal static bool _g1520 { get { return DorbevoCompilerSetting.UseOptionalParameters; } }
+	internal static bool UseOptionalParameters { get { return DorbevoCompilerSetting.UseOptionalParameters; } }
 }
