@@ -287,7 +287,7 @@ internal static class CompilationUnitManager
 						blnAlReadyInserted0 = false;
 						foreach (MemberOverload objStructMember in objObjectStruct.ImplementedMembers[strMemberName0])
 						{
-							if (_g908._g958(objInterfaceMember.Signature, objStructMember.Signature))
+							if (DeclarationHelpers.SameSignature(objInterfaceMember.Signature, objStructMember.Signature))
 							{
 								blnAlReadyInserted0 = true;
 								break;
@@ -324,7 +324,7 @@ internal static class CompilationUnitManager
 						blnAlreadyInserted1 = false;
 						foreach (MemberOverload objStructMember in objObjectStruct.ImplementedMembers[strMemberName1])
 						{
-							if (_g908._g958(objInterfaceMember.Signature, objStructMember.Signature))
+							if (DeclarationHelpers.SameSignature(objInterfaceMember.Signature, objStructMember.Signature))
 							{
 								blnAlreadyInserted1 = true;
 								break;
@@ -537,7 +537,7 @@ internal static class CompilationUnitManager
 				_g176._g216(signature, flag, ref arrStrOverloadSignature, ref arrStrParamTypesCLI);
 				foreach (MemberOverload objOverload in objInfo.PureMembers[functionName])
 				{
-					if (_g908._g958(arrStrOverloadSignature, objOverload.Signature))
+					if (DeclarationHelpers.SameSignature(arrStrOverloadSignature, objOverload.Signature))
 					{
 						isAbstract = true;
 						return true;
@@ -551,7 +551,7 @@ internal static class CompilationUnitManager
 				_g176._g216(signature, flag, ref arrStrOverloadSignature, ref arrStrParamTypesCLI);
 				foreach (MemberOverload objOverload in objInfo.ImplementedMembers[functionName])
 				{
-					if (_g908._g958(arrStrOverloadSignature, objOverload.Signature))
+					if (DeclarationHelpers.SameSignature(arrStrOverloadSignature, objOverload.Signature))
 					{
 						isAbstract = false;
 						return true;
@@ -758,7 +758,7 @@ internal static class CompilationUnitManager
 			string currStructure = _g1031.CurrentTypeName;
 			if (currStructure.Length == 0)
 			{
-				currStructure = _g908._g981;
+				currStructure = DeclarationHelpers.GlobalsClassName;
 			}
 			if (currentDefinitions.ContainsKey(currStructure))
 			{

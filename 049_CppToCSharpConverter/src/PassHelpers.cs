@@ -38,7 +38,7 @@ internal static class PassHelpers {
             }
             else
             {
-                _g908._g933(ref line);
+                DeclarationHelpers.MoveStaticFirst(ref line);
                 bool declarationFlag;
                 if (_g176._g197(line, out declarationFlag) && StringHelpers.StartsWithKeyword(line.Trim(), _g1560._g1617 + " ", false, true))
                 {
@@ -186,7 +186,7 @@ internal static class PassHelpers {
         attribute = "[" + attribute + "]";
     }
     internal static void RetrieveAndConvertFunctionPointerReturnType(ref string line, ref string declaration, System.Collections.Generic.List<string> lines, int lineIndex, ref int endIndex, System.Text.StringBuilder output, string sourceName) {
-        _g908._g955(ref declaration, lines, ref endIndex, false, false, true, sourceName);
+        DeclarationHelpers.ToDelegateHeader(ref declaration, lines, ref endIndex, false, false, true, sourceName);
         string pointerName = _g176._g237(declaration);
         bool firstFlag, secondFlag, thirdFlag;
         _g1497._g1502(ref declaration, lines, ref lineIndex, ref endIndex, output, pointerName, false, out firstFlag, new System.Collections.Generic.List<string>(), "", null, false, false, "", "", out secondFlag, out thirdFlag, false, null, sourceName, false, LineCodeType.FunctionPointer, null);

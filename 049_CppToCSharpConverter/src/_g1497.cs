@@ -8,11 +8,11 @@ static class _g1497
     {
         string typeName;
         bool isStatic, isConst, isInitOnly, hasError, isVolatile;
-        _g908._g991(ref line, className, scopeName, lines, lineIndex, out identifier, out typeName, out trailingText, out isStatic, out isConst, out isInitOnly, out hasError, out isVolatile);
+        DeclarationHelpers.ParseFieldDeclaration(ref line, className, scopeName, lines, lineIndex, out identifier, out typeName, out trailingText, out isStatic, out isConst, out isInitOnly, out hasError, out isVolatile);
         // If there was an error parsing the declaration, do not do anything:
         if (hasError)
         {
-            // Returning here leaves line as _g908._g991 left it, with no modifiers added and
+            // Returning here leaves line as DeclarationHelpers.ParseFieldDeclaration left it, with no modifiers added and
             // nothing registered.
             return;
         }
@@ -80,9 +80,9 @@ static class _g1497
 
             if (isReference || isPointer)
             {
-                _g908._g944(ref line, identifier, typeName, isReference, isPointer, isString, isStringArray);
+                DeclarationHelpers.RemoveDeclaratorMarks(ref line, identifier, typeName, isReference, isPointer, isString, isStringArray);
             }
-            else if (!isPreScan && _g908._g974(line, typeName, hasArray, hasFixedSize, isReference, isPointer, isHandle, OutputLanguage.GetDefaultValue(typeName)))
+            else if (!isPreScan && DeclarationHelpers.NeedsNewInitializer(line, typeName, hasArray, hasFixedSize, isReference, isPointer, isHandle, OutputLanguage.GetDefaultValue(typeName)))
             {
                 // The type for the declaration needs an initializer:
                 if (isStatic || !deferInitializer)
@@ -135,7 +135,7 @@ static class _g1497
             genericArguments = "";
         }
 
-        isHandle = _g908._g946(ref line, true, false);
+        isHandle = DeclarationHelpers.RemoveHandleMarks(ref line, true, false);
 
         string fixedSize = "";
 
@@ -238,7 +238,7 @@ static class _g1497
         if (declaration.TrimStart(new char[0]).StartsWith("**"))
         {
             isDoublePointer = true;
-            declaration = _g908._g953(declaration);
+            declaration = DeclarationHelpers.DoublePointerToArray(declaration);
         }
         else
         {
@@ -298,7 +298,7 @@ static class _g1497
             // C# does not have an equivalent for C++ references:
             string withoutReference = declaration.TrimStart(new char[] { '&', ' ' });
             // The '&' is written back before the name when the line is rebuilt, and isReference is
-            // what both callers pass to _g908._g944.
+            // what both callers pass to DeclarationHelpers.RemoveDeclaratorMarks.
             pointerPrefix = "";
             isPointer = false;
             isReference = true;
@@ -363,7 +363,7 @@ static class _g1497
             {
                 declaration = declaration.Substring(0, equalsIndex).TrimEnd(new char[0]) + " = new " + typeName + genericArguments + "(" + initialValue + ")";
 
-                _g823._g838(MessageTypes.Warning, _g908._g925);
+                _g823._g838(MessageTypes.Warning, DeclarationHelpers.CopyConstructorWarning);
                 _g823._g844();
             }
         }
@@ -413,9 +413,9 @@ static class _g1497
             if (isWholeCall && (equalsIndex == -1 || initializesSameType))
             {
                 // If there's no type, it's a function call or possibly a constructor call:
-                _g908._g954(ref declaration, out arraySize, out arrayBrackets);
+                DeclarationHelpers.ExtractArrayBrackets(ref declaration, out arraySize, out arrayBrackets);
 
-                // _g908._g954 may change declaration, so the '(' is searched again.
+                // DeclarationHelpers.ExtractArrayBrackets may change declaration, so the '(' is searched again.
                 parenIndex = declaration.IndexOf('(');
                 if (parenIndex > -1)
                 {
@@ -476,13 +476,13 @@ static class _g1497
                         if (typeName == "string" && argumentList.Length == 3)
                         {
                             // C# string has a (char[], int, int) constructor. A three-argument
-                            // string whose source is of unknown, string or _g908._g919 type
+                            // string whose source is of unknown, string or DeclarationHelpers.CharTypeName type
                             // therefore takes the source's ToCharArray(): "string s(buf, 0, n)"
                             // passes "buf.ToCharArray(), 0, n".
                             string sourceType = BasicTypeInfo.GetExpressionType(argumentList[0].Trim());
 
                             // Special case: conversion from a C string:
-                            if (sourceType.Length == 0 || sourceType == "string" || sourceType == _g908._g919)
+                            if (sourceType.Length == 0 || sourceType == "string" || sourceType == DeclarationHelpers.CharTypeName)
                             {
                                 converted = true;
 
@@ -534,7 +534,7 @@ static class _g1497
             {
                 // A declarator that is not a whole call, or that is initialized from another type,
                 // is appended unchanged.
-                _g908._g954(ref declaration, out arraySize, out arrayBrackets);
+                DeclarationHelpers.ExtractArrayBrackets(ref declaration, out arraySize, out arrayBrackets);
                 if (arrayBrackets.Length > 0)
                 {
                     line = line + pointerPrefix + arrayBrackets + " " + declaration.Trim();
@@ -566,7 +566,7 @@ static class _g1497
             // Sort out string initialization (also works for character array declarations):
             bool isCharString = false, isCharPointer = false;
 
-            _g908._g954(ref declaration, out arraySize, out arrayBrackets);
+            DeclarationHelpers.ExtractArrayBrackets(ref declaration, out arraySize, out arrayBrackets);
 
             if (isDoublePointer)
             {
@@ -606,7 +606,7 @@ static class _g1497
             }
 
             string stringArrayBrackets = "", charArraySize = "";
-            if (typeName == _g908._g919)
+            if (typeName == DeclarationHelpers.CharTypeName)
             {
                 if (arrayBrackets.Length == 0)
                 {
@@ -695,7 +695,7 @@ static class _g1497
                     }
                     else
                     {
-                        // A non-pointer array of _g908._g919 with more than one dimension stays an
+                        // A non-pointer array of DeclarationHelpers.CharTypeName with more than one dimension stays an
                         // array of that type.
                         int dimensions = 1 + StringHelpers.CountOf(arrayBrackets, ',', false);
                         if (dimensions <= 1)
@@ -737,7 +737,7 @@ static class _g1497
             if (isString)
             {
                 // Replace the C++ char type with the .NET string type:
-                StringHelpers.ReplaceWord(ref line, _g908._g919, "string", false, false, true);
+                StringHelpers.ReplaceWord(ref line, DeclarationHelpers.CharTypeName, "string", false, false, true);
                 // _g106._g148 is applied to the declarator only on this string path.
                 _g106._g148(ref declaration);
 
@@ -746,7 +746,7 @@ static class _g1497
             else if (isStringArray)
             {
                 // Special case for string arrays:
-                StringHelpers.ReplaceWord(ref line, _g908._g919, "string" + stringArrayBrackets, false, false, true);
+                StringHelpers.ReplaceWord(ref line, DeclarationHelpers.CharTypeName, "string" + stringArrayBrackets, false, false, true);
 
                 line = line + " " + declaration.Trim();
             }
@@ -756,7 +756,7 @@ static class _g1497
                 {
                     string defaultValue;
                     // The default is "0" for types BasicTypeInfo.IsIntegerType accepts and _g1560._g1602 for
-                    // others; either goes with arraySize to _g908._g947.
+                    // others; either goes with arraySize to DeclarationHelpers._g947.
                     if (BasicTypeInfo.IsIntegerType(typeName))
                     {
                         defaultValue = "0";
@@ -766,7 +766,7 @@ static class _g1497
                         defaultValue = _g1560._g1602;
                     }
 
-                    _g908._g947(ref declaration, arraySize, defaultValue);
+                    DeclarationHelpers._g947(ref declaration, arraySize, defaultValue);
                 }
 
                 line = line + arrayBrackets + " " + declaration.Trim();
@@ -838,8 +838,8 @@ static class _g1497
     internal static void _g1499(ref string line, List<string> lines, ref int insertIndex, bool addInitializer, int nestingLevel, out string identifier)
     {
         bool isConst, isVolatile;
-        _g908._g990(ref line, out isConst, out isVolatile);
-        // 'auto' declarations not matched by _g908._g990:
+        DeclarationHelpers.ParseLocalDeclaration(ref line, out isConst, out isVolatile);
+        // 'auto' declarations not matched by DeclarationHelpers.ParseLocalDeclaration:
         if (line.TrimStart(new char[0]).StartsWith(_g1560._g1565 + " "))
         {
             StringHelpers.ReplaceWord(ref line, _g1560._g1565, "var", false, false, true);
@@ -882,9 +882,9 @@ static class _g1497
         {
             if (isReference || isPointer)
             {
-                _g908._g944(ref line, identifier, typeName, isReference, isPointer, isString, isStringArray);
+                DeclarationHelpers.RemoveDeclaratorMarks(ref line, identifier, typeName, isReference, isPointer, isString, isStringArray);
             }
-            else if (addInitializer && _g908._g974(line, typeName, hasArray, hasFixedSize, isReference, isPointer, isHandle, OutputLanguage.GetDefaultValue(typeName)))
+            else if (addInitializer && DeclarationHelpers.NeedsNewInitializer(line, typeName, hasArray, hasFixedSize, isReference, isPointer, isHandle, OutputLanguage.GetDefaultValue(typeName)))
             {
                 // Only when addInitializer is set; range-based for loops pass false.
                 line = line.TrimEnd(new char[] { ';', ' ' }) + " = " + _g1560._g1601 + " " + typeName + genericArguments + "();";
@@ -1026,9 +1026,9 @@ static class _g1497
 
     internal static void _g1501(ref string line)
     {
-        _g908._g946(ref line, true, false);
+        DeclarationHelpers.RemoveHandleMarks(ref line, true, false);
         bool found;
-        _g908._g956(ref line, 0, out found);
+        DeclarationHelpers._g956(ref line, 0, out found);
 
         // A "= Name::Member" tail is cut at the '=' found searching back from the "::": "void
         // Run() = IJob::Run;" becomes "void Run();", and the _g1630 and _g1615 words are removed.
@@ -1057,9 +1057,9 @@ static class _g1497
         returnsArray = false;
         isExplicitImplementation = false;
 
-        _g908._g922(ref line);
-        _g908._g921(ref line);
-        _g908._g930(ref line);
+        DeclarationHelpers.MoveTrailingModifiers(ref line);
+        DeclarationHelpers.MoveTrailingReturnType(ref line);
+        DeclarationHelpers._g930(ref line);
 
         // The entry is created before the parameters are parsed. That way the rebuild at the end
         // of _g1503 finds the key and stores the parameter list in it; the return type is stored
@@ -1072,7 +1072,7 @@ static class _g1497
             }
         }
 
-        _g908._g995(ref line, isPrototype, isPreScan);
+        DeclarationHelpers._g995(ref line, isPrototype, isPreScan);
         // 'extern "C"' has no meaning in C#:
         StringHelpers.ReplaceWord(ref line, _g1560._g1582 + " \"C\" ", "", false);
         StringHelpers.ReplaceWord(ref line, _g1560._g1582 + " \"C++\" ", "", false);
@@ -1130,7 +1130,7 @@ static class _g1497
                 parameterText = StringHelpers.GetInnerText(line, openIndex, ArgumentGrouping.Round);
 
                 // Check for a typedef function type:
-                if (_g908._g932(ref line, openIndex))
+                if (DeclarationHelpers._g932(ref line, openIndex))
                 {
                     // The typedef rewrite can move the '(', so its index is found again.
                     openIndex = line.IndexOf('(');
@@ -1171,7 +1171,7 @@ static class _g1497
 
         bool hadHandle;
 
-        if (_g908._g946(ref line, false, true))
+        if (DeclarationHelpers.RemoveHandleMarks(ref line, false, true))
         {
             hadHandle = true;
 
@@ -1325,8 +1325,8 @@ static class _g1497
 
         if (openIndex > -1)
         {
-            // _g908._g962 may move the '(' and updates openIndex through ref.
-            _g908._g962(ref line, ref openIndex);
+            // DeclarationHelpers._g962 may move the '(' and updates openIndex through ref.
+            DeclarationHelpers._g962(ref line, ref openIndex);
 
             // Check whether this is a constructor with initializers:
             int closeParen = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
@@ -1742,8 +1742,8 @@ static class _g1497
                         if (starCount == 1)
                         {
                             // One star becomes "[]" only when _g176._g221 agrees and the type is
-                            // not _g908._g919, which becomes string instead.
-                            if (returnType != _g908._g919 && _g176._g221(lines, lineIndex))
+                            // not DeclarationHelpers.CharTypeName, which becomes string instead.
+                            if (returnType != DeclarationHelpers.CharTypeName && _g176._g221(lines, lineIndex))
                             {
                                 arraySuffix = "[]";
 
@@ -1757,17 +1757,17 @@ static class _g1497
                         }
                         else if (starCount > 1)
                         {
-                            // Two or more stars take their suffix from _g908._g952, without the
+                            // Two or more stars take their suffix from DeclarationHelpers.GetJaggedArraySuffix, without the
                             // _g176._g221 check.
-                            arraySuffix = _g908._g952(starCount);
+                            arraySuffix = DeclarationHelpers.GetJaggedArraySuffix(starCount);
                             int insertAt = line.IndexOf(' ', starIndex - 2);
                             line = line.Insert(insertAt, arraySuffix);
                         }
 
                         // "char*" is replaced with "string":
-                        if (returnType == _g908._g919)
+                        if (returnType == DeclarationHelpers.CharTypeName)
                         {
-                            StringHelpers.ReplaceWord(ref line, _g908._g919, "string", false);
+                            StringHelpers.ReplaceWord(ref line, DeclarationHelpers.CharTypeName, "string", false);
                             returnsString = true;
                         }
                         else if (OutputLanguage.IsValueType(returnType))
@@ -1967,7 +1967,7 @@ static class _g1497
             parameters[index] = parameters[index].Trim();
 
             // Function pointer declarations are skipped:
-            if (_g908._g971(parameters[index]))
+            if (DeclarationHelpers.IsUnnamedFunctionPointer(parameters[index]))
                 continue;
 
             bool isCharString = false;
@@ -1984,7 +1984,7 @@ static class _g1497
             if (_g176._g182(parameters[index]))
             {
                 // Function pointer parameter: declare a delegate type for it.
-                _g908._g955(ref parameters[index], lines, ref insertIndex, false, true, false, _g1560._g1606);
+                DeclarationHelpers.ToDelegateHeader(ref parameters[index], lines, ref insertIndex, false, true, false, _g1560._g1606);
 
                 string pointerName = _g176._g237(parameters[index]);
 
@@ -2029,7 +2029,7 @@ static class _g1497
                 }
             }
 
-            bool hadHandle = _g908._g946(ref parameters[index], false, true);
+            bool hadHandle = DeclarationHelpers.RemoveHandleMarks(ref parameters[index], false, true);
 
             if (parameters[index].StartsWith("["))
             {
@@ -2218,9 +2218,9 @@ static class _g1497
 
                     string pointerText = parameters[index].Substring(doubleIndex);
 
-                    pointerText = _g908._g953(pointerText);
+                    pointerText = DeclarationHelpers.DoublePointerToArray(pointerText);
 
-                    // _g908._g953 rewrites only the text from the "**" onward.
+                    // DeclarationHelpers.DoublePointerToArray rewrites only the text from the "**" onward.
                     parameters[index] = parameters[index].Substring(0, doubleIndex) + pointerText;
                 }
                 else
@@ -2278,7 +2278,7 @@ static class _g1497
                     isArray = true;
 
                     string sizeText = "";
-                    _g908._g954(ref parameters[index], out sizeText, out arrayBrackets);
+                    DeclarationHelpers.ExtractArrayBrackets(ref parameters[index], out sizeText, out arrayBrackets);
 
                     if (isDoublePointer)
                     {
@@ -2289,16 +2289,16 @@ static class _g1497
 
                     parameters[index] = parameters[index].Replace(" *", " * ");
 
-                    if (StringHelpers.IndexOfWord(parameters[index], _g908._g919, 0, false, true) > -1)
+                    if (StringHelpers.IndexOfWord(parameters[index], DeclarationHelpers.CharTypeName, 0, false, true) > -1)
                     {
                         // Char arrays are converted to strings:
                         if (parameters[index].IndexOf('*') > -1)
                         {
-                            // For _g908._g919 arrays, a pointer keeps all its brackets on string.
+                            // For DeclarationHelpers.CharTypeName arrays, a pointer keeps all its brackets on string.
                             // Otherwise one dimension folds into the string: two dimensions give
                             // string[] and three give string[,], since PadLeft adds dimensions - 2
                             // commas.
-                            StringHelpers.ReplaceWord(ref parameters[index], _g908._g919, "string" + arrayBrackets, false, false, true);
+                            StringHelpers.ReplaceWord(ref parameters[index], DeclarationHelpers.CharTypeName, "string" + arrayBrackets, false, false, true);
                         }
                         else if (arrayBrackets.IndexOf(',') > -1)
                         {
@@ -2307,16 +2307,16 @@ static class _g1497
 
                             if (dimensions == 2)
                             {
-                                StringHelpers.ReplaceWord(ref parameters[index], _g908._g919, "string[]", false, false, true);
+                                StringHelpers.ReplaceWord(ref parameters[index], DeclarationHelpers.CharTypeName, "string[]", false, false, true);
                             }
                             else
                             {
-                                StringHelpers.ReplaceWord(ref parameters[index], _g908._g919, "string[" + "".PadLeft(dimensions - 2, ',') + "]", false, false, true);
+                                StringHelpers.ReplaceWord(ref parameters[index], DeclarationHelpers.CharTypeName, "string[" + "".PadLeft(dimensions - 2, ',') + "]", false, false, true);
                             }
                         }
                         else
                         {
-                            StringHelpers.ReplaceWord(ref parameters[index], _g908._g919, "string", false, false, true);
+                            StringHelpers.ReplaceWord(ref parameters[index], DeclarationHelpers.CharTypeName, "string", false, false, true);
                             isCharString = true;
                         }
 
@@ -2376,7 +2376,7 @@ static class _g1497
 
             string converted = parameters[index];
 
-            _g908._g930(ref converted);
+            DeclarationHelpers._g930(ref converted);
 
             if (converted != parameters[index])
             {
@@ -2518,12 +2518,12 @@ static class _g1497
                                 }
                             }
                         }
-                        else if (_g908._g940(ref parameters[index], argumentName))
+                        else if (DeclarationHelpers.RemovePointerMark(ref parameters[index], argumentName))
                         {
                             // "char*" becomes string:
-                            if (StringHelpers.IndexOfWord(parameters[index], _g908._g919, 0, false, true) > -1)
+                            if (StringHelpers.IndexOfWord(parameters[index], DeclarationHelpers.CharTypeName, 0, false, true) > -1)
                             {
-                                StringHelpers.ReplaceWord(ref parameters[index], _g908._g919, "string", false, false, true);
+                                StringHelpers.ReplaceWord(ref parameters[index], DeclarationHelpers.CharTypeName, "string", false, false, true);
                                 isCharString = true;
                             }
                             changed = true;
@@ -2925,18 +2925,18 @@ static class _g1497
 
             CodeHelpers.ExtractComment(ref text, out comment);
 
-            if (_g908._g929(text, out commentType))
+            if (DeclarationHelpers.IsAccessLabelLine(text, out commentType))
             {
                 accessorType = commentType;
 
-                // A line matched by _g908._g929 is removed, and its type applies to the accessors
+                // A line matched by DeclarationHelpers.IsAccessLabelLine is removed, and its type applies to the accessors
                 // that follow.
                 lines.RemoveAt(index);
                 index--;
             }
             else
             {
-                if (_g908._g951(ref text, out commentType))
+                if (DeclarationHelpers.RemoveAccessLabel(ref text, out commentType))
                 {
                     accessorType = commentType;
                 }
@@ -2944,10 +2944,10 @@ static class _g1497
                 // String properties: replace the char pointer type in the accessor:
                 if (typeName == "string" && StringHelpers.IndexOfWord(text, _g1560._g1589, 0, false, true) > -1)
                 {
-                    // Only getter lines of string properties have their _g908._g919 pointer type
+                    // Only getter lines of string properties have their DeclarationHelpers.CharTypeName pointer type
                     // replaced.
-                    StringHelpers.ReplaceWord(ref text, _g908._g919 + "*", "string ", false, false, true);
-                    StringHelpers.ReplaceWord(ref text, _g908._g919 + " *", "string ", false, false, true);
+                    StringHelpers.ReplaceWord(ref text, DeclarationHelpers.CharTypeName + "*", "string ", false, false, true);
+                    StringHelpers.ReplaceWord(ref text, DeclarationHelpers.CharTypeName + " *", "string ", false, false, true);
 
                     StringHelpers.CollapseSpaces(ref text);
                 }
@@ -3019,8 +3019,8 @@ static class _g1497
 
                     if (setterModifiers.Length > 0)
                     {
-                        // setterModifiers take precedence over a type found by _g908._g929 or
-                        // _g908._g951.
+                        // setterModifiers take precedence over a type found by DeclarationHelpers.IsAccessLabelLine or
+                        // DeclarationHelpers.RemoveAccessLabel.
                         text = StringHelpers.GetIndent(text) + setterModifiers + " " + _g1560._g1616;
                     }
                     else if (accessorType.Length > 0)
@@ -3259,7 +3259,7 @@ static class _g1497
             string comment;
             CodeHelpers.ExtractComment(ref text, out comment);
 
-            if (_g908._g929(text, out commentType))
+            if (DeclarationHelpers.IsAccessLabelLine(text, out commentType))
             {
                 accessorType = commentType;
                 lines.RemoveAt(index);
@@ -3267,7 +3267,7 @@ static class _g1497
             }
             else
             {
-                if (_g908._g951(ref text, out commentType))
+                if (DeclarationHelpers.RemoveAccessLabel(ref text, out commentType))
                 {
                     accessorType = commentType;
                 }
@@ -3451,7 +3451,7 @@ static class _g1497
 
                 // The header is cut right after the name, dropping the empty parameter list.
                 line = line.Substring(0, nameIndex + propertyName.Length);
-                _g908._g959(lines, ownerTypeName, getterType, closingIndex, indent, namespaceName, className, scopes, extraCode, replacements);
+                DeclarationHelpers._g959(lines, ownerTypeName, getterType, closingIndex, indent, namespaceName, className, scopes, extraCode, replacements);
             }
         }
         else if (propertyName.StartsWith(_g1560._g1616 + "_"))
@@ -3485,7 +3485,7 @@ static class _g1497
 
                 line = line.Substring(0, nameIndex + propertyName.Length);
 
-                _g908._g960(lines, ownerTypeName, parameterTypes[0], closingIndex, indent, namespaceName, className, scopes, extraCode, replacements);
+                DeclarationHelpers._g960(lines, ownerTypeName, parameterTypes[0], closingIndex, indent, namespaceName, className, scopes, extraCode, replacements);
             }
         }
     }
@@ -3524,7 +3524,7 @@ static class _g1497
 
             StringHelpers.ReplaceAll(ref line, "__" + _g1560._g1607 + " ", "", false);
 
-            _g908._g937(ref line);
+            DeclarationHelpers._g937(ref line);
 
             if (!isInterface)
             {
@@ -4020,7 +4020,7 @@ static class _g1497
                             // The first element decides the element type, and the braced list
                             // becomes a collection initializer. When int is reported, "{1, 2, 3}"
                             // becomes "new List<int>() {1, 2, 3}".
-                            _g908._g992(firstElement, out elementType, out elementGenerics, out elementArray);
+                            DeclarationHelpers.SplitExpressionType(firstElement, out elementType, out elementGenerics, out elementArray);
 
                             if (elementType.Length > 0)
                             {
@@ -4116,7 +4116,7 @@ static class _g1497
         }
 
         // The loop's start declares its variable with the type as C# writes it.
-        _g908._g930(ref line);
+        DeclarationHelpers._g930(ref line);
 
         bool hasDeclaration = false;
 

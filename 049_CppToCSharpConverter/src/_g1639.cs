@@ -24,7 +24,7 @@ partial class _g1639 {
 		_g1649 = resolveFromTemplate;
 		// The out arguments set _g1651, _g1658, _g1656 and _g1663. The returned key then selects
 		// the conversion list in _g1642.
-		string conversionKey = _g908._g993(_g1640, _g1641, out _g1651, out _g1658, out _g1656, out _g1663);
+		string conversionKey = DeclarationHelpers._g993(_g1640, _g1641, out _g1651, out _g1658, out _g1656, out _g1663);
 		_g1642 = MemberReplacements.GetMemberReplacements(conversionKey, _g1641.Length > 0);
 		if (isArray) {
 			_g1643 = true;
@@ -237,11 +237,11 @@ partial class _g1639 {
 	internal bool _g1689;
 	internal _g1639 _g1690;
 	/// <summary>
-	/// _g1689 stays true only when _g972 accepts the name and GetElementType yields a non-empty element
+	/// _g1689 stays true only when IsIndexedCollection accepts the name and GetElementType yields a non-empty element
 	/// type. The element info it builds has no template index (-1).
 	/// </summary>
 	internal void _g1693() {
-		_g1689 = _g908._g972(_g1640);
+		_g1689 = DeclarationHelpers.IsIndexedCollection(_g1640);
 		if (_g1689) {
 			string elementType = CodeHelpers.GetElementType(_g1641);
 			if (elementType.Length == 0) {
@@ -362,10 +362,10 @@ partial class _g1639 {
 			if (pointerOperationsOnly) {
 				if (!info._g1677) {
 					if (info.HasDereferenceOperator) {
-						_g908._g997(ref line, expression, info._g1640, "Indirection", false, ref start, ref end);
+						DeclarationHelpers._g997(ref line, expression, info._g1640, "Indirection", false, ref start, ref end);
 					}
 					if (info.HasArrowOperator) {
-						_g908._g998(ref line, expression, info._g1640, "Dereference", ref start, ref end);
+						DeclarationHelpers._g998(ref line, expression, info._g1640, "Dereference", ref start, ref end);
 					}
 				}
 			} else {
@@ -484,28 +484,28 @@ partial class _g1639 {
 		bool assignmentConverted = false;
 		if (info._g1677 || info._g1668 || info._g1646) {
 			if (info._g1646) {
-				_g908._g927(ref line, name, start);
-				_g908._g928(ref line, name, ref start, ref end);
+				DeclarationHelpers._g927(ref line, name, start);
+				DeclarationHelpers.PointerToElement(ref line, name, ref start, ref end);
 			} else if (line.Substring(end).StartsWith(" = &")) {
 				StringHelpers.ReplaceRange(ref line, end, " = &".Length, " = ");
 			}
-			assignmentConverted = _g908._g940(ref line, name, ref start, ref end);
+			assignmentConverted = DeclarationHelpers.RemovePointerMark(ref line, name, ref start, ref end);
 			if (info._g1646) {
-				_g908._g942(ref line, name, ref start, ref end);
+				DeclarationHelpers.RemoveAddressOf(ref line, name, ref start, ref end);
 			}
 		}
 		if (!info._g1668 && !info._g1646) {
-			// Pointers are only re-declared after _g940 has converted their assignment, unless the
+			// Pointers are only re-declared after RemovePointerMark has converted their assignment, unless the
 			// name is this or base.
 			if (assignmentConverted || !info._g1677 || name == "this" || name == "base") {
 				// Spaces are removed before the name+"=" test, so "x = 1" and "x=1" both match.
 				if (MiscOptions.DetectCopyAssignment && !info._g1668 && !info._g1673 && StringHelpers.StartsWithKeyword(line.TrimStart().Replace(" ", ""), name + "=", false, true)) {
-					_g908._g926(ref line, info._g1674, info._g1640, info._g1641);
+					DeclarationHelpers.ConvertCopyAssignment(ref line, info._g1674, info._g1640, info._g1641);
 				}
 			}
 		}
 		if (info._g1675) {
-			_g908._g942(ref line, name, ref start, ref end);
+			DeclarationHelpers.RemoveAddressOf(ref line, name, ref start, ref end);
 			_g106._g142(ref line, name, "null", "", info.HasNotOperator, ref start, ref end);
 		}
 	}

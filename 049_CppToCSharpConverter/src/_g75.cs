@@ -280,7 +280,7 @@ internal static class _g75
 	{
 		_g1031._g1038 = checkLimit;
 
-		_g908._g980(filePath);
+		DeclarationHelpers._g980(filePath);
 
 		macroHandler = new CppToCSharpConverter.MacroConverter();
 		macroNames = new List<string>();
@@ -719,7 +719,7 @@ internal static class _g75
 								//A '#if 0' block is flagged as a block that should be ignored:
 								if (line.Trim() == "#if 0" || line.Trim() == "#elif 0")
 								{
-									_g908._g923(lines, currentLine);
+									DeclarationHelpers._g923(lines, currentLine);
 								}
 
 								if (line.TrimStart().StartsWith("#if", StringComparison.Ordinal))

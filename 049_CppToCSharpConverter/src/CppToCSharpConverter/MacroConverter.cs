@@ -12,7 +12,7 @@ namespace CppToCSharpConverter
     {
         /// <summary>
         /// Each list holds the distinct definitions of the name in the order seen. A definition's
-        /// 1-based position in the list is the number passed with the name to _g908._g920 for the
+        /// 1-based position in the list is the number passed with the name to DeclarationHelpers.GetDefineName for the
         /// #if/#elif directives.
         /// </summary>
         private Dictionary<string, List<FunctionMacro>> fileMacros = new Dictionary<string, List<FunctionMacro>>(); // #define for whole file
@@ -307,9 +307,9 @@ namespace CppToCSharpConverter
                     hasAlternatives = true;
                     alternativeCount++;
                     if (alternativeCount == 1)
-                        alternativeLines.Add("#if " + _g908._g920(name, index));
+                        alternativeLines.Add("#if " + DeclarationHelpers.GetDefineName(name, index));
                     else
-                        alternativeLines.Add("#elif " + _g908._g920(name, index));
+                        alternativeLines.Add("#elif " + DeclarationHelpers.GetDefineName(name, index));
                     alternativeLines.Add(temp);
                 }
                 if (!hasAlternatives) continue;
@@ -362,9 +362,9 @@ namespace CppToCSharpConverter
                         hasAlternatives = true;
                         alternativeCount++;
                         if (alternativeCount == 1)
-                            alternativeLines.Add("#if " + _g908._g920(name, index));
+                            alternativeLines.Add("#if " + DeclarationHelpers.GetDefineName(name, index));
                         else
-                            alternativeLines.Add("#elif " + _g908._g920(name, index));
+                            alternativeLines.Add("#elif " + DeclarationHelpers.GetDefineName(name, index));
                         alternativeLines.Add(temp);
                     }
                     if (!hasAlternatives) continue;

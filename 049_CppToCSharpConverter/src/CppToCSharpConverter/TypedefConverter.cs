@@ -221,20 +221,20 @@ namespace CppToCSharpConverter
                         // OutputLanguage.Language is CodeType.VBCode.
                         if (useBasicDirectives && OutputLanguage.Language == CodeType.VBCode)
                         {
-                            alternativeLines.Add("#If " + _g908._g920(baseName, index) + " Then");
+                            alternativeLines.Add("#If " + DeclarationHelpers.GetDefineName(baseName, index) + " Then");
                         }
                         else
                         {
-                            alternativeLines.Add("#if " + _g908._g920(baseName, index));
+                            alternativeLines.Add("#if " + DeclarationHelpers.GetDefineName(baseName, index));
                         }
                     }
                     else if (useBasicDirectives && OutputLanguage.Language == CodeType.VBCode)
                     {
-                        alternativeLines.Add("#ElseIf " + _g908._g920(baseName, index) + " Then");
+                        alternativeLines.Add("#ElseIf " + DeclarationHelpers.GetDefineName(baseName, index) + " Then");
                     }
                     else
                     {
-                        alternativeLines.Add("#elif " + _g908._g920(baseName, index));
+                        alternativeLines.Add("#elif " + DeclarationHelpers.GetDefineName(baseName, index));
                     }
                     alternativeLines.Add(alternative);
                 }
@@ -514,13 +514,13 @@ namespace CppToCSharpConverter
                         baseName = name;
                     if (OutputLanguage.Language == CodeType.CSharpCode)
                     {
-                        output.Add(StringHelpers.GetIndent(line) + "#define " + _g908._g920(baseName, count));
+                        output.Add(StringHelpers.GetIndent(line) + "#define " + DeclarationHelpers.GetDefineName(baseName, count));
                     }
                     else
                     {
                         if (OutputLanguage.Language == CodeType.VBCode)
                         {
-                            output.Add(StringHelpers.GetIndent(line) + "#Const " + _g908._g920(baseName, count) + " = True");
+                            output.Add(StringHelpers.GetIndent(line) + "#Const " + DeclarationHelpers.GetDefineName(baseName, count) + " = True");
                         }
                     }
                 }

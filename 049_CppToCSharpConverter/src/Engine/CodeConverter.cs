@@ -64,5 +64,5 @@ internal static class CodeConverter
 	}
 	internal static readonly string GlobalClassName = Conversion.GlobalsClassName;
 	internal static string CopyMethodName = "";
-	internal static string ObjectCopyWarning = _g908._g925;
+	internal static string ObjectCopyWarning = DeclarationHelpers.CopyConstructorWarning;
 }

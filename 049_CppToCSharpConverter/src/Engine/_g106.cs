@@ -17,7 +17,7 @@ internal static class _g106
 		// its element; true when rewritten.
 		string before = p0;
 		int start = p3, end = p3 + p1.Length;
-		_g908._g928(ref p0, p1, ref start, ref end);
+		DeclarationHelpers.PointerToElement(ref p0, p1, ref start, ref end);
 		return p0 != before;
 	}
 	internal static void _g116(ref string p0, string p1, ref int p2, ref int p3)

@@ -171,7 +171,7 @@ internal static class _g176
 		string line = p0;
 		string modifiers;
 		p1 = true;
-		return _g908.DeclarationType(ref line, out modifiers);
+		return DeclarationHelpers.DeclarationType(ref line, out modifiers);
 	}
 	internal static string _g208(string p0)
 	{

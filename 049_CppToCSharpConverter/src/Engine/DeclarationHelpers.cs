@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Text;
 
-internal static class _g908
+internal static class DeclarationHelpers
 {
 	private static readonly System.Text.RegularExpressions.Regex LeadingType = new System.Text.RegularExpressions.Regex(@"^(((?:unsigned|signed|long|short)\s+)*(unsigned|signed|long|short|int|char|double)\b|[A-Za-z_]\w*(\s*::\s*[A-Za-z_]\w*)*)");
 
@@ -48,7 +48,7 @@ internal static class _g908
 		return p0;
 	}
 	// A collection whose indexer gives its last template argument: a vector's element, a map's value.
-	internal static bool _g972(string p0)
+	internal static bool IsIndexedCollection(string p0)
 	{
 		string name = p0.Substring(Math.Max(p0.LastIndexOf('.'), p0.LastIndexOf(':')) + 1).Trim();
 		return Array.IndexOf(new string[] { "ClassicVector", "ClassicMap", "List", "Dictionary", "SortedDictionary", "vector", "map", "deque", "array" }, name) > -1;
@@ -62,7 +62,7 @@ internal static class _g908
 	internal static void _g927(ref string p0, string p1, int p2)
 	{
 	}
-	internal static void _g928(ref string p0, string p1, ref int p2, ref int p3)
+	internal static void PointerToElement(ref string p0, string p1, ref int p2, ref int p3)
 	{
 		// An array name used as a pointer to its elements: "*(a + i)" gives "a[i]", "*a" gives
 		// "a[0]"; p2 and p3 then span the element.
@@ -85,7 +85,7 @@ internal static class _g908
 			p3 = p2 + p1.Length + 3;
 		}
 	}
-	internal static bool _g940(ref string p0, string p1, ref int p2, ref int p3)
+	internal static bool RemovePointerMark(ref string p0, string p1, ref int p2, ref int p3)
 	{
 		// The dereference mark before a pointer's use goes ("*px = 10" gives "px = 10"), since
 		// the variable is no pointer in C#; true when there was one.
@@ -96,7 +96,7 @@ internal static class _g908
 		p3--;
 		return true;
 	}
-	internal static bool _g940(ref string p0, string p1)
+	internal static bool RemovePointerMark(ref string p0, string p1)
 	{
 		// A pointer parameter loses its pointer marks before its name: "int* a", "int *a" and
 		// "int * a" become "int a"; true when there was one.
@@ -109,7 +109,7 @@ internal static class _g908
 		p0 = bare + " " + p1;
 		return true;
 	}
-	internal static void _g942(ref string p0, string p1, ref int p2, ref int p3)
+	internal static void RemoveAddressOf(ref string p0, string p1, ref int p2, ref int p3)
 	{
 		// The address-of mark before an object, string or array goes, since C# passes those by
 		// reference: "&obj" gives "obj", "&a[0]" gives "a".
@@ -120,7 +120,7 @@ internal static class _g908
 		p2--;
 		p3 = p2 + p1.Length;
 	}
-	internal static void _g926(ref string p0, ParameterType p1, string p2, string p3)
+	internal static void ConvertCopyAssignment(ref string p0, ParameterType p1, string p2, string p3)
 	{
 		// Copy assignment (Misc option): an object of a C++ class (p1) assigned from another
 		// variable of its type p2 is copied, as C++ assigns it, with the copy construction the
@@ -129,11 +129,11 @@ internal static class _g908
 		if (p1 != ParameterType.ClassicType || !assignment.Success || StringHelpers.GetShortTypeName(BasicTypeInfo.GetExpressionType(assignment.Groups[2].Value)) != StringHelpers.GetShortTypeName(p2))
 			return;
 		p0 = assignment.Groups[1].Value + " new " + p2 + p3 + "(" + assignment.Groups[2].Value + ");" + p0.Substring(assignment.Length);
-		_g823._g838(MessageTypes.Warning, _g925);
+		_g823._g838(MessageTypes.Warning, CopyConstructorWarning);
 		_g823._g844();
 	}
 	// Two parameter type signatures are the same overload.
-	internal static bool _g958(string[] p0, string[] p1)
+	internal static bool SameSignature(string[] p0, string[] p1)
 	{
 		if (p0 == null || p1 == null)
 			return p0 == p1;
@@ -144,15 +144,15 @@ internal static class _g908
 				return false;
 		return true;
 	}
-	internal static readonly string _g981 = Conversion.GlobalsClassName;
-	internal static void _g933(ref string p0)
+	internal static readonly string GlobalsClassName = Conversion.GlobalsClassName;
+	internal static void MoveStaticFirst(ref string p0)
 	{
 		// A static word written after other declaration words comes first ("const static int n"
 		// gives "static const int n"), where the static local test looks for it.
 		string word = System.Text.RegularExpressions.Regex.Escape(_g1560._g1617);
 		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"^(\s*)((?:(?:const|volatile|unsigned|signed|register)\s+)+)" + word + @"\s+", m => m.Groups[1].Value + _g1560._g1617 + " " + m.Groups[2].Value);
 	}
-	internal static void _g955(ref string p0, List<string> p1, ref int p2, bool p3, bool p4, bool p5, string p6)
+	internal static void ToDelegateHeader(ref string p0, List<string> p1, ref int p2, bool p3, bool p4, bool p5, string p6)
 	{
 		// A function pointer declaration is written as the method header its delegate takes:
 		// "int (*fn)(int, int)" (or "typedef int (*fn)(int, int);") gives "int fn(int, int)".
@@ -168,7 +168,7 @@ internal static class _g908
 	internal static void _g923(List<string> p0, int p1)
 	{
 	}
-	internal static void _g991(ref string p0, string p1, string p2, List<string> p3, int p4, out string p5, out string p6, out string p7, out bool p8, out bool p9, out bool p10, out bool p11, out bool p12)
+	internal static void ParseFieldDeclaration(ref string p0, string p1, string p2, List<string> p3, int p4, out string p5, out string p6, out string p7, out bool p8, out bool p9, out bool p10, out bool p11, out bool p12)
 	{
 		// A field declaration: static, const, mutable and volatile are taken off (and reported),
 		// the type as C# writes it; p5 is the first declared name, p6 the type.
@@ -183,7 +183,7 @@ internal static class _g908
 		p7 = "";
 		p11 = p6.Length == 0 || p5.Length == 0;
 	}
-	internal static void _g944(ref string p0, string p1, string p2, bool p3, bool p4, bool p5, bool p6)
+	internal static void RemoveDeclaratorMarks(ref string p0, string p1, string p2, bool p3, bool p4, bool p5, bool p6)
 	{
 		// A pointer (p4) or reference (p3) declaration of p1: the marks between the type and the
 		// name go, since C# declares the variable itself ("FILE *file;" gives "FILE file;").
@@ -196,7 +196,7 @@ internal static class _g908
 		if (start > 0 && p0.IndexOfAny(new char[] { '*', '&' }, start, index - start) > -1)
 			p0 = p0.Substring(0, start) + " " + p0.Substring(index);
 	}
-	internal static bool _g974(string p0, string p1, bool p2, bool p3, bool p4, bool p5, bool p6, string p7)
+	internal static bool NeedsNewInitializer(string p0, string p1, bool p2, bool p3, bool p4, bool p5, bool p6, string p7)
 	{
 		// A declaration of a class or container object with no initializer: C++ constructs it
 		// where C# leaves it unassigned, so the type needs " = new T()". Arrays, references,
@@ -212,7 +212,7 @@ internal static class _g908
 			return ClassRegistry.GetBaseClasses(p1) != null && Strings.IndexOfWord(Messages.CurrentLine, p1, 0, false, true) > -1;
 		return (kind == ParameterType.ClassicType || kind == ParameterType.Ref2003Type || kind == ParameterType.RefCLIType) && !p1.EndsWith("Iterator");
 	}
-	internal static bool _g946(ref string p0, bool p1, bool p2)
+	internal static bool RemoveHandleMarks(ref string p0, bool p1, bool p2)
 	{
 		// C++/CLI handle marks ("String^ s", "List<int>^") go; true when there was one.
 		string before = p0;
@@ -220,7 +220,7 @@ internal static class _g908
 		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"(?<=[\w>])\s*\^(?=\s*([&%,)\]>]|$))", "");
 		return p0 != before;
 	}
-	internal static string _g953(string p0)
+	internal static string DoublePointerToArray(string p0)
 	{
 		// A double pointer is taken as an array of pointers: "**argv" becomes "*argv[]", which the
 		// callers' array handling then turns into C# ("string[] argv").
@@ -230,8 +230,8 @@ internal static class _g908
 		return match.Groups[1].Value + "*" + match.Groups[2].Value + "[]" + p0.Substring(match.Length);
 	}
 	// The warning over an object copied where C++ copies it (copy construction or assignment).
-	internal static string _g925 = "C# assigns and passes objects by reference, so a copy is made here with the class's copy constructor:";
-	internal static void _g954(ref string p0, out string p1, out string p2)
+	internal static string CopyConstructorWarning = "C# assigns and passes objects by reference, so a copy is made here with the class's copy constructor:";
+	internal static void ExtractArrayBrackets(ref string p0, out string p1, out string p2)
 	{
 		// The array brackets after a declarator's name go ("a[2][3]", "buf [] = data"): p1 is their
 		// sizes in C# brackets ("[2,3]", "" when no size is given), p2 the C# brackets ("[,]").
@@ -247,11 +247,11 @@ internal static class _g908
 		p0 = p0.Remove(match.Index, match.Length).TrimEnd();
 	}
 	// The C character type, whose arrays and pointers are strings in C#.
-	internal static readonly string _g919 = "char";
+	internal static readonly string CharTypeName = "char";
 	internal static void _g947(ref string p0, string p1, string p2)
 	{
 	}
-	internal static void _g990(ref string p0, out bool p1, out bool p2)
+	internal static void ParseLocalDeclaration(ref string p0, out bool p1, out bool p2)
 	{
 		// A local declaration: const and volatile are taken off (and reported), the type as C#
 		// writes it.
@@ -264,7 +264,7 @@ internal static class _g908
 	{
 		p2 = false;
 	}
-	internal static void _g922(ref string p0)
+	internal static void MoveTrailingModifiers(ref string p0)
 	{
 		// C++/CLI and C++11 write override, sealed (final) and new after the parameter list; C#,
 		// and the modifier handling that follows, have them in front of the header: "virtual void
@@ -278,7 +278,7 @@ internal static class _g908
 		string text = p0.Substring(0, close + 1) + " " + p0.Substring(close + 1 + words.Length);
 		p0 = Strings.GetIndent(text) + modifiers + " " + text.TrimStart().TrimEnd();
 	}
-	internal static void _g921(ref string p0)
+	internal static void MoveTrailingReturnType(ref string p0)
 	{
 		// A C++11 trailing return type goes in the place of auto before the name, where C# and
 		// the return type reading below have it: "auto Sum(int a) -> int {" gives "int Sum(int a) {".
@@ -311,12 +311,12 @@ internal static class _g908
 	internal static void _g962(ref string p0, ref int p1)
 	{
 	}
-	internal static string _g952(int p0)
+	internal static string GetJaggedArraySuffix(int p0)
 	{
 		// The array suffix for p0 pointer marks on a return type: jagged, "[][]" for two.
 		return new StringBuilder().Insert(0, "[]", Math.Max(p0, 0)).ToString();
 	}
-	internal static bool _g971(string p0)
+	internal static bool IsUnnamedFunctionPointer(string p0)
 	{
 		// A function pointer parameter with no name ("int (*)(int)", "void (A::*)()"): no
 		// delegate can be named for it, so it is left as written.
@@ -324,12 +324,12 @@ internal static class _g908
 	}
 	// A property body's line that is only an access label ("protected:"); p1 is its access for
 	// the accessors that follow.
-	internal static bool _g929(string p0, out string p1)
+	internal static bool IsAccessLabelLine(string p0, out string p1)
 	{
 		return Conversion.IsAccessSpecifier(p0, out p1);
 	}
 	// An accessor line led by an access label ("public: int get()"): the label goes, p1 is its access.
-	internal static bool _g951(ref string p0, out string p1)
+	internal static bool RemoveAccessLabel(ref string p0, out string p1)
 	{
 		System.Text.RegularExpressions.Match label = System.Text.RegularExpressions.Regex.Match(p0, @"^(\s*)(public|private|protected|internal)\s*:(?!:)\s*(?=\S)");
 		p1 = label.Success ? Conversion.AccessText(label.Groups[2].Value) : "";
@@ -346,13 +346,13 @@ internal static class _g908
 	internal static void _g937(ref string p0)
 	{
 	}
-	internal static void _g992(string p0, out string p1, out string p2, out string p3)
+	internal static void SplitExpressionType(string p0, out string p1, out string p2, out string p3)
 	{
 		// The type of the expression p0 (a literal's, a variable's), split into its name, its
 		// generic arguments and its array brackets; all "" when it is not known.
 		CodeHelpers.SplitTypeName(BasicTypeInfo.GetExpressionType(p0), out p1, out p2, out p3);
 	}
-	internal static string _g920(string p0, int p1)
+	internal static string GetDefineName(string p0, int p1)
 	{
 		// The numbered name of a define's variant.
 		return Conversion.GetDefineName(p0, p1);
