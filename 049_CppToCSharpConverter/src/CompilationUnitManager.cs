@@ -58,7 +58,7 @@ internal static class CompilationUnitManager
 		int intEndingSquaredBracketIdx = line.LastIndexOf(']');
 		if (intEndingSquaredBracketIdx > -1)
 		{
-			string strFunctionName = _g176._g237(line);
+			string strFunctionName = DeclarationReader.GetDeclaredName(line);
 			if (strFunctionName.Length > 0)
 			{
 				int intStartingSquaredBracketIdx = StringHelpers.GetOpeningIndex(line, intEndingSquaredBracketIdx, ArgumentGrouping.Square);
@@ -82,7 +82,7 @@ internal static class CompilationUnitManager
 							int intStartingIdxFunctionName = StringHelpers.IndexOfWord(line, strFunctionName, 0, false, true);
 							if (intStartingIdxFunctionName > -1)
 							{
-								string strDefinitionPrefix = _g176._g186(line, intStartingIdxFunctionName);
+								string strDefinitionPrefix = DeclarationReader.GetTypeBefore(line, intStartingIdxFunctionName);
 								RegisterIndexer(typeName, intNParameters, strFunctionNameUsed, strDefinitionPrefix);
 							}
 						} //end if
@@ -106,7 +106,7 @@ internal static class CompilationUnitManager
 					int intNParameters = StringHelpers.SplitArguments(strParameters, ',').Length;
 					if (intNParameters > 0)
 					{
-						string strDefinitionPrefix = _g176._g186(line, startIdx);
+						string strDefinitionPrefix = DeclarationReader.GetTypeBefore(line, startIdx);
 						RegisterIndexer(typeName, intNParameters, IndexerName, strDefinitionPrefix);
 					} //end if
 				} //end if
@@ -266,7 +266,7 @@ internal static class CompilationUnitManager
 		string strCurrStructure = _g1031.CurrentTypeName;
 		if (strCurrStructure.Length > 0 && _dctStructures.Count > 0 && _dctStructures.ContainsKey(strCurrStructure))
 		{
-			string strVariableType = _g176._g237(line);
+			string strVariableType = DeclarationReader.GetDeclaredName(line);
 			_dctStructures[strCurrStructure].AddField(strVariableType, line, false);
 		} //end if
 	} //end sub
@@ -534,7 +534,7 @@ internal static class CompilationUnitManager
 			{
 				arrStrOverloadSignature = new string[0];
 				arrStrParamTypesCLI = null;
-				_g176._g216(signature, flag, ref arrStrOverloadSignature, ref arrStrParamTypesCLI);
+				DeclarationReader.GetParameterTypes(signature, flag, ref arrStrOverloadSignature, ref arrStrParamTypesCLI);
 				foreach (MemberOverload objOverload in objInfo.PureMembers[functionName])
 				{
 					if (DeclarationHelpers.SameSignature(arrStrOverloadSignature, objOverload.Signature))
@@ -548,7 +548,7 @@ internal static class CompilationUnitManager
 			{
 				arrStrOverloadSignature = new string[0];
 				arrStrParamTypesCLI = null;
-				_g176._g216(signature, flag, ref arrStrOverloadSignature, ref arrStrParamTypesCLI);
+				DeclarationReader.GetParameterTypes(signature, flag, ref arrStrOverloadSignature, ref arrStrParamTypesCLI);
 				foreach (MemberOverload objOverload in objInfo.ImplementedMembers[functionName])
 				{
 					if (DeclarationHelpers.SameSignature(arrStrOverloadSignature, objOverload.Signature))
@@ -811,7 +811,7 @@ internal static class CompilationUnitManager
 	{
 		if (StringHelpers.IndexOfWord(line, _g1560._g1617, 0, false, true) == - 1)
 		{
-			string strFunctionName = _g176._g237(line);
+			string strFunctionName = DeclarationReader.GetDeclaredName(line);
 			if (StringHelpers.StartsWithKeyword(strFunctionName, _g1560._g1604, false, true))
 			{
 				string strCurrStructure = _g1031.CurrentTypeName;

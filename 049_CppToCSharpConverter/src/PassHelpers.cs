@@ -40,7 +40,7 @@ internal static class PassHelpers {
             {
                 DeclarationHelpers.MoveStaticFirst(ref line);
                 bool declarationFlag;
-                if (_g176._g197(line, out declarationFlag) && StringHelpers.StartsWithKeyword(line.Trim(), _g1560._g1617 + " ", false, true))
+                if (DeclarationReader.IsVariableDeclaration(line, out declarationFlag) && StringHelpers.StartsWithKeyword(line.Trim(), _g1560._g1617 + " ", false, true))
                 {
                     lines[i] = CodeHelpers.CommentOut(lines[i]);
                     _g823._g840(lines, i, MessageTypes.Note, "This static local variable declaration (not allowed in C#) has been moved just prior to the method:");
@@ -52,7 +52,7 @@ internal static class PassHelpers {
                     // "int".
                     string baseType = typeText.TrimEnd('*', ' ').TrimStart();
                     string remainder;
-                    string variableName = _g176._g179(line, baseType, out remainder);
+                    string variableName = DeclarationReader.GetNameAfterType(line, baseType, out remainder);
                     // The name is recorded before the rename below, so the list holds the name as
                     // written in the method.
                     staticLocalNames.Add(variableName);
@@ -187,7 +187,7 @@ internal static class PassHelpers {
     }
     internal static void RetrieveAndConvertFunctionPointerReturnType(ref string line, ref string declaration, System.Collections.Generic.List<string> lines, int lineIndex, ref int endIndex, System.Text.StringBuilder output, string sourceName) {
         DeclarationHelpers.ToDelegateHeader(ref declaration, lines, ref endIndex, false, false, true, sourceName);
-        string pointerName = _g176._g237(declaration);
+        string pointerName = DeclarationReader.GetDeclaredName(declaration);
         bool firstFlag, secondFlag, thirdFlag;
         _g1497._g1502(ref declaration, lines, ref lineIndex, ref endIndex, output, pointerName, false, out firstFlag, new System.Collections.Generic.List<string>(), "", null, false, false, "", "", out secondFlag, out thirdFlag, false, null, sourceName, false, LineCodeType.FunctionPointer, null);
         int parenIndex = declaration.IndexOf('(');

@@ -264,16 +264,16 @@ static class _g1497
                 hasBracket = declaration.LastIndexOf('[', assignIndex) > -1;
             }
 
-            // A pointer of a non-string type that _g176._g222 reports in use as an array becomes
+            // A pointer of a non-string type that DeclarationReader.IsUsedAsArray reports in use as an array becomes
             // an array declaration. The '*' is dropped here and "[]" is added further down.
-            if (!hasBracket && StringHelpers.IndexOf(typeName, "string", 0) == -1 && _g176._g222(identifier, lines, insertIndex, typeName, line, isField))
+            if (!hasBracket && StringHelpers.IndexOf(typeName, "string", 0) == -1 && DeclarationReader.IsUsedAsArray(identifier, lines, insertIndex, typeName, line, isField))
             {
                 pointerPrefix = "";
                 isPointer = false;
                 declaration = declaration.TrimStart(new char[] { '*', ' ' });
                 declaresArray = true;
             }
-            else if (_g176._g224(identifier, lines, insertIndex))
+            else if (DeclarationReader.HasPointerArithmetic(identifier, lines, insertIndex))
             {
                 pointerPrefix = "";
                 isPointer = false;
@@ -846,7 +846,7 @@ static class _g1497
         }
 
         bool keepType;
-        string declaredType = _g176._g207(line, out keepType);
+        string declaredType = DeclarationReader.GetDeclarationType(line, out keepType);
 
         if (declaredType.Length == 0)
         {
@@ -857,7 +857,7 @@ static class _g1497
 
         string remainder;
 
-        identifier = _g176._g179(line, declaredType, out remainder);
+        identifier = DeclarationReader.GetNameAfterType(line, declaredType, out remainder);
 
         string typeName;
         if (keepType)
@@ -866,7 +866,7 @@ static class _g1497
         }
         else
         {
-            typeName = _g176._g208(declaredType);
+            typeName = DeclarationReader._g208(declaredType);
         }
 
         bool isPointer, isReference, hasArray, isString, isStringArray, isHandle;
@@ -1077,7 +1077,7 @@ static class _g1497
         StringHelpers.ReplaceWord(ref line, _g1560._g1582 + " \"C\" ", "", false);
         StringHelpers.ReplaceWord(ref line, _g1560._g1582 + " \"C++\" ", "", false);
 
-        int throwIndex = _g176._g206(line);
+        int throwIndex = DeclarationReader.IndexOfThrow(line);
         // Remove throw clauses (with a warning):
         if (throwIndex > -1)
         {
@@ -1224,7 +1224,7 @@ static class _g1497
                 string[] implementedMembers = StringHelpers.SplitArguments(implementedText, ',');
                 // Argument names are read after the tail is cut; they feed the forwarding calls
                 // below.
-                string[] argumentNames = _g176._g218(line);
+                string[] argumentNames = DeclarationReader.GetParameterNames(line);
                 string argumentList = "";
 
                 for (int argumentIndex = 0; argumentIndex < argumentNames.Length; argumentIndex++)
@@ -1741,9 +1741,9 @@ static class _g1497
                         // The '[]' goes after the return type:
                         if (starCount == 1)
                         {
-                            // One star becomes "[]" only when _g176._g221 agrees and the type is
+                            // One star becomes "[]" only when DeclarationReader.ReturnsArray agrees and the type is
                             // not DeclarationHelpers.CharTypeName, which becomes string instead.
-                            if (returnType != DeclarationHelpers.CharTypeName && _g176._g221(lines, lineIndex))
+                            if (returnType != DeclarationHelpers.CharTypeName && DeclarationReader.ReturnsArray(lines, lineIndex))
                             {
                                 arraySuffix = "[]";
 
@@ -1758,7 +1758,7 @@ static class _g1497
                         else if (starCount > 1)
                         {
                             // Two or more stars take their suffix from DeclarationHelpers.GetJaggedArraySuffix, without the
-                            // _g176._g221 check.
+                            // DeclarationReader.ReturnsArray check.
                             arraySuffix = DeclarationHelpers.GetJaggedArraySuffix(starCount);
                             int insertAt = line.IndexOf(' ', starIndex - 2);
                             line = line.Insert(insertAt, arraySuffix);
@@ -1981,12 +1981,12 @@ static class _g1497
             // Main's arguments are found by the text "args" anywhere in the parameter. They skip
             // the _g1713 flag in the char-array and pointer branches.
             bool isMainArguments = methodName == "Main" && parameters[index].Contains("args");
-            if (_g176._g182(parameters[index]))
+            if (DeclarationReader.IsNamedFunctionPointer(parameters[index]))
             {
                 // Function pointer parameter: declare a delegate type for it.
                 DeclarationHelpers.ToDelegateHeader(ref parameters[index], lines, ref insertIndex, false, true, false, _g1560._g1606);
 
-                string pointerName = _g176._g237(parameters[index]);
+                string pointerName = DeclarationReader.GetDeclaredName(parameters[index]);
 
                 bool nestedParamArray, nestedReturnsArray, nestedExplicit;
                 // The nested header is converted with a null function pointer map, so it records
@@ -2528,10 +2528,10 @@ static class _g1497
                             }
                             changed = true;
 
-                            // A pointer that _g176._g222 reports in use as an array becomes
+                            // A pointer that DeclarationReader.IsUsedAsArray reports in use as an array becomes
                             // "Type[] name" instead of being flagged. String types and char
                             // strings are excluded.
-                            if (!isCharString && !parameters[index].Contains("[") && StringHelpers.IndexOf(typeName, "string", 0) == -1 && _g176._g222(argumentName, lines, lineIndex, typeName, "", false))
+                            if (!isCharString && !parameters[index].Contains("[") && StringHelpers.IndexOf(typeName, "string", 0) == -1 && DeclarationReader.IsUsedAsArray(argumentName, lines, lineIndex, typeName, "", false))
                             {
                                 // The pointer is used as an array:
                                 isPointer = false;
@@ -2758,7 +2758,7 @@ static class _g1497
             }
         }
 
-        string typeName = _g176._g186(line, nameIndex);
+        string typeName = DeclarationReader.GetTypeBefore(line, nameIndex);
 
         string indexParameter = "";
 
@@ -2901,7 +2901,7 @@ static class _g1497
 
         int nameIndex = line.LastIndexOf(propertyName);
 
-        string typeName = _g176._g186(line, nameIndex);
+        string typeName = DeclarationReader.GetTypeBefore(line, nameIndex);
 
         string accessorType = "";
         string commentType = "";
@@ -2967,7 +2967,7 @@ static class _g1497
                 else if (StringHelpers.IndexOf(text, _g1560._g1631 + " " + _g1560._g1616, 0, false, true) > -1)
                 {
                     inSetter = true;
-                    string target = _g176._g187(text);
+                    string target = DeclarationReader.GetExplicitImplementation(text);
                     if (target.Length > 0)
                     {
                         int setIndex = target.LastIndexOf("::set");
@@ -3008,7 +3008,7 @@ static class _g1497
 
                     if (text.IndexOf('(') > -1)
                     {
-                        string[] parameterNames = _g176._g218(text);
+                        string[] parameterNames = DeclarationReader.GetParameterNames(text);
 
                         if (parameterNames.Length >= 1)
                         {
@@ -3036,7 +3036,7 @@ static class _g1497
                 {
                     inSetter = false;
 
-                    string target = _g176._g187(text);
+                    string target = DeclarationReader.GetExplicitImplementation(text);
 
                     if (target.Length > 0)
                     {
@@ -3423,7 +3423,7 @@ static class _g1497
 
         if (propertyName.StartsWith(_g1560._g1589 + "_"))
         {
-            string[] parameterTypes = _g176._g230(line, false);
+            string[] parameterTypes = DeclarationReader.GetParameterTypes(line, false);
             // Only convert simple property get wrappers:
             if (parameterTypes.Length == 0)
             {
@@ -3456,7 +3456,7 @@ static class _g1497
         }
         else if (propertyName.StartsWith(_g1560._g1616 + "_"))
         {
-            string[] parameterTypes = _g176._g230(line, false);
+            string[] parameterTypes = DeclarationReader.GetParameterTypes(line, false);
 
             // A setter wrapper must take exactly one parameter. Its name, when one is found, is
             // replaced by _g1560._g1629 in the body.
@@ -3465,7 +3465,7 @@ static class _g1497
                 int startIndex = lineIndex + 1;
                 string indent = StringHelpers.GetIndent(line);
 
-                string[] parameterNames = _g176._g218(line);
+                string[] parameterNames = DeclarationReader.GetParameterNames(line);
                 string valueName;
                 if (parameterNames.Length == 1)
                 {
@@ -3500,7 +3500,7 @@ static class _g1497
 
         bool hasParameters = false;
 
-        string[] parameterTypes = _g176._g230(line, false);
+        string[] parameterTypes = DeclarationReader.GetParameterTypes(line, false);
 
         // A getter with parameters, or a setter with more than its value parameter, is indexed and
         // stays a method.
@@ -3552,11 +3552,11 @@ static class _g1497
             string typeName = "";
             if (isGetter)
             {
-                typeName = _g176._g193(line);
+                typeName = DeclarationReader.GetGetterType(line);
             }
             else if (isSetter)
             {
-                typeName = _g176._g194(line);
+                typeName = DeclarationReader.GetSetterType(line);
             }
 
             if (isInterface)

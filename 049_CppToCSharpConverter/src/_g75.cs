@@ -861,7 +861,7 @@ internal static class _g75
 												indentRemainder = false;
 											}
 										}
-										else if (_g176._g183(line))
+										else if (DeclarationReader.IsTemplateHeader(line))
 										{
 											indentRemainder = false;
 										}
@@ -979,14 +979,14 @@ internal static class _g75
 							if (inMethodBody)
 							{
 								// inMethodBody ends at a line that is just '}' or '};'. It starts
-								// at a line passing both _g176._g180 and _g399._g411. _g101 treats
+								// at a line passing both DeclarationReader.IsFunctionHeader and _g399._g411. _g101 treats
 								// commas and braces differently inside bodies.
 								if (line.Trim() != "{" && (line.Trim() == "};" || line.Trim() == "}"))
 								{
 									inMethodBody = false;
 								}
 							}
-							else if (_g176._g180(line) && _g399._g411(line, lines, currentLine))
+							else if (DeclarationReader.IsFunctionHeader(line) && _g399._g411(line, lines, currentLine))
 							{
 								inMethodBody = true;
 							}
@@ -1875,7 +1875,7 @@ internal static class _g75
 						// scope's depth stays 0 until its '{' line.
 						if (_g399._g411(line, lines, currentLine))
 						{
-							if (_g176._g236(line) || _g176._g180(line))
+							if (DeclarationReader.IsGlobalVariableDeclaration(line) || DeclarationReader.IsFunctionHeader(line))
 							{
 								if (!processOnly)
 								{
@@ -1889,11 +1889,11 @@ internal static class _g75
 									hasDeclarations = true;
 								}
 
-								namespaceScopes.Push(new ScopeEntry(_g176._g199(line)));
+								namespaceScopes.Push(new ScopeEntry(DeclarationReader.GetNamespaceName(line)));
 							}
 							else
 							{
-								bool isClass = _g176._g209(line);
+								bool isClass = DeclarationReader.IsClassHeader(line);
 								bool isStruct;
 								if (isClass)
 								{
@@ -1901,7 +1901,7 @@ internal static class _g75
 								}
 								else
 								{
-									isStruct = _g176._g210(line);
+									isStruct = DeclarationReader.IsStructHeader(line);
 								}
 
 								if (isClass || isStruct)
@@ -2131,7 +2131,7 @@ internal static class _g75
 						CodeHelpers.ExtractComment(ref line, out comment);
 						ProcessDeclarations(ref line);
 
-						if (!inMethodBody && _g176._g180(line) && _g399._g411(line, lines, currentLine))
+						if (!inMethodBody && DeclarationReader.IsFunctionHeader(line) && _g399._g411(line, lines, currentLine))
 						{
 							inMethodBody = true;
 						}
@@ -2392,7 +2392,7 @@ internal static class _g75
 							StringHelpers.ReplaceWord(ref line, _g1560._g1630 + "~", _g1560._g1630 + " ~", false, false, true);
 							StringHelpers.ReplaceWord(ref line, _g1560._g1630 + "!", _g1560._g1630 + " !", false, false, true);
 
-							bool isOperatorMethod = _g399._g411(line, lines, currentLine) && _g176._g214(line, "", true);
+							bool isOperatorMethod = _g399._g411(line, lines, currentLine) && DeclarationReader.IsOperatorDeclaration(line, "", true);
 
 							if (line.IndexOf(_g1560._g1604, StringComparison.Ordinal) > -1)
 							{
@@ -3012,7 +3012,7 @@ internal static class _g75
 					if (line.EndsWith(";", StringComparison.Ordinal))
 					{
 						string withoutDeclspec = line.Remove(declspecIndex, fullRange);
-						if (_g176._g214(withoutDeclspec, "", false))
+						if (DeclarationReader.IsOperatorDeclaration(withoutDeclspec, "", false))
 						{
 							if (OutputLanguage.Language == CodeType.JavaCode)
 							{
@@ -3255,7 +3255,7 @@ internal static class _g75
 		{
 			matched = true;
 		}
-		else if (_g176._g183(line))
+		else if (DeclarationReader.IsTemplateHeader(line))
 		{
 			int indexOpener = line.IndexOf('<');
 
@@ -3877,7 +3877,7 @@ internal static class _g75
 
 	/// <summary>
 	/// Finds the first line from startIndex that names the method, skipping lines under two
-	/// characters and lines starting with OutputLanguage.LineCommentStart. A definition must pass _g176._g214 with
+	/// characters and lines starting with OutputLanguage.LineCommentStart. A definition must pass DeclarationReader.IsOperatorDeclaration with
 	/// true; a declaration must end in ';' once its comment is cut. isDeclaration tells which was
 	/// found.
 	/// </summary>
@@ -3891,7 +3891,7 @@ internal static class _g75
 			{
 				if (_g399._g411(line, lines, index))
 				{
-					if (_g176._g214(line, "", true))
+					if (DeclarationReader.IsOperatorDeclaration(line, "", true))
 					{
 						foundIndex = index;
 						return true;
@@ -3901,7 +3901,7 @@ internal static class _g75
 				{
 					string lineComment;
 					CodeHelpers.ExtractComment(ref line, out lineComment);
-					if (line.EndsWith(";", StringComparison.Ordinal) && _g176._g214(line, "", false))
+					if (line.EndsWith(";", StringComparison.Ordinal) && DeclarationReader.IsOperatorDeclaration(line, "", false))
 					{
 						foundIndex = index;
 						isDeclaration = true;
@@ -3922,7 +3922,7 @@ internal static class _g75
 			if (line.Length >= 2 && !line.StartsWith(OutputLanguage.LineCommentStart, StringComparison.Ordinal))
 			{
 				int nameIndex = StringHelpers.IndexOf(line, methodName, 0, false, true);
-				if (nameIndex > -1 && StringHelpers.IsQualified(line, nameIndex) && _g399._g411(line, lines, index) && _g176._g214(line, "", true))
+				if (nameIndex > -1 && StringHelpers.IsQualified(line, nameIndex) && _g399._g411(line, lines, index) && DeclarationReader.IsOperatorDeclaration(line, "", true))
 				{
 					foundIndex = index;
 					return true;

@@ -179,7 +179,7 @@ internal static class DeclarationHelpers
 		p12 = modifiers.Contains("volatile");
 		p10 = false;
 		string remainder;
-		p5 = p6.Length > 0 ? _g176._g179(p0, p6, out remainder) : "";
+		p5 = p6.Length > 0 ? DeclarationReader.GetNameAfterType(p0, p6, out remainder) : "";
 		p7 = "";
 		p11 = p6.Length == 0 || p5.Length == 0;
 	}

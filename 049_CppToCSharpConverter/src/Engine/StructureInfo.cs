@@ -37,7 +37,7 @@ internal class StructureInfo
 	{
 		string[] signature = new string[0];
 		string[] managedTypes = null;
-		_g176._g216(line, isManaged, ref signature, ref managedTypes);
+		DeclarationReader.GetParameterTypes(line, isManaged, ref signature, ref managedTypes);
 		string code = line.Replace(" ", "");
 		bool isPure = code.EndsWith(")=0;") || code.EndsWith("=0;") && code.Contains(")") || line.Contains(" abstract");
 		Add(isPure ? PureMembers : ImplementedMembers, name, signature);

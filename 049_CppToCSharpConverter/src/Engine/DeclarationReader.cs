@@ -3,15 +3,15 @@ using System.Collections.Generic;
 using System.IO;
 using System.Text;
 
-internal static class _g176
+internal static class DeclarationReader
 {
-	internal static string _g237(string p0)
+	internal static string GetDeclaredName(string p0)
 	{
 		// The name a declaration line declares: a function pointer's or member function's name
 		// ("int fn(int, int)" gives "fn"), as its callers take it.
 		return Analyzer.GetDeclaredName(Analyzer.WithoutAccessLabel(p0).TrimEnd(';'));
 	}
-	internal static string _g186(string p0, int p1)
+	internal static string GetTypeBefore(string p0, int p1)
 	{
 		// The type written just before the name at p1 ("List<int>", "unsigned int", "N::T*").
 		if (p1 < 0 || p1 > p0.Length)
@@ -39,7 +39,7 @@ internal static class _g176
 		System.Text.RegularExpressions.Match before = System.Text.RegularExpressions.Regex.Match(p0.Substring(0, start), @"((unsigned|signed|long|short)\s+)+$");
 		return before.Value + type;
 	}
-	internal static void _g216(string p0, bool p1, ref string[] p2, ref string[] p3)
+	internal static void GetParameterTypes(string p0, bool p1, ref string[] p2, ref string[] p3)
 	{
 		// The parameter types of a method line.
 		int open = p0.IndexOf('(');
@@ -53,12 +53,12 @@ internal static class _g176
 			}
 		p2 = types.ToArray();
 	}
-	internal static bool _g197(string p0, out bool p1)
+	internal static bool IsVariableDeclaration(string p0, out bool p1)
 	{
 		// A variable declaration (p1: of a data member pointer, "int A::* p;").
 		return Analyzer.IsVariableDeclaration(Analyzer.WithoutAccessLabel(p0), out p1);
 	}
-	internal static string _g179(string p0, string p1, out string p2)
+	internal static string GetNameAfterType(string p0, string p1, out string p2)
 	{
 		// The name declared after typeName (past template arguments and pointer marks); p2 is the
 		// text after the name.
@@ -75,39 +75,39 @@ internal static class _g176
 		p2 = text.Substring(System.Math.Min(text.Length, index + name.Length));
 		return name;
 	}
-	internal static bool _g183(string p0)
+	internal static bool IsTemplateHeader(string p0)
 	{
 		// A template header.
 		return Strings.StartsWithKeyword(p0.Trim(), "template", false, true);
 	}
-	internal static bool _g180(string p0)
+	internal static bool IsFunctionHeader(string p0)
 	{
 		// A function header: a return type and name before a parameter list, no statement keyword.
 		string text = Analyzer.WithoutAccessLabel(Strings.CodeOnly(p0)).Trim();
 		return !System.Text.RegularExpressions.Regex.IsMatch(text, @"^(if|else|while|for|switch|return|do|catch|new|delete|throw)\b") && System.Text.RegularExpressions.Regex.IsMatch(text, @"^[\w:<>,\*&\s~]*[\w\*&>]\s+[\*&]*[\w:~]+\s*\([^;]*\)[\w\s]*(\{.*)?$");
 	}
-	internal static bool _g236(string p0)
+	internal static bool IsGlobalVariableDeclaration(string p0)
 	{
 		// A file-level variable declaration.
 		bool isDataMemberPointer;
 		return Analyzer.IsVariableDeclaration(Analyzer.WithoutAccessLabel(p0), out isDataMemberPointer);
 	}
-	internal static string _g199(string p0)
+	internal static string GetNamespaceName(string p0)
 	{
 		// The namespace a line opens.
 		return Analyzer.GetNamespaceName(p0);
 	}
-	internal static bool _g209(string p0)
+	internal static bool IsClassHeader(string p0)
 	{
 		// A class header.
 		return System.Text.RegularExpressions.Regex.IsMatch(Analyzer.WithoutAccessLabel(p0), @"^((public|private|ref|value|__gc|abstract|sealed)\s+)*class\s+\w+[^;()]*$");
 	}
-	internal static bool _g210(string p0)
+	internal static bool IsStructHeader(string p0)
 	{
 		// A struct header.
 		return System.Text.RegularExpressions.Regex.IsMatch(Analyzer.WithoutAccessLabel(p0), @"^((public|private|ref|value|__gc|__value)\s+)*struct(\s+\w+)?[^;()]*$");
 	}
-	internal static bool _g214(string p0, string p1, bool p2)
+	internal static bool IsOperatorDeclaration(string p0, string p1, bool p2)
 	{
 		// An operator declaration (with includeConversions, conversion operators too).
 		string code = Strings.CodeOnly(p0);
@@ -132,7 +132,7 @@ internal static class _g176
 				yield break;
 		}
 	}
-	internal static bool _g222(string p0, List<string> p1, int p2, string p3, string p4, bool p5)
+	internal static bool IsUsedAsArray(string p0, List<string> p1, int p2, string p3, string p4, bool p5)
 	{
 		// The pointer p0 is used as an array where it is declared or after: indexed ("p[i]"),
 		// given a new array ("p = new int[n]") or deleted as one ("delete[] p").
@@ -152,7 +152,7 @@ internal static class _g176
 				return true;
 		return false;
 	}
-	internal static bool _g224(string p0, List<string> p1, int p2)
+	internal static bool HasPointerArithmetic(string p0, List<string> p1, int p2)
 	{
 		// Pointer arithmetic on p0 where it is declared or after: "p++", "--p", "p += n",
 		// "*(p + i)".
@@ -165,7 +165,7 @@ internal static class _g176
 				return true;
 		return false;
 	}
-	internal static string _g207(string p0, out bool p1)
+	internal static string GetDeclarationType(string p0, out bool p1)
 	{
 		// The type that starts a declaration line (written as it stands).
 		string line = p0;
@@ -177,11 +177,11 @@ internal static class _g176
 	{
 		return p0;
 	}
-	internal static int _g206(string p0)
+	internal static int IndexOfThrow(string p0)
 	{
 		return Strings.IndexOfWord(p0, "throw", 0, false, true);
 	}
-	internal static string[] _g218(string p0)
+	internal static string[] GetParameterNames(string p0)
 	{
 		// The parameter names of a method line ("void F(int a, T& b = x)" gives a, b).
 		int open = p0.IndexOf('(');
@@ -192,23 +192,23 @@ internal static class _g176
 				names.Add(Strings.GetLastWord(parameter.Split('=')[0].TrimEnd(' ', ']', '[')));
 		return names.ToArray();
 	}
-	internal static bool _g221(List<string> p0, int p1)
+	internal static bool ReturnsArray(List<string> p0, int p1)
 	{
 		// The method whose header is at p1 returns an array: "return new T[n];", or a returned
 		// name that its body uses as an array.
 		foreach (string code in _scopeCode(p0, p1)) {
 			System.Text.RegularExpressions.Match returned = System.Text.RegularExpressions.Regex.Match(code, @"\breturn\s+(new\s+[\w:<>\s]+\[|(\w+)\s*;)");
-			if (returned.Success && (returned.Groups[2].Length == 0 || _g222(returned.Groups[2].Value, p0, p1, "", "", false)))
+			if (returned.Success && (returned.Groups[2].Length == 0 || IsUsedAsArray(returned.Groups[2].Value, p0, p1, "", "", false)))
 				return true;
 		}
 		return false;
 	}
-	internal static bool _g182(string p0)
+	internal static bool IsNamedFunctionPointer(string p0)
 	{
 		// A function pointer parameter with a name: "int (*fn)(int, int)".
 		return System.Text.RegularExpressions.Regex.IsMatch(Strings.CodeOnly(p0), @"^[^()]*\(\s*\*\s*[A-Za-z_]\w*\s*\)\s*\(.*\)\s*$");
 	}
-	internal static string _g187(string p0)
+	internal static string GetExplicitImplementation(string p0)
 	{
 		// The explicit implementation an accessor line names after its parameter list
 		// ("= IShape::Area::get"), "" when none.
@@ -217,24 +217,24 @@ internal static class _g176
 		int assign = close < 0 ? -1 : Strings.CodeOnly(p0).IndexOf('=', close);
 		return assign < 0 ? "" : p0.Substring(assign).Split('{')[0].TrimEnd(';', ' ');
 	}
-	internal static string[] _g230(string p0, bool p1)
+	internal static string[] GetParameterTypes(string p0, bool p1)
 	{
 		// The parameter types of a method line.
 		string[] types = new string[0], unused = null;
-		_g216(p0, p1, ref types, ref unused);
+		GetParameterTypes(p0, p1, ref types, ref unused);
 		return types;
 	}
-	internal static string _g193(string p0)
+	internal static string GetGetterType(string p0)
 	{
 		// A get_ accessor's type: its return type.
 		int open = p0.IndexOf('(');
 		string name = open < 0 ? "" : Strings.GetLastWord(p0.Substring(0, open));
-		return name.Length == 0 ? "" : _g186(p0, p0.LastIndexOf(name, open));
+		return name.Length == 0 ? "" : GetTypeBefore(p0, p0.LastIndexOf(name, open));
 	}
-	internal static string _g194(string p0)
+	internal static string GetSetterType(string p0)
 	{
 		// A set_ accessor's type: the type of its value parameter.
-		string[] types = _g230(p0, false);
+		string[] types = GetParameterTypes(p0, false);
 		return types.Length > 0 ? types[types.Length - 1] : "";
 	}
 }
