@@ -127,12 +127,12 @@ internal static class CompilationUnitManager
 		{
 			return false;
 		} //end if
-		_g399._g447(ref typeName);
+		LineScanner.ToIndexerKey(ref typeName);
 		return _dctIndexers.ContainsKey(StringHelpers.GetShortTypeName(typeName));
 	}
 	internal static List<IndexerInfo> GetIndexers(string typeName)
 	{
-		_g399._g447(ref typeName);
+		LineScanner.ToIndexerKey(ref typeName);
 		string strInsideText = StringHelpers.GetShortTypeName(typeName);
 		if (_dctIndexers.ContainsKey(strInsideText))
 		{

@@ -30,7 +30,7 @@ internal static class PassHelpers {
             CodeHelpers.ExtractComment(ref line, out comment);
             if (line.Trim() == "{")
                 depth++;
-            else if (_g399._g413(line.Trim()))
+            else if (LineScanner.IsClosingBraceLine(line.Trim()))
             {
                 depth--;
                 if (depth == 0)
@@ -181,7 +181,7 @@ internal static class PassHelpers {
         }
     }
     internal static void GetAndRemoveFirstAttribute(ref string line, out string attribute) {
-        _g399._g408(ref line, out attribute);
+        LineScanner.SplitOffAttribute(ref line, out attribute);
         _g106._g137(ref attribute);
         attribute = "[" + attribute + "]";
     }

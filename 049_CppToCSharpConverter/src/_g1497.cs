@@ -124,7 +124,7 @@ static class _g1497
         if (line.TrimStart(new char[0]).Substring(typeName.Length).StartsWith("<"))
         {
             // Remove '^', '*' and '&' from the generic arguments:
-            _g399._g448(ref line, out genericArguments);
+            LineScanner.ExtractGenericArguments(ref line, out genericArguments);
             // e.g. "<Foo^, Bar*>" becomes "<Foo, Bar>".
             genericArguments = genericArguments.Replace("^", "");
             genericArguments = genericArguments.Replace("*", "");
@@ -1352,7 +1352,7 @@ static class _g1497
             {
                 // Find the '{' of the constructor body:
                 int braceIndex;
-                _g399._g417(lines, "{", lineIndex + 1, true, false, out braceIndex, "", false);
+                LineScanner.PropertyIsCodeContainingGetAndSetStatements(lines, "{", lineIndex + 1, true, false, out braceIndex, "", false);
 
                 // If the initializers are inside #if blocks, copy the '{' into each branch:
                 int endifIndex;
@@ -1433,7 +1433,7 @@ static class _g1497
                     }
 
                     // Find the '{' again:
-                    _g399._g417(lines, "{", lineIndex + 1, true, false, out braceIndex, "", false);
+                    LineScanner.PropertyIsCodeContainingGetAndSetStatements(lines, "{", lineIndex + 1, true, false, out braceIndex, "", false);
                 }
 
                 string initializerText = line.Substring(colonIndex + 1);
@@ -2689,7 +2689,7 @@ static class _g1497
                     lines[index] = CodeHelpers.Indent + lines[index];
                 }
             }
-            else if (_g399._g413(text.Trim()))
+            else if (LineScanner.IsClosingBraceLine(text.Trim()))
             {
                 depth--;
 
@@ -2780,7 +2780,7 @@ static class _g1497
             {
                 depth++;
             }
-            else if (_g399._g413(text.Trim()))
+            else if (LineScanner.IsClosingBraceLine(text.Trim()))
             {
                 depth--;
                 if (depth == 0)
@@ -2956,7 +2956,7 @@ static class _g1497
                 {
                     depth++;
                 }
-                else if (_g399._g413(text.Trim()))
+                else if (LineScanner.IsClosingBraceLine(text.Trim()))
                 {
                     depth--;
                     if (depth == 0)
@@ -3283,7 +3283,7 @@ static class _g1497
                         index--;
                     }
                 }
-                else if (_g399._g413(text.Trim()))
+                else if (LineScanner.IsClosingBraceLine(text.Trim()))
                 {
                     depth--;
                     if (depth == 0)
@@ -3540,11 +3540,11 @@ static class _g1497
 
             // The partner accessor is searched only further down, so whichever accessor comes
             // first becomes the property and the later header line is removed.
-            if (isGetter && _g399._g417(lines, _g1560._g1616 + "_" + name, lineIndex + 1, false, false, out otherIndex, "", false))
+            if (isGetter && LineScanner.PropertyIsCodeContainingGetAndSetStatements(lines, _g1560._g1616 + "_" + name, lineIndex + 1, false, false, out otherIndex, "", false))
             {
                 hasOtherAccessor = true;
             }
-            else if (isSetter && _g399._g417(lines, _g1560._g1589 + "_" + name, lineIndex + 1, false, false, out otherIndex, "", false))
+            else if (isSetter && LineScanner.PropertyIsCodeContainingGetAndSetStatements(lines, _g1560._g1589 + "_" + name, lineIndex + 1, false, false, out otherIndex, "", false))
             {
                 hasOtherAccessor = true;
             }
@@ -3620,7 +3620,7 @@ static class _g1497
                     lines[index] = CodeHelpers.Indent + lines[index];
                 }
             }
-            else if (_g399._g413(text.Trim()))
+            else if (LineScanner.IsClosingBraceLine(text.Trim()))
             {
                 depth--;
                 if (depth == 1)
@@ -4136,7 +4136,7 @@ static class _g1497
                 bool isPointer, isDeclaration;
                 // Later declarators without a type take the first one's, so "int i = 0, j = 10"
                 // registers both as int.
-                _g399._g432(initializers[index].Trim(), index == 0, index > 0 && firstType.Length > 0, out variableName, out variableType, out initialValue, out isPointer, out isDeclaration);
+                LineScanner._g432(initializers[index].Trim(), index == 0, index > 0 && firstType.Length > 0, out variableName, out variableType, out initialValue, out isPointer, out isDeclaration);
 
                 if (variableName.Length == 0)
                 {

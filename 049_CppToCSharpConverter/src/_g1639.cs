@@ -290,7 +290,7 @@ partial class _g1639 {
 		int innerLast;
 		// If _g465 finds an inner range, only that range is converted and the outer range is left
 		// as it is.
-		if (!pointerOperationsOnly && _g399._g465(line, start, end, out innerStart, out innerLast)) {
+		if (!pointerOperationsOnly && LineScanner._g465(line, start, end, out innerStart, out innerLast)) {
 			int innerEnd = innerLast + 1;
 			_g1694(ref line, "", ref innerStart, ref innerEnd, ref handled, false, false);
 			return;

@@ -175,7 +175,7 @@ internal static class _g75
 	}
 
 	/// <summary>
-	/// Only lines that are exactly '{' raise depths; lines accepted by _g399._g413 lower them. The
+	/// Only lines that are exactly '{' raise depths; lines accepted by LineScanner.IsClosingBraceLine lower them. The
 	/// innermost class and the innermost namespace are both adjusted, and each is popped when it
 	/// reaches 0.
 	/// </summary>
@@ -193,7 +193,7 @@ internal static class _g75
 				namespaceScopes.Peek().BraceDepth++;
 			}
 		}
-		else if (_g399._g413(trimmedLine))
+		else if (LineScanner.IsClosingBraceLine(trimmedLine))
 		{
 			if (classScopes.Count > 0)
 			{
@@ -301,7 +301,7 @@ internal static class _g75
 		List<string> lines = new List<string>();
 		lines.AddRange(StringHelpers.SplitLines(code));
 
-		_g399._g403(lines);
+		LineScanner._g403(lines);
 
 		_g100(lines);
 
@@ -610,7 +610,7 @@ internal static class _g75
 								continue;
 							}
 
-							if (_g399._g457(line, lines, currentLine))
+							if (LineScanner._g457(line, lines, currentLine))
 							{
 								continue;
 							}
@@ -647,7 +647,7 @@ internal static class _g75
 										bool isValueDefine = (nextDirective.StartsWith("#define " + guardName + " ", StringComparison.Ordinal));
 										if (isSameDefine || isValueDefine)
 										{
-											int guardEndIndex = _g399._g453(lines, currentLine);
+											int guardEndIndex = LineScanner.GetEndifIndex(lines, currentLine);
 											if (guardEndIndex > -1)
 											{
 												bool keepGuard = false;
@@ -724,7 +724,7 @@ internal static class _g75
 
 								if (line.TrimStart().StartsWith("#if", StringComparison.Ordinal))
 								{
-									_g399._g441(lines, currentLine, new StabilizeLineMethod(_g101));
+									LineScanner._g441(lines, currentLine, new StabilizeLineMethod(_g101));
 								}
 
 								_g1497._g1510(ref line);
@@ -789,9 +789,9 @@ internal static class _g75
 								bool alreadyReplaced = (closingBrace > 0 && StringHelpers.PreviousNonSpaceChar(line, closingBrace - 1) == '=');
 
 								bool openBraceFollows;
-								if (_g399._g404(ref line, lines, ref currentLine, closingBrace, alreadyReplaced, out openBraceFollows))
+								if (LineScanner._g404(ref line, lines, ref currentLine, closingBrace, alreadyReplaced, out openBraceFollows))
 								{
-									// When _g399._g404 takes over the line, its comment moves to
+									// When LineScanner._g404 takes over the line, its comment moves to
 									// pendingComment so it lands on the finished line.
 									if (comment.Length > 0)
 									{
@@ -888,7 +888,7 @@ internal static class _g75
 									bool nextIsDefine = false;
 
 									// A line skipped before nextLine may be a directive. With
-									// #define the join is skipped. With #if, _g399._g452 handles
+									// #define the join is skipped. With #if, LineScanner._g452 handles
 									// the line and it is not output here. With #elif, #else or
 									// #endif the line is output unjoined.
 									if (nextLineIndex > (currentLine + 1))
@@ -904,7 +904,7 @@ internal static class _g75
 											}
 											else if (tempLine.StartsWith("#if", StringComparison.Ordinal))
 											{
-												_g399._g452(lines, line, tempIndex);
+												LineScanner._g452(lines, line, tempIndex);
 												continue;
 											}
 											else if (tempLine.StartsWith("#elif", StringComparison.Ordinal) || tempLine.StartsWith("#else", StringComparison.Ordinal) || tempLine.StartsWith("#endif", StringComparison.Ordinal))
@@ -979,14 +979,14 @@ internal static class _g75
 							if (inMethodBody)
 							{
 								// inMethodBody ends at a line that is just '}' or '};'. It starts
-								// at a line passing both DeclarationReader.IsFunctionHeader and _g399._g411. _g101 treats
+								// at a line passing both DeclarationReader.IsFunctionHeader and LineScanner.IsMethodImplementation. _g101 treats
 								// commas and braces differently inside bodies.
 								if (line.Trim() != "{" && (line.Trim() == "};" || line.Trim() == "}"))
 								{
 									inMethodBody = false;
 								}
 							}
-							else if (DeclarationReader.IsFunctionHeader(line) && _g399._g411(line, lines, currentLine))
+							else if (DeclarationReader.IsFunctionHeader(line) && LineScanner.IsMethodImplementation(line, lines, currentLine))
 							{
 								inMethodBody = true;
 							}
@@ -1873,7 +1873,7 @@ internal static class _g75
 						// Declaration lines mark the file as having declarations (outside
 						// process-only sections) and push namespace and class scopes. A new
 						// scope's depth stays 0 until its '{' line.
-						if (_g399._g411(line, lines, currentLine))
+						if (LineScanner.IsMethodImplementation(line, lines, currentLine))
 						{
 							if (DeclarationReader.IsGlobalVariableDeclaration(line) || DeclarationReader.IsFunctionHeader(line))
 							{
@@ -2131,7 +2131,7 @@ internal static class _g75
 						CodeHelpers.ExtractComment(ref line, out comment);
 						ProcessDeclarations(ref line);
 
-						if (!inMethodBody && DeclarationReader.IsFunctionHeader(line) && _g399._g411(line, lines, currentLine))
+						if (!inMethodBody && DeclarationReader.IsFunctionHeader(line) && LineScanner.IsMethodImplementation(line, lines, currentLine))
 						{
 							inMethodBody = true;
 						}
@@ -2216,7 +2216,7 @@ internal static class _g75
 								line = StringHelpers.GetIndent(line) + "while (false)";
 							}
 
-							_g399._g460(ref line, lines, ref lineIndex);
+							LineScanner._g460(ref line, lines, ref lineIndex);
 
 							ConvertCommonConstructs(ref line);
 
@@ -2392,7 +2392,7 @@ internal static class _g75
 							StringHelpers.ReplaceWord(ref line, _g1560._g1630 + "~", _g1560._g1630 + " ~", false, false, true);
 							StringHelpers.ReplaceWord(ref line, _g1560._g1630 + "!", _g1560._g1630 + " !", false, false, true);
 
-							bool isOperatorMethod = _g399._g411(line, lines, currentLine) && DeclarationReader.IsOperatorDeclaration(line, "", true);
+							bool isOperatorMethod = LineScanner.IsMethodImplementation(line, lines, currentLine) && DeclarationReader.IsOperatorDeclaration(line, "", true);
 
 							if (line.IndexOf(_g1560._g1604, StringComparison.Ordinal) > -1)
 							{
@@ -3889,7 +3889,7 @@ internal static class _g75
 			string line = lines[index].Trim();
 			if (line.Length >= 2 && !line.StartsWith(OutputLanguage.LineCommentStart, StringComparison.Ordinal) && StringHelpers.IndexOfWord(line, methodName, 0, false, true) > -1)
 			{
-				if (_g399._g411(line, lines, index))
+				if (LineScanner.IsMethodImplementation(line, lines, index))
 				{
 					if (DeclarationReader.IsOperatorDeclaration(line, "", true))
 					{
@@ -3922,7 +3922,7 @@ internal static class _g75
 			if (line.Length >= 2 && !line.StartsWith(OutputLanguage.LineCommentStart, StringComparison.Ordinal))
 			{
 				int nameIndex = StringHelpers.IndexOf(line, methodName, 0, false, true);
-				if (nameIndex > -1 && StringHelpers.IsQualified(line, nameIndex) && _g399._g411(line, lines, index) && DeclarationReader.IsOperatorDeclaration(line, "", true))
+				if (nameIndex > -1 && StringHelpers.IsQualified(line, nameIndex) && LineScanner.IsMethodImplementation(line, lines, index) && DeclarationReader.IsOperatorDeclaration(line, "", true))
 				{
 					foundIndex = index;
 					return true;
@@ -4573,7 +4573,7 @@ internal static class _g75
 	/// <summary>
 	/// _g60.OmitFromConversionTokens is a ';'-separated list of names. Lines containing '&amp;' are never excluded.
 	/// "#ifdef X" matches by exact name. For #if and #elif, every defined(NAME) not preceded by '!'
-	/// must be in the list; _g399._g459 then makes the final call.
+	/// must be in the list; LineScanner.OmitRegion then makes the final call.
 	/// </summary>
 	private static void CheckExcludedDefines(string directiveLine, List<string> lines, int lineIndex, out bool excluded)
 	{
@@ -4663,7 +4663,7 @@ internal static class _g75
 
 		if (isMatch)
 		{
-			_g399._g459(isElif, lines, lineIndex, ref excluded);
+			LineScanner.OmitRegion(isElif, lines, lineIndex, ref excluded);
 		}
 	}
 

@@ -418,7 +418,7 @@ namespace CppToCSharpConverter
             }
             else
                 return;
-            var closeIndex = _g399._g414(lines, lineIndex + 1);
+            var closeIndex = LineScanner.GetEndOfBlockIndex(lines, lineIndex + 1);
             if (closeIndex <= -1) return;
             var closeLine = lines[closeIndex].Trim();
             string closeComment;

@@ -35,7 +35,7 @@ internal static class BlockHelper
 
 	internal static int GetEndOfBlockIndex(List<string> lines, int braceIndex)
 	{
-		return _g399._g414(lines, braceIndex);
+		return LineScanner.GetEndOfBlockIndex(lines, braceIndex);
 	}
 
 	internal static bool IsIfStatement(string line)

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Text;
 
-internal static class _g399
+internal static class LineScanner
 {
 	internal static bool _g465(string p0, int p1, int p2, out int p3, out int p4)
 	{
@@ -11,17 +11,17 @@ internal static class _g399
 		p4 = 0;
 		return false;
 	}
-	internal static void _g447(ref string p0)
+	internal static void ToIndexerKey(ref string p0)
 	{
 		// A type name as the indexer table keys it: no const, no pointer, handle or reference mark.
 		p0 = System.Text.RegularExpressions.Regex.Replace(p0.Trim(), @"^const\s+", "").TrimEnd('*', '&', '^', '%', ' ');
 	}
-	internal static bool _g413(string p0)
+	internal static bool IsClosingBraceLine(string p0)
 	{
 		// A closing brace line.
 		return p0 == "}" || p0 == "};";
 	}
-	internal static void _g408(ref string p0, out string p1)
+	internal static void SplitOffAttribute(ref string p0, out string p1)
 	{
 		// The leading [attribute] is split off the line: p1 is its text without the brackets,
 		// the line keeps its indent and what follows the attribute.
@@ -40,7 +40,7 @@ internal static class _g399
 	{
 		return false;
 	}
-	internal static int _g453(List<string> p0, int p1)
+	internal static int GetEndifIndex(List<string> p0, int p1)
 	{
 		// End of the conditional block (#if/#ifdef/#ifndef) that starts at p1: its #endif.
 		int depth = 0;
@@ -64,7 +64,7 @@ internal static class _g399
 	internal static void _g452(List<string> p0, string p1, int p2)
 	{
 	}
-	internal static bool _g411(string p0, List<string> p1, int p2)
+	internal static bool IsMethodImplementation(string p0, List<string> p1, int p2)
 	{
 		// A method implementation header (BlockHelper's test).
 		return BlockHelper.IsMethodImplementation(p0, p1, p2);
@@ -72,7 +72,7 @@ internal static class _g399
 	internal static void _g460(ref string p0, List<string> p1, ref int p2)
 	{
 	}
-	internal static void _g459(bool p0, List<string> p1, int p2, ref bool p3)
+	internal static void OmitRegion(bool p0, List<string> p1, int p2, ref bool p3)
 	{
 		// An omitted region (its directive p2 names an option's token) goes with its lines, up to
 		// the next branch of the same #if. After an omitted #elif (p0) the chain goes on as it
@@ -103,13 +103,13 @@ internal static class _g399
 		else if (p1[end].Trim().Replace(" ", "").StartsWith("#endif"))
 			p1[end] = "ignore";
 		else {
-			int endif = _g453(p1, p2);
+			int endif = GetEndifIndex(p1, p2);
 			p1[end] = "ignore";
 			if (endif > -1)
 				p1[endif] = "ignore";
 		}
 	}
-	internal static void _g448(ref string p0, out string p1)
+	internal static void ExtractGenericArguments(ref string p0, out string p1)
 	{
 		// The generic arguments after the line's type ("<int>") are taken out of the line into p1.
 		p1 = "";
@@ -120,7 +120,7 @@ internal static class _g399
 		p1 = p0.Substring(open, close - open + 1);
 		p0 = p0.Remove(open, close - open + 1);
 	}
-	internal static bool _g417(List<string> p0, string p1, int p2, bool p3, bool p4, out int p5, string p6, bool p7)
+	internal static bool PropertyIsCodeContainingGetAndSetStatements(List<string> p0, string p1, int p2, bool p3, bool p4, out int p5, string p6, bool p7)
 	{
 		return BlockHelpers.PropertyIsCodeContainingGetAndSetStatements(p0, p1, p2, p3, p4, out p5, p6, p7);
 	}
@@ -135,7 +135,7 @@ internal static class _g399
 	/// <summary>
 	/// Index of the line whose '}' closes the block opened at or after startIndex; -1 if none.
 	/// </summary>
-	internal static int _g414(List<string> lines, int startIndex)
+	internal static int GetEndOfBlockIndex(List<string> lines, int startIndex)
 	{
 		int depth = 0;
 		bool opened = false;
