@@ -70,7 +70,7 @@ internal static class PassHelpers {
                     // methods apart once they share class scope. A static "calls" in method
                     // "Count" becomes "Count_calls".
                     StringHelpers.ReplaceWord(ref declaration, variableName, methodName + "_" + variableName, true, false, true);
-                    _g106._g108(ref declaration, _g1560._g1606, true, false);
+                    ExpressionConverter.AddAccessModifier(ref declaration, _g1560._g1606, true, false);
                     movedDeclarations.Append(StringHelpers.NewLine + declaration);
                 }
             }
@@ -182,7 +182,7 @@ internal static class PassHelpers {
     }
     internal static void GetAndRemoveFirstAttribute(ref string line, out string attribute) {
         LineScanner.SplitOffAttribute(ref line, out attribute);
-        _g106._g137(ref attribute);
+        ExpressionConverter.ConvertAttributeText(ref attribute);
         attribute = "[" + attribute + "]";
     }
     internal static void RetrieveAndConvertFunctionPointerReturnType(ref string line, ref string declaration, System.Collections.Generic.List<string> lines, int lineIndex, ref int endIndex, System.Text.StringBuilder output, string sourceName) {

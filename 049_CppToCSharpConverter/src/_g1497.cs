@@ -371,7 +371,7 @@ static class _g1497
         // Handle brace initializers:
         if (equalsIndex > -1 && StringHelpers.NextNonSpaceChar(declaration, equalsIndex + 1) == '{')
         {
-            _g106._g153(ref declaration, equalsIndex, typeName, genericArguments, fixedSize);
+            ExpressionConverter._g153(ref declaration, equalsIndex, typeName, genericArguments, fixedSize);
         }
 
         // From here, line holds only the indent, type, generic arguments and fixed size. The
@@ -461,7 +461,7 @@ static class _g1497
                             // It's an initializer:
                             string initializer = identifier + " = " + arguments;
                             int initializerEquals = initializer.IndexOf('=');
-                            _g106._g153(ref initializer, initializerEquals, typeName, genericArguments, fixedSize);
+                            ExpressionConverter._g153(ref initializer, initializerEquals, typeName, genericArguments, fixedSize);
                             line = line + initializer;
                         }
                         else
@@ -738,8 +738,8 @@ static class _g1497
             {
                 // Replace the C++ char type with the .NET string type:
                 StringHelpers.ReplaceWord(ref line, DeclarationHelpers.CharTypeName, "string", false, false, true);
-                // _g106._g148 is applied to the declarator only on this string path.
-                _g106._g148(ref declaration);
+                // ExpressionConverter.ZeroToNull is applied to the declarator only on this string path.
+                ExpressionConverter.ZeroToNull(ref declaration);
 
                 line = line + " " + declaration.Trim();
             }
@@ -1301,7 +1301,7 @@ static class _g1497
                         if (isOverride)
                         {
                             StringHelpers.ReplaceWord(ref wrapper, _g1560._g1630, _g1560._g1605, false);
-                            _g106._g108(ref wrapper, accessModifier, true, false);
+                            ExpressionConverter.AddAccessModifier(ref wrapper, accessModifier, true, false);
                         }
                         else
                         {
@@ -2075,7 +2075,7 @@ static class _g1497
             if (isConst)
             {
                 // 'const' is not supported on method parameters in C#:
-                _g106._g154(ref parameters[index]);
+                ExpressionConverter._g154(ref parameters[index]);
 
                 changed = true;
             }
@@ -3799,11 +3799,11 @@ static class _g1497
 
     internal static void _g1512(ref string line)
     {
-        _g106._g110(ref line, "static_cast");
-        _g106._g110(ref line, "__try_cast");
-        _g106._g110(ref line, "safe_cast");
+        ExpressionConverter.ConvertCast(ref line, "static_cast");
+        ExpressionConverter.ConvertCast(ref line, "__try_cast");
+        ExpressionConverter.ConvertCast(ref line, "safe_cast");
 
-        _g106._g109(ref line);
+        ExpressionConverter.ConvertRemainingCasts(ref line);
     }
 
     internal static void _g1513(ref string line)
@@ -4326,7 +4326,7 @@ static class _g1497
 
                         string convertedValue = value;
 
-                        _g106._g145(ref convertedValue, _g75._g95, false, context._g1793, context._g1813, context._g72);
+                        ExpressionConverter._g145(ref convertedValue, _g75._g95, false, context._g1793, context._g1813, context._g72);
 
                         if (convertedValue != value)
                         {

@@ -321,7 +321,7 @@ partial class _g1639 {
 						// The closing bracket must be followed by "=". Then _g114 takes over the
 						// whole statement.
 						if (closeIndex > -1 && closeIndex < line.Length - 1 && StringHelpers.GetFirstToken(line.Substring(closeIndex + 1)) == "=") {
-							_g106._g114(ref line, expression, openIndex, closeIndex, ref handled);
+							ExpressionConverter._g114(ref line, expression, openIndex, closeIndex, ref handled);
 							return;
 						}
 					}
@@ -370,7 +370,7 @@ partial class _g1639 {
 				}
 			} else {
 				if (info._g1674 == ParameterType.RefCLIType) {
-					_g106._g115(ref line, expression, ref start, ref end);
+					ExpressionConverter._g115(ref line, expression, ref start, ref end);
 				} else {
 					_convertValue(ref line, info, expression, ref start, ref end);
 				}
@@ -378,7 +378,7 @@ partial class _g1639 {
 					if (end >= line.Length) {
 						break;
 					}
-					if (_g106._g150(ref line, expression, _g1640, start)) {
+					if (ExpressionConverter.ReplaceArrayPointerUse(ref line, expression, _g1640, start)) {
 						return;
 					}
 					if (StringHelpers.NextNonSpaceChar(line, end) != '[') {
@@ -402,20 +402,20 @@ partial class _g1639 {
 					return;
 				}
 				if (info._g1665) {
-					_g106._g116(ref line, expression, ref start, ref end);
+					ExpressionConverter.ConvertIntegerCondition(ref line, expression, ref start, ref end);
 					if (info._g1667) {
-						_g106._g156(ref line, ref start, ref end);
+						ExpressionConverter._g156(ref line, ref start, ref end);
 					} else if (info._g1666) {
-						_g106._g130(ref line, expression, info._g1640, end);
+						ExpressionConverter._g130(ref line, expression, info._g1640, end);
 					}
 				} else if (info._g1669) {
-					_g106._g142(ref line, expression, "0", "", false, ref start, ref end);
+					ExpressionConverter.AddTruthComparison(ref line, expression, "0", "", false, ref start, ref end);
 				} else if (info._g1675) {
-					_g106._g142(ref line, expression, "null", "", info.HasNotOperator, ref start, ref end);
+					ExpressionConverter.AddTruthComparison(ref line, expression, "null", "", info.HasNotOperator, ref start, ref end);
 				} else if (info._g1676) {
-					_g106._g141(ref line, expression, ref start, ref end);
+					ExpressionConverter._g141(ref line, expression, ref start, ref end);
 				} else if (info._g1670) {
-					_g106._g142(ref line, expression, "0F", "", false, ref start, ref end);
+					ExpressionConverter.AddTruthComparison(ref line, expression, "0F", "", false, ref start, ref end);
 					CodeHelpers._g1439(ref line, expression);
 					// end + 3 skips " = ". The "F;" suffix is added only when NeedsFloatSuffix accepts the
 					// value, and it goes at the end of the trimmed line.
@@ -429,9 +429,9 @@ partial class _g1639 {
 				}
 				if (info._g1673) {
 					if (!skipStatementChecks) {
-						_g106._g124(ref line, expression, new TypeIsAnIntegerType(BasicTypeInfo.IsIntegerType), start, end);
+						ExpressionConverter._g124(ref line, expression, new TypeIsAnIntegerType(BasicTypeInfo.IsIntegerType), start, end);
 					}
-					_g106._g142(ref line, expression, "null", "", false, ref start, ref end);
+					ExpressionConverter.AddTruthComparison(ref line, expression, "null", "", false, ref start, ref end);
 				}
 				if (!skipStatementChecks) {
 					if (info._g1674 == ParameterType.RefCLIType || info._g1674 == ParameterType.ClassicType) {
@@ -447,7 +447,7 @@ partial class _g1639 {
 					}
 				}
 				if (info._g1671) {
-					_g106._g117(ref line, expression, end);
+					ExpressionConverter.ConvertIntegerToBool(ref line, expression, end);
 				} else if (info._g1672) {
 					FunctionTranslator.TranslateComplexFunctions(ref line, expression, ref start, ref end);
 				} else if (info._g1668) {
@@ -506,7 +506,7 @@ partial class _g1639 {
 		}
 		if (info._g1675) {
 			DeclarationHelpers.RemoveAddressOf(ref line, name, ref start, ref end);
-			_g106._g142(ref line, name, "null", "", info.HasNotOperator, ref start, ref end);
+			ExpressionConverter.AddTruthComparison(ref line, name, "null", "", info.HasNotOperator, ref start, ref end);
 		}
 	}
 }

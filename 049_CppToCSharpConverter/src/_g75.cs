@@ -306,7 +306,7 @@ internal static class _g75
 		_g100(lines);
 
 		//This handles lambda functions that have function-calls as arguments:
-		_g106._g107(lines);
+		ExpressionConverter._g107(lines);
 
 		StringBuilder result = new StringBuilder();
 
@@ -2164,10 +2164,10 @@ internal static class _g75
 
 							ConvertWindowsPointerTypes(ref line);
 
-							_g106._g129(ref line);
-							_g106._g128(ref line);
-							_g106._g125(ref line);
-							_g106._g126(ref line);
+							ExpressionConverter._g129(ref line);
+							ExpressionConverter._g128(ref line);
+							ExpressionConverter._g125(ref line);
+							ExpressionConverter._g126(ref line);
 
 							// _g1497._g1517 runs only outside method bodies.
 							if (!inMethodBody)
@@ -4668,7 +4668,7 @@ internal static class _g75
 	}
 
 	/// <summary>
-	/// A value like F("abc") becomes "abc" when _g106._g127 accepts F.
+	/// A value like F("abc") becomes "abc" when ExpressionConverter.IsTextMacro accepts F.
 	/// </summary>
 	private static bool TryExtractStringValue(ref string value)
 	{
@@ -4682,7 +4682,7 @@ internal static class _g75
 				if (StringHelpers.IsStringLiteral(inner))
 				{
 					string before = value.Substring(0, splitIndex).TrimEnd();
-					if (_g106._g127(before))
+					if (ExpressionConverter.IsTextMacro(before))
 					{
 						value = inner;
 						return true;

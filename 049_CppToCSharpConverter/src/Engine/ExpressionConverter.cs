@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Text;
 
-internal static class _g106
+internal static class ExpressionConverter
 {
 	internal static void _g114(ref string p0, string p1, int p2, int p3, ref bool p4)
 	{
@@ -11,7 +11,7 @@ internal static class _g106
 	internal static void _g115(ref string p0, string p1, ref int p2, ref int p3)
 	{
 	}
-	internal static bool _g150(ref string p0, string p1, string p2, int p3)
+	internal static bool ReplaceArrayPointerUse(ref string p0, string p1, string p2, int p3)
 	{
 		// The array p1 at p3 used as a pointer to its elements ("*a", "*(a + i)") is written as
 		// its element; true when rewritten.
@@ -20,10 +20,10 @@ internal static class _g106
 		DeclarationHelpers.PointerToElement(ref p0, p1, ref start, ref end);
 		return p0 != before;
 	}
-	internal static void _g116(ref string p0, string p1, ref int p2, ref int p3)
+	internal static void ConvertIntegerCondition(ref string p0, string p1, ref int p2, ref int p3)
 	{
 		// An integer used as a truth value.
-		_g142(ref p0, p1, "0", "", false, ref p2, ref p3);
+		AddTruthComparison(ref p0, p1, "0", "", false, ref p2, ref p3);
 	}
 	internal static void _g156(ref string p0, ref int p1, ref int p2)
 	{
@@ -31,7 +31,7 @@ internal static class _g106
 	internal static void _g130(ref string p0, string p1, string p2, int p3)
 	{
 	}
-	internal static void _g142(ref string p0, string p1, string p2, string p3, bool p4, ref int p5, ref int p6)
+	internal static void AddTruthComparison(ref string p0, string p1, string p2, string p3, bool p4, ref int p5, ref int p6)
 	{
 		// A variable used as a truth value (C++ tests it against zero or null) gets the explicit
 		// comparison C# needs: "if (p)" gives "if (p != null)", "!n" gives "n == 0". With p4 (the
@@ -58,7 +58,7 @@ internal static class _g106
 	internal static void _g124(ref string p0, string p1, TypeIsAnIntegerType p2, int p3, int p4)
 	{
 	}
-	internal static void _g117(ref string p0, string p1, int p2)
+	internal static void ConvertIntegerToBool(ref string p0, string p1, int p2)
 	{
 		// A bool variable p1 (ending at p2) assigned or compared with an integer, as C++ allows:
 		// 0 gives false, any other number true ("done = 1;", "if (done == 0)").
@@ -69,11 +69,11 @@ internal static class _g106
 			p0 = p0.Substring(0, p2) + value.Groups[1].Value + (value.Groups[2].Value.Trim('0').Length == 0 ? "false" : "true") + p0.Substring(p2 + value.Length);
 	}
 	// The access modifier goes in front of a member, as MainPass puts it.
-	internal static void _g108(ref string p0, string p1, bool p2, bool p3)
+	internal static void AddAccessModifier(ref string p0, string p1, bool p2, bool p3)
 	{
 		Converters.AddAccessModifier(ref p0, p1, p2, p3);
 	}
-	internal static void _g137(ref string p0)
+	internal static void ConvertAttributeText(ref string p0)
 	{
 		// An attribute's text as C# writes it: "T::typeid" is typeof(T), "::" is '.', gcnew is
 		// new, and the return value target is "return:".
@@ -97,7 +97,7 @@ internal static class _g106
 	internal static void _g126(ref string p0)
 	{
 	}
-	internal static bool _g127(string p0)
+	internal static bool IsTextMacro(string p0)
 	{
 		// A macro that only marks a string literal (as wide or portable text).
 		string name = p0.Trim();
@@ -106,7 +106,7 @@ internal static class _g106
 	internal static void _g153(ref string p0, int p1, string p2, string p3, string p4)
 	{
 	}
-	internal static void _g148(ref string p0)
+	internal static void ZeroToNull(ref string p0)
 	{
 		// A char pointer given the null pointer 0 becomes a string, which takes null.
 		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"=\s*0\s*$", "= null");
@@ -116,7 +116,7 @@ internal static class _g106
 	{
 		StringHelpers.ReplaceWord(ref p0, _g1560._g1571 + " ", "", true, false, true);
 	}
-	internal static void _g110(ref string p0, string p1)
+	internal static void ConvertCast(ref string p0, string p1)
 	{
 		// Each "cast<T>(x)" of the named kind becomes "(T)(x)" ("dynamic_cast" gives "(x as T)").
 		for (int guard = 0; guard < 50; guard++) {
@@ -135,12 +135,12 @@ internal static class _g106
 			p0 = p0.Substring(0, index) + replacement + p0.Substring(parenClose + 1);
 		}
 	}
-	internal static void _g109(ref string p0)
+	internal static void ConvertRemainingCasts(ref string p0)
 	{
 		// The casts left: dynamic_cast, and those C# has no word for.
-		_g110(ref p0, "dynamic_cast");
-		_g110(ref p0, "reinterpret_cast");
-		_g110(ref p0, "const_cast");
+		ConvertCast(ref p0, "dynamic_cast");
+		ConvertCast(ref p0, "reinterpret_cast");
+		ConvertCast(ref p0, "const_cast");
 	}
 	internal static void _g145(ref string p0, Dictionary<string, List<_g71>> p1, bool p2, string p3, string p4, string p5)
 	{
