@@ -25,7 +25,7 @@ internal static class _g75
 	private static CppToCSharpConverter.TypedefConverter declarationHandler;
 	private static List<string> variableNames;
 	private static CppToCSharpConverter.MacroConverter macroHandler;
-	private static _g1069 defineHandler;
+	private static DefineTable defineHandler;
 	private static List<string> macroNames;
 	private static List<PropertyAccessors> properties;
 
@@ -109,11 +109,11 @@ internal static class _g75
 		return variableNames.Contains(name);
 	}
 
-	internal static Dictionary<string, List<DefineVariant>> _g91
+	internal static Dictionary<string, List<DefineVariant>> Defines
 	{
 		get
 		{
-			return defineHandler._g91;
+			return defineHandler.Defines;
 		}
 	}
 
@@ -224,7 +224,7 @@ internal static class _g75
 		variableNames = new List<string>();
 		macroHandler = new CppToCSharpConverter.MacroConverter();
 		macroNames = new List<string>();
-		defineHandler = new _g1069();
+		defineHandler = new DefineTable();
 		propertyAttributesFound = false;
 		methodInfos = new Dictionary<string, List<_g71>>();
 	}
@@ -705,7 +705,7 @@ internal static class _g75
 
 								if (!multiLined)
 								{
-									defineHandler._g1072(ref line);
+									defineHandler.QualifyDefines(ref line);
 								}
 
 								IncludeFiles.InsertIncludedHeader(ref line, lines, currentLine, filePath, includeFolders, processOnly, headerFiles, out aborted, false);
@@ -1030,7 +1030,7 @@ internal static class _g75
 
 							if (!multiLined)
 							{
-								defineHandler._g1072(ref line);
+								defineHandler.QualifyDefines(ref line);
 							}
 
 							// A macro that expands to several lines replaces the current line. The
@@ -1661,7 +1661,7 @@ internal static class _g75
 								// define sits inside a conditional block. The line becomes a
 								// marker: "#define name" in C#, "#Const name = ..." in VB, and in
 								// Java the saved text with "#Const ".
-								defineHandler._g1070(name, new DefineVariant(name, declaration, (ifDepth > 0)));
+								defineHandler.Add(name, new DefineVariant(name, declaration, (ifDepth > 0)));
 
 								if (OutputLanguage.Language == CodeType.CSharpCode)
 								{

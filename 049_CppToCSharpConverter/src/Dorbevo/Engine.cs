@@ -1243,17 +1243,17 @@ namespace Dorbevo
                 // numbered names (1, 2, ...), with the last non-conditional variant under #else.
                 // Example: variants A and B (conditional) and C (plain) give '#if name1 A #elif
                 // name2 B #else C #endif'. A single variant is written without directives.
-                if (!_g75._g92 && _g75._g91.Count > 0)
+                if (!_g75._g92 && _g75.Defines.Count > 0)
                 {
                     _g75._g93();
                     mainText.Append(Strings.NewLine + Strings.NewLine + "internal static partial class " + Conversion.DefinesClassName);
                     mainText.Append(Strings.NewLine + "{");
-                    foreach (string defineName in _g75._g91.Keys)
+                    foreach (string defineName in _g75.Defines.Keys)
                     {
-                        bool hasVariants = _g75._g91[defineName].Count > 1;
+                        bool hasVariants = _g75.Defines[defineName].Count > 1;
                         int variantNumber = 0;
                         string fallbackText = "";
-                        foreach (DefineVariant variant in _g75._g91[defineName])
+                        foreach (DefineVariant variant in _g75.Defines[defineName])
                         {
                             if (variant.IsConditional)
                             {
@@ -2355,8 +2355,8 @@ namespace Dorbevo
                 // conditional variant, also gets a numbered define. The first such line for X uses
                 // number 1 and the next uses 2. These are the numbers the #if/#elif chain in the
                 // defines class uses.
-                if (definition == symbol && outerContexts.Count > 0 && _g75._g91.ContainsKey(symbol) &&
-                    _g75._g91[symbol].Count > 1)
+                if (definition == symbol && outerContexts.Count > 0 && _g75.Defines.ContainsKey(symbol) &&
+                    _g75.Defines[symbol].Count > 1)
                 {
                     int defineNumber;
                     if (defineCounters.ContainsKey(symbol))
