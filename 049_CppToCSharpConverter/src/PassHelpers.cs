@@ -4,7 +4,7 @@ internal static class PassHelpers {
         Statements.Reset();
         CompilationUnitManager.Reset();
         IncludeFiles.Reset();
-        _g75.Reset();
+        CleanupPasses.Reset();
         _g466._g335();
         _g894._g899();
     }

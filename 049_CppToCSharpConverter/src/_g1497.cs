@@ -4326,7 +4326,7 @@ static class _g1497
 
                         string convertedValue = value;
 
-                        ExpressionConverter._g145(ref convertedValue, _g75._g95, false, context._g1793, context._g1813, context._g72);
+                        ExpressionConverter._g145(ref convertedValue, CleanupPasses.MethodInfos, false, context._g1793, context._g1813, context._g72);
 
                         if (convertedValue != value)
                         {

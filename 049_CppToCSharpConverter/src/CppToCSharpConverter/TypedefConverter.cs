@@ -484,7 +484,7 @@ namespace CppToCSharpConverter
             var name = GetTypedefName(line);
             if (name.Length > 0)
             {
-                if (addDefines && _g75._g90(name))
+                if (addDefines && CleanupPasses.IsVariableName(name))
                 {
                     // counts numbers each definition of a name from 1, and the emitted #define or
                     // #Const symbol uses that number, matching the branch index in

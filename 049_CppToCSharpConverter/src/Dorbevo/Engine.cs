@@ -51,10 +51,10 @@ namespace Dorbevo
             ClassRegistry.Reset();
             IncludeFiles.ReadIncludingFiles(fileName);
             code = ctlCustomStringReplacements.Apply(code, "Before");
-            string text = _g75._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
+            string text = CleanupPasses._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
             if (text.Length > 0)
             {
-                text = _g75._g99(text, fullConversion);
+                text = CleanupPasses._g99(text, fullConversion);
                 text = Conversion.SetStaticInitializers(text);
                 bool statementsOnly;
                 if (fullConversion)
@@ -177,11 +177,11 @@ namespace Dorbevo
             if (!convertingMethodBody)
             {
                 Scope.Reset();
-                _g75._g100(lines);
+                CleanupPasses.JoinContinuedDirectives(lines);
                 PassHelpers.ResetCaches();
                 PassHelpers.ResetMethodState();
                 PassHelpers._g1489();
-                _g75._g102(lines);
+                CleanupPasses.RenamePropertyAccessors(lines);
             }
 
             while (index < lines.Count - 1)
@@ -1025,7 +1025,7 @@ namespace Dorbevo
                                             {
                                                 if (statementType == LineCodeType.Other || statementType == LineCodeType.MethodHeader ||
                                                     statementType == LineCodeType.FileLevelDeclaration)
-                                                    Converters.ExpandMacroCalls(ref line, _g75._g94, statementType == LineCodeType.MethodHeader,
+                                                    Converters.ExpandMacroCalls(ref line, CleanupPasses.MacroNames, statementType == LineCodeType.MethodHeader,
                                                                                 context.ClassStack, context.CurrentNamespace, "");
 
                                                 Conversion.CountMethodCalls(ref line, methodCounts);
@@ -1243,17 +1243,17 @@ namespace Dorbevo
                 // numbered names (1, 2, ...), with the last non-conditional variant under #else.
                 // Example: variants A and B (conditional) and C (plain) give '#if name1 A #elif
                 // name2 B #else C #endif'. A single variant is written without directives.
-                if (!_g75._g92 && _g75.Defines.Count > 0)
+                if (!CleanupPasses.PropertyAttributesFound && CleanupPasses.Defines.Count > 0)
                 {
-                    _g75._g93();
+                    CleanupPasses.SetPropertyAttributesFound();
                     mainText.Append(Strings.NewLine + Strings.NewLine + "internal static partial class " + Conversion.DefinesClassName);
                     mainText.Append(Strings.NewLine + "{");
-                    foreach (string defineName in _g75.Defines.Keys)
+                    foreach (string defineName in CleanupPasses.Defines.Keys)
                     {
-                        bool hasVariants = _g75.Defines[defineName].Count > 1;
+                        bool hasVariants = CleanupPasses.Defines[defineName].Count > 1;
                         int variantNumber = 0;
                         string fallbackText = "";
-                        foreach (DefineVariant variant in _g75.Defines[defineName])
+                        foreach (DefineVariant variant in CleanupPasses.Defines[defineName])
                         {
                             if (variant.IsConditional)
                             {
@@ -1568,7 +1568,7 @@ namespace Dorbevo
                         if (line.Trim().Length != 0)
                         {
                             bool isDefine;
-                            _g75._g105(ref line, out isDefine);
+                            CleanupPasses.RemoveFracturedInitializerMarkers(ref line, out isDefine);
                             if (!isDefine)
                             {
                                 if (line.Trim().Length > 1 && !line.TrimStart().StartsWith("//") && !line.TrimStart().StartsWith("#"))
@@ -1825,7 +1825,7 @@ namespace Dorbevo
 
                         // Placeholders are restored on every line, including blank and unformatted
                         // ones.
-                        _g75._g104(ref line);
+                        CleanupPasses.ConvertVerbatimStrings(ref line);
                         if (result.Length == 0 || appendToPrevious)
                             result.Append(line);
                         else
@@ -2355,8 +2355,8 @@ namespace Dorbevo
                 // conditional variant, also gets a numbered define. The first such line for X uses
                 // number 1 and the next uses 2. These are the numbers the #if/#elif chain in the
                 // defines class uses.
-                if (definition == symbol && outerContexts.Count > 0 && _g75.Defines.ContainsKey(symbol) &&
-                    _g75.Defines[symbol].Count > 1)
+                if (definition == symbol && outerContexts.Count > 0 && CleanupPasses.Defines.ContainsKey(symbol) &&
+                    CleanupPasses.Defines[symbol].Count > 1)
                 {
                     int defineNumber;
                     if (defineCounters.ContainsKey(symbol))
@@ -2380,7 +2380,7 @@ namespace Dorbevo
                 // conditional variants above.
                 if (Options.RenameDuplicateDefines)
                 {
-                    if (outerContexts.Count > 0 && _g75._g94.Contains(symbol))
+                    if (outerContexts.Count > 0 && CleanupPasses.MacroNames.Contains(symbol))
                     {
                         int defineNumber;
                         if (renamedDefineCounters.ContainsKey(symbol))

@@ -17,7 +17,7 @@ internal class DefineVariant
 }
 
 /// <summary>
-/// The define table of _g75: every variant of each defined constant, by name.
+/// The define table of CleanupPasses: every variant of each defined constant, by name.
 /// </summary>
 internal class DefineTable
 {

@@ -94,9 +94,9 @@ internal static class IncludeFiles
 			else if (line.EndsWith(ProcessOnlyEnd, StringComparison.Ordinal))
 				inHeader = false;
 			else if (inHeader && line.Trim().StartsWith("#define "))
-				_g75.Defines.Remove(line.Trim().Substring("#define ".Length).Trim());
+				CleanupPasses.Defines.Remove(line.Trim().Substring("#define ".Length).Trim());
 		}
-		_g75._g103(lines);
+		CleanupPasses.RemoveMarkedSections(lines);
 		return string.Join(Strings.NewLine, lines.ToArray());
 	}
 }

@@ -191,7 +191,7 @@ internal static class MemberQueries
 	internal static bool IsDefinedConstantOrEnumValue(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, string> definedConstants)
 	{
 		string name = LeadingName(expression);
-		if (definedConstants.ContainsKey(name) || _g75.Defines.ContainsKey(name))
+		if (definedConstants.ContainsKey(name) || CleanupPasses.Defines.ContainsKey(name))
 			return true;
 		_g1695 variable;
 		return TryGetVariable(name, out variable, locals, classVariables, variablesByName) && variable.IsConst;

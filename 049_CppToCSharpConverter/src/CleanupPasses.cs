@@ -2,19 +2,19 @@ using System;
 using System.Collections.Generic;
 using System.Text;
 
-internal static class _g75
+internal static class CleanupPasses
 {
 	private const string CommentMarker = "//";
-	internal const string _g76 = "DorbevoTempGlobal";
+	internal const string TempGlobalMarker = "DorbevoTempGlobal";
 	private const string BraceInitializerTag = "DorbevoBraceInitializer";
-	internal const string _g77 = "DorbevoTempImmunity";
+	internal const string TempImmunityMarker = "DorbevoTempImmunity";
 	/// <summary>
-	/// _g79, _g80 and _g81 all start with this character, so _g105 can skip any line without '$'.
+	/// FracturedInitializerStart, FracturedInitializerBody and FracturedInitializerClose all start with this character, so RemoveFracturedInitializerMarkers can skip any line without '$'.
 	/// </summary>
-	internal const char _g78 = '$';
-	internal const string _g79 = "$DorbevoFracturedBraceInitializerStart };";
-	internal const string _g80 = "$DorbevoFracturedBraceInitializerBody = ";
-	internal const string _g81 = "$DorbevoFracturedBraceInitializerClose";
+	internal const char FracturedMarkerStart = '$';
+	internal const string FracturedInitializerStart = "$DorbevoFracturedBraceInitializerStart };";
+	internal const string FracturedInitializerBody = "$DorbevoFracturedBraceInitializerBody = ";
+	internal const string FracturedInitializerClose = "$DorbevoFracturedBraceInitializerClose";
 	private const string VerbatimOpenTag = "DorbevoTempVerbatimOpenTag";
 	private const string VerbatimCloseTag = "DorbevoTempVerbatimCloseTag";
 	private const string VerbatimDoubleQuote = "DorbevoTempVerbatimDoubleQuote";
@@ -59,7 +59,7 @@ internal static class _g75
 	private static string[] MakeSharedPrefixes = new string[]{"boost::make_shared", "std::make_shared", "make_shared"};
 
 	/// <summary>
-	/// The characters where the scan in _g101 stops.
+	/// The characters where the scan in ClassifyBraceLine stops.
 	/// </summary>
 	private static char[] ScanCharacters = new char[]{'"', '\'', ';', '}', '{', '[', '('};
 
@@ -104,7 +104,7 @@ internal static class _g75
 		}
 	}
 
-	internal static bool _g90(string name)
+	internal static bool IsVariableName(string name)
 	{
 		return variableNames.Contains(name);
 	}
@@ -117,7 +117,7 @@ internal static class _g75
 		}
 	}
 
-	internal static bool _g92
+	internal static bool PropertyAttributesFound
 	{
 		get
 		{
@@ -125,12 +125,12 @@ internal static class _g75
 		}
 	}
 
-	internal static void _g93()
+	internal static void SetPropertyAttributesFound()
 	{
 		propertyAttributesFound = true;
 	}
 
-	internal static List<string> _g94
+	internal static List<string> MacroNames
 	{
 		get
 		{
@@ -138,7 +138,7 @@ internal static class _g75
 		}
 	}
 
-	internal static Dictionary<string, List<_g71>> _g95
+	internal static Dictionary<string, List<_g71>> MethodInfos
 	{
 		get
 		{
@@ -150,7 +150,7 @@ internal static class _g75
 	/// Adds the pair under key and creates the list on first use. A pair whose two values both
 	/// match an existing entry is not added again.
 	/// </summary>
-	internal static void _g96(string firstValue, string key, string secondValue)
+	internal static void AddMethodInfo(string firstValue, string key, string secondValue)
 	{
 		bool exists = false;
 		if (methodInfos.ContainsKey(key))
@@ -303,7 +303,7 @@ internal static class _g75
 
 		LineScanner._g403(lines);
 
-		_g100(lines);
+		JoinContinuedDirectives(lines);
 
 		//This handles lambda functions that have function-calls as arguments:
 		ExpressionConverter._g107(lines);
@@ -724,7 +724,7 @@ internal static class _g75
 
 								if (line.TrimStart().StartsWith("#if", StringComparison.Ordinal))
 								{
-									LineScanner._g441(lines, currentLine, new StabilizeLineMethod(_g101));
+									LineScanner._g441(lines, currentLine, new StabilizeLineMethod(ClassifyBraceLine));
 								}
 
 								_g1497._g1510(ref line);
@@ -777,9 +777,9 @@ internal static class _g75
 							int closingBrace = -1;
 							// Lines holding the fractured-initializer body marker skip the brace
 							// analysis.
-							if (line.IndexOf('$') <= -1 || !line.Contains(_g80))
+							if (line.IndexOf('$') <= -1 || !line.Contains(FracturedInitializerBody))
 							{
-								_g101(ref line, nextLine, braceIndents, inMethodBody, out usingBrace, out firstBrace, out closingBrace);
+								ClassifyBraceLine(ref line, nextLine, braceIndents, inMethodBody, out usingBrace, out firstBrace, out closingBrace);
 							}
 
 							if (usingBrace && closingBrace > -1)
@@ -979,7 +979,7 @@ internal static class _g75
 							if (inMethodBody)
 							{
 								// inMethodBody ends at a line that is just '}' or '};'. It starts
-								// at a line passing both DeclarationReader.IsFunctionHeader and LineScanner.IsMethodImplementation. _g101 treats
+								// at a line passing both DeclarationReader.IsFunctionHeader and LineScanner.IsMethodImplementation. ClassifyBraceLine treats
 								// commas and braces differently inside bodies.
 								if (line.Trim() != "{" && (line.Trim() == "};" || line.Trim() == "}"))
 								{
@@ -2315,7 +2315,7 @@ internal static class _g75
 							// after a character for which StringHelpers.IsIdentifierStart and char.IsDigit both
 							// fail. '_', '>' and ']' end qualifiers and do not count. A ')' counts
 							// only when its matching '(' follows such a character. VB gets
-							// "Global.", C# the _g76 placeholder, and Java drops the '::'.
+							// "Global.", C# the TempGlobalMarker placeholder, and Java drops the '::'.
 							while ((scopeIndex = StringHelpers.IndexOf(line, "::", scopeIndex + 1, false, true)) > -1)
 							{
 								bool isGlobal = false;
@@ -2368,7 +2368,7 @@ internal static class _g75
 									}
 									else if (OutputLanguage.Language == CodeType.CSharpCode)
 									{
-										StringHelpers.ReplaceRange(ref line, scopeIndex, 2, _g76 + ".");
+										StringHelpers.ReplaceRange(ref line, scopeIndex, 2, TempGlobalMarker + ".");
 									}
 									else if (OutputLanguage.Language == CodeType.JavaCode)
 									{
@@ -2480,7 +2480,7 @@ internal static class _g75
 								StringHelpers.ReplaceAll(ref line, ". ", ".", true, false, true);
 							}
 
-							line = line.Replace(_g77, "");
+							line = line.Replace(TempImmunityMarker, "");
 							// The Managed C++ 2003 type words marked in the first pass (so they were
 							// not taken for C++/CLI there) become "ref class", "value struct", ...
 							line = line.Replace("temp2003", "");
@@ -2692,7 +2692,7 @@ internal static class _g75
 	/// Block comments are then removed from the joined line only. The last list entry is never
 	/// examined.
 	/// </summary>
-	internal static void _g100(List<string> lines)
+	internal static void JoinContinuedDirectives(List<string> lines)
 	{
 		int index = -1;
 		while (index < lines.Count - 1)
@@ -3039,7 +3039,7 @@ internal static class _g75
 				}
 				else if (command == _g1560._g1607)
 				{
-					// This form records getter, setter and property name for _g102, and the line
+					// This form records getter, setter and property name for RenamePropertyAccessors, and the line
 					// is dropped. Spaces in the accessor list are removed, so "get = GetX" matches
 					// as "get=GetX".
 					string propertyName = StringHelpers._g1246(line.TrimEnd(';', ' ', ']', '['));
@@ -3119,7 +3119,7 @@ internal static class _g75
 	/// line. braceIndents holds the indentation of each line that opened a brace and is popped by
 	/// each closing line.
 	/// </summary>
-	internal static void _g101(ref string line, string nextLine, Stack<string> braceIndents, bool inMethodBody, out bool usingBrace, out int firstBrace, out int unclosedBrace)
+	internal static void ClassifyBraceLine(ref string line, string nextLine, Stack<string> braceIndents, bool inMethodBody, out bool usingBrace, out int firstBrace, out int unclosedBrace)
 	{
 		usingBrace = false;
 		firstBrace = -1;
@@ -3810,7 +3810,7 @@ internal static class _g75
 	/// declaration, the next definition is renamed too. Setters are renamed only on lines
 	/// containing _g1560._g1631.
 	/// </summary>
-	internal static void _g102(List<string> lines)
+	internal static void RenamePropertyAccessors(List<string> lines)
 	{
 		bool usePrefix;
 		if (OutputLanguage.Language == CodeType.JavaCode)
@@ -4453,7 +4453,7 @@ internal static class _g75
 	/// Removes every line from a start marker through its end marker, both included. index steps
 	/// back after each removal.
 	/// </summary>
-	internal static void _g103(List<string> lines)
+	internal static void RemoveMarkedSections(List<string> lines)
 	{
 		bool inProcessOnlyBlock = false;
 
@@ -4696,7 +4696,7 @@ internal static class _g75
 	/// <summary>
 	/// Rewrites each R"delim(...)delim" literal as an opening quote, the open tag, the raw text,
 	/// the close tag and a closing quote. Later steps on this line then never read its quotes,
-	/// backslashes or line breaks as string syntax. _g104 turns the tagged text back into a
+	/// backslashes or line breaks as string syntax. ConvertVerbatimStrings turns the tagged text back into a
 	/// verbatim literal.
 	/// </summary>
 	private static void ConvertRawStringLiterals(ref string line, List<string> lines, int lineIndex)
@@ -4790,7 +4790,7 @@ internal static class _g75
 				int backslashIndex = index - 1;
 
 				// Backslashes up to the close tag become placeholders so no later step reads them
-				// as escapes. _g104 restores them as single backslashes, which a verbatim literal
+				// as escapes. ConvertVerbatimStrings restores them as single backslashes, which a verbatim literal
 				// keeps as they are.
 				while (backslashIndex + 2 < line.Length && (backslashIndex = line.IndexOf("\\", backslashIndex + 2)) > -1)
 				{
@@ -4805,7 +4805,7 @@ internal static class _g75
 
 				int quoteIndex = index;
 
-				// Quotes inside the raw text become placeholders, and _g104 writes each one back
+				// Quotes inside the raw text become placeholders, and ConvertVerbatimStrings writes each one back
 				// doubled, the verbatim form of one quote. The search starts after the opening
 				// quote at index, so that quote is kept.
 				while (quoteIndex + 1 < line.Length && (quoteIndex = line.IndexOf("\"", quoteIndex + 1)) > -1)
@@ -4827,7 +4827,7 @@ internal static class _g75
 	/// quotes, real line breaks and single backslashes. It stops at the first span with no close
 	/// tag or no quote after it.
 	/// </summary>
-	internal static void _g104(ref string line)
+	internal static void ConvertVerbatimStrings(ref string line)
 	{
 		int index = -1;
 
@@ -4855,26 +4855,26 @@ internal static class _g75
 	}
 
 	/// <summary>
-	/// A line ending with _g79 loses it, and a line starting with _g80 loses it and its trailing
-	/// ';'. A comment line that is exactly "//" + _g81 becomes "};" and reports addedClosingBrace.
+	/// A line ending with FracturedInitializerStart loses it, and a line starting with FracturedInitializerBody loses it and its trailing
+	/// ';'. A comment line that is exactly "//" + FracturedInitializerClose becomes "};" and reports addedClosingBrace.
 	/// Other comment lines have all three markers removed.
 	/// </summary>
-	internal static void _g105(ref string line, out bool addedClosingBrace)
+	internal static void RemoveFracturedInitializerMarkers(ref string line, out bool addedClosingBrace)
 	{
 		bool doBrace;
 
 		doBrace = false;
 		if (line.IndexOf('$') > -1)
 		{
-			if (line.EndsWith(_g79))
+			if (line.EndsWith(FracturedInitializerStart))
 			{
-				line = line.Substring(0, line.Length - _g79.Length);
+				line = line.Substring(0, line.Length - FracturedInitializerStart.Length);
 			}
-			else if (line.TrimStart().StartsWith(_g80))
+			else if (line.TrimStart().StartsWith(FracturedInitializerBody))
 			{
-				line = StringHelpers.GetIndent(line) + line.TrimStart().Substring(_g80.Length).TrimEnd(';');
+				line = StringHelpers.GetIndent(line) + line.TrimStart().Substring(FracturedInitializerBody.Length).TrimEnd(';');
 			}
-			else if (line.TrimStart() == CommentMarker + _g81)
+			else if (line.TrimStart() == CommentMarker + FracturedInitializerClose)
 			{
 				line = StringHelpers.GetIndent(line) + "};";
 				doBrace = true;
@@ -4882,9 +4882,9 @@ internal static class _g75
 
 			if (line.TrimStart().StartsWith(CommentMarker))
 			{
-				line = line.Replace(_g79, "");
-				line = line.Replace(_g80, "");
-				line = line.Replace(_g81, "");
+				line = line.Replace(FracturedInitializerStart, "");
+				line = line.Replace(FracturedInitializerBody, "");
+				line = line.Replace(FracturedInitializerClose, "");
 			}
 		}
 
