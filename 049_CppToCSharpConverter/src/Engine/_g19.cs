@@ -3,11 +3,11 @@
 /// held, the edition is Demo and the demo line limit is 200 code lines per conversion.
 /// </summary>
 static class _g19 {
-	// Edition; CleanupPasses._g98 reads it as int, where 0 is the demo edition.
+	// Edition; _g75._g98 reads it as int, where 0 is the demo edition.
 	internal static AccessLevel _g21 = AccessLevel.Demo;
 	// Key handed to _g386._g387: the demo edition holds none.
 	internal static string _g24 = "";
-	// Demo line limit; CleanupPasses._g98 refuses to convert when the demo edition's limit is not 200.
+	// Demo line limit; _g75._g98 refuses to convert when the demo edition's limit is not 200.
 	internal static int _g31 = 200;
 	// Auto-properties ({ get; set; }) instead of a backing field and property.
 	internal static bool _g35 = false;
