@@ -727,7 +727,7 @@ internal static class CleanupPasses
 									LineScanner._g441(lines, currentLine, new StabilizeLineMethod(ClassifyBraceLine));
 								}
 
-								_g1497._g1510(ref line);
+								DeclarationPass.ConvertDirectives(ref line);
 								if (line.TrimStart().StartsWith("#error") || line.TrimStart().StartsWith(CommentMarker))
 								{
 									FinishLine(result, line, ref comment, pendingCommentLines, ref processOnly, endProcessOnly);
@@ -2169,10 +2169,10 @@ internal static class CleanupPasses
 							ExpressionConverter._g125(ref line);
 							ExpressionConverter._g126(ref line);
 
-							// _g1497._g1517 runs only outside method bodies.
+							// DeclarationPass.ConvertSystemTypeNames runs only outside method bodies.
 							if (!inMethodBody)
 							{
-								_g1497._g1517(ref line);
+								DeclarationPass.ConvertSystemTypeNames(ref line);
 							}
 
 							ConvertAlternativeOperators(ref line);
@@ -2220,7 +2220,7 @@ internal static class CleanupPasses
 
 							ConvertCommonConstructs(ref line);
 
-							_g1497._g1513(ref line);
+							DeclarationPass._g1513(ref line);
 
 							ConvertDeclspec(ref line, result);
 

@@ -72,7 +72,7 @@ internal enum LineCodeType
 	OperatorHeader,
 	Constructor,
 	NotApplicable,
-	// Named only by number where _g1497 reads it.
+	// Named only by number where DeclarationPass reads it.
 	_g192
 }
 

@@ -189,7 +189,7 @@ internal static class PassHelpers {
         DeclarationHelpers.ToDelegateHeader(ref declaration, lines, ref endIndex, false, false, true, sourceName);
         string pointerName = DeclarationReader.GetDeclaredName(declaration);
         bool firstFlag, secondFlag, thirdFlag;
-        _g1497._g1502(ref declaration, lines, ref lineIndex, ref endIndex, output, pointerName, false, out firstFlag, new System.Collections.Generic.List<string>(), "", null, false, false, "", "", out secondFlag, out thirdFlag, false, null, sourceName, false, LineCodeType.FunctionPointer, null);
+        DeclarationPass.ConvertMethodHeader(ref declaration, lines, ref lineIndex, ref endIndex, output, pointerName, false, out firstFlag, new System.Collections.Generic.List<string>(), "", null, false, false, "", "", out secondFlag, out thirdFlag, false, null, sourceName, false, LineCodeType.FunctionPointer, null);
         int parenIndex = declaration.IndexOf('(');
         if (parenIndex > -1) {
             // Removing one space before '(' makes the "Delegate" suffix join the name, so "int

@@ -365,7 +365,7 @@ namespace Dorbevo
                                         if (context.InEnum)
                                         {
                                             bool enumLineHandled;
-                                            _g1497._g1518(line, context, activeText, hasAttributes, attributes, ref comment, out enumLineHandled);
+                                            DeclarationPass.WriteMembers(line, context, activeText, hasAttributes, attributes, ref comment, out enumLineHandled);
                                             if (enumLineHandled)
                                                 continue;
                                         }
@@ -426,7 +426,7 @@ namespace Dorbevo
                                                             bool isStaticDelegate = Strings.IndexOfKeyword(line, Keywords.Static, 0, false, true) > -1;
                                                             string delegateName = Analyzer.GetDeclaredName(line);
                                                             bool delegateInitializers, delegateRefParameters, delegateModifiersHandled;
-                                                            _g1497._g1502(ref line, lines, ref index, ref lastIndex, activeText, delegateName, false,
+                                                            DeclarationPass.ConvertMethodHeader(ref line, lines, ref index, ref lastIndex, activeText, delegateName, false,
                                                                 out delegateInitializers, delegateOverloads, "", null, true, isStaticDelegate,
                                                                 context.PendingTypeParameters, context.PendingConstraints, out delegateRefParameters,
                                                                 out delegateModifiersHandled, false, null, context.CurrentAccess, false, statementType, context);
@@ -447,7 +447,7 @@ namespace Dorbevo
                                                         activeText = mainText;
                                                         context.DeclarationsStarted = true;
                                                         Conversion.ConvertMemberAccess(ref line, false, true);
-                                                        _g1497._g1500(line, context.CurrentAccess, activeText, context.InInterface);
+                                                        DeclarationPass.ConvertProperty(line, context.CurrentAccess, activeText, context.InInterface);
                                                         continue;
                                                     case LineCodeType.ExternHeader:
                                                         activeText = mainText;
@@ -592,7 +592,7 @@ namespace Dorbevo
                                                         {
                                                             bool isStatic = Strings.IndexOfWord(line, Keywords.Static, 0, false, true) > -1;
                                                             string globalName;
-                                                            _g1497._g1498(ref line, lines, index, ref lastIndex, context.CurrentClassName,
+                                                            DeclarationPass.ConvertFieldDeclaration(ref line, lines, index, ref lastIndex, context.CurrentClassName,
                                                                 context.ClosedTypeName, out variableComment, context.CurrentAccess, false, context.ClassTypeParameters, out globalName);
                                                             TypeConverter.QualifyEnumValues(ref line);
                                                             if (activeText == globalsText || globalName.Length > 0)
@@ -711,7 +711,7 @@ namespace Dorbevo
                                                     }
                                                     else
                                                     {
-                                                        _g1497._g1499(ref line, lines, ref lastIndex, true, context.Blocks.Count, out variableComment);
+                                                        DeclarationPass.ConvertLocalDeclaration(ref line, lines, ref lastIndex, true, context.Blocks.Count, out variableComment);
                                                         isVariableDeclaration = true;
                                                     }
                                                 }
@@ -738,7 +738,7 @@ namespace Dorbevo
                                                 else if (line.TrimStart().StartsWith(Keywords.For + " (") || line.TrimStart().StartsWith(Keywords.For + "("))
                                                 {
                                                     context.InMethodBody = true;
-                                                    _g1497._g1516(ref line, context.Blocks.Count, lines, ref lastIndex, out variableComment);
+                                                    DeclarationPass.ConvertForLoop(ref line, context.Blocks.Count, lines, ref lastIndex, out variableComment);
                                                     context.Blocks.Push(new Block(BlockType.ForBlock));
                                                 }
                                                 else if (line.TrimStart().StartsWith(Keywords.For + " " + Keywords.Each + " (") ||
@@ -761,7 +761,7 @@ namespace Dorbevo
                                                             // in'. A variable with no space in it is left
                                                             // unchanged.
                                                             string declaration = loopVariable + " = foo();";
-                                                            _g1497._g1499(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
+                                                            DeclarationPass.ConvertLocalDeclaration(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
                                                             int equalsIndex = declaration.LastIndexOf('=');
                                                             declaration = declaration.Substring(0, equalsIndex).TrimEnd();
                                                             Strings.ReplaceRange(ref line, openParen + 1, inIndex - openParen - 1, declaration);
@@ -812,7 +812,7 @@ namespace Dorbevo
                                                             if (exceptionDeclaration.IndexOf(' ') > -1)
                                                             {
                                                                 string declaration = exceptionDeclaration + ";";
-                                                                _g1497._g1499(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
+                                                                DeclarationPass.ConvertLocalDeclaration(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
                                                                 Strings.ReplaceRange(ref line, openParen + 1, closeParen - openParen - 1, declaration.TrimEnd(';'));
                                                             }
                                                             else
@@ -963,7 +963,7 @@ namespace Dorbevo
                                                     if (context.ConvertRefParameters)
                                                         Strings.ReplaceAll(ref line, Keywords.ParameterModifier + " &", Keywords.ParameterModifier + " ", false);
                                                     Converters.ConvertNullPointers(ref line, false);
-                                                    _g1497._g1512(ref line);
+                                                    DeclarationPass.ConvertCasts(ref line);
                                                     if (Analyzer.HasIncrementInExpression(line) || Analyzer.HasDecrementInExpression(line))
                                                         Conversion.ConvertIncrements(ref line);
 
@@ -1063,7 +1063,7 @@ namespace Dorbevo
                                                                     string[] parameterList = Strings.SplitArguments(parameters, ',');
                                                                     _g1712[] convertedParameters = new _g1712[parameterList.Length];
                                                                     bool parametersChanged = false;
-                                                                    _g1497._g1503(ref line, openParen, Strings.GetInnerText(line, openParen, ArgumentGrouping.Round),
+                                                                    DeclarationPass.ConvertParameters(ref line, openParen, Strings.GetInnerText(line, openParen, ArgumentGrouping.Round),
                                                                         parameterList, convertedParameters, "", mainText, lines, index, ref lastIndex, new List<string>(), "",
                                                                         new List<string>(), "", false, false, LineCodeType.Other, false, ref parametersChanged, null);
                                                                 }
@@ -1995,7 +1995,7 @@ namespace Dorbevo
             context.CurrentMethodIsStatic = isStatic;
 
             bool modifiersHandled;
-            _g1497._g1502(ref line, lines, ref index, ref lastIndex, activeText, context.CurrentMethodName, returnsReference,
+            DeclarationPass.ConvertMethodHeader(ref line, lines, ref index, ref lastIndex, activeText, context.CurrentMethodName, returnsReference,
                 out context.HasPendingInitializers, defaultParameterOverloads, className, ClassRegistry.GetBaseClasses(ownerClassName), isPrototype, isStatic,
                 context.PendingTypeParameters, context.PendingConstraints, out context.ConvertRefParameters, out modifiersHandled,
                 isConstructor, methodSignatures, context.CurrentAccess, false, statementType, context);
@@ -2059,7 +2059,7 @@ namespace Dorbevo
             bool isIndexer = statementType == LineCodeType.ConvertibleIndexer2005;
             if (isPrototype && !context.InInterface && Analyzer.IsPropertyAccessor(line))
             {
-                _g1497._g1509(ref line, lines, index, context.CurrentMethodName, false);
+                DeclarationPass.ConvertAccessorMethods(ref line, lines, index, context.CurrentMethodName, false);
                 Converters.AddAccessModifier(ref line, context.CurrentAccess, context.IsManagedRefType, context.IsManagedValueType);
                 return;
             }
@@ -2067,27 +2067,27 @@ namespace Dorbevo
             if (statementType == LineCodeType.Property2003)
             {
                 if (context.InInterface)
-                    _g1497._g1509(ref line, lines, index, context.CurrentMethodName, true);
+                    DeclarationPass.ConvertAccessorMethods(ref line, lines, index, context.CurrentMethodName, true);
                 else
                 {
                     // Property2003 names drop their first four characters, e.g. 'get_Size' gives
                     // 'Size'. The name must be at least four characters long.
                     string propertyName = context.CurrentMethodName.Substring(4);
                     if (!isPrototype)
-                        _g1497._g1508(ref line, context.CurrentMethodName, propertyName, lines, index,
+                        DeclarationPass._g1508(ref line, context.CurrentMethodName, propertyName, lines, index,
                             context.CurrentNamespace, className, context.ClassStack, activeText, renamedTypes);
                     Strings.ReplaceKeyword(ref line, " " + context.CurrentMethodName, " " + propertyName, false);
                     Strings.ReplaceKeyword(ref line, "__" + Keywords.Property + " ", "", false);
                 }
             }
             else if (statementType == LineCodeType.NonConvertibleIndexer2005)
-                _g1497._g1507(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText, context.SetAccessorText, isPrototype);
+                DeclarationPass.SplitIndexedProperty(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText, context.SetAccessorText, isPrototype);
             else if (statementType == LineCodeType.Property2005 || isIndexer)
             {
                 if (isPrototype)
-                    _g1497._g1505(ref line, context.CurrentMethodName, lines, index, context.InInterface, isIndexer);
+                    DeclarationPass.CollapseProperty(ref line, context.CurrentMethodName, lines, index, context.InInterface, isIndexer);
                 else
-                    _g1497._g1506(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText,
+                    DeclarationPass.ConvertPropertyBlock(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText,
                                                     context.SetAccessorText, isIndexer, out modifiersHandled);
                 // 'default[' names the indexer and becomes 'this['.
                 if (isIndexer)
@@ -2099,7 +2099,7 @@ namespace Dorbevo
                 // Whether the operator returns a reference is read from the source line. For
                 // example, 'Foo& operator=(' contains '&operator' once spaces are removed.
                 bool returnsReferenceOperator = Messages.CurrentLine.Trim().Replace(" ", "").Contains("&operator");
-                _g1497._g1504(ref line, lines, index, isPrototype, returnsReferenceOperator);
+                DeclarationPass.ConvertToIndexer(ref line, lines, index, isPrototype, returnsReferenceOperator);
             }
 
             // Methods in the globals class count as static unless they are orphaned.
@@ -2772,7 +2772,7 @@ namespace Dorbevo
         {
             skipLine = false;
             bool endsStatement, isGet, isSet, isTry, isCatch, isFinally, isElse, isDo, isOpeningBrace, isClosingBrace;
-            _g1497._g1515(line, out isBraceLine, out endsStatement, out isTry, out isCatch, out isFinally,
+            DeclarationPass.ClassifyKeywordLine(line, out isBraceLine, out endsStatement, out isTry, out isCatch, out isFinally,
                                              out isGet, out isSet, out isElse, out isDo, out isOpeningBrace, out isClosingBrace);
             if (!isBraceLine)
                 return;

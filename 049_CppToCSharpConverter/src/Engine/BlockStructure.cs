@@ -51,7 +51,7 @@ internal class BlockStructure
 	internal string MethodClassName { get { return OrphanClassName.Length > 0 ? OrphanClassName : CurrentClassName; } }
 	// The name Statements files that class's members under, with its namespace.
 	internal string OrphanClassKey { get { return Scope.NamespaceDepth > 0 ? Scope.CurrentNamespace + "." + OrphanClassName : OrphanClassName; } }
-	// The names _g1497 reads the context under: namespace, class and method (by their use in a
+	// The names DeclarationPass reads the context under: namespace, class and method (by their use in a
 	// call's lookup).
 	internal string _g1793 { get { return CurrentNamespace; } }
 	internal string _g1813 { get { return CurrentClassName; } }

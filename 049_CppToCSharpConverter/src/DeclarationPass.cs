@@ -2,9 +2,9 @@ using System;
 using System.Collections.Generic;
 using System.Text;
 
-static class _g1497
+static class DeclarationPass
 {
-    internal static void _g1498(ref string line, List<string> lines, int lineIndex, ref int insertIndex, string className, string scopeName, out string identifier, string accessModifier, bool isPreScan, bool deferInitializer, out string trailingText)
+    internal static void ConvertFieldDeclaration(ref string line, List<string> lines, int lineIndex, ref int insertIndex, string className, string scopeName, out string identifier, string accessModifier, bool isPreScan, bool deferInitializer, out string trailingText)
     {
         string typeName;
         bool isStatic, isConst, isInitOnly, hasError, isVolatile;
@@ -835,7 +835,7 @@ static class _g1497
     /// Converts a local declaration. Unlike a field, the variable is registered whenever it has a
     /// name and a type, at nestingLevel, and volatile is never applied.
     /// </summary>
-    internal static void _g1499(ref string line, List<string> lines, ref int insertIndex, bool addInitializer, int nestingLevel, out string identifier)
+    internal static void ConvertLocalDeclaration(ref string line, List<string> lines, ref int insertIndex, bool addInitializer, int nestingLevel, out string identifier)
     {
         bool isConst, isVolatile;
         DeclarationHelpers.ParseLocalDeclaration(ref line, out isConst, out isVolatile);
@@ -918,7 +918,7 @@ static class _g1497
     /// <summary>
     /// Convert a property declaration to a C# property:
     /// </summary>
-    internal static void _g1500(string line, string modifiers, StringBuilder extraCode, bool isInterface)
+    internal static void ConvertProperty(string line, string modifiers, StringBuilder extraCode, bool isInterface)
     {
         bool isStatic;
 
@@ -1048,7 +1048,7 @@ static class _g1497
         }
     }
 
-    internal static void _g1502(ref string line, List<string> lines, ref int lineIndex, ref int insertIndex, StringBuilder extraCode, string
+    internal static void ConvertMethodHeader(ref string line, List<string> lines, ref int lineIndex, ref int insertIndex, StringBuilder extraCode, string
         methodName, bool isIndexer, out bool hasParamArray, List<string> defaultValues, string className, List<string> baseClassNames, bool isPrototype, bool omitThisQualifier, string genericParameters, string
         genericConstraints, out bool returnsArray, out bool isExplicitImplementation, bool isOperator, Dictionary<string, FunctionPointerSignature>
         functionPointers, string accessModifier, bool isPreScan, LineCodeType declarationKind, BlockStructure context)
@@ -1062,7 +1062,7 @@ static class _g1497
         DeclarationHelpers._g930(ref line);
 
         // The entry is created before the parameters are parsed. That way the rebuild at the end
-        // of _g1503 finds the key and stores the parameter list in it; the return type is stored
+        // of ConvertParameters finds the key and stores the parameter list in it; the return type is stored
         // further down.
         if (declarationKind == LineCodeType.FunctionPointer && functionPointers != null)
         {
@@ -1163,7 +1163,7 @@ static class _g1497
 
             parameterInfos = new _g1712[parameters.Length];
 
-            _g1503(ref line, openIndex, originalParameterText, parameters, parameterInfos, methodName, extraCode, lines, lineIndex, ref insertIndex, defaultValues,
+            ConvertParameters(ref line, openIndex, originalParameterText, parameters, parameterInfos, methodName, extraCode, lines, lineIndex, ref insertIndex, defaultValues,
                 className, baseClassNames, accessModifier, isPreScan, isPrototype, declarationKind, isIndexer, ref hasParamArray, functionPointers);
         }
 
@@ -1360,7 +1360,7 @@ static class _g1497
                 {
                     string braceLine = lines[braceIndex];
                     // The old '{' line is overwritten with the marker "ignore" rather than
-                    // removed, so no index into lines shifts. _g1507 leaves lines holding this
+                    // removed, so no index into lines shifts. SplitIndexedProperty leaves lines holding this
                     // marker alone when it strips accessor indentation.
                     lines[braceIndex] = "ignore";
 
@@ -1952,7 +1952,7 @@ static class _g1497
     /// Rewrites each entry of parameters, fills parameterInfos and defaultValues, and replaces the
     /// list in line only when some parameter changed. parameterInfos must be as long as parameters.
     /// </summary>
-    internal static void _g1503(ref string line, int openIndex, string parameterText, string[] parameters, _g1712[] parameterInfos, string methodName, StringBuilder extraCode, List<string> lines, int lineIndex, ref int insertIndex, List<string> defaultValues, string className, List<string> baseClassNames, string accessModifier, bool isPreScan, bool isPrototype, LineCodeType declarationKind, bool isIndexer, ref bool hasParamArray, Dictionary<string, FunctionPointerSignature> functionPointers)
+    internal static void ConvertParameters(ref string line, int openIndex, string parameterText, string[] parameters, _g1712[] parameterInfos, string methodName, StringBuilder extraCode, List<string> lines, int lineIndex, ref int insertIndex, List<string> defaultValues, string className, List<string> baseClassNames, string accessModifier, bool isPreScan, bool isPrototype, LineCodeType declarationKind, bool isIndexer, ref bool hasParamArray, Dictionary<string, FunctionPointerSignature> functionPointers)
     {
         string[] attributes = new string[parameters.Length];
 
@@ -1991,7 +1991,7 @@ static class _g1497
                 bool nestedParamArray, nestedReturnsArray, nestedExplicit;
                 // The nested header is converted with a null function pointer map, so it records
                 // no entry of its own.
-                _g1502(ref parameters[index], lines, ref lineIndex, ref insertIndex, extraCode, pointerName, false, out nestedParamArray, defaultValues, className, baseClassNames, false, false, "", "", out nestedReturnsArray, out nestedExplicit, false, null, accessModifier, isPreScan, LineCodeType.FunctionPointer, null);
+                ConvertMethodHeader(ref parameters[index], lines, ref lineIndex, ref insertIndex, extraCode, pointerName, false, out nestedParamArray, defaultValues, className, baseClassNames, false, false, "", "", out nestedReturnsArray, out nestedExplicit, false, null, accessModifier, isPreScan, LineCodeType.FunctionPointer, null);
 
                 int parenIndex = parameters[index].IndexOf('(');
                 if (parenIndex > -1)
@@ -2633,7 +2633,7 @@ static class _g1497
     /// Turns the method into an indexer: the parameter parentheses become brackets and the body is
     /// wrapped in a get accessor. With hasSetter, a set stub holding a note is added.
     /// </summary>
-    internal static void _g1504(ref string line, List<string> lines, int lineIndex, bool isPrototype, bool hasSetter)
+    internal static void ConvertToIndexer(ref string line, List<string> lines, int lineIndex, bool isPrototype, bool hasSetter)
     {
         int depth = 0;
 
@@ -2732,7 +2732,7 @@ static class _g1497
     /// Replaces a property block with a one-line property. Every line of the block is removed, and
     /// the accessor list shows which accessors were declared.
     /// </summary>
-    internal static void _g1505(ref string line, string propertyName, List<string> lines, int lineIndex, bool isInterface, bool isIndexer)
+    internal static void CollapseProperty(ref string line, string propertyName, List<string> lines, int lineIndex, bool isInterface, bool isIndexer)
     {
         int depth = 0;
 
@@ -2890,7 +2890,7 @@ static class _g1497
     /// the accessors move to the property header, unless both accessors name the same implemented
     /// member.
     /// </summary>
-    internal static void _g1506(ref string line, string propertyName, List<string> lines, int lineIndex, string getterModifiers, string setterModifiers, bool isIndexer, out bool
+    internal static void ConvertPropertyBlock(ref string line, string propertyName, List<string> lines, int lineIndex, string getterModifiers, string setterModifiers, bool isIndexer, out bool
         isExplicitImplementation)
     {
         isExplicitImplementation = false;
@@ -3218,7 +3218,7 @@ static class _g1497
     /// the _g1589 prefix and its brackets become parentheses; the getter body stays in place, and
     /// the setter body moves into a new method after the property's closing brace.
     /// </summary>
-    internal static void _g1507(ref string line, string propertyName, List<string> lines, int lineIndex, string getterModifiers, string setterModifiers, bool isPrototype)
+    internal static void SplitIndexedProperty(ref string line, string propertyName, List<string> lines, int lineIndex, string getterModifiers, string setterModifiers, bool isPrototype)
     {
         int depth = 0;
 
@@ -3493,7 +3493,7 @@ static class _g1497
     /// <summary>
     /// Convert get_/set_ accessor methods:
     /// </summary>
-    internal static void _g1509(ref string line, List<string> lines, int lineIndex, string propertyName, bool isInterface)
+    internal static void ConvertAccessorMethods(ref string line, List<string> lines, int lineIndex, string propertyName, bool isInterface)
     {
         bool isGetter = propertyName.StartsWith(_g1560._g1589 + "_");
         bool isSetter = propertyName.StartsWith(_g1560._g1616 + "_");
@@ -3609,7 +3609,7 @@ static class _g1497
                 depth++;
                 if (depth == 1)
                 {
-                    // As in _g1504, the '{' inserted here is visited next and counted, so it is
+                    // As in ConvertToIndexer, the '{' inserted here is visited next and counted, so it is
                     // the method's own '}' that brings depth back to 1.
                     lines.Insert(index + 1, indent + accessorKeyword);
                     lines.Insert(index + 2, indent + "{");
@@ -3655,7 +3655,7 @@ static class _g1497
         }
     }
 
-    internal static void _g1510(ref string line)
+    internal static void ConvertDirectives(ref string line)
     {
         if (line.TrimStart(new char[0]).StartsWith("#pragma "))
         {
@@ -3734,7 +3734,7 @@ static class _g1497
         }
     }
 
-    internal static void _g1511(ref string line)
+    internal static void ConvertDynamicCasts(ref string line)
     {
         int castIndex = -1;
         // The search resumes just after the replaced start, so a dynamic_cast inside the operand
@@ -3797,7 +3797,7 @@ static class _g1497
         }
     }
 
-    internal static void _g1512(ref string line)
+    internal static void ConvertCasts(ref string line)
     {
         ExpressionConverter.ConvertCast(ref line, "static_cast");
         ExpressionConverter.ConvertCast(ref line, "__try_cast");
@@ -3810,7 +3810,7 @@ static class _g1497
     {
     }
 
-    internal static void _g1514(ref string line)
+    internal static void RemoveNeedlessEscapes(ref string line)
     {
         int atIndex = -1;
         // A '@' is kept only where KeywordCheck.IsCSharpKeyword accepts the word after it. The next search starts
@@ -3838,7 +3838,7 @@ static class _g1497
     /// Classifies a line by its trimmed text. On a match exactly one flag is set, and isKeywordLine
     /// stays true unless nothing matched.
     /// </summary>
-    internal static void _g1515(string line, out bool isKeywordLine, out bool isJumpStatement, out bool isTryKeyword, out bool isCatchKeyword, out bool isFinallyKeyword, out bool isGetAccessor, out bool
+    internal static void ClassifyKeywordLine(string line, out bool isKeywordLine, out bool isJumpStatement, out bool isTryKeyword, out bool isCatchKeyword, out bool isFinallyKeyword, out bool isGetAccessor, out bool
         isSetAccessor, out bool isElseKeyword, out bool isDoKeyword, out bool isOpenBrace, out bool isCloseBrace)
     {
         string
@@ -3957,7 +3957,7 @@ static class _g1497
     /// <summary>
     /// Convert 'for' loops, including range-based loops and string iterator loops, to C#:
     /// </summary>
-    internal static void _g1516(ref string line, int nestingLevel, List<string> lines, ref int insertIndex, out string identifier)
+    internal static void ConvertForLoop(ref string line, int nestingLevel, List<string> lines, ref int insertIndex, out string identifier)
     {
         // identifier stays empty unless a range-based loop's declaration supplies one.
         identifier = "";
@@ -4041,7 +4041,7 @@ static class _g1497
                     }
                     else
                     {
-                        // The placeholder only gives _g1499 an initialized declaration to work on.
+                        // The placeholder only gives ConvertLocalDeclaration an initialized declaration to work on.
                         // Everything from the last '=' is cut off below, so it never reaches the
                         // output.
                         declaration = variable + " = " + "foo();";
@@ -4053,7 +4053,7 @@ static class _g1497
                 }
 
                 // addInitializer is false, so no construction is added to the loop variable.
-                _g1499(ref declaration, lines, ref insertIndex, false, nestingLevel, out identifier);
+                ConvertLocalDeclaration(ref declaration, lines, ref insertIndex, false, nestingLevel, out identifier);
 
                 if (isAuto)
                 {
@@ -4264,7 +4264,7 @@ static class _g1497
         }
     }
 
-    internal static void _g1517(ref string line)
+    internal static void ConvertSystemTypeNames(ref string line)
     {
         // Qualified names go first, so "System::Int64" becomes "long" and not "System::long".
         StringHelpers.ReplaceWord(ref line, "System::Int64", "long", true, false, true);
@@ -4282,7 +4282,7 @@ static class _g1497
     /// converted values and '@' escapes. handled is set only when the line held more than "{" or
     /// "};".
     /// </summary>
-    internal static void _g1518(string line, BlockStructure context, StringBuilder output, bool appendHeader, string header, ref string pendingComment, out bool handled)
+    internal static void WriteMembers(string line, BlockStructure context, StringBuilder output, bool appendHeader, string header, ref string pendingComment, out bool handled)
     {
         handled = false;
 
@@ -4314,13 +4314,13 @@ static class _g1497
                         PassHelpers.GetAndRemoveFirstAttribute(ref member, out attribute);
                     }
 
-                    // assignIndex is taken before _g1512 rewrites the casts, which relies on the
+                    // assignIndex is taken before ConvertCasts rewrites the casts, which relies on the
                     // text before '=' staying unchanged.
                     int assignIndex = member.IndexOf('=');
 
                     if (assignIndex > -1)
                     {
-                        _g1512(ref member);
+                        ConvertCasts(ref member);
 
                         string value = member.Substring(assignIndex + 1);
 
