@@ -106,7 +106,7 @@ internal static class CastConversionFunctions
 			} //end if
 			string strPointedType, strPointedNamespace, strPointedVariable;
 			CodeHelpers.SplitTypeName(strInBetweenText, out strPointedType, out strPointedNamespace, out strPointedVariable);
-			_g1639 objInfo = new _g1639(strPointedType, false, blnIsPointer, blnIsZCHandle, ParameterType.ClassicType, false, strPointedNamespace, strPointedVariable, false, 0, - 1, false);
+			TypeDetail objInfo = new TypeDetail(strPointedType, false, blnIsPointer, blnIsZCHandle, ParameterType.ClassicType, false, strPointedNamespace, strPointedVariable, false, 0, - 1, false);
 			if (objInfo.HasDereferenceOperator || objInfo.HasArrowOperator)
 			{
 				objInfo._g1694(ref line, "", ref intSearchStartingIdx, ref intEndingExpressionBracketIdx, ref changed, false, true);

@@ -4,13 +4,13 @@ internal class ConversionJob {
 	internal string statusText = "";
 	internal bool sameSourceAndTarget, primaryEnabled, secondaryEnabled, fourthOption;
 	internal int limit, secondLimit;
-	internal _g1712[] items;
+	internal ParameterDetail[] items;
 	internal bool sourceIsSpecial, lastOption;
 	internal _g752 options;
-	internal _g1639 settings;
+	internal TypeDetail settings;
 	private ConversionJob() {
 	}
-	internal ConversionJob(string source, string target, string extra, bool first, bool second, bool third, bool fourth, bool unusedFlagA, bool unusedFlagB, string unusedText, int limitValue, int secondLimitValue, _g1712[] itemList, bool settingsFlag, bool primary, bool secondary, string settingsText, string settingsSecondText, string settingsThirdText, ParameterType settingsKind, bool settingsFirstFlag, bool settingsSecondFlag, bool skipThirdText, int settingsNumber, bool last, int settingsSecondNumber, bool settingsLastFlag) {
+	internal ConversionJob(string source, string target, string extra, bool first, bool second, bool third, bool fourth, bool unusedFlagA, bool unusedFlagB, string unusedText, int limitValue, int secondLimitValue, ParameterDetail[] itemList, bool settingsFlag, bool primary, bool secondary, string settingsText, string settingsSecondText, string settingsThirdText, ParameterType settingsKind, bool settingsFirstFlag, bool settingsSecondFlag, bool skipThirdText, int settingsNumber, bool last, int settingsSecondNumber, bool settingsLastFlag) {
 		sourcePath = source;
 		targetPath = target;
 		extraPath = extra;
@@ -29,7 +29,7 @@ internal class ConversionJob {
 		sourceIsSpecial = KeywordCheck.IsCSharpKeyword(source);
 		lastOption = last;
 		if (primary || secondaryEnabled)
-			settings = new _g1639(settingsText, false, settingsFirstFlag, settingsSecondFlag, settingsKind, settingsFlag, settingsSecondText, skipThirdText ? "" : settingsThirdText, skipThirdText, settingsNumber, settingsSecondNumber, settingsLastFlag);
+			settings = new TypeDetail(settingsText, false, settingsFirstFlag, settingsSecondFlag, settingsKind, settingsFlag, settingsSecondText, skipThirdText ? "" : settingsThirdText, skipThirdText, settingsNumber, settingsSecondNumber, settingsLastFlag);
 		else
 			settings = null;
 		// A limit of zero or less turns the limit switch off.

@@ -1139,7 +1139,7 @@ static class DeclarationPass
         }
 
         string[] parameters = null;
-        _g1712[] parameterInfos = null;
+        ParameterDetail[] parameterInfos = null;
 
         if (parameterText.Length > 0)
         {
@@ -1161,7 +1161,7 @@ static class DeclarationPass
 
             parameters = StringHelpers.SplitArguments(parameterText, ',');
 
-            parameterInfos = new _g1712[parameters.Length];
+            parameterInfos = new ParameterDetail[parameters.Length];
 
             ConvertParameters(ref line, openIndex, originalParameterText, parameters, parameterInfos, methodName, extraCode, lines, lineIndex, ref insertIndex, defaultValues,
                 className, baseClassNames, accessModifier, isPreScan, isPrototype, declarationKind, isIndexer, ref hasParamArray, functionPointers);
@@ -1952,7 +1952,7 @@ static class DeclarationPass
     /// Rewrites each entry of parameters, fills parameterInfos and defaultValues, and replaces the
     /// list in line only when some parameter changed. parameterInfos must be as long as parameters.
     /// </summary>
-    internal static void ConvertParameters(ref string line, int openIndex, string parameterText, string[] parameters, _g1712[] parameterInfos, string methodName, StringBuilder extraCode, List<string> lines, int lineIndex, ref int insertIndex, List<string> defaultValues, string className, List<string> baseClassNames, string accessModifier, bool isPreScan, bool isPrototype, LineCodeType declarationKind, bool isIndexer, ref bool hasParamArray, Dictionary<string, FunctionPointerSignature> functionPointers)
+    internal static void ConvertParameters(ref string line, int openIndex, string parameterText, string[] parameters, ParameterDetail[] parameterInfos, string methodName, StringBuilder extraCode, List<string> lines, int lineIndex, ref int insertIndex, List<string> defaultValues, string className, List<string> baseClassNames, string accessModifier, bool isPreScan, bool isPrototype, LineCodeType declarationKind, bool isIndexer, ref bool hasParamArray, Dictionary<string, FunctionPointerSignature> functionPointers)
     {
         string[] attributes = new string[parameters.Length];
 
@@ -1962,7 +1962,7 @@ static class DeclarationPass
 
         for (int index = 0; index < parameters.Length; index++)
         {
-            parameterInfos[index] = new _g1712();
+            parameterInfos[index] = new ParameterDetail();
 
             parameters[index] = parameters[index].Trim();
 

@@ -1104,7 +1104,7 @@ static partial class Statements
                 }
                 arguments[argumentIndex] = arguments[argumentIndex].Trim();
                 // Each argument position needs a recorded parameter at the same index.
-                _g1712 parameter = method.Parameters[argumentIndex];
+                ParameterDetail parameter = method.Parameters[argumentIndex];
 
                 if (parameter.IsInitializerList && arguments[argumentIndex].StartsWith("{")) {
                     // A brace initializer passed to an initializer-list parameter becomes "new
@@ -1129,7 +1129,7 @@ static partial class Statements
                 }
                 else {
                     string argument = arguments[argumentIndex];
-                    _g1695 variable;
+                    VariableDetail variable;
                     // An object passed by value is wrapped in a copy, for example "p" of type
                     // Point becomes "new Point(p)". This is skipped for pointer or reference
                     // parameters, for a method named like the variable's type, for the copy method
@@ -1241,7 +1241,7 @@ static partial class Statements
             qualifiedClassName = CurrentContext.QualifiedClassName;
         }
 
-        _g1695 variable = new _g1695(name, classKey, qualifiedClassName, isTemplateContext, isStatic, isConst, typeName, isGlobal, isPointer, isDoublePointer, accessibility, isArray, arrayRank, memberNamespace, defaultValue, isFunctionPointer, isFunctionPointerArray, functionPointerArrayRank, isVolatile, isTemplateParameter, templateArguments, declarationLineIndex, isExtern);
+        VariableDetail variable = new VariableDetail(name, classKey, qualifiedClassName, isTemplateContext, isStatic, isConst, typeName, isGlobal, isPointer, isDoublePointer, accessibility, isArray, arrayRank, memberNamespace, defaultValue, isFunctionPointer, isFunctionPointerArray, functionPointerArrayRank, isVolatile, isTemplateParameter, templateArguments, declarationLineIndex, isExtern);
 
         if (isLocal) {
             localVariables.Add(variable);
@@ -1252,7 +1252,7 @@ static partial class Statements
         // classVariables. Per-class lookups never see it.
         if (!useClassNameAsIs) {
             if (!classVariables.ContainsKey(qualifiedClassName)) {
-                classVariables.Add(qualifiedClassName, new List<_g1695>());
+                classVariables.Add(qualifiedClassName, new List<VariableDetail>());
             }
             classVariables[qualifiedClassName].Add(variable);
         }
@@ -1267,7 +1267,7 @@ static partial class Statements
     /// <summary>
     /// Records a method, keyed like RecordMemberDetail except that there are no locals.
     /// </summary>
-    public static void RecordMethodDetail(string methodName, string className, bool isTemplateContext, bool isStatic, bool isConst, bool isGlobal, bool isVariadic, bool hasDefaultArguments, string returnType, int minimumArgumentCount, int maximumArgumentCount, _g1712[] parameters, bool isAbstract, bool isOperator, bool isDestructor, string templateClause, string methodNamespace, string signature, ParameterType accessibility, bool isPointerReturn, bool isReferenceReturn, bool isFunctionPointerArray, int functionPointerArrayRank, bool isInline, int declarationLineIndex, bool isExtern, bool useClassNameAsIs)
+    public static void RecordMethodDetail(string methodName, string className, bool isTemplateContext, bool isStatic, bool isConst, bool isGlobal, bool isVariadic, bool hasDefaultArguments, string returnType, int minimumArgumentCount, int maximumArgumentCount, ParameterDetail[] parameters, bool isAbstract, bool isOperator, bool isDestructor, string templateClause, string methodNamespace, string signature, ParameterType accessibility, bool isPointerReturn, bool isReferenceReturn, bool isFunctionPointerArray, int functionPointerArrayRank, bool isInline, int declarationLineIndex, bool isExtern, bool useClassNameAsIs)
     {
         string classKey, qualifiedClassName;
         if (useClassNameAsIs) {
@@ -1341,13 +1341,13 @@ static partial class Statements
             searchClassName = className;
         }
 
-        List<_g1695> variables;
+        List<VariableDetail> variables;
         if (!classVariables.TryGetValue(lookupClassName, out variables)) {
             return;
         }
 
         for (int variableIndex = 0; variableIndex < variables.Count; variableIndex++) {
-            _g1695 variable = variables[variableIndex];
+            VariableDetail variable = variables[variableIndex];
             // Unlike methods, variables always carry TypeInfo, so it is read without a null check.
             if (!isPointerPass || variable.TypeInfo.RequiresPointerConversion || variable.TypeInfo.RequiresReferenceConversion) {
                 if (SymbolSearcher.IndexOf(statement, variable.Name, 0, false, true) != -1) {
@@ -1384,13 +1384,13 @@ static partial class Statements
         }
         enclosingClassName = enclosingClassName.Substring(0, enclosingClassName.LastIndexOf('.'));
 
-        List<_g1695> variables;
+        List<VariableDetail> variables;
         if (!classVariables.TryGetValue(enclosingClassName, out variables)) {
             return;
         }
 
         for (int variableIndex = 0; variableIndex < variables.Count; variableIndex++) {
-            _g1695 variable = variables[variableIndex];
+            VariableDetail variable = variables[variableIndex];
             if ((variable.IsStatic || variable.IsConst) && !variable.IsGlobal) {
                 if (!isPointerPass || variable.TypeInfo.RequiresPointerConversion || variable.TypeInfo.RequiresReferenceConversion) {
                     if (SymbolSearcher.IndexOf(statement, variable.Name, 0, false, true) != -1 && SymbolSearcher.IndexOf(searchableStatement, variable.Name, 0, false, true) != -1) {
@@ -1413,9 +1413,9 @@ static partial class Statements
             int lastDotIndex = qualifiedClassName.LastIndexOf('.');
             string enclosingClassName = qualifiedClassName.Substring(0, lastDotIndex);
             if (classVariables.ContainsKey(enclosingClassName)) {
-                List<_g1695> variables = classVariables[enclosingClassName];
+                List<VariableDetail> variables = classVariables[enclosingClassName];
                 for (int variableIndex = 0; variableIndex < variables.Count; variableIndex++) {
-                    _g1695 variable = variables[variableIndex];
+                    VariableDetail variable = variables[variableIndex];
                     if (variable.IsGlobal) {
                         if (!isPointerPass || variable.TypeInfo.RequiresPointerConversion || variable.TypeInfo.RequiresReferenceConversion) {
                             if (SymbolSearcher.IndexOf(statement, variable.Name, 0, false, true) != -1 && SymbolSearcher.IndexOf(searchableStatement, variable.Name, 0, false, true) != -1) {
@@ -1440,7 +1440,7 @@ static partial class Statements
     public static void ReplaceLocalVariables(ref string statement, string scopeName, string searchableStatement, ref bool isChanged, LineCodeType statementType, bool isAssignmentTarget, bool isDeclaration, bool isPointerPass)
     {
         for (int variableIndex = 0; variableIndex < localVariables.Count; variableIndex++) {
-            _g1695 variable = localVariables[variableIndex];
+            VariableDetail variable = localVariables[variableIndex];
             if (!isPointerPass || variable.TypeInfo.RequiresPointerConversion || variable.TypeInfo.RequiresReferenceConversion) {
                 string variableName = variable.Name;
                 if (SymbolSearcher.IndexOfKeyword(statement, variableName, 0, false, true) != -1 && SymbolSearcher.IndexOfKeyword(searchableStatement, variableName, 0, false, true) != -1) {
@@ -1481,11 +1481,11 @@ static partial class Statements
             int memberStartIndex = dotIndex + 1;
             string memberName = SymbolSearcher.GetLeadingIdentifier(statement.Substring(memberStartIndex));
             if (memberName.Length != 0) {
-                List<_g1695> variables = variablesByName.Get(memberName);
+                List<VariableDetail> variables = variablesByName.Get(memberName);
                 if (variables != null) {
                     int referenceIndex, matchStart, matchEnd;
                     string matchedText;
-                    foreach (_g1695 variable in variables) {
+                    foreach (VariableDetail variable in variables) {
                         if (!isPointerPass || variable.TypeInfo.RequiresPointerConversion || variable.TypeInfo.RequiresReferenceConversion) {
                             if ((referenceIndex = MemberReferenceFinder.FindMemberReference(statement, variable.Name, ResultIdentifierType.Global, memberStartIndex - 1, variable.IsGlobal, variable.NamespaceName, variable.QualifiedClassName, variable.TemplateArguments, out matchedText, searchClassName, out matchStart, out matchEnd, false, isDeclaration, CodeOrigin.UserCode)) == memberStartIndex) {
                                 ConvertVariableReference(ref statement, variable, matchedText, ref referenceIndex, ref matchStart, ref matchEnd, ref isChanged, statementType, isAssignmentTarget, isPointerPass);
@@ -1499,7 +1499,7 @@ static partial class Statements
         }
     }
 
-    private static void ConvertVariableReference(ref string statement, _g1695 variable, string matchedText, ref int referenceIndex, ref int matchStart, ref int matchEnd, ref bool isChanged, LineCodeType statementType, bool isAssignmentTarget, bool isPointerPass)
+    private static void ConvertVariableReference(ref string statement, VariableDetail variable, string matchedText, ref int referenceIndex, ref int matchStart, ref int matchEnd, ref bool isChanged, LineCodeType statementType, bool isAssignmentTarget, bool isPointerPass)
     {
         int originalMatchStart = matchStart;
         variable.TypeInfo.ApplyConversion(ref statement, matchedText, ref matchStart, ref matchEnd, ref isChanged, false, isPointerPass);
@@ -1637,9 +1637,9 @@ static partial class Statements
     /// Locals are removed by brace level through RemoveLocalVariables. The class tables are keyed
     /// by dot-qualified class name. The name indexes hold only non-static, non-const entries.
     /// </summary>
-    private static List<_g1695> localVariables = new List<_g1695>();
-    private static Dictionary<string, List<_g1695>> classVariables = new Dictionary<string, List<_g1695>>();
-    private static KeyedLists<_g1695> variablesByName = new KeyedLists<_g1695>();
+    private static List<VariableDetail> localVariables = new List<VariableDetail>();
+    private static Dictionary<string, List<VariableDetail>> classVariables = new Dictionary<string, List<VariableDetail>>();
+    private static KeyedLists<VariableDetail> variablesByName = new KeyedLists<VariableDetail>();
     private static Dictionary<string, List<MethodDetail>> classMethods = new Dictionary<string, List<MethodDetail>>();
     private static KeyedLists<MethodDetail> methodsByName = new KeyedLists<MethodDetail>();
     private static BaseClassAccessSpecifier classGlobalInheritance = BaseClassAccessSpecifier.NotApplicable;

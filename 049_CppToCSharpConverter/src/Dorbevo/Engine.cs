@@ -1061,7 +1061,7 @@ namespace Dorbevo
                                                                 if (parameters.Length > 0)
                                                                 {
                                                                     string[] parameterList = Strings.SplitArguments(parameters, ',');
-                                                                    _g1712[] convertedParameters = new _g1712[parameterList.Length];
+                                                                    ParameterDetail[] convertedParameters = new ParameterDetail[parameterList.Length];
                                                                     bool parametersChanged = false;
                                                                     DeclarationPass.ConvertParameters(ref line, openParen, Strings.GetInnerText(line, openParen, ArgumentGrouping.Round),
                                                                         parameterList, convertedParameters, "", mainText, lines, index, ref lastIndex, new List<string>(), "",

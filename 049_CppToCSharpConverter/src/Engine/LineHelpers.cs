@@ -32,7 +32,7 @@ internal static class BlockHelpers
 	}
 
 	// Locals declared deeper than braceLevel go out of scope.
-	internal static void RemoveLocalVariables(int braceLevel, List<_g1695> locals)
+	internal static void RemoveLocalVariables(int braceLevel, List<VariableDetail> locals)
 	{
 		locals.RemoveAll(v => v._g1706 > braceLevel);
 	}

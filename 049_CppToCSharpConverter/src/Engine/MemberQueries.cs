@@ -16,7 +16,7 @@ internal static class MemberQueries
 	/// <summary>
 	/// A derived class sees its base class's members: they are listed under it too.
 	/// </summary>
-	internal static void AssociateBaseClassWithVTable(string className, string baseClassName, string baseClassNameOnly, string templateClauses, Dictionary<string, List<string>> classesAndStatements, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
+	internal static void AssociateBaseClassWithVTable(string className, string baseClassName, string baseClassNameOnly, string templateClauses, Dictionary<string, List<string>> classesAndStatements, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
 	{
 		if (!classesAndStatements.ContainsKey(className))
 			classesAndStatements.Add(className, new List<string>());
@@ -27,7 +27,7 @@ internal static class MemberQueries
 	/// <summary>
 	/// The innermost variable of that name: a local first, then by name.
 	/// </summary>
-	internal static bool TryGetVariable(string expression, out _g1695 variable, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
+	internal static bool TryGetVariable(string expression, out VariableDetail variable, List<VariableDetail> locals, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName)
 	{
 		string name = LeadingName(expression);
 		variable = null;
@@ -37,14 +37,14 @@ internal static class MemberQueries
 					variable = locals[i];
 					return true;
 				}
-		List<_g1695> named = variablesByName != null ? variablesByName.Get(name) : null;
+		List<VariableDetail> named = variablesByName != null ? variablesByName.Get(name) : null;
 		if (named != null && named.Count > 0) {
 			variable = named[named.Count - 1];
 			return true;
 		}
 		if (classVariables != null)
-			foreach (List<_g1695> variables in classVariables.Values)
-				foreach (_g1695 candidate in variables)
+			foreach (List<VariableDetail> variables in classVariables.Values)
+				foreach (VariableDetail candidate in variables)
 					if (candidate.Name == name) {
 						variable = candidate;
 						return true;
@@ -52,15 +52,15 @@ internal static class MemberQueries
 		return false;
 	}
 
-	internal static bool IsVariable(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
+	internal static bool IsVariable(string expression, List<VariableDetail> locals, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName)
 	{
-		_g1695 variable;
+		VariableDetail variable;
 		return TryGetVariable(expression, out variable, locals, classVariables, variablesByName);
 	}
 
-	internal static string GetVariableTypeName(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
+	internal static string GetVariableTypeName(string expression, List<VariableDetail> locals, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName)
 	{
-		_g1695 variable;
+		VariableDetail variable;
 		return TryGetVariable(expression, out variable, locals, classVariables, variablesByName) ? variable.TypeInfo.TypeName : "";
 	}
 
@@ -89,10 +89,10 @@ internal static class MemberQueries
 		return null;
 	}
 
-	internal static bool TryGetVariableDetails(string expression, out string typeName, out string className, out string namespaceName, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
+	internal static bool TryGetVariableDetails(string expression, out string typeName, out string className, out string namespaceName, List<VariableDetail> locals, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName)
 	{
 		typeName = className = namespaceName = "";
-		_g1695 variable;
+		VariableDetail variable;
 		if (!TryGetVariable(expression, out variable, locals, classVariables, variablesByName))
 			return false;
 		typeName = variable.TypeInfo.TypeName;
@@ -105,33 +105,33 @@ internal static class MemberQueries
 	/// The type of an expression: of its variable, or the return type of its method; a member
 	/// access chain ("a.b") takes the last part's.
 	/// </summary>
-	internal static string GetExpressionType(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName, int startIndex)
+	internal static string GetExpressionType(string expression, List<VariableDetail> locals, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName, int startIndex)
 	{
 		return GetExpressionType(startIndex > 0 && startIndex < expression.Length ? expression.Substring(startIndex) : expression, locals, classVariables, variablesByName, classMethods, methodsByName);
 	}
 
-	internal static string GetExpressionType(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
+	internal static string GetExpressionType(string expression, List<VariableDetail> locals, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
 	{
 		string text = expression.Trim();
 		string type = BasicTypeInfo.GetExpressionType(text);
 		if (type.Length > 0)
 			return type;
-		_g1695 variable;
+		VariableDetail variable;
 		if (TryGetVariable(text, out variable, locals, classVariables, variablesByName))
 			return variable.TypeInfo.TypeName;
 		MethodDetail method = FindMethod(LeadingName(text), classMethods, methodsByName);
 		return method != null && method.ReturnTypeInfo != null ? method.ReturnTypeInfo.TypeName : "";
 	}
 
-	internal static bool IsPointerVariable(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
+	internal static bool IsPointerVariable(string expression, List<VariableDetail> locals, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName)
 	{
-		_g1695 variable;
+		VariableDetail variable;
 		return TryGetVariable(expression, out variable, locals, classVariables, variablesByName) && variable.TypeInfo.RequiresPointerConversion;
 	}
 
-	internal static bool IsArrayVariable(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName)
+	internal static bool IsArrayVariable(string expression, List<VariableDetail> locals, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName)
 	{
-		_g1695 variable;
+		VariableDetail variable;
 		return TryGetVariable(expression, out variable, locals, classVariables, variablesByName) && variable.TypeInfo._g1643;
 	}
 
@@ -152,23 +152,23 @@ internal static class MemberQueries
 		return false;
 	}
 
-	internal static bool IsFieldOfClass(string name, string className, Dictionary<string, List<_g1695>> classVariables)
+	internal static bool IsFieldOfClass(string name, string className, Dictionary<string, List<VariableDetail>> classVariables)
 	{
-		List<_g1695> variables;
+		List<VariableDetail> variables;
 		return classVariables.TryGetValue(className, out variables) && variables.Exists(v => v.Name == name);
 	}
 
-	internal static bool IsStaticFieldOfClass(string name, string className, Dictionary<string, List<_g1695>> classVariables)
+	internal static bool IsStaticFieldOfClass(string name, string className, Dictionary<string, List<VariableDetail>> classVariables)
 	{
-		List<_g1695> variables;
+		List<VariableDetail> variables;
 		return classVariables.TryGetValue(className, out variables) && variables.Exists(v => v.Name == name && v.IsStatic);
 	}
 
-	internal static bool IsClassVariable(string name, out bool isGlobal, Dictionary<string, List<_g1695>> classVariables)
+	internal static bool IsClassVariable(string name, out bool isGlobal, Dictionary<string, List<VariableDetail>> classVariables)
 	{
 		isGlobal = false;
-		foreach (List<_g1695> variables in classVariables.Values)
-			foreach (_g1695 variable in variables)
+		foreach (List<VariableDetail> variables in classVariables.Values)
+			foreach (VariableDetail variable in variables)
 				if (variable.Name == name) {
 					isGlobal = variable.IsGlobal;
 					return true;
@@ -182,22 +182,22 @@ internal static class MemberQueries
 		return TryGetMethodDetails(expression, out typeName, out className, out namespaceName, classMethods, methodsByName) ? typeName : "";
 	}
 
-	internal static bool IsLocalVariable(string name, List<_g1695> locals)
+	internal static bool IsLocalVariable(string name, List<VariableDetail> locals)
 	{
 		return locals.Exists(v => v.Name == name);
 	}
 
 	// A #define constant or a const variable.
-	internal static bool IsDefinedConstantOrEnumValue(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, string> definedConstants)
+	internal static bool IsDefinedConstantOrEnumValue(string expression, List<VariableDetail> locals, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName, Dictionary<string, string> definedConstants)
 	{
 		string name = LeadingName(expression);
 		if (definedConstants.ContainsKey(name) || CleanupPasses.Defines.ContainsKey(name))
 			return true;
-		_g1695 variable;
+		VariableDetail variable;
 		return TryGetVariable(name, out variable, locals, classVariables, variablesByName) && variable.IsConst;
 	}
 
-	internal static bool IsKnownIdentifier(string expression, List<_g1695> locals, Dictionary<string, List<_g1695>> classVariables, KeyedLists<_g1695> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
+	internal static bool IsKnownIdentifier(string expression, List<VariableDetail> locals, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName, Dictionary<string, List<MethodDetail>> classMethods, KeyedLists<MethodDetail> methodsByName)
 	{
 		return IsVariable(expression, locals, classVariables, variablesByName) || FindMethod(LeadingName(expression), classMethods, methodsByName) != null;
 	}

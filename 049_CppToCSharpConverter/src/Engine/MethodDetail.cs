@@ -3,7 +3,7 @@
 /// parameters and return type facts, as Statements.RecordMethodDetail hands them in.
 /// </summary>
 class MethodDetail {
-	internal MethodDetail(string name, string className, string qualifiedClassName, bool isTemplateContext, bool isStatic, bool isConst, bool isGlobal, bool isVariadic, bool hasDefaultArguments, string returnType, int minimumArgumentCount, int maximumArgumentCount, _g1712[] parameters, bool isAbstract, bool isOperator, bool isDestructor, string templateClause, string methodNamespace, string signature, ParameterType accessibility, bool isPointerReturn, bool isReferenceReturn, bool isFunctionPointerArray, int functionPointerArrayRank, bool isInline, int declarationLineIndex, bool isExtern) {
+	internal MethodDetail(string name, string className, string qualifiedClassName, bool isTemplateContext, bool isStatic, bool isConst, bool isGlobal, bool isVariadic, bool hasDefaultArguments, string returnType, int minimumArgumentCount, int maximumArgumentCount, ParameterDetail[] parameters, bool isAbstract, bool isOperator, bool isDestructor, string templateClause, string methodNamespace, string signature, ParameterType accessibility, bool isPointerReturn, bool isReferenceReturn, bool isFunctionPointerArray, int functionPointerArrayRank, bool isInline, int declarationLineIndex, bool isExtern) {
 		Name = name;
 		ClassName = className;
 		QualifiedClassName = qualifiedClassName;
@@ -18,7 +18,7 @@ class MethodDetail {
 		IsConstructor = name == className || className.EndsWith("." + name) || className.EndsWith("::" + name);
 		IsKeywordName = KeywordCheck.IsCSharpKeyword(name);
 		if (returnType.Length > 0)
-			ReturnTypeInfo = new _g1639(returnType, false, isPointerReturn, isReferenceReturn, accessibility, false, templateClause, "", false, 0, -1, false);
+			ReturnTypeInfo = new TypeDetail(returnType, false, isPointerReturn, isReferenceReturn, accessibility, false, templateClause, "", false, 0, -1, false);
 	}
 	internal string Name;
 	internal string ClassName;
@@ -31,7 +31,7 @@ class MethodDetail {
 	internal bool IsGlobal;
 	internal bool IsConstructor;
 	internal bool IsKeywordName;
-	internal _g1712[] Parameters;
-	internal _g1639 ReturnTypeInfo;
+	internal ParameterDetail[] Parameters;
+	internal TypeDetail ReturnTypeInfo;
 	internal string _g82 { get { return Name; } }
 }

@@ -1,8 +1,8 @@
 /// <summary>
-/// Readable names under which Statements reads _g1695 (VariableDetail): each maps to the field that
-/// the constructor argument in the same position fills.
+/// Readable names under which Statements reads VariableDetail: each maps to the field that the
+/// constructor argument in the same position fills.
 /// </summary>
-partial class _g1695 {
+partial class VariableDetail {
 	internal string Name { get { return _g82; } }
 	internal string QualifiedClassName { get { return _g1402; } }
 	internal bool IsStatic { get { return _g1700; } }
@@ -11,13 +11,13 @@ partial class _g1695 {
 	internal bool IsKeywordName { get { return _g1705; } }
 	internal string NamespaceName { get { return _g1709._g1641; } }
 	internal string TemplateArguments { get { return _g1702; } }
-	internal _g1639 TypeInfo { get { return _g1709; } }
+	internal TypeDetail TypeInfo { get { return _g1709; } }
 }
 
 /// <summary>
-/// Readable names of _g1712 (ParameterDetail).
+/// Readable names of ParameterDetail.
 /// </summary>
-partial class _g1712 {
+partial class ParameterDetail {
 	internal bool IsByRef { get { return _g1713; } set { _g1713 = value; } }
 	internal bool IsPointerOrReference { get { return _g1714; } set { _g1714 = value; } }
 	internal bool IsInitializerList { get { return _g1715; } set { _g1715 = value; } }
@@ -25,9 +25,9 @@ partial class _g1712 {
 }
 
 /// <summary>
-/// Readable names of _g1639, the type facts that VariableDetail.TypeInfo and MethodDetail.ReturnTypeInfo hold.
+/// Readable names of TypeDetail, the type facts that VariableDetail.TypeInfo and MethodDetail.ReturnTypeInfo hold.
 /// </summary>
-partial class _g1639 {
+partial class TypeDetail {
 	internal string TypeName { get { return _g1640; } }
 	internal bool RequiresPointerConversion { get { return _g1677; } }
 	internal bool RequiresReferenceConversion { get { return _g1678; } }

@@ -7,10 +7,10 @@ using System.Windows.Forms;
 /// Holds the type facts for one declared variable. _g1694 uses them to rewrite each use of that
 /// variable in a line.
 /// </summary>
-partial class _g1639 {
-	internal _g1639() {
+partial class TypeDetail {
+	internal TypeDetail() {
 	}
-	internal _g1639(string typeName, bool iteratorFlag, bool isPointer, bool isReference, ParameterType typeKind, bool isNullable, string templateArguments, string arrayBrackets, bool isArray, int arrayRank, int templateArgumentIndex, bool resolveFromTemplate) {
+	internal TypeDetail(string typeName, bool iteratorFlag, bool isPointer, bool isReference, ParameterType typeKind, bool isNullable, string templateArguments, string arrayBrackets, bool isArray, int arrayRank, int templateArgumentIndex, bool resolveFromTemplate) {
 		// The name returned by _g376 is used only when it is longer than the given name. Otherwise
 		// the given name is kept.
 		string expandedName = CompilationUnitManager.GetBaseTypeName(typeName);
@@ -181,7 +181,7 @@ partial class _g1639 {
 			// the recursion stops after one level.
 			_resolvingItemType = itemTypeName == shortName || itemTypeName.EndsWith("." + shortName);
 			ParameterType itemKind = CompilationUnitManager.GetTypeKind(itemTypeName);
-			_g1688 = new _g1639(itemTypeName, false, false, false, itemKind, false, itemTemplateArguments, itemArrayBrackets, false, 0, -1, false);
+			_g1688 = new TypeDetail(itemTypeName, false, false, false, itemKind, false, itemTemplateArguments, itemArrayBrackets, false, 0, -1, false);
 			_resolvingItemType = false;
 		}
 		// _g1685 is true when either an element type (_g1689) or indexers (_g1687) are known.
@@ -233,9 +233,9 @@ partial class _g1639 {
 	internal bool _g1685;
 	internal List<IndexerInfo> _g1686;
 	internal bool _g1687;
-	internal _g1639 _g1688;
+	internal TypeDetail _g1688;
 	internal bool _g1689;
-	internal _g1639 _g1690;
+	internal TypeDetail _g1690;
 	/// <summary>
 	/// _g1689 stays true only when IsIndexedCollection accepts the name and GetElementType yields a non-empty element
 	/// type. The element info it builds has no template index (-1).
@@ -253,7 +253,7 @@ partial class _g1639 {
 			string elementArrayBrackets;
 			CodeHelpers.SplitTypeName(elementType, out elementTypeName, out elementTemplateArguments, out elementArrayBrackets);
 			ParameterType elementKind = CompilationUnitManager.GetTypeKind(elementTypeName);
-			_g1690 = new _g1639(elementTypeName, false, false, false, elementKind, false, elementTemplateArguments, elementArrayBrackets, false, 0, -1, false);
+			_g1690 = new TypeDetail(elementTypeName, false, false, false, elementKind, false, elementTemplateArguments, elementArrayBrackets, false, 0, -1, false);
 		}
 	}
 	/// <summary>
@@ -261,7 +261,7 @@ partial class _g1639 {
 	/// through each trailing [..], widening expression and end as it goes.
 	/// </summary>
 	internal void _g1694(ref string line, string templateArguments, ref int start, ref int end, ref bool handled, bool skipStatementChecks, bool pointerOperationsOnly) {
-		_g1639 info;
+		TypeDetail info;
 		// The variable's type comes from the template argument at _g1648. An empty argument at
 		// that index leaves the line unchanged. With no template arguments, this instance is used.
 		if (_g1648 > -1) {
@@ -273,7 +273,7 @@ partial class _g1639 {
 					string argumentArrayBrackets;
 					CodeHelpers.SplitTypeName(argument, out argumentTypeName, out argumentTemplateArguments, out argumentArrayBrackets);
 					ParameterType argumentKind = CompilationUnitManager.GetTypeKind(argumentTypeName);
-					info = new _g1639(argumentTypeName, false, false, false, argumentKind, false, argumentTemplateArguments, argumentArrayBrackets, false, 0, -1, false);
+					info = new TypeDetail(argumentTypeName, false, false, false, argumentKind, false, argumentTemplateArguments, argumentArrayBrackets, false, 0, -1, false);
 				} else {
 					return;
 				}
@@ -282,7 +282,7 @@ partial class _g1639 {
 			}
 		} else if (_g1649) {
 			string resolvedArguments = Statements.GetExpressionType(templateArguments);
-			info = new _g1639(_g1640, _g1661, _g1677, _g1678, _g1674, _g1673, resolvedArguments, _g1645, false, 0, -1, false);
+			info = new TypeDetail(_g1640, _g1661, _g1677, _g1678, _g1674, _g1673, resolvedArguments, _g1645, false, 0, -1, false);
 		} else {
 			info = this;
 		}
@@ -476,7 +476,7 @@ partial class _g1639 {
 	/// The order matters. _g1439 runs first, then for bracketed arrays "]=" gets a space, then the
 	/// assignment is rewritten.
 	/// </summary>
-	private void _convertValue(ref string line, _g1639 info, string name, ref int start, ref int end) {
+	private void _convertValue(ref string line, TypeDetail info, string name, ref int start, ref int end) {
 		CodeHelpers._g1439(ref line, name);
 		if (info._g1646) {
 			StringHelpers.ReplaceAll(ref line, "]=", "] =", true);

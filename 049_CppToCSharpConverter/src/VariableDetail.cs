@@ -2,10 +2,10 @@ using System.Windows.Forms;
 /// <summary>
 /// One declared variable, with its scope flags and type info.
 /// </summary>
-partial class _g1695 {
-	private _g1695() {
+partial class VariableDetail {
+	private VariableDetail() {
 	}
-	internal _g1695(string name, string qualifiedName, string declaration, bool isStatic, bool isMember, bool isConst, string typeName, bool isParameter, bool isPointer, bool isReference, ParameterType typeKind, bool isLocal, int depth, string templateArguments, string arrayBrackets, bool isNullable, bool isArray, int arrayRank, bool iteratorFlag, bool isGlobal, string extra, int templateArgumentIndex, bool resolveFromTemplate) {
+	internal VariableDetail(string name, string qualifiedName, string declaration, bool isStatic, bool isMember, bool isConst, string typeName, bool isParameter, bool isPointer, bool isReference, ParameterType typeKind, bool isLocal, int depth, string templateArguments, string arrayBrackets, bool isNullable, bool isArray, int arrayRank, bool iteratorFlag, bool isGlobal, string extra, int templateArgumentIndex, bool resolveFromTemplate) {
 		_g82 = name;
 		_g314 = qualifiedName;
 		_g1402 = declaration;
@@ -19,7 +19,7 @@ partial class _g1695 {
 		_g1705 = KeywordCheck.IsCSharpKeyword(name) && (!isMember || name != "this" && name != "base");
 		_g1706 = depth;
 		_g1707 = isGlobal;
-		_g1709 = new _g1639(typeName, iteratorFlag, isPointer, isReference, typeKind, isNullable, templateArguments, arrayBrackets, isArray, arrayRank, templateArgumentIndex, resolveFromTemplate);
+		_g1709 = new TypeDetail(typeName, iteratorFlag, isPointer, isReference, typeKind, isNullable, templateArguments, arrayBrackets, isArray, arrayRank, templateArgumentIndex, resolveFromTemplate);
 	}
 	internal string _g82;
 	internal string _g314;
@@ -33,14 +33,14 @@ partial class _g1695 {
 	internal bool _g1705;
 	internal int _g1706;
 	internal bool _g1707;
-	internal _g1639 _g1709;
+	internal TypeDetail _g1709;
 	/// <summary>
 	/// The copy shares _g1709 with this instance. A change made through either instance's _g1709 is
 	/// seen by both.
 	/// </summary>
-	internal _g1695 _g166 {
+	internal VariableDetail Clone {
 		get {
-			_g1695 copy = new _g1695();
+			VariableDetail copy = new VariableDetail();
 			copy._g82 = _g82;
 			copy._g314 = _g314;
 			copy._g1402 = _g1402;
