@@ -19,67 +19,67 @@ partial class TypeDetail {
 		} else {
 			_g1640 = typeName;
 		}
-		_g1641 = templateArguments;
-		_g1648 = templateArgumentIndex;
-		_g1649 = resolveFromTemplate;
+		TemplateArguments = templateArguments;
+		TemplateArgumentIndex = templateArgumentIndex;
+		ResolveFromTemplate = resolveFromTemplate;
 		// The out arguments set _g1651, _g1658, _g1656 and _g1663. The returned key then selects
-		// the conversion list in _g1642.
-		string conversionKey = DeclarationHelpers._g993(_g1640, _g1641, out _g1651, out _g1658, out _g1656, out _g1663);
-		_g1642 = MemberReplacements.GetMemberReplacements(conversionKey, _g1641.Length > 0);
+		// the conversion list in Replacements.
+		string conversionKey = DeclarationHelpers._g993(_g1640, TemplateArguments, out _g1651, out _g1658, out _g1656, out _g1663);
+		Replacements = MemberReplacements.GetMemberReplacements(conversionKey, TemplateArguments.Length > 0);
 		if (isArray) {
-			_g1643 = true;
-			_g1644 = arrayRank;
+			IsArray = true;
+			ArrayRank = arrayRank;
 		} else if (arrayBrackets.Length > 0) {
-			_g1643 = true;
-			_g1646 = true;
+			IsArray = true;
+			HasArrayBrackets = true;
 			// For bracket text, the rank is one more than what CountOf returns for the "]["
 			// separator.
-			_g1644 = 1 + StringHelpers.CountOf(arrayBrackets, "][", false);
-			// A comma inside the brackets sets _g1647. _g1694 acts on that flag only when a '['
+			ArrayRank = 1 + StringHelpers.CountOf(arrayBrackets, "][", false);
+			// A comma inside the brackets sets IsMultiDimensional. _g1694 acts on that flag only when a '['
 			// follows the expression.
-			_g1647 = arrayBrackets.Contains(",");
-			_g1645 = arrayBrackets;
+			IsMultiDimensional = arrayBrackets.Contains(",");
+			ArrayBrackets = arrayBrackets;
 		} else {
-			_g1643 = false;
+			IsArray = false;
 		}
-		_g1674 = typeKind;
-		_g1673 = isNullable;
-		// Nullable always implies _g1675, whatever the base type.
-		if (_g1673) {
-			_g1675 = true;
+		TypeKind = typeKind;
+		IsNullable = isNullable;
+		// Nullable always implies CanBeNull, whatever the base type.
+		if (IsNullable) {
+			CanBeNull = true;
 		}
 		equivalenttype basicType = BasicTypeInfo.GetBasicType(typeName);
-		_g1665 = BasicTypeInfo.IsIntegerType(basicType);
-		if (_g1665) {
-			_g1666 = basicType == equivalenttype.Byte || basicType == equivalenttype.SByte;
+		IsInteger = BasicTypeInfo.IsIntegerType(basicType);
+		if (IsInteger) {
+			IsByte = basicType == equivalenttype.Byte || basicType == equivalenttype.SByte;
 			// _g1667 is only evaluated for non-byte integers, so it stays false for Byte and
 			// SByte.
-			if (!_g1666) {
+			if (!IsByte) {
 				_g1667 = basicType == equivalenttype.Long || basicType == equivalenttype.UnsignedLong || basicType == equivalenttype.UnsignedInt;
 			}
 		} else {
 			switch (basicType) {
 			case equivalenttype.Double:
-				_g1669 = true;
+				IsDouble = true;
 				break;
 			case equivalenttype.Float:
-				_g1670 = true;
+				IsFloat = true;
 				break;
-			// String sets both _g1668 and _g1675.
+			// String sets both IsString and CanBeNull.
 			case equivalenttype.String:
-				_g1668 = true;
-				_g1675 = true;
+				IsString = true;
+				CanBeNull = true;
 				break;
 			case equivalenttype.Boolean:
-				_g1671 = true;
+				IsBoolean = true;
 				break;
 			default:
 				if (typeName == "System.Numerics.Complex") {
-					_g1672 = true;
-				} else if (!_g1673) {
-					_g1676 = CompilationUnitManager.IsValueStruct(typeName);
-					if (!_g1676) {
-						_g1675 = !OutputLanguage.IsValueType(typeName);
+					IsComplex = true;
+				} else if (!IsNullable) {
+					IsValueStruct = CompilationUnitManager.IsValueStruct(typeName);
+					if (!IsValueStruct) {
+						CanBeNull = !OutputLanguage.IsValueType(typeName);
 						CompilationUnitManager.GetOperatorFlags(typeName, out HasNotOperator, out HasDereferenceOperator, out HasArrowOperator);
 					}
 				}
@@ -112,39 +112,39 @@ partial class TypeDetail {
 			}
 			switch (resolvedName) {
 			case "ClassicVector":
-				_g1650 = true;
+				IsVector = true;
 				break;
 			case "ClassicLinkedList":
-				_g1652 = true;
+				IsLinkedList = true;
 				break;
 			case "ClassicQueue":
-				_g1653 = true;
+				IsQueue = true;
 				break;
 			case "ClassicStack":
-				_g1654 = true;
+				IsStack = true;
 				break;
 			case "ClassicMap":
-				_g1655 = true;
+				IsMap = true;
 				break;
 			case "ClassicSet":
-				_g1657 = true;
+				IsSet = true;
 				break;
 			case "ClassicVectorIterator":
 			case "ClassicQueueIterator":
 			case "ClassicLinkedListIterator":
 			case "ClassicStackIterator":
 			case "ClassicSetIterator":
-				_g1659 = true;
+				IsIterator = true;
 				break;
 			case "ClassicMapIterator":
-				_g1659 = true;
-				_g1662 = true;
+				IsIterator = true;
+				IsMapIterator = true;
 				break;
 			case "CharEnumerator":
-				_g1660 = true;
+				IsCharEnumerator = true;
 				break;
 			case "System.Exception":
-				_g1664 = true;
+				IsException = true;
 				break;
 			}
 			// _g1661 is only assigned when the basic type is Unknown. Otherwise it keeps its
@@ -153,99 +153,99 @@ partial class TypeDetail {
 			// StringBuilder gets one indexer named "Item" of type char, even when CompilationUnitManager lists
 			// none.
 			if (typeName == "System.Text.StringBuilder" || typeName == "StringBuilder") {
-				_g1687 = true;
-				_g1686 = new List<IndexerInfo>();
-				_g1686.Add(new IndexerInfo("Item", 1, "char"));
+				HasIndexer = true;
+				Indexers = new List<IndexerInfo>();
+				Indexers.Add(new IndexerInfo("Item", 1, "char"));
 			} else if (CompilationUnitManager.HasIndexer(typeName)) {
-				_g1687 = true;
+				HasIndexer = true;
 				List<IndexerInfo> indexers = CompilationUnitManager.GetIndexers(typeName);
 				if (indexers != null) {
-					_g1686 = new List<IndexerInfo>();
+					Indexers = new List<IndexerInfo>();
 					foreach (IndexerInfo indexer in indexers) {
-						_g1686.Add(new IndexerInfo(indexer.Name, indexer.ParameterCount, indexer.DefinitionPrefix));
+						Indexers.Add(new IndexerInfo(indexer.Name, indexer.ParameterCount, indexer.DefinitionPrefix));
 					}
 				}
 			}
 		}
 		// When template arguments are present, the item type is not built from an indexer.
 		if (templateArguments.Length > 0) {
-			_g1693();
-		} else if (_g1686 != null && !_resolvingItemType) {
+			ResolveElementType();
+		} else if (Indexers != null && !_resolvingItemType) {
 			string itemTypeName;
 			string itemTemplateArguments;
 			string itemArrayBrackets;
-			CodeHelpers.SplitTypeName(_g1686[0].DefinitionPrefix, out itemTypeName, out itemTemplateArguments, out itemArrayBrackets);
+			CodeHelpers.SplitTypeName(Indexers[0].DefinitionPrefix, out itemTypeName, out itemTemplateArguments, out itemArrayBrackets);
 			string shortName = StringHelpers.GetShortTypeName(_g1640);
 			// _resolvingItemType is static and is set before the nested construction. If the
 			// indexer's item type names this same type, the nested instance skips this branch, so
 			// the recursion stops after one level.
 			_resolvingItemType = itemTypeName == shortName || itemTypeName.EndsWith("." + shortName);
 			ParameterType itemKind = CompilationUnitManager.GetTypeKind(itemTypeName);
-			_g1688 = new TypeDetail(itemTypeName, false, false, false, itemKind, false, itemTemplateArguments, itemArrayBrackets, false, 0, -1, false);
+			ItemTypeDetail = new TypeDetail(itemTypeName, false, false, false, itemKind, false, itemTemplateArguments, itemArrayBrackets, false, 0, -1, false);
 			_resolvingItemType = false;
 		}
-		// _g1685 is true when either an element type (_g1689) or indexers (_g1687) are known.
-		_g1685 = _g1689 || _g1687;
+		// IsIndexable is true when either an element type (HasElementType) or indexers (HasIndexer) are known.
+		IsIndexable = HasElementType || HasIndexer;
 	}
 	private static bool _resolvingItemType;
 	internal string _g1640 = "";
-	internal string _g1641 = "";
-	internal List<MemberReplacement> _g1642;
-	internal bool _g1643;
-	internal int _g1644;
-	internal string _g1645 = "";
-	internal bool _g1646;
-	internal bool _g1647;
-	internal int _g1648 = -1;
-	internal bool _g1649;
-	internal bool _g1650;
+	internal string TemplateArguments = "";
+	internal List<MemberReplacement> Replacements;
+	internal bool IsArray;
+	internal int ArrayRank;
+	internal string ArrayBrackets = "";
+	internal bool HasArrayBrackets;
+	internal bool IsMultiDimensional;
+	internal int TemplateArgumentIndex = -1;
+	internal bool ResolveFromTemplate;
+	internal bool IsVector;
 	internal bool _g1651;
-	internal bool _g1652;
-	internal bool _g1653;
-	internal bool _g1654;
-	internal bool _g1655;
+	internal bool IsLinkedList;
+	internal bool IsQueue;
+	internal bool IsStack;
+	internal bool IsMap;
 	internal bool _g1656;
-	internal bool _g1657;
+	internal bool IsSet;
 	internal bool _g1658;
-	internal bool _g1659;
-	internal bool _g1660;
+	internal bool IsIterator;
+	internal bool IsCharEnumerator;
 	internal bool _g1661;
-	internal bool _g1662;
+	internal bool IsMapIterator;
 	internal bool _g1663;
-	internal bool _g1664;
-	internal bool _g1665;
-	internal bool _g1666;
+	internal bool IsException;
+	internal bool IsInteger;
+	internal bool IsByte;
 	internal bool _g1667;
-	internal bool _g1668;
-	internal bool _g1669;
-	internal bool _g1670;
-	internal bool _g1671;
-	internal bool _g1672;
-	internal bool _g1673;
-	internal ParameterType _g1674;
-	internal bool _g1675;
-	internal bool _g1676;
+	internal bool IsString;
+	internal bool IsDouble;
+	internal bool IsFloat;
+	internal bool IsBoolean;
+	internal bool IsComplex;
+	internal bool IsNullable;
+	internal ParameterType TypeKind;
+	internal bool CanBeNull;
+	internal bool IsValueStruct;
 	internal bool _g1677;
 	internal bool _g1678;
 	internal bool HasNotOperator;
 	internal bool HasDereferenceOperator;
 	internal bool HasArrowOperator;
-	internal bool _g1685;
-	internal List<IndexerInfo> _g1686;
-	internal bool _g1687;
-	internal TypeDetail _g1688;
-	internal bool _g1689;
-	internal TypeDetail _g1690;
+	internal bool IsIndexable;
+	internal List<IndexerInfo> Indexers;
+	internal bool HasIndexer;
+	internal TypeDetail ItemTypeDetail;
+	internal bool HasElementType;
+	internal TypeDetail ElementTypeDetail;
 	/// <summary>
-	/// _g1689 stays true only when IsIndexedCollection accepts the name and GetElementType yields a non-empty element
+	/// HasElementType stays true only when IsIndexedCollection accepts the name and GetElementType yields a non-empty element
 	/// type. The element info it builds has no template index (-1).
 	/// </summary>
-	internal void _g1693() {
-		_g1689 = DeclarationHelpers.IsIndexedCollection(_g1640);
-		if (_g1689) {
-			string elementType = CodeHelpers.GetElementType(_g1641);
+	internal void ResolveElementType() {
+		HasElementType = DeclarationHelpers.IsIndexedCollection(_g1640);
+		if (HasElementType) {
+			string elementType = CodeHelpers.GetElementType(TemplateArguments);
 			if (elementType.Length == 0) {
-				_g1689 = false;
+				HasElementType = false;
 				return;
 			}
 			string elementTypeName;
@@ -253,7 +253,7 @@ partial class TypeDetail {
 			string elementArrayBrackets;
 			CodeHelpers.SplitTypeName(elementType, out elementTypeName, out elementTemplateArguments, out elementArrayBrackets);
 			ParameterType elementKind = CompilationUnitManager.GetTypeKind(elementTypeName);
-			_g1690 = new TypeDetail(elementTypeName, false, false, false, elementKind, false, elementTemplateArguments, elementArrayBrackets, false, 0, -1, false);
+			ElementTypeDetail = new TypeDetail(elementTypeName, false, false, false, elementKind, false, elementTemplateArguments, elementArrayBrackets, false, 0, -1, false);
 		}
 	}
 	/// <summary>
@@ -262,11 +262,11 @@ partial class TypeDetail {
 	/// </summary>
 	internal void _g1694(ref string line, string templateArguments, ref int start, ref int end, ref bool handled, bool skipStatementChecks, bool pointerOperationsOnly) {
 		TypeDetail info;
-		// The variable's type comes from the template argument at _g1648. An empty argument at
+		// The variable's type comes from the template argument at TemplateArgumentIndex. An empty argument at
 		// that index leaves the line unchanged. With no template arguments, this instance is used.
-		if (_g1648 > -1) {
+		if (TemplateArgumentIndex > -1) {
 			if (templateArguments.Length > 0) {
-				string argument = Statements.GetExpressionType(templateArguments, _g1648);
+				string argument = Statements.GetExpressionType(templateArguments, TemplateArgumentIndex);
 				if (argument.Length > 0) {
 					string argumentTypeName;
 					string argumentTemplateArguments;
@@ -280,9 +280,9 @@ partial class TypeDetail {
 			} else {
 				info = this;
 			}
-		} else if (_g1649) {
+		} else if (ResolveFromTemplate) {
 			string resolvedArguments = Statements.GetExpressionType(templateArguments);
-			info = new TypeDetail(_g1640, _g1661, _g1677, _g1678, _g1674, _g1673, resolvedArguments, _g1645, false, 0, -1, false);
+			info = new TypeDetail(_g1640, _g1661, _g1677, _g1678, TypeKind, IsNullable, resolvedArguments, ArrayBrackets, false, 0, -1, false);
 		} else {
 			info = this;
 		}
@@ -297,15 +297,15 @@ partial class TypeDetail {
 		}
 		string expression = line.Substring(start, end - start);
 		bool firstPass = true;
-		// The first pass uses the chosen info. Later passes step into _g1690 or _g1688 and stop at
+		// The first pass uses the chosen info. Later passes step into ElementTypeDetail or ItemTypeDetail and stop at
 		// the first missing or unmatched '['.
-		while (firstPass || (info._g1689 || info._g1688 != null)) {
+		while (firstPass || (info.HasElementType || info.ItemTypeDetail != null)) {
 			if (firstPass) {
 				firstPass = false;
 				if (!skipStatementChecks) {
 					// The bracket text is passed to ReplaceAll with "][" and ", ". The result is
 					// written back over the original span.
-					if (info._g1647 && StringHelpers.NextNonSpaceChar(line, end) == '[') {
+					if (info.IsMultiDimensional && StringHelpers.NextNonSpaceChar(line, end) == '[') {
 						int openIndex = line.IndexOf('[', end);
 						int closeIndex = StringHelpers.GetLastClosingIndex(line, openIndex, ArgumentGrouping.Square);
 						if (closeIndex > -1) {
@@ -315,7 +315,7 @@ partial class TypeDetail {
 							StringHelpers.ReplaceRange(ref line, openIndex, brackets.Length, replacement);
 						}
 					}
-					if (info._g1673 && !info._g1677 && StringHelpers.NextNonSpaceChar(line, end) == '[') {
+					if (info.IsNullable && !info._g1677 && StringHelpers.NextNonSpaceChar(line, end) == '[') {
 						int openIndex = line.IndexOf('[', end);
 						int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Square);
 						// The closing bracket must be followed by "=". Then _g114 takes over the
@@ -326,11 +326,11 @@ partial class TypeDetail {
 						}
 					}
 				}
-			} else if (info._g1689) {
-				if (info._g1690 == null) {
+			} else if (info.HasElementType) {
+				if (info.ElementTypeDetail == null) {
 					return;
 				}
-				info = info._g1690;
+				info = info.ElementTypeDetail;
 				if (end >= line.Length || StringHelpers.NextNonSpaceChar(line, end) != '[') {
 					break;
 				}
@@ -341,8 +341,8 @@ partial class TypeDetail {
 				}
 				expression += line.Substring(end, 1 + closeIndex - end);
 				end = closeIndex + 1;
-			} else if (info._g1688 != null) {
-				info = info._g1688;
+			} else if (info.ItemTypeDetail != null) {
+				info = info.ItemTypeDetail;
 				if (end >= line.Length || StringHelpers.NextNonSpaceChar(line, end) != '[') {
 					break;
 				}
@@ -369,12 +369,12 @@ partial class TypeDetail {
 					}
 				}
 			} else {
-				if (info._g1674 == ParameterType.RefCLIType) {
+				if (info.TypeKind == ParameterType.RefCLIType) {
 					ExpressionConverter._g115(ref line, expression, ref start, ref end);
 				} else {
 					_convertValue(ref line, info, expression, ref start, ref end);
 				}
-				if (info._g1643) {
+				if (info.IsArray) {
 					if (end >= line.Length) {
 						break;
 					}
@@ -390,31 +390,31 @@ partial class TypeDetail {
 					}
 					// GetClosingIndex gets the rank, so the closing bracket found can span several
 					// dimensions.
-					int closeIndex = CodeHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Square, info._g1644);
+					int closeIndex = CodeHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Square, info.ArrayRank);
 					if (closeIndex <= -1) {
 						break;
 					}
 					end = closeIndex + 1;
 					expression += line.Substring(openIndex, 1 + closeIndex - openIndex);
 				}
-				// A matching conversion from _g1642 completes the rewrite.
-				if (info._g1642 != null && MemberReplacements.ReplaceMemberAccess(ref line, info._g1642, expression, ref start, ref end)) {
+				// A matching conversion from Replacements completes the rewrite.
+				if (info.Replacements != null && MemberReplacements.ReplaceMemberAccess(ref line, info.Replacements, expression, ref start, ref end)) {
 					return;
 				}
-				if (info._g1665) {
+				if (info.IsInteger) {
 					ExpressionConverter.ConvertIntegerCondition(ref line, expression, ref start, ref end);
 					if (info._g1667) {
 						ExpressionConverter._g156(ref line, ref start, ref end);
-					} else if (info._g1666) {
+					} else if (info.IsByte) {
 						ExpressionConverter._g130(ref line, expression, info._g1640, end);
 					}
-				} else if (info._g1669) {
+				} else if (info.IsDouble) {
 					ExpressionConverter.AddTruthComparison(ref line, expression, "0", "", false, ref start, ref end);
-				} else if (info._g1675) {
+				} else if (info.CanBeNull) {
 					ExpressionConverter.AddTruthComparison(ref line, expression, "null", "", info.HasNotOperator, ref start, ref end);
-				} else if (info._g1676) {
+				} else if (info.IsValueStruct) {
 					ExpressionConverter._g141(ref line, expression, ref start, ref end);
-				} else if (info._g1670) {
+				} else if (info.IsFloat) {
 					ExpressionConverter.AddTruthComparison(ref line, expression, "0F", "", false, ref start, ref end);
 					CodeHelpers._g1439(ref line, expression);
 					// end + 3 skips " = ". The "F;" suffix is added only when NeedsFloatSuffix accepts the
@@ -427,14 +427,14 @@ partial class TypeDetail {
 						}
 					}
 				}
-				if (info._g1673) {
+				if (info.IsNullable) {
 					if (!skipStatementChecks) {
 						ExpressionConverter._g124(ref line, expression, new TypeIsAnIntegerType(BasicTypeInfo.IsIntegerType), start, end);
 					}
 					ExpressionConverter.AddTruthComparison(ref line, expression, "null", "", false, ref start, ref end);
 				}
 				if (!skipStatementChecks) {
-					if (info._g1674 == ParameterType.RefCLIType || info._g1674 == ParameterType.ClassicType) {
+					if (info.TypeKind == ParameterType.RefCLIType || info.TypeKind == ParameterType.ClassicType) {
 						// A bare "delete x;" becomes a null check plus Dispose. start and end are
 						// moved to the last occurrence of the expression.
 						if (line.Trim() == "delete " + expression + ";") {
@@ -446,27 +446,27 @@ partial class TypeDetail {
 						}
 					}
 				}
-				if (info._g1671) {
+				if (info.IsBoolean) {
 					ExpressionConverter.ConvertIntegerToBool(ref line, expression, end);
-				} else if (info._g1672) {
+				} else if (info.IsComplex) {
 					FunctionTranslator.TranslateComplexFunctions(ref line, expression, ref start, ref end);
-				} else if (info._g1668) {
+				} else if (info.IsString) {
 					FunctionTranslator.TranslateStringMethods(ref line, expression, ref start, ref end);
-				} else if (info._g1650) {
-					FunctionTranslator.TranslateVectorMethods(ref line, expression, info._g1641, ref start, ref end);
-				} else if (info._g1652) {
+				} else if (info.IsVector) {
+					FunctionTranslator.TranslateVectorMethods(ref line, expression, info.TemplateArguments, ref start, ref end);
+				} else if (info.IsLinkedList) {
 					FunctionTranslator.TranslateListMethods(ref line, ref start, ref end);
-				} else if (info._g1653) {
+				} else if (info.IsQueue) {
 					FunctionTranslator.TranslateQueueMethods(ref line, ref start, ref end);
-				} else if (info._g1654) {
+				} else if (info.IsStack) {
 					FunctionTranslator.TranslateStackMethods(ref line, ref start, ref end);
-				} else if (info._g1655) {
-					FunctionTranslator.TranslateMapMethods(ref line, expression, info._g1641, ref start, ref end);
-				} else if (info._g1657) {
-					FunctionTranslator.TranslateSetMethods(ref line, expression, info._g1641, ref start, ref end);
-				} else if (info._g1659 || info._g1660) {
-					FunctionTranslator.TranslateIteratorUsage(ref line, expression, info._g1661, info._g1662, ref start, ref end);
-				} else if (info._g1664) {
+				} else if (info.IsMap) {
+					FunctionTranslator.TranslateMapMethods(ref line, expression, info.TemplateArguments, ref start, ref end);
+				} else if (info.IsSet) {
+					FunctionTranslator.TranslateSetMethods(ref line, expression, info.TemplateArguments, ref start, ref end);
+				} else if (info.IsIterator || info.IsCharEnumerator) {
+					FunctionTranslator.TranslateIteratorUsage(ref line, expression, info._g1661, info.IsMapIterator, ref start, ref end);
+				} else if (info.IsException) {
 					FunctionTranslator.TranslateExceptionMethods(ref line, end);
 				}
 			}
@@ -478,33 +478,33 @@ partial class TypeDetail {
 	/// </summary>
 	private void _convertValue(ref string line, TypeDetail info, string name, ref int start, ref int end) {
 		CodeHelpers._g1439(ref line, name);
-		if (info._g1646) {
+		if (info.HasArrayBrackets) {
 			StringHelpers.ReplaceAll(ref line, "]=", "] =", true);
 		}
 		bool assignmentConverted = false;
-		if (info._g1677 || info._g1668 || info._g1646) {
-			if (info._g1646) {
+		if (info._g1677 || info.IsString || info.HasArrayBrackets) {
+			if (info.HasArrayBrackets) {
 				DeclarationHelpers._g927(ref line, name, start);
 				DeclarationHelpers.PointerToElement(ref line, name, ref start, ref end);
 			} else if (line.Substring(end).StartsWith(" = &")) {
 				StringHelpers.ReplaceRange(ref line, end, " = &".Length, " = ");
 			}
 			assignmentConverted = DeclarationHelpers.RemovePointerMark(ref line, name, ref start, ref end);
-			if (info._g1646) {
+			if (info.HasArrayBrackets) {
 				DeclarationHelpers.RemoveAddressOf(ref line, name, ref start, ref end);
 			}
 		}
-		if (!info._g1668 && !info._g1646) {
+		if (!info.IsString && !info.HasArrayBrackets) {
 			// Pointers are only re-declared after RemovePointerMark has converted their assignment, unless the
 			// name is this or base.
 			if (assignmentConverted || !info._g1677 || name == "this" || name == "base") {
 				// Spaces are removed before the name+"=" test, so "x = 1" and "x=1" both match.
-				if (MiscOptions.DetectCopyAssignment && !info._g1668 && !info._g1673 && StringHelpers.StartsWithKeyword(line.TrimStart().Replace(" ", ""), name + "=", false, true)) {
-					DeclarationHelpers.ConvertCopyAssignment(ref line, info._g1674, info._g1640, info._g1641);
+				if (MiscOptions.DetectCopyAssignment && !info.IsString && !info.IsNullable && StringHelpers.StartsWithKeyword(line.TrimStart().Replace(" ", ""), name + "=", false, true)) {
+					DeclarationHelpers.ConvertCopyAssignment(ref line, info.TypeKind, info._g1640, info.TemplateArguments);
 				}
 			}
 		}
-		if (info._g1675) {
+		if (info.CanBeNull) {
 			DeclarationHelpers.RemoveAddressOf(ref line, name, ref start, ref end);
 			ExpressionConverter.AddTruthComparison(ref line, name, "null", "", info.HasNotOperator, ref start, ref end);
 		}

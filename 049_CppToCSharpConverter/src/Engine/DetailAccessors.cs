@@ -9,7 +9,7 @@ partial class VariableDetail {
 	internal bool IsConst { get { return _g1701; } }
 	internal bool IsGlobal { get { return _g1703; } }
 	internal bool IsKeywordName { get { return _g1705; } }
-	internal string NamespaceName { get { return _g1709._g1641; } }
+	internal string NamespaceName { get { return _g1709.TemplateArguments; } }
 	internal string TemplateArguments { get { return _g1702; } }
 	internal TypeDetail TypeInfo { get { return _g1709; } }
 }

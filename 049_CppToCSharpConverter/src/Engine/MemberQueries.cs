@@ -132,7 +132,7 @@ internal static class MemberQueries
 	internal static bool IsArrayVariable(string expression, List<VariableDetail> locals, Dictionary<string, List<VariableDetail>> classVariables, KeyedLists<VariableDetail> variablesByName)
 	{
 		VariableDetail variable;
-		return TryGetVariable(expression, out variable, locals, classVariables, variablesByName) && variable.TypeInfo._g1643;
+		return TryGetVariable(expression, out variable, locals, classVariables, variablesByName) && variable.TypeInfo.IsArray;
 	}
 
 	internal static bool IsMethodOfClass(string name, string className, Dictionary<string, List<MethodDetail>> classMethods)
