@@ -11,8 +11,8 @@ partial class TypeDetail {
 	internal TypeDetail() {
 	}
 	internal TypeDetail(string typeName, bool iteratorFlag, bool isPointer, bool isReference, ParameterType typeKind, bool isNullable, string templateArguments, string arrayBrackets, bool isArray, int arrayRank, int templateArgumentIndex, bool resolveFromTemplate) {
-		// The name returned by _g376 is used only when it is longer than the given name. Otherwise
-		// the given name is kept.
+		// The name returned by GetBaseTypeName is used only when it is longer than the given name.
+		// Otherwise the given name is kept.
 		string expandedName = CompilationUnitManager.GetBaseTypeName(typeName);
 		if (expandedName.Length > typeName.Length) {
 			_g1640 = expandedName;
@@ -89,7 +89,7 @@ partial class TypeDetail {
 		}
 
 		// IntPtr and UIntPtr count as pointers even without isPointer. The step after this clears
-		// any HasDereferenceOperator or HasArrowOperator that _g379 set.
+		// any HasDereferenceOperator or HasArrowOperator that GetOperatorFlags set.
 		_g1677 = isPointer || basicType == equivalenttype.IntPtr || basicType == equivalenttype.UIntPtr;
 		_g1678 = isReference;
 		if (_g1677) {

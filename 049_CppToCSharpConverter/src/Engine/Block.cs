@@ -1,8 +1,8 @@
 using System.Collections.Generic;
 
 /// <summary>
-/// One open block on a block stack (also called Statement by FunctionTranslator and _g1539 by
-/// PassHelpers): its kind, where it stands in its header/body, and its label.
+/// One open block on a block stack (also called Statement by FunctionTranslator): its kind,
+/// where it stands in its header/body, and its label.
 /// </summary>
 internal class Block
 {
