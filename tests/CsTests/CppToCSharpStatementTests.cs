@@ -6,7 +6,7 @@ using Engine = CppToCSharp::Dorbevo.Engine;
 
 namespace CsTests
 {
-    // Ordinary statements of 049's engine (issue 66): a conversion that once never ended runs in a
+    // Ordinary statements of 049's engine: a conversion that once never ended runs in a
     // bounded wait, and every statement stays in its function.
     public class CppToCSharpStatementTests
     {
