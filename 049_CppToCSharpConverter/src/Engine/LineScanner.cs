@@ -11,27 +11,27 @@ internal static class LineScanner
 		p4 = 0;
 		return false;
 	}
-	internal static void ToIndexerKey(ref string p0)
+	internal static void ToIndexerKey(ref string typeName)
 	{
 		// A type name as the indexer table keys it: no const, no pointer, handle or reference mark.
-		p0 = System.Text.RegularExpressions.Regex.Replace(p0.Trim(), @"^const\s+", "").TrimEnd('*', '&', '^', '%', ' ');
+		typeName = System.Text.RegularExpressions.Regex.Replace(typeName.Trim(), @"^const\s+", "").TrimEnd('*', '&', '^', '%', ' ');
 	}
-	internal static bool IsClosingBraceLine(string p0)
+	internal static bool IsClosingBraceLine(string line)
 	{
 		// A closing brace line.
-		return p0 == "}" || p0 == "};";
+		return line == "}" || line == "};";
 	}
-	internal static void SplitOffAttribute(ref string p0, out string p1)
+	internal static void SplitOffAttribute(ref string line, out string attribute)
 	{
-		// The leading [attribute] is split off the line: p1 is its text without the brackets,
+		// The leading [attribute] is split off the line: attribute is its text without the brackets,
 		// the line keeps its indent and what follows the attribute.
-		p1 = "";
-		string text = p0.TrimStart();
+		attribute = "";
+		string text = line.TrimStart();
 		int close = text.StartsWith("[") ? Strings.GetClosingIndex(text, 0, ArgumentGrouping.Square) : -1;
 		if (close < 0)
 			return;
-		p1 = text.Substring(1, close - 1).Trim();
-		p0 = p0.Substring(0, p0.Length - text.Length) + text.Substring(close + 1).TrimStart();
+		attribute = text.Substring(1, close - 1).Trim();
+		line = line.Substring(0, line.Length - text.Length) + text.Substring(close + 1).TrimStart();
 	}
 	internal static void _g403(List<string> p0)
 	{
@@ -40,12 +40,12 @@ internal static class LineScanner
 	{
 		return false;
 	}
-	internal static int GetEndifIndex(List<string> p0, int p1)
+	internal static int GetEndifIndex(List<string> lines, int startIndex)
 	{
-		// End of the conditional block (#if/#ifdef/#ifndef) that starts at p1: its #endif.
+		// End of the conditional block (#if/#ifdef/#ifndef) that starts at startIndex: its #endif.
 		int depth = 0;
-		for (int i = p1; i < p0.Count; i++) {
-			string text = p0[i].Trim().Replace(" ", "");
+		for (int i = startIndex; i < lines.Count; i++) {
+			string text = lines[i].Trim().Replace(" ", "");
 			if (text.StartsWith("#if"))
 				depth++;
 			else if (text.StartsWith("#endif") && --depth == 0)
@@ -64,25 +64,25 @@ internal static class LineScanner
 	internal static void _g452(List<string> p0, string p1, int p2)
 	{
 	}
-	internal static bool IsMethodImplementation(string p0, List<string> p1, int p2)
+	internal static bool IsMethodImplementation(string line, List<string> lines, int index)
 	{
 		// A method implementation header (BlockHelper's test).
-		return BlockHelper.IsMethodImplementation(p0, p1, p2);
+		return BlockHelper.IsMethodImplementation(line, lines, index);
 	}
 	internal static void _g460(ref string p0, List<string> p1, ref int p2)
 	{
 	}
-	internal static void OmitRegion(bool p0, List<string> p1, int p2, ref bool p3)
+	internal static void OmitRegion(bool isElif, List<string> lines, int directiveIndex, ref bool excluded)
 	{
-		// An omitted region (its directive p2 names an option's token) goes with its lines, up to
-		// the next branch of the same #if. After an omitted #elif (p0) the chain goes on as it
+		// An omitted region (the directive at directiveIndex names an option's token) goes with its
+		// lines, up to the next branch of the same #if. After an omitted #elif (isElif) the chain goes on as it
 		// stands; after an omitted #if a following #elif takes its place, and an #else and the
 		// #endif go, so what they held stays as plain code. With no end found nothing is omitted.
-		if (!p3)
+		if (!excluded)
 			return;
 		int depth = 0, end = -1;
-		for (int i = p2 + 1; i < p1.Count && end < 0; i++) {
-			string text = p1[i].Trim().Replace(" ", "");
+		for (int i = directiveIndex + 1; i < lines.Count && end < 0; i++) {
+			string text = lines[i].Trim().Replace(" ", "");
 			if (text.StartsWith("#if"))
 				depth++;
 			else if (depth > 0 && text.StartsWith("#endif"))
@@ -91,38 +91,39 @@ internal static class LineScanner
 				end = i;
 		}
 		if (end < 0) {
-			p3 = false;
+			excluded = false;
 			return;
 		}
-		for (int i = p2 + 1; i < end; i++)
-			p1[i] = "ignore";
-		if (p0)
+		for (int i = directiveIndex + 1; i < end; i++)
+			lines[i] = "ignore";
+		if (isElif)
 			return;
-		if (p1[end].Trim().Replace(" ", "").StartsWith("#elif"))
-			p1[end] = System.Text.RegularExpressions.Regex.Replace(p1[end], @"#\s*elif", "#if");
-		else if (p1[end].Trim().Replace(" ", "").StartsWith("#endif"))
-			p1[end] = "ignore";
+		if (lines[end].Trim().Replace(" ", "").StartsWith("#elif"))
+			lines[end] = System.Text.RegularExpressions.Regex.Replace(lines[end], @"#\s*elif", "#if");
+		else if (lines[end].Trim().Replace(" ", "").StartsWith("#endif"))
+			lines[end] = "ignore";
 		else {
-			int endif = GetEndifIndex(p1, p2);
-			p1[end] = "ignore";
+			int endif = GetEndifIndex(lines, directiveIndex);
+			lines[end] = "ignore";
 			if (endif > -1)
-				p1[endif] = "ignore";
+				lines[endif] = "ignore";
 		}
 	}
-	internal static void ExtractGenericArguments(ref string p0, out string p1)
+	internal static void ExtractGenericArguments(ref string line, out string genericArguments)
 	{
-		// The generic arguments after the line's type ("<int>") are taken out of the line into p1.
-		p1 = "";
-		int open = p0.IndexOf('<');
-		int close = open < 0 ? -1 : Strings.GetClosingIndex(p0, open, ArgumentGrouping.Angle);
+		// The generic arguments after the line's type ("<int>") are taken out of the line into
+		// genericArguments.
+		genericArguments = "";
+		int open = line.IndexOf('<');
+		int close = open < 0 ? -1 : Strings.GetClosingIndex(line, open, ArgumentGrouping.Angle);
 		if (close < 0)
 			return;
-		p1 = p0.Substring(open, close - open + 1);
-		p0 = p0.Remove(open, close - open + 1);
+		genericArguments = line.Substring(open, close - open + 1);
+		line = line.Remove(open, close - open + 1);
 	}
-	internal static bool PropertyIsCodeContainingGetAndSetStatements(List<string> p0, string p1, int p2, bool p3, bool p4, out int p5, string p6, bool p7)
+	internal static bool PropertyIsCodeContainingGetAndSetStatements(List<string> lines, string accessorKeyword, int index, bool p3, bool p4, out int accessorLineIndex, string p6, bool p7)
 	{
-		return BlockHelpers.PropertyIsCodeContainingGetAndSetStatements(p0, p1, p2, p3, p4, out p5, p6, p7);
+		return BlockHelpers.PropertyIsCodeContainingGetAndSetStatements(lines, accessorKeyword, index, p3, p4, out accessorLineIndex, p6, p7);
 	}
 	internal static void _g432(string p0, bool p1, bool p2, out string p3, out string p4, out string p5, out bool p6, out bool p7)
 	{
