@@ -75,9 +75,10 @@ internal static class LineScanner
 	internal static void OmitRegion(bool isElif, List<string> lines, int directiveIndex, ref bool excluded)
 	{
 		// An omitted region (the directive at directiveIndex names an option's token) goes with its
-		// lines, up to the next branch of the same #if. After an omitted #elif (isElif) the chain goes on as it
-		// stands; after an omitted #if a following #elif takes its place, and an #else and the
-		// #endif go, so what they held stays as plain code. With no end found nothing is omitted.
+		// lines, up to the next branch of the same #if. After an omitted #elif (isElif) the chain
+		// goes on as it stands; after an omitted #if a following #elif takes its place, and an
+		// #else and the #endif go, so what they held stays as plain code. With no end found nothing
+		// is omitted.
 		if (!excluded)
 			return;
 		int depth = 0, end = -1;
