@@ -48,9 +48,9 @@ internal static class DeclarationHelpers
 		return p0;
 	}
 	// A collection whose indexer gives its last template argument: a vector's element, a map's value.
-	internal static bool IsIndexedCollection(string p0)
+	internal static bool IsIndexedCollection(string typeName)
 	{
-		string name = p0.Substring(Math.Max(p0.LastIndexOf('.'), p0.LastIndexOf(':')) + 1).Trim();
+		string name = typeName.Substring(Math.Max(typeName.LastIndexOf('.'), typeName.LastIndexOf(':')) + 1).Trim();
 		return Array.IndexOf(new string[] { "ClassicVector", "ClassicMap", "List", "Dictionary", "SortedDictionary", "vector", "map", "deque", "array" }, name) > -1;
 	}
 	internal static void _g997(ref string p0, string p1, string p2, string p3, bool p4, ref int p5, ref int p6)
@@ -62,105 +62,105 @@ internal static class DeclarationHelpers
 	internal static void _g927(ref string p0, string p1, int p2)
 	{
 	}
-	internal static void PointerToElement(ref string p0, string p1, ref int p2, ref int p3)
+	internal static void PointerToElement(ref string line, string arrayName, ref int start, ref int end)
 	{
 		// An array name used as a pointer to its elements: "*(a + i)" gives "a[i]", "*a" gives
-		// "a[0]"; p2 and p3 then span the element.
-		string code = Strings.CodeOnly(p0);
-		if (p2 > code.Length)
+		// "a[0]"; start and end then span the element.
+		string code = Strings.CodeOnly(line);
+		if (start > code.Length)
 			return;
-		System.Text.RegularExpressions.Match offset = System.Text.RegularExpressions.Regex.Match(code.Substring(0, p2), @"\*\s*\(\s*$");
-		if (offset.Success && Pointers.IsOperandStart(p0.Substring(0, offset.Index))) {
-			int close = Strings.GetClosingIndex(p0, code.IndexOf('(', offset.Index), ArgumentGrouping.Round);
-			System.Text.RegularExpressions.Match index = System.Text.RegularExpressions.Regex.Match(p0.Substring(p3, System.Math.Max(close - p3, 0)), @"^\s*\+\s*(.+?)\s*$");
-			if (close > p3 && index.Success) {
-				string element = p1 + "[" + index.Groups[1].Value + "]";
-				p0 = p0.Substring(0, offset.Index) + element + p0.Substring(close + 1);
-				p2 = offset.Index;
-				p3 = p2 + element.Length;
+		System.Text.RegularExpressions.Match offset = System.Text.RegularExpressions.Regex.Match(code.Substring(0, start), @"\*\s*\(\s*$");
+		if (offset.Success && Pointers.IsOperandStart(line.Substring(0, offset.Index))) {
+			int close = Strings.GetClosingIndex(line, code.IndexOf('(', offset.Index), ArgumentGrouping.Round);
+			System.Text.RegularExpressions.Match index = System.Text.RegularExpressions.Regex.Match(line.Substring(end, System.Math.Max(close - end, 0)), @"^\s*\+\s*(.+?)\s*$");
+			if (close > end && index.Success) {
+				string element = arrayName + "[" + index.Groups[1].Value + "]";
+				line = line.Substring(0, offset.Index) + element + line.Substring(close + 1);
+				start = offset.Index;
+				end = start + element.Length;
 			}
-		} else if (p2 > 0 && p0[p2 - 1] == '*' && Pointers.IsOperandStart(p0.Substring(0, p2 - 1)) && StringHelpers.NextNonSpaceChar(p0, p3) != '[') {
-			p0 = p0.Substring(0, p2 - 1) + p1 + "[0]" + p0.Substring(p3);
-			p2--;
-			p3 = p2 + p1.Length + 3;
+		} else if (start > 0 && line[start - 1] == '*' && Pointers.IsOperandStart(line.Substring(0, start - 1)) && StringHelpers.NextNonSpaceChar(line, end) != '[') {
+			line = line.Substring(0, start - 1) + arrayName + "[0]" + line.Substring(end);
+			start--;
+			end = start + arrayName.Length + 3;
 		}
 	}
-	internal static bool RemovePointerMark(ref string p0, string p1, ref int p2, ref int p3)
+	internal static bool RemovePointerMark(ref string line, string name, ref int start, ref int end)
 	{
 		// The dereference mark before a pointer's use goes ("*px = 10" gives "px = 10"), since
 		// the variable is no pointer in C#; true when there was one.
-		if (p2 < 1 || p0[p2 - 1] != '*' || !Pointers.IsOperandStart(p0.Substring(0, p2 - 1)))
+		if (start < 1 || line[start - 1] != '*' || !Pointers.IsOperandStart(line.Substring(0, start - 1)))
 			return false;
-		p0 = p0.Remove(p2 - 1, 1);
-		p2--;
-		p3--;
+		line = line.Remove(start - 1, 1);
+		start--;
+		end--;
 		return true;
 	}
-	internal static bool RemovePointerMark(ref string p0, string p1)
+	internal static bool RemovePointerMark(ref string parameter, string name)
 	{
 		// A pointer parameter loses its pointer marks before its name: "int* a", "int *a" and
 		// "int * a" become "int a"; true when there was one.
-		if (p1.Length == 0 || !p0.EndsWith(p1))
+		if (name.Length == 0 || !parameter.EndsWith(name))
 			return false;
-		string type = p0.Substring(0, p0.Length - p1.Length);
+		string type = parameter.Substring(0, parameter.Length - name.Length);
 		string bare = type.TrimEnd(' ', '*');
 		if (bare.Length == 0 || type.IndexOf('*', bare.Length) < 0)
 			return false;
-		p0 = bare + " " + p1;
+		parameter = bare + " " + name;
 		return true;
 	}
-	internal static void RemoveAddressOf(ref string p0, string p1, ref int p2, ref int p3)
+	internal static void RemoveAddressOf(ref string line, string name, ref int start, ref int end)
 	{
 		// The address-of mark before an object, string or array goes, since C# passes those by
 		// reference: "&obj" gives "obj", "&a[0]" gives "a".
-		if (p2 < 1 || p0[p2 - 1] != '&' || p2 > 1 && p0[p2 - 2] == '&' || !Pointers.IsOperandStart(p0.Substring(0, p2 - 1)))
+		if (start < 1 || line[start - 1] != '&' || start > 1 && line[start - 2] == '&' || !Pointers.IsOperandStart(line.Substring(0, start - 1)))
 			return;
-		System.Text.RegularExpressions.Match first = System.Text.RegularExpressions.Regex.Match(p0.Substring(p3), @"^\s*\[\s*0\s*\]");
-		p0 = p0.Substring(0, p2 - 1) + p1 + p0.Substring(p3 + first.Length);
-		p2--;
-		p3 = p2 + p1.Length;
+		System.Text.RegularExpressions.Match first = System.Text.RegularExpressions.Regex.Match(line.Substring(end), @"^\s*\[\s*0\s*\]");
+		line = line.Substring(0, start - 1) + name + line.Substring(end + first.Length);
+		start--;
+		end = start + name.Length;
 	}
-	internal static void ConvertCopyAssignment(ref string p0, ParameterType p1, string p2, string p3)
+	internal static void ConvertCopyAssignment(ref string line, ParameterType typeKind, string typeName, string templateArguments)
 	{
-		// Copy assignment (Misc option): an object of a C++ class (p1) assigned from another
-		// variable of its type p2 is copied, as C++ assigns it, with the copy construction the
+		// Copy assignment (Misc option): an object of a C++ class (typeKind) assigned from another
+		// variable of its type typeName is copied, as C++ assigns it, with the copy construction the
 		// declarations get: "a = b;" gives "a = new T(b);" under the copy warning.
-		System.Text.RegularExpressions.Match assignment = System.Text.RegularExpressions.Regex.Match(p0, @"^(\s*[A-Za-z_][\w.]*\s*=)\s*([A-Za-z_]\w*)\s*;");
-		if (p1 != ParameterType.ClassicType || !assignment.Success || StringHelpers.GetShortTypeName(BasicTypeInfo.GetExpressionType(assignment.Groups[2].Value)) != StringHelpers.GetShortTypeName(p2))
+		System.Text.RegularExpressions.Match assignment = System.Text.RegularExpressions.Regex.Match(line, @"^(\s*[A-Za-z_][\w.]*\s*=)\s*([A-Za-z_]\w*)\s*;");
+		if (typeKind != ParameterType.ClassicType || !assignment.Success || StringHelpers.GetShortTypeName(BasicTypeInfo.GetExpressionType(assignment.Groups[2].Value)) != StringHelpers.GetShortTypeName(typeName))
 			return;
-		p0 = assignment.Groups[1].Value + " new " + p2 + p3 + "(" + assignment.Groups[2].Value + ");" + p0.Substring(assignment.Length);
+		line = assignment.Groups[1].Value + " new " + typeName + templateArguments + "(" + assignment.Groups[2].Value + ");" + line.Substring(assignment.Length);
 		_g823._g838(MessageTypes.Warning, CopyConstructorWarning);
 		_g823._g844();
 	}
 	// Two parameter type signatures are the same overload.
-	internal static bool SameSignature(string[] p0, string[] p1)
+	internal static bool SameSignature(string[] first, string[] second)
 	{
-		if (p0 == null || p1 == null)
-			return p0 == p1;
-		if (p0.Length != p1.Length)
+		if (first == null || second == null)
+			return first == second;
+		if (first.Length != second.Length)
 			return false;
-		for (int i = 0; i < p0.Length; i++)
-			if (p0[i].Replace(" ", "") != p1[i].Replace(" ", ""))
+		for (int i = 0; i < first.Length; i++)
+			if (first[i].Replace(" ", "") != second[i].Replace(" ", ""))
 				return false;
 		return true;
 	}
 	internal static readonly string GlobalsClassName = Conversion.GlobalsClassName;
-	internal static void MoveStaticFirst(ref string p0)
+	internal static void MoveStaticFirst(ref string line)
 	{
 		// A static word written after other declaration words comes first ("const static int n"
 		// gives "static const int n"), where the static local test looks for it.
 		string word = System.Text.RegularExpressions.Regex.Escape(_g1560._g1617);
-		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"^(\s*)((?:(?:const|volatile|unsigned|signed|register)\s+)+)" + word + @"\s+", m => m.Groups[1].Value + _g1560._g1617 + " " + m.Groups[2].Value);
+		line = System.Text.RegularExpressions.Regex.Replace(line, @"^(\s*)((?:(?:const|volatile|unsigned|signed|register)\s+)+)" + word + @"\s+", m => m.Groups[1].Value + _g1560._g1617 + " " + m.Groups[2].Value);
 	}
-	internal static void ToDelegateHeader(ref string p0, List<string> p1, ref int p2, bool p3, bool p4, bool p5, string p6)
+	internal static void ToDelegateHeader(ref string line, List<string> lines, ref int endIndex, bool p3, bool p4, bool p5, string sourceName)
 	{
 		// A function pointer declaration is written as the method header its delegate takes:
 		// "int (*fn)(int, int)" (or "typedef int (*fn)(int, int);") gives "int fn(int, int)".
-		System.Text.RegularExpressions.Match pointer = System.Text.RegularExpressions.Regex.Match(p0, @"\(\s*\*\s*([A-Za-z_]\w*)\s*\)\s*(?=\()");
+		System.Text.RegularExpressions.Match pointer = System.Text.RegularExpressions.Regex.Match(line, @"\(\s*\*\s*([A-Za-z_]\w*)\s*\)\s*(?=\()");
 		if (!pointer.Success)
 			return;
-		string head = System.Text.RegularExpressions.Regex.Replace(p0.Substring(0, pointer.Index), @"^(\s*)typedef\s+", "$1").TrimEnd();
-		p0 = head + " " + pointer.Groups[1].Value + p0.Substring(pointer.Index + pointer.Length).TrimEnd().TrimEnd(';');
+		string head = System.Text.RegularExpressions.Regex.Replace(line.Substring(0, pointer.Index), @"^(\s*)typedef\s+", "$1").TrimEnd();
+		line = head + " " + pointer.Groups[1].Value + line.Substring(pointer.Index + pointer.Length).TrimEnd().TrimEnd(';');
 	}
 	internal static void _g980(string p0)
 	{
@@ -168,128 +168,129 @@ internal static class DeclarationHelpers
 	internal static void _g923(List<string> p0, int p1)
 	{
 	}
-	internal static void ParseFieldDeclaration(ref string p0, string p1, string p2, List<string> p3, int p4, out string p5, out string p6, out string p7, out bool p8, out bool p9, out bool p10, out bool p11, out bool p12)
+	internal static void ParseFieldDeclaration(ref string line, string className, string scopeName, List<string> lines, int lineIndex, out string identifier, out string typeName, out string trailingText, out bool isStatic, out bool isConst, out bool isInitOnly, out bool hasError, out bool isVolatile)
 	{
 		// A field declaration: static, const, mutable and volatile are taken off (and reported),
-		// the type as C# writes it; p5 is the first declared name, p6 the type.
+		// the type as C# writes it; identifier is the first declared name, typeName the type.
 		string modifiers;
-		p6 = DeclarationType(ref p0, out modifiers);
-		p8 = modifiers.Contains("static");
-		p9 = modifiers.Contains("const");
-		p12 = modifiers.Contains("volatile");
-		p10 = false;
+		typeName = DeclarationType(ref line, out modifiers);
+		isStatic = modifiers.Contains("static");
+		isConst = modifiers.Contains("const");
+		isVolatile = modifiers.Contains("volatile");
+		isInitOnly = false;
 		string remainder;
-		p5 = p6.Length > 0 ? DeclarationReader.GetNameAfterType(p0, p6, out remainder) : "";
-		p7 = "";
-		p11 = p6.Length == 0 || p5.Length == 0;
+		identifier = typeName.Length > 0 ? DeclarationReader.GetNameAfterType(line, typeName, out remainder) : "";
+		trailingText = "";
+		hasError = typeName.Length == 0 || identifier.Length == 0;
 	}
-	internal static void RemoveDeclaratorMarks(ref string p0, string p1, string p2, bool p3, bool p4, bool p5, bool p6)
+	internal static void RemoveDeclaratorMarks(ref string line, string identifier, string typeName, bool isReference, bool isPointer, bool isString, bool isStringArray)
 	{
-		// A pointer (p4) or reference (p3) declaration of p1: the marks between the type and the
-		// name go, since C# declares the variable itself ("FILE *file;" gives "FILE file;").
-		int index = Strings.IndexOfWord(p0, p1, 0, false, true);
-		if (index < 0 || !p3 && !p4)
+		// A pointer (isPointer) or reference (isReference) declaration of identifier: the marks
+		// between the type and the name go, since C# declares the variable itself ("FILE *file;" gives "FILE file;").
+		int index = Strings.IndexOfWord(line, identifier, 0, false, true);
+		if (index < 0 || !isReference && !isPointer)
 			return;
 		int start = index;
-		while (start > 0 && " *&".IndexOf(p0[start - 1]) > -1)
+		while (start > 0 && " *&".IndexOf(line[start - 1]) > -1)
 			start--;
-		if (start > 0 && p0.IndexOfAny(new char[] { '*', '&' }, start, index - start) > -1)
-			p0 = p0.Substring(0, start) + " " + p0.Substring(index);
+		if (start > 0 && line.IndexOfAny(new char[] { '*', '&' }, start, index - start) > -1)
+			line = line.Substring(0, start) + " " + line.Substring(index);
 	}
-	internal static bool NeedsNewInitializer(string p0, string p1, bool p2, bool p3, bool p4, bool p5, bool p6, string p7)
+	internal static bool NeedsNewInitializer(string line, string typeName, bool hasArray, bool hasFixedSize, bool isReference, bool isPointer, bool isHandle, string defaultValue)
 	{
 		// A declaration of a class or container object with no initializer: C++ constructs it
 		// where C# leaves it unassigned, so the type needs " = new T()". Arrays, references,
-		// pointers, handles and types whose default is a value (p7) need none.
-		if (p2 || p3 || p4 || p5 || p6 || p7 != "null")
+		// pointers, handles and types whose default is a value (defaultValue) need none.
+		if (hasArray || hasFixedSize || isReference || isPointer || isHandle || defaultValue != "null")
 			return false;
-		if (StringHelpers.IndexOf(p0, '=', 0, true) > -1 || StringHelpers.IndexOf(p0, '(', 0, true) > -1 || StringHelpers.IndexOf(p0, '{', 0, true) > -1)
+		if (StringHelpers.IndexOf(line, '=', 0, true) > -1 || StringHelpers.IndexOf(line, '(', 0, true) > -1 || StringHelpers.IndexOf(line, '{', 0, true) > -1)
 			return false;
 		// A container, a recorded ref type, or a class of the file met before the declaration
 		// and named in the C++ line (an alias, such as a typedef of a pointer, is left alone).
-		ParameterType kind = CompilationUnitManager.GetTypeKind(p1);
+		ParameterType kind = CompilationUnitManager.GetTypeKind(typeName);
 		if (kind == ParameterType.None)
-			return ClassRegistry.GetBaseClasses(p1) != null && Strings.IndexOfWord(Messages.CurrentLine, p1, 0, false, true) > -1;
-		return (kind == ParameterType.ClassicType || kind == ParameterType.Ref2003Type || kind == ParameterType.RefCLIType) && !p1.EndsWith("Iterator");
+			return ClassRegistry.GetBaseClasses(typeName) != null && Strings.IndexOfWord(Messages.CurrentLine, typeName, 0, false, true) > -1;
+		return (kind == ParameterType.ClassicType || kind == ParameterType.Ref2003Type || kind == ParameterType.RefCLIType) && !typeName.EndsWith("Iterator");
 	}
-	internal static bool RemoveHandleMarks(ref string p0, bool p1, bool p2)
+	internal static bool RemoveHandleMarks(ref string line, bool p1, bool p2)
 	{
 		// C++/CLI handle marks ("String^ s", "List<int>^") go; true when there was one.
-		string before = p0;
-		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"(?<=[\w>])\s*\^\s*(?=[A-Za-z_])", " ");
-		p0 = System.Text.RegularExpressions.Regex.Replace(p0, @"(?<=[\w>])\s*\^(?=\s*([&%,)\]>]|$))", "");
-		return p0 != before;
+		string before = line;
+		line = System.Text.RegularExpressions.Regex.Replace(line, @"(?<=[\w>])\s*\^\s*(?=[A-Za-z_])", " ");
+		line = System.Text.RegularExpressions.Regex.Replace(line, @"(?<=[\w>])\s*\^(?=\s*([&%,)\]>]|$))", "");
+		return line != before;
 	}
-	internal static string DoublePointerToArray(string p0)
+	internal static string DoublePointerToArray(string parameter)
 	{
 		// A double pointer is taken as an array of pointers: "**argv" becomes "*argv[]", which the
 		// callers' array handling then turns into C# ("string[] argv").
-		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0, @"^(\s*)\*\s*\*\s*([A-Za-z_]\w*)");
+		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(parameter, @"^(\s*)\*\s*\*\s*([A-Za-z_]\w*)");
 		if (!match.Success)
-			return p0;
-		return match.Groups[1].Value + "*" + match.Groups[2].Value + "[]" + p0.Substring(match.Length);
+			return parameter;
+		return match.Groups[1].Value + "*" + match.Groups[2].Value + "[]" + parameter.Substring(match.Length);
 	}
 	// The warning over an object copied where C++ copies it (copy construction or assignment).
 	internal static string CopyConstructorWarning = "C# assigns and passes objects by reference, so a copy is made here with the class's copy constructor:";
-	internal static void ExtractArrayBrackets(ref string p0, out string p1, out string p2)
+	internal static void ExtractArrayBrackets(ref string declarator, out string sizeBrackets, out string brackets)
 	{
-		// The array brackets after a declarator's name go ("a[2][3]", "buf [] = data"): p1 is their
-		// sizes in C# brackets ("[2,3]", "" when no size is given), p2 the C# brackets ("[,]").
-		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(p0, @"(?<=^\s*[A-Za-z_]\w*)(\s*\[[^\]]*\])+");
-		p1 = "";
-		p2 = "";
+		// The array brackets after a declarator's name go ("a[2][3]", "buf [] = data"): sizeBrackets
+		// is their sizes in C# brackets ("[2,3]", "" when no size is given), brackets the C#
+		// brackets ("[,]").
+		System.Text.RegularExpressions.Match match = System.Text.RegularExpressions.Regex.Match(declarator, @"(?<=^\s*[A-Za-z_]\w*)(\s*\[[^\]]*\])+");
+		sizeBrackets = "";
+		brackets = "";
 		if (!match.Success)
 			return;
 		string[] sizes = System.Text.RegularExpressions.Regex.Replace(match.Value.Trim(), @"^\[|\]$", "").Split(new string[] { "][" }, StringSplitOptions.None);
-		p1 = string.Join(",", sizes).Replace(" ", "");
-		p1 = p1.Trim(',').Length > 0 ? "[" + p1 + "]" : "";
-		p2 = "[" + new string(',', sizes.Length - 1) + "]";
-		p0 = p0.Remove(match.Index, match.Length).TrimEnd();
+		sizeBrackets = string.Join(",", sizes).Replace(" ", "");
+		sizeBrackets = sizeBrackets.Trim(',').Length > 0 ? "[" + sizeBrackets + "]" : "";
+		brackets = "[" + new string(',', sizes.Length - 1) + "]";
+		declarator = declarator.Remove(match.Index, match.Length).TrimEnd();
 	}
 	// The C character type, whose arrays and pointers are strings in C#.
 	internal static readonly string CharTypeName = "char";
 	internal static void _g947(ref string p0, string p1, string p2)
 	{
 	}
-	internal static void ParseLocalDeclaration(ref string p0, out bool p1, out bool p2)
+	internal static void ParseLocalDeclaration(ref string line, out bool isConst, out bool isVolatile)
 	{
 		// A local declaration: const and volatile are taken off (and reported), the type as C#
 		// writes it.
 		string modifiers;
-		DeclarationType(ref p0, out modifiers);
-		p1 = modifiers.Contains("const");
-		p2 = modifiers.Contains("volatile");
+		DeclarationType(ref line, out modifiers);
+		isConst = modifiers.Contains("const");
+		isVolatile = modifiers.Contains("volatile");
 	}
 	internal static void _g956(ref string p0, int p1, out bool p2)
 	{
 		p2 = false;
 	}
-	internal static void MoveTrailingModifiers(ref string p0)
+	internal static void MoveTrailingModifiers(ref string line)
 	{
 		// C++/CLI and C++11 write override, sealed (final) and new after the parameter list; C#,
 		// and the modifier handling that follows, have them in front of the header: "virtual void
 		// F() override {" gives "override virtual void F() {", "final" gives "sealed".
-		int open = Strings.CodeOnly(p0).IndexOf('(');
-		int close = open < 0 ? -1 : Strings.GetClosingIndex(p0, open, ArgumentGrouping.Round);
-		System.Text.RegularExpressions.Match words = System.Text.RegularExpressions.Regex.Match(close < 0 ? "" : p0.Substring(close + 1), @"^(\s+(override|sealed|final|new)\b)+\s*(?=[{;:=]|$)");
+		int open = Strings.CodeOnly(line).IndexOf('(');
+		int close = open < 0 ? -1 : Strings.GetClosingIndex(line, open, ArgumentGrouping.Round);
+		System.Text.RegularExpressions.Match words = System.Text.RegularExpressions.Regex.Match(close < 0 ? "" : line.Substring(close + 1), @"^(\s+(override|sealed|final|new)\b)+\s*(?=[{;:=]|$)");
 		if (close < 0 || !words.Success)
 			return;
 		string modifiers = System.Text.RegularExpressions.Regex.Replace(words.Value.Trim(), @"\bfinal\b", "sealed");
-		string text = p0.Substring(0, close + 1) + " " + p0.Substring(close + 1 + words.Length);
-		p0 = Strings.GetIndent(text) + modifiers + " " + text.TrimStart().TrimEnd();
+		string text = line.Substring(0, close + 1) + " " + line.Substring(close + 1 + words.Length);
+		line = Strings.GetIndent(text) + modifiers + " " + text.TrimStart().TrimEnd();
 	}
-	internal static void MoveTrailingReturnType(ref string p0)
+	internal static void MoveTrailingReturnType(ref string line)
 	{
 		// A C++11 trailing return type goes in the place of auto before the name, where C# and
 		// the return type reading below have it: "auto Sum(int a) -> int {" gives "int Sum(int a) {".
-		int open = Strings.CodeOnly(p0).IndexOf('(');
-		int close = open < 0 ? -1 : Strings.GetClosingIndex(p0, open, ArgumentGrouping.Round);
-		System.Text.RegularExpressions.Match trailing = System.Text.RegularExpressions.Regex.Match(close < 0 ? "" : p0.Substring(close + 1), @"^\s*->\s*([^(){};=]+?)\s*(?=[{;=]|$)");
-		System.Text.RegularExpressions.Match auto = System.Text.RegularExpressions.Regex.Match(open < 0 ? "" : p0.Substring(0, open), @"\bauto(?=\s+[~\w:]+\s*$)");
+		int open = Strings.CodeOnly(line).IndexOf('(');
+		int close = open < 0 ? -1 : Strings.GetClosingIndex(line, open, ArgumentGrouping.Round);
+		System.Text.RegularExpressions.Match trailing = System.Text.RegularExpressions.Regex.Match(close < 0 ? "" : line.Substring(close + 1), @"^\s*->\s*([^(){};=]+?)\s*(?=[{;=]|$)");
+		System.Text.RegularExpressions.Match auto = System.Text.RegularExpressions.Regex.Match(open < 0 ? "" : line.Substring(0, open), @"\bauto(?=\s+[~\w:]+\s*$)");
 		if (!trailing.Success || !auto.Success)
 			return;
-		p0 = p0.Substring(0, auto.Index) + trailing.Groups[1].Value + p0.Substring(auto.Index + auto.Length, close + 1 - auto.Index - auto.Length) + " " + p0.Substring(close + 1 + trailing.Length).TrimStart();
-		p0 = p0.TrimEnd();
+		line = line.Substring(0, auto.Index) + trailing.Groups[1].Value + line.Substring(auto.Index + auto.Length, close + 1 - auto.Index - auto.Length) + " " + line.Substring(close + 1 + trailing.Length).TrimStart();
+		line = line.TrimEnd();
 	}
 	internal static void _g930(ref string p0)
 	{
@@ -311,30 +312,31 @@ internal static class DeclarationHelpers
 	internal static void _g962(ref string p0, ref int p1)
 	{
 	}
-	internal static string GetJaggedArraySuffix(int p0)
+	internal static string GetJaggedArraySuffix(int pointerCount)
 	{
-		// The array suffix for p0 pointer marks on a return type: jagged, "[][]" for two.
-		return new StringBuilder().Insert(0, "[]", Math.Max(p0, 0)).ToString();
+		// The array suffix for pointerCount pointer marks on a return type: jagged, "[][]" for two.
+		return new StringBuilder().Insert(0, "[]", Math.Max(pointerCount, 0)).ToString();
 	}
-	internal static bool IsUnnamedFunctionPointer(string p0)
+	internal static bool IsUnnamedFunctionPointer(string parameter)
 	{
 		// A function pointer parameter with no name ("int (*)(int)", "void (A::*)()"): no
 		// delegate can be named for it, so it is left as written.
-		return System.Text.RegularExpressions.Regex.IsMatch(Strings.CodeOnly(p0), @"\(\s*([A-Za-z_][\w:]*::)?\s*[*^]\s*\)\s*\(");
+		return System.Text.RegularExpressions.Regex.IsMatch(Strings.CodeOnly(parameter), @"\(\s*([A-Za-z_][\w:]*::)?\s*[*^]\s*\)\s*\(");
 	}
-	// A property body's line that is only an access label ("protected:"); p1 is its access for
+	// A property body's line that is only an access label ("protected:"); access is its access for
 	// the accessors that follow.
-	internal static bool IsAccessLabelLine(string p0, out string p1)
+	internal static bool IsAccessLabelLine(string line, out string access)
 	{
-		return Conversion.IsAccessSpecifier(p0, out p1);
+		return Conversion.IsAccessSpecifier(line, out access);
 	}
-	// An accessor line led by an access label ("public: int get()"): the label goes, p1 is its access.
-	internal static bool RemoveAccessLabel(ref string p0, out string p1)
+	// An accessor line led by an access label ("public: int get()"): the label goes, access is its
+	// access.
+	internal static bool RemoveAccessLabel(ref string line, out string access)
 	{
-		System.Text.RegularExpressions.Match label = System.Text.RegularExpressions.Regex.Match(p0, @"^(\s*)(public|private|protected|internal)\s*:(?!:)\s*(?=\S)");
-		p1 = label.Success ? Conversion.AccessText(label.Groups[2].Value) : "";
+		System.Text.RegularExpressions.Match label = System.Text.RegularExpressions.Regex.Match(line, @"^(\s*)(public|private|protected|internal)\s*:(?!:)\s*(?=\S)");
+		access = label.Success ? Conversion.AccessText(label.Groups[2].Value) : "";
 		if (label.Success)
-			p0 = label.Groups[1].Value + p0.Substring(label.Length);
+			line = label.Groups[1].Value + line.Substring(label.Length);
 		return label.Success;
 	}
 	internal static void _g959(List<string> p0, string p1, string p2, int p3, string p4, string p5, string p6, Stack<ClassInfo> p7, StringBuilder p8, Dictionary<string, string> p9)
@@ -346,15 +348,15 @@ internal static class DeclarationHelpers
 	internal static void _g937(ref string p0)
 	{
 	}
-	internal static void SplitExpressionType(string p0, out string p1, out string p2, out string p3)
+	internal static void SplitExpressionType(string expression, out string typeName, out string genericArguments, out string arrayBrackets)
 	{
-		// The type of the expression p0 (a literal's, a variable's), split into its name, its
+		// The type of the expression (a literal's, a variable's), split into its name, its
 		// generic arguments and its array brackets; all "" when it is not known.
-		CodeHelpers.SplitTypeName(BasicTypeInfo.GetExpressionType(p0), out p1, out p2, out p3);
+		CodeHelpers.SplitTypeName(BasicTypeInfo.GetExpressionType(expression), out typeName, out genericArguments, out arrayBrackets);
 	}
-	internal static string GetDefineName(string p0, int p1)
+	internal static string GetDefineName(string name, int index)
 	{
 		// The numbered name of a define's variant.
-		return Conversion.GetDefineName(p0, p1);
+		return Conversion.GetDefineName(name, index);
 	}
 }
