@@ -186,7 +186,8 @@ internal static class DeclarationHelpers
 	internal static void RemoveDeclaratorMarks(ref string line, string identifier, string typeName, bool isReference, bool isPointer, bool isString, bool isStringArray)
 	{
 		// A pointer (isPointer) or reference (isReference) declaration of identifier: the marks
-		// between the type and the name go, since C# declares the variable itself ("FILE *file;" gives "FILE file;").
+		// between the type and the name go, since C# declares the variable itself ("FILE *file;"
+		// gives "FILE file;").
 		int index = Strings.IndexOfWord(line, identifier, 0, false, true);
 		if (index < 0 || !isReference && !isPointer)
 			return;
