@@ -5,9 +5,9 @@ using System.Text;
 
 internal static class AttributeConverter
 {
-	internal static void GetAndRemoveFirstAttribute(ref string p0, out string p1)
+	internal static void GetAndRemoveFirstAttribute(ref string line, out string attribute)
 	{
-		PassHelpers.GetAndRemoveFirstAttribute(ref p0, out p1);
+		PassHelpers.GetAndRemoveFirstAttribute(ref line, out attribute);
 	}
 	internal static void RetrieveAndConvertFunctionPointerReturnType(ref string line, ref string returnType, List<string> lines, int lineIndex, ref int lastLineIndex, StringBuilder output, string leadingComments)
 	{

@@ -5,7 +5,7 @@ using System.Text;
 
 internal static class TraceFile
 {
-	internal static void AppendLine(string p0, string p1)
+	internal static void AppendLine(string filePath, string line)
 	{
 	}
 }
