@@ -14,17 +14,17 @@ internal static class Pointers
 	/// opening bracket, a comma or return) and a name or '(' follows it directly; multiplications,
 	/// pointer types, casts and comments stay.
 	/// </summary>
-	internal static void RemovePointerSyntax(ref string p0)
+	internal static void RemovePointerSyntax(ref string line)
 	{
-		if (p0.IndexOf('*') < 0)
+		if (line.IndexOf('*') < 0)
 			return;
-		string code = Strings.CodeOnly(p0);
-		StringBuilder result = new StringBuilder(p0.Length);
-		for (int i = 0; i < p0.Length; i++) {
+		string code = Strings.CodeOnly(line);
+		StringBuilder result = new StringBuilder(line.Length);
+		for (int i = 0; i < line.Length; i++) {
 			if (i < code.Length && code[i] == '*' && i + 1 < code.Length && (char.IsLetter(code[i + 1]) || code[i + 1] == '_' || code[i + 1] == '(' || code[i + 1] == '*')) {
-				if (IsOperandStart(result.ToString()) && (i == 0 || p0[i - 1] != '/')) {
-					int close = code[i + 1] == '(' ? Strings.GetClosingIndex(p0, i + 1, ArgumentGrouping.Round) : -1;
-					System.Text.RegularExpressions.Match offset = System.Text.RegularExpressions.Regex.Match(close < 0 ? "" : p0.Substring(i + 2, close - i - 2), @"^\s*([A-Za-z_][\w.]*)\s*\+\s*(.+?)\s*$");
+				if (IsOperandStart(result.ToString()) && (i == 0 || line[i - 1] != '/')) {
+					int close = code[i + 1] == '(' ? Strings.GetClosingIndex(line, i + 1, ArgumentGrouping.Round) : -1;
+					System.Text.RegularExpressions.Match offset = System.Text.RegularExpressions.Regex.Match(close < 0 ? "" : line.Substring(i + 2, close - i - 2), @"^\s*([A-Za-z_][\w.]*)\s*\+\s*(.+?)\s*$");
 					if (offset.Success) {
 						result.Append(offset.Groups[1].Value + "[" + offset.Groups[2].Value + "]");
 						i = close;
@@ -32,9 +32,9 @@ internal static class Pointers
 					continue;
 				}
 			}
-			result.Append(p0[i]);
+			result.Append(line[i]);
 		}
-		p0 = result.ToString();
+		line = result.ToString();
 	}
 
 	// An operand starts after this text (the text is empty or ends in an operator, an opening
