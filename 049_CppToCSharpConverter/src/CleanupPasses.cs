@@ -286,7 +286,7 @@ internal static class CleanupPasses
 		macroNames = new List<string>();
 
 		string errorFile = "";
-		if (_g60.WriteTraceFiles)
+		if (CleanupOptions.WriteTraceFiles)
 		{
 			errorFile = System.Windows.Forms.Application.ExecutablePath + " CleanupPassOne.txt";
 		}
@@ -374,7 +374,7 @@ internal static class CleanupPasses
 					line = line.Substring(0, returnIndex);
 				}
 
-				if (_g60.WriteTraceFiles)
+				if (CleanupOptions.WriteTraceFiles)
 				{
 					TraceFile.AppendLine(errorFile, line);
 				}
@@ -2024,7 +2024,7 @@ internal static class CleanupPasses
 		}
 
 		// Early returns leave the trace file in place.
-		if (_g60.WriteTraceFiles)
+		if (CleanupOptions.WriteTraceFiles)
 		{
 			System.IO.File.Delete(errorFile);
 		}
@@ -2076,7 +2076,7 @@ internal static class CleanupPasses
 	internal static string _g99(string code, bool checkLimit)
 	{
 		string errorFile = "";
-		if (_g60.WriteTraceFiles)
+		if (CleanupOptions.WriteTraceFiles)
 		{
 			errorFile = System.Windows.Forms.Application.ExecutablePath + " CleanupPassTwo.txt";
 		}
@@ -2110,7 +2110,7 @@ internal static class CleanupPasses
 				//Make sure no carriage-returns linger:
 				line = lines[currentLine].TrimEnd('\r');
 
-				if (_g60.WriteTraceFiles)
+				if (CleanupOptions.WriteTraceFiles)
 				{
 					TraceFile.AppendLine(errorFile, line);
 				}
@@ -2512,7 +2512,7 @@ internal static class CleanupPasses
 			}
 		}
 
-		if (_g60.WriteTraceFiles)
+		if (CleanupOptions.WriteTraceFiles)
 		{
 			System.IO.File.Delete(errorFile);
 		}
@@ -4571,7 +4571,7 @@ internal static class CleanupPasses
 	}
 
 	/// <summary>
-	/// _g60.OmitFromConversionTokens is a ';'-separated list of names. Lines containing '&amp;' are never excluded.
+	/// CleanupOptions.OmitFromConversionTokens is a ';'-separated list of names. Lines containing '&amp;' are never excluded.
 	/// "#ifdef X" matches by exact name. For #if and #elif, every defined(NAME) not preceded by '!'
 	/// must be in the list; LineScanner.OmitRegion then makes the final call.
 	/// </summary>
@@ -4579,7 +4579,7 @@ internal static class CleanupPasses
 	{
 		excluded = false;
 
-		if (_g60.OmitFromConversionTokens.Length == 0)
+		if (CleanupOptions.OmitFromConversionTokens.Length == 0)
 		{
 			return;
 		}
@@ -4604,7 +4604,7 @@ internal static class CleanupPasses
 			}
 		}
 
-		string[] defines = _g60.OmitFromConversionTokens.Split(';');
+		string[] defines = CleanupOptions.OmitFromConversionTokens.Split(';');
 
 		bool isMatch = false;
 

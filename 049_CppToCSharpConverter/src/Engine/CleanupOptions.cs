@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Text;
 
-internal static class _g60
+internal static class CleanupOptions
 {
 	internal static bool WriteTraceFiles = false;
 	// The Misc option "Omit code regions for these preprocessor tokens" (';'-separated).
