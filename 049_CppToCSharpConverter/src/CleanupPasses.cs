@@ -2073,7 +2073,7 @@ internal static class CleanupPasses
 	/// pass unchanged, and '}' lines only end a method body. It uses the same 'ignore' sentinel,
 	/// and a failing line is output as saved, with a note.
 	/// </summary>
-	internal static string _g99(string code, bool checkLimit)
+	internal static string RunSecondPass(string code, bool checkLimit)
 	{
 		string errorFile = "";
 		if (CleanupOptions.WriteTraceFiles)

@@ -54,7 +54,7 @@ namespace Dorbevo
             string text = CleanupPasses._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
             if (text.Length > 0)
             {
-                text = CleanupPasses._g99(text, fullConversion);
+                text = CleanupPasses.RunSecondPass(text, fullConversion);
                 text = Conversion.SetStaticInitializers(text);
                 bool statementsOnly;
                 if (fullConversion)
