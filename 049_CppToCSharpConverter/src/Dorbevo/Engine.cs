@@ -47,14 +47,14 @@ namespace Dorbevo
             bool hasGlobalMembers = false;
             // Every file starts from empty structure, member, define, macro and class tables (the
             // scans record the classes of included headers too).
-            _g1486._g1488();
+            PassHelpers.ResetForConversion();
             ClassRegistry.Reset();
-            _g724.ReadIncludingFiles(fileName);
+            IncludeFiles.ReadIncludingFiles(fileName);
             code = ctlCustomStringReplacements.Apply(code, "Before");
-            string text = _g75._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
+            string text = CleanupPasses._g98(code, out lineCount, fullConversion, isHeader, fileName, headerFileName, out hasErrors, ref hasGlobalMembers);
             if (text.Length > 0)
             {
-                text = _g75._g99(text, fullConversion);
+                text = CleanupPasses.RunSecondPass(text, fullConversion);
                 text = Conversion.SetStaticInitializers(text);
                 bool statementsOnly;
                 if (fullConversion)
@@ -79,7 +79,7 @@ namespace Dorbevo
                 lines.AddRange(Strings.SplitLines(text));
                 Statements.AcquireCodeDetailsPass(lines, TypeNameClassMemberLevel.BaseClassMembers, statementsOnly, globalVariables, hasGlobalMembers, renamedTypes, fileName);
                 // The lines of included headers were there for the scans; they are not converted.
-                text = _g724.RemoveIncludedLines(text);
+                text = IncludeFiles.RemoveIncludedLines(text);
 
                 // The anonymous type counters restart for every file, so numbering begins again at
                 // the unsuffixed name.
@@ -124,7 +124,7 @@ namespace Dorbevo
 
             Dictionary<string, List<int>> methodCounts = new Dictionary<string, List<int>>();
             Dictionary<string, string> typeRegistry = new Dictionary<string, string>();
-            Dictionary<string, _g905> methodSignatures = new Dictionary<string, _g905>();
+            Dictionary<string, FunctionPointerSignature> methodSignatures = new Dictionary<string, FunctionPointerSignature>();
             List<List<string>> orphanedMethods = new List<List<string>>();
             List<string> localVariables = new List<string>();
             List<string> templateParameters = null;
@@ -177,11 +177,11 @@ namespace Dorbevo
             if (!convertingMethodBody)
             {
                 Scope.Reset();
-                _g75._g100(lines);
-                _g1486._g336();
-                _g1486._g1491();
-                _g1486._g1489();
-                _g75._g102(lines);
+                CleanupPasses.JoinContinuedDirectives(lines);
+                PassHelpers.ResetCaches();
+                PassHelpers.ResetMethodState();
+                PassHelpers._g1489();
+                CleanupPasses.RenamePropertyAccessors(lines);
             }
 
             while (index < lines.Count - 1)
@@ -270,7 +270,7 @@ namespace Dorbevo
                                 if (!compactLine.StartsWith("template<>"))
                                 {
                                     templateParameters = Analyzer.GetTemplateParameterNames(line);
-                                    _g1486._g1494(line, out context.PendingTypeParameters, out context.PendingConstraints);
+                                    PassHelpers.SplitTemplateHeader(line, out context.PendingTypeParameters, out context.PendingConstraints);
                                     Analyzer.RegisterTemplateParameters(line, context.PendingTypeParameters);
                                     if (heldLines.Count > 0)
                                         Conversion.FlushHeldLines(heldLines, activeText, activeText == globalsText, ref flushedCount, mainText, globalsText, false);
@@ -303,7 +303,7 @@ namespace Dorbevo
                                 if (line.TrimStart().StartsWith("["))
                                 {
                                     Messages.CurrentLine = line;
-                                    _g1486._g1495(ref line, out attributes);
+                                    PassHelpers.GetAndRemoveFirstAttribute(ref line, out attributes);
                                     if (line.Trim() == ";")
                                     {
                                         line = attributes;
@@ -365,7 +365,7 @@ namespace Dorbevo
                                         if (context.InEnum)
                                         {
                                             bool enumLineHandled;
-                                            _g1497._g1518(line, context, activeText, hasAttributes, attributes, ref comment, out enumLineHandled);
+                                            DeclarationPass.WriteMembers(line, context, activeText, hasAttributes, attributes, ref comment, out enumLineHandled);
                                             if (enumLineHandled)
                                                 continue;
                                         }
@@ -426,7 +426,7 @@ namespace Dorbevo
                                                             bool isStaticDelegate = Strings.IndexOfKeyword(line, Keywords.Static, 0, false, true) > -1;
                                                             string delegateName = Analyzer.GetDeclaredName(line);
                                                             bool delegateInitializers, delegateRefParameters, delegateModifiersHandled;
-                                                            _g1497._g1502(ref line, lines, ref index, ref lastIndex, activeText, delegateName, false,
+                                                            DeclarationPass.ConvertMethodHeader(ref line, lines, ref index, ref lastIndex, activeText, delegateName, false,
                                                                 out delegateInitializers, delegateOverloads, "", null, true, isStaticDelegate,
                                                                 context.PendingTypeParameters, context.PendingConstraints, out delegateRefParameters,
                                                                 out delegateModifiersHandled, false, null, context.CurrentAccess, false, statementType, context);
@@ -447,7 +447,7 @@ namespace Dorbevo
                                                         activeText = mainText;
                                                         context.DeclarationsStarted = true;
                                                         Conversion.ConvertMemberAccess(ref line, false, true);
-                                                        _g1497._g1500(line, context.CurrentAccess, activeText, context.InInterface);
+                                                        DeclarationPass.ConvertProperty(line, context.CurrentAccess, activeText, context.InInterface);
                                                         continue;
                                                     case LineCodeType.ExternHeader:
                                                         activeText = mainText;
@@ -503,7 +503,7 @@ namespace Dorbevo
                                                     case LineCodeType.UnionHeader:
                                                         activeText = mainText;
                                                         context.DeclarationsStarted = true;
-                                                        _g1486._g1491();
+                                                        PassHelpers.ResetMethodState();
                                                         ConvertTypeHeader(ref line, context, statementType, lines, index, renamedTypes, conflictingTypeNames, usings,
                                                                           typeRegistry, ref hasAttributes, ref attributes, ref interopUsingAdded, templateParameters);
                                                         break;
@@ -592,7 +592,7 @@ namespace Dorbevo
                                                         {
                                                             bool isStatic = Strings.IndexOfWord(line, Keywords.Static, 0, false, true) > -1;
                                                             string globalName;
-                                                            _g1497._g1498(ref line, lines, index, ref lastIndex, context.CurrentClassName,
+                                                            DeclarationPass.ConvertFieldDeclaration(ref line, lines, index, ref lastIndex, context.CurrentClassName,
                                                                 context.ClosedTypeName, out variableComment, context.CurrentAccess, false, context.ClassTypeParameters, out globalName);
                                                             TypeConverter.QualifyEnumValues(ref line);
                                                             if (activeText == globalsText || globalName.Length > 0)
@@ -711,7 +711,7 @@ namespace Dorbevo
                                                     }
                                                     else
                                                     {
-                                                        _g1497._g1499(ref line, lines, ref lastIndex, true, context.Blocks.Count, out variableComment);
+                                                        DeclarationPass.ConvertLocalDeclaration(ref line, lines, ref lastIndex, true, context.Blocks.Count, out variableComment);
                                                         isVariableDeclaration = true;
                                                     }
                                                 }
@@ -738,7 +738,7 @@ namespace Dorbevo
                                                 else if (line.TrimStart().StartsWith(Keywords.For + " (") || line.TrimStart().StartsWith(Keywords.For + "("))
                                                 {
                                                     context.InMethodBody = true;
-                                                    _g1497._g1516(ref line, context.Blocks.Count, lines, ref lastIndex, out variableComment);
+                                                    DeclarationPass.ConvertForLoop(ref line, context.Blocks.Count, lines, ref lastIndex, out variableComment);
                                                     context.Blocks.Push(new Block(BlockType.ForBlock));
                                                 }
                                                 else if (line.TrimStart().StartsWith(Keywords.For + " " + Keywords.Each + " (") ||
@@ -761,7 +761,7 @@ namespace Dorbevo
                                                             // in'. A variable with no space in it is left
                                                             // unchanged.
                                                             string declaration = loopVariable + " = foo();";
-                                                            _g1497._g1499(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
+                                                            DeclarationPass.ConvertLocalDeclaration(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
                                                             int equalsIndex = declaration.LastIndexOf('=');
                                                             declaration = declaration.Substring(0, equalsIndex).TrimEnd();
                                                             Strings.ReplaceRange(ref line, openParen + 1, inIndex - openParen - 1, declaration);
@@ -812,7 +812,7 @@ namespace Dorbevo
                                                             if (exceptionDeclaration.IndexOf(' ') > -1)
                                                             {
                                                                 string declaration = exceptionDeclaration + ";";
-                                                                _g1497._g1499(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
+                                                                DeclarationPass.ConvertLocalDeclaration(ref declaration, lines, ref lastIndex, false, context.Blocks.Count, out variableComment);
                                                                 Strings.ReplaceRange(ref line, openParen + 1, closeParen - openParen - 1, declaration.TrimEnd(';'));
                                                             }
                                                             else
@@ -963,7 +963,7 @@ namespace Dorbevo
                                                     if (context.ConvertRefParameters)
                                                         Strings.ReplaceAll(ref line, Keywords.ParameterModifier + " &", Keywords.ParameterModifier + " ", false);
                                                     Converters.ConvertNullPointers(ref line, false);
-                                                    _g1497._g1512(ref line);
+                                                    DeclarationPass.ConvertCasts(ref line);
                                                     if (Analyzer.HasIncrementInExpression(line) || Analyzer.HasDecrementInExpression(line))
                                                         Conversion.ConvertIncrements(ref line);
 
@@ -1025,7 +1025,7 @@ namespace Dorbevo
                                             {
                                                 if (statementType == LineCodeType.Other || statementType == LineCodeType.MethodHeader ||
                                                     statementType == LineCodeType.FileLevelDeclaration)
-                                                    Converters.ExpandMacroCalls(ref line, _g75._g94, statementType == LineCodeType.MethodHeader,
+                                                    Converters.ExpandMacroCalls(ref line, CleanupPasses.MacroNames, statementType == LineCodeType.MethodHeader,
                                                                                 context.ClassStack, context.CurrentNamespace, "");
 
                                                 Conversion.CountMethodCalls(ref line, methodCounts);
@@ -1061,9 +1061,9 @@ namespace Dorbevo
                                                                 if (parameters.Length > 0)
                                                                 {
                                                                     string[] parameterList = Strings.SplitArguments(parameters, ',');
-                                                                    _g1712[] convertedParameters = new _g1712[parameterList.Length];
+                                                                    ParameterDetail[] convertedParameters = new ParameterDetail[parameterList.Length];
                                                                     bool parametersChanged = false;
-                                                                    _g1497._g1503(ref line, openParen, Strings.GetInnerText(line, openParen, ArgumentGrouping.Round),
+                                                                    DeclarationPass.ConvertParameters(ref line, openParen, Strings.GetInnerText(line, openParen, ArgumentGrouping.Round),
                                                                         parameterList, convertedParameters, "", mainText, lines, index, ref lastIndex, new List<string>(), "",
                                                                         new List<string>(), "", false, false, LineCodeType.Other, false, ref parametersChanged, null);
                                                                 }
@@ -1218,10 +1218,10 @@ namespace Dorbevo
                     if (closeStatementBlock && context.Blocks.Count > 0)
                     {
                         bool blockClosed, classClosed, interfaceClosed, methodClosed, enumClosed, namespaceClosed;
-                        _g1486._g1493(context.Blocks, lines, index, false, out blockClosed, out classClosed, out interfaceClosed,
+                        PassHelpers.PopClosedBlocks(context.Blocks, lines, index, false, out blockClosed, out classClosed, out interfaceClosed,
                                               out methodClosed, out enumClosed, out namespaceClosed);
                         if (classClosed)
-                            _g1486._g1491();
+                            PassHelpers.ResetMethodState();
                     }
                 }
                 catch (Exception ex)
@@ -1243,17 +1243,17 @@ namespace Dorbevo
                 // numbered names (1, 2, ...), with the last non-conditional variant under #else.
                 // Example: variants A and B (conditional) and C (plain) give '#if name1 A #elif
                 // name2 B #else C #endif'. A single variant is written without directives.
-                if (!_g75._g92 && _g75._g91.Count > 0)
+                if (!CleanupPasses.PropertyAttributesFound && CleanupPasses.Defines.Count > 0)
                 {
-                    _g75._g93();
+                    CleanupPasses.SetPropertyAttributesFound();
                     mainText.Append(Strings.NewLine + Strings.NewLine + "internal static partial class " + Conversion.DefinesClassName);
                     mainText.Append(Strings.NewLine + "{");
-                    foreach (string defineName in _g75._g91.Keys)
+                    foreach (string defineName in CleanupPasses.Defines.Keys)
                     {
-                        bool hasVariants = _g75._g91[defineName].Count > 1;
+                        bool hasVariants = CleanupPasses.Defines[defineName].Count > 1;
                         int variantNumber = 0;
                         string fallbackText = "";
-                        foreach (DefineVariant variant in _g75._g91[defineName])
+                        foreach (DefineVariant variant in CleanupPasses.Defines[defineName])
                         {
                             if (variant.IsConditional)
                             {
@@ -1355,7 +1355,7 @@ namespace Dorbevo
             context.OrphanClassName = "";
             Conversion.StoreOrphanedMethod(lines, index, orphanedMethods);
             localVariables.Clear();
-            _g1486._g1489();
+            PassHelpers._g1489();
         }
 
         /// <summary>
@@ -1568,7 +1568,7 @@ namespace Dorbevo
                         if (line.Trim().Length != 0)
                         {
                             bool isDefine;
-                            _g75._g105(ref line, out isDefine);
+                            CleanupPasses.RemoveFracturedInitializerMarkers(ref line, out isDefine);
                             if (!isDefine)
                             {
                                 if (line.Trim().Length > 1 && !line.TrimStart().StartsWith("//") && !line.TrimStart().StartsWith("#"))
@@ -1806,7 +1806,7 @@ namespace Dorbevo
                                 {
                                     StringServices.ExtractComment(ref line, out comment);
                                     Converters.QualifyConflictingTypeNames(ref line, conflictingTypeNames);
-                                    _g796.ReplaceTypes(ref line);
+                                    MemberReplacements.ReplaceTypes(ref line);
                                 }
                             }
                             if (!skipFormatting)
@@ -1825,7 +1825,7 @@ namespace Dorbevo
 
                         // Placeholders are restored on every line, including blank and unformatted
                         // ones.
-                        _g75._g104(ref line);
+                        CleanupPasses.ConvertVerbatimStrings(ref line);
                         if (result.Length == 0 || appendToPrevious)
                             result.Append(line);
                         else
@@ -1916,7 +1916,7 @@ namespace Dorbevo
         private static void ConvertMethodHeader(ref string line, BlockStructure context, ref LineCodeType statementType, bool hasGlobalMembers,
             ref StringBuilder activeText, StringBuilder globalsText, StringBuilder mainText, List<string> lines, ref int index, ref int lastIndex,
             bool isMethodDefinition, string attributes, bool isFunctionPointer, Dictionary<string, string> renamedTypes,
-            Dictionary<string, _g905> methodSignatures, ref string comment, List<MethodReturningAddressSpecifierWhenParameterized> globalVariables,
+            Dictionary<string, FunctionPointerSignature> methodSignatures, ref string comment, List<MethodReturningAddressSpecifierWhenParameterized> globalVariables,
             out bool skipLine, out bool emitLine, List<string> localVariables, List<string> insertedLines)
         {
             skipLine = false;
@@ -1947,7 +1947,7 @@ namespace Dorbevo
                 out context.CurrentMethodName, out returnsReference, out isPrototype, out isDestructor, out isConstructor,
                 out implementationMissing, out suppressModifiers,
                 new ExtractFunctionPointerReturnTypeMethod(Conversion.ExtractFunctionPointerReturnType),
-                new ConvertFunctionPointerReturnTypeMethod(_g1486._g1496),
+                new ConvertFunctionPointerReturnTypeMethod(PassHelpers.RetrieveAndConvertFunctionPointerReturnType),
                 out context.RequiresDispose, insertedLines);
 
             // If the signature conversion produced lines to insert, the caller inserts them and
@@ -1995,7 +1995,7 @@ namespace Dorbevo
             context.CurrentMethodIsStatic = isStatic;
 
             bool modifiersHandled;
-            _g1497._g1502(ref line, lines, ref index, ref lastIndex, activeText, context.CurrentMethodName, returnsReference,
+            DeclarationPass.ConvertMethodHeader(ref line, lines, ref index, ref lastIndex, activeText, context.CurrentMethodName, returnsReference,
                 out context.HasPendingInitializers, defaultParameterOverloads, className, ClassRegistry.GetBaseClasses(ownerClassName), isPrototype, isStatic,
                 context.PendingTypeParameters, context.PendingConstraints, out context.ConvertRefParameters, out modifiersHandled,
                 isConstructor, methodSignatures, context.CurrentAccess, false, statementType, context);
@@ -2059,7 +2059,7 @@ namespace Dorbevo
             bool isIndexer = statementType == LineCodeType.ConvertibleIndexer2005;
             if (isPrototype && !context.InInterface && Analyzer.IsPropertyAccessor(line))
             {
-                _g1497._g1509(ref line, lines, index, context.CurrentMethodName, false);
+                DeclarationPass.ConvertAccessorMethods(ref line, lines, index, context.CurrentMethodName, false);
                 Converters.AddAccessModifier(ref line, context.CurrentAccess, context.IsManagedRefType, context.IsManagedValueType);
                 return;
             }
@@ -2067,27 +2067,27 @@ namespace Dorbevo
             if (statementType == LineCodeType.Property2003)
             {
                 if (context.InInterface)
-                    _g1497._g1509(ref line, lines, index, context.CurrentMethodName, true);
+                    DeclarationPass.ConvertAccessorMethods(ref line, lines, index, context.CurrentMethodName, true);
                 else
                 {
                     // Property2003 names drop their first four characters, e.g. 'get_Size' gives
                     // 'Size'. The name must be at least four characters long.
                     string propertyName = context.CurrentMethodName.Substring(4);
                     if (!isPrototype)
-                        _g1497._g1508(ref line, context.CurrentMethodName, propertyName, lines, index,
+                        DeclarationPass._g1508(ref line, context.CurrentMethodName, propertyName, lines, index,
                             context.CurrentNamespace, className, context.ClassStack, activeText, renamedTypes);
                     Strings.ReplaceKeyword(ref line, " " + context.CurrentMethodName, " " + propertyName, false);
                     Strings.ReplaceKeyword(ref line, "__" + Keywords.Property + " ", "", false);
                 }
             }
             else if (statementType == LineCodeType.NonConvertibleIndexer2005)
-                _g1497._g1507(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText, context.SetAccessorText, isPrototype);
+                DeclarationPass.SplitIndexedProperty(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText, context.SetAccessorText, isPrototype);
             else if (statementType == LineCodeType.Property2005 || isIndexer)
             {
                 if (isPrototype)
-                    _g1497._g1505(ref line, context.CurrentMethodName, lines, index, context.InInterface, isIndexer);
+                    DeclarationPass.CollapseProperty(ref line, context.CurrentMethodName, lines, index, context.InInterface, isIndexer);
                 else
-                    _g1497._g1506(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText,
+                    DeclarationPass.ConvertPropertyBlock(ref line, context.CurrentMethodName, lines, index, context.GetAccessorText,
                                                     context.SetAccessorText, isIndexer, out modifiersHandled);
                 // 'default[' names the indexer and becomes 'this['.
                 if (isIndexer)
@@ -2099,12 +2099,12 @@ namespace Dorbevo
                 // Whether the operator returns a reference is read from the source line. For
                 // example, 'Foo& operator=(' contains '&operator' once spaces are removed.
                 bool returnsReferenceOperator = Messages.CurrentLine.Trim().Replace(" ", "").Contains("&operator");
-                _g1497._g1504(ref line, lines, index, isPrototype, returnsReferenceOperator);
+                DeclarationPass.ConvertToIndexer(ref line, lines, index, isPrototype, returnsReferenceOperator);
             }
 
             // Methods in the globals class count as static unless they are orphaned.
             if (!isFunctionPointer && !isPrototype && !suppressModifiers)
-                _g1486._g1492(lines, index, activeText, isStatic || (activeText == globalsText && !isOrphaned),
+                PassHelpers.MoveStaticLocalVariables(lines, index, activeText, isStatic || (activeText == globalsText && !isOrphaned),
                                           globalVariables, renamedTypes, localVariables, context.CurrentMethodName);
 
             bool isOperatorMethod = false;
@@ -2355,8 +2355,8 @@ namespace Dorbevo
                 // conditional variant, also gets a numbered define. The first such line for X uses
                 // number 1 and the next uses 2. These are the numbers the #if/#elif chain in the
                 // defines class uses.
-                if (definition == symbol && outerContexts.Count > 0 && _g75._g91.ContainsKey(symbol) &&
-                    _g75._g91[symbol].Count > 1)
+                if (definition == symbol && outerContexts.Count > 0 && CleanupPasses.Defines.ContainsKey(symbol) &&
+                    CleanupPasses.Defines[symbol].Count > 1)
                 {
                     int defineNumber;
                     if (defineCounters.ContainsKey(symbol))
@@ -2380,7 +2380,7 @@ namespace Dorbevo
                 // conditional variants above.
                 if (Options.RenameDuplicateDefines)
                 {
-                    if (outerContexts.Count > 0 && _g75._g94.Contains(symbol))
+                    if (outerContexts.Count > 0 && CleanupPasses.MacroNames.Contains(symbol))
                     {
                         int defineNumber;
                         if (renamedDefineCounters.ContainsKey(symbol))
@@ -2772,7 +2772,7 @@ namespace Dorbevo
         {
             skipLine = false;
             bool endsStatement, isGet, isSet, isTry, isCatch, isFinally, isElse, isDo, isOpeningBrace, isClosingBrace;
-            _g1497._g1515(line, out isBraceLine, out endsStatement, out isTry, out isCatch, out isFinally,
+            DeclarationPass.ClassifyKeywordLine(line, out isBraceLine, out endsStatement, out isTry, out isCatch, out isFinally,
                                              out isGet, out isSet, out isElse, out isDo, out isOpeningBrace, out isClosingBrace);
             if (!isBraceLine)
                 return;
@@ -2858,7 +2858,7 @@ namespace Dorbevo
                     }
 
                     bool blockClosed, classClosed, interfaceClosed, methodClosed, enumClosed, namespaceClosed;
-                    _g1486._g1493(context.Blocks, lines, index, true, out blockClosed, out classClosed, out interfaceClosed,
+                    PassHelpers.PopClosedBlocks(context.Blocks, lines, index, true, out blockClosed, out classClosed, out interfaceClosed,
                                           out methodClosed, out enumClosed, out namespaceClosed);
                     if (enumClosed)
                     {
@@ -2923,7 +2923,7 @@ namespace Dorbevo
                         }
                         else if (classClosed)
                         {
-                            _g1486._g1491();
+                            PassHelpers.ResetMethodState();
                             context.IsManagedRefType = false;
                             context.IsManagedValueType = false;
                             context.IsExplicitLayout = false;

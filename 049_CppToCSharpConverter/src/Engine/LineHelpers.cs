@@ -32,7 +32,7 @@ internal static class BlockHelpers
 	}
 
 	// Locals declared deeper than braceLevel go out of scope.
-	internal static void RemoveLocalVariables(int braceLevel, List<_g1695> locals)
+	internal static void RemoveLocalVariables(int braceLevel, List<VariableDetail> locals)
 	{
 		locals.RemoveAll(v => v._g1706 > braceLevel);
 	}
@@ -55,14 +55,14 @@ internal static class Helpers
 {
 	internal static void GetAndRemoveFirstAttribute(ref string line, out string attribute)
 	{
-		_g1486._g1495(ref line, out attribute);
+		PassHelpers.GetAndRemoveFirstAttribute(ref line, out attribute);
 	}
 
 	// A literal, or a name that is a defined constant or enum value.
 	internal static bool IsConstantExpression(string expression, IsDefinedConstantOrEnumValue isDefined)
 	{
 		string text = expression.Trim();
-		return _g1152.IsNumericLiteral(text) || _g1152._g1173(text) || Regex.IsMatch(text, @"^'.*'$") || Regex.IsMatch(text, @"^[A-Za-z_][\w\.:]*$") && isDefined(text);
+		return StringHelpers.IsNumericLiteral(text) || StringHelpers.IsStringLiteral(text) || Regex.IsMatch(text, @"^'.*'$") || Regex.IsMatch(text, @"^[A-Za-z_][\w\.:]*$") && isDefined(text);
 	}
 }
 

@@ -2,19 +2,19 @@ using System;
 using System.Collections.Generic;
 using System.Text;
 
-internal static class _g75
+internal static class CleanupPasses
 {
 	private const string CommentMarker = "//";
-	internal const string _g76 = "DorbevoTempGlobal";
+	internal const string TempGlobalMarker = "DorbevoTempGlobal";
 	private const string BraceInitializerTag = "DorbevoBraceInitializer";
-	internal const string _g77 = "DorbevoTempImmunity";
+	internal const string TempImmunityMarker = "DorbevoTempImmunity";
 	/// <summary>
-	/// _g79, _g80 and _g81 all start with this character, so _g105 can skip any line without '$'.
+	/// FracturedInitializerStart, FracturedInitializerBody and FracturedInitializerClose all start with this character, so RemoveFracturedInitializerMarkers can skip any line without '$'.
 	/// </summary>
-	internal const char _g78 = '$';
-	internal const string _g79 = "$DorbevoFracturedBraceInitializerStart };";
-	internal const string _g80 = "$DorbevoFracturedBraceInitializerBody = ";
-	internal const string _g81 = "$DorbevoFracturedBraceInitializerClose";
+	internal const char FracturedMarkerStart = '$';
+	internal const string FracturedInitializerStart = "$DorbevoFracturedBraceInitializerStart };";
+	internal const string FracturedInitializerBody = "$DorbevoFracturedBraceInitializerBody = ";
+	internal const string FracturedInitializerClose = "$DorbevoFracturedBraceInitializerClose";
 	private const string VerbatimOpenTag = "DorbevoTempVerbatimOpenTag";
 	private const string VerbatimCloseTag = "DorbevoTempVerbatimCloseTag";
 	private const string VerbatimDoubleQuote = "DorbevoTempVerbatimDoubleQuote";
@@ -25,7 +25,7 @@ internal static class _g75
 	private static CppToCSharpConverter.TypedefConverter declarationHandler;
 	private static List<string> variableNames;
 	private static CppToCSharpConverter.MacroConverter macroHandler;
-	private static _g1069 defineHandler;
+	private static DefineTable defineHandler;
 	private static List<string> macroNames;
 	private static List<PropertyAccessors> properties;
 
@@ -59,7 +59,7 @@ internal static class _g75
 	private static string[] MakeSharedPrefixes = new string[]{"boost::make_shared", "std::make_shared", "make_shared"};
 
 	/// <summary>
-	/// The characters where the scan in _g101 stops.
+	/// The characters where the scan in ClassifyBraceLine stops.
 	/// </summary>
 	private static char[] ScanCharacters = new char[]{'"', '\'', ';', '}', '{', '[', '('};
 
@@ -104,20 +104,20 @@ internal static class _g75
 		}
 	}
 
-	internal static bool _g90(string name)
+	internal static bool IsVariableName(string name)
 	{
 		return variableNames.Contains(name);
 	}
 
-	internal static Dictionary<string, List<DefineVariant>> _g91
+	internal static Dictionary<string, List<DefineVariant>> Defines
 	{
 		get
 		{
-			return defineHandler._g91;
+			return defineHandler.Defines;
 		}
 	}
 
-	internal static bool _g92
+	internal static bool PropertyAttributesFound
 	{
 		get
 		{
@@ -125,12 +125,12 @@ internal static class _g75
 		}
 	}
 
-	internal static void _g93()
+	internal static void SetPropertyAttributesFound()
 	{
 		propertyAttributesFound = true;
 	}
 
-	internal static List<string> _g94
+	internal static List<string> MacroNames
 	{
 		get
 		{
@@ -138,7 +138,7 @@ internal static class _g75
 		}
 	}
 
-	internal static Dictionary<string, List<_g71>> _g95
+	internal static Dictionary<string, List<_g71>> MethodInfos
 	{
 		get
 		{
@@ -150,7 +150,7 @@ internal static class _g75
 	/// Adds the pair under key and creates the list on first use. A pair whose two values both
 	/// match an existing entry is not added again.
 	/// </summary>
-	internal static void _g96(string firstValue, string key, string secondValue)
+	internal static void AddMethodInfo(string firstValue, string key, string secondValue)
 	{
 		bool exists = false;
 		if (methodInfos.ContainsKey(key))
@@ -175,7 +175,7 @@ internal static class _g75
 	}
 
 	/// <summary>
-	/// Only lines that are exactly '{' raise depths; lines accepted by _g399._g413 lower them. The
+	/// Only lines that are exactly '{' raise depths; lines accepted by LineScanner.IsClosingBraceLine lower them. The
 	/// innermost class and the innermost namespace are both adjusted, and each is popped when it
 	/// reaches 0.
 	/// </summary>
@@ -193,7 +193,7 @@ internal static class _g75
 				namespaceScopes.Peek().BraceDepth++;
 			}
 		}
-		else if (_g399._g413(trimmedLine))
+		else if (LineScanner.IsClosingBraceLine(trimmedLine))
 		{
 			if (classScopes.Count > 0)
 			{
@@ -218,13 +218,13 @@ internal static class _g75
 	/// Resets all shared state. _g98 resets only the macro table, the macro names and the property
 	/// list, and leaves variable names, defines and method info as they were.
 	/// </summary>
-	internal static void _g97()
+	internal static void Reset()
 	{
 		declarationHandler = new CppToCSharpConverter.TypedefConverter();
 		variableNames = new List<string>();
 		macroHandler = new CppToCSharpConverter.MacroConverter();
 		macroNames = new List<string>();
-		defineHandler = new _g1069();
+		defineHandler = new DefineTable();
 		propertyAttributesFound = false;
 		methodInfos = new Dictionary<string, List<_g71>>();
 	}
@@ -250,7 +250,7 @@ internal static class _g75
 		}
 		else
 		{
-			result.Append(_g1152._g1157 + line);
+			result.Append(StringHelpers.NewLine + line);
 		}
 
 		if (comment.Length > 0)
@@ -263,7 +263,7 @@ internal static class _g75
 		{
 			for (int i = 0; i < commentLines.Count; i++)
 			{
-				result.Append(_g1152._g1157 + commentLines[i]);
+				result.Append(StringHelpers.NewLine + commentLines[i]);
 			}
 
 			commentLines.Clear();
@@ -280,13 +280,13 @@ internal static class _g75
 	{
 		_g1031._g1038 = checkLimit;
 
-		_g908._g980(filePath);
+		DeclarationHelpers._g980(filePath);
 
 		macroHandler = new CppToCSharpConverter.MacroConverter();
 		macroNames = new List<string>();
 
 		string errorFile = "";
-		if (_g60._g66)
+		if (CleanupOptions.WriteTraceFiles)
 		{
 			errorFile = System.Windows.Forms.Application.ExecutablePath + " CleanupPassOne.txt";
 		}
@@ -299,14 +299,14 @@ internal static class _g75
 		properties = new List<PropertyAccessors>();
 
 		List<string> lines = new List<string>();
-		lines.AddRange(_g1152._g1162(code));
+		lines.AddRange(StringHelpers.SplitLines(code));
 
-		_g399._g403(lines);
+		LineScanner._g403(lines);
 
-		_g100(lines);
+		JoinContinuedDirectives(lines);
 
 		//This handles lambda functions that have function-calls as arguments:
-		_g106._g107(lines);
+		ExpressionConverter._g107(lines);
 
 		StringBuilder result = new StringBuilder();
 
@@ -356,9 +356,9 @@ internal static class _g75
 
 				//Make sure no carriage-returns linger:
 				line = lines[currentLine].TrimEnd('\r');
-				// Drops the last of two trailing semicolons unless _g1152._g1225 holds at that
+				// Drops the last of two trailing semicolons unless StringHelpers.IsInLiteralOrComment holds at that
 				// position.
-				if (line.EndsWith(";;", StringComparison.Ordinal) && !_g1152._g1225(line, line.Length - 1))
+				if (line.EndsWith(";;", StringComparison.Ordinal) && !StringHelpers.IsInLiteralOrComment(line, line.Length - 1))
 				{
 					line = line.Substring(0, line.Length - 1);
 				}
@@ -374,12 +374,12 @@ internal static class _g75
 					line = line.Substring(0, returnIndex);
 				}
 
-				if (_g60._g66)
+				if (CleanupOptions.WriteTraceFiles)
 				{
-					_g656._g677(errorFile, line);
+					TraceFile.AppendLine(errorFile, line);
 				}
 
-				_g1407._g1475(ref line);
+				CodeHelpers._g1475(ref line);
 
 				bool isSplitLine;
 				if (splitLineCount > 0)
@@ -399,12 +399,12 @@ internal static class _g75
 					if (line.IndexOf("\t") > -1)
 					{
 						int indentLength = line.Length - line.TrimStart().Length;
-						line = line.Substring(0, indentLength).Replace("\t", _g1407._g1435) + line.Substring(indentLength);
+						line = line.Substring(0, indentLength).Replace("\t", CodeHelpers.Indent) + line.Substring(indentLength);
 					}
 				}
 				else if (!continuedInString)
 				{
-					_g1152._g1196(ref line, "\t", _g1407._g1435, true);
+					StringHelpers.ReplaceAll(ref line, "\t", CodeHelpers.Indent, true);
 				}
 
 				comment = "";
@@ -470,7 +470,7 @@ internal static class _g75
 					// when a step throws, and several branches restore the line from it. That is
 					// why it is refreshed after every join and every move of a #define.
 					_g823._g843 = line;
-					_g1407._g1447(ref line, out comment);
+					CodeHelpers.ExtractComment(ref line, out comment);
 
 					// A comment held from a joined line is attached to the finished line. When
 					// both comments exist they are joined with " - ".
@@ -513,7 +513,7 @@ internal static class _g75
 								// go on with what follows.
 								if (line.TrimStart().StartsWith("#include", StringComparison.Ordinal))
 								{
-									_g724._g731(ref line, lines, currentLine, filePath, includeFolders, processOnly, headerFiles, out aborted, true);
+									IncludeFiles.InsertIncludedHeader(ref line, lines, currentLine, filePath, includeFolders, processOnly, headerFiles, out aborted, true);
 									if (aborted)
 									{
 										return "";
@@ -539,12 +539,12 @@ internal static class _g75
 
 						// Removes each __attribute__((...)) from the keyword through the matching
 						// ')'. Without "((" or a match, the search just moves one character on.
-						while ((attributeIndex = _g1152._g1209(line, "__attribute__", attributeIndex + 1, false, true)) > -1)
+						while ((attributeIndex = StringHelpers.IndexOfWord(line, "__attribute__", attributeIndex + 1, false, true)) > -1)
 						{
 							if (line.Substring(attributeIndex + "__attribute__".Length).TrimStart().StartsWith("(("))
 							{
 								int openParen = line.IndexOf('(', attributeIndex);
-								int closeParen = _g1152._g1216(line, openParen, ArgumentGrouping.Round);
+								int closeParen = StringHelpers.GetClosingIndex(line, openParen, ArgumentGrouping.Round);
 								if (closeParen > -1)
 								{
 									line = line.Remove(attributeIndex, 1 + closeParen - attributeIndex);
@@ -557,18 +557,18 @@ internal static class _g75
 							}
 						}
 
-						_g1152._g1198(ref line, _g1560._g1598 + " [", _g1560._g1598 + "[", false, false, true);
-						_g1152._g1198(ref line, _g1560._g1573 + " [", _g1560._g1573 + "[", false, false, true);
+						StringHelpers.ReplaceWord(ref line, _g1560._g1598 + " [", _g1560._g1598 + "[", false, false, true);
+						StringHelpers.ReplaceWord(ref line, _g1560._g1573 + " [", _g1560._g1573 + "[", false, false, true);
 
 						// A "{;" line keeps its indentation and loses the ';'.
 						if (line.Trim() == "{;")
 						{
-							line = _g1152._g1168(line) + "{";
+							line = StringHelpers.GetIndent(line) + "{";
 						}
 
 						line = line.Replace("} ;", "};");
 
-						_g1152._g1218(ref line);
+						StringHelpers.CollapseSpaces(ref line);
 					}
 
 					if (line.Trim().Length == 0)
@@ -584,13 +584,13 @@ internal static class _g75
 					else
 					{
 						//Move trailing #define directives to their own lines:
-						while (_g1152._g1206(line.TrimStart(), "#define", line.Length - 1, true, true) > 0)
+						while (StringHelpers._g1206(line.TrimStart(), "#define", line.Length - 1, true, true) > 0)
 						{
 							// Trailing #define directives move to lines of their own right below,
 							// with the same indentation. This repeats until no #define follows
 							// other text.
-							int defineIndex = _g1152._g1206(line, "#define", line.Length - 1, true, true);
-							lines.Insert(currentLine + 1, _g1152._g1168(line) + line.Substring(defineIndex).Trim());
+							int defineIndex = StringHelpers._g1206(line, "#define", line.Length - 1, true, true);
+							lines.Insert(currentLine + 1, StringHelpers.GetIndent(line) + line.Substring(defineIndex).Trim());
 							line = line.Substring(0, defineIndex).TrimEnd();
 							_g823._g843 = line;
 						}
@@ -600,7 +600,7 @@ internal static class _g75
 						//Handle preprocessor directives:
 						if (line.TrimStart().StartsWith("#", StringComparison.Ordinal))
 						{
-							_g1152._g1198(ref line, "_DEBUG", "DEBUG", true, false, true);
+							StringHelpers.ReplaceWord(ref line, "_DEBUG", "DEBUG", true, false, true);
 
 							bool excluded;
 							CheckExcludedDefines(line, lines, currentLine, out excluded);
@@ -610,7 +610,7 @@ internal static class _g75
 								continue;
 							}
 
-							if (_g399._g457(line, lines, currentLine))
+							if (LineScanner._g457(line, lines, currentLine))
 							{
 								continue;
 							}
@@ -618,7 +618,7 @@ internal static class _g75
 							//Detect include guards of the form #ifndef X / #define X:
 							string guardName;
 							// An include guard is "#ifndef X" or "#if !defined(X)" whose next line
-							// found by _g1407._g1452 is "#define X" or "#define X value".
+							// found by CodeHelpers.GetNextNonEmptyLineIndex is "#define X" or "#define X value".
 							if (line.TrimStart().StartsWith("#ifndef ", StringComparison.Ordinal))
 							{
 								guardName = line.TrimStart().Substring("#ifndef ".Length).Trim();
@@ -634,20 +634,20 @@ internal static class _g75
 
 							if (guardName.Length > 0)
 							{
-								int nextIndex = _g1407._g1452(lines, currentLine + 1);
+								int nextIndex = CodeHelpers.GetNextNonEmptyLineIndex(lines, currentLine + 1);
 								if (nextIndex > -1)
 								{
 									string nextDirective = lines[nextIndex].Trim();
 
 									if (nextDirective.StartsWith("#define", StringComparison.Ordinal))
 									{
-										_g1152._g1218(ref nextDirective);
+										StringHelpers.CollapseSpaces(ref nextDirective);
 
 										bool isSameDefine = (nextDirective == "#define " + guardName);
 										bool isValueDefine = (nextDirective.StartsWith("#define " + guardName + " ", StringComparison.Ordinal));
 										if (isSameDefine || isValueDefine)
 										{
-											int guardEndIndex = _g399._g453(lines, currentLine);
+											int guardEndIndex = LineScanner.GetEndifIndex(lines, currentLine);
 											if (guardEndIndex > -1)
 											{
 												bool keepGuard = false;
@@ -658,7 +658,7 @@ internal static class _g75
 												// the #if, #define and #endif all become 'ignore'.
 												if (isValueDefine)
 												{
-													int afterDefineIndex = _g1407._g1452(lines, nextIndex + 1);
+													int afterDefineIndex = CodeHelpers.GetNextNonEmptyLineIndex(lines, nextIndex + 1);
 													if (afterDefineIndex == guardEndIndex)
 													{
 														keepGuard = true;
@@ -691,7 +691,7 @@ internal static class _g75
 								continue;
 							}
 
-							_g1152._g1218(ref line);
+							StringHelpers.CollapseSpaces(ref line);
 
 							if (line.TrimStart().StartsWith("#include", StringComparison.Ordinal))
 							{
@@ -705,10 +705,10 @@ internal static class _g75
 
 								if (!multiLined)
 								{
-									defineHandler._g1072(ref line);
+									defineHandler.QualifyDefines(ref line);
 								}
 
-								_g724._g731(ref line, lines, currentLine, filePath, includeFolders, processOnly, headerFiles, out aborted, false);
+								IncludeFiles.InsertIncludedHeader(ref line, lines, currentLine, filePath, includeFolders, processOnly, headerFiles, out aborted, false);
 								if (aborted)
 								{
 									return "";
@@ -719,15 +719,15 @@ internal static class _g75
 								//A '#if 0' block is flagged as a block that should be ignored:
 								if (line.Trim() == "#if 0" || line.Trim() == "#elif 0")
 								{
-									_g908._g923(lines, currentLine);
+									DeclarationHelpers._g923(lines, currentLine);
 								}
 
 								if (line.TrimStart().StartsWith("#if", StringComparison.Ordinal))
 								{
-									_g399._g441(lines, currentLine, new StabilizeLineMethod(_g101));
+									LineScanner._g441(lines, currentLine, new StabilizeLineMethod(ClassifyBraceLine));
 								}
 
-								_g1497._g1510(ref line);
+								DeclarationPass.ConvertDirectives(ref line);
 								if (line.TrimStart().StartsWith("#error") || line.TrimStart().StartsWith(CommentMarker))
 								{
 									FinishLine(result, line, ref comment, pendingCommentLines, ref processOnly, endProcessOnly);
@@ -757,19 +757,19 @@ internal static class _g75
 
 							// Closes up "kw :" to "kw:" for three keywords so later checks can
 							// match "kw:" exactly.
-							_g1152._g1198(ref line, _g1560._g1609 + " :", _g1560._g1609 + ":", false);
-							_g1152._g1198(ref line, _g1560._g1606 + " :", _g1560._g1606 + ":", false);
-							_g1152._g1198(ref line, _g1560._g1608 + " :", _g1560._g1608 + ":", false);
+							StringHelpers.ReplaceWord(ref line, _g1560._g1609 + " :", _g1560._g1609 + ":", false);
+							StringHelpers.ReplaceWord(ref line, _g1560._g1606 + " :", _g1560._g1606 + ":", false);
+							StringHelpers.ReplaceWord(ref line, _g1560._g1608 + " :", _g1560._g1608 + ":", false);
 
 							string nextLine = "";
-							// nextLine is the line found by _g1407._g1454 with its trailing
+							// nextLine is the line found by CodeHelpers.GetNextNonEmptyLineIndex with its trailing
 							// comment cut off. It drives the join and split decisions below.
-							int nextLineIndex = _g1407._g1454(lines, currentLine + 1, true);
+							int nextLineIndex = CodeHelpers.GetNextNonEmptyLineIndex(lines, currentLine + 1, true);
 							if (nextLineIndex > -1)
 							{
 								nextLine = lines[nextLineIndex].Trim();
 								string nextComment;
-								_g1407._g1447(ref nextLine, out nextComment);
+								CodeHelpers.ExtractComment(ref nextLine, out nextComment);
 							}
 
 							bool usingBrace = false;
@@ -777,21 +777,21 @@ internal static class _g75
 							int closingBrace = -1;
 							// Lines holding the fractured-initializer body marker skip the brace
 							// analysis.
-							if (line.IndexOf('$') <= -1 || !line.Contains(_g80))
+							if (line.IndexOf('$') <= -1 || !line.Contains(FracturedInitializerBody))
 							{
-								_g101(ref line, nextLine, braceIndents, inMethodBody, out usingBrace, out firstBrace, out closingBrace);
+								ClassifyBraceLine(ref line, nextLine, braceIndents, inMethodBody, out usingBrace, out firstBrace, out closingBrace);
 							}
 
 							if (usingBrace && closingBrace > -1)
 							{
-								// alreadyReplaced holds when _g1152._g1237 gives '=' just before
+								// alreadyReplaced holds when StringHelpers.PreviousNonSpaceChar gives '=' just before
 								// the unmatched '{'.
-								bool alreadyReplaced = (closingBrace > 0 && _g1152._g1237(line, closingBrace - 1) == '=');
+								bool alreadyReplaced = (closingBrace > 0 && StringHelpers.PreviousNonSpaceChar(line, closingBrace - 1) == '=');
 
 								bool openBraceFollows;
-								if (_g399._g404(ref line, lines, ref currentLine, closingBrace, alreadyReplaced, out openBraceFollows))
+								if (LineScanner._g404(ref line, lines, ref currentLine, closingBrace, alreadyReplaced, out openBraceFollows))
 								{
-									// When _g399._g404 takes over the line, its comment moves to
+									// When LineScanner._g404 takes over the line, its comment moves to
 									// pendingComment so it lands on the finished line.
 									if (comment.Length > 0)
 									{
@@ -813,7 +813,7 @@ internal static class _g75
 							{
 								// A split needs something after firstBrace. Worked example: "    {
 								// a = 1;" has firstBrace 4. The line becomes "    {", and "a = 1;"
-								// is inserted below one _g1407._g1435 deeper. splitLineCount marks
+								// is inserted below one CodeHelpers.Indent deeper. splitLineCount marks
 								// that inserted line.
 								if (firstBrace < line.Length - 1)
 								{
@@ -821,7 +821,7 @@ internal static class _g75
 									string remainder = line.Substring(firstBrace + 1).TrimStart();
 									// A remainder of just ';' after a line starting with
 									// _g1560._g1633 stays on the line.
-									if (!(((remainder.TrimEnd()) == ";") && _g1152._g1164(line.TrimStart(), _g1560._g1633, false, true)))
+									if (!(((remainder.TrimEnd()) == ";") && StringHelpers.StartsWithKeyword(line.TrimStart(), _g1560._g1633, false, true)))
 									{
 										line = line.Substring(0, firstBrace + 1).TrimEnd();
 										bool atBraceIndent = false;
@@ -861,7 +861,7 @@ internal static class _g75
 												indentRemainder = false;
 											}
 										}
-										else if (_g176._g183(line))
+										else if (DeclarationReader.IsTemplateHeader(line))
 										{
 											indentRemainder = false;
 										}
@@ -876,7 +876,7 @@ internal static class _g75
 										}
 										else
 										{
-											lines.Insert(currentLine + 1, _g1152._g1168(line) + (indentRemainder ? _g1407._g1435 : "") + remainder);
+											lines.Insert(currentLine + 1, StringHelpers.GetIndent(line) + (indentRemainder ? CodeHelpers.Indent : "") + remainder);
 										}
 									}
 								}
@@ -888,12 +888,12 @@ internal static class _g75
 									bool nextIsDefine = false;
 
 									// A line skipped before nextLine may be a directive. With
-									// #define the join is skipped. With #if, _g399._g452 handles
+									// #define the join is skipped. With #if, LineScanner._g452 handles
 									// the line and it is not output here. With #elif, #else or
 									// #endif the line is output unjoined.
 									if (nextLineIndex > (currentLine + 1))
 									{
-										int tempIndex = _g1407._g1452(lines, currentLine + 1);
+										int tempIndex = CodeHelpers.GetNextNonEmptyLineIndex(lines, currentLine + 1);
 										string tempLine = lines[tempIndex].TrimStart().Replace(" ", "");
 
 										if (tempLine.StartsWith("#", StringComparison.Ordinal))
@@ -904,7 +904,7 @@ internal static class _g75
 											}
 											else if (tempLine.StartsWith("#if", StringComparison.Ordinal))
 											{
-												_g399._g452(lines, line, tempIndex);
+												LineScanner._g452(lines, line, tempIndex);
 												continue;
 											}
 											else if (tempLine.StartsWith("#elif", StringComparison.Ordinal) || tempLine.StartsWith("#else", StringComparison.Ordinal) || tempLine.StartsWith("#endif", StringComparison.Ordinal))
@@ -930,16 +930,16 @@ internal static class _g75
 										else if (line.EndsWith("\\", StringComparison.Ordinal))
 										{
 											// A trailing backslash inside a string means the
-											// literal goes on (for VB, _g1152._g1227 is also
+											// literal goes on (for VB, StringHelpers._g1227 is also
 											// checked). The backslash is removed, and
 											// continuedInString makes the next line join without a
 											// space.
-											if ((_g1521._g1529 == CodeType.VBCode && _g1152._g1227(line, line.Length - 1)) || _g1152._g1226(line, line.Length - 1))
+											if ((OutputLanguage.Language == CodeType.VBCode && StringHelpers._g1227(line, line.Length - 1)) || StringHelpers.IsInOpenLiteral(line, line.Length - 1))
 											{
 												continuedInString = true;
 												line = line.Substring(0, line.Length - 1);
 											}
-											else if (_g1152._g1237(line, line.Length - 2) == System.Convert.ToChar("\""))
+											else if (StringHelpers.PreviousNonSpaceChar(line, line.Length - 2) == System.Convert.ToChar("\""))
 											{
 												// After a closing quote, the backslash becomes a '+'
 												// concatenation.
@@ -974,19 +974,19 @@ internal static class _g75
 								}
 							}
 
-							_g1407._g1466(ref line);
+							CodeHelpers._g1466(ref line);
 
 							if (inMethodBody)
 							{
 								// inMethodBody ends at a line that is just '}' or '};'. It starts
-								// at a line passing both _g176._g180 and _g399._g411. _g101 treats
+								// at a line passing both DeclarationReader.IsFunctionHeader and LineScanner.IsMethodImplementation. ClassifyBraceLine treats
 								// commas and braces differently inside bodies.
 								if (line.Trim() != "{" && (line.Trim() == "};" || line.Trim() == "}"))
 								{
 									inMethodBody = false;
 								}
 							}
-							else if (_g176._g180(line) && _g399._g411(line, lines, currentLine))
+							else if (DeclarationReader.IsFunctionHeader(line) && LineScanner.IsMethodImplementation(line, lines, currentLine))
 							{
 								inMethodBody = true;
 							}
@@ -1009,9 +1009,9 @@ internal static class _g75
 						int zeroIndex = -1;
 						// Adds at most one octal note per line. A '0' found at index 0 ends the
 						// scan, since the loop needs an index above 0.
-						while ((zeroIndex = _g1152._g1207(line, '0', zeroIndex + 1, true)) > 0)
+						while ((zeroIndex = StringHelpers.IndexOf(line, '0', zeroIndex + 1, true)) > 0)
 						{
-							if (_g1407._g1417(line, zeroIndex))
+							if (CodeHelpers.IsOctalLiteralAt(line, zeroIndex))
 							{
 								_g823._g838(MessageTypes.ToDo, "Octal literals cannot be represented in C#:");
 								break;
@@ -1030,7 +1030,7 @@ internal static class _g75
 
 							if (!multiLined)
 							{
-								defineHandler._g1072(ref line);
+								defineHandler.QualifyDefines(ref line);
 							}
 
 							// A macro that expands to several lines replaces the current line. The
@@ -1109,28 +1109,28 @@ internal static class _g75
 							{
 								int defineStart = line.IndexOf("#define ", StringComparison.Ordinal);
 								string rest = line.Substring(defineStart + "#define ".Length).Trim();
-								string name = _g1152._g1240(rest);
+								string name = StringHelpers.GetFirstWord(rest);
 
-								int nameIndex = _g1152._g1207(rest, name, 0, false, true);
+								int nameIndex = StringHelpers.IndexOf(rest, name, 0, false, true);
 								bool handled = false;
 								// A function-like macro has '(' right after its name. With
-								// _g275._g279 unset, it is dropped with a note.
-								if (nameIndex + name.Length < rest.Length && _g1152._g1235(rest, nameIndex + name.Length) == '(')
+								// MiscOptions.ExpandMacrosInline unset, it is dropped with a note.
+								if (nameIndex + name.Length < rest.Length && StringHelpers.NextNonSpaceChar(rest, nameIndex + name.Length) == '(')
 								{
 									int openIndex = rest.IndexOf('(');
-									int closeIndex = _g1152._g1216(rest, openIndex, ArgumentGrouping.Round);
+									int closeIndex = StringHelpers.GetClosingIndex(rest, openIndex, ArgumentGrouping.Round);
 									if (closeIndex > -1)
 									{
 										if (closeIndex + 1 < rest.Length)
 										{
-											if (_g275._g279)
+											if (MiscOptions.ExpandMacrosInline)
 											{
 												string body = rest.Substring(closeIndex + 1).Trim();
 												if (body.Length > 0)
 												{
 													bool hasEllipsis = false;
 
-													string arguments = _g1152._g1248(rest, openIndex, closeIndex);
+													string arguments = StringHelpers.GetInnerText(rest, openIndex, closeIndex);
 
 													// A macro is registered only when its body contains
 													// at least one parameter name, by plain substring
@@ -1140,7 +1140,7 @@ internal static class _g75
 													string[] args;
 													if (arguments.Trim().Length > 0)
 													{
-														args = _g1152._g1205(arguments, ',');
+														args = StringHelpers.SplitArguments(arguments, ',');
 														for (int j = 0; j < args.Length; j++)
 														{
 															args[j] = args[j].Trim();
@@ -1165,7 +1165,7 @@ internal static class _g75
 														// "DorbevoTempFlag_", so the re-run above does not
 														// take it as the macro again. The flag is removed
 														// further down.
-														_g1152._g1198(ref body, name, name + "DorbevoTempFlag_", true, false, true);
+														StringHelpers.ReplaceWord(ref body, name, name + "DorbevoTempFlag_", true, false, true);
 
 														macroHandler.AddMacro(name, args, body, hasEllipsis, processOnly, macroNames, ifDepth);
 
@@ -1250,13 +1250,13 @@ internal static class _g75
 									value = originalValue;
 								}
 
-								if (_g1152._g1173(value) || TryExtractStringValue(ref value))
+								if (StringHelpers.IsStringLiteral(value) || TryExtractStringValue(ref value))
 								{
 									matched = true;
 
 									if (isPrivate)
 									{
-										if (_g1521._g1529 == CodeType.CSharpCode)
+										if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											localDeclaration = "const string " + name + " = " + value + ";";
 										}
@@ -1265,26 +1265,26 @@ internal static class _g75
 											localDeclaration = "const String " + name + " = " + value + ";";
 										}
 									}
-									else if (_g1521._g1529 == CodeType.CSharpCode)
+									else if (OutputLanguage.Language == CodeType.CSharpCode)
 									{
 										declaration = modifier + " const string " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == CodeType.VBCode)
+									else if (OutputLanguage.Language == CodeType.VBCode)
 									{
 										declaration = modifier + " Const " + name + " As String = " + value;
 									}
-									else if (_g1521._g1529 == CodeType.JavaCode)
+									else if (OutputLanguage.Language == CodeType.JavaCode)
 									{
 										declaration = modifier + " static final String " + name + " = " + value + ";";
 									}
 								}
-								else if (_g1152._g1170(value))
+								else if (StringHelpers.IsCharLiteral(value))
 								{
 									matched = true;
 
 									if (isPrivate)
 									{
-										if (_g1521._g1529 == CodeType.VBCode)
+										if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											localDeclaration = "const Char " + name + " = " + value + ";";
 										}
@@ -1293,59 +1293,59 @@ internal static class _g75
 											localDeclaration = "const char " + name + " = " + value + ";";
 										}
 									}
-									else if (_g1521._g1529 == CodeType.CSharpCode)
+									else if (OutputLanguage.Language == CodeType.CSharpCode)
 									{
 										declaration = modifier + " const char " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == CodeType.VBCode)
+									else if (OutputLanguage.Language == CodeType.VBCode)
 									{
 										declaration = modifier + " Const " + name + " As Char = " + value;
 									}
-									else if (_g1521._g1529 == CodeType.JavaCode)
+									else if (OutputLanguage.Language == CodeType.JavaCode)
 									{
 										declaration = modifier + " static final char " + name + " = " + value + ";";
 									}
 								}
-								else if (_g1007._g1026(value))
+								else if (LiteralChecks.IsIntegerLiteral(value))
 								{
 									matched = true;
 
 									string typeName;
-									// A trailing 'L' or 'l', or _g1152._g1187 at index 0, selects
+									// A trailing 'L' or 'l', or StringHelpers.IsBeyondIntRange at index 0, selects
 									// the long type; otherwise the int type is used.
 									if (value.EndsWith("L", StringComparison.Ordinal) || value.EndsWith("l", StringComparison.Ordinal))
 									{
-										typeName = _g1350._g1383(equivalenttype.Long);
+										typeName = BasicTypeInfo.GetCSharpName(equivalenttype.Long);
 									}
-									else if (_g1152._g1187(value, 0))
+									else if (StringHelpers.IsBeyondIntRange(value, 0))
 									{
-										typeName = _g1350._g1383(equivalenttype.Long);
+										typeName = BasicTypeInfo.GetCSharpName(equivalenttype.Long);
 									}
 									else
 									{
-										typeName = _g1350._g1383(equivalenttype.Int);
+										typeName = BasicTypeInfo.GetCSharpName(equivalenttype.Int);
 									}
 
 									if (isPrivate)
 									{
 										localDeclaration = "const " + typeName + " " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == CodeType.CSharpCode)
+									else if (OutputLanguage.Language == CodeType.CSharpCode)
 									{
 										declaration = modifier + " const " + typeName + " " + name + " = " + value + ";";
 									}
-									else if (_g1521._g1529 == CodeType.VBCode)
+									else if (OutputLanguage.Language == CodeType.VBCode)
 									{
 										declaration = modifier + " Const " + name + " As " + typeName + " = " + value;
 									}
-									else if (_g1521._g1529 == CodeType.JavaCode)
+									else if (OutputLanguage.Language == CodeType.JavaCode)
 									{
 										declaration = modifier + " static final " + typeName + " " + name + " = " + value + ";";
 									}
 								}
 								else
 								{
-									bool isNumber = _g1152._g1181(value, "-.0123456789");
+									bool isNumber = StringHelpers.ConsistsOf(value, "-.0123456789");
 									bool isDouble = false;
 									bool isFloat = false;
 									bool isUnsignedLong = false;
@@ -1355,7 +1355,7 @@ internal static class _g75
 
 									if (isNumber)
 									{
-										isDouble = _g1007._g1012(value);
+										isDouble = LiteralChecks.IsRealLiteral(value);
 										if (!isDouble)
 										{
 											// Suffixes are tried longest first: ULL, then UL or
@@ -1363,31 +1363,31 @@ internal static class _g75
 											// as ending in just 'L'. Each branch strips its
 											// suffix, for example "1000UL" gives "1000" flagged
 											// unsigned.
-											if (_g1152._g1166(value, "F", true, false) && !_g1152._g1181(value.Substring(0, value.Length - 1), "-.0123456789"))
+											if (StringHelpers.EndsWithKeyword(value, "F", true, false) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 1), "-.0123456789"))
 											{
 												isFloat = true;
 											}
-											else if (_g1152._g1166(value, "ULL", true, false) && !_g1152._g1181(value.Substring(0, value.Length - 3), "-.0123456789"))
+											else if (StringHelpers.EndsWithKeyword(value, "ULL", true, false) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 3), "-.0123456789"))
 											{
 												isUnsignedLong = true;
 												value = value.Substring(0, value.Length - 3);
 											}
-											else if ((_g1152._g1166(value, "UL", true, false) || _g1152._g1166(value, "LU", true, false)) && !_g1152._g1181(value.Substring(0, value.Length - 2), "-.0123456789"))
+											else if ((StringHelpers.EndsWithKeyword(value, "UL", true, false) || StringHelpers.EndsWithKeyword(value, "LU", true, false)) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 2), "-.0123456789"))
 											{
 												isUnsigned = true;
 												value = value.Substring(0, value.Length - 2);
 											}
-											else if (_g1152._g1166(value, "U", true, false) && !_g1152._g1181(value.Substring(0, value.Length - 1), "-.0123456789"))
+											else if (StringHelpers.EndsWithKeyword(value, "U", true, false) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 1), "-.0123456789"))
 											{
 												isUnsigned = true;
 												value = value.Substring(0, value.Length - 1);
 											}
-											else if (_g1152._g1166(value, "LL", true, false) && !_g1152._g1181(value.Substring(0, value.Length - 2), "-.0123456789"))
+											else if (StringHelpers.EndsWithKeyword(value, "LL", true, false) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 2), "-.0123456789"))
 											{
 												isLongLong = true;
 												value = value.Substring(0, value.Length - 2);
 											}
-											else if (_g1152._g1166(value, "L", true, false) && !_g1152._g1181(value.Substring(0, value.Length - 1), "-.0123456789"))
+											else if (StringHelpers.EndsWithKeyword(value, "L", true, false) && !StringHelpers.ConsistsOf(value.Substring(0, value.Length - 1), "-.0123456789"))
 											{
 												isLong = true;
 												value = value.Substring(0, value.Length - 1);
@@ -1400,7 +1400,7 @@ internal static class _g75
 												if (value.StartsWith("(unsigned long long)", StringComparison.Ordinal) && value != "(unsigned long long)")
 												{
 													string temp = value.Substring("(unsigned long long)".Length);
-													if (!_g1152._g1181(temp, "-0123456789"))
+													if (!StringHelpers.ConsistsOf(temp, "-0123456789"))
 													{
 														isUnsignedLong = true;
 														value = temp;
@@ -1409,7 +1409,7 @@ internal static class _g75
 												else if (value.StartsWith("(unsigned long)", StringComparison.Ordinal) && value != "(unsigned long)")
 												{
 													string temp = value.Substring("(unsigned long)".Length);
-													if (!_g1152._g1181(temp, "-0123456789"))
+													if (!StringHelpers.ConsistsOf(temp, "-0123456789"))
 													{
 														isUnsigned = true;
 														value = temp;
@@ -1418,7 +1418,7 @@ internal static class _g75
 												else if (value.StartsWith("(unsigned)", StringComparison.Ordinal) && value != "(unsigned)")
 												{
 													string temp = value.Substring("(unsigned)".Length);
-													if (!_g1152._g1181(temp, "-0123456789"))
+													if (!StringHelpers.ConsistsOf(temp, "-0123456789"))
 													{
 														isUnsigned = true;
 														value = temp;
@@ -1427,7 +1427,7 @@ internal static class _g75
 												else if (value.StartsWith("(long long)", StringComparison.Ordinal) && value != "(long long)")
 												{
 													string temp = value.Substring("(long long)".Length);
-													if (!_g1152._g1181(temp, "-0123456789"))
+													if (!StringHelpers.ConsistsOf(temp, "-0123456789"))
 													{
 														isLongLong = true;
 														value = temp;
@@ -1436,7 +1436,7 @@ internal static class _g75
 												else if (value.StartsWith("(long)", StringComparison.Ordinal) && value != "(long)")
 												{
 													string temp = value.Substring("(long)".Length);
-													if (!_g1152._g1181(temp, "-0123456789"))
+													if (!StringHelpers.ConsistsOf(temp, "-0123456789"))
 													{
 														isLong = true;
 														value = temp;
@@ -1459,7 +1459,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const Single " + name + " = " + value + ";";
 											}
@@ -1468,15 +1468,15 @@ internal static class _g75
 												localDeclaration = "const float " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const float " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Single = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final float " + name + " = " + value + ";";
 										}
@@ -1488,7 +1488,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const Double " + name + " = " + value + ";";
 											}
@@ -1497,15 +1497,15 @@ internal static class _g75
 												localDeclaration = "const double " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const double " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Double = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final double " + name + " = " + value + ";";
 										}
@@ -1516,11 +1516,11 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const ULong " + name + " = " + value + ";";
 											}
-											else if (_g1521._g1529 == CodeType.JavaCode)
+											else if (OutputLanguage.Language == CodeType.JavaCode)
 											{
 												localDeclaration = "const long " + name + " = " + value + ";";
 											}
@@ -1529,15 +1529,15 @@ internal static class _g75
 												localDeclaration = "const ulong " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const ulong " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As ULong = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											// Java has no unsigned integer types, so the signed
 											// type of the same width is used: long for ulong, int
@@ -1551,11 +1551,11 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const UInteger " + name + " = " + value + ";";
 											}
-											else if (_g1521._g1529 == CodeType.JavaCode)
+											else if (OutputLanguage.Language == CodeType.JavaCode)
 											{
 												localDeclaration = "const int " + name + " = " + value + ";";
 											}
@@ -1564,15 +1564,15 @@ internal static class _g75
 												localDeclaration = "const uint " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const uint " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As UInteger = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final int " + name + " = " + value + ";";
 										}
@@ -1583,7 +1583,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const Long " + name + " = " + value + ";";
 											}
@@ -1592,15 +1592,15 @@ internal static class _g75
 												localDeclaration = "const long " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const long " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Long = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final long " + name + " = " + value + ";";
 										}
@@ -1611,7 +1611,7 @@ internal static class _g75
 
 										if (isPrivate)
 										{
-											if (_g1521._g1529 == CodeType.VBCode)
+											if (OutputLanguage.Language == CodeType.VBCode)
 											{
 												localDeclaration = "const Integer " + name + " = " + value + ";";
 											}
@@ -1620,15 +1620,15 @@ internal static class _g75
 												localDeclaration = "const int " + name + " = " + value + ";";
 											}
 										}
-										else if (_g1521._g1529 == CodeType.CSharpCode)
+										else if (OutputLanguage.Language == CodeType.CSharpCode)
 										{
 											declaration = modifier + " const int " + name + " = " + value + ";";
 										}
-										else if (_g1521._g1529 == CodeType.VBCode)
+										else if (OutputLanguage.Language == CodeType.VBCode)
 										{
 											declaration = modifier + " Const " + name + " As Integer = " + value;
 										}
-										else if (_g1521._g1529 == CodeType.JavaCode)
+										else if (OutputLanguage.Language == CodeType.JavaCode)
 										{
 											declaration = modifier + " static final int " + name + " = " + value + ";";
 										}
@@ -1646,10 +1646,10 @@ internal static class _g75
 								// replaced by one indent level.
 								if (isPrivate && localDeclaration.Length > 0)
 								{
-									string indent = _g1152._g1168(line);
+									string indent = StringHelpers.GetIndent(line);
 									if (indent.Length == 0)
 									{
-										indent = _g1407._g1435;
+										indent = CodeHelpers.Indent;
 									}
 
 									line = indent + localDeclaration;
@@ -1661,17 +1661,17 @@ internal static class _g75
 								// define sits inside a conditional block. The line becomes a
 								// marker: "#define name" in C#, "#Const name = ..." in VB, and in
 								// Java the saved text with "#Const ".
-								defineHandler._g1070(name, new DefineVariant(name, declaration, (ifDepth > 0)));
+								defineHandler.Add(name, new DefineVariant(name, declaration, (ifDepth > 0)));
 
-								if (_g1521._g1529 == CodeType.CSharpCode)
+								if (OutputLanguage.Language == CodeType.CSharpCode)
 								{
-									line = _g1152._g1168(line) + "#define " + name;
+									line = StringHelpers.GetIndent(line) + "#define " + name;
 								}
-								else if (_g1521._g1529 == CodeType.VBCode)
+								else if (OutputLanguage.Language == CodeType.VBCode)
 								{
-									line = _g1152._g1168(line) + "#Const " + name + " = " + _g1152._g1178(_g1560._g1623);
+									line = StringHelpers.GetIndent(line) + "#Const " + name + " = " + StringHelpers._g1178(_g1560._g1623);
 								}
-								else if (_g1521._g1529 == CodeType.JavaCode)
+								else if (OutputLanguage.Language == CodeType.JavaCode)
 								{
 									line = _g823._g843.Replace("#define ", "#Const ");
 								}
@@ -1684,18 +1684,18 @@ internal static class _g75
 						int attributeStart = -1;
 
 						// Each [[...]] attribute is removed with a note.
-						while ((attributeStart = _g1152._g1207(line, "[[", attributeStart + 1, false, true)) > -1)
+						while ((attributeStart = StringHelpers.IndexOf(line, "[[", attributeStart + 1, false, true)) > -1)
 						{
-							int attributeEnd = _g1152._g1216(line, attributeStart, ArgumentGrouping.Square);
+							int attributeEnd = StringHelpers.GetClosingIndex(line, attributeStart, ArgumentGrouping.Square);
 							if (attributeEnd > -1)
 							{
 								_g823._g844();
-								_g823._g838(MessageTypes.ToDo, "C++11 attributes are not converted to " + _g1521._g1532 + ":");
+								_g823._g838(MessageTypes.ToDo, "C++11 attributes are not converted to " + OutputLanguage.Name + ":");
 								line = line.Remove(attributeStart, 1 + attributeEnd - attributeStart);
 							}
 						}
 
-						_g1152._g1198(ref line, "decltype (", "decltype(", true, false, true);
+						StringHelpers.ReplaceWord(ref line, "decltype (", "decltype(", true, false, true);
 
 						//Convert alias declarations to typedefs:
 						if (line.TrimStart().StartsWith("using ", StringComparison.Ordinal))
@@ -1722,7 +1722,7 @@ internal static class _g75
 							}
 						}
 
-						if (_g1152._g1164(line.Trim(), _g1560._g1625 + " ", false, true))
+						if (StringHelpers.StartsWithKeyword(line.Trim(), _g1560._g1625 + " ", false, true))
 						{
 							line = line.Replace(" [", "[");
 
@@ -1735,23 +1735,23 @@ internal static class _g75
 								// and _g1618 are the keywords used below for classes and structs.
 								if (!line.EndsWith(";", StringComparison.Ordinal))
 								{
-									if (_g1152._g1207(line, _g1560._g1570, 0, false, true) > -1)
+									if (StringHelpers.IndexOf(line, _g1560._g1570, 0, false, true) > -1)
 									{
 										typeKeyword = _g1560._g1570;
 									}
-									else if (_g1152._g1207(line, _g1560._g1618, 0, false, true) > -1)
+									else if (StringHelpers.IndexOf(line, _g1560._g1618, 0, false, true) > -1)
 									{
 										typeKeyword = _g1560._g1618;
 									}
-									else if (_g1152._g1207(line, _g1560._g1628, 0, false, true) > -1)
+									else if (StringHelpers.IndexOf(line, _g1560._g1628, 0, false, true) > -1)
 									{
 										typeKeyword = _g1560._g1628;
 									}
-									else if (_g1152._g1207(line, _g1560._g1595, 0, false, true) > -1)
+									else if (StringHelpers.IndexOf(line, _g1560._g1595, 0, false, true) > -1)
 									{
 										typeKeyword = _g1560._g1595;
 									}
-									else if (_g1152._g1207(line, _g1560._g1579, 0, false, true) > -1)
+									else if (StringHelpers.IndexOf(line, _g1560._g1579, 0, false, true) > -1)
 									{
 										typeKeyword = _g1560._g1579;
 									}
@@ -1773,22 +1773,22 @@ internal static class _g75
 									// the name gets no scope prefix.
 									if (line.TrimStart().StartsWith(_g1560._g1625 + " " + _g1560._g1609 + " ", StringComparison.Ordinal))
 									{
-										_g1152._g1196(ref line, _g1560._g1625 + " " + _g1560._g1609, _g1560._g1625, false, false, true);
+										StringHelpers.ReplaceAll(ref line, _g1560._g1625 + " " + _g1560._g1609, _g1560._g1625, false, false, true);
 									}
 									else if (line.TrimStart().StartsWith(_g1560._g1625 + " " + _g1560._g1606 + " ", StringComparison.Ordinal))
 									{
-										_g1152._g1196(ref line, _g1560._g1625 + " " + _g1560._g1606, _g1560._g1625, false, false, true);
+										StringHelpers.ReplaceAll(ref line, _g1560._g1625 + " " + _g1560._g1606, _g1560._g1625, false, false, true);
 										notVariableDefinition = true;
 									}
 									else if (line.TrimStart().StartsWith(_g1560._g1625 + " " + _g1560._g1608 + " ", StringComparison.Ordinal))
 									{
-										_g1152._g1196(ref line, _g1560._g1625 + " " + _g1560._g1608, _g1560._g1625, false, false, true);
+										StringHelpers.ReplaceAll(ref line, _g1560._g1625 + " " + _g1560._g1608, _g1560._g1625, false, false, true);
 									}
 
 									// Several declarators are split. The first stays here, ending
 									// with ';'. Each other one is inserted below, after the text
 									// of the first up to the token from CppToCSharpConverter.TypedefConverter.GetTypedefName.
-									string[] parts = _g1152._g1205(line.Trim().TrimEnd(';'), ',');
+									string[] parts = StringHelpers.SplitArguments(line.Trim().TrimEnd(';'), ',');
 									if (parts.Length > 1)
 									{
 										line = parts[0] + ";";
@@ -1847,7 +1847,7 @@ internal static class _g75
 									{
 										for (int j = 0; j < extraLines.Count; j++)
 										{
-											result.Append(_g1152._g1157 + extraLines[j]);
+											result.Append(StringHelpers.NewLine + extraLines[j]);
 										}
 										continue;
 									}
@@ -1873,9 +1873,9 @@ internal static class _g75
 						// Declaration lines mark the file as having declarations (outside
 						// process-only sections) and push namespace and class scopes. A new
 						// scope's depth stays 0 until its '{' line.
-						if (_g399._g411(line, lines, currentLine))
+						if (LineScanner.IsMethodImplementation(line, lines, currentLine))
 						{
-							if (_g176._g236(line) || _g176._g180(line))
+							if (DeclarationReader.IsGlobalVariableDeclaration(line) || DeclarationReader.IsFunctionHeader(line))
 							{
 								if (!processOnly)
 								{
@@ -1889,11 +1889,11 @@ internal static class _g75
 									hasDeclarations = true;
 								}
 
-								namespaceScopes.Push(new ScopeEntry(_g176._g199(line)));
+								namespaceScopes.Push(new ScopeEntry(DeclarationReader.GetNamespaceName(line)));
 							}
 							else
 							{
-								bool isClass = _g176._g209(line);
+								bool isClass = DeclarationReader.IsClassHeader(line);
 								bool isStruct;
 								if (isClass)
 								{
@@ -1901,7 +1901,7 @@ internal static class _g75
 								}
 								else
 								{
-									isStruct = _g176._g210(line);
+									isStruct = DeclarationReader.IsStructHeader(line);
 								}
 
 								if (isClass || isStruct)
@@ -1925,12 +1925,12 @@ internal static class _g75
 									// words from _g1615, _g1561 and _g1625 are stripped from a
 									// copy. An empty name pushes no scope.
 									string temp = line;
-									_g1152._g1198(ref temp, " " + _g1560._g1615, "", false, false, true);
-									_g1152._g1198(ref temp, " " + _g1560._g1561, "", false, false, true);
-									_g1152._g1198(ref temp, _g1560._g1625 + " ", "", false, false, true);
+									StringHelpers.ReplaceWord(ref temp, " " + _g1560._g1615, "", false, false, true);
+									StringHelpers.ReplaceWord(ref temp, " " + _g1560._g1561, "", false, false, true);
+									StringHelpers.ReplaceWord(ref temp, _g1560._g1625 + " ", "", false, false, true);
 
-									int keywordIndex = _g1152._g1209(temp, keyword, 0, false, true);
-									string typeName = _g1152._g1240(temp.Substring(keywordIndex + keyword.Length));
+									int keywordIndex = StringHelpers.IndexOfWord(temp, keyword, 0, false, true);
+									string typeName = StringHelpers.GetFirstWord(temp.Substring(keywordIndex + keyword.Length));
 									if (typeName.Length != 0)
 									{
 										classScopes.Push(new ScopeEntry(typeName));
@@ -1961,7 +1961,7 @@ internal static class _g75
 
 						if (!processOnly && line.IndexOf("\\?") > -1)
 						{
-							_g823._g838(MessageTypes.ToDo, "There is no equivalent to escaping the '?' character in " + _g1521._g1532 + ":");
+							_g823._g838(MessageTypes.ToDo, "There is no equivalent to escaping the '?' character in " + OutputLanguage.Name + ":");
 						}
 
 						// With a file path every line sets hasDeclarations; without one only
@@ -1975,7 +1975,7 @@ internal static class _g75
 							hasDeclarations = true;
 						}
 
-						_g1152._g1196(ref line, "array <", "array<", true, false, true);
+						StringHelpers.ReplaceAll(ref line, "array <", "array<", true, false, true);
 
 						// The first line that shows an array flavour decides it, and it stays
 						// fixed for the run.
@@ -2001,7 +2001,7 @@ internal static class _g75
 
 				if (!processOnly)
 				{
-					result.Append(_g1152._g1157 + _g823._g843);
+					result.Append(StringHelpers.NewLine + _g823._g843);
 				}
 			}
 		}
@@ -2024,7 +2024,7 @@ internal static class _g75
 		}
 
 		// Early returns leave the trace file in place.
-		if (_g60._g66)
+		if (CleanupOptions.WriteTraceFiles)
 		{
 			System.IO.File.Delete(errorFile);
 		}
@@ -2039,7 +2039,7 @@ internal static class _g75
 	/// </summary>
 	private static void DetermineArrayKind(string line)
 	{
-		if (_g1152._g1209(line, "std::array", 0, false, true) > -1)
+		if (StringHelpers.IndexOfWord(line, "std::array", 0, false, true) > -1)
 		{
 			arrayKind = ArrayKind.CPlus11;
 			return;
@@ -2047,11 +2047,11 @@ internal static class _g75
 
 		int index = -1;
 
-		while ((index = _g1152._g1207(line, "array<", index + 1, false, true)) > -1)
+		while ((index = StringHelpers.IndexOf(line, "array<", index + 1, false, true)) > -1)
 		{
 			int opener = line.IndexOf('<', index);
-			string args = _g1152._g1248(line, opener, ArgumentGrouping.Angle).Trim();
-			if (_g1152._g1205(args, ',').Length == 1)
+			string args = StringHelpers.GetInnerText(line, opener, ArgumentGrouping.Angle).Trim();
+			if (StringHelpers.SplitArguments(args, ',').Length == 1)
 			{
 				arrayKind = ArrayKind.CPlusCLI;
 				return;
@@ -2060,7 +2060,7 @@ internal static class _g75
 
 		foreach (string indicator in CppCliIndicators)
 		{
-			if (_g1152._g1209(line, indicator, 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, indicator, 0, false, true) > -1)
 			{
 				arrayKind = ArrayKind.CPlusCLI;
 				return;
@@ -2073,16 +2073,16 @@ internal static class _g75
 	/// pass unchanged, and '}' lines only end a method body. It uses the same 'ignore' sentinel,
 	/// and a failing line is output as saved, with a note.
 	/// </summary>
-	internal static string _g99(string code, bool checkLimit)
+	internal static string RunSecondPass(string code, bool checkLimit)
 	{
 		string errorFile = "";
-		if (_g60._g66)
+		if (CleanupOptions.WriteTraceFiles)
 		{
 			errorFile = System.Windows.Forms.Application.ExecutablePath + " CleanupPassTwo.txt";
 		}
 
 		List<string> lines = new List<string>();
-		lines.AddRange(_g1152._g1162(code));
+		lines.AddRange(StringHelpers.SplitLines(code));
 
 		bool inMethodBody = false;
 		StringBuilder result = new StringBuilder();
@@ -2110,9 +2110,9 @@ internal static class _g75
 				//Make sure no carriage-returns linger:
 				line = lines[currentLine].TrimEnd('\r');
 
-				if (_g60._g66)
+				if (CleanupOptions.WriteTraceFiles)
 				{
-					_g656._g677(errorFile, line);
+					TraceFile.AppendLine(errorFile, line);
 				}
 
 				if (line.Trim().Length != 0 && !line.TrimStart().StartsWith(CommentMarker, StringComparison.Ordinal) && !(line.Trim() == "{"))
@@ -2128,10 +2128,10 @@ internal static class _g75
 					{
 						_g823._g843 = line;
 						comment = "";
-						_g1407._g1447(ref line, out comment);
+						CodeHelpers.ExtractComment(ref line, out comment);
 						ProcessDeclarations(ref line);
 
-						if (!inMethodBody && _g176._g180(line) && _g399._g411(line, lines, currentLine))
+						if (!inMethodBody && DeclarationReader.IsFunctionHeader(line) && LineScanner.IsMethodImplementation(line, lines, currentLine))
 						{
 							inMethodBody = true;
 						}
@@ -2153,7 +2153,7 @@ internal static class _g75
 
 						if (line.Trim() == "BEGIN_INTERFACE" || line.Trim() == "END_INTERFACE")
 						{
-							line = _g1407._g1438(line);
+							line = CodeHelpers.CommentOut(line);
 						}
 						else
 						{
@@ -2164,28 +2164,28 @@ internal static class _g75
 
 							ConvertWindowsPointerTypes(ref line);
 
-							_g106._g129(ref line);
-							_g106._g128(ref line);
-							_g106._g125(ref line);
-							_g106._g126(ref line);
+							ExpressionConverter._g129(ref line);
+							ExpressionConverter._g128(ref line);
+							ExpressionConverter._g125(ref line);
+							ExpressionConverter._g126(ref line);
 
-							// _g1497._g1517 runs only outside method bodies.
+							// DeclarationPass.ConvertSystemTypeNames runs only outside method bodies.
 							if (!inMethodBody)
 							{
-								_g1497._g1517(ref line);
+								DeclarationPass.ConvertSystemTypeNames(ref line);
 							}
 
 							ConvertAlternativeOperators(ref line);
 
 							if (line.Trim() == "main()")
 							{
-								if (_g1521._g1529 == CodeType.VBCode)
+								if (OutputLanguage.Language == CodeType.VBCode)
 								{
-									line = _g1152._g1168(line) + "Integer main()";
+									line = StringHelpers.GetIndent(line) + "Integer main()";
 								}
 								else
 								{
-									line = _g1152._g1168(line) + "int main()";
+									line = StringHelpers.GetIndent(line) + "int main()";
 								}
 							}
 
@@ -2193,34 +2193,34 @@ internal static class _g75
 							// ignored when matching.
 							if (line.Trim().Replace(" ", "") == "if(1)")
 							{
-								line = _g1152._g1168(line) + "if (true)";
+								line = StringHelpers.GetIndent(line) + "if (true)";
 							}
 							else if (line.Trim().Replace(" ", "") == "if(0)")
 							{
-								line = _g1152._g1168(line) + "if (false)";
+								line = StringHelpers.GetIndent(line) + "if (false)";
 							}
 							else if (line.Trim().Replace(" ", "") == "else if(1)")
 							{
-								line = _g1152._g1168(line) + "else if (true)";
+								line = StringHelpers.GetIndent(line) + "else if (true)";
 							}
 							else if (line.Trim().Replace(" ", "") == "else if(0)")
 							{
-								line = _g1152._g1168(line) + "else if (false)";
+								line = StringHelpers.GetIndent(line) + "else if (false)";
 							}
 							else if (line.Trim().Replace(" ", "") == "while(1)")
 							{
-								line = _g1152._g1168(line) + "while (true)";
+								line = StringHelpers.GetIndent(line) + "while (true)";
 							}
 							else if (line.Trim().Replace(" ", "") == "while(0)")
 							{
-								line = _g1152._g1168(line) + "while (false)";
+								line = StringHelpers.GetIndent(line) + "while (false)";
 							}
 
-							_g399._g460(ref line, lines, ref lineIndex);
+							LineScanner._g460(ref line, lines, ref lineIndex);
 
 							ConvertCommonConstructs(ref line);
 
-							_g1497._g1513(ref line);
+							DeclarationPass._g1513(ref line);
 
 							ConvertDeclspec(ref line, result);
 
@@ -2229,94 +2229,94 @@ internal static class _g75
 								continue;
 							}
 
-							if (_g1152._g1209(line, _g1560._g1625, 0, false, true) > -1)
+							if (StringHelpers.IndexOfWord(line, _g1560._g1625, 0, false, true) > -1)
 							{
-								_g1152._g1198(ref line, "_CRT_ALIGN(16) ", "", false, false, true);
-								_g1152._g1198(ref line, "_CRT_ALIGN(8) ", "", false, false, true);
+								StringHelpers.ReplaceWord(ref line, "_CRT_ALIGN(16) ", "", false, false, true);
+								StringHelpers.ReplaceWord(ref line, "_CRT_ALIGN(8) ", "", false, false, true);
 							}
 
 							ConvertAccessModifiers(ref line);
 
 							string tempstr = _g1560._g1607 + " " + _g1560._g1630;
-							_g1152._g1196(ref line, tempstr, _g1560._g1630 + " " + _g1560._g1607, false, false, true);
+							StringHelpers.ReplaceAll(ref line, tempstr, _g1560._g1630 + " " + _g1560._g1607, false, false, true);
 
 							if (arrayKind == ArrayKind.CPlusCLI)
 							{
 								ConvertArrayDeclarations(ref line);
 								ConvertArrayTypes(ref line);
 							}
-							else if (_g1152._g1209(line, "array<", 0, false, true) > -1)
+							else if (StringHelpers.IndexOfWord(line, "array<", 0, false, true) > -1)
 							{
-								_g823._g838(MessageTypes.ToDo, "C++11 std::array is not converted since " + _g1521._g1532 + " does not allow fixed-size arrays for method return types or parameters:");
+								_g823._g838(MessageTypes.ToDo, "C++11 std::array is not converted since " + OutputLanguage.Name + " does not allow fixed-size arrays for method return types or parameters:");
 							}
 
-							if (_g1152._g1209(line, "static_assert(", 0, false, true) > -1 || _g1152._g1209(line, "static_assert (", 0, false, true) > -1)
+							if (StringHelpers.IndexOfWord(line, "static_assert(", 0, false, true) > -1 || StringHelpers.IndexOfWord(line, "static_assert (", 0, false, true) > -1)
 							{
-								line = _g1407._g1438(line);
-								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'static_assert':");
+								line = CodeHelpers.CommentOut(line);
+								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + OutputLanguage.Name + " to 'static_assert':");
 							}
 
-							int inlineIndex = _g1152._g1209(line, "inline namespace ", 0, false, true);
+							int inlineIndex = StringHelpers.IndexOfWord(line, "inline namespace ", 0, false, true);
 							if (inlineIndex > -1)
 							{
 								line = line.Remove(inlineIndex, "inline ".Length);
-								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'inline' namespaces:");
+								_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + OutputLanguage.Name + " to 'inline' namespaces:");
 								_g823._g844();
 							}
 
-							int alignasIndex = _g1152._g1209(line, "alignas(", 0, false, true);
+							int alignasIndex = StringHelpers.IndexOfWord(line, "alignas(", 0, false, true);
 							if (alignasIndex > -1)
 							{
 								int openIndex = line.IndexOf('(', alignasIndex);
-								int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+								int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 								if (closeIndex > -1)
 								{
 									line = line.Remove(alignasIndex, 1 + closeIndex - alignasIndex);
-									_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'alignas':");
+									_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + OutputLanguage.Name + " to 'alignas':");
 									_g823._g844();
 								}
 							}
 
-							int alignofIndex = _g1152._g1209(line, "alignof(", 0, false, true);
+							int alignofIndex = StringHelpers.IndexOfWord(line, "alignof(", 0, false, true);
 							if (alignofIndex > -1)
 							{
 								int openIndex = line.IndexOf('(', alignofIndex);
-								int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+								int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 								if (closeIndex > -1)
 								{
-									_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + _g1521._g1532 + " to 'alignof':");
+									_g823._g838(MessageTypes.ToDo, "There is no equivalent in " + OutputLanguage.Name + " to 'alignof':");
 								}
 							}
 
 							//Remove C++/CLI tracking reference operators:
-							_g1152._g1196(ref line, " =% ", " = ", true);
+							StringHelpers.ReplaceAll(ref line, " =% ", " = ", true);
 							// A C++/CLI '%' after '=', '(' or ',' is removed.
-							_g1152._g1196(ref line, " =%", " = ", true);
-							_g1152._g1196(ref line, " = % ", " = ", true);
-							_g1152._g1196(ref line, " = %", " = ", true);
-							_g1152._g1196(ref line, "(%", "(", true);
-							_g1152._g1196(ref line, "( %", "(", true);
-							_g1152._g1196(ref line, ",%", ",", true);
-							_g1152._g1196(ref line, ", %", ", ", true);
+							StringHelpers.ReplaceAll(ref line, " =%", " = ", true);
+							StringHelpers.ReplaceAll(ref line, " = % ", " = ", true);
+							StringHelpers.ReplaceAll(ref line, " = %", " = ", true);
+							StringHelpers.ReplaceAll(ref line, "(%", "(", true);
+							StringHelpers.ReplaceAll(ref line, "( %", "(", true);
+							StringHelpers.ReplaceAll(ref line, ",%", ",", true);
+							StringHelpers.ReplaceAll(ref line, ", %", ", ", true);
 
-							_g1152._g1196(ref line, " =& ", " = &", true);
-							_g1152._g1196(ref line, " =&", " = &", true);
+							StringHelpers.ReplaceAll(ref line, " =& ", " = &", true);
+							StringHelpers.ReplaceAll(ref line, " =&", " = &", true);
 
 							// '->' and '::' are closed up first, so the scan below sees them
 							// without spaces.
-							_g1152._g1196(ref line, "-> ", "->", true, false, true);
-							_g1152._g1196(ref line, " ->", "->", true, false, true);
+							StringHelpers.ReplaceAll(ref line, "-> ", "->", true, false, true);
+							StringHelpers.ReplaceAll(ref line, " ->", "->", true, false, true);
 
-							_g1152._g1196(ref line, ":: ", "::", true, false, true);
+							StringHelpers.ReplaceAll(ref line, ":: ", "::", true, false, true);
 
 							//Leading '::' refers to the global namespace:
 							int scopeIndex = -1;
 							// A '::' is global at the start of the line, after _g1560._g1614, or
-							// after a character for which _g1152._g1159 and char.IsDigit both
+							// after a character for which StringHelpers.IsIdentifierStart and char.IsDigit both
 							// fail. '_', '>' and ']' end qualifiers and do not count. A ')' counts
 							// only when its matching '(' follows such a character. VB gets
-							// "Global.", C# the _g76 placeholder, and Java drops the '::'.
-							while ((scopeIndex = _g1152._g1207(line, "::", scopeIndex + 1, false, true)) > -1)
+							// "Global.", C# the TempGlobalMarker placeholder, and Java drops the '::'.
+							while ((scopeIndex = StringHelpers.IndexOf(line, "::", scopeIndex + 1, false, true)) > -1)
 							{
 								bool isGlobal = false;
 
@@ -2326,24 +2326,24 @@ internal static class _g75
 								{
 									isGlobal = true;
 								}
-								else if (_g1152._g1166(line.Substring(0, scopeIndex).TrimEnd(), _g1560._g1614))
+								else if (StringHelpers.EndsWithKeyword(line.Substring(0, scopeIndex).TrimEnd(), _g1560._g1614))
 								{
 									isGlobal = true;
 								}
 								else
 								{
-									char prevchar = _g1152._g1237(line, scopeIndex - 1);
-									if (!_g1152._g1159(prevchar) && !char.IsDigit(prevchar))
+									char prevchar = StringHelpers.PreviousNonSpaceChar(line, scopeIndex - 1);
+									if (!StringHelpers.IsIdentifierStart(prevchar) && !char.IsDigit(prevchar))
 									{
 										if (prevchar == ')')
 										{
 											int lastClosingIndex = line.LastIndexOf(')', scopeIndex - 1);
-											int matchingOpener = _g1152._g1217(line, lastClosingIndex, ArgumentGrouping.Round);
+											int matchingOpener = StringHelpers.GetOpeningIndex(line, lastClosingIndex, ArgumentGrouping.Round);
 
 											if (matchingOpener > -1 && matchingOpener > 0)
 											{
-												char beforeOpener = _g1152._g1237(line, matchingOpener - 1);
-												if (!_g1152._g1159(beforeOpener) && !char.IsDigit(beforeOpener))
+												char beforeOpener = StringHelpers.PreviousNonSpaceChar(line, matchingOpener - 1);
+												if (!StringHelpers.IsIdentifierStart(beforeOpener) && !char.IsDigit(beforeOpener))
 												{
 													isGlobal = true;
 												}
@@ -2362,43 +2362,43 @@ internal static class _g75
 
 								if (isGlobal)
 								{
-									if (_g1521._g1529 == CodeType.VBCode)
+									if (OutputLanguage.Language == CodeType.VBCode)
 									{
-										_g1152._g1195(ref line, scopeIndex, 2, "Global.");
+										StringHelpers.ReplaceRange(ref line, scopeIndex, 2, "Global.");
 									}
-									else if (_g1521._g1529 == CodeType.CSharpCode)
+									else if (OutputLanguage.Language == CodeType.CSharpCode)
 									{
-										_g1152._g1195(ref line, scopeIndex, 2, _g76 + ".");
+										StringHelpers.ReplaceRange(ref line, scopeIndex, 2, TempGlobalMarker + ".");
 									}
-									else if (_g1521._g1529 == CodeType.JavaCode)
+									else if (OutputLanguage.Language == CodeType.JavaCode)
 									{
-										_g1152._g1195(ref line, scopeIndex, 2, "");
+										StringHelpers.ReplaceRange(ref line, scopeIndex, 2, "");
 									}
 								}
 								else if (removeSpace)
 								{
-									_g1152._g1195(ref line, scopeIndex - 1, 1, "");
+									StringHelpers.ReplaceRange(ref line, scopeIndex - 1, 1, "");
 								}
 							}
 
 							if (line.IndexOf(':') > -1)
 							{
-								_g1152._g1196(ref line, ":: ~", "::~", true, false, true);
-								_g1152._g1196(ref line, "::~ ", "::~", true, false, true);
-								_g1152._g1196(ref line, ":: !", "::!", true, false, true);
-								_g1152._g1196(ref line, "::! ", "::!", true, false, true);
+								StringHelpers.ReplaceAll(ref line, ":: ~", "::~", true, false, true);
+								StringHelpers.ReplaceAll(ref line, "::~ ", "::~", true, false, true);
+								StringHelpers.ReplaceAll(ref line, ":: !", "::!", true, false, true);
+								StringHelpers.ReplaceAll(ref line, "::! ", "::!", true, false, true);
 							}
 
-							_g1152._g1198(ref line, _g1560._g1630 + "~", _g1560._g1630 + " ~", false, false, true);
-							_g1152._g1198(ref line, _g1560._g1630 + "!", _g1560._g1630 + " !", false, false, true);
+							StringHelpers.ReplaceWord(ref line, _g1560._g1630 + "~", _g1560._g1630 + " ~", false, false, true);
+							StringHelpers.ReplaceWord(ref line, _g1560._g1630 + "!", _g1560._g1630 + " !", false, false, true);
 
-							bool isOperatorMethod = _g399._g411(line, lines, currentLine) && _g176._g214(line, "", true);
+							bool isOperatorMethod = LineScanner.IsMethodImplementation(line, lines, currentLine) && DeclarationReader.IsOperatorDeclaration(line, "", true);
 
 							if (line.IndexOf(_g1560._g1604, StringComparison.Ordinal) > -1)
 							{
 								foreach (char symbol in OperatorSymbols)
 								{
-									_g1152._g1196(ref line, _g1560._g1604 + symbol, _g1560._g1604 + " " + symbol, false, false, true);
+									StringHelpers.ReplaceAll(ref line, _g1560._g1604 + symbol, _g1560._g1604 + " " + symbol, false, false, true);
 								}
 
 								if (!isOperatorMethod)
@@ -2407,9 +2407,9 @@ internal static class _g75
 									// Outside operator-method lines, an explicit call such as
 									// "v.operator [](2)" becomes "v[2]". The same applies after
 									// '->' or '::'.
-									while ((operatorIndex = _g1152._g1207(line, "operator []", operatorIndex + 1, false, true)) > 0)
+									while ((operatorIndex = StringHelpers.IndexOf(line, "operator []", operatorIndex + 1, false, true)) > 0)
 									{
-										char prev = _g1152._g1237(line, operatorIndex - 1);
+										char prev = StringHelpers.PreviousNonSpaceChar(line, operatorIndex - 1);
 										switch (prev)
 										{
 											case '.':
@@ -2422,14 +2422,14 @@ internal static class _g75
 
 										int bracketCloseIndex = line.IndexOf(']', operatorIndex);
 
-										if (bracketCloseIndex < line.Length - 1 && _g1152._g1235(line, bracketCloseIndex + 1) == '(')
+										if (bracketCloseIndex < line.Length - 1 && StringHelpers.NextNonSpaceChar(line, bracketCloseIndex + 1) == '(')
 										{
 											int openParenIndex = line.IndexOf('(', bracketCloseIndex + 1);
-											int closeParenIndex = _g1152._g1216(line, openParenIndex, ArgumentGrouping.Round);
+											int closeParenIndex = StringHelpers.GetClosingIndex(line, openParenIndex, ArgumentGrouping.Round);
 
 											if (closeParenIndex > -1)
 											{
-												string argument = _g1152._g1248(line, openParenIndex, closeParenIndex).Trim();
+												string argument = StringHelpers.GetInnerText(line, openParenIndex, closeParenIndex).Trim();
 
 												if (prev == '>')
 												{
@@ -2437,13 +2437,13 @@ internal static class _g75
 
 													if (accessIndex > -1)
 													{
-														_g1152._g1195(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
+														StringHelpers.ReplaceRange(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
 													}
 												}
 												else if (prev == '.')
 												{
 													int accessIndex = line.LastIndexOf('.', operatorIndex);
-													_g1152._g1195(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
+													StringHelpers.ReplaceRange(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
 												}
 												else if (prev == ':')
 												{
@@ -2451,7 +2451,7 @@ internal static class _g75
 
 													if (accessIndex > -1)
 													{
-														_g1152._g1195(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
+														StringHelpers.ReplaceRange(ref line, accessIndex, 1 + closeParenIndex - accessIndex, "[" + argument + "]");
 													}
 												}
 											}
@@ -2465,7 +2465,7 @@ internal static class _g75
 								int defaultIndex = -1;
 								// "x->default[i]" and "x::default[i]" become "x[i]": the two
 								// access characters and 'default' are removed together.
-								while ((defaultIndex = _g1152._g1207(line, "default[", defaultIndex + 1, false, true)) > 0)
+								while ((defaultIndex = StringHelpers.IndexOf(line, "default[", defaultIndex + 1, false, true)) > 0)
 								{
 									if (line.Substring(0, defaultIndex).EndsWith("::") || line.Substring(0, defaultIndex).EndsWith("->"))
 									{
@@ -2475,12 +2475,12 @@ internal static class _g75
 							}
 
 							// ". " is closed up only when the line has no "...".
-							if (_g1152._g1207(line, ". ", 0, false, true) > -1 && !line.Contains("..."))
+							if (StringHelpers.IndexOf(line, ". ", 0, false, true) > -1 && !line.Contains("..."))
 							{
-								_g1152._g1196(ref line, ". ", ".", true, false, true);
+								StringHelpers.ReplaceAll(ref line, ". ", ".", true, false, true);
 							}
 
-							line = line.Replace(_g77, "");
+							line = line.Replace(TempImmunityMarker, "");
 							// The Managed C++ 2003 type words marked in the first pass (so they were
 							// not taken for C++/CLI there) become "ref class", "value struct", ...
 							line = line.Replace("temp2003", "");
@@ -2495,7 +2495,7 @@ internal static class _g75
 				}
 				else
 				{
-					result.Append(_g1152._g1157 + line);
+					result.Append(StringHelpers.NewLine + line);
 				}
 
 				if (comment.Length > 0)
@@ -2508,11 +2508,11 @@ internal static class _g75
 			{
 				_g823._g830 = false;
 				_g823._g839(result, MessageTypes.ToDo, "The following line could not be converted:");
-				result.Append(_g1152._g1157 + _g823._g843);
+				result.Append(StringHelpers.NewLine + _g823._g843);
 			}
 		}
 
-		if (_g60._g66)
+		if (CleanupOptions.WriteTraceFiles)
 		{
 			System.IO.File.Delete(errorFile);
 		}
@@ -2531,10 +2531,10 @@ internal static class _g75
 
 	private static void FixPointerToArrayDeclaration(ref string line)
 	{
-		int index = _g1152._g1207(line, ")[", 0, false, true);
+		int index = StringHelpers.IndexOf(line, ")[", 0, false, true);
 		if (index == -1)
 		{
-			index = _g1152._g1207(line, ") [", 0, false, true);
+			index = StringHelpers.IndexOf(line, ") [", 0, false, true);
 		}
 
 		if (index == -1)
@@ -2542,31 +2542,31 @@ internal static class _g75
 			return;
 		}
 
-		int openIndex = _g1152._g1217(line, index, ArgumentGrouping.Round);
+		int openIndex = StringHelpers.GetOpeningIndex(line, index, ArgumentGrouping.Round);
 		if (openIndex > -1)
 		{
-			char c = _g1152._g1235(line, openIndex + 1);
+			char c = StringHelpers.NextNonSpaceChar(line, openIndex + 1);
 			if (c == '&' || c == '*')
 			{
 				int bracketIndex = line.IndexOf('[', index);
-				int closerBracket = _g1152._g1216(line, bracketIndex, ArgumentGrouping.Square);
+				int closerBracket = StringHelpers.GetClosingIndex(line, bracketIndex, ArgumentGrouping.Square);
 
 				if (closerBracket > -1)
 				{
-					char next = closerBracket == line.Length - 1 ? '\0' : _g1152._g1235(line, closerBracket + 1);
+					char next = closerBracket == line.Length - 1 ? '\0' : StringHelpers.NextNonSpaceChar(line, closerBracket + 1);
 					if (next != '\0' && next != ';' && next != '=')
 					{
 						return;
 					}
 
 					string beforeParen = line.Substring(0, openIndex).Trim();
-					if (_g1407._g1446(beforeParen))
+					if (CodeHelpers.IsQualifiedName(beforeParen))
 					{
 						line = line.Remove(index, 1);
 						int pointerIndex = line.IndexOf(c, openIndex + 1);
 						line = line.Remove(pointerIndex, 1);
 						line = line.Remove(openIndex, 1);
-						_g1152._g1218(ref line);
+						StringHelpers.CollapseSpaces(ref line);
 					}
 				}
 			}
@@ -2583,10 +2583,10 @@ internal static class _g75
 		while ((tagIndex = line.IndexOf(BraceInitializerTag, tagIndex + 1)) > -1)
 		{
 			int openCheck = tagIndex + BraceInitializerTag.Length;
-			if (openCheck < line.Length && _g1152._g1235(line, openCheck) == '{')
+			if (openCheck < line.Length && StringHelpers.NextNonSpaceChar(line, openCheck) == '{')
 			{
 				int open = line.IndexOf('{', openCheck);
-				int close = _g1152._g1216(line, open, ArgumentGrouping.Curly);
+				int close = StringHelpers.GetClosingIndex(line, open, ArgumentGrouping.Curly);
 
 				if (close > -1)
 				{
@@ -2599,25 +2599,25 @@ internal static class _g75
 
 		int index = -1;
 
-		// Inside each parenthesised group, a '{' right after a character passing _g1152._g1159, a
+		// Inside each parenthesised group, a '{' right after a character passing StringHelpers.IsIdentifierStart, a
 		// digit or '_' is wrapped the same way. Groups with "struct" from the '(' onward are left
 		// alone.
-		while ((index = _g1152._g1207(line, '(', index + 1, false)) > -1)
+		while ((index = StringHelpers.IndexOf(line, '(', index + 1, false)) > -1)
 		{
-			int closingParen = _g1152._g1216(line, index, ArgumentGrouping.Round);
+			int closingParen = StringHelpers.GetClosingIndex(line, index, ArgumentGrouping.Round);
 			int braceIndex = index + 1;
 
-			while ((braceIndex = _g1152._g1207(line, '{', braceIndex + 1, false)) > -1 && braceIndex < closingParen)
+			while ((braceIndex = StringHelpers.IndexOf(line, '{', braceIndex + 1, false)) > -1 && braceIndex < closingParen)
 			{
-				char prev = _g1152._g1237(line, braceIndex - 1);
-				if (_g1152._g1159(prev) || char.IsDigit(prev) || prev == '_')
+				char prev = StringHelpers.PreviousNonSpaceChar(line, braceIndex - 1);
+				if (StringHelpers.IsIdentifierStart(prev) || char.IsDigit(prev) || prev == '_')
 				{
-					if (_g1152._g1209(line, "struct", index, false, true) > -1)
+					if (StringHelpers.IndexOfWord(line, "struct", index, false, true) > -1)
 					{
 						break;
 					}
 
-					int closingBrace = _g1152._g1216(line, braceIndex, ArgumentGrouping.Curly);
+					int closingBrace = StringHelpers.GetClosingIndex(line, braceIndex, ArgumentGrouping.Curly);
 					if (closingBrace > -1 && closingBrace < closingParen)
 					{
 						line = line.Insert(closingBrace + 1, ")");
@@ -2640,26 +2640,26 @@ internal static class _g75
 
 		if (line.IndexOf(':') > -1)
 		{
-			_g1152._g1196(ref line, _g1560._g1606 + " " + _g1560._g1609 + ":", internalReplacement + ":", true, false, true);
-			_g1152._g1196(ref line, _g1560._g1609 + " " + _g1560._g1606 + ":", internalReplacement + ":", true, false, true);
-			_g1152._g1196(ref line, _g1560._g1608 + " " + _g1560._g1609 + ":", protectedReplacement + " " + internalReplacement + ":", true, false, true);
-			_g1152._g1196(ref line, _g1560._g1609 + " " + _g1560._g1608 + ":", protectedReplacement + " " + internalReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1606 + " " + _g1560._g1609 + ":", internalReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1609 + " " + _g1560._g1606 + ":", internalReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1608 + " " + _g1560._g1609 + ":", protectedReplacement + " " + internalReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1609 + " " + _g1560._g1608 + ":", protectedReplacement + " " + internalReplacement + ":", true, false, true);
 		}
 
-		if (_g1152._g1207(line, _g1560._g1608 + " " + _g1560._g1606, 0, false, true) > -1 || _g1152._g1207(line, _g1560._g1606 + " " + _g1560._g1608, 0, false, true) > -1)
+		if (StringHelpers.IndexOf(line, _g1560._g1608 + " " + _g1560._g1606, 0, false, true) > -1 || StringHelpers.IndexOf(line, _g1560._g1606 + " " + _g1560._g1608, 0, false, true) > -1)
 		{
-			_g823._g838(MessageTypes.ToDo, "The 'protected private' C++ modifier does not translate to any " + _g1521._g1532 + " access modifier:");
+			_g823._g838(MessageTypes.ToDo, "The 'protected private' C++ modifier does not translate to any " + OutputLanguage.Name + " access modifier:");
 			_g823._g844();
 
-			_g1152._g1196(ref line, _g1560._g1608 + " " + _g1560._g1606 + ":", protectedReplacement + ":", true, false, true);
-			_g1152._g1196(ref line, _g1560._g1606 + " " + _g1560._g1608 + ":", protectedReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1608 + " " + _g1560._g1606 + ":", protectedReplacement + ":", true, false, true);
+			StringHelpers.ReplaceAll(ref line, _g1560._g1606 + " " + _g1560._g1608 + ":", protectedReplacement + ":", true, false, true);
 		}
 
-		int start = _g1152._g1209(line, _g1560._g1606, 0, false, true);
+		int start = StringHelpers.IndexOfWord(line, _g1560._g1606, 0, false, true);
 		if (start > -1)
 		{
 			int afterIndex = start + _g1560._g1606.Length;
-			if (afterIndex < line.Length && _g1152._g1235(line, afterIndex) != ':')
+			if (afterIndex < line.Length && StringHelpers.NextNonSpaceChar(line, afterIndex) != ':')
 			{
 				bool change;
 				if (start == 0)
@@ -2668,7 +2668,7 @@ internal static class _g75
 				}
 				else
 				{
-					char prev = _g1152._g1237(line, start - 1);
+					char prev = StringHelpers.PreviousNonSpaceChar(line, start - 1);
 					if (prev != ':' && prev != ',')
 					{
 						change = true;
@@ -2681,7 +2681,7 @@ internal static class _g75
 
 				if (change)
 				{
-					_g1152._g1195(ref line, start, _g1560._g1606.Length, internalReplacement);
+					StringHelpers.ReplaceRange(ref line, start, _g1560._g1606.Length, internalReplacement);
 				}
 			}
 		}
@@ -2692,7 +2692,7 @@ internal static class _g75
 	/// Block comments are then removed from the joined line only. The last list entry is never
 	/// examined.
 	/// </summary>
-	internal static void _g100(List<string> lines)
+	internal static void JoinContinuedDirectives(List<string> lines)
 	{
 		int index = -1;
 		while (index < lines.Count - 1)
@@ -2701,7 +2701,7 @@ internal static class _g75
 
 			if (index < lines.Count - 1 && lines[index].TrimStart().StartsWith("#", StringComparison.Ordinal))
 			{
-				lines[index] = _g1407._g1484(lines[index]);
+				lines[index] = CodeHelpers.NormalizeDirective(lines[index]);
 				if (lines[index].TrimEnd().EndsWith("\\", StringComparison.Ordinal))
 				{
 					//Join the continued directive lines:
@@ -2717,7 +2717,7 @@ internal static class _g75
 					//Remove block comments from the joined line:
 					int commentStart = -1;
 
-					while ((commentStart = _g1152._g1207(lines[index], "/*", commentStart + 1, false, true)) > -1)
+					while ((commentStart = StringHelpers.IndexOf(lines[index], "/*", commentStart + 1, false, true)) > -1)
 					{
 						int commentEnd = lines[index].IndexOf("*/", commentStart);
 						if (commentEnd > -1)
@@ -2737,14 +2737,14 @@ internal static class _g75
 		if (line.TrimStart().StartsWith("BOOST_FOREACH("))
 		{
 			int start = line.IndexOf('(');
-			int closingParen = _g1152._g1216(line, start, ArgumentGrouping.Round);
+			int closingParen = StringHelpers.GetClosingIndex(line, start, ArgumentGrouping.Round);
 			if (closingParen == line.Length - 1)
 			{
-				string argumentText = _g1152._g1248(line, start, closingParen).Trim();
-				string[] parts = _g1152._g1205(argumentText, ',');
+				string argumentText = StringHelpers.GetInnerText(line, start, closingParen).Trim();
+				string[] parts = StringHelpers.SplitArguments(argumentText, ',');
 				if (parts.Length == 2)
 				{
-					line = _g1152._g1168(line) + "for (" + parts[0].Trim() + " : " + parts[1].Trim() + ")";
+					line = StringHelpers.GetIndent(line) + "for (" + parts[0].Trim() + " : " + parts[1].Trim() + ")";
 				}
 			}
 		}
@@ -2754,17 +2754,17 @@ internal static class _g75
 		foreach (string prefix in SharedPointerPrefixes)
 		{
 			int index = -1;
-			while ((index = _g1152._g1209(line, prefix, index + 1, false, true)) > -1)
+			while ((index = StringHelpers.IndexOfWord(line, prefix, index + 1, false, true)) > -1)
 			{
 				int endIndex = index + prefix.Length;
-				if (_g1152._g1235(line, endIndex) == '<')
+				if (StringHelpers.NextNonSpaceChar(line, endIndex) == '<')
 				{
 					int opener = line.IndexOf('<', endIndex);
-					int closer = _g1152._g1253(line, opener);
+					int closer = StringHelpers.GetTemplateClosingIndex(line, opener);
 					if (closer > -1)
 					{
-						string typeArgument = _g1152._g1248(line, opener, closer).Trim();
-						_g1152._g1195(ref line, index, 1 + closer - index, typeArgument + "*");
+						string typeArgument = StringHelpers.GetInnerText(line, opener, closer).Trim();
+						StringHelpers.ReplaceRange(ref line, index, 1 + closer - index, typeArgument + "*");
 					}
 				}
 			}
@@ -2773,87 +2773,87 @@ internal static class _g75
 		foreach (string prefix in MakeSharedPrefixes)
 		{
 			int index = -1;
-			while ((index = _g1152._g1209(line, prefix, index + 1, false, true)) > -1)
+			while ((index = StringHelpers.IndexOfWord(line, prefix, index + 1, false, true)) > -1)
 			{
 				int endIndex = index + prefix.Length;
-				if (_g1152._g1235(line, endIndex) == '<')
+				if (StringHelpers.NextNonSpaceChar(line, endIndex) == '<')
 				{
 					int opener = line.IndexOf('<', endIndex);
-					int closer = _g1152._g1253(line, opener);
+					int closer = StringHelpers.GetTemplateClosingIndex(line, opener);
 					if (closer > -1)
 					{
-						string typeArgument = _g1152._g1248(line, opener, closer).Trim();
-						_g1152._g1195(ref line, index, 1 + closer - index, "new " + typeArgument);
+						string typeArgument = StringHelpers.GetInnerText(line, opener, closer).Trim();
+						StringHelpers.ReplaceRange(ref line, index, 1 + closer - index, "new " + typeArgument);
 					}
 				}
 			}
 		}
 
-		_g1152._g1196(ref line, "(string)\"", "\"", true, false, false);
-		_g1152._g1196(ref line, "* *", "**", true);
-		_g1152._g1198(ref line, "new struct ", "new ", true, false, true);
-		_g1152._g1198(ref line, "new class ", "new ", true, false, true);
-		_g1152._g1198(ref line, "cli::pin_ptr", "pin_ptr", true, false, true);
-		_g1152._g1198(ref line, "cli::array", "array", true, false, true);
-		_g1152._g1198(ref line, "cli::safe_cast", "safe_cast", true, false, true);
-		_g1152._g1198(ref line, "std::array", "array", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "(string)\"", "\"", true, false, false);
+		StringHelpers.ReplaceAll(ref line, "* *", "**", true);
+		StringHelpers.ReplaceWord(ref line, "new struct ", "new ", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "new class ", "new ", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "cli::pin_ptr", "pin_ptr", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "cli::array", "array", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "cli::safe_cast", "safe_cast", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "std::array", "array", true, false, true);
 
 		if (line.Contains("__"))
 		{
-			if (_g1152._g1209(line, "__LINE__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__LINE__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __LINE__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __LINE__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__FILE__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__FILE__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FILE__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __FILE__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__DATE__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__DATE__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __DATE__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __DATE__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__TIME__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__TIME__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __TIME__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __TIME__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__STDC__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__STDC__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __STDC__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __STDC__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__cplusplus", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__cplusplus", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __cplusplus macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __cplusplus macro:");
 			}
 
-			if (_g1152._g1209(line, "__FUNCSIG__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__FUNCSIG__", 0, false, true) > -1)
 			{
-				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FUNCSIG__ macro:");
+				_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __FUNCSIG__ macro:");
 			}
 
-			if (_g1152._g1209(line, "__FUNCTION__", 0, false, true) > -1)
+			if (StringHelpers.IndexOfWord(line, "__FUNCTION__", 0, false, true) > -1)
 			{
-				if (_g1521._g1529 == CodeType.JavaCode)
+				if (OutputLanguage.Language == CodeType.JavaCode)
 				{
-					_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + _g1521._g1532 + " to the C++ __FUNCTION__ macro:");
+					_g823._g838(MessageTypes.ToDo, "There is no direct equivalent in " + OutputLanguage.Name + " to the C++ __FUNCTION__ macro:");
 				}
 				else
 				{
-					_g1152._g1198(ref line, "__FUNCTION__", "System.Reflection.MethodBase.GetCurrentMethod().Name", true, false, true);
+					StringHelpers.ReplaceWord(ref line, "__FUNCTION__", "System.Reflection.MethodBase.GetCurrentMethod().Name", true, false, true);
 				}
 			}
 
 			//Remove the unnecessary __box keyword:
-			_g1152._g1198(ref line, "__box ", "", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "__box ", "", true, false, true);
 			int boxIndex = -1;
-			while ((boxIndex = _g1152._g1209(line, "__box(", boxIndex + 1, false, true)) > -1)
+			while ((boxIndex = StringHelpers.IndexOfWord(line, "__box(", boxIndex + 1, false, true)) > -1)
 			{
 				int openIndex = boxIndex + 5;
-				int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+				int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 
 				// Removing the ')' before "__box(" keeps closeIndex valid. boxIndex + 5 is the
 				// '('.
@@ -2865,12 +2865,12 @@ internal static class _g75
 			int identifierIndex = -1;
 			// "__identifier(x)" becomes "@x". The later characters are removed first so the
 			// earlier indexes stay valid.
-			while ((identifierIndex = _g1152._g1207(line, "__identifier", identifierIndex + 1, false, true)) > -1)
+			while ((identifierIndex = StringHelpers.IndexOf(line, "__identifier", identifierIndex + 1, false, true)) > -1)
 			{
-				if (_g1152._g1235(line, identifierIndex + "__identifier".Length) == '(')
+				if (StringHelpers.NextNonSpaceChar(line, identifierIndex + "__identifier".Length) == '(')
 				{
 					int start = line.IndexOf('(', identifierIndex);
-					int end = _g1152._g1216(line, start, ArgumentGrouping.Round);
+					int end = StringHelpers.GetClosingIndex(line, start, ArgumentGrouping.Round);
 
 					if (end > -1)
 					{
@@ -2883,32 +2883,32 @@ internal static class _g75
 			}
 		}
 
-		_g1152._g1196(ref line, _g1560._g1601 + " " + _g1560._g1584 + " ", _g1560._g1637 + " ", true, false, _g1521._g1529 != CodeType.VBCode);
+		StringHelpers.ReplaceAll(ref line, _g1560._g1601 + " " + _g1560._g1584 + " ", _g1560._g1637 + " ", true, false, OutputLanguage.Language != CodeType.VBCode);
 
 		if (line.StartsWith("typename ", StringComparison.Ordinal))
 		{
-			_g1152._g1196(ref line, "typename ", "", false);
+			StringHelpers.ReplaceAll(ref line, "typename ", "", false);
 		}
 
-		_g1152._g1198(ref line, "__" + _g1560._g1619, _g1560._g1635, true, false, true);
-		_g1152._g1198(ref line, _g1560._g1619, _g1560._g1635, true, false, true);
-		_g1152._g1198(ref line, "S\"", "\"", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "__" + _g1560._g1619, _g1560._g1635, true, false, true);
+		StringHelpers.ReplaceWord(ref line, _g1560._g1619, _g1560._g1635, true, false, true);
+		StringHelpers.ReplaceWord(ref line, "S\"", "\"", true, false, true);
 
 		if (line.IndexOf('(') > -1)
 		{
 			string voidArgument = "(" + _g1560._g1631 + ")";
 
-			_g1152._g1196(ref line, "( " + _g1560._g1631 + " )", voidArgument, true, false, true);
+			StringHelpers.ReplaceAll(ref line, "( " + _g1560._g1631 + " )", voidArgument, true, false, true);
 			int voidIndex = -1;
 
 			// After '=', '(' or ',', the parenthesised _g1560._g1631 is a cast and is removed
 			// whole. Elsewhere it is an empty parameter list, so only the word inside goes and
 			// "()" remains.
-			while ((voidIndex = _g1152._g1207(line, voidArgument, voidIndex + 1, false, true)) > -1)
+			while ((voidIndex = StringHelpers.IndexOf(line, voidArgument, voidIndex + 1, false, true)) > -1)
 			{
 				if (voidIndex > 0)
 				{
-					char c = _g1152._g1237(line, voidIndex - 1);
+					char c = StringHelpers.PreviousNonSpaceChar(line, voidIndex - 1);
 					if (c == '=' || c == '(' || c == ',')
 					{
 						line = line.Remove(voidIndex, voidArgument.Length);
@@ -2921,46 +2921,46 @@ internal static class _g75
 			}
 		}
 
-		if (_g1521._g1529 == CodeType.VBCode)
+		if (OutputLanguage.Language == CodeType.VBCode)
 		{
-			_g1152._g1198(ref line, "endl", "ControlChars.Lf", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "endl", "ControlChars.Lf", true, false, true);
 		}
 		else
 		{
-			_g1152._g1198(ref line, "endl", "\"\\n\"", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "endl", "\"\\n\"", true, false, true);
 		}
 
-		if (_g1521._g1529 == CodeType.VBCode)
+		if (OutputLanguage.Language == CodeType.VBCode)
 		{
-			_g1152._g1198(ref line, "null", "Nothing", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "null", "Nothing", true, false, true);
 		}
 
-		_g1152._g1198(ref line, "NULL", _g1560._g1634, true, false, true);
-		_g1152._g1198(ref line, "TRUE", "1", true, false, true);
-		_g1152._g1198(ref line, "FALSE", "0", true, false, true);
-		_g1152._g1198(ref line, "OR", "|", true, false, true);
-		_g1152._g1198(ref line, "AND", "&", true, false, true);
-		_g1152._g1198(ref line, "nullptr", _g1560._g1634, true, false, true);
-		_g1152._g1198(ref line, "__nullptr", _g1560._g1634, true, false, true);
-		_g1152._g1198(ref line, "gcnew ", _g1560._g1637 + " ", true, false, true);
-		_g1152._g1198(ref line, "gcnew(", _g1560._g1637 + "(", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "NULL", _g1560._g1634, true, false, true);
+		StringHelpers.ReplaceWord(ref line, "TRUE", "1", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "FALSE", "0", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "OR", "|", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "AND", "&", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "nullptr", _g1560._g1634, true, false, true);
+		StringHelpers.ReplaceWord(ref line, "__nullptr", _g1560._g1634, true, false, true);
+		StringHelpers.ReplaceWord(ref line, "gcnew ", _g1560._g1637 + " ", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "gcnew(", _g1560._g1637 + "(", true, false, true);
 
 		//Reverse comparisons of the form 'null == x':
 		if (line.Contains("=="))
 		{
 			// With N as _g1560._g1634, "N == p" becomes "p == N". The text from after N through
-			// the token that _g1152._g1185 gives after "==" is removed, then that token and " == "
+			// the token that StringHelpers.TokenAfter gives after "==" is removed, then that token and " == "
 			// go in front of N.
 			int nullIndex = -1;
 
-			while ((nullIndex = _g1152._g1209(line, _g1560._g1634, nullIndex + 1, false, true)) > -1)
+			while ((nullIndex = StringHelpers.IndexOfWord(line, _g1560._g1634, nullIndex + 1, false, true)) > -1)
 			{
 				int afterNull = nullIndex + _g1560._g1634.Length;
 				if (afterNull < line.Length && line.Substring(afterNull).TrimStart().StartsWith("==", StringComparison.Ordinal))
 				{
 					int operatorIndex = line.IndexOf("==", afterNull);
 
-					string token = _g1152._g1185(line, operatorIndex + 1, true, true).Trim();
+					string token = StringHelpers.TokenAfter(line, operatorIndex + 1, true, true).Trim();
 
 					int tokenIndex = line.IndexOf(token, operatorIndex + 1, StringComparison.Ordinal);
 					int comparisonEnd = tokenIndex + token.Length;
@@ -2971,13 +2971,13 @@ internal static class _g75
 			}
 		}
 
-		if (line.IndexOf('(') > -1 && _g1152._g1209(line, "nothrow", 0, false, true) > -1)
+		if (line.IndexOf('(') > -1 && StringHelpers.IndexOfWord(line, "nothrow", 0, false, true) > -1)
 		{
-			_g1152._g1198(ref line, "new ( nothrow )", _g1560._g1637 + " ", true, false, true);
-			_g1152._g1198(ref line, "new (nothrow)", _g1560._g1637 + " ", true, false, true);
-			_g1152._g1198(ref line, "new( nothrow )", _g1560._g1637 + " ", true, false, true);
-			_g1152._g1198(ref line, "new(nothrow)", _g1560._g1637 + " ", true, false, true);
-			_g1152._g1218(ref line);
+			StringHelpers.ReplaceWord(ref line, "new ( nothrow )", _g1560._g1637 + " ", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "new (nothrow)", _g1560._g1637 + " ", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "new( nothrow )", _g1560._g1637 + " ", true, false, true);
+			StringHelpers.ReplaceWord(ref line, "new(nothrow)", _g1560._g1637 + " ", true, false, true);
+			StringHelpers.CollapseSpaces(ref line);
 		}
 	}
 
@@ -2986,11 +2986,11 @@ internal static class _g75
 	/// </summary>
 	private static void ConvertDeclspec(ref string line, StringBuilder result)
 	{
-		int declspecIndex = _g1152._g1209(line, "__declspec", 0, false, true);
-		if (declspecIndex > -1 && _g1152._g1235(line, declspecIndex + "__declspec".Length) == '(')
+		int declspecIndex = StringHelpers.IndexOfWord(line, "__declspec", 0, false, true);
+		if (declspecIndex > -1 && StringHelpers.NextNonSpaceChar(line, declspecIndex + "__declspec".Length) == '(')
 		{
 			int openIndex = line.IndexOf('(', declspecIndex);
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
@@ -3004,7 +3004,7 @@ internal static class _g75
 
 				int fullRange = 1 + closeIndex - declspecIndex;
 
-				string command = _g1152._g1241(line.Substring(openIndex + 1));
+				string command = StringHelpers._g1241(line.Substring(openIndex + 1));
 				// A dllimport declaration gets an attribute with a placeholder dll name and a
 				// note. _g1560._g1617 is added in front when missing.
 				if (command == "dllimport")
@@ -3012,9 +3012,9 @@ internal static class _g75
 					if (line.EndsWith(";", StringComparison.Ordinal))
 					{
 						string withoutDeclspec = line.Remove(declspecIndex, fullRange);
-						if (_g176._g214(withoutDeclspec, "", false))
+						if (DeclarationReader.IsOperatorDeclaration(withoutDeclspec, "", false))
 						{
-							if (_g1521._g1529 == CodeType.JavaCode)
+							if (OutputLanguage.Language == CodeType.JavaCode)
 							{
 								_g823._g838(MessageTypes.ToDo, "Enter the dll name in the loadLibrary call for the dll containing this method:");
 							}
@@ -3024,13 +3024,13 @@ internal static class _g75
 							}
 							_g823._g844();
 
-							if (_g1152._g1209(line, _g1560._g1617, 0, false, true) > -1)
+							if (StringHelpers.IndexOfWord(line, _g1560._g1617, 0, false, true) > -1)
 							{
-								line = _g1152._g1168(line) + "[DllImport(<dll file name>)]" + withoutDeclspec.TrimStart();
+								line = StringHelpers.GetIndent(line) + "[DllImport(<dll file name>)]" + withoutDeclspec.TrimStart();
 							}
 							else
 							{
-								line = _g1152._g1168(line) + "[DllImport(<dll file name>)]" + _g1560._g1617 + " " + withoutDeclspec.TrimStart();
+								line = StringHelpers.GetIndent(line) + "[DllImport(<dll file name>)]" + _g1560._g1617 + " " + withoutDeclspec.TrimStart();
 							}
 
 							foundMatch = true;
@@ -3039,14 +3039,14 @@ internal static class _g75
 				}
 				else if (command == _g1560._g1607)
 				{
-					// This form records getter, setter and property name for _g102, and the line
+					// This form records getter, setter and property name for RenamePropertyAccessors, and the line
 					// is dropped. Spaces in the accessor list are removed, so "get = GetX" matches
 					// as "get=GetX".
-					string propertyName = _g1152._g1246(line.TrimEnd(';', ' ', ']', '['));
+					string propertyName = StringHelpers._g1246(line.TrimEnd(';', ' ', ']', '['));
 					if (propertyName.Length > 0)
 					{
 						int start = line.IndexOf('(', openIndex + 1);
-						string accessors = _g1152._g1248(line, start, ArgumentGrouping.Round).Replace(" ", "");
+						string accessors = StringHelpers.GetInnerText(line, start, ArgumentGrouping.Round).Replace(" ", "");
 
 						int getIndex = accessors.IndexOf("get=", StringComparison.Ordinal);
 						int putIndex = accessors.IndexOf("put=", StringComparison.Ordinal);
@@ -3055,7 +3055,7 @@ internal static class _g75
 							string getterName;
 							if (getIndex > -1)
 							{
-								getterName = _g1152._g1241(accessors.Substring(getIndex + "get=".Length));
+								getterName = StringHelpers._g1241(accessors.Substring(getIndex + "get=".Length));
 							}
 							else
 							{
@@ -3065,7 +3065,7 @@ internal static class _g75
 							string setterName;
 							if (putIndex > -1)
 							{
-								setterName = _g1152._g1241(accessors.Substring(putIndex + "put=".Length));
+								setterName = StringHelpers._g1241(accessors.Substring(putIndex + "put=".Length));
 							}
 							else
 							{
@@ -3087,7 +3087,7 @@ internal static class _g75
 					string argument;
 					if (argumentIndex > -1 && argumentIndex < closeIndex)
 					{
-						argument = _g1152._g1248(line, argumentIndex, ArgumentGrouping.Round).Trim();
+						argument = StringHelpers.GetInnerText(line, argumentIndex, ArgumentGrouping.Round).Trim();
 					}
 					else
 					{
@@ -3096,7 +3096,7 @@ internal static class _g75
 
 					// The argument of deprecated becomes an "[Obsolete(...)]" prefix, and the
 					// __declspec is removed.
-					line = _g1152._g1168(line) + "[Obsolete(" + argument + ")]" + line.Remove(declspecIndex, fullRange);
+					line = StringHelpers.GetIndent(line) + "[Obsolete(" + argument + ")]" + line.Remove(declspecIndex, fullRange);
 				}
 
 				if (!foundMatch)
@@ -3105,7 +3105,7 @@ internal static class _g75
 					// __declspec(...) is removed.
 					_g823._g843 = line;
 					line = line.Remove(declspecIndex, fullRange);
-					_g823._g838(MessageTypes.Warning, "Most '__declspec' modifiers cannot be converted to " + _g1521._g1532 + ".");
+					_g823._g838(MessageTypes.Warning, "Most '__declspec' modifiers cannot be converted to " + OutputLanguage.Name + ".");
 					_g823._g844();
 				}
 			}
@@ -3119,7 +3119,7 @@ internal static class _g75
 	/// line. braceIndents holds the indentation of each line that opened a brace and is popped by
 	/// each closing line.
 	/// </summary>
-	internal static void _g101(ref string line, string nextLine, Stack<string> braceIndents, bool inMethodBody, out bool usingBrace, out int firstBrace, out int unclosedBrace)
+	internal static void ClassifyBraceLine(ref string line, string nextLine, Stack<string> braceIndents, bool inMethodBody, out bool usingBrace, out int firstBrace, out int unclosedBrace)
 	{
 		usingBrace = false;
 		firstBrace = -1;
@@ -3129,7 +3129,7 @@ internal static class _g75
 
 		if (trimmed == "{")
 		{
-			braceIndents.Push(_g1152._g1168(line));
+			braceIndents.Push(StringHelpers.GetIndent(line));
 			return;
 		}
 
@@ -3144,7 +3144,7 @@ internal static class _g75
 
 		if (trimmed.StartsWith("{", StringComparison.Ordinal))
 		{
-			braceIndents.Push(_g1152._g1168(line));
+			braceIndents.Push(StringHelpers.GetIndent(line));
 			firstBrace = line.IndexOf('{');
 			return;
 		}
@@ -3182,11 +3182,11 @@ internal static class _g75
 			// moved that comma onto the end of the previous line.
 			if (trimmed.StartsWith(",", StringComparison.Ordinal))
 			{
-				line = _g1152._g1168(line) + line.TrimStart().TrimStart(',', ' ');
+				line = StringHelpers.GetIndent(line) + line.TrimStart().TrimStart(',', ' ');
 			}
 
-			int closerIndex = _g1152._g1207(line, '}', 0, false);
-			int openerIndex = _g1152._g1207(line, '{', 0, false);
+			int closerIndex = StringHelpers.IndexOf(line, '}', 0, false);
+			int openerIndex = StringHelpers.IndexOf(line, '{', 0, false);
 			bool isListInitializer;
 			if (closerIndex > -1 && (openerIndex == -1 || openerIndex > closerIndex || line.LastIndexOf('(', openerIndex) < line.LastIndexOf(')', openerIndex) && IsBlockOpener(line.Substring(0, openerIndex).TrimEnd(), out isListInitializer)))
 			{
@@ -3200,10 +3200,10 @@ internal static class _g75
 			}
 
 			// A line ending with a comma is neither joined nor split. The exception is a line that
-			// starts with '[' where _g1152._g1230 holds for its final character.
+			// starts with '[' where StringHelpers.IsInsideBrackets holds for its final character.
 			if (trimmed.EndsWith(",", StringComparison.Ordinal))
 			{
-				if (!trimmed.StartsWith("[", StringComparison.Ordinal) || !_g1152._g1230(trimmed, trimmed.Length - 1, ArgumentGrouping.Square))
+				if (!trimmed.StartsWith("[", StringComparison.Ordinal) || !StringHelpers.IsInsideBrackets(trimmed, trimmed.Length - 1, ArgumentGrouping.Square))
 				{
 					return;
 				}
@@ -3224,7 +3224,7 @@ internal static class _g75
 
 		int placement = 0;
 		bool matched = false;
-		string firstToken = _g1152._g1241(trimmed);
+		string firstToken = StringHelpers._g1241(trimmed);
 
 		if (firstToken == _g1560._g1575)
 		{
@@ -3242,7 +3242,7 @@ internal static class _g75
 		{
 			// _g1577 followed by _g1592 is handled like a _g1592 line. It is split after its
 			// condition rather than after the first keyword.
-			if (_g1152._g1164(trimmed.Substring(_g1560._g1577.Length).TrimStart(), _g1560._g1592, false, true))
+			if (StringHelpers.StartsWithKeyword(trimmed.Substring(_g1560._g1577.Length).TrimStart(), _g1560._g1592, false, true))
 			{
 				matched = true;
 			}
@@ -3255,11 +3255,11 @@ internal static class _g75
 		{
 			matched = true;
 		}
-		else if (_g176._g183(line))
+		else if (DeclarationReader.IsTemplateHeader(line))
 		{
 			int indexOpener = line.IndexOf('<');
 
-			int indexCloser = _g1152._g1253(line, indexOpener);
+			int indexCloser = StringHelpers.GetTemplateClosingIndex(line, indexOpener);
 			if (indexCloser == -1)
 			{
 				usingBrace = true;
@@ -3293,33 +3293,33 @@ internal static class _g75
 				bool foundAny = false;
 
 				string token;
-				while ((token = _g1152._g1241(line.Substring(index))).Length > 0)
+				while ((token = StringHelpers._g1241(line.Substring(index))).Length > 0)
 				{
 					foundAny = true;
 
 					int tokenIndex = line.IndexOf(token, index, StringComparison.Ordinal);
 					index = tokenIndex + token.Length;
 
-					if (token == "gcnew" && _g1152._g1235(line, index) == '(')
+					if (token == "gcnew" && StringHelpers.NextNonSpaceChar(line, index) == '(')
 					{
 						int parenIndex = line.IndexOf('(', index);
 
-						if (_g1152._g1235(line, parenIndex + 1) == ')')
+						if (StringHelpers.NextNonSpaceChar(line, parenIndex + 1) == ')')
 						{
 							index = 1 + line.IndexOf(')', parenIndex);
 						}
 					}
 					else if (token == _g1560._g1611 || token == _g1560._g1629)
 					{
-						if (_g1152._g1241(line.Substring(index)) == _g1560._g1570)
+						if (StringHelpers._g1241(line.Substring(index)) == _g1560._g1570)
 						{
 							index = line.IndexOf(_g1560._g1570, index, StringComparison.Ordinal) + _g1560._g1570.Length;
 						}
 					}
-					else if (_g1152._g1235(line, index) == '<')
+					else if (StringHelpers.NextNonSpaceChar(line, index) == '<')
 					{
 						int angleOpen = line.IndexOf('<', index);
-						int angleClose = _g1152._g1253(line, angleOpen);
+						int angleClose = StringHelpers.GetTemplateClosingIndex(line, angleOpen);
 
 						if (angleClose > -1)
 						{
@@ -3332,7 +3332,7 @@ internal static class _g75
 						}
 					}
 
-					if (_g1152._g1235(line, index) == ',')
+					if (StringHelpers.NextNonSpaceChar(line, index) == ',')
 					{
 						int commaIndex = line.IndexOf(',', index);
 						if (commaIndex == line.Length - 1)
@@ -3370,13 +3370,13 @@ internal static class _g75
 			firstBrace = index - 1;
 			return;
 		}
-		else if (_g1152._g1164(trimmed, _g1560._g1568, false, true))
+		else if (StringHelpers.StartsWithKeyword(trimmed, _g1560._g1568, false, true))
 		{
 			//Look for an isolated colon (not part of '::'):
 			int colonIndex = -1;
 			// Starting each search at colonIndex + 2 skips the second character of a '::', so only
 			// a single colon is taken. A colon at the very end leaves nothing to split.
-			while ((colonIndex = _g1152._g1207(line, ':', colonIndex + 2, false)) > -1)
+			while ((colonIndex = StringHelpers.IndexOf(line, ':', colonIndex + 2, false)) > -1)
 			{
 				if (colonIndex == line.Length - 1)
 				{
@@ -3396,7 +3396,7 @@ internal static class _g75
 		}
 		else if (line.IndexOf(':') > -1)
 		{
-			int colonIndex = _g1152._g1207(trimmed, ':', 0, false);
+			int colonIndex = StringHelpers.IndexOf(trimmed, ':', 0, false);
 
 			if (colonIndex > -1)
 			{
@@ -3410,7 +3410,7 @@ internal static class _g75
 					{
 						string firstPart = trimmed.Substring(0, colonIndex).TrimEnd();
 
-						if (_g1407._g1446(firstPart))
+						if (CodeHelpers.IsQualifiedName(firstPart))
 						{
 							placement = colonIndex + 1;
 						}
@@ -3434,7 +3434,7 @@ internal static class _g75
 			int parenIndex = line.IndexOf('(');
 			if (parenIndex > -1)
 			{
-				int closingParen = _g1152._g1216(line, parenIndex, ArgumentGrouping.Round);
+				int closingParen = StringHelpers.GetClosingIndex(line, parenIndex, ArgumentGrouping.Round);
 				if (closingParen > -1 && closingParen < line.Length)
 				{
 					firstBrace = closingParen;
@@ -3458,14 +3458,14 @@ internal static class _g75
 				// Worked example: with 4 spaces of indentation and a placement of 4, firstBrace is
 				// 7, the last character of the keyword, so the remainder starts at index 8.
 				// Nothing is split when the trimmed line is no longer than the keyword.
-				firstBrace = _g1152._g1168(line).Length + placement - 1;
+				firstBrace = StringHelpers.GetIndent(line).Length + placement - 1;
 			}
 			return;
 		}
 
 		// The line is split before the first '{' that _g240._g241 accepts.
 		int braceIndex = -1;
-		while ((braceIndex = _g1152._g1207(line, '{', braceIndex + 1, false)) > -1)
+		while ((braceIndex = StringHelpers.IndexOf(line, '{', braceIndex + 1, false)) > -1)
 		{
 			if (_g240._g241(line, braceIndex, nextLine))
 			{
@@ -3482,7 +3482,7 @@ internal static class _g75
 		{
 			if (line[scanIndex] == '"')
 			{
-				scanIndex = _g1152._g1229(line, scanIndex);
+				scanIndex = StringHelpers.GetStringLiteralEnd(line, scanIndex);
 
 				//No closing quote was found:
 				if (scanIndex == -1)
@@ -3495,7 +3495,7 @@ internal static class _g75
 			}
 			else if (line[scanIndex] == '\'')
 			{
-				int charEnd = _g1152._g1228(line, scanIndex);
+				int charEnd = StringHelpers.GetCharLiteralEnd(line, scanIndex);
 				if (charEnd > -1)
 				{
 					scanIndex = charEnd;
@@ -3514,7 +3514,7 @@ internal static class _g75
 				{
 					// A '}' followed by _g1560._g1633 stays on this line. Otherwise the split puts
 					// the '}' at the start of the remainder.
-					if (scanIndex < line.Length - 1 && !_g1152._g1164(line.Substring(scanIndex + 1).TrimStart(), _g1560._g1633, false, true))
+					if (scanIndex < line.Length - 1 && !StringHelpers.StartsWithKeyword(line.Substring(scanIndex + 1).TrimStart(), _g1560._g1633, false, true))
 					{
 						firstBrace = scanIndex - 1;
 						return;
@@ -3540,7 +3540,7 @@ internal static class _g75
 					}
 
 					int openIndex = scanIndex;
-					scanIndex = _g1152._g1216(line, scanIndex, ArgumentGrouping.Curly);
+					scanIndex = StringHelpers.GetClosingIndex(line, scanIndex, ArgumentGrouping.Curly);
 
 					if (scanIndex == -1)
 					{
@@ -3553,7 +3553,7 @@ internal static class _g75
 				}
 				else if (line[scanIndex] == '[')
 				{
-					scanIndex = _g1152._g1256(line, scanIndex, ArgumentGrouping.Square);
+					scanIndex = StringHelpers.GetLastClosingIndex(line, scanIndex, ArgumentGrouping.Square);
 
 					if (scanIndex == -1)
 					{
@@ -3563,7 +3563,7 @@ internal static class _g75
 				}
 				else if (line[scanIndex] == '(')
 				{
-					scanIndex = _g1152._g1216(line, scanIndex, ArgumentGrouping.Round);
+					scanIndex = StringHelpers.GetClosingIndex(line, scanIndex, ArgumentGrouping.Round);
 
 					if (scanIndex == -1)
 					{
@@ -3627,16 +3627,16 @@ internal static class _g75
 		// starts its element list.
 		if (last == ']')
 		{
-			int openLoc = _g1152._g1217(text, text.Length - 1, ArgumentGrouping.Square);
+			int openLoc = StringHelpers.GetOpeningIndex(text, text.Length - 1, ArgumentGrouping.Square);
 			if (openLoc > -1)
 			{
 				int checkIndex = -1;
 
-				if (_g1152._g1237(text, openLoc - 1) == '>')
+				if (StringHelpers.PreviousNonSpaceChar(text, openLoc - 1) == '>')
 				{
 					int templateClose = text.LastIndexOf('>', openLoc - 1);
 
-					int templateOpen = _g1152._g1217(text, templateClose, ArgumentGrouping.Angle);
+					int templateOpen = StringHelpers.GetOpeningIndex(text, templateClose, ArgumentGrouping.Angle);
 
 					if (templateOpen > -1)
 					{
@@ -3650,12 +3650,12 @@ internal static class _g75
 
 				if (checkIndex > -1)
 				{
-					string lastToken = _g1152._g1246(text.Substring(0, checkIndex));
+					string lastToken = StringHelpers._g1246(text.Substring(0, checkIndex));
 					if (lastToken.Length > 0)
 					{
 						int tokenStart = text.LastIndexOf(lastToken, checkIndex);
 
-						if (_g1152._g1166(text.Substring(0, tokenStart), _g1560._g1601 + " ", false, true))
+						if (StringHelpers.EndsWithKeyword(text.Substring(0, tokenStart), _g1560._g1601 + " ", false, true))
 						{
 							return false;
 						}
@@ -3668,19 +3668,19 @@ internal static class _g75
 		// brace gives initial values.
 		if (last == ')' || last == '>')
 		{
-			int gcnewIndex = _g1152._g1220(text, "gcnew", text.Length - 1, false, true);
+			int gcnewIndex = StringHelpers._g1220(text, "gcnew", text.Length - 1, false, true);
 			if (gcnewIndex > -1 && text.IndexOf('{', gcnewIndex) == -1)
 			{
 				return false;
 			}
 		}
-		else if (_g1152._g1159(last) || char.IsDigit(last) || last == '_')
+		else if (StringHelpers.IsIdentifierStart(last) || char.IsDigit(last) || last == '_')
 		{
 			int index = text.IndexOf('(', 0);
 
 			if (index > -1)
 			{
-				int closerParen = _g1152._g1216(text, index, ArgumentGrouping.Round);
+				int closerParen = StringHelpers.GetClosingIndex(text, index, ArgumentGrouping.Round);
 
 				if (closerParen > -1)
 				{
@@ -3688,7 +3688,7 @@ internal static class _g75
 					// constructor initializer list. For "Foo() : m_x{1}" the text "Foo() : m_x"
 					// sets isInitializer. A group without the colon, as in "void f()", opens a
 					// body.
-					if (_g1152._g1235(text, closerParen + 1) == ':')
+					if (StringHelpers.NextNonSpaceChar(text, closerParen + 1) == ':')
 					{
 						isInitializer = true;
 						return false;
@@ -3701,7 +3701,7 @@ internal static class _g75
 			// Any other trailing identifier, as in "int x{5}", is a brace-initialized variable.
 			if (index == -1)
 			{
-				string token = _g1152._g1246(text);
+				string token = StringHelpers._g1246(text);
 
 				if (token.Length > 0)
 				{
@@ -3720,7 +3720,7 @@ internal static class _g75
 							return true;
 					}
 
-					if (_g1152._g1209(text, "class", 0, false, true) > -1 || _g1152._g1209(text, "struct", 0, false, true) > -1 || _g1152._g1209(text, "enum", 0, false, true) > -1 || _g1152._g1209(text, "union", 0, false, true) > -1 || _g1152._g1209(text, "namespace", 0, false, true) > -1 || _g1152._g1209(text, "property", 0, false, true) > -1 || _g1152._g1209(text, "event", 0, false, true) > -1 || _g1152._g1209(text, "interface", 0, false, true) > -1 || _g1152._g1209(text, "__interface", 0, false, true) > -1)
+					if (StringHelpers.IndexOfWord(text, "class", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "struct", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "enum", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "union", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "namespace", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "property", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "event", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "interface", 0, false, true) > -1 || StringHelpers.IndexOfWord(text, "__interface", 0, false, true) > -1)
 					{
 						return true;
 					}
@@ -3746,62 +3746,62 @@ internal static class _g75
 			return;
 		}
 
-		_g1152._g1196(ref line, "__delegate ", "delegate ", true, false, true);
-		_g1152._g1196(ref line, "__value class ", "temp2003value class ", true, false, true);
-		_g1152._g1196(ref line, "__value struct ", "temp2003value struct ", true, false, true);
-		_g1152._g1196(ref line, "__value enum ", "enum ", true, false, true);
-		_g1152._g1196(ref line, "__value ", "", true, false, true);
-		_g1152._g1196(ref line, "__gc class ", "temp2003ref class ", true, false, true);
-		_g1152._g1196(ref line, "__gc struct ", "temp2003ref struct ", true, false, true);
-		_g1152._g1196(ref line, "__gc __abstract class ", "temp2003abstract ref class ", true, false, true);
-		_g1152._g1196(ref line, "__gc __abstract struct ", "temp2003abstract ref struct ", true, false, true);
-		_g1152._g1196(ref line, "__nogc __abstract class ", "abstract class ", true, false, true);
-		_g1152._g1196(ref line, "__nogc __abstract struct ", "abstract struct ", true, false, true);
-		_g1152._g1196(ref line, "__abstract class ", "abstract class ", true, false, true);
-		_g1152._g1196(ref line, "__abstract struct ", "abstract struct ", true, false, true);
-		_g1152._g1196(ref line, "__abstract temp2003ref class ", "temp2003abstract ref class ", true, false, true);
-		_g1152._g1196(ref line, "__abstract temp2003ref struct ", "temp2003abstract ref struct ", true, false, true);
-		_g1152._g1196(ref line, "__abstract __nogc class ", "abstract class ", true, false, true);
-		_g1152._g1196(ref line, "__abstract __nogc struct ", "abstract struct ", true, false, true);
-		_g1152._g1196(ref line, "__gc __sealed class ", "temp2003sealed ref class ", true, false, true);
-		_g1152._g1196(ref line, "__gc __sealed struct ", "temp2003sealed ref struct ", true, false, true);
-		_g1152._g1196(ref line, "__nogc __sealed class ", "sealed class ", true, false, true);
-		_g1152._g1196(ref line, "__nogc __sealed struct ", "sealed struct ", true, false, true);
-		_g1152._g1196(ref line, "__sealed class ", "sealed class ", true, false, true);
-		_g1152._g1196(ref line, "__sealed struct ", "sealed struct ", true, false, true);
-		_g1152._g1196(ref line, "__sealed temp2003ref class ", "temp2003sealed ref class ", true, false, true);
-		_g1152._g1196(ref line, "__sealed temp2003ref struct ", "temp2003sealed ref struct ", true, false, true);
-		_g1152._g1196(ref line, "__sealed __nogc class ", "sealed class ", true, false, true);
-		_g1152._g1196(ref line, "__sealed __nogc struct ", "sealed struct ", true, false, true);
-		if (_g1521._g1529 == CodeType.JavaCode)
+		StringHelpers.ReplaceAll(ref line, "__delegate ", "delegate ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__value class ", "temp2003value class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__value struct ", "temp2003value struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__value enum ", "enum ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__value ", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc class ", "temp2003ref class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc struct ", "temp2003ref struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc __abstract class ", "temp2003abstract ref class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc __abstract struct ", "temp2003abstract ref struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc __abstract class ", "abstract class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc __abstract struct ", "abstract struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract class ", "abstract class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract struct ", "abstract struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract temp2003ref class ", "temp2003abstract ref class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract temp2003ref struct ", "temp2003abstract ref struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract __nogc class ", "abstract class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__abstract __nogc struct ", "abstract struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc __sealed class ", "temp2003sealed ref class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc __sealed struct ", "temp2003sealed ref struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc __sealed class ", "sealed class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc __sealed struct ", "sealed struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed class ", "sealed class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed struct ", "sealed struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed temp2003ref class ", "temp2003sealed ref class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed temp2003ref struct ", "temp2003sealed ref struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed __nogc class ", "sealed class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__sealed __nogc struct ", "sealed struct ", true, false, true);
+		if (OutputLanguage.Language == CodeType.JavaCode)
 		{
-			_g1152._g1196(ref line, "__sealed ", "final ", true, false, true);
+			StringHelpers.ReplaceAll(ref line, "__sealed ", "final ", true, false, true);
 		}
 		else
 		{
-			_g1152._g1196(ref line, "__sealed ", "sealed ", true, false, true);
+			StringHelpers.ReplaceAll(ref line, "__sealed ", "sealed ", true, false, true);
 		}
 
-		_g1152._g1196(ref line, "__nogc class ", "class ", true, false, true);
-		_g1152._g1196(ref line, "__nogc struct ", "struct ", true, false, true);
-		_g1152._g1196(ref line, "__gc __interface ", "interface ", true, false, true);
-		_g1152._g1196(ref line, "__nogc __interface ", "interface ", true, false, true);
-		_g1152._g1196(ref line, "__interface ", "interface ", true, false, true);
-		_g1152._g1196(ref line, " __gc[", "[", true, false, true);
-		_g1152._g1196(ref line, "__gc[", "[", true, false, true);
-		_g1152._g1196(ref line, " __nogc[", "[", true, false, true);
-		_g1152._g1196(ref line, "__nogc[", "[", true, false, true);
-		_g1152._g1196(ref line, "__gc* ", "", true, false, true);
-		_g1152._g1196(ref line, "__gc *", "", true, false, true);
-		_g1152._g1196(ref line, "__gc ", "", true, false, true);
-		_g1152._g1196(ref line, "__nogc* ", "", true, false, true);
-		_g1152._g1196(ref line, "__nogc *", "", true, false, true);
-		_g1152._g1196(ref line, "__nogc ", "", true, false, true);
-		_g1152._g1196(ref line, "__try", "try", true, false, true);
-		_g1152._g1196(ref line, "__finally", "finally", true, false, true);
-		_g1152._g1196(ref line, "__typeof", "typeof", true, false, true);
-		_g1152._g1196(ref line, "__inline", "inline", true, false, true);
-		_g1152._g1196(ref line, "__forceinline", "forceinline", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc class ", "class ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc struct ", "struct ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc __interface ", "interface ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc __interface ", "interface ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__interface ", "interface ", true, false, true);
+		StringHelpers.ReplaceAll(ref line, " __gc[", "[", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc[", "[", true, false, true);
+		StringHelpers.ReplaceAll(ref line, " __nogc[", "[", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc[", "[", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc* ", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc *", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__gc ", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc* ", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc *", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__nogc ", "", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__try", "try", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__finally", "finally", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__typeof", "typeof", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__inline", "inline", true, false, true);
+		StringHelpers.ReplaceAll(ref line, "__forceinline", "forceinline", true, false, true);
 	}
 
 	/// <summary>
@@ -3810,10 +3810,10 @@ internal static class _g75
 	/// declaration, the next definition is renamed too. Setters are renamed only on lines
 	/// containing _g1560._g1631.
 	/// </summary>
-	internal static void _g102(List<string> lines)
+	internal static void RenamePropertyAccessors(List<string> lines)
 	{
 		bool usePrefix;
-		if (_g1521._g1529 == CodeType.JavaCode)
+		if (OutputLanguage.Language == CodeType.JavaCode)
 		{
 			usePrefix = false;
 		}
@@ -3835,8 +3835,8 @@ internal static class _g75
 				string line = lines[getterIndex].TrimEnd('\r');
 				if (line.Replace(" ", "").Contains(property.GetterName + "("))
 				{
-					_g1152._g1198(ref line, property.GetterName, "get" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
-					line = _g1152._g1168(line) + "__property " + line.TrimStart();
+					StringHelpers.ReplaceWord(ref line, property.GetterName, "get" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
+					line = StringHelpers.GetIndent(line) + "__property " + line.TrimStart();
 					lines[getterIndex] = line;
 				}
 
@@ -3845,7 +3845,7 @@ internal static class _g75
 					string line2 = lines[nextIndex].TrimEnd('\r');
 					if (line2.Replace(" ", "").Contains(property.GetterName + "("))
 					{
-						_g1152._g1196(ref line2, property.GetterName, "get" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
+						StringHelpers.ReplaceAll(ref line2, property.GetterName, "get" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
 						lines[nextIndex] = line2;
 					}
 				}
@@ -3856,8 +3856,8 @@ internal static class _g75
 				string line = lines[setterIndex];
 				if (line.Replace(" ", "").Contains(property.SetterName + "(") && line.Contains(_g1560._g1631))
 				{
-					_g1152._g1198(ref line, property.SetterName, "set" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
-					line = _g1152._g1168(line) + "__property " + line.TrimStart();
+					StringHelpers.ReplaceWord(ref line, property.SetterName, "set" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
+					line = StringHelpers.GetIndent(line) + "__property " + line.TrimStart();
 					lines[setterIndex] = line;
 
 					if (setterIsDeclaration && FindNextMethodDefinition(lines, property.SetterName, setterIndex + 1, out nextIndex))
@@ -3866,7 +3866,7 @@ internal static class _g75
 
 						if (line2.Replace(" ", "").Contains(property.SetterName + "(") && line2.Contains(_g1560._g1631))
 						{
-							_g1152._g1196(ref line2, property.SetterName, "set" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
+							StringHelpers.ReplaceAll(ref line2, property.SetterName, "set" + (usePrefix ? "_" : "") + property.PropertyName, false, false, true);
 							lines[nextIndex] = line2;
 						}
 					}
@@ -3877,7 +3877,7 @@ internal static class _g75
 
 	/// <summary>
 	/// Finds the first line from startIndex that names the method, skipping lines under two
-	/// characters and lines starting with _g1521._g1525. A definition must pass _g176._g214 with
+	/// characters and lines starting with OutputLanguage.LineCommentStart. A definition must pass DeclarationReader.IsOperatorDeclaration with
 	/// true; a declaration must end in ';' once its comment is cut. isDeclaration tells which was
 	/// found.
 	/// </summary>
@@ -3887,11 +3887,11 @@ internal static class _g75
 		for (int index = startIndex; index < lines.Count; index++)
 		{
 			string line = lines[index].Trim();
-			if (line.Length >= 2 && !line.StartsWith(_g1521._g1525, StringComparison.Ordinal) && _g1152._g1209(line, methodName, 0, false, true) > -1)
+			if (line.Length >= 2 && !line.StartsWith(OutputLanguage.LineCommentStart, StringComparison.Ordinal) && StringHelpers.IndexOfWord(line, methodName, 0, false, true) > -1)
 			{
-				if (_g399._g411(line, lines, index))
+				if (LineScanner.IsMethodImplementation(line, lines, index))
 				{
-					if (_g176._g214(line, "", true))
+					if (DeclarationReader.IsOperatorDeclaration(line, "", true))
 					{
 						foundIndex = index;
 						return true;
@@ -3900,8 +3900,8 @@ internal static class _g75
 				else
 				{
 					string lineComment;
-					_g1407._g1447(ref line, out lineComment);
-					if (line.EndsWith(";", StringComparison.Ordinal) && _g176._g214(line, "", false))
+					CodeHelpers.ExtractComment(ref line, out lineComment);
+					if (line.EndsWith(";", StringComparison.Ordinal) && DeclarationReader.IsOperatorDeclaration(line, "", false))
 					{
 						foundIndex = index;
 						isDeclaration = true;
@@ -3919,10 +3919,10 @@ internal static class _g75
 		for (int index = startIndex; index < lines.Count; index++)
 		{
 			string line = lines[index].Trim();
-			if (line.Length >= 2 && !line.StartsWith(_g1521._g1525, StringComparison.Ordinal))
+			if (line.Length >= 2 && !line.StartsWith(OutputLanguage.LineCommentStart, StringComparison.Ordinal))
 			{
-				int nameIndex = _g1152._g1207(line, methodName, 0, false, true);
-				if (nameIndex > -1 && _g1152._g1179(line, nameIndex) && _g399._g411(line, lines, index) && _g176._g214(line, "", true))
+				int nameIndex = StringHelpers.IndexOf(line, methodName, 0, false, true);
+				if (nameIndex > -1 && StringHelpers.IsQualified(line, nameIndex) && LineScanner.IsMethodImplementation(line, lines, index) && DeclarationReader.IsOperatorDeclaration(line, "", true))
 				{
 					foundIndex = index;
 					return true;
@@ -3935,19 +3935,19 @@ internal static class _g75
 
 	/// <summary>
 	/// Inserts a space before the symbol when it sits between an identifier character and a
-	/// character accepted by _g1152._g1160 or a digit. The symbol must be at index 2 or later.
+	/// character accepted by StringHelpers._g1160 or a digit. The symbol must be at index 2 or later.
 	/// After an insertion the symbol is found again, but now follows a space, so the scan moves on.
 	/// </summary>
 	private static void SeparatePointerOperator(ref string line, char symbol)
 	{
 		int index = -1;
-		while ((index = _g1152._g1207(line, symbol, index + 1, true)) > -1)
+		while ((index = StringHelpers.IndexOf(line, symbol, index + 1, true)) > -1)
 		{
 			if (index - 1 > 0 && index + 1 < line.Length)
 			{
-				if (_g1152._g1159(line[index - 1]) || char.IsDigit(line[index - 1]) || line[index - 1] == '_')
+				if (StringHelpers.IsIdentifierStart(line[index - 1]) || char.IsDigit(line[index - 1]) || line[index - 1] == '_')
 				{
-					if (_g1152._g1160(line[index + 1]) || char.IsDigit(line[index + 1]))
+					if (StringHelpers._g1160(line[index + 1]) || char.IsDigit(line[index + 1]))
 					{
 						line = line.Insert(index, " ");
 					}
@@ -3958,71 +3958,71 @@ internal static class _g75
 
 	private static void ConvertWindowsPointerTypes(ref string line)
 	{
-		_g1152._g1198(ref line, "LPBOOL", "BOOL *", true, false, true);
-		_g1152._g1198(ref line, "LPBYTE", "BYTE *", true, false, true);
-		_g1152._g1198(ref line, "LPCOLORREF", "DWORD *", true, false, true);
-		_g1152._g1198(ref line, "LPDWORD", "DWORD *", true, false, true);
-		_g1152._g1198(ref line, "LPINT", "int *", true, false, true);
-		_g1152._g1198(ref line, "LPLONG", "long *", true, false, true);
-		_g1152._g1198(ref line, "LPVOID", "void *", true, false, true);
-		_g1152._g1198(ref line, "LPWORD", "WORD *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPBOOL", "BOOL *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPBYTE", "BYTE *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPCOLORREF", "DWORD *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPDWORD", "DWORD *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPINT", "int *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPLONG", "long *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPVOID", "void *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "LPWORD", "WORD *", true, false, true);
 
-		_g1152._g1198(ref line, "PBOOL", "BOOL *", true, false, true);
-		_g1152._g1198(ref line, "PBOOLEAN", "BOOLEAN *", true, false, true);
-		_g1152._g1198(ref line, "PBYTE", "BYTE *", true, false, true);
-		_g1152._g1198(ref line, "PCHAR", "CHAR *", true, false, true);
-		_g1152._g1198(ref line, "PDWORD", "DWORD *", true, false, true);
-		_g1152._g1198(ref line, "PDWORDLONG", "DWORDLONG *", true, false, true);
-		_g1152._g1198(ref line, "PDWORD_PTR", "DWORD_PTR *", true, false, true);
-		_g1152._g1198(ref line, "PDWORD32", "DWORD32 *", true, false, true);
-		_g1152._g1198(ref line, "PDWORD64", "DWORD64 *", true, false, true);
-		_g1152._g1198(ref line, "PFLOAT", "FLOAT *", true, false, true);
-		_g1152._g1198(ref line, "PHANDLE", "HANDLE *", true, false, true);
-		_g1152._g1198(ref line, "PHKEY", "HKEY *", true, false, true);
-		_g1152._g1198(ref line, "PINT", "int *", true, false, true);
-		_g1152._g1198(ref line, "PINT_PTR", "INT_PTR *", true, false, true);
-		_g1152._g1198(ref line, "PINT32", "INT32 *", true, false, true);
-		_g1152._g1198(ref line, "PINT64", "INT64 *", true, false, true);
-		_g1152._g1198(ref line, "PLONG", "LONG *", true, false, true);
-		_g1152._g1198(ref line, "PLONGLONG", "LONGLONG *", true, false, true);
-		_g1152._g1198(ref line, "PLONG_PTR", "LONG_PTR *", true, false, true);
-		_g1152._g1198(ref line, "PLONG32", "LONG32 *", true, false, true);
-		_g1152._g1198(ref line, "PLONG64", "LONG64 *", true, false, true);
-		_g1152._g1198(ref line, "PSHORT", "SHORT *", true, false, true);
-		_g1152._g1198(ref line, "PSIZE_T", "SIZE_T *", true, false, true);
-		_g1152._g1198(ref line, "PSSIZE_T", "SSIZE_T *", true, false, true);
-		_g1152._g1198(ref line, "PSTR", "CHAR *", true, false, true);
-		_g1152._g1198(ref line, "PTBYTE", "TBYTE *", true, false, true);
-		_g1152._g1198(ref line, "PTCHAR", "TCHAR *", true, false, true);
-		_g1152._g1198(ref line, "PUCHAR", "UCHAR *", true, false, true);
-		_g1152._g1198(ref line, "PUINT", "UINT *", true, false, true);
-		_g1152._g1198(ref line, "PUINT_PTR", "UINT_PTR *", true, false, true);
-		_g1152._g1198(ref line, "PUINT32", "UINT32 *", true, false, true);
-		_g1152._g1198(ref line, "PUINT64", "UINT64 *", true, false, true);
-		_g1152._g1198(ref line, "PULONG", "ULONG *", true, false, true);
-		_g1152._g1198(ref line, "PULONGLONG", "ULONGLONG *", true, false, true);
-		_g1152._g1198(ref line, "PULONG_PTR", "ULONG_PTR *", true, false, true);
-		_g1152._g1198(ref line, "PULONG32", "ULONG32 *", true, false, true);
-		_g1152._g1198(ref line, "PULONG64", "ULONG64 *", true, false, true);
-		_g1152._g1198(ref line, "PUSHORT", "USHORT *", true, false, true);
-		_g1152._g1198(ref line, "PVOID", "void *", true, false, true);
-		_g1152._g1198(ref line, "PWCHAR", "WCHAR *", true, false, true);
-		_g1152._g1198(ref line, "PWORD", "WORD *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PBOOL", "BOOL *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PBOOLEAN", "BOOLEAN *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PBYTE", "BYTE *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PCHAR", "CHAR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PDWORD", "DWORD *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PDWORDLONG", "DWORDLONG *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PDWORD_PTR", "DWORD_PTR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PDWORD32", "DWORD32 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PDWORD64", "DWORD64 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PFLOAT", "FLOAT *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PHANDLE", "HANDLE *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PHKEY", "HKEY *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PINT", "int *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PINT_PTR", "INT_PTR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PINT32", "INT32 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PINT64", "INT64 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PLONG", "LONG *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PLONGLONG", "LONGLONG *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PLONG_PTR", "LONG_PTR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PLONG32", "LONG32 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PLONG64", "LONG64 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PSHORT", "SHORT *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PSIZE_T", "SIZE_T *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PSSIZE_T", "SSIZE_T *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PSTR", "CHAR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PTBYTE", "TBYTE *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PTCHAR", "TCHAR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUCHAR", "UCHAR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUINT", "UINT *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUINT_PTR", "UINT_PTR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUINT32", "UINT32 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUINT64", "UINT64 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PULONG", "ULONG *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PULONGLONG", "ULONGLONG *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PULONG_PTR", "ULONG_PTR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PULONG32", "ULONG32 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PULONG64", "ULONG64 *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PUSHORT", "USHORT *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PVOID", "void *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PWCHAR", "WCHAR *", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "PWORD", "WORD *", true, false, true);
 	}
 
 	private static void ConvertAlternativeOperators(ref string line)
 	{
-		_g1152._g1198(ref line, "and", "&&", true, false, true);
-		_g1152._g1198(ref line, "and_eq", "&=", true, false, true);
-		_g1152._g1198(ref line, "bitand", "&", true, false, true);
-		_g1152._g1198(ref line, "bitor", "|", true, false, true);
-		_g1152._g1198(ref line, "compl", "~", true, false, true);
-		_g1152._g1198(ref line, "not", "!", true, false, true);
-		_g1152._g1198(ref line, "not_eq", "!=", true, false, true);
-		_g1152._g1198(ref line, "or", "||", true, false, true);
-		_g1152._g1198(ref line, "or_eq", "|=", true, false, true);
-		_g1152._g1198(ref line, "xor", "^", true, false, true);
-		_g1152._g1198(ref line, "xor_eq", "^=", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "and", "&&", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "and_eq", "&=", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "bitand", "&", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "bitor", "|", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "compl", "~", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "not", "!", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "not_eq", "!=", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "or", "||", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "or_eq", "|=", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "xor", "^", true, false, true);
+		StringHelpers.ReplaceWord(ref line, "xor_eq", "^=", true, false, true);
 	}
 
 	/// <summary>
@@ -4041,14 +4041,14 @@ internal static class _g75
 		{
 			int macroIndex = line.IndexOf("STDMETHOD(", StringComparison.Ordinal);
 			int openIndex = line.IndexOf('(');
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
-				string methodName = _g1152._g1248(line, openIndex, closeIndex);
+				string methodName = StringHelpers.GetInnerText(line, openIndex, closeIndex);
 				if (methodName.Length > 0)
 				{
-					_g1152._g1195(ref line, macroIndex, 1 + closeIndex - macroIndex, "virtual HRESULT STDMETHODCALLTYPE " + methodName);
+					StringHelpers.ReplaceRange(ref line, macroIndex, 1 + closeIndex - macroIndex, "virtual HRESULT STDMETHODCALLTYPE " + methodName);
 				}
 			}
 		}
@@ -4056,18 +4056,18 @@ internal static class _g75
 		{
 			int macroIndex = line.IndexOf("STDMETHOD_(", StringComparison.Ordinal);
 			int openIndex = line.IndexOf('(');
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
-				string insideArguments = _g1152._g1248(line, openIndex, closeIndex);
-				string[] parts = _g1152._g1205(insideArguments, ',');
+				string insideArguments = StringHelpers.GetInnerText(line, openIndex, closeIndex);
+				string[] parts = StringHelpers.SplitArguments(insideArguments, ',');
 				if (parts.Length == 2)
 				{
 					string returnType = parts[0].Trim();
 					string methodName = parts[1].Trim();
 
-					_g1152._g1195(ref line, macroIndex, 1 + closeIndex - macroIndex, "virtual " + returnType + " STDMETHODCALLTYPE " + methodName);
+					StringHelpers.ReplaceRange(ref line, macroIndex, 1 + closeIndex - macroIndex, "virtual " + returnType + " STDMETHODCALLTYPE " + methodName);
 				}
 			}
 		}
@@ -4075,17 +4075,17 @@ internal static class _g75
 		{
 			int macroIndex = line.IndexOf("STDMETHODIMP_(", StringComparison.Ordinal);
 			int openIndex = line.IndexOf('(');
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 
 			if (closeIndex > -1)
 			{
-				string insideArguments = _g1152._g1248(line, openIndex, closeIndex);
-				string[] parts = _g1152._g1205(insideArguments, ',');
+				string insideArguments = StringHelpers.GetInnerText(line, openIndex, closeIndex);
+				string[] parts = StringHelpers.SplitArguments(insideArguments, ',');
 				if (parts.Length == 1)
 				{
 					string returnType = parts[0].Trim();
 
-					_g1152._g1195(ref line, macroIndex, 1 + closeIndex - macroIndex, returnType + " STDMETHODCALLTYPE");
+					StringHelpers.ReplaceRange(ref line, macroIndex, 1 + closeIndex - macroIndex, returnType + " STDMETHODCALLTYPE");
 				}
 			}
 		}
@@ -4101,7 +4101,7 @@ internal static class _g75
 		string trimmedLine = line.Trim();
 		if (trimmedLine == "TRY")
 		{
-			line = _g1152._g1168(line) + _g1560._g1624;
+			line = StringHelpers.GetIndent(line) + _g1560._g1624;
 			return;
 		}
 		else if (trimmedLine == "END_CATCH" || trimmedLine == "END_CATCH_ALL")
@@ -4113,17 +4113,17 @@ internal static class _g75
 		{
 			int openIndex = line.IndexOf('(');
 
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 			if (closeIndex > -1)
 			{
-				string arguments = _g1152._g1248(line, openIndex, closeIndex);
+				string arguments = StringHelpers.GetInnerText(line, openIndex, closeIndex);
 
-				string[] parts = _g1152._g1205(arguments, ',');
+				string[] parts = StringHelpers.SplitArguments(arguments, ',');
 				if (parts.Length == 2)
 				{
 					string exceptionType = parts[0].Trim();
 					string exceptionName = parts[1].Trim();
-					line = _g1152._g1168(line) + _g1560._g1569 + " (" + exceptionType + " " + exceptionName + ")";
+					line = StringHelpers.GetIndent(line) + _g1560._g1569 + " (" + exceptionType + " " + exceptionName + ")";
 					return;
 				}
 			}
@@ -4132,34 +4132,34 @@ internal static class _g75
 		{
 			int openIndex = line.IndexOf('(');
 
-			string arguments = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
+			string arguments = StringHelpers.GetInnerText(line, openIndex, ArgumentGrouping.Round);
 
-			if (_g1152._g1205(arguments, ',').Length == 1)
+			if (StringHelpers.SplitArguments(arguments, ',').Length == 1)
 			{
-				if (_g1521._g1529 == CodeType.JavaCode)
+				if (OutputLanguage.Language == CodeType.JavaCode)
 				{
-					line = _g1152._g1168(line) + _g1560._g1569 + " (Exception " + arguments + ")";
+					line = StringHelpers.GetIndent(line) + _g1560._g1569 + " (Exception " + arguments + ")";
 					return;
 				}
 
-				line = _g1152._g1168(line) + _g1560._g1569 + " (System.Exception " + arguments + ")";
+				line = StringHelpers.GetIndent(line) + _g1560._g1569 + " (System.Exception " + arguments + ")";
 				return;
 			}
 		}
 		else if (trimmedLine.Replace(" ", "") == "THROW_LAST();")
 		{
-			line = _g1152._g1168(line) + _g1560._g1622 + ";";
+			line = StringHelpers.GetIndent(line) + _g1560._g1622 + ";";
 			return;
 		}
 		else if (trimmedLine.StartsWith("THROW(", StringComparison.Ordinal))
 		{
 			int openIndex = line.IndexOf('(');
 
-			string arguments = _g1152._g1248(line, openIndex, ArgumentGrouping.Round);
+			string arguments = StringHelpers.GetInnerText(line, openIndex, ArgumentGrouping.Round);
 
-			if (_g1152._g1205(arguments, ',').Length == 1)
+			if (StringHelpers.SplitArguments(arguments, ',').Length == 1)
 			{
-				line = _g1152._g1168(line) + _g1560._g1622 + " " + arguments + ";";
+				line = StringHelpers.GetIndent(line) + _g1560._g1622 + " " + arguments + ";";
 			}
 		}
 	}
@@ -4172,7 +4172,7 @@ internal static class _g75
 	{
 		int searchStart = 0;
 		int index;
-		while ((index = _g1152._g1209(line, _g1560._g1601 + " array", searchStart, false, _g1521._g1529 != CodeType.VBCode)) > -1)
+		while ((index = StringHelpers.IndexOfWord(line, _g1560._g1601 + " array", searchStart, false, OutputLanguage.Language != CodeType.VBCode)) > -1)
 		{
 			int templateOpener = line.IndexOf('<', index);
 			if (templateOpener == -1)
@@ -4181,32 +4181,32 @@ internal static class _g75
 				continue;
 			}
 
-			int closer = _g1152._g1253(line, templateOpener);
+			int closer = StringHelpers.GetTemplateClosingIndex(line, templateOpener);
 			if (closer == -1)
 			{
 				return;
 			}
 
-			string argumentText = _g1152._g1248(line, templateOpener, closer).Trim();
+			string argumentText = StringHelpers.GetInnerText(line, templateOpener, closer).Trim();
 			if (argumentText.Length == 0)
 			{
 				return;
 			}
 
-			string[] arguments = _g1152._g1205(argumentText, ',');
+			string[] arguments = StringHelpers.SplitArguments(argumentText, ',');
 
 			string elementType = arguments[0].Trim().TrimEnd(new char[] {'^', ' '});
 			string dimensions;
 			int typeEnd;
 
 			//Array dimensions given in parentheses:
-			if (((closer + 1) < line.Length) && _g1152._g1235(line, closer + 1) == '(')
+			if (((closer + 1) < line.Length) && StringHelpers.NextNonSpaceChar(line, closer + 1) == '(')
 			{
-				int parenIndex = _g1152._g1207(line, '(', closer, false);
-				if (_g1521._g1529 == CodeType.JavaCode)
+				int parenIndex = StringHelpers.IndexOf(line, '(', closer, false);
+				if (OutputLanguage.Language == CodeType.JavaCode)
 				{
-					string sizes = _g1152._g1248(line, parenIndex, ArgumentGrouping.Round);
-					string[] sizeParts = _g1152._g1205(sizes, ',');
+					string sizes = StringHelpers.GetInnerText(line, parenIndex, ArgumentGrouping.Round);
+					string[] sizeParts = StringHelpers.SplitArguments(sizes, ',');
 					dimensions = "[";
 					for (int i = 0; i < sizeParts.Length; i++)
 					{
@@ -4220,14 +4220,14 @@ internal static class _g75
 				}
 				else
 				{
-					dimensions = "[" + _g1152._g1248(line, parenIndex, ArgumentGrouping.Round) + "]";
+					dimensions = "[" + StringHelpers.GetInnerText(line, parenIndex, ArgumentGrouping.Round) + "]";
 				}
 
-				typeEnd = _g1152._g1216(line, parenIndex, ArgumentGrouping.Round);
+				typeEnd = StringHelpers.GetClosingIndex(line, parenIndex, ArgumentGrouping.Round);
 			}
 			else
 			{
-				string[] parts = _g1152._g1205(argumentText, ',');
+				string[] parts = StringHelpers.SplitArguments(argumentText, ',');
 				if (parts.Length == 1)
 				{
 					dimensions = "[]";
@@ -4235,20 +4235,20 @@ internal static class _g75
 				else
 				{
 					string rankText = parts[1].Trim();
-					int rank = _g1007._g1019(rankText);
+					int rank = LiteralChecks._g1019(rankText);
 
 					if (rank > 0)
 					{
-						if (_g1521._g1529 == CodeType.JavaCode)
+						if (OutputLanguage.Language == CodeType.JavaCode)
 						{
-							dimensions = _g1152._g1251(rank, "[]");
+							dimensions = StringHelpers.Repeat(rank, "[]");
 						}
 						else
 						{
-							dimensions = "[" + _g1152._g1251(rank - 1, ",") + "]";
+							dimensions = "[" + StringHelpers.Repeat(rank - 1, ",") + "]";
 						}
 
-						_g1407._g1418(ref line, rank);
+						CodeHelpers._g1418(ref line, rank);
 					}
 					else
 					{
@@ -4259,33 +4259,33 @@ internal static class _g75
 				typeEnd = closer;
 			}
 
-			if (_g1152._g1235(line, typeEnd + 1) == '[')
+			if (StringHelpers.NextNonSpaceChar(line, typeEnd + 1) == '[')
 			{
 				int arrayOpen = line.IndexOf('[', typeEnd + 1);
-				int arrayClose = _g1152._g1256(line, arrayOpen, ArgumentGrouping.Square);
+				int arrayClose = StringHelpers.GetLastClosingIndex(line, arrayOpen, ArgumentGrouping.Square);
 
 				line = line.Insert(arrayClose + 1, dimensions);
 
-				_g1152._g1195(ref line, index, 1 + typeEnd - index, _g1560._g1601 + " " + elementType);
+				StringHelpers.ReplaceRange(ref line, index, 1 + typeEnd - index, _g1560._g1601 + " " + elementType);
 			}
 			else
 			{
 				//Remove an initializer consisting only of empty braces:
-				if ((dimensions.IndexOf('0') > -1) && dimensions.IndexOf(',') > -1 && !_g1152._g1181(dimensions, "[] ,0") && _g1152._g1235(line, typeEnd + 1) == '{')
+				if ((dimensions.IndexOf('0') > -1) && dimensions.IndexOf(',') > -1 && !StringHelpers.ConsistsOf(dimensions, "[] ,0") && StringHelpers.NextNonSpaceChar(line, typeEnd + 1) == '{')
 				{
 					int curlyOpen = line.IndexOf('{', typeEnd);
-					int curlyClose = _g1152._g1216(line, curlyOpen, ArgumentGrouping.Curly);
+					int curlyClose = StringHelpers.GetClosingIndex(line, curlyOpen, ArgumentGrouping.Curly);
 					if (curlyClose > -1)
 					{
 						string bracedValues = line.Substring(curlyOpen, 1 + curlyClose - curlyOpen);
-						if (!_g1152._g1181(bracedValues, "{} "))
+						if (!StringHelpers.ConsistsOf(bracedValues, "{} "))
 						{
 							line = line.Remove(curlyOpen, bracedValues.Length);
 						}
 					}
 				}
 
-				_g1152._g1195(ref line, index, 1 + typeEnd - index, _g1560._g1601 + " " + elementType + dimensions);
+				StringHelpers.ReplaceRange(ref line, index, 1 + typeEnd - index, _g1560._g1601 + " " + elementType + dimensions);
 			}
 		}
 	}
@@ -4303,27 +4303,27 @@ internal static class _g75
 		if (text.TrimStart().StartsWith("[", StringComparison.Ordinal))
 		{
 			int start = text.IndexOf('[');
-			int closing = _g1152._g1256(text, start, ArgumentGrouping.Square);
+			int closing = StringHelpers.GetLastClosingIndex(text, start, ArgumentGrouping.Square);
 			attributePrefix = text.Substring(0, closing + 1).Trim();
 			text = text.Substring(closing + 1);
 		}
 
 		bool changed = false;
 		int arrayIndex = text.Length;
-		while (arrayIndex > 0 && (arrayIndex = _g1152._g1220(text, "array<", arrayIndex - 1, false, true)) > -1)
+		while (arrayIndex > 0 && (arrayIndex = StringHelpers._g1220(text, "array<", arrayIndex - 1, false, true)) > -1)
 		{
 			string before = text.Substring(0, arrayIndex).TrimEnd();
 			// Occurrences after "..." or "]" are skipped.
 			if (!before.EndsWith("...", StringComparison.Ordinal) && !before.EndsWith("]", StringComparison.Ordinal))
 			{
 				int templateOpener = text.IndexOf('<', arrayIndex);
-				int closingAngle = _g1152._g1253(text, templateOpener);
+				int closingAngle = StringHelpers.GetTemplateClosingIndex(text, templateOpener);
 				if (closingAngle == -1)
 				{
 					return;
 				}
 
-				string argumentText = _g1152._g1248(text, templateOpener, closingAngle).Trim();
+				string argumentText = StringHelpers.GetInnerText(text, templateOpener, closingAngle).Trim();
 				if (argumentText.Length == 0)
 				{
 					return;
@@ -4331,7 +4331,7 @@ internal static class _g75
 
 				int rank = 0;
 
-				string[] arguments = _g1152._g1205(argumentText, ',');
+				string[] arguments = StringHelpers.SplitArguments(argumentText, ',');
 				string elementType = arguments[0].Trim().TrimEnd(new char[] { '^', ' ' });
 
 				if (arguments.Length == 1)
@@ -4345,24 +4345,24 @@ internal static class _g75
 						continue;
 					}
 
-					if (_g1007._g1013(arguments[1].Trim()))
+					if (LiteralChecks.IsArrayRank(arguments[1].Trim()))
 					{
-						rank = _g1007._g1016(arguments[1].Trim());
+						rank = LiteralChecks.GetArrayRank(arguments[1].Trim());
 					}
 				}
 
-				if (_g1152._g1235(text, closingAngle + 1) == '^')
+				if (StringHelpers.NextNonSpaceChar(text, closingAngle + 1) == '^')
 				{
 					int hat = text.IndexOf('^', closingAngle);
 					text = text.Remove(hat, 1);
 				}
 
-				string rankSuffix = "[" + _g1152._g1251(rank - 1, ",") + "]";
+				string rankSuffix = "[" + StringHelpers.Repeat(rank - 1, ",") + "]";
 
 				string convertedType;
 				if (elementType.EndsWith("]", StringComparison.Ordinal))
 				{
-					int bracketIndex = _g1152._g1257(elementType, elementType.Length - 1, ArgumentGrouping.Square);
+					int bracketIndex = StringHelpers._g1257(elementType, elementType.Length - 1, ArgumentGrouping.Square);
 					if (bracketIndex > -1)
 					{
 						convertedType = elementType.Substring(0, bracketIndex) + rankSuffix + elementType.Substring(bracketIndex);
@@ -4378,15 +4378,15 @@ internal static class _g75
 				}
 
 				//Replace 'array<type>^' with 'type[]':
-				_g1152._g1195(ref text, arrayIndex, 1 + closingAngle - arrayIndex, convertedType);
-				_g1407._g1418(ref text, rank);
+				StringHelpers.ReplaceRange(ref text, arrayIndex, 1 + closingAngle - arrayIndex, convertedType);
+				CodeHelpers._g1418(ref text, rank);
 				changed = true;
 			}
 		}
 
 		if (changed)
 		{
-			line = _g1152._g1168(text) + attributePrefix + text.TrimStart();
+			line = StringHelpers.GetIndent(text) + attributePrefix + text.TrimStart();
 		}
 	}
 
@@ -4397,37 +4397,37 @@ internal static class _g75
 	{
 		//Remove the 'L' prefix of wide string literals:
 		int prefixIndex = -1;
-		while ((prefixIndex = _g1152._g1207(line, "L\"", prefixIndex + 1)) > -1)
+		while ((prefixIndex = StringHelpers.IndexOf(line, "L\"", prefixIndex + 1)) > -1)
 		{
 			line = line.Remove(prefixIndex, 1);
 		}
 
 		int macroIndex = -1;
-		while ((macroIndex = _g1152._g1209(line, "_T(", macroIndex + 1, false, true)) > -1)
+		while ((macroIndex = StringHelpers.IndexOfWord(line, "_T(", macroIndex + 1, false, true)) > -1)
 		{
 			int openIndex = line.IndexOf('(', macroIndex);
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 			if (closeIndex > -1)
 			{
-				string argument = _g1152._g1248(line, openIndex, closeIndex).Trim();
+				string argument = StringHelpers.GetInnerText(line, openIndex, closeIndex).Trim();
 				if (argument.StartsWith("\"", StringComparison.Ordinal) && argument.EndsWith("\"", StringComparison.Ordinal))
 				{
-					_g1152._g1195(ref line, macroIndex, 1 + closeIndex - macroIndex, argument);
+					StringHelpers.ReplaceRange(ref line, macroIndex, 1 + closeIndex - macroIndex, argument);
 				}
 			}
 		}
 
 		int textIndex = -1;
-		while ((textIndex = _g1152._g1209(line, "TEXT(", textIndex + 1, false, true)) > -1)
+		while ((textIndex = StringHelpers.IndexOfWord(line, "TEXT(", textIndex + 1, false, true)) > -1)
 		{
 			int openIndex = line.IndexOf('(', textIndex);
-			int closeIndex = _g1152._g1216(line, openIndex, ArgumentGrouping.Round);
+			int closeIndex = StringHelpers.GetClosingIndex(line, openIndex, ArgumentGrouping.Round);
 			if (closeIndex > -1)
 			{
-				string argument = _g1152._g1248(line, openIndex, closeIndex).Trim();
+				string argument = StringHelpers.GetInnerText(line, openIndex, closeIndex).Trim();
 				if (argument.StartsWith("\"", StringComparison.Ordinal) && argument.EndsWith("\"", StringComparison.Ordinal))
 				{
-					_g1152._g1195(ref line, textIndex, 1 + closeIndex - textIndex, argument);
+					StringHelpers.ReplaceRange(ref line, textIndex, 1 + closeIndex - textIndex, argument);
 				}
 			}
 		}
@@ -4440,7 +4440,7 @@ internal static class _g75
 	private static void ConvertWideCharLiterals(ref string line)
 	{
 		int index = -1;
-		while ((index = _g1152._g1207(line, "L'", index + 1)) > -1)
+		while ((index = StringHelpers.IndexOf(line, "L'", index + 1)) > -1)
 		{
 			if (line.Length > index + 3 && line[index + 3] == '\'')
 			{
@@ -4453,7 +4453,7 @@ internal static class _g75
 	/// Removes every line from a start marker through its end marker, both included. index steps
 	/// back after each removal.
 	/// </summary>
-	internal static void _g103(List<string> lines)
+	internal static void RemoveMarkedSections(List<string> lines)
 	{
 		bool inProcessOnlyBlock = false;
 
@@ -4502,19 +4502,19 @@ internal static class _g75
 	{
 		int newIndex = -1;
 
-		while ((newIndex = _g1152._g1209(line, _g1560._g1601 + " ", newIndex + 1, false, true)) > -1)
+		while ((newIndex = StringHelpers.IndexOfWord(line, _g1560._g1601 + " ", newIndex + 1, false, true)) > -1)
 		{
 			int afterNew = newIndex + _g1560._g1601.Length;
-			string typeToken = _g1152._g1241(line.Substring(afterNew));
+			string typeToken = StringHelpers._g1241(line.Substring(afterNew));
 
 			int tokenIndex = line.IndexOf(typeToken, afterNew, StringComparison.Ordinal);
 			int tokenEnd = tokenIndex + typeToken.Length;
 
 			int insertIndex;
-			if (_g1152._g1235(line, tokenEnd) == '<')
+			if (StringHelpers.NextNonSpaceChar(line, tokenEnd) == '<')
 			{
 				int angleOpen = line.IndexOf('<', tokenEnd);
-				int angleClose = _g1152._g1253(line, angleOpen);
+				int angleClose = StringHelpers.GetTemplateClosingIndex(line, angleOpen);
 
 				if (angleClose == -1)
 				{
@@ -4532,7 +4532,7 @@ internal static class _g75
 
 			if (newIndex > 0)
 			{
-				char prevchar = _g1152._g1237(line, newIndex - 1);
+				char prevchar = StringHelpers.PreviousNonSpaceChar(line, newIndex - 1);
 				if (prevchar == ')' || prevchar == ']')
 				{
 					return;
@@ -4545,7 +4545,7 @@ internal static class _g75
 			}
 			else
 			{
-				char next = _g1152._g1235(line, insertIndex);
+				char next = StringHelpers.NextNonSpaceChar(line, insertIndex);
 				switch (next)
 				{
 					case '&':
@@ -4555,7 +4555,7 @@ internal static class _g75
 					case '^':
 						break;
 					default:
-						if (!_g1152._g1159(next) && !char.IsDigit(next))
+						if (!StringHelpers.IsIdentifierStart(next) && !char.IsDigit(next))
 						{
 							shouldHaveParentheses = true;
 						}
@@ -4571,15 +4571,15 @@ internal static class _g75
 	}
 
 	/// <summary>
-	/// _g60._g61 is a ';'-separated list of names. Lines containing '&amp;' are never excluded.
+	/// CleanupOptions.OmitFromConversionTokens is a ';'-separated list of names. Lines containing '&amp;' are never excluded.
 	/// "#ifdef X" matches by exact name. For #if and #elif, every defined(NAME) not preceded by '!'
-	/// must be in the list; _g399._g459 then makes the final call.
+	/// must be in the list; LineScanner.OmitRegion then makes the final call.
 	/// </summary>
 	private static void CheckExcludedDefines(string directiveLine, List<string> lines, int lineIndex, out bool excluded)
 	{
 		excluded = false;
 
-		if (_g60._g61.Length == 0)
+		if (CleanupOptions.OmitFromConversionTokens.Length == 0)
 		{
 			return;
 		}
@@ -4604,7 +4604,7 @@ internal static class _g75
 			}
 		}
 
-		string[] defines = _g60._g61.Split(';');
+		string[] defines = CleanupOptions.OmitFromConversionTokens.Split(';');
 
 		bool isMatch = false;
 
@@ -4628,10 +4628,10 @@ internal static class _g75
 			int index = -1;
 			while ((index = trimmed.IndexOf("defined", index + 1, StringComparison.Ordinal)) > -1)
 			{
-				if (_g1152._g1235(trimmed, index + "defined".Length) == '(' && _g1152._g1237(trimmed, index - 1) != '!')
+				if (StringHelpers.NextNonSpaceChar(trimmed, index + "defined".Length) == '(' && StringHelpers.PreviousNonSpaceChar(trimmed, index - 1) != '!')
 				{
 					int openIndex = trimmed.IndexOf('(', index + "defined".Length);
-					string defineName = _g1152._g1248(trimmed, openIndex, ArgumentGrouping.Round).Trim();
+					string defineName = StringHelpers.GetInnerText(trimmed, openIndex, ArgumentGrouping.Round).Trim();
 					bool found = false;
 
 					for (int def = 0; def < defines.Length; def++)
@@ -4663,26 +4663,26 @@ internal static class _g75
 
 		if (isMatch)
 		{
-			_g399._g459(isElif, lines, lineIndex, ref excluded);
+			LineScanner.OmitRegion(isElif, lines, lineIndex, ref excluded);
 		}
 	}
 
 	/// <summary>
-	/// A value like F("abc") becomes "abc" when _g106._g127 accepts F.
+	/// A value like F("abc") becomes "abc" when ExpressionConverter.IsTextMacro accepts F.
 	/// </summary>
 	private static bool TryExtractStringValue(ref string value)
 	{
 		if (value.EndsWith(")"))
 		{
-			int splitIndex = _g1152._g1217(value, value.Length - 1, ArgumentGrouping.Round);
+			int splitIndex = StringHelpers.GetOpeningIndex(value, value.Length - 1, ArgumentGrouping.Round);
 			if (splitIndex > -1)
 			{
-				string inner = _g1152._g1248(value, splitIndex, ArgumentGrouping.Round).Trim();
+				string inner = StringHelpers.GetInnerText(value, splitIndex, ArgumentGrouping.Round).Trim();
 
-				if (_g1152._g1173(inner))
+				if (StringHelpers.IsStringLiteral(inner))
 				{
 					string before = value.Substring(0, splitIndex).TrimEnd();
-					if (_g106._g127(before))
+					if (ExpressionConverter.IsTextMacro(before))
 					{
 						value = inner;
 						return true;
@@ -4696,7 +4696,7 @@ internal static class _g75
 	/// <summary>
 	/// Rewrites each R"delim(...)delim" literal as an opening quote, the open tag, the raw text,
 	/// the close tag and a closing quote. Later steps on this line then never read its quotes,
-	/// backslashes or line breaks as string syntax. _g104 turns the tagged text back into a
+	/// backslashes or line breaks as string syntax. ConvertVerbatimStrings turns the tagged text back into a
 	/// verbatim literal.
 	/// </summary>
 	private static void ConvertRawStringLiterals(ref string line, List<string> lines, int lineIndex)
@@ -4706,7 +4706,7 @@ internal static class _g75
 		// characters past the previous match.
 		int index = -2;
 
-		while ((index = _g1152._g1207(line, "R\"", index + 2, false, true)) > -1)
+		while ((index = StringHelpers.IndexOf(line, "R\"", index + 2, false, true)) > -1)
 		{
 			// Worked example: R"(ab)" loses the R, then the '(' (the delimiter is empty), then the
 			// ')' of the closing tag. It ends as a quote, the open tag, ab, the close tag and a
@@ -4781,16 +4781,16 @@ internal static class _g75
 				closingIndex += VerbatimCloseTag.Length;
 
 				int joinIndex = -1;
-				while ((joinIndex = _g1152._g1207(line, "+ \"\" +", joinIndex + 1)) > -1)
+				while ((joinIndex = StringHelpers.IndexOf(line, "+ \"\" +", joinIndex + 1)) > -1)
 				{
-					_g1152._g1195(ref line, joinIndex, "+ \"\" +".Length, "+");
+					StringHelpers.ReplaceRange(ref line, joinIndex, "+ \"\" +".Length, "+");
 					closingIndex -= "+ \"\" +".Length - "+".Length;
 				}
 
 				int backslashIndex = index - 1;
 
 				// Backslashes up to the close tag become placeholders so no later step reads them
-				// as escapes. _g104 restores them as single backslashes, which a verbatim literal
+				// as escapes. ConvertVerbatimStrings restores them as single backslashes, which a verbatim literal
 				// keeps as they are.
 				while (backslashIndex + 2 < line.Length && (backslashIndex = line.IndexOf("\\", backslashIndex + 2)) > -1)
 				{
@@ -4799,13 +4799,13 @@ internal static class _g75
 						break;
 					}
 
-					_g1152._g1195(ref line, backslashIndex, 1, VerbatimBackslash);
+					StringHelpers.ReplaceRange(ref line, backslashIndex, 1, VerbatimBackslash);
 					closingIndex += VerbatimBackslash.Length - 1;
 				}
 
 				int quoteIndex = index;
 
-				// Quotes inside the raw text become placeholders, and _g104 writes each one back
+				// Quotes inside the raw text become placeholders, and ConvertVerbatimStrings writes each one back
 				// doubled, the verbatim form of one quote. The search starts after the opening
 				// quote at index, so that quote is kept.
 				while (quoteIndex + 1 < line.Length && (quoteIndex = line.IndexOf("\"", quoteIndex + 1)) > -1)
@@ -4815,7 +4815,7 @@ internal static class _g75
 						break;
 					}
 
-					_g1152._g1195(ref line, quoteIndex, 1, VerbatimDoubleQuote);
+					StringHelpers.ReplaceRange(ref line, quoteIndex, 1, VerbatimDoubleQuote);
 					closingIndex += VerbatimDoubleQuote.Length - 1;
 				}
 			}
@@ -4827,7 +4827,7 @@ internal static class _g75
 	/// quotes, real line breaks and single backslashes. It stops at the first span with no close
 	/// tag or no quote after it.
 	/// </summary>
-	internal static void _g104(ref string line)
+	internal static void ConvertVerbatimStrings(ref string line)
 	{
 		int index = -1;
 
@@ -4842,7 +4842,7 @@ internal static class _g75
 			int contentStart = index + "\"".Length + VerbatimOpenTag.Length;
 			string content = line.Substring(contentStart, closeIndex - contentStart);
 			content = content.Replace(VerbatimDoubleQuote, "\"\"");
-			content = content.Replace(VerbatimLineJoin, _g1152._g1157);
+			content = content.Replace(VerbatimLineJoin, StringHelpers.NewLine);
 			content = content.Replace(VerbatimBackslash, "\\");
 
 			int quoteIndex = line.IndexOf("\"", closeIndex);
@@ -4850,41 +4850,41 @@ internal static class _g75
 			{
 				return;
 			}
-			_g1152._g1195(ref line, index, 1 + quoteIndex - index, "@\"" + content + "\"");
+			StringHelpers.ReplaceRange(ref line, index, 1 + quoteIndex - index, "@\"" + content + "\"");
 		}
 	}
 
 	/// <summary>
-	/// A line ending with _g79 loses it, and a line starting with _g80 loses it and its trailing
-	/// ';'. A comment line that is exactly "//" + _g81 becomes "};" and reports addedClosingBrace.
+	/// A line ending with FracturedInitializerStart loses it, and a line starting with FracturedInitializerBody loses it and its trailing
+	/// ';'. A comment line that is exactly "//" + FracturedInitializerClose becomes "};" and reports addedClosingBrace.
 	/// Other comment lines have all three markers removed.
 	/// </summary>
-	internal static void _g105(ref string line, out bool addedClosingBrace)
+	internal static void RemoveFracturedInitializerMarkers(ref string line, out bool addedClosingBrace)
 	{
 		bool doBrace;
 
 		doBrace = false;
 		if (line.IndexOf('$') > -1)
 		{
-			if (line.EndsWith(_g79))
+			if (line.EndsWith(FracturedInitializerStart))
 			{
-				line = line.Substring(0, line.Length - _g79.Length);
+				line = line.Substring(0, line.Length - FracturedInitializerStart.Length);
 			}
-			else if (line.TrimStart().StartsWith(_g80))
+			else if (line.TrimStart().StartsWith(FracturedInitializerBody))
 			{
-				line = _g1152._g1168(line) + line.TrimStart().Substring(_g80.Length).TrimEnd(';');
+				line = StringHelpers.GetIndent(line) + line.TrimStart().Substring(FracturedInitializerBody.Length).TrimEnd(';');
 			}
-			else if (line.TrimStart() == CommentMarker + _g81)
+			else if (line.TrimStart() == CommentMarker + FracturedInitializerClose)
 			{
-				line = _g1152._g1168(line) + "};";
+				line = StringHelpers.GetIndent(line) + "};";
 				doBrace = true;
 			}
 
 			if (line.TrimStart().StartsWith(CommentMarker))
 			{
-				line = line.Replace(_g79, "");
-				line = line.Replace(_g80, "");
-				line = line.Replace(_g81, "");
+				line = line.Replace(FracturedInitializerStart, "");
+				line = line.Replace(FracturedInitializerBody, "");
+				line = line.Replace(FracturedInitializerClose, "");
 			}
 		}
 
