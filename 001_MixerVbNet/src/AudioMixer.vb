@@ -161,6 +161,9 @@ Public Module AudioMixer
    ByRef pmxcd As MIXERCONTROLDETAILS, _
    ByVal fdwDetails As Int32) As Int32
 
+    Private Declare Function mixerClose Lib "winmm.dll" ( _
+     ByVal hmx As Int32) As Int32
+
 #End Region
 
 
@@ -237,7 +240,7 @@ Public Module AudioMixer
         'We need to copy this value from unmanaged memory to a managed structure
 
 
-        volume = Marshal.ReadInt32(pUnsigned, 0)
+        If MMRESULT = MMSYSERR_NOERROR Then volume = Marshal.ReadInt32(pUnsigned, 0)
 
         Marshal.FreeHGlobal(pUnsigned) 'Free the allocated Memory
     End Sub
@@ -280,6 +283,7 @@ Public Module AudioMixer
         GetMixerControl(hmixer, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, _
                         MIXERCONTROL_CONTROLTYPE_VOLUME, mxc)
         Get_Mixer_Control_Details(hmixer, mxc, volume)
+        mixerClose(hmixer)
         ' The / operator divides as Double before the result is rounded to Integer, so 32768 out
         ' of 65535 gives 50.
         res = volume * 100 / mxc.lMaximum
@@ -294,12 +298,17 @@ Public Module AudioMixer
 
         GetMixerControl(hmixer, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, _
                         MIXERCONTROL_CONTROLTYPE_VOLUME, mxc)
+        If mxc.dwControlType <> MIXERCONTROL_CONTROLTYPE_VOLUME Then
+            mixerClose(hmixer)
+            Exit Sub
+        End If
         If Level < 0 Then Level = 0
         If Level > 100 Then Level = 100
         ' Maps 0 to 100 onto the control range with rounding. For example, Level 50 with lMaximum
         ' 65535 gives 32767.5, which is stored as 32768.
         volume = mxc.lMaximum * (Level / 100.0)
         Set_Mixer_Control_Details(hmixer, mxc, volume)
+        mixerClose(hmixer)
     End Sub
 
     Private Function MMSYS_GetMainMute() As Boolean
@@ -315,6 +324,7 @@ Public Module AudioMixer
                         MIXERCONTROL_CONTROLTYPE_MUTE, mxc)
 
         Get_Mixer_Control_Details(hmixer, mxc, volume)
+        mixerClose(hmixer)
         ' Only a raw value of 1 counts as muted.
         Mute = volume = 1
         Return Mute
@@ -327,6 +337,10 @@ Public Module AudioMixer
         If mixerOpen(hmixer, 0, 0, 0, 0) <> 0 Then Exit Sub
         GetMixerControl(hmixer, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, _
                        MIXERCONTROL_CONTROLTYPE_MUTE, mxc)
+        If mxc.dwControlType <> MIXERCONTROL_CONTROLTYPE_MUTE Then
+            mixerClose(hmixer)
+            Exit Sub
+        End If
 
         If boolMute Then
             Set_Mixer_Control_Details(hmixer, mxc, 1)
@@ -334,6 +348,7 @@ Public Module AudioMixer
             Set_Mixer_Control_Details(hmixer, mxc, 0)
 
         End If
+        mixerClose(hmixer)
     End Sub
 
 
@@ -451,7 +466,7 @@ Public Module AudioMixer
     ''' <remarks></remarks>
     Public Sub Mixer_ChangeMainVolume(ByVal delta As Double)
         Try
-            Dim Level As Integer = Mixer_GetMainVolume()
+            Dim Level As Integer = If(Environment.OSVersion.Version.Major >= 6, GetVistaMasterVolume(), MMSYS_GetMainVolume())
             ' The step scales with the current level. At 50 with delta 4, x is 2 and the level
             ' moves to 52. At 10 with delta 4, x is only 0.4.
             Dim x As Double = Level * 0.01 * Math.Abs(delta)
