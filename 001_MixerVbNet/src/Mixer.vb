@@ -411,6 +411,9 @@ Public Module Mixer
    Public Function Find(ByRef s1 As String, ByRef s2 As String) As Boolean
       If InStr(1, s1, s2, vbTextCompare) > 0 Then Find = True
    End Function
+   ' Objects pinned by VarPtr and VarPtr_Int stay pinned until MixerEnd.
+   Private pinnedHandles As New List(Of GCHandle)
+
    ''' <summary>
    ''' ToInt32 limits the address to 32 bits; in a 64-bit process a higher address raises
    ''' OverflowException.
@@ -418,14 +421,14 @@ Public Module Mixer
    Public Function VarPtr(ByVal e As Object) As IntPtr
       Dim GC As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.Alloc(e, System.Runtime.InteropServices.GCHandleType.Pinned)
       Dim GC2 As Int32 = GC.AddrOfPinnedObject.ToInt32
-      GC.Free()
+      pinnedHandles.Add(GC)
       Return GC2
    End Function
 
    Public Function VarPtr_Int(ByVal e As Object) As Integer
       Dim GC As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.Alloc(e, System.Runtime.InteropServices.GCHandleType.Pinned)
       Dim GC2 As Integer = GC.AddrOfPinnedObject.ToInt32
-      GC.Free()
+      pinnedHandles.Add(GC)
       Return GC2
    End Function
 
@@ -830,6 +833,10 @@ Public Module Mixer
    ''' </summary>
    Public Sub MixerEnd()
       mixerClose(hmixer)
+      For Each h As GCHandle In pinnedHandles
+         h.Free()
+      Next
+      pinnedHandles.Clear()
    End Sub
    Public Sub Mixer_SetMasterVolume(ByVal v As Integer)
       ' Scales 0 to 100 onto 0 to 65535 for both channels. For example, v = 50 gives 1638750 / 100
