@@ -7,6 +7,9 @@ Imports System.Runtime.InteropServices
 Friend Class Form1
     Inherits System.Windows.Forms.Form
 
+    ' Objects pinned by VarPtr and VarPtr_Int stay pinned until the form closes.
+    Private pinnedHandles As New List(Of GCHandle)
+
     ''' <summary>
     ''' Runs the default form instance; its Load handler enters the endless drawing loop in Test_1.
     ''' </summary>
@@ -45,6 +48,12 @@ Friend Class Form1
 
         ' delete allocated bitmap memory
         BMP_End()
+
+        ' unpin objects whose addresses were handed out
+        For Each h As GCHandle In pinnedHandles
+            h.Free()
+        Next
+        pinnedHandles.Clear()
 
         ' quit program
         End
@@ -178,14 +187,14 @@ Friend Class Form1
     Public Function VarPtr(ByVal e As Object) As IntPtr
         Dim pinHandle As GCHandle = GCHandle.Alloc(e, GCHandleType.Pinned)
         Dim address As Integer = pinHandle.AddrOfPinnedObject().ToInt32()
-        pinHandle.Free()
+        pinnedHandles.Add(pinHandle)
         Return CType(address, IntPtr)
     End Function
 
     Public Function VarPtr_Int(ByVal e As Object) As Integer
         Dim pinHandle As GCHandle = GCHandle.Alloc(e, GCHandleType.Pinned)
         Dim address As Integer = pinHandle.AddrOfPinnedObject().ToInt32()
-        pinHandle.Free()
+        pinnedHandles.Add(pinHandle)
         Return address
     End Function
 
