@@ -122,6 +122,7 @@ Partial Public Class MainForm
 
         ' Disabling Start blocks re-entry while DoEvents below processes clicks.
         Me.buttonStart.Enabled = False
+        Me.buttonClean.Enabled = False
         Me.buttonStop.Enabled = True
         m_bCancel = False
 
@@ -220,7 +221,11 @@ Partial Public Class MainForm
                     sFilePath = dgvRow.Cells(4).Value.ToString()
                     ' Skips files removed since the search.
                     If IO.File.Exists(sFilePath) Then
-                        IO.File.Delete(sFilePath)
+                        Try
+                            IO.File.Delete(sFilePath)
+                        Catch ex As IO.IOException
+                        Catch ex As System.UnauthorizedAccessException
+                        End Try
                     End If
                 End If
             End If

@@ -32,7 +32,10 @@ Public Class FindFilesTests
             Assert.Equal(1, Grid(form).RowCount)
 
             CType(GetMember(form, "checkInclude"), CheckBox).Checked = True
+            Dim cleanDuringSearch As Boolean
+            AddHandler Grid(form).RowsAdded, Sub() cleanDuringSearch = cleanDuringSearch Or CType(GetMember(form, "buttonClean"), Button).Enabled
             Click(form, "OnButtonStart")
+            Assert.False(cleanDuringSearch)     ' Clean would clear the grid under the search
             Dim rows = Grid(form).Rows.Cast(Of DataGridViewRow)().ToList()
             Assert.Equal({"Thumbs.db", "thumbcache_32.db", "ehthumbs_vista.db"}, rows.Select(Function(r) Path.GetFileName(CStr(r.Cells(4).Value))))
             Assert.All(rows, Sub(r) Assert.True(CBool(r.Cells(1).Value)))
