@@ -92,7 +92,7 @@ Public Class File : Inherits System.Web.UI.Page
             Context.Response.Buffer = True
             Context.Response.Clear()
             Context.Response.ContentType = "application/octet-stream"
-            Context.Response.AddHeader("content-disposition", "attachment; filename=" & File_Name)
+            Context.Response.AddHeader("content-disposition", "attachment; filename=""" & File_Name & """")
             Context.Response.AddHeader("Content-Length", lngSize)
             Context.Response.Charset = "UTF-8"
             Context.Response.Flush()
@@ -107,6 +107,7 @@ Public Class File : Inherits System.Web.UI.Page
             End While
             Context.Response.BinaryWrite(strStream.Read(lngSize - lngPrevPos))
             Context.Response.Flush()
+            strStream.Close()
             Context.Response.End()
             strStream = Nothing
             File_System = Nothing

@@ -45,5 +45,13 @@ namespace ADODB
       data.Read(buffer, 0, buffer.Length);
       return buffer;
     }
+
+    // Lets go of the stream's contents; a closed stream can be opened again.
+    public void Close()
+    {
+      if (data == null) throw new InvalidOperationException("The stream is not open.");
+      data.Dispose();
+      data = null;
+    }
   }
 }

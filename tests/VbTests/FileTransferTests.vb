@@ -100,7 +100,7 @@ Public Class FileTransferTests
     Public Sub DownloadSendsTheFileAsAnAttachmentOrSaysItIsMissing()
         Using c As New WebClient()
             Assert.Equal(File.ReadAllBytes(Path.Combine(Site, "files", "sample.txt")), c.DownloadData(Url & "?download=sample.txt"))
-            Assert.Equal("attachment; filename=sample.txt", c.ResponseHeaders("content-disposition"))
+            Assert.Equal("attachment; filename=""sample.txt""", c.ResponseHeaders("content-disposition"))
             Assert.Equal("application/octet-stream; charset=UTF-8", c.ResponseHeaders("Content-Type"))
             Assert.StartsWith("File does not exist<!DOCTYPE html>", c.DownloadString(Url & "?download=missing.txt"))
         End Using
