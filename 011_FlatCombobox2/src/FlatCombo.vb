@@ -22,6 +22,7 @@ Public Class FlatCombo
             _ButtonColor = value
             ' The brush is rebuilt from the new colour, and Invalidate forces a repaint so the
             ' change shows at once.
+            DropButtonBrush.Dispose()
             DropButtonBrush = New SolidBrush(ButtonColor)
             Me.Invalidate()
         End Set
@@ -57,6 +58,7 @@ Public Class FlatCombo
 
                 ' The colour is picked on every paint, so the arrow follows the open or closed
                 ' state.
+                ArrowBrush.Dispose()
                 If Me.DroppedDown = True Then
                     ArrowBrush = New SolidBrush(SystemColors.HighlightText)
                 Else
@@ -64,6 +66,9 @@ Public Class FlatCombo
                 End If
 
                 g.FillPath(ArrowBrush, Arrow)
+                Arrow.Dispose()
+                p.Dispose()
+                g.Dispose()
             Case Else
         End Select
     End Sub
