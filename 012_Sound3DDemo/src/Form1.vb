@@ -183,12 +183,14 @@ Public Class Form1
         g.DrawLine(Pens.Black, 0, Yorigin, PictureBox1.Width, Yorigin)
 
         ' Draw the Listener's direction vector
-        g.DrawLine(New Pen(Color.Black, 16.0F), _
-                   CSng(Xorigin + ListenerPos.X), _
-                   CSng(Yorigin - ListenerPos.Z), _
-                   CSng(Xorigin + ListenerPos.X + ListenerFront.X * 10.0F), _
-                   CSng(Yorigin - ListenerPos.Z - ListenerFront.Z * 10.0F) _
-                  )
+        Using ListenerPen As New Pen(Color.Black, 16.0F)
+            g.DrawLine(ListenerPen, _
+                       CSng(Xorigin + ListenerPos.X), _
+                       CSng(Yorigin - ListenerPos.Z), _
+                       CSng(Xorigin + ListenerPos.X + ListenerFront.X * 10.0F), _
+                       CSng(Yorigin - ListenerPos.Z - ListenerFront.Z * 10.0F) _
+                      )
+        End Using
 
         ' Draw the listener
         g.FillEllipse(Brushes.Green, Xorigin + (ListenerPos.X - 4), Yorigin - (ListenerPos.Z + 4), 8, 8)
