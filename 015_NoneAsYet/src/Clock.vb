@@ -170,7 +170,10 @@ Public Class Clock
     Public Overridable Sub ShapeMe()
         Dim GPl As New Drawing2D.GraphicsPath
         GPl.AddEllipse(0, 0, Me.Width, Me.Height)
+        Dim OldRegion As Region = Me.Region
         Me.Region = New Region(GPl)
+        GPl.Dispose()
+        If OldRegion IsNot Nothing Then OldRegion.Dispose()
     End Sub
 
     ''' <summary>
@@ -297,6 +300,7 @@ Public Class Clock
             g.DrawString(CStr(i), Me.Font, m_Brush, TextX, TextY, SF)
         Next
         m_Brush.Dispose()
+        SF.Dispose()
     End Sub
 
     Protected Overridable Sub DrawHands(ByVal g As Graphics)
