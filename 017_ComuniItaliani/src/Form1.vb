@@ -21,7 +21,7 @@ Friend Class Form1
 
             If m.Msg = &H20A Then
                 ' Rotella Mouse
-                If m.WParam.ToInt32 > 0 Then
+                If CInt((m.WParam.ToInt64 << 32) >> 32) > 0 Then
                     ' Each wheel event scales by 1.2 whatever the notch count. The sign of WParam
                     ' gives the direction.
                     Form1.zx *= 1.2F
@@ -75,7 +75,9 @@ Friend Class Form1
 
     Private Sub DoResize()
         ' A null image makes Disegna allocate a new page sized to the current PBox.
+        Dim OldImage As Image = PBox.Image
         PBox.Image = Nothing
+        If OldImage IsNot Nothing Then OldImage.Dispose()
         Disegna()
     End Sub
 
@@ -151,6 +153,7 @@ Friend Class Form1
         Dim DeltaP, Cx, Cy As Single
         Dim xP0, yP0 As Integer
         Dim xC, yC As Single
+        Dim NameFont As Font = Nothing
 
         If PBox.Image Is Nothing Then
             ' Di solito avviene solo la prima volta o quando c'è un Resize:
@@ -174,6 +177,7 @@ Friend Class Form1
         With PBox.Image
             G = Graphics.FromImage(PBox.Image)
             G.Clear(PBox.BackColor)
+            If zx > 500 Then NameFont = New Font("Arial", zx / 200)
 
             ' Disegno Comuni:
             For i = 0 To UBound(Comuni)
@@ -194,7 +198,7 @@ Friend Class Form1
                                 ' Mostra solo se nei parametri dello schermo stesso
                                 G.DrawEllipse(Pens.Black, xC - DeltaP / 2, yC - DeltaP / 2, DeltaP, DeltaP)   ' Punto centro Comune
 
-                                If zx > 500 Then G.DrawString(Comuni(i).Nome, New Font("Arial", DeltaP), Brushes.Black, xC, yC + DeltaP / 2)     ' Nome Comune
+                                If zx > 500 Then G.DrawString(Comuni(i).Nome, NameFont, Brushes.Black, xC, yC + DeltaP / 2)     ' Nome Comune
                             End If
                         Else
                             ' Qui, sotto zx > 100, si suppone che si stia al riparo da molteplici Comuni
@@ -207,6 +211,9 @@ Friend Class Form1
                     End With
                 End With
             Next
+
+            If NameFont IsNot Nothing Then NameFont.Dispose()
+            G.Dispose()
 
             ' Disegno Immagine su schermo reale:
             Me.Refresh()
