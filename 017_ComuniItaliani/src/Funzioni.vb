@@ -78,6 +78,7 @@ Module Funzioni
         n_aInt = CInt(Int(X))
         rest = (X - n_aInt) * 60
         n_as = CInt(Int(rest + 0.5))
+        If n_as >= 60 Then n_aInt = n_aInt + 1 : n_as = 0
         XToLat = VB6.Format(n_aInt, "0") & suffix & VB6.Format(n_as, "00")
     End Function
 
@@ -90,6 +91,7 @@ Module Funzioni
         n_aInt = CInt(Int(X))
         rest = (X - n_aInt) * 60
         n_as = CInt(Int(rest + 0.5))
+        If n_as >= 60 Then n_aInt = n_aInt + 1 : n_as = 0
         XToLon = VB6.Format(n_aInt, "0") & suffix & VB6.Format(n_as, "00")
     End Function
 
