@@ -164,10 +164,10 @@ Module Module_SaveLoad
                 End If
             End While
             Fp.Close()
-            ' Trims the array to the rows actually read. With zero valid rows, idx - 1 is -1,
-            ' which leaves an empty array.
-            ReDim Preserve Comuni(idx - 1)
         End If
+        ' Trims the array to the rows actually read. With zero valid rows, idx - 1 is -1,
+        ' which leaves an empty array.
+        ReDim Preserve Comuni(idx - 1)
     End Sub
 #End Region
 
