@@ -51,7 +51,13 @@ Public Class EvalProvider
             oExecInstance = oAssy.CreateInstance("EvalRunTime")
             oType = oExecInstance.GetType()
             oMethodInfo = oType.GetMethod("Evaluate")
-            oRetObj = oMethodInfo.Invoke(oExecInstance, Nothing)
+            Try
+                oRetObj = oMethodInfo.Invoke(oExecInstance, Nothing)
+            Catch ex As TargetInvocationException
+                oRetObj = Nothing
+                ErrorCount = 1
+                Errors = ex.InnerException.Message & vbCrLf
+            End Try
         Else
             ErrorCount = CResults.Errors.Count
             Errors = ""

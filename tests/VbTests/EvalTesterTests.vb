@@ -20,4 +20,13 @@ Public Class EvalTesterTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SnippetThatThrowsShowsTheExceptionAsAnError()
+        Using f As New EvalTester.Form1()
+            Box(f, "txt_Code").Text = "Return CInt(""x"")"
+            Assert.StartsWith("Error Count = 1", Box(f, "txt_Result").Text)
+            Assert.Contains("""x""", Box(f, "txt_Result").Text)
+        End Using
+    End Sub
+
 End Class
