@@ -45,13 +45,21 @@ Public Class Form1
    End Sub
 
    Private Sub SetParams()
-      ' Val gives 0 for empty or non-numeric text; CInt rounds fractions and throws if the value
-      ' exceeds Integer range.
-      RouterEnable_Slot = CInt(Val(Txt_RouterEnable_Slot.Text))
-      RouterDisable_Seconds = CInt(Val(Txt_RouterDisable_Seconds.Text))
-      TestNetKO_Seconds = CInt(Val(Txt_TestNetKO_Seconds.Text))
-      WaitReconnection_Seconds = CInt(Val(Txt_WaitReconnection_Seconds.Text))
+      ' Val gives 0 for empty or non-numeric text; CInt rounds fractions. A value beyond Integer
+      ' range leaves its setting as it was.
+      RouterEnable_Slot = ParamValue(Txt_RouterEnable_Slot.Text, RouterEnable_Slot)
+      RouterDisable_Seconds = ParamValue(Txt_RouterDisable_Seconds.Text, RouterDisable_Seconds)
+      TestNetKO_Seconds = ParamValue(Txt_TestNetKO_Seconds.Text, TestNetKO_Seconds)
+      WaitReconnection_Seconds = ParamValue(Txt_WaitReconnection_Seconds.Text, WaitReconnection_Seconds)
    End Sub
+
+   Private Shared Function ParamValue(ByVal Text As String, ByVal Current As Integer) As Integer
+      Try
+         Return CInt(Val(Text))
+      Catch ex As OverflowException
+         Return Current
+      End Try
+   End Function
 
    ''' <summary>
    ''' Runs once a second on the UI thread, so each DNS check and the power-cycle sleep below freeze
@@ -105,6 +113,7 @@ Public Class Form1
       Try
          req = System.Net.WebRequest.Create(myUrl)
          resp = req.GetResponse()
+         resp.Close()
       Catch ex As Exception
          Return False
       End Try

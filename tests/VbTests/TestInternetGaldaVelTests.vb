@@ -75,6 +75,16 @@ Public Class TestInternetGaldaVelTests
     End Sub
 
     <Fact>
+    Public Sub TestInternetKeepsAParamBeyondIntegerRangeAndTakesTheOthers()
+        Using f As New Test_Internet.Form1()
+            CType(Member(f, "Txt_RouterEnable_Slot"), TextBox).Text = "99999999999"
+            CType(Member(f, "Txt_TestNetKO_Seconds"), TextBox).Text = "7"
+            Assert.Equal(100, CInt(Member(f, "RouterEnable_Slot")))
+            Assert.Equal(7, CInt(Member(f, "TestNetKO_Seconds")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GaldaVelLoadsTitleAndSavedValuesAndSavesOnClose()
         Dim ini As String = Path.Combine(Application.StartupPath, "GaldaVel_INI.txt")
         File.WriteAllLines(ini, {"LowPass=  100", "NumLines=  8"})
