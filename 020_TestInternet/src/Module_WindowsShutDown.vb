@@ -36,6 +36,8 @@ Module Module_WindowsShutDown
 
     Private Declare Function ExitWindowsEx Lib "user32.dll" (ByVal flg As Integer, ByVal rea As Integer) As Boolean
 
+    Private Declare Function CloseHandle Lib "kernel32.dll" (ByVal h As IntPtr) As Boolean
+
     'This is the function that exits Windows according to the given flags:
     Private Sub DoExitWindows(ByVal flg As Integer)
         Dim TKP As TokPriv1Luid
@@ -51,6 +53,7 @@ Module Module_WindowsShutDown
         AdjustTokenPrivileges(hdlTokenHandle, False, TKP, 0, IntPtr.Zero, IntPtr.Zero)
         ' Flags may be combined, e.g. EWX_SHUTDOWN Or EWX_FORCE = 5.
         ExitWindowsEx(flg, 0)
+        If hdlTokenHandle <> IntPtr.Zero Then CloseHandle(hdlTokenHandle)
     End Sub
 
 End Module
