@@ -75,7 +75,9 @@ Class ctlLogo
 
 		e.Graphics.InterpolationMode = InterpolationMode.HighQualityBilinear
 
-		appNamePath = StringToPath(e.Graphics, "taldenia Productions", New Font("Arial", 14, FontStyle.Bold Or FontStyle.Bold, GraphicsUnit.Pixel))
+		Using appNameFont As New Font("Arial", 14, FontStyle.Bold Or FontStyle.Bold, GraphicsUnit.Pixel)
+			appNamePath = StringToPath(e.Graphics, "taldenia Productions", appNameFont)
+		End Using
 		Using appNamePath
 			Dim offsetMatrix As New Matrix()
 
@@ -85,7 +87,9 @@ Class ctlLogo
 			e.Graphics.FillPath(Brushes.DarkGray, appNamePath)
 		End Using
 
-		titlePath = StringToPath(e.Graphics, "Image Filters", New Font("Arial", 40, FontStyle.Bold Or FontStyle.Bold, GraphicsUnit.Pixel))
+		Using titleFont As New Font("Arial", 40, FontStyle.Bold Or FontStyle.Bold, GraphicsUnit.Pixel)
+			titlePath = StringToPath(e.Graphics, "Image Filters", titleFont)
+		End Using
 		Using titlePath
 			Dim offsetMatrix As New Matrix()
 
@@ -95,7 +99,9 @@ Class ctlLogo
 			' Clips the title to the upper half less 3 px (54 at 115 px), so it stops above
 			' the lower band. The clip is never reset afterwards.
 			e.Graphics.SetClip(New Rectangle(0, 0, Me.ClientSize.Width, CType((Me.ClientSize.Height / 2 - 3), Integer)))
-			e.Graphics.FillPath(New SolidBrush(AlphaColor(Color.Black, 159)), titlePath)
+			Using titleBrush As New SolidBrush(AlphaColor(Color.Black, 159))
+				e.Graphics.FillPath(titleBrush, titlePath)
+			End Using
 		End Using
 	End Sub
 End Class
