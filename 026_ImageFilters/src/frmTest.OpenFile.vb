@@ -45,7 +45,7 @@ Partial Public Class frmTest
                 Me.tsiFilters.Enabled = True
             End If
 
-            Me.tsiStats.Text = "Opened " & Me.mc_OpenFile.Filename
+            If mc_OpenFile IsNot Nothing Then Me.tsiStats.Text = "Opened " & Me.mc_OpenFile.Filename
         End Set
     End Property
 
