@@ -47,7 +47,7 @@ Partial Public Class frmTest
         ' Same clear-then-assign as in FilterComplete, so the panel redraws even if the bitmap
         ' reference has not changed.
         Me.bpImage.BackgroundImage = Nothing
-        Me.bpImage.BackgroundImage = mc_OpenFile.bitmap
+        If mc_OpenFile IsNot Nothing Then Me.bpImage.BackgroundImage = mc_OpenFile.bitmap
     End Sub
 
 #End Region
@@ -71,7 +71,11 @@ Partial Public Class frmTest
     End Sub
 
     Private Sub tsiSave_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsiSave.ButtonClick
-        OpenFile.Save("")
+        Try
+            OpenFile.Save("")
+        Catch ex As Exception
+            MsgBox("The following error occured when saving " & Path.GetFileName(OpenFile.Filename) & vbCrLf & ex.Message, MsgBoxStyle.Critical)
+        End Try
     End Sub
 
     Private Sub tsiSaveAs_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsiSaveAs.Click
@@ -295,6 +299,7 @@ Partial Public Class frmTest
         Dim rfdst As RectangleF = DrawingFunctions.GetBestFitRect(rftar, rfimg, DrawingFunctions.BestFitStyle.Stretch)
         Dim b As Bitmap = OpenFile.bitmap.Clone(CInt(rfdst.Width), CInt(rfdst.Height))
         b.Filters.AlphaMask(tsiAlphaMaskAlphaColor.SelectedColor, tsiAlphaMaskSolidColor.SelectedColor)
+        If tsiAlphaMaskPreview.Image IsNot Nothing Then tsiAlphaMaskPreview.Image.Dispose()
         tsiAlphaMaskPreview.Image = b
     End Sub
 
@@ -322,6 +327,7 @@ Partial Public Class frmTest
         ' The amount is the same value tsiGausianBlurGo_Click applies, so the preview matches the
         ' result.
         b.Filters.GausianBlur(tsiGausianBlurAmount.Value)
+        If tsiGausianBlurPreview.Image IsNot Nothing Then tsiGausianBlurPreview.Image.Dispose()
         tsiGausianBlurPreview.Image = b
     End Sub
 
@@ -350,6 +356,7 @@ Partial Public Class frmTest
         ' rounds to the even 128, and 100 gives 255. A value above 100 would exceed 255, and CByte
         ' would throw an OverflowException.
         b.Filters.Alpha(CByte((tsiAlphaAmount.Value / 100) * 255))
+        If tsiAlphaPreview.Image IsNot Nothing Then tsiAlphaPreview.Image.Dispose()
         tsiAlphaPreview.Image = b
     End Sub
 
@@ -379,6 +386,7 @@ Partial Public Class frmTest
         ' The slider is a percentage passed as a fraction, so -50 gives -0.5, the fixed value used
         ' for the Filters menu icon.
         b.Filters.Brightness(CSng(tsiBrightnessAmount.Value / 100))
+        If tsiBrightnessPreview.Image IsNot Nothing Then tsiBrightnessPreview.Image.Dispose()
         tsiBrightnessPreview.Image = b
     End Sub
 
@@ -404,6 +412,7 @@ Partial Public Class frmTest
         Dim rfdst As RectangleF = DrawingFunctions.GetBestFitRect(rftar, rfimg, DrawingFunctions.BestFitStyle.Stretch)
         Dim b As Bitmap = OpenFile.bitmap.Clone(CInt(rfdst.Width), CInt(rfdst.Height))
         b.Filters.Static(tsiStaticAmount.Value)
+        If tsiStaticPreview.Image IsNot Nothing Then tsiStaticPreview.Image.Dispose()
         tsiStaticPreview.Image = b
     End Sub
 
@@ -432,6 +441,7 @@ Partial Public Class frmTest
         ' Color.FromArgb throws an ArgumentException outside 0-255, so the slider must stay within
         ' 0-100. Depth is used for both X and Y, so the shadow always falls diagonally.
         b.Filters.DropShadow(Color.FromArgb(CInt(tsiDropShadowTrans.Value / 100 * 255), tsiDropShadowColor.SelectedColor), New Point(tsiDropShadowDepth.Value, tsiDropShadowDepth.Value), tsiDropShadowBlur.Value)
+        If tsiDropShadowPreview.Image IsNot Nothing Then tsiDropShadowPreview.Image.Dispose()
         tsiDropShadowPreview.Image = b
     End Sub
 
@@ -473,6 +483,7 @@ Partial Public Class frmTest
         ' Hue is passed as is, while saturation and luminance are percentages turned into
         ' fractions, so 100 gives 1.0. The Filters menu icon uses the fixed values -90, 1.0 and 0.
         b.Filters.HSL(tsiHSLHue.Value, CSng(tsiHSLSaturation.Value / 100), CSng(tsiHSLLuminance.Value / 100))
+        If tsiHSLPreview.Image IsNot Nothing Then tsiHSLPreview.Image.Dispose()
         tsiHSLPreview.Image = b
     End Sub
 
@@ -507,6 +518,7 @@ Partial Public Class frmTest
         Dim rfdst As RectangleF = DrawingFunctions.GetBestFitRect(rftar, rfimg, DrawingFunctions.BestFitStyle.Stretch)
         Dim b As Bitmap = OpenFile.bitmap.Clone(CInt(rfdst.Width), CInt(rfdst.Height))
         b.Filters.OilPainting(tsiOilPaintingAmount.Value, False)
+        If tsiOilPaintingPreview.Image IsNot Nothing Then tsiOilPaintingPreview.Image.Dispose()
         tsiOilPaintingPreview.Image = b
     End Sub
 

@@ -95,6 +95,10 @@ Public Class ImageFiltersTests
                 Assert.Equal(Imaging.ImageFormat.Bmp.Guid, saved.RawFormat.Guid)
             End Using
             Assert.False(form.Text.EndsWith("*"))
+
+            ' Save into a folder that is gone: a message, and the program goes on
+            Directory.Delete(dir, True)
+            Assert.StartsWith("The following error occured when saving copy.bmp", Assert.Single(AnswerMessages(Sub() Click(form, "tsiSave_ButtonClick"))))
         End Using
     End Sub
 
