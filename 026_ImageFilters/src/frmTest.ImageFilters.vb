@@ -136,11 +136,13 @@ Partial Public Class frmTest
         ''' property moves the filter handlers to the restored bitmap.
         ''' </summary>
         Public Sub Undo()
+            Dim oldBitmap As Bitmap = bitmap
             bitmap = UndoStates.Last.Image
             UndoStates.Remove(UndoStates.Last)
             Saved = False
             RaiseEvent UndoChanged(Me, EventArgs.Empty)
             RaiseEvent ImageChanged(Me, EventArgs.Empty)
+            If oldBitmap IsNot Nothing Then oldBitmap.Dispose()
         End Sub
 
         Public Filename As String = ""
@@ -219,7 +221,9 @@ Partial Public Class frmTest
         Dim newSize = DrawingFunctions.GetBestFitRect(New RectangleF(Point.Empty, tsiTwoTonePreview.Size), New RectangleF(Point.Empty, OpenFile.bitmap.Size), DrawingFunctions.BestFitStyle.Stretch)
         Dim cutDown As Bitmap = OpenFile.bitmap.Clone(newSize.Width, newSize.Height)
         ext_ImageFilters.Filters(cutDown).TwoTone(tsiTwoToneAmount.Value)
+        Dim oldPreview As Image = tsiTwoTonePreview.Image
         tsiTwoTonePreview.Image = cutDown
+        If oldPreview IsNot Nothing Then oldPreview.Dispose()
     End Sub
     Private Sub tsiTwoToneGo_Click(sender As Object, e As EventArgs) Handles tsiTwoToneGo.Click
         ' Assumes an image is open; OpenFile must not be Nothing here.
@@ -273,6 +277,7 @@ Partial Public Class frmTest
                 ElseIf fontItem.FontFamily.IsStyleAvailable(System.Drawing.FontStyle.Strikeout) Then
                     FontStyle = System.Drawing.FontStyle.Strikeout
                 Else
+                    cutDown.Dispose()
                     Exit Sub
                 End If
             End If
@@ -282,7 +287,9 @@ Partial Public Class frmTest
         Using font As New Font(tsiFontifyFontFace.Text, tsiFontifyFontSize.Value, FontStyle)
             ext_ImageFilters.Filters(cutDown).Fontify(font, tsiFontifyColorCount.Value, tsiFontifyColorize.Checked)
         End Using
+        Dim oldPreview As Image = tsiFontifyPreview.Image
         tsiFontifyPreview.Image = cutDown
+        If oldPreview IsNot Nothing Then oldPreview.Dispose()
     End Sub
     ''' <summary>
     ''' Uses the same style rules as CreateFontifyPreview; the two must be kept in step so the
@@ -340,6 +347,7 @@ Partial Public Class frmTest
             tsiFontifyFontBold.Enabled = fontItem.FontFamily.IsStyleAvailable(System.Drawing.FontStyle.Bold)
             tsiFontifyFontItalic.Enabled = fontItem.FontFamily.IsStyleAvailable(System.Drawing.FontStyle.Italic)
             tsiFontifyFontUnderline.Enabled = fontItem.FontFamily.IsStyleAvailable(System.Drawing.FontStyle.Underline)
+            tsiFontifyFontStrikeout.Enabled = fontItem.FontFamily.IsStyleAvailable(System.Drawing.FontStyle.Strikeout)
             CreateFontifyPreview()
         End If
     End Sub
