@@ -72,6 +72,8 @@ Public Class tsiImage
         End Get
         Set(value As Size)
             mc_BlockSize = value
+            Resize()
+            Invalidate()
         End Set
     End Property
     Dim mc_BlockSize As Size = New Size(8, 5)
