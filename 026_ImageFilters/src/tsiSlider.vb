@@ -286,6 +286,8 @@ Public Class tsiSlider
 
     Private Sub tsiColorPickerItem_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
 
+        ToolTip.Dispose()
+
     End Sub
 
     ''' <summary>
@@ -434,6 +436,7 @@ Public Class tsiSlider
     Public ReadOnly Property TrackPosition As Rectangle
         Get
             Dim PixelWidth As Integer = Me.Width - ThumbSize.Width
+            If mc_Maximum = mc_Minimum Then Return New Rectangle(Point.Empty, ThumbSize)
             ' The thumb left edge is the value's fraction of the range times the travel width.
             ' Value 50 in 0 to 100 with a travel of 166 gives X = 83. Y is always 0.
             Return New Rectangle(Point.Empty, ThumbSize) With {.X = (mc_Value - mc_Minimum) / (mc_Maximum - mc_Minimum) * PixelWidth}
