@@ -39,7 +39,7 @@ Public Module AudioOut
             Case WaveNative.MM_WOM_DONE         'using for buffers?
                 ' Runs on a winmm thread. The device has finished playing one buffer, so the timer
                 ' may queue another in its place.
-                m_ActiveOutBuffers -= 1 'il buffer è stato svuotato...
+                Interlocked.Decrement(m_ActiveOutBuffers) 'il buffer è stato svuotato...
         End Select
 
 
@@ -47,9 +47,9 @@ Public Module AudioOut
 
     ''' <summary>
     ''' Advances the ring index, lets the caller's routine fill that buffer, queues it on the device
-    ''' and counts it as in flight.
+    ''' and counts it as in flight. Returns False when the device refuses the buffer.
     ''' </summary>
-    Private Sub FillBuffer()
+    Private Function FillBuffer() As Boolean
         Dim res As Integer
 
         'PERCHE' QUESTA SCRITTURA CON SYNCLOCK??
@@ -70,10 +70,16 @@ Public Module AudioOut
 
             'scriviamo il buffer
             res = WaveNative.waveOutWrite(m_hWaveOut, m_Buffers(m_ActualBuffer).Header, Marshal.SizeOf(m_Buffers(m_ActualBuffer).Header))
-            If (res <> 0) Then MsgBox("waveOutWrite - " & WaveNative.MMSYSERR(res))
-            m_ActiveOutBuffers += 1
+            If (res <> 0) Then
+                MsgBox("waveOutWrite - " & WaveNative.MMSYSERR(res))
+                ' The buffer was not queued, so the next call fills and writes it again.
+                m_ActualBuffer -= 1
+            Else
+                Interlocked.Increment(m_ActiveOutBuffers)
+            End If
         End SyncLock
-    End Sub
+        Return res = 0
+    End Function
 
     Friend Sub OutputOff()
         Timer_Stop()
@@ -147,6 +153,9 @@ Public Module AudioOut
             'When called the waveout class feeds our buffers from waveheaders allocated to audio data memory locations
             If (res <> 0) Then
                 MsgBox("waveOutPrepareHeader - " & WaveNative.MMSYSERR(res))
+                m_BufferCount = i + 1
+                OutputOff()
+                Return False
             End If
         Next
         m_ActiveOutBuffers = 0
@@ -169,10 +178,11 @@ Public Module AudioOut
         'We fill the buffers since windows will call us on thread.  If any buffer is available fill it        
         Form1.Text = m_ActiveOutBuffers.ToString & " " & m_BufferCount.ToString
 
-        ' Keeps queuing until every buffer is on the device or output has been switched off.
+        ' Keeps queuing until every buffer is on the device, the device refuses one, or output has
+        ' been switched off.
         Do While m_ActiveOutBuffers < m_BufferCount AndAlso m_OutputActive   'quando meno è uguale... (nessun viene svuotato rimpiazzato)
             'When is it that the buffer is emptied?
-            FillBuffer()
+            If Not FillBuffer() Then Exit Do
         Loop
 
     End Sub
