@@ -124,6 +124,7 @@ Public Module AudioOut
     ''' <summary>
     ''' Returns False without opening a device when fillProc is missing, bits is not 16, or
     ''' waveOutOpen fails. OutputOff runs first, so a second call replaces the running output.
+    ''' A buffer that cannot be prepared closes the device again and returns False.
     ''' </summary>
     Friend Function OutputOn(ByVal device As Integer, ByVal rate As Integer, ByVal bits As Integer, ByVal channels As Integer, ByVal bufferSize As Integer, ByVal bufferCount As Integer, ByVal fillProc As BufferFillEventHandler) As Boolean
 
@@ -154,7 +155,7 @@ Public Module AudioOut
         End If
 
 
-        ' A failed prepare is only reported, and the loop goes on with the next slot.
+        ' A failed prepare is reported, the device is closed again and OutputOn returns False.
         ReDim m_Buffers(m_OutBuffersCount - 1)
         For i As Integer = 0 To m_OutBuffersCount - 1
             ReDim m_Buffers(i).Data(bufferSize - 1)
@@ -176,6 +177,12 @@ Public Module AudioOut
 
             m_Result = Global.Audio_InOut.WaveNative.WaveNative.waveOutPrepareHeader(m_hWaveOut, m_Buffers(i).Header, System.Runtime.InteropServices.Marshal.SizeOf(m_Buffers(i).Header))
             Global.Audio_InOut.WaveNative.WaveNative.DecodeError("waveOutPrepareHeader", m_Result)
+            If m_Result <> Global.Audio_InOut.WaveNative.WaveNative.MMSYSERR_NOERROR Then
+                m_OutBuffersCount = i + 1
+                m_OutputActive = True
+                OutputOff()
+                Return False
+            End If
 
         Next
 
@@ -261,14 +268,15 @@ Public Module AudioOut
 
         Select Case uMsg
             Case Global.Audio_InOut.WaveNative.WaveNative.MM_WOM_DONE
-                m_OutBuffersActive = m_OutBuffersActive - 1
+                Threading.Interlocked.Decrement(m_OutBuffersActive)
         End Select
 
     End Sub
 
     ''' <summary>
-    ''' Fills and queues slots in ring order until all are queued or output is switched off. The
-    ''' index moves before the fill, so the first buffer written after OutputOn is slot 1.
+    ''' Fills and queues slots in ring order until all are queued, the device refuses one, or output
+    ''' is switched off. The index moves before the fill, so the first buffer written after OutputOn
+    ''' is slot 1.
     ''' </summary>
     Private Sub FillBuffers()
 
@@ -281,7 +289,11 @@ Public Module AudioOut
             m_Result = Global.Audio_InOut.WaveNative.WaveNative.waveOutWrite(m_hWaveOut, m_Buffers(m_ActualBuffer).Header, System.Runtime.InteropServices.Marshal.SizeOf(m_Buffers(m_ActualBuffer).Header))
             ' Only a write the device accepted counts as queued.
             If m_Result = Global.Audio_InOut.WaveNative.WaveNative.MMSYSERR_NOERROR Then
-                m_OutBuffersActive = m_OutBuffersActive + 1
+                Threading.Interlocked.Increment(m_OutBuffersActive)
+            Else
+                If m_ActualBuffer = 0 Then m_ActualBuffer = m_OutBuffersCount
+                m_ActualBuffer = m_ActualBuffer - 1
+                Exit Do
             End If
         Loop
 
