@@ -207,7 +207,7 @@ Friend Module WaveNative
 
     ' call this to open an instance of wave input
     <System.Runtime.InteropServices.DllImport("winmm.dll")> _
-    Public Function waveInOpen(ByRef phwi As IntPtr, ByVal uDeviceID As Integer, ByVal lpFormat As WAVEFORMATEX, ByVal dwCallback As WaveDelegate, ByVal dwInstance As Integer, ByVal dwFlags As Integer) As Integer
+    Public Function waveInOpen(ByRef phwi As IntPtr, ByVal uDeviceID As Integer, ByRef lpFormat As WAVEFORMATEX, ByVal dwCallback As WaveDelegate, ByVal dwInstance As Integer, ByVal dwFlags As Integer) As Integer
     End Function
 
     ' prepare a buffer for recording
