@@ -98,7 +98,7 @@ Friend Class WaveNative
     Declare Function waveInAddBuffer Lib "winmm.dll" (ByVal hwi As IntPtr, ByRef pwh As WaveHdr, ByVal cbwh As Int32) As Int32
     Declare Function waveInClose Lib "winmm.dll" (ByVal hwi As IntPtr) As Int32
     Declare Function waveInOpen Lib "winmm.dll" (ByRef phwi As IntPtr, ByVal uDeviceID As Int32, _
-        ByVal lpFormat As WaveFormat, ByVal dwCallback As WaveNative.WaveDelegate, ByVal dwInstance As Int32, _
+        ByRef lpFormat As WaveFormat, ByVal dwCallback As WaveNative.WaveDelegate, ByVal dwInstance As Int32, _
         ByVal dwFlags As Int32) As Int32
     Declare Function waveInPrepareHeader Lib "winmm.dll" (ByVal hWaveIn As IntPtr, ByRef lpWaveInHdr As WaveHdr, ByVal uSize As Int32) As Int32
     Declare Function waveInUnprepareHeader Lib "winmm.dll" (ByVal hWaveIn As IntPtr, ByRef lpWaveInHdr As WaveHdr, ByVal uSize As Int32) As Int32
