@@ -12,7 +12,7 @@ Public Class Form1
         ' Any failure from the dialog or the player ends in the single error message below.
         Try
             opd.InitialDirectory = "c:\"
-            opd.ShowDialog()
+            If opd.ShowDialog() <> DialogResult.OK Then Return
             ' The chosen file becomes the player source before play is called, so play starts that
             ' file.
             player.URL = opd.FileName

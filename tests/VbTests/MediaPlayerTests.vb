@@ -21,9 +21,14 @@ Public Class MediaPlayerTests
             Dim player As Object = GetMember(form, "player")
             Dim opd As OpenFileDialog = CType(GetMember(form, "opd"), OpenFileDialog)
 
-            ' The file dialog is answered with the file already in it; full screen needs it playing
-            opd.FileName = media
+            ' A cancelled file dialog leaves the player as it is
             Assert.DoesNotContain("Some error occur so can't play media", AnswerMessages(Sub() Click(form, "open_Click")))
+
+            ' The file dialog is answered with Open and the file already in it; full screen needs it playing
+            Dim openButton As Button = CType(GetMember(opd, "openSaveButton"), Button)
+            opd.FileName = media
+            Assert.DoesNotContain("Some error occur so can't play media", AnswerMessages(Sub() Click(form, "open_Click"), openButton))
+            Assert.Equal("wmppsPlaying", GetMember(player, "playState").ToString())
 
             Click(form, "mpause_Click")
             Click(form, "play_Click")
@@ -40,8 +45,9 @@ Public Class MediaPlayerTests
             Assert.Equal(20, GetMember(settings, "volume"))
 
             ' A file that is not there cannot be played
+            opd.CheckFileExists = False
             opd.FileName = media & ".missing"
-            Assert.Contains("Some error occur so can't play media", AnswerMessages(Sub() Click(form, "open_Click")))
+            Assert.Contains("Some error occur so can't play media", AnswerMessages(Sub() Click(form, "open_Click"), openButton))
         End Using
         Directory.Delete(folder, True)
     End Sub

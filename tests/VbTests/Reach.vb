@@ -100,14 +100,16 @@ Friend Module Reach
 
     ''' <summary>
     ''' Runs an action that shows modal boxes (MsgBox, dialogs), closing each as it opens; returns
-    ''' their messages (a message box's text, else the window's title).
+    ''' their messages (a message box's text, else the window's title). A box that holds the button
+    ''' answer is answered with that button instead.
     ''' </summary>
-    Function AnswerMessages(ByVal action As Action) As List(Of String)
+    Function AnswerMessages(ByVal action As Action, Optional ByVal answer As Button = Nothing) As List(Of String)
         Dim texts As New List(Of String)
         Dim t As New Timer With {.Interval = 20}
         AddHandler t.Tick, Sub()
                                Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
                                If box Is Nothing Then Return
+                               If answer IsNot Nothing AndAlso answer.FindForm() Is box Then answer.PerformClick() : Return
                                Dim message As FieldInfo = box.GetType().GetField("msgbox_text", Flags)
                                texts.Add(If(message IsNot Nothing, CStr(message.GetValue(box)), box.Text))
                                box.Close()
