@@ -166,9 +166,15 @@ Module Module1
                         bufferCount = Space(PropertyBufferSize)
                         Result = SetupDiGetDeviceRegistryProperty(hDevInfo, DID, RegSetting, PropertyRegDataType, bufferCount, Len(bufferCount), PropertyBufferSize)
                     Case REGPROPERTYTYPES.REG_DWORD_BIG_ENDIAN, REGPROPERTYTYPES.REG_DWORD_LITTLE_ENDIAN
+                        bufferCount = Space(PropertyBufferSize)
                         Result = SetupDiGetDeviceRegistryProperty(hDevInfo, DID, RegSetting, PropertyRegDataType, bufferCount, Len(bufferCount), PropertyBufferSize)
+                        temp = BitConverter.ToInt32(System.Text.Encoding.Default.GetBytes(bufferCount), 0)
+                        If PropertyRegDataType = REGPROPERTYTYPES.REG_DWORD_BIG_ENDIAN Then
+                            temp = System.Net.IPAddress.NetworkToHostOrder(temp)
+                        End If
                         bufferCount = temp
                         temp = temp + 1
+                        PropertyBufferSize = Len(bufferCount) + 1
                 End Select
                 ' On success the trailing null is dropped. For example, a value "PCI" reports a
                 ' size of 4 and 3 characters are kept. For REG_MULTI_SZ only the final null goes,
@@ -241,7 +247,7 @@ Module Module1
                     If device_name = "" Then
                         device_name = GetSetupRegSetting(hDevInfo, DeviceInfoData, DEVICEPROPERTYINDEX.SPDRP_DEVICEDESC)
                     End If
-                    If (device_name Is Nothing) Then
+                    If (device_name = "") Then
                         device_name = "---"
                     End If
                     ' Device nodes get an empty key and are never looked up by key, so devices
