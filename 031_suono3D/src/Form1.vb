@@ -62,9 +62,9 @@ Public Class Form1
         Dim tmp As SecondaryBuffer
         tmp = New SecondaryBuffer(filesrc, bd, DS_Device)
         s3D = New Buffer3D(tmp)
-        ' In head-relative mode the positions set on this buffer are taken relative to the
-        ' listener's position and orientation.
-        s3D.Mode = Mode3D.HeadRelative
+        ' In normal mode the positions set on this buffer are world coordinates, so moving
+        ' the listener changes what is heard.
+        s3D.Mode = Mode3D.Normal
         Return tmp
 
     End Function
@@ -110,11 +110,14 @@ Public Class Form1
         End If
 
         Dim gr As Graphics = PictureBox1.CreateGraphics
+        Dim penna As New Pen(Color.White)
         gr.Clear(Color.Black)
 
         ' The panel centre is (100, 100) and distances are doubled, so dist 7 at 0 degrees draws
         ' at (114, 100).
-        gr.DrawEllipse(New Pen(Color.White), CType((Math.Cos(angoloX * rad) * dist * 2) + 100, Single), CType((Math.Sin(angoloX * rad) * dist * 2) + 100, Single), 10, 10)
+        gr.DrawEllipse(penna, CType((Math.Cos(angoloX * rad) * dist * 2) + 100, Single), CType((Math.Sin(angoloX * rad) * dist * 2) + 100, Single), 10, 10)
+        penna.Dispose()
+        gr.Dispose()
 
     End Sub
 
