@@ -99,7 +99,7 @@ Private Class MemoryMappedFile
     Private Const INVALID_HANDLE_VALUE As Integer = -1
 
     <StructLayout(LayoutKind.Sequential)> Private Structure SECURITY_ATTRIBUTES
-        Public Const nLength As Integer = 12
+        Public nLength As Integer
         Public lpSecurityDescriptor As Integer
         Public bInheritHandle As Integer
     End Structure
@@ -118,6 +118,7 @@ Private Class MemoryMappedFile
 
     Friend Sub New(ByVal Filename As String, Optional ByVal Length As Integer = 1024)
         Dim SA As New SECURITY_ATTRIBUTES
+        SA.nLength = Marshal.SizeOf(GetType(SECURITY_ATTRIBUTES))
         ' With INVALID_HANDLE_VALUE as the file, the mapping is backed by the paging file rather
         ' than a disk file.
         FileHandle = CreateFileMapping(INVALID_HANDLE_VALUE, SA, PAGE_READWRITE, 0, Length, Filename)
