@@ -187,14 +187,15 @@ Friend Class frmMain
     Public Sub mnuAngle_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAngle.Click
 
         Dim Tmp_String As String
+        Dim Tmp_Value As Single
 
         Tmp_String = InputBox("Enter angle of rotation (radians):", "Angle of Rotation", _
                                Me.DeltaTheta)
         If Trim(Tmp_String) = "" Then
             'Just closed the dialog value - do nothing.
-        Else
+        ElseIf Single.TryParse(Tmp_String, Tmp_Value) Then
             'use value provided
-            Me.DeltaTheta = CSng(Tmp_String)
+            Me.DeltaTheta = Tmp_Value
             Me.mnuAngle.Text = "Angle of rotation (" & Me.DeltaTheta & ")"
         End If
 
@@ -203,14 +204,15 @@ Friend Class frmMain
     Public Sub mnuPoint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuPoint.Click
 
         Dim Tmp_String As String
+        Dim Tmp_Value As Single
 
         Tmp_String = InputBox("Enter distance to Point of View:", "Point of View", _
                                Me.POV)
         If Trim(Tmp_String) = "" Then
             'Just closed the dialog value - do nothing.
-        Else
+        ElseIf Single.TryParse(Tmp_String, Tmp_Value) Then
             'use value provided
-            Me.POV = CSng(Tmp_String)
+            Me.POV = Tmp_Value
             Me.mnuPoint.Text = "Point of View (" & Me.POV & ")"
         End If
 
@@ -219,14 +221,15 @@ Friend Class frmMain
     Public Sub mnuSpeed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSpeed.Click
 
         Dim Tmp_String As String
+        Dim Tmp_Value As Integer
 
         Tmp_String = InputBox("Enter rotation interval (ms):", "Rotation Interval", _
                                Me.Timer1.Interval)
         If Trim(Tmp_String) = "" Then
             'Just closed the dialog value - do nothing.
-        Else
+        ElseIf Integer.TryParse(Tmp_String, Tmp_Value) AndAlso Tmp_Value > 0 Then
             'use value provided
-            Me.Timer1.Interval = CInt(Tmp_String)
+            Me.Timer1.Interval = Tmp_Value
             Me.mnuSpeed.Text = "Rotation Interval (" & Me.Timer1.Interval & ")"
         End If
 
@@ -387,7 +390,10 @@ Friend Class frmMain
         ' Create an instance of the System.Drawing.Graphics
         ' object from the active picturebox.  It allows us to
         ' perform the actual drawing from this point on
+        Dim OldImage As Image = pbox.Image
+        If Me.GFX IsNot Nothing Then Me.GFX.Dispose()
         Me.InitPictureboxImage(pbox)
+        If OldImage IsNot Nothing AndAlso OldImage IsNot pbox.Image Then OldImage.Dispose()
         Me.GFX = System.Drawing.Graphics.FromImage(pbox.Image)
 
         ' d is one fifth of the box width, so the cube side is 0.4 of the width. A 278 wide box
@@ -599,12 +605,12 @@ Friend Class frmMain
                         Me.P(Me.T(i).p3).Z) / 3
         Next
 
-        ' Exchange sort leaving T in ascending ZDepth. Whole triangles are swapped, so each
+        ' Exchange sort leaving T in descending ZDepth. Whole triangles are swapped, so each
         ' DotProduct moves with its triangle and the face numbers DrawCube lists are positions
         ' after the sort, not the numbering in Initialize.
         For i = 1 To UBound(Me.T) - 1
             For j = i + 1 To UBound(Me.T)
-                If Me.T(i).ZDepth > Me.T(j).ZDepth Then
+                If Me.T(i).ZDepth < Me.T(j).ZDepth Then
                     iHold = Me.T(i)
                     Me.T(i) = Me.T(j)
                     Me.T(j) = iHold
@@ -802,14 +808,22 @@ Friend Class frmMain
 
         Dim pts(2) As Drawing.PointF
 
-        ' xp and yp are written only by CalculatePointProjections, so these corners come from its
-        ' most recent run.
-        pts(0).X = Me.P(p1).xp
-        pts(0).Y = Me.P(p1).yp
-        pts(1).X = Me.P(p2).xp
-        pts(1).Y = Me.P(p2).yp
-        pts(2).X = Me.P(p3).xp
-        pts(2).Y = Me.P(p3).yp
+        ' The corners follow the same rendering settings as DrawLine.
+        If Me.mnuProjection.Checked = True Then
+            pts(0).X = ((Me.P(p1).X * Me.POV) / (Me.POV + Me.P(p1).Z)) + Me.OffsetX
+            pts(0).Y = ((Me.P(p1).Y * Me.POV) / (Me.POV + Me.P(p1).Z)) + Me.OffsetY
+            pts(1).X = ((Me.P(p2).X * Me.POV) / (Me.POV + Me.P(p2).Z)) + Me.OffsetX
+            pts(1).Y = ((Me.P(p2).Y * Me.POV) / (Me.POV + Me.P(p2).Z)) + Me.OffsetY
+            pts(2).X = ((Me.P(p3).X * Me.POV) / (Me.POV + Me.P(p3).Z)) + Me.OffsetX
+            pts(2).Y = ((Me.P(p3).Y * Me.POV) / (Me.POV + Me.P(p3).Z)) + Me.OffsetY
+        Else
+            pts(0).X = Me.P(p1).X + Me.OffsetX
+            pts(0).Y = Me.P(p1).Y + Me.OffsetY
+            pts(1).X = Me.P(p2).X + Me.OffsetX
+            pts(1).Y = Me.P(p2).Y + Me.OffsetY
+            pts(2).X = Me.P(p3).X + Me.OffsetX
+            pts(2).Y = Me.P(p3).Y + Me.OffsetY
+        End If
 
         'Draw the filled polygon
         Me.GFX.FillPolygon(Brushes.Red, pts)

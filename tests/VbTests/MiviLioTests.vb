@@ -26,6 +26,33 @@ Public Class MiviLioTests
     End Sub
 
     <Fact>
+    Public Sub TextThatIsNoNumberLeavesAngleViewAndInterval()
+        Dim f As Object = Activator.CreateInstance(Reflection.Assembly.Load("miviLio").GetType("miviLio.frmMain"), True)
+        CType(f, Form).Show()
+        ' Each input box is answered with OK on text that is no number
+        Dim t As New Timer With {.Interval = 20}
+        AddHandler t.Tick, Sub()
+                               Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal)
+                               If box Is Nothing Then Return
+                               box.Controls.OfType(Of TextBox)().First().Text = "abc"
+                               CType(box.AcceptButton, Button).PerformClick()
+                           End Sub
+        t.Start()
+        Try
+            Dim pov As Single = CSng(GetMember(f, "POV"))
+            For Each handler As String In {"mnuAngle_Click", "mnuPoint_Click", "mnuSpeed_Click"}
+                Click(f, handler)
+            Next
+            Assert.Equal(0.02F, CSng(GetMember(f, "DeltaTheta")))
+            Assert.Equal(pov, CSng(GetMember(f, "POV")))
+            Assert.Equal(25, CType(GetMember(f, "Timer1"), Timer).Interval)
+        Finally
+            t.Dispose()
+            CType(f, Form).Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub WebSiteHandsTheAddressToXdgOpen()
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "h43_033_" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(dir)
