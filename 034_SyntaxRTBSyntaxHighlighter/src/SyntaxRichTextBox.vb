@@ -63,6 +63,7 @@ Public Class SyntaxRichTextBox
         ColorSingleLine(GetLineFromCharIndex(SelectionStart))
         m_bPaint=true
         've gotta turn Win Paint on, otherwise nothing is updated.
+        MyBase.OnTextChanged(e)
     End sub   
 
     '-------------------------------------------------------------------------------------------------------------------------
@@ -213,7 +214,7 @@ Public Class SyntaxRichTextBox
     Private Function RemoveComments(ByRef s As String) As Integer
         Dim CommentStart As Integer = s.IndexOf("'")
         If CommentStart > 0 Then
-            s = s.Remove(CommentStart)
+            s = s.Remove(CommentStart).TrimEnd()
         End If
         If CommentStart = 0 Then
             s = ""
@@ -227,8 +228,12 @@ Public Class SyntaxRichTextBox
     End Sub
     Private Sub MarkCommentLine(ByVal i As Integer, Optional ByVal FirstCommentedChar As Integer = -1)
         SelectLine(i)
-        ' The offset is an index into the trimmed, collapsed text that RemoveComments saw.
-        If FirstCommentedChar > 0 Then Me.SelectionStart += FirstCommentedChar
+        ' The offset is an index into the trimmed, collapsed text that RemoveComments saw, so the
+        ' comment start is looked up again in the original line.
+        If FirstCommentedChar > 0 Then
+            Dim c As Integer = Me.Lines(i).IndexOf("'")
+            Me.Select(Me.SelectionStart + c, Me.SelectionLength - c)
+        End If
         Me.SelectionBackColor = Me.Color_CommentBack
     End Sub
 

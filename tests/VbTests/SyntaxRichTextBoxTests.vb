@@ -22,6 +22,7 @@ Public Class SyntaxRichTextBoxTests
         Assert.Equal(errorBack, Colored(box, "jump"))
         Assert.Equal(comment, Colored(box, "' note"))
         Assert.Equal(comment, Colored(box, "output slot 2 sleep'x"))
+        Assert.Equal(comment, Colored(box, "wait seconds 5 ' pause"))
         Assert.Equal(errorBack, Colored(box, "output slot 2 nap'x"))
     End Sub
 
