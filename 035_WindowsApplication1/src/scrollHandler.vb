@@ -10,7 +10,7 @@ Public Class scrollHandler
     Private Const SIF_RANGE As Integer = 1
     Private Const SIF_PAGE As Integer = 2
     Private Const SIF_POS As Integer = 4
-    Private Const SIF_TRACKPOS As Integer = 10
+    Private Const SIF_TRACKPOS As Integer = &H10
     Private Const SIF_ALL As Integer = SIF_RANGE Or SIF_PAGE Or SIF_POS Or SIF_TRACKPOS
 
     ''' <summary>
