@@ -135,7 +135,9 @@ Public Class Guage2Cls
         With MyForm
             ' Drawing goes straight to the surface and is not retained, so a repaint of the
             ' control erases it.
-            .CreateGraphics.DrawEllipse(GP, R1, S1, CircleDiameter, CircleDiameter)
+            Using G As Graphics = .CreateGraphics
+                G.DrawEllipse(GP, R1, S1, CircleDiameter, CircleDiameter)
+            End Using
         End With
         GP.Dispose()
     End Sub
@@ -171,7 +173,9 @@ Public Class Guage2Cls
         GP = New Pen(C, LineWidth)
         Try
             With MyForm
-                .CreateGraphics.DrawLine(GP, R1, S1, R2, S2)
+                Using G As Graphics = .CreateGraphics
+                    G.DrawLine(GP, R1, S1, R2, S2)
+                End Using
             End With
         Catch exc As Exception
             Dim ExcMsg As String
