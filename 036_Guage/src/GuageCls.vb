@@ -266,8 +266,8 @@ Public Class GuageCls
         'Draw the ray
 
         AngleInDegrees = AngleInDegrees + ZeroOffset
-        ' Mod keeps the sign of the left operand: 420 becomes 60, but -60 stays -60.
-        AngleInDegrees = AngleInDegrees Mod 360
+        ' Mod keeps the sign of the left operand, so 360 is added back: 420 becomes 60, and -60 becomes 300.
+        AngleInDegrees = ((AngleInDegrees Mod 360) + 360) Mod 360
         Angle = AngleInDegrees * 0.0174532925199433
 
         ' A ray between 45 and 135 or 225 and 315 is mostly horizontal, so extra width is stacked
@@ -332,6 +332,7 @@ Public Class GuageCls
                     Exit For
                 End If
             Next
+            If z > LineRadius Then z = LineRadius
             X1 = Xctr + z
             X2 = Xctr - z
             ' There is no bounds check here: the whole circle must lie within the bitmap, since
