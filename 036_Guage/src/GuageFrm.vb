@@ -92,7 +92,9 @@ Public Class GuageFrm
         MyCirclePen = New Pen(MyCircleColor, LineWidth)
         ' Drawing through CreateGraphics is not kept by the form, so the next repaint of that area
         ' erases it.
-        CreateGraphics.DrawEllipse(MyCirclePen, CircleX, CircleY, CircleDiameter, CircleDiameter)
+        Using g As Graphics = CreateGraphics()
+            g.DrawEllipse(MyCirclePen, CircleX, CircleY, CircleDiameter, CircleDiameter)
+        End Using
         MyCirclePen.Dispose()
     End Sub
 
@@ -121,7 +123,9 @@ Public Class GuageFrm
             MyLineColor = Color.FromName("White") 'change to white if we used bogus color
         End If
         MyLinePen = New Pen(MyLineColor, LineWidth)
-        CreateGraphics.DrawLine(MyLinePen, RaySX, RaySY, RayEX, RayEY)
+        Using g As Graphics = CreateGraphics()
+            g.DrawLine(MyLinePen, RaySX, RaySY, RayEX, RayEY)
+        End Using
         MyLinePen.Dispose()
     End Sub
 
@@ -163,7 +167,9 @@ Public Class GuageFrm
         MyGuageBM.GuageMaxValue = CInt(txtTickEndAngle.Text)
         MyGuageBM.DrawTickMarks(CInt(txtTickMarks.Text), CInt(txtTickStartAngle.Text), CInt(txtTickEndAngle.Text), 1, 10, txtTickColor.Text)
         MyGuageBM.DrawNeedle(NeedlePercent, CInt(txtNeedleWidth.Text), 0, txtNeedleColor.Text)
+        Dim OldImage As Image = PictureBox1.Image
         PictureBox1.Image = MyBitmap
+        If OldImage IsNot Nothing Then OldImage.Dispose()
         PictureBox1.Refresh()
     End Sub
 
@@ -179,8 +185,9 @@ Public Class GuageFrm
     Private Sub cmdDrawNeedle2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDrawNeedle2.Click
         Dim needlepercent As Single
         Dim strneedlepercent As String
-        ' Cancel returns an empty string, which CSng rejects with an exception.
+        ' Cancel returns an empty string, which is no number, so no needle is drawn.
         strneedlepercent = InputBox("Enter a guage %, e.g. 50", , "0")
+        If Not IsNumeric(strneedlepercent) Then Exit Sub
         needlepercent = CSng(strneedlepercent)
         MyGuage.DrawNeedle(needlepercent)
     End Sub
@@ -203,7 +210,9 @@ Public Class GuageFrm
     End Sub
     Private Sub DrawCirc(ByVal xx As Integer, ByVal MyColor As Color)
         Dim MyPen As New Pen(MyColor, 2)
-        CreateGraphics.DrawEllipse(MyPen, xx, 100, 100, 100)
+        Using g As Graphics = CreateGraphics()
+            g.DrawEllipse(MyPen, xx, 100, 100, 100)
+        End Using
         MyPen.Dispose()
     End Sub
 
@@ -228,7 +237,9 @@ Public Class GuageFrm
         NeedlePercent = (((MyHour) / 720) * 100)
         MyGuageBM.DrawNeedle(NeedlePercent, 5, 50, "")
         MyGuageBM.DrawNeedle(MinutePercent, 2, 70, "")
+        Dim OldImage As Image = PictureBox1.Image
         Me.PictureBox1.Image = MyBitmap
+        If OldImage IsNot Nothing Then OldImage.Dispose()
 
     End Sub
 

@@ -45,4 +45,16 @@ Public Class GuageTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CancelledNeedlePercentDrawsNoNeedle()
+        Dim f As New Guage.GuageFrm()
+        f.Show()
+        Try
+            ' The box is closed as Cancel would, which gives an empty string.
+            Assert.Single(AnswerMessages(Sub() CType(GetMember(f, "cmdDrawNeedle2"), Button).PerformClick()))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
