@@ -114,12 +114,12 @@ Friend Class Form1
     Private Sub ScrVol_Scroll_Renamed(ByRef Index As Short, ByVal newScrollValue As Integer)
         Select Case Index
             Case 0
-                Call MP3_SetVolume("MyTrackA", ScrVol(Index).Value)
+                Call MP3_SetVolume("MyTrackA", newScrollValue)
             Case 1
-                Call MP3_SetVolume("MyTrackB", ScrVol(Index).Value)
+                Call MP3_SetVolume("MyTrackB", newScrollValue)
         End Select
 
-        lblVol(Index).Text = CStr(ScrVol(Index).Value) & "%"
+        lblVol(Index).Text = CStr(newScrollValue) & "%"
 
     End Sub
 
