@@ -31,7 +31,7 @@ Module Mod_WMP_Controls
         Private Const WS_MAXIMIZEBOX As Integer = &H10000
         Private Const WS_OVERLAPPEDWINDOW As Boolean = True
         Private Const SW_HIDE As Integer = 0
-        Private Const SW_SHOW As Integer = 1
+        Private Const SW_SHOW As Integer = 5
         Private Const WM_APPCOMMAND As Integer = &H319
         Private Const WM_COMMAND As Long = &H111
         '
