@@ -56,9 +56,9 @@ Friend Module Utils_ExportToHtml
         Else
             With sbHTML
                 If IncludeHeader Then .Append(headerHTML)
-                ' Without coloring, only line feeds and tabs are converted, and each tab becomes
-                ' five non-breaking spaces.
-                .Append(Replace(Replace(RTF.Text, Chr(10), "<br>"), Chr(9), "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;"))
+                ' Without coloring, markup characters are escaped, then line feeds and tabs are
+                ' converted, and each tab becomes five non-breaking spaces.
+                .Append(Replace(Replace(HtmlEscape(RTF.Text), Chr(10), "<br>"), Chr(9), "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;"))
                 If IncludeFooter Then .Append(footerHTML)
             End With
 
@@ -115,7 +115,7 @@ Friend Module Utils_ExportToHtml
         Else
             With sbHTML
                 .Append(headerHTML)
-                .Append(Replace(Replace(RTF.Text, Chr(10), "<br>"), Chr(9), "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;"))
+                .Append(Replace(Replace(HtmlEscape(RTF.Text), Chr(10), "<br>"), Chr(9), "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;"))
                 .Append(footerHTML)
             End With
 
@@ -177,6 +177,7 @@ Friend Module Utils_ExportToHtml
         ' Redrawing stays frozen while the text box is rewritten and is released at the end of
         ' this function.
         Utils_LockWindowUpdate.LockUpdate(True)
+        Try
 
         With RTF
             Dim f As Integer = .Lines.GetUpperBound(0)
@@ -214,7 +215,7 @@ Friend Module Utils_ExportToHtml
                             ' Any partial word still pending goes out ahead of the comment without
                             ' a keyword check. The rest of the line, from the marker on, goes
                             ' inside the comment tag.
-                            strMaster = strMaster & CommentTag & Mid(strLine, intPos) & EndTag
+                            strMaster = strMaster & CommentTag & HtmlEscape(Mid(strLine, intPos)) & EndTag
                             strCurrent = strCurrent & strMaster & " "
                             IsCode = False
                             Exit For
@@ -254,7 +255,9 @@ Friend Module Utils_ExportToHtml
         ' The markup replaces the box's contents and is read back from it as the return value.
         RTF.Clear()
         RTF.Text = sbHTML.ToString
-        Utils_LockWindowUpdate.LockUpdate(False)
+        Finally
+            Utils_LockWindowUpdate.LockUpdate(False)
+        End Try
 
         HTML_Body = RTF.Text
 
@@ -269,6 +272,10 @@ Friend Module Utils_ExportToHtml
         Else
             IsKeyword = True
         End If
+    End Function
+
+    Private Function HtmlEscape(ByVal Text As String) As String
+        Return Replace(Replace(Replace(Text, "&", "&amp;"), "<", "&lt;"), ">", "&gt;")
     End Function
 
 End Module

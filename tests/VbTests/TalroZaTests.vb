@@ -135,4 +135,18 @@ Public Class TalroZaTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub HtmlShowsMarkupCharactersOfTextAndCommentsAsText()
+        Dim f As New Tester.Form1()
+        f.Show()
+        Try
+            Dim box As talroZa.talroZa = Editor(f)
+            box.Text = "x = a < b ' a<b & c"
+            Assert.Equal("x = a &lt; b ' a&lt;b &amp; c", box.ConvertToHTML(False, False, False))
+            Assert.Contains("' a&lt;b &amp; c", box.ConvertToHTML(False, False, True))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
