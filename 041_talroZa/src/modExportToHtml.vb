@@ -67,7 +67,7 @@ Friend Module modExportToHtml
                 End If
                 ' Only line feeds become breaks, and each tab becomes five non-breaking spaces so
                 ' indentation survives in the browser.
-                .Append(Replace(Replace(RTF.Text, vbLf, "<br>"), vbTab, "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;"))
+                .Append(Replace(Replace(EscapeHtml(RTF.Text), vbLf, "<br>"), vbTab, "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;"))
                 If IncludeFooter = True Then
                     .Append(Footer)
                 End If
@@ -118,7 +118,7 @@ Friend Module modExportToHtml
         Else
             With sb
                 .Append(Header)
-                .Append(Replace(Replace(RTF.Text, vbLf, "<br>"), vbTab, "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;"))
+                .Append(Replace(Replace(EscapeHtml(RTF.Text), vbLf, "<br>"), vbTab, "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;"))
                 .Append(Footer)
             End With
         End If
@@ -176,6 +176,7 @@ Friend Module modExportToHtml
         ' Redraw is frozen while the box is cleared and refilled, so the rebuild does not flicker
         ' on screen.
         LockUpdate(True)
+        Try
         With RTF
             MaxLine = .Lines.GetUpperBound(0)
             For x = 0 To MaxLine
@@ -223,7 +224,7 @@ Friend Module modExportToHtml
                             If StringLiteral = False Then
                                 ' The rest of the line, from the marker on, goes into one comment
                                 ' tag and the line is finished.
-                                currentWord = currentWord & CommentTag & Mid(currentLine, Index) & EndTag
+                                currentWord = currentWord & CommentTag & EscapeHtml(Mid(currentLine, Index)) & EndTag
                                 tempLine = tempLine & currentWord & " "
                                 CheckForComment = False
                                 ' Jump out of the loop early
@@ -255,7 +256,9 @@ Friend Module modExportToHtml
             .Text = sb.ToString
 
         End With
-        LockUpdate(False)
+        Finally
+            LockUpdate(False)
+        End Try
 
         Return RTF.Text
 
@@ -265,6 +268,10 @@ Friend Module modExportToHtml
         ' BinarySearch returns a negative index when the word is absent. Trim lets padded words
         ' still match.
         If Array.BinarySearch(KeyWordArray, Trim(Word)) < 0 Then Return False Else Return True
+    End Function
+
+    Private Function EscapeHtml(ByVal Text As String) As String
+        Return Replace(Replace(Replace(Replace(Text, "&", "&amp;"), "<", "&lt;"), ">", "&gt;"), Chr(34), "&quot;")
     End Function
 
 End Module
