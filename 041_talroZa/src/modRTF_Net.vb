@@ -29,7 +29,7 @@ Friend Module modRTF_Net
         Get
             Try
                 ' An index outside Lines returns an empty string instead of throwing.
-                Return CStr(rtf.Lines.GetValue(LineNumber(rtf)))
+                Return CStr(rtf.Lines.GetValue(rtf.Text.Substring(0, rtf.SelectionStart).Split(ControlChars.Lf).Length - 1))
             Catch ex As Exception
                 Return ""
             End Try
