@@ -53,10 +53,9 @@ Module Utils_RichTextBox
             Dim ex As Exception
             Try
 
-                ' With word wrap on, the control counts wrapped display lines while Lines is split
-                ' at line breaks, so the index can point elsewhere or past the end. Out of range
-                ' gives "".
-                Return rtf.Lines.GetValue(LineNumber(rtf))
+                ' Lines is split at line breaks, so the line feeds before the caret give its index
+                ' (the control's own line number counts wrapped display lines). Out of range gives "".
+                Return rtf.Lines.GetValue(rtf.Text.Substring(0, rtf.SelectionStart).Split(ControlChars.Lf).Length - 1)
             Catch ex
                 Return ""
             End Try
