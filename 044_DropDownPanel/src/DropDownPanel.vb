@@ -565,22 +565,24 @@ Partial Public Class DropDownPanel
         If e.Button = Windows.Forms.MouseButtons.Left = True Then
             ' Clicks count only in the 20-pixel header band. Panel clicks fall through.
             If e.Y < 20 Then
-                If IsMouseOverArea(e.X, e.Y, GetButtonPath) = True Then
-                    ' While pinned, the drop-down button does nothing.
-                    If PushPinState = ePushPinState.Down = True Then
-                        Exit Sub
-                    Else
-                        MouseDownButton = True
-                        ' Moving the gradient's white centre deeper into the button gives the
-                        ' pressed look. MouseUp moves it back to 4.
-                        CenterPointAdjust = 16
-                        Me.Invalidate(rectDropDownButton)
+                Using ButtonPath As GraphicsPath = GetButtonPath()
+                    If IsMouseOverArea(e.X, e.Y, ButtonPath) = True Then
+                        ' While pinned, the drop-down button does nothing.
+                        If PushPinState = ePushPinState.Down = True Then
+                            Exit Sub
+                        Else
+                            MouseDownButton = True
+                            ' Moving the gradient's white centre deeper into the button gives the
+                            ' pressed look. MouseUp moves it back to 4.
+                            CenterPointAdjust = 16
+                            Me.Invalidate(rectDropDownButton)
+                        End If
+                    ElseIf IsOpen = True AndAlso rectPushPin.Contains(e.Location) = True Then
+                        ' Toggling works through Not because Down is -1 and Up is 0.
+                        PushPinState = Not PushPinState
+                        Me.Invalidate(rectPushPin)
                     End If
-                ElseIf IsOpen = True AndAlso rectPushPin.Contains(e.Location) = True Then
-                    ' Toggling works through Not because Down is -1 and Up is 0.
-                    PushPinState = Not PushPinState
-                    Me.Invalidate(rectPushPin)
-                End If
+                End Using
             End If
         End If
 
@@ -621,21 +623,29 @@ Partial Public Class DropDownPanel
             MaxWidth = IIf(_GraphicAutoWidth = True, _GraphicImage.Width / _GraphicImage.Height * 20, _GraphicWidth)
 
             e.Graphics.DrawImage(_GraphicImage, 0, 0, MaxWidth, 20)
-            e.Graphics.DrawRectangle(New Pen(_GraphicBorderColor), 0, 0, MaxWidth, 19)
+            Using GraphicPen As New Pen(_GraphicBorderColor)
+                e.Graphics.DrawRectangle(GraphicPen, 0, 0, MaxWidth, 19)
+            End Using
 
         End If
 
         ' The text box is drawn only when it is wider than both corner arcs together. Otherwise
         ' the arcs would overlap.
         If rectTextBox.Width > (_TextBoxCornerRadius * 2) Then
-            If _TextBoxGradientType = eGradientType.Solid Then
-                e.Graphics.FillPath(New SolidBrush(_TextBoxBackColorA), GetRectPath(rectTextBox, TextBoxCornerRadius))
-            Else
-                Using LGB As LinearGradientBrush = GetGradientBrush(rectTextBox, _TextBoxBackColorA, _TextBoxBackColorB, _TextBoxGradientType)
-                    e.Graphics.FillPath(LGB, GetRectPath(rectTextBox, TextBoxCornerRadius))
+            Using TextBoxPath As GraphicsPath = GetRectPath(rectTextBox, TextBoxCornerRadius)
+                If _TextBoxGradientType = eGradientType.Solid Then
+                    Using TextBoxBrush As New SolidBrush(_TextBoxBackColorA)
+                        e.Graphics.FillPath(TextBoxBrush, TextBoxPath)
+                    End Using
+                Else
+                    Using LGB As LinearGradientBrush = GetGradientBrush(rectTextBox, _TextBoxBackColorA, _TextBoxBackColorB, _TextBoxGradientType)
+                        e.Graphics.FillPath(LGB, TextBoxPath)
+                    End Using
+                End If
+                Using TextBoxPen As New Pen(_TextBoxBorderColor)
+                    e.Graphics.DrawPath(TextBoxPen, TextBoxPath)
                 End Using
-            End If
-            e.Graphics.DrawPath(New Pen(_TextBoxBorderColor), GetRectPath(rectTextBox, TextBoxCornerRadius))
+            End Using
 
             If _Text <> "" Then
                 Using SF As New StringFormat
@@ -643,7 +653,9 @@ Partial Public Class DropDownPanel
                     SF.LineAlignment = StringAlignment.Center
                     SF.FormatFlags = StringFormatFlags.NoWrap
                     SF.Trimming = StringTrimming.EllipsisCharacter
-                    e.Graphics.DrawString(_Text, Me.Font, New SolidBrush(Me.ForeColor), rectTextBox, SF)
+                    Using TextBrush As New SolidBrush(Me.ForeColor)
+                        e.Graphics.DrawString(_Text, Me.Font, TextBrush, rectTextBox, SF)
+                    End Using
                 End Using
             End If
 
@@ -653,14 +665,20 @@ Partial Public Class DropDownPanel
             ' One pixel is taken off width and height so the border line stays inside the region
             ' built by UpdateRegion.
             Dim rect As Rectangle = New Rectangle(0, 21, PanelSize.Width - 1, PanelSize.Height - 1)
-            If _PanelGradientType = eGradientType.Solid Then
-                e.Graphics.FillPath(New SolidBrush(_PanelBackColorA), GetRectPath(rect, PanelCornerRadius))
-            Else
-                Using LGB As LinearGradientBrush = GetGradientBrush(rect, _PanelBackColorA, _PanelBackColorB, _PanelGradientType)
-                    e.Graphics.FillPath(LGB, GetRectPath(rect, PanelCornerRadius))
+            Using PanelPath As GraphicsPath = GetRectPath(rect, PanelCornerRadius)
+                If _PanelGradientType = eGradientType.Solid Then
+                    Using PanelBrush As New SolidBrush(_PanelBackColorA)
+                        e.Graphics.FillPath(PanelBrush, PanelPath)
+                    End Using
+                Else
+                    Using LGB As LinearGradientBrush = GetGradientBrush(rect, _PanelBackColorA, _PanelBackColorB, _PanelGradientType)
+                        e.Graphics.FillPath(LGB, PanelPath)
+                    End Using
+                End If
+                Using PanelPen As New Pen(_PanelBorderColor)
+                    e.Graphics.DrawPath(PanelPen, PanelPath)
                 End Using
-            End If
-            e.Graphics.DrawPath(New Pen(_PanelBorderColor), GetRectPath(rect, PanelCornerRadius))
+            End Using
         End If
 
 
