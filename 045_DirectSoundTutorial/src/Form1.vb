@@ -15,6 +15,11 @@ Public Class Form1
 
     Private Sub btnSelFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelFile.Click
         If ofd.ShowDialog = DialogResult.OK Then
+            If Not _buffer Is Nothing Then
+                _buffer.Stop()
+                _buffer.Dispose()
+                _buffer = Nothing
+            End If
             _buffer = New SecondaryBuffer(ofd.FileName, _dev)
             txtFileSelected.Text = ofd.FileName
         End If

@@ -89,6 +89,10 @@ namespace Microsoft.DirectX.DirectSound
         public void SetCurrentPosition(int newPosition)
         {
         }
+
+        public void Dispose()
+        {
+        }
     }
 
     /// <summary>A buffer holding the sound of a WAV file.</summary>
