@@ -21,6 +21,8 @@ Partial Friend Class Form1
 
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
 
+        Command2_Click(eventSender, eventArgs)
+
         seg1 = DML.LoadSegment(My.Application.Info.DirectoryPath & "\_Suoni\FUSION.WAV")
         seg2 = DML.LoadSegment(My.Application.Info.DirectoryPath & "\_Suoni\Beethoven's 5th Symphony.mid")
 
