@@ -28,7 +28,9 @@ Public Class Form1
         Try
             With Open
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                    OriginalGif = Image.FromFile(.FileName)
+                    Dim NewGif As Image = Image.FromFile(.FileName)
+                    If Not OriginalGif Is Nothing Then OriginalGif.Dispose()
+                    OriginalGif = NewGif
                     Rip()
                     ' Restart at the first frame of the newly ripped list.
                     N = 0
@@ -49,6 +51,10 @@ Public Class Form1
     End Sub
 
     Public Sub Rip()
+        pbOutput.Image = Nothing
+        For Each Frame As Image In PicArray1
+            Frame.Dispose()
+        Next
         PicArray1.Clear()
         Dim TotalFrames As Integer
         Dim CurrentFrame As Integer
@@ -64,7 +70,7 @@ Public Class Form1
             ' Mono's New Bitmap(Image) leaves the resolution at 0, which SetResolution in ConvertToRGB rejects.
             TmpBmp.SetResolution(OriginalGif.HorizontalResolution, OriginalGif.VerticalResolution)
             Using TmpBmp
-                PicArray1.Add(ConvertToRGB(CType(TmpBmp.Clone, Bitmap)))
+                PicArray1.Add(ConvertToRGB(TmpBmp))
             End Using
         Next
     End Sub
