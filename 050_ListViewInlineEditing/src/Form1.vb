@@ -59,9 +59,11 @@ Public Class Form1
         For Each lvSB In ListView1.Items
             bowlRuns = CInt(lvSB.SubItems(2).Text)
             bowlWickets = CInt(lvSB.SubItems(3).Text)
-            ' A bowler with zero wickets keeps whatever the Average column already shows, which is
-            ' "0.00" from load.
-            If bowlWickets = 0 Then Continue For
+            ' A bowler with zero wickets shows an Average of "0.00".
+            If bowlWickets = 0 Then
+                lvSB.SubItems(4).Text = "0.00"
+                Continue For
+            End If
             ' Integer division here yields a fractional result, so 1234 runs over 50 wickets gives
             ' 24.68.
             bAve = bowlRuns / bowlWickets
@@ -152,7 +154,7 @@ Public Class Form1
         If bCancelEdit = False Then
             ' Blank input leaves the cell as it was and saves nothing.
             If Not TextBox1.Text.Trim = "" Then
-                If Not IsNumeric(TextBox1.Text) Then
+                If Not IsNumeric(TextBox1.Text) OrElse Math.Round(CDbl(TextBox1.Text)) > Integer.MaxValue OrElse Math.Round(CDbl(TextBox1.Text)) < Integer.MinValue Then
                     MsgBox("Please enter a numeric value in this field.", MsgBoxStyle.Exclamation)
                     ' Invalid input is dropped and the TextBox stays hidden; focus is not returned
                     ' to the ListView.

@@ -47,6 +47,18 @@ Public Class ListViewInlineEditingTests
             f.Show()
             lv = CType(GetMember(f, "ListView1"), ListView)
             Assert.Equal({"40", "3,630"}, {lv.Items(0).SubItems(3).Text, lv.Items(1).SubItems(2).Text})
+
+            box = CType(GetMember(f, "TextBox1"), TextBox)
+            lv.Items(1).Selected = True
+            Run(f, "LV_KeyDown", lv, New KeyEventArgs(Keys.F2))
+            box.Text = "99999999999"                                              ' too big for a whole number
+            Assert.Equal({"Please enter a numeric value in this field."}, AnswerMessages(Sub() Key(f, ChrW(13))))
+            Assert.Equal("3,630", lv.Items(1).SubItems(2).Text)
+            cell = lv.Items(0).SubItems(3).Bounds
+            Run(f, "ListView1_MouseDoubleClick", lv, New MouseEventArgs(MouseButtons.Left, 2, cell.X + 5, cell.Y + 3, 0))
+            box.Text = "0"
+            Key(f, ChrW(13))
+            Assert.Equal({"0", "0.00"}, {lv.Items(0).SubItems(3).Text, lv.Items(0).SubItems(4).Text})
         Finally
             f.Close()
             File.WriteAllText(data, saved)
