@@ -222,6 +222,8 @@ Public Class Form1
             ' FilterIndex counts from 1, so 2 is the JPEG entry and every other choice saves PNG.
             SaveImage(img, sfd.FileName, If(sfd.FilterIndex = 2, "jpg", "png"), 100)
         End If
+        sfd.Dispose()
+        img.Dispose()
     End Sub
 
     Friend Function GetImage(ByVal cnt As Control) As Bitmap
