@@ -64,7 +64,12 @@ Friend Class DistanceCalc
 		Dim intDistInMiles As Double
 		
 		'call the distance function
-		strDistInMeters = GetDistanceInMeters(CDbl(txtLatStart.Text), CDbl(txtLonStart.Text), CDbl(txtLatEnd.Text), CDbl(txtLonEnd.Text))
+		Try
+			strDistInMeters = GetDistanceInMeters(CDbl(txtLatStart.Text), CDbl(txtLonStart.Text), CDbl(txtLatEnd.Text), CDbl(txtLonEnd.Text))
+		Catch ex As InvalidCastException
+			lblResult.Text = "Please enter numeric coordinates."
+			Exit Sub
+		End Try
 		'change the label result text
 		lblResult.Text = "Distance: " & CStr(CInt(strDistInMeters)) & " meters"
 		'round the results (in meters)

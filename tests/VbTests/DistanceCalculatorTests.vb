@@ -13,6 +13,9 @@ Public Class DistanceCalculatorTests
             Next
             CType(f.Controls("btnCalculate"), Button).PerformClick()
             Assert.StartsWith("0 meters", f.Controls("lblResult").Text)
+            f.Controls("txtLatStart").Text = "north"
+            CType(f.Controls("btnCalculate"), Button).PerformClick()
+            Assert.Equal("Please enter numeric coordinates.", f.Controls("lblResult").Text)
         Finally
             f.Close()
         End Try
