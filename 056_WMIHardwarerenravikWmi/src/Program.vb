@@ -138,6 +138,7 @@ Class Program
             Console.WriteLine(str_line)
         Next
 
+        Console.WriteLine("")
         Console.WriteLine("------| " & o_Win32_Keyboard.GetType().ToString & " |------")
         For Each str_line As String In o_Win32_Keyboard.GetPropertyValues()
             Console.WriteLine(str_line)
