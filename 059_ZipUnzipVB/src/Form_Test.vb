@@ -70,15 +70,19 @@ Public Class Form_Test
 
             Dim FileName As String = txtFilePath.Text.Substring(txtFilePath.Text.LastIndexOfAny({"\"c, "/"c}) + 1)
             ' Drops only the last extension, so "report.txt.zip" becomes "report.txt". With no
-            ' dot, LastIndexOf returns -1 and Remove throws, and the Catch below shows that as the
-            ' format message.
+            ' dot, LastIndexOf returns -1 and Remove throws, and the Catch below shows that error's
+            ' message.
             FileName = FileName.Remove(FileName.LastIndexOf("."))
             decompressedByte = gz.DecompressByte(System.IO.File.ReadAllBytes(txtFilePath.Text))
             System.IO.File.WriteAllBytes(txtDestainationFolder.Text & "\" & FileName, decompressedByte)
             MsgBox("File decompressed successfully and placed in destination folder", , "Decompression")
 
-        Catch ex As Exception
+        ' Data that is not gzip stops DecompressByte with an InvalidDataException, on Mono with an
+        ' IOException.
+        Catch ex As Exception When TypeOf ex Is System.IO.InvalidDataException OrElse (TypeOf ex Is System.IO.IOException AndAlso decompressedByte Is Nothing)
             MsgBox("Decompression failed. Reason: File used to decompress may not have gzip compression format")
+        Catch ex As Exception
+            MsgBox("Decompression failed. Reason: " & ex.Message)
         End Try
 
 
