@@ -69,7 +69,7 @@ Public Module AudioOut
             End If
 
             'scriviamo il buffer
-            res = WaveNative.waveOutWrite(m_hWaveOut, m_Buffers(m_ActualBuffer).Header, Marshal.SizeOf(m_Buffers(m_ActualBuffer).Header))
+            res = WaveNative.waveOutWrite(m_hWaveOut, m_Buffers(m_ActualBuffer).gcHandleHeader.AddrOfPinnedObject(), Marshal.SizeOf(m_Buffers(m_ActualBuffer).Header))
             If (res <> 0) Then
                 MsgBox("waveOutWrite - " & WaveNative.MMSYSERR(res))
                 ' The buffer was not queued, so the next call fills and writes it again.
@@ -100,7 +100,7 @@ Public Module AudioOut
         Loop
         Dim i As Integer
         For i = 0 To m_BufferCount - 1
-            res = WaveNative.waveOutUnprepareHeader(m_hWaveOut, m_Buffers(i).Header, Marshal.SizeOf(m_Buffers(i).Header))
+            res = WaveNative.waveOutUnprepareHeader(m_hWaveOut, m_Buffers(i).gcHandleHeader.AddrOfPinnedObject(), Marshal.SizeOf(m_Buffers(i).Header))
             If (res <> 0) Then MsgBox("waveOutUnprepareHeader - " & WaveNative.MMSYSERR(res))
         Next
         res = WaveNative.waveOutClose(m_hWaveOut)
@@ -149,7 +149,9 @@ Public Module AudioOut
             m_Buffers(i).Header.dwLoops = 0
             m_Buffers(i).Header.lpNext = IntPtr.Zero
             m_Buffers(i).Header.reserved = 0
-            res = WaveNative.waveOutPrepareHeader(m_hWaveOut, m_Buffers(i).Header, Marshal.SizeOf(m_Buffers(i).Header))
+            ' The driver keeps the address of the header it is given, so it gets the pinned copy.
+            Marshal.StructureToPtr(m_Buffers(i).Header, m_Buffers(i).gcHandleHeader.AddrOfPinnedObject(), False)
+            res = WaveNative.waveOutPrepareHeader(m_hWaveOut, m_Buffers(i).gcHandleHeader.AddrOfPinnedObject(), Marshal.SizeOf(m_Buffers(i).Header))
             'When called the waveout class feeds our buffers from waveheaders allocated to audio data memory locations
             If (res <> 0) Then
                 MsgBox("waveOutPrepareHeader - " & WaveNative.MMSYSERR(res))

@@ -68,14 +68,14 @@ Friend Class WaveNative
 
     Declare Function waveOutGetNumDevs Lib "winmm.dll" () As Int32
 
-    Declare Function waveOutPrepareHeader Lib "winmm.dll" (ByVal hWaveOut As IntPtr, ByRef lpWaveOutHdr As WaveHdr, ByVal uSize As Int32) As Int32
+    Declare Function waveOutPrepareHeader Lib "winmm.dll" (ByVal hWaveOut As IntPtr, ByVal lpWaveOutHdr As IntPtr, ByVal uSize As Int32) As Int32
 
-    Declare Function waveOutUnprepareHeader Lib "winmm.dll" (ByVal hWaveOut As IntPtr, ByRef lpWaveOutHdr As WaveHdr, ByVal uSize As Int32) As Int32
+    Declare Function waveOutUnprepareHeader Lib "winmm.dll" (ByVal hWaveOut As IntPtr, ByVal lpWaveOutHdr As IntPtr, ByVal uSize As Int32) As Int32
 
     '*************************************************'
     'PER IL CALLBACK FUCTION EVENTS Wave Header e ptr*'
     '*************************************************'
-    Declare Function waveOutWrite Lib "winmm.dll" (ByVal hWaveOut As IntPtr, ByRef lpWaveOutHdr As WaveHdr, ByVal uSize As Int32) As Int32
+    Declare Function waveOutWrite Lib "winmm.dll" (ByVal hWaveOut As IntPtr, ByVal lpWaveOutHdr As IntPtr, ByVal uSize As Int32) As Int32
     ''' <summary>
     ''' The device handle comes back through the ByRef hWaveOut. It is valid only when the return
     ''' value is 0.

@@ -316,7 +316,7 @@ int32_t waveOutUnprepareHeader(intptr_t h, WAVEHDR *hdr, int32_t size)
     return MMSYSERR_NOERROR;
 }
 
-/* The caller's header lives only for the call, so the queue keeps a copy of it. */
+/* The queue keeps a copy of the caller's header. */
 int32_t waveOutWrite(intptr_t h, WAVEHDR *hdr, int32_t size)
 {
     Dev *d = dev_of(h);

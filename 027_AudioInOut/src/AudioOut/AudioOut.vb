@@ -29,8 +29,9 @@ Public Module AudioOut
 
 
     ''' <summary>
-    ''' One output slot: the header given to waveOut, the sample array that lpData points to, and
-    ''' the pin handles that must stay allocated until the header is unprepared.
+    ''' One output slot: the header, whose pinned copy is given to waveOut, the sample array that
+    ''' lpData points to, and the pin handles that must stay allocated until the header is
+    ''' unprepared.
     ''' </summary>
     Private Structure Buffer
         Dim Header As Global.Audio_InOut.WaveNative.WaveNative.WAVEHDR
@@ -174,8 +175,10 @@ Public Module AudioOut
             m_Buffers(i).Header.dwLoops = 0&
             m_Buffers(i).Header.lpNext = IntPtr.Zero
             m_Buffers(i).Header.reserved = 0&
+            ' The driver keeps the address of the header it is given, so it gets the pinned copy.
+            System.Runtime.InteropServices.Marshal.StructureToPtr(m_Buffers(i).Header, m_Buffers(i).gcHandleHeader.AddrOfPinnedObject, False)
 
-            m_Result = Global.Audio_InOut.WaveNative.WaveNative.waveOutPrepareHeader(m_hWaveOut, m_Buffers(i).Header, System.Runtime.InteropServices.Marshal.SizeOf(m_Buffers(i).Header))
+            m_Result = Global.Audio_InOut.WaveNative.WaveNative.waveOutPrepareHeader(m_hWaveOut, m_Buffers(i).gcHandleHeader.AddrOfPinnedObject, System.Runtime.InteropServices.Marshal.SizeOf(m_Buffers(i).Header))
             Global.Audio_InOut.WaveNative.WaveNative.DecodeError("waveOutPrepareHeader", m_Result)
             If m_Result <> Global.Audio_InOut.WaveNative.WaveNative.MMSYSERR_NOERROR Then
                 m_OutBuffersCount = i + 1
@@ -221,7 +224,7 @@ Public Module AudioOut
             ' Up to 100 tries 100 ms apart while the driver still holds the header. Only the last
             ' result is reported.
             For cnt = 1 To 100
-                m_Result = Global.Audio_InOut.WaveNative.WaveNative.waveOutUnprepareHeader(m_hWaveOut, m_Buffers(i).Header, System.Runtime.InteropServices.Marshal.SizeOf(m_Buffers(i).Header))
+                m_Result = Global.Audio_InOut.WaveNative.WaveNative.waveOutUnprepareHeader(m_hWaveOut, m_Buffers(i).gcHandleHeader.AddrOfPinnedObject, System.Runtime.InteropServices.Marshal.SizeOf(m_Buffers(i).Header))
 
                 If m_Result = Global.Audio_InOut.WaveNative.WaveNative.MMSYSERR_NOERROR Then
                     Exit For    'v pripade diskoverani chyby neni restartovani potreba
@@ -286,7 +289,7 @@ Public Module AudioOut
             If m_ActualBuffer >= m_OutBuffersCount Then m_ActualBuffer = 0
             m_FillProc(m_Buffers(m_ActualBuffer).Data)
 
-            m_Result = Global.Audio_InOut.WaveNative.WaveNative.waveOutWrite(m_hWaveOut, m_Buffers(m_ActualBuffer).Header, System.Runtime.InteropServices.Marshal.SizeOf(m_Buffers(m_ActualBuffer).Header))
+            m_Result = Global.Audio_InOut.WaveNative.WaveNative.waveOutWrite(m_hWaveOut, m_Buffers(m_ActualBuffer).gcHandleHeader.AddrOfPinnedObject, System.Runtime.InteropServices.Marshal.SizeOf(m_Buffers(m_ActualBuffer).Header))
             ' Only a write the device accepted counts as queued.
             If m_Result = Global.Audio_InOut.WaveNative.WaveNative.MMSYSERR_NOERROR Then
                 Threading.Interlocked.Increment(m_OutBuffersActive)

@@ -102,12 +102,13 @@ Friend Module WaveNative
 
     ''' <summary>
     ''' A header must be prepared before waveOutWrite and unprepared before its memory is released.
-    ''' Unprepare fails with WAVERR_STILLPLAYING while the device still holds the buffer.
+    ''' Unprepare fails with WAVERR_STILLPLAYING while the device still holds the buffer. The driver
+    ''' keeps the header's address, so lpWaveOutHdr points at a pinned header.
     ''' </summary>
     <System.Runtime.InteropServices.DllImport("winmm.dll")> _
     Public Function waveOutPrepareHeader( _
        ByVal hWaveOut As IntPtr, _
-       ByRef lpWaveOutHdr As WAVEHDR, _
+       ByVal lpWaveOutHdr As IntPtr, _
        ByVal uSize As Integer _
        ) As Integer
     End Function
@@ -115,7 +116,7 @@ Friend Module WaveNative
     <System.Runtime.InteropServices.DllImport("winmm.dll")> _
     Public Function waveOutUnprepareHeader( _
           ByVal hWaveOut As IntPtr, _
-          ByRef lpWaveOutHdr As WAVEHDR, _
+          ByVal lpWaveOutHdr As IntPtr, _
          ByVal uSize As Integer) As Integer
     End Function
 
@@ -125,7 +126,7 @@ Friend Module WaveNative
     <System.Runtime.InteropServices.DllImport("winmm.dll")> _
     Public Function waveOutWrite( _
         ByVal hWaveOut As IntPtr, _
-        ByRef lpWaveOutHdr As WAVEHDR, _
+        ByVal lpWaveOutHdr As IntPtr, _
         ByVal uSize As Integer _
       ) As Integer
     End Function
@@ -173,10 +174,14 @@ Friend Module WaveNative
         ByVal hWaveOut As IntPtr _
         ) As Integer
     End Function
+    ''' <summary>
+    ''' lpInfo holds an MMTIME of 12 bytes: the time format in element 0 and the position from
+    ''' element 1.
+    ''' </summary>
     <System.Runtime.InteropServices.DllImport("winmm.dll")> _
     Public Function waveOutGetPosition( _
         ByVal hWaveOut As IntPtr, _
-        ByRef lpInfo As Integer, _
+        ByVal lpInfo() As Integer, _
         ByVal uSize As Integer _
     ) As Integer
     End Function
