@@ -608,8 +608,8 @@ Partial Public Class talroZa
 
     Public Sub Undo()
         ' -1 marks that no snapshot is held. It is set after one restore, so a second Undo does
-        ' nothing until a new snapshot is taken.
-        If UndoHistoryPosition <> -1 Then
+        ' nothing until a new snapshot is taken. A new control or a loaded file holds none either.
+        If UndoHistoryPosition <> -1 AndAlso UndoHistory IsNot Nothing Then
             ' Without the closing paragraph mark, as in ParseText: Mono would add a line break.
             RTF.Rtf = Regex.Replace(UndoHistory, "\\par\s*\}[\s\x00]*$", "}")
             RTF.SelectionStart = UndoHistoryPosition

@@ -86,6 +86,8 @@ Public Class TalroZaTests
         Try
             Dim box As talroZa.talroZa = Editor(f)
             box.Text = "alpha beta"
+            Click(f, "MenuItem2_Click")                      ' Undo before any snapshot keeps the text
+            Assert.Equal("alpha beta", box.Text)
             box.SelectText(0, 6)
             Click(f, "MenuItem4_Click")                      ' Cut
             Assert.Equal("beta", box.Text)
