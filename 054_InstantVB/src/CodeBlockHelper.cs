@@ -1421,8 +1421,9 @@ class CodeBlockHelper
                         int open = strings_CS.RevparenthesisClosing(line, index, strings_CS.inputType.Round);
                         // The expression starts right after the ')' only when Conversion.Target is 0
                         // and strings_CS.LastWordOf of the text before the '(' equals "Function".
-                        // Otherwise the whole bracket group is stepped over.
-                        if ((int)Conversion.Target == 0)
+                        // Otherwise the whole bracket group is stepped over, and a ')' that opens
+                        // nowhere on the line ends the scan.
+                        if ((int)Conversion.Target == 0 && open > -1)
                         {
                             if (strings_CS.LastWordOf(line.Substring(0, open)) == "Function")
                             {
@@ -1518,7 +1519,7 @@ class CodeBlockHelper
                             break;
                     }
 
-                    if (index >= line.Length)
+                    if (index < 0 || index >= line.Length)
                     {
                         break; //Off end
                     }

@@ -312,10 +312,9 @@ internal class TextHelper
     for (int LineIndex = 0; LineIndex < LineCount; LineIndex++)
     {
       // A trailing '\r' is stripped so CRLF and LF line endings are not counted as differences.
-      if (LineIndex < Lines2.Count)
-        line2 = Lines2[LineIndex].TrimEnd('\r');
-      if (LineIndex < Lines1.Count)
-        line1 = Lines1[LineIndex].TrimEnd('\r');
+      // A line that one text lacks is null, so it differs from any line of the other.
+      line2 = LineIndex < Lines2.Count ? Lines2[LineIndex].TrimEnd('\r') : null;
+      line1 = LineIndex < Lines1.Count ? Lines1[LineIndex].TrimEnd('\r') : null;
       if (line2 != line1)
         return true;
     }
@@ -1991,13 +1990,15 @@ internal class TextHelper
       {
         int ArgsIndex = line.IndexOf("(", Index);
         string Args = strings_CS.InputArea(line, ArgsIndex, strings_CS.inputType.Round);
-        if (Args.Length > 0 && strings_CS.split(line, ',').Length == 1)
+        if (Args.Length > 0 && strings_CS.split(Args, ',').Length == 1)
         {
           string ToReplace;
           int Index1;
-          if (strings_CS.IsOutsideString(line, Index))
+          // A qualified name is cast with its qualifier: "x.o.Equals(b)" becomes
+          // "CType(x.o, Object).Equals(b)".
+          if (strings_CS.IsOutsideString(line, Index) && line[Index - 1] == '.')
           {
-            string NextObject = strings_CS.LeadingExpression(line.Substring(0, Index - 1));
+            string NextObject = strings_CS.GetPrecedingExpression(line.Substring(0, Index - 1));
             Index1 = Index - NextObject.Length - 1;
             ToReplace = NextObject + "." + identifier;
           }
@@ -2378,7 +2379,7 @@ internal class TextHelper
         else if (Attribuite.StartsWith("Function("))
           Attribute = Attribute.Replace("Function(", "FunctionAttribute(");
 
-        if (Count == 0)
+        if (attributes.Length == 0)
           attributes = Attribute;
         else
           attributes = attributes + ", " + Attribute;
@@ -2410,12 +2411,12 @@ internal class TextHelper
       Index++;
     }
     // Inside a Target:= argument, project resource and settings paths are rewritten, including any
-    // prefix back to the opening quote.
+    // prefix back to the opening quote. A qualified path with no quote before it is left.
     if (attributes.Replace(" ", "").ToUpper().IndexOf("Target:=".ToUpper()) > -1)
     {
       attributes = attributes.Replace(".Properties.Settings", ".Settings");
       int InsertIndex = -1;
-      while ((InsertIndex = attributes.IndexOf("Properties.Resources")) > -1)
+      while ((InsertIndex = attributes.IndexOf("Properties.Resources", InsertIndex + 1)) > -1)
       {
         if (attributes[InsertIndex - 1] == '.')
         {

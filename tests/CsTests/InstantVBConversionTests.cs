@@ -78,6 +78,15 @@ namespace CsTests
         }
 
         [Fact]
+        public void TargetNamingAQualifiedResourcesTypeOutsideQuotesEnds()
+        {
+            System.Threading.Tasks.Task<string> conversion = System.Threading.Tasks.Task.Run(() => StylizeCode.BeautifyAndStylizeSourceCode(Clean(
+                "[Editor(typeof(string), Target = typeof(App.Properties.Resources))]\nclass A\n{\n}\n", false), true, false, false, false));
+            Assert.True(conversion.Wait(60000), "The conversion did not end.");
+            Assert.Contains("GetType(App.Properties.Resources))> Class A", conversion.Result);
+        }
+
+        [Fact]
         public void OptionsForIIfNextTagsAndAsNewAreFollowed()
         {
             frmConversionWizard.t_bConvertConditionalToIIf = frmConversionWizard.t_bIncludeNextTags = true;

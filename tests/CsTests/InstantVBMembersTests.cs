@@ -51,6 +51,16 @@ namespace CsTests
         }
 
         [Fact]
+        public void EqualsOfAnObjectFieldCastsTheFieldWithItsQualifier()
+        {
+            string vb = StylizeCode.BeautifyAndStylizeSourceCode(InstantVBConversionTests.Clean(
+                "class B { public object w; }\nclass A\n{\n    object o;\n    B bb;\n    void M(object b, int c)\n    {\n" +
+                "        bool e = o.Equals(b), f = this.o.Equals(b);\n        Show(c, bb.w.Equals(b));\n    }\n}\n", false), true, false, false, false);
+            Assert.Contains("        Dim e As Boolean = CType(o, Object).Equals(b), f As Boolean = CType(Me.o, Object).Equals(b)\r\n" +
+                "        Show(c, CType(bb.w, Object).Equals(b))\r\n", vb);
+        }
+
+        [Fact]
         public void MethodGroupsJoinedObjectsCharCastsAndCastsOfCallsBecomeValidVB()
         {
             string vb = StylizeCode.BeautifyAndStylizeSourceCode(InstantVBConversionTests.Clean(
